@@ -1,0 +1,50 @@
+Partial Class MainForm
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents ToolStripButton40 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel3 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SoloPannelliToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SoloPannelliRigidToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SoloAsteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SoloVincoliToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SoloNLinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SoloNodiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SoloInterfacceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ModelloCompletoPPDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ElaborazionePPDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AvanzateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ParametriDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton36 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton35 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents VistaAssonometricaStandardToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator28 As ToolStripSeparator
+    Friend WithEvents SalvaVistaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VisteSalvateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripButton42 As ToolStripButton
+    Friend WithEvents ToolStripButton41 As ToolStripButton
+    Friend WithEvents ToolStripSeparator29 As ToolStripSeparator
+    Friend WithEvents ToolStripButton43 As ToolStripButton
+    Friend WithEvents ImageListElements As ImageList
+    Friend WithEvents ToolStripButton44 As ToolStripButton
+    Friend WithEvents EseguiModelloParzialeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenFile3DG As OpenFileDialog
+    Friend WithEvents ToolStripButton46 As ToolStripButton
+    Friend WithEvents OpzioniDiCalcoloToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EspoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FileDiTestoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ContextMenuStripPanel As ContextMenuStrip
+    Friend WithEvents PannelloToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ImpostaNodoDiControlloToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PareteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ImageListGeneral As ImageList
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Friend WithEvents ToolStrip9 As ToolStrip
+End Class

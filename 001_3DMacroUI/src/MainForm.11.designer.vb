@@ -1,0 +1,52 @@
+Partial Class MainForm
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents ToolStripLabel4 As ToolStripLabel
+    Friend WithEvents ToolStripButton47 As ToolStripButton
+    Friend WithEvents ListView2 As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents ToolStripButton48 As ToolStripButton
+    Friend WithEvents SaveFileDialog2 As SaveFileDialog
+    Friend WithEvents ModelliRecentiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Solo3DPToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenFileDialog3 As OpenFileDialog
+    Friend WithEvents ToolStripSeparator35 As ToolStripSeparator
+    Friend WithEvents OpzioniDellaMeshToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ZoomTuttoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents StrutturaAdAlberoDelModelloToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProprietàToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator32 As ToolStripSeparator
+    Friend WithEvents CaricoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ColoreDegliElementiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ImpostaColoreDegliElementiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents LegendaDeiColoriToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpzioniToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripButton49 As ToolStripButton
+    Friend WithEvents ToolStripSeparator16 As ToolStripSeparator
+    Friend WithEvents ToolStripSplitButton1 As ToolStripSplitButton
+    Friend WithEvents SaveToolStripButton As ToolStripSplitButton
+    Friend WithEvents SalvaConNomeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripButton50 As ToolStripButton
+    Friend WithEvents RecuperaBackupToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator17 As ToolStripSeparator
+    Friend WithEvents ContextMenuStripFrame As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As ToolStripMenuItem
+    Friend WithEvents ContextMenuStripFloor As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem11 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem12 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem13 As ToolStripMenuItem
+    Friend WithEvents RigidoCompostoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ContextMenuStripGRestraint As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem15 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem16 As ToolStripMenuItem
+    Friend WithEvents ContextMenuStripLineLoad As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem17 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem18 As ToolStripMenuItem
+End Class

@@ -1,0 +1,54 @@
+Partial Public Class MainForm
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents GreekToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PersianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChineseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents JapaneseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpzioniGeotecnicheToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Terreni As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Stratigrafie As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VerificheGeotecniche As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManualeUtenteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManualeTeoricoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManualeUtenteModuloGeotecnicoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManualeTeoricoModuloGeotecnicoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripLabel10 As ToolStripLabel
+    Friend WithEvents ApriIlFileLogToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VerificaGliScarichiDeiSolaiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_DebugBtn_temp As ToolStripMenuItem
+    Friend WithEvents ToolStripLabel21 As ToolStripLabel
+    Friend WithEvents ToolStripMenuItem33 As ToolStripMenuItem
+    Friend WithEvents CFormatInput1 As _3DMCore.cFormatInput
+    Friend WithEvents NumericUpDown2 As NumericUpDown
+    Friend WithEvents Button6 As Button
+    Friend WithEvents Button5 As Button
+    Friend WithEvents Button4 As Button
+    Friend WithEvents Button3 As Button
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents TextBox3 As TextBox
+    Friend WithEvents TextBox2 As TextBox
+    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents ToolStrip16 As ToolStrip
+    Friend WithEvents ToolStripLabel22 As ToolStripLabel
+    Friend WithEvents ToolStripButton70 As ToolStripButton
+    Friend WithEvents ToolStripMenuItem34 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator50 As ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem35 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem36 As ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox2 As ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem37 As ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox3 As ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem38 As ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox4 As ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem39 As ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox5 As ToolStripTextBox
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents Button10 As Button
+End Class

@@ -1,0 +1,49 @@
+Partial Class MainForm
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents ToolStripMenuItem40 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents ContextMenuStripSnap3D As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents InserisciLineaDiRiferimentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrizzontaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VerticaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator54 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EntrambeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox6 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents OffsetLineaDiRiferimentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EliminaLineaDiRiferimentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents ToolStripMenuItem41 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents ToolStripMenuItem42 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripBody As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RigidoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PareteToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelezionaPareteToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditaFormatoToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem47 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem48 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox7 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem49 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox8 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem50 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox9 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem51 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox10 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripMenuItem52 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator55 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ImpostaNodoDiControlloToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator56 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RispostaDellelementoSelezionatoToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeFrame2DTo3DToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+End Class

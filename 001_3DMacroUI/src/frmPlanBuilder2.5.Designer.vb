@@ -1,0 +1,54 @@
+Partial Class frmPlanBuilder2
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents CarichiLineaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CarichiLineaEliminaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CarichiLineaOrientamentoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CarichiLineaFormatoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem36 As ToolStripMenuItem
+    Friend WithEvents EliminaToolStripMenuItem7 As ToolStripMenuItem
+    Friend WithEvents CedimentiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DettagliArmaturaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CopiaDettagliArmaturaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents IncollaDettagliArmaturaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ApplicaSchemaArmaturaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator20 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
+    Friend WithEvents CaricoDaVentoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RegioniPieneToollStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem40 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator55 As ToolStripSeparator
+    Friend WithEvents AggiungiLineeGuidaSullaRegioneToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VerticaleCentrataToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OrizzontaleCentrataToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator56 As ToolStripSeparator
+    Friend WithEvents DueVerticaliCentrateToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents DueOrizzontaliCentrateToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents RinforzoCAMToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RinforzoConFibreToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator57 As ToolStripSeparator
+    Friend WithEvents MeshAutomaticaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EditaLaMeshToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpzioniDellaMeshToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CollegaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UsaCriteriGeometriciToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator59 As ToolStripSeparator
+    Friend WithEvents PersonalizzaICriteriPerQuestaRegioneToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SelezionaRegioniConfinantiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AdattaAllaTracciapareteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator61 As ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem54 As ToolStripMenuItem
+    Friend WithEvents AzioniConcentrateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CerottiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem55 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator64 As ToolStripSeparator
+    Friend WithEvents GroupFoundationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SeparaToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents RaggruppaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AssegnaStratigrafiaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EliminaStratigrafiaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator65 As ToolStripSeparator
+    Friend WithEvents SplitContainer6 As SplitContainer
+    Friend WithEvents SplitContainer5 As SplitContainer
+    Friend WithEvents Panel3 As Panel
+End Class

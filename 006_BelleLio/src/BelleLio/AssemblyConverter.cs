@@ -1,0 +1,15 @@
+using System.Drawing;
+
+namespace BelleLio
+{
+	internal sealed class AssemblyConverter
+	{
+		/// <summary>
+		/// Returns the Rectangle handle, the same value on every call.
+		/// </summary>
+		internal static System.RuntimeTypeHandle GetTypeHandle()
+		{
+			return typeof(Rectangle).TypeHandle;
+		}
+	}
+}

@@ -1,0 +1,15 @@
+using System.Collections.Generic;
+
+namespace BelleLio
+{
+	internal sealed class ClientOptions
+	{
+		/// <summary>
+		/// Overwrites the enumerator with a default that is tied to no list.
+		/// </summary>
+		internal static void Reset(ref List<TeltaZo.SerializeBinaryReader.XmlFileStream>.Enumerator value)
+		{
+			value = default(List<TeltaZo.SerializeBinaryReader.XmlFileStream>.Enumerator);
+		}
+	}
+}

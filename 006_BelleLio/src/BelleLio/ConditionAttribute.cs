@@ -1,0 +1,13 @@
+namespace BelleLio
+{
+	internal sealed class ConditionAttribute
+	{
+		/// <summary>
+		/// Inner arrays start null and must each be created before use.
+		/// </summary>
+		internal static float[][] CreateArray(int length)
+		{
+			return new float[length][];
+		}
+	}
+}

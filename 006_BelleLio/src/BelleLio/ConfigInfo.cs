@@ -1,0 +1,12 @@
+using System.Collections.Generic;
+
+namespace BelleLio
+{
+	internal sealed class ConfigInfo
+	{
+		/// <summary>
+		/// Static and shared, so all callers step through one enumerator.
+		/// </summary>
+		internal static IEnumerator<string> Value;
+	}
+}

@@ -1,0 +1,13 @@
+namespace BelleLio
+{
+	internal sealed class ConfigSerializer
+	{
+		/// <summary>
+		/// Every slot starts null, not an empty string.
+		/// </summary>
+		internal static string[] CreateArray(int length)
+		{
+			return new string[length];
+		}
+	}
+}

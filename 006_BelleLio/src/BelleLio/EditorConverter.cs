@@ -1,0 +1,15 @@
+using TeltaZo;
+
+namespace BelleLio
+{
+	internal sealed class EditorConverter
+	{
+		/// <summary>
+		/// Returns the ISerializableAsValue interface handle, the same on every call.
+		/// </summary>
+		internal static System.RuntimeTypeHandle GetTypeHandle()
+		{
+			return typeof(ISerializableAsValue).TypeHandle;
+		}
+	}
+}

@@ -1,0 +1,131 @@
+using TeltaZo;
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Reflection;
+
+namespace BelleLio
+{
+    class Icon
+    {
+        internal Type type;
+        internal Dictionary<string, DiskAttribute> dict = new Dictionary<string, DiskAttribute>();
+
+        /// <summary>
+        /// Keyed by type plus both flags, so the same type read in different modes gets separate
+        /// entries.
+        /// </summary>
+        private static Dictionary<Method, Icon> cache = new Dictionary<Method, Icon>();
+        private static HashSet<Type> vSkips = AssistantHelper.fontMap;
+        private static object threadSafe = new object();
+
+        internal static Icon Read(Type type, bool nameTable = true, bool createTable = false)
+        {
+            var method = new Method { type = type, nameTable = nameTable, createTable = createTable };
+            // The first lookup runs without the lock; only a miss takes the lock.
+            var data = ReflectUti.GetOrDefault(cache, method, null);
+
+            // The inner check repeats the same local, so a thread that waited on the lock still
+            // rebuilds and overwrites the entry another thread just stored.
+            if (data == null) lock (threadSafe) if (data == null)
+                    {
+                        if (vSkips == null)
+                        {
+                            vSkips = new HashSet<Type>();
+                            var ignore1 = vSkips.Add(Type.GetTypeFromHandle(VectorEditor.ResolveAssembly()));
+                            var ignore2 = vSkips.Add(Type.GetTypeFromHandle(PageDictionary.ResolveAssembly()));
+                        }
+
+                        data = new Icon();
+                        var fieldNames = new HashSet<string>();
+
+                        // Walks from the given type up through base types, stopping at the skip
+                        // set, so derived members come before base members.
+                        for (var t = type; t != null && t != Type.GetTypeFromHandle(VectorEditor.ResolveAssembly()) && !vSkips.Contains(t); t = t.BaseType)
+                        {
+                            // Members lacking a SerializeAttribute sort as order 0; OrderBy is
+                            // stable, so ties keep enumeration order.
+                            foreach (var field in ReflectUti.EnumFields(t, BindingFlags.FlattenHierarchy | BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public, false).OrderBy(u => ReflectUti.HasAttribute<SerializeAttribute>(u) ? ReflectUti.Attribute<SerializeAttribute>(u).order : 0))
+                            {
+                                var property = field as PropertyInfo;
+                                // Properties without a getter, and indexers, are skipped because
+                                // they cannot be read as a single value.
+                                if (property != null && (property.GetGetMethod(true) == null || property.GetGetMethod(true).GetParameters().Length > 0)) continue;
+
+                                string name;
+                                SerializeAttribute attribute;
+                                if (nameTable)
+                                {
+                                    var data1 = ReflectUti.Attribute<SerializeAttribute>(field);
+                                    // In name-table mode only attributed members count, and the
+                                    // first member seen with a name wins, so a derived member
+                                    // hides a base one of the same name.
+                                    if (data1 == null || fieldNames.Contains(data1.name)) continue;
+
+                                    name = data1.name;
+                                    attribute = data1;
+                                }
+                                else
+                                {
+                                    // Outside name-table mode members need no attribute; an empty
+                                    // or null name drops the member.
+                                    name = ReflectUti.Name(field, null, !createTable, false);
+
+                                    if (StringUti.IsNull(name)) continue;
+                                    attribute = ReflectUti.Attribute<SerializeAttribute>(field);
+                                }
+
+                                var ignore = fieldNames.Add(name);
+                                var disk = new DiskAttribute() { field = field, attribute = attribute };
+
+                                var type1 = ReflectUti.FieldType(field);
+                                // Nullable<T> is unwrapped so the native check below looks at T;
+                                // for int? the member is marked nullable and tested as int.
+                                if (type1.IsValueType)
+                                {
+                                    var type2 = Nullable.GetUnderlyingType(type1);
+                                    if (type2 != null)
+                                    {
+                                        disk.nullable = true;
+                                        type1 = type2;
+                                    }
+                                }
+
+                                var data2 = disk;
+                                data2.native = (null != attribute && attribute.nativeSerializer) || Serializer.IsAttribute(type1);
+
+                                // Indexer assignment, so a repeated name outside name-table mode
+                                // replaces the earlier entry instead of throwing.
+                                data.dict[name] = disk;
+                            }
+                        }
+
+                        cache[method] = data;
+                    }
+
+            // Reads the cache again, not the local, so the caller gets whatever entry is stored
+            // last.
+            return ReflectUti.GetOrDefault(cache, method, null);
+        }
+
+        internal class DiskAttribute
+        {
+            //成员
+            internal MemberInfo field;
+
+            internal SerializeAttribute attribute;
+
+            internal bool native;
+
+            internal bool nullable;
+        }
+        private struct Method
+        {
+            internal Type type;
+
+            internal bool nameTable;
+
+            internal bool createTable;
+        }
+    }
+}

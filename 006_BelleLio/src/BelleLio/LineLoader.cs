@@ -1,0 +1,13 @@
+namespace BelleLio
+{
+	internal sealed class LineLoader
+	{
+		/// <summary>
+		/// Every element starts at 0f; a negative length throws OverflowException.
+		/// </summary>
+		internal static float[] CreateArray(int length)
+		{
+			return new float[length];
+		}
+	}
+}

@@ -1,0 +1,12 @@
+namespace BelleLio
+{
+	/// <summary>
+	/// A mutable value type, so each copy changes independently of the original.
+	/// </summary>
+	internal struct StubContext
+	{
+		public System.Type type;
+		public string name;
+		public bool trim;
+	}
+}

@@ -1,0 +1,15 @@
+using TeltaZo;
+
+namespace BelleLio
+{
+	internal sealed class TreeNodeType
+	{
+		/// <summary>
+		/// Returns the ISerializable handle from the TeltaZo namespace import.
+		/// </summary>
+		internal static System.RuntimeTypeHandle GetTypeHandle()
+		{
+			return typeof(ISerializable).TypeHandle;
+		}
+	}
+}

@@ -1,0 +1,13 @@
+namespace BelleLio
+{
+	internal sealed class VectorEditor
+	{
+		/// <summary>
+		/// Returns the object handle, the root of every reference type.
+		/// </summary>
+		internal static System.RuntimeTypeHandle GetTypeHandle()
+		{
+			return typeof(object).TypeHandle;
+		}
+	}
+}

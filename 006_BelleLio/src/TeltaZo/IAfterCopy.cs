@@ -1,0 +1,10 @@
+namespace TeltaZo
+{
+	/// <summary>
+	/// Declares a single parameterless hook with no result or arguments.
+	/// </summary>
+	public interface IAfterCopy
+	{
+		void OnAfterCopy();
+	}
+}

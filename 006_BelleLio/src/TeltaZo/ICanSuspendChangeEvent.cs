@@ -1,0 +1,11 @@
+namespace TeltaZo
+{
+	/// <summary>
+	/// Declares the suspend and resume calls as a matched pair.
+	/// </summary>
+	public interface ICanSuspendChangeEvent
+	{
+		void SuspendChangedEvent();
+		void ResumeChangedEvent();
+	}
+}

@@ -1,0 +1,10 @@
+namespace TeltaZo
+{
+	/// <summary>
+	/// Declares a single parameterless change hook with no result.
+	/// </summary>
+	public interface IOnFieldChanged
+	{
+		void OnChanged();
+	}
+}

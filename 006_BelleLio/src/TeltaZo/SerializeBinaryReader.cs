@@ -1,0 +1,825 @@
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Drawing;
+using System.IO;
+using System.IO.Compression;
+using System.Reflection;
+using static BelleLio.ActivatorQueue;
+
+namespace TeltaZo
+{
+    public class SerializeBinaryReader : ISerializerReader, IDisposable
+    {
+        private Stream stream;
+
+        private SerializeAttribute currentAttribute;
+
+        private List<string> stringTable = new List<string>();
+
+        private Stack<Node> nodeStack = new Stack<Node>();
+
+        public SerializeAttribute saCurrent
+        {
+            get
+            {
+                return currentAttribute;
+            }
+            set
+            {
+                currentAttribute = value;
+            }
+        }
+
+        public IEnumerable<SerializableChildDef> Children
+        {
+            get
+            {
+                Node node = CurrentNode;
+                foreach (Node item in node.Nodes)
+                {
+                    nodeStack.Push(item);
+                    yield return new SerializableChildDef
+                    {
+                        Name = item.Name,
+                        Reader = this
+                    };
+                    nodeStack.Pop();
+                }
+            }
+        }
+
+        public IEnumerable<string> AttributeNames => CurrentNode.Attributes.Keys;
+
+        private SerializeBinaryReader(Stream stream)
+        {
+            this.stream = stream;
+            using (BinaryReader binaryReader = new BinaryReader(stream, ct, leaveOpen: true))
+            {
+                if (binaryReader.ReadInt32() != 1998681050)
+                {
+                    throw new Exception("Invalid format");
+                }
+            }
+            using (GZipStream gzipStream = new GZipStream(stream, CompressionMode.Decompress, leaveOpen: true))
+            {
+                using (BinaryReader binaryReader2 = new BinaryReader(gzipStream, ct, leaveOpen: true))
+                {
+                    int num = binaryReader2.ReadInt32();
+                    for (int i = 0; i < num; i++)
+                    {
+                        stringTable.Add(binaryReader2.ReadString());
+                    }
+                    if (ReadToken(binaryReader2) != 0)
+                    {
+                        throw new Exception("Invalid format");
+                    }
+                    Node item = ReadNode(binaryReader2);
+                    nodeStack.Push(item);
+                }
+            }
+        }
+
+        public void Dispose()
+        {
+        }
+
+        public bool HasAttribute(string name, Type type)
+        {
+            if (!CurrentNode.Attributes.ContainsKey(name))
+            {
+                return false;
+            }
+            return true;
+        }
+
+        public object Read(string name, Type type)
+        {
+            object obj = null;
+            Type type2 = MatchExpectedType(GetNodeType(CurrentNode), type);
+            if (type2 != null)
+            {
+                type = type2;
+            }
+            if (type != null)
+            {
+                object obj2 = CreateInstance(type);
+                if (obj2 != null)
+                {
+                    if (obj2 is ISerializeBeforeRead serializeBeforeRead)
+                    {
+                        serializeBeforeRead.OnBeforeRead();
+                    }
+                    if (obj2 is ISerializable serializable)
+                    {
+                        Serializer.ResolveAssembly(this, obj2);
+                        Serializer.ExitConfig(this, obj2);
+                        serializable.Read(this);
+                    }
+                    else
+                    {
+                        if (type == typeof(string))
+                        {
+                            throw new NotImplementedException();
+                        }
+                        ReadObject(obj2);
+                    }
+                    if (obj2 is ISerializeAfterRead serializeAfterRead)
+                    {
+                        serializeAfterRead.OnAfterRead();
+                    }
+                }
+                obj = obj2;
+                Serializer.RaiseAfterLoad(this, obj2);
+            }
+            return obj;
+        }
+
+        public object ReadAttribute(string name)
+        {
+            return null;
+        }
+
+        public object ReadAttribute(MemberInfo mi, string name, Type type)
+        {
+            if (!CurrentNode.Attributes.ContainsKey(name))
+            {
+                return null;
+            }
+            try
+            {
+                object obj = CurrentNode.Attributes[name].Value;
+                if (type == typeof(object))
+                {
+                    return obj;
+                }
+                if (obj != null)
+                {
+                    if (type == typeof(bool))
+                    {
+                        return (obj is bool boolValue) ? boolValue : false;
+                    }
+                    if (type == typeof(int))
+                    {
+                        return (obj is int intValue) ? intValue : 0;
+                    }
+                    if (type == typeof(long))
+                    {
+                        return (obj is long longValue) ? longValue : 0L;
+                    }
+                    if (type == typeof(float))
+                    {
+                        return (obj is float floatValue) ? floatValue : 0f;
+                    }
+                    if (type == typeof(double))
+                    {
+                        return (obj is double doubleValue) ? doubleValue : 0d;
+                    }
+                    if (type == typeof(decimal))
+                    {
+                        return (obj is decimal decimalValue) ? decimalValue : 0m;
+                    }
+                    if (type == typeof(string))
+                    {
+                        return obj as string;
+                    }
+                    if (type == typeof(DateTime))
+                    {
+                        return (obj is long dateTicks) ? new DateTime(dateTicks, DateTimeKind.Utc) : (DateTime)Defs.Null;
+                    }
+                    if (type == typeof(TimeSpan))
+                    {
+                        return (obj is long spanTicks) ? TimeSpan.FromTicks(spanTicks) : (TimeSpan)Defs.Null;
+                    }
+                    if (type == typeof(Color))
+                    {
+                        return (obj is int argb) ? Color.FromArgb(argb) : Color.Black;
+                    }
+                    if (DaltaraUti.HasInterface(type, typeof(ISerializableAsValue)))
+                    {
+                        ISerializableAsValue serializableAsValue = (ISerializableAsValue)CreateInstance(type);
+                        if (serializableAsValue is ISerializeBeforeRead serializeBeforeRead)
+                        {
+                            serializeBeforeRead.OnBeforeRead();
+                        }
+                        serializableAsValue.SerializableValue = (obj as string);
+                        if (serializableAsValue is ISerializeAfterRead serializeAfterRead)
+                        {
+                            serializeAfterRead.OnAfterRead();
+                        }
+                        return serializableAsValue;
+                    }
+                    if (mi != null && mi.HasAttribute<SerializeAttribute>() && mi.Attribute<SerializeAttribute>().nativeSerializer)
+                    {
+                        object obj2 = (obj as string).Deserialize();
+                        if (obj2 != null && type.IsAssignableFrom(obj2.GetType()))
+                        {
+                            return obj2;
+                        }
+                        return null;
+                    }
+                    if (type == typeof(Point))
+                    {
+                        return (!(obj is Point point)) ? new Point() : point;
+                    }
+                    if (type == typeof(Rectangle))
+                    {
+                        return (!(obj is Rectangle rectangle)) ? default(Rectangle) : rectangle;
+                    }
+                    if (type.IsEnum)
+                    {
+                        return ReflectUti.EnumFromName(type, stringTable[(int)obj], ignorecase: false, hasParameter: false);
+                    }
+                    if (type == typeof(double[]))
+                    {
+                        return obj as double[];
+                    }
+                }
+            }
+            catch
+            {
+                return null;
+            }
+            if (type == typeof(int))
+            {
+                return (int)Defs.Null;
+            }
+            if (type == typeof(long))
+            {
+                return (long)Defs.Null;
+            }
+            if (type == typeof(double))
+            {
+                return (double)Defs.Null;
+            }
+            return null;
+        }
+
+        public object ReadChild(SerializableChildDef cd, Type type)
+        {
+            Type type2 = MatchExpectedType(GetNodeType(CurrentNode), type);
+            if (type2 != null)
+            {
+                type = type2;
+            }
+            if (Serializer.IsAttribute(type) && CurrentNode.Attributes.ContainsKey("fields"))
+            {
+                return CurrentNode.Attributes["fields"].Value;
+            }
+            object obj = CreateInstance(type);
+            if (obj == null)
+            {
+                return null;
+            }
+            if (obj is ISerializeBeforeRead serializeBeforeRead)
+            {
+                serializeBeforeRead.OnBeforeRead();
+            }
+            if (obj is ISerializableAsValue serializableAsValue && CurrentNode.Attributes.ContainsKey("value"))
+            {
+                serializableAsValue.SerializableValue = (CurrentNode.Attributes["value"].Value as string);
+            }
+            else if (obj is ISerializable serializable)
+            {
+                Serializer.ResolveAssembly(this, obj);
+                Serializer.ExitConfig(this, obj);
+                serializable.Read(this);
+            }
+            else
+            {
+                ReadObject(obj);
+            }
+            if (obj is ISerializeAfterRead serializeAfterRead)
+            {
+                serializeAfterRead.OnAfterRead();
+            }
+            return obj;
+        }
+
+        public void ReadChild(SerializableChildDef cd, object o)
+        {
+            if (o == null)
+            {
+                return;
+            }
+            Type type = o.GetType();
+            if (type == typeof(string))
+            {
+                throw new NotImplementedException();
+            }
+            if (type == typeof(int))
+            {
+                throw new NotImplementedException();
+            }
+            if (type == typeof(long))
+            {
+                throw new NotImplementedException();
+            }
+            if (type == typeof(double))
+            {
+                throw new NotImplementedException();
+            }
+            if (type == typeof(float))
+            {
+                throw new NotImplementedException();
+            }
+            if (o is ISerializeBeforeRead serializeBeforeRead)
+            {
+                serializeBeforeRead.OnBeforeRead();
+            }
+            if (o is ISerializableAsValue serializableAsValue && CurrentNode.Attributes.ContainsKey("value"))
+            {
+                o = ReflectUti.Create(type);
+                serializableAsValue.SerializableValue = (CurrentNode.Attributes["value"].Value as string);
+            }
+            else if (o is ISerializable serializable)
+            {
+                Serializer.ResolveAssembly(this, o);
+                Serializer.ExitConfig(this, o);
+                serializable.Read(this);
+            }
+            else
+            {
+                ReadObject(o);
+            }
+            if (o is ISerializeAfterRead serializeAfterRead)
+            {
+                serializeAfterRead.OnAfterRead();
+            }
+        }
+
+        public string ReadContent(SerializableChildDef cd)
+        {
+            return CurrentNode.Content;
+        }
+
+        public string ReadContent()
+        {
+            return CurrentNode.Content;
+        }
+
+        private Node CurrentNode
+        {
+            get
+            {
+                return nodeStack.Peek();
+            }
+        }
+
+        public void Read(string name, object o)
+        {
+            if (CurrentNode.Name != name)
+            {
+                throw new Exception("Invalid format");
+            }
+            if (o is ISerializeBeforeRead serializeBeforeRead)
+            {
+                serializeBeforeRead.OnBeforeRead();
+            }
+            if (o is ISerializable serializable)
+            {
+                Serializer.ResolveAssembly(this, o);
+                Serializer.ExitConfig(this, o);
+                serializable.Read(this);
+            }
+            else
+            {
+                ReadObject(o);
+            }
+            if (o is ISerializeAfterRead serializeAfterRead)
+            {
+                serializeAfterRead.OnAfterRead();
+            }
+        }
+
+        private void ReadDictionary(IDictionary dictionary)
+        {
+            if (dictionary == null)
+            {
+                return;
+            }
+            SerializeDictionaryAttribute serializeDictionaryAttribute = saCurrent as SerializeDictionaryAttribute;
+            string text = (serializeDictionaryAttribute != null) ? serializeDictionaryAttribute.rowName : "row";
+            string text2 = (serializeDictionaryAttribute != null) ? serializeDictionaryAttribute.keyName : "key";
+            Type type = dictionary.GetType().GetGenericArguments()[0];
+            Type type2 = dictionary.GetType().GetGenericArguments()[1];
+            foreach (Node item in CurrentNode.Nodes)
+            {
+                if (!(item.Name != text))
+                {
+                    nodeStack.Push(item);
+                    try
+                    {
+                        object key = ReadAttribute(null, text2, type) ?? ReadAttribute(null, "value", type);
+                        object obj = ReadAttribute(null, "fields", type2);
+                        bool flag = obj == null && "input" == (ReadAttribute(null, "fields", typeof(string)) as string);
+                        if (obj == null && !flag)
+                        {
+                            string typeText = GetTypeName(CurrentNode);
+                            Type type3 = (!typeText.IsNull()) ? MatchExpectedType(typeText.FindType(), type2) : null;
+                            if (type3 == null)
+                            {
+                                type3 = type2;
+                            }
+                            obj = CreateInstance(type3);
+                            if (obj == null)
+                            {
+                                continue;
+                            }
+                            if (obj is ISerializeBeforeRead serializeBeforeRead)
+                            {
+                                serializeBeforeRead.OnBeforeRead();
+                            }
+                            if (obj is ISerializable serializable)
+                            {
+                                Serializer.ResolveAssembly(this, obj);
+                                Serializer.ExitConfig(this, obj);
+                                serializable.Read(this);
+                            }
+                            else
+                            {
+                                ReadObject(obj);
+                            }
+                            if (obj is ISerializeAfterRead serializeAfterRead)
+                            {
+                                serializeAfterRead.OnAfterRead();
+                            }
+                        }
+                        dictionary[key] = obj;
+                        continue;
+                    }
+                    finally
+                    {
+                        nodeStack.Pop();
+                    }
+                }
+            }
+        }
+
+        private void ReadList(IList list)
+        {
+            SerializeListAttribute serializeListAttribute = saCurrent as SerializeListAttribute;
+            string text = (serializeListAttribute != null) ? serializeListAttribute.rowName : "row";
+            list.Clear();
+            Type implementedType = ReflectUti.GetImplementedType(list);
+            if (Serializer.IsAttribute(implementedType))
+            {
+                foreach (Node item in CurrentNode.Nodes)
+                {
+                    if (!(item.Name != text))
+                    {
+                        nodeStack.Push(item);
+                        try
+                        {
+                            list.Add(ReadAttribute(null, "fields", implementedType));
+                            continue;
+                        }
+                        finally
+                        {
+                            nodeStack.Pop();
+                        }
+                    }
+                }
+                return;
+            }
+            foreach (Node item2 in CurrentNode.Nodes)
+            {
+                if (!(item2.Name != text))
+                {
+                    nodeStack.Push(item2);
+                    try
+                    {
+                        string typeText = GetTypeName(CurrentNode);
+                        if (typeText.IsNull() && implementedType == null)
+                        {
+                            continue;
+                        }
+                        Type type = typeText.IsNull() ? implementedType : MatchExpectedType(typeText.FindType(), implementedType);
+                        if (type != null)
+                        {
+                            if (Serializer.IsAttribute(type))
+                            {
+                                list.Add(ReadAttribute(null, "fields", type));
+                                continue;
+                            }
+                            object obj = CreateInstance(type);
+                            if (obj != null)
+                            {
+                                if (obj is ISerializeBeforeRead serializeBeforeRead)
+                                {
+                                    serializeBeforeRead.OnBeforeRead();
+                                }
+                                if (obj is ISerializable serializable)
+                                {
+                                    Serializer.ResolveAssembly(this, obj);
+                                    Serializer.ExitConfig(this, obj);
+                                    serializable.Read(this);
+                                }
+                                else
+                                {
+                                    ReadObject(obj);
+                                }
+                                if (obj is ISerializeAfterRead serializeAfterRead)
+                                {
+                                    serializeAfterRead.OnAfterRead();
+                                }
+                                list.Add(obj);
+                            }
+                        }
+                        continue;
+                    }
+                    finally
+                    {
+                        nodeStack.Pop();
+                    }
+                }
+            }
+        }
+
+        private void ReadObject(object target)
+        {
+            if (target is IDictionary dictionary)
+            {
+                ReadDictionary(dictionary);
+                return;
+            }
+            if (target is IList list)
+            {
+                ReadList(list);
+                return;
+            }
+            if (target is ISerializableAsValue serializableAsValue && CurrentNode.Attributes.ContainsKey("value"))
+            {
+                serializableAsValue.SerializableValue = (CurrentNode.Attributes["value"].Value as string);
+                return;
+            }
+            Serializer.ResolveAssembly(this, target);
+            Serializer.ExitConfig(this, target);
+            Serializer.RaiseAfterLoad(this, target);
+        }
+
+        public static T ReadFromFile<T>(string filename, string name) where T : class
+        {
+            object obj = ReflectUti.Create(typeof(T));
+            ReadFromFile(filename, name, obj);
+            return (T)obj;
+        }
+
+        public static void ReadFromFile(string filename, string name, object o)
+        {
+            using (FileStream fileStream = File.OpenRead(filename))
+            {
+                using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(fileStream))
+                {
+                    serializeBinaryReader.Read(name, o);
+                }
+            }
+        }
+
+        public static void ReadFromStream(Stream stream, string name, object o)
+        {
+            using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(stream))
+            {
+                serializeBinaryReader.Read(name, o);
+            }
+        }
+
+        public static object ReadFromStream(Stream stream, string name, Type type)
+        {
+            using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(stream))
+            {
+                return serializeBinaryReader.Read(name, type);
+            }
+        }
+
+        public static T ReadFromStream<T>(Stream stream, string name) where T : class
+        {
+            using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(stream))
+            {
+                return serializeBinaryReader.Read(name, typeof(T)) as T;
+            }
+        }
+
+        public static void ReadFromString(string binaryString, string name, object o)
+        {
+            using (MemoryStream memoryStream = new MemoryStream())
+            {
+                memoryStream.Write(binaryString.DecodeBase64ToBytes());
+                memoryStream.Position = 0L;
+                using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(memoryStream))
+                {
+                    serializeBinaryReader.Read(name, o);
+                }
+            }
+        }
+
+        public static object ReadFromString(string binaryString, string name, Type type)
+        {
+            using (MemoryStream memoryStream = new MemoryStream())
+            {
+                memoryStream.Write(binaryString.DecodeBase64ToBytes());
+                memoryStream.Position = 0L;
+                using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(memoryStream))
+                {
+                    return serializeBinaryReader.Read(name, type);
+                }
+            }
+        }
+
+        public static T ReadFromString<T>(string binaryString, string name) where T : class
+        {
+            using (MemoryStream memoryStream = new MemoryStream())
+            {
+                byte[] buffer = binaryString.DecodeBase64ToBytes();
+                memoryStream.Write(buffer);
+                memoryStream.Position = 0L;
+                using (SerializeBinaryReader serializeBinaryReader = new SerializeBinaryReader(memoryStream))
+                {
+                    if (serializeBinaryReader.nodeStack.Count == 0 || serializeBinaryReader.nodeStack.Peek().Name != name)
+                    {
+                        return null;
+                    }
+                    Node node = serializeBinaryReader.nodeStack.Peek();
+                    return new SerializableChildDef
+                    {
+                        Name = node.Name,
+                        Reader = serializeBinaryReader
+                    }.Read<T>();
+                }
+            }
+        }
+
+        private object ReadValue(BinaryReader reader)
+        {
+            switch ((DiskSite)reader.ReadByte())
+            {
+                case DiskSite.fontMap:
+                    return reader.ReadBoolean();
+                case DiskSite.rootUrl:
+                    return reader.ReadInt32();
+                case DiskSite.currentLine:
+                    return reader.ReadInt64();
+                case DiskSite.sessionLength:
+                    return reader.ReadSingle();
+                case DiskSite.cancelDisposed:
+                    return reader.ReadDouble();
+                case DiskSite.versionLength:
+                    return reader.ReadDecimal();
+                case DiskSite.timerAvailable:
+                    return reader.ReadString();
+                case DiskSite.timerCollection:
+                    return new Point(reader.ReadInt32(), reader.ReadInt32());
+                case DiskSite.reasonHeader:
+                    return new Rectangle(reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32());
+                case DiskSite.urlHeader:
+                    {
+                        int num2 = reader.ReadInt32();
+                        double[] array2 = new double[num2];
+                        for (int i = 0; i < num2; i++)
+                        {
+                            array2[i] = reader.ReadDouble();
+                        }
+                        return array2;
+                    }
+                default:
+                    return null;
+            }
+        }
+
+        private Node ReadNode(BinaryReader reader)
+        {
+            Node node = new Node();
+            BookmarkToken bookmarkToken;
+            while ((bookmarkToken = ReadToken(reader)) != BookmarkToken.rootUrl)
+            {
+                switch (bookmarkToken)
+                {
+                    case BookmarkToken.currentLine:
+                        node.Name = stringTable[reader.ReadInt32()];
+                        break;
+                    case BookmarkToken.sessionLength:
+                        {
+                            NodeAttribute nodeAttribute = ReadNodeAttribute();
+                            node.Attributes[nodeAttribute.Name] = nodeAttribute;
+                            break;
+                        }
+                    case BookmarkToken.cancelDisposed:
+                        node.Content = reader.ReadString();
+                        break;
+                    case BookmarkToken.versionLength:
+                        node.Nodes.Add(new Node
+                        {
+                            Name = reader.ReadString(),
+                            Content = reader.ReadString()
+                        });
+                        break;
+                    case BookmarkToken.fontMap:
+                        node.Nodes.Add(ReadNode(reader));
+                        break;
+                    default:
+                        throw new Exception("Invalid format");
+                }
+            }
+            return node;
+
+            NodeAttribute ReadNodeAttribute()
+            {
+                NodeAttribute attribute = new NodeAttribute
+                {
+                    Name = stringTable[reader.ReadInt32()]
+                };
+                attribute.Value = ReadValue(reader);
+                if (attribute.Value == null)
+                {
+                    throw new Exception("Invalid format");
+                }
+                return attribute;
+            }
+        }
+
+        private static BookmarkToken ReadToken(BinaryReader reader)
+        {
+            return (BookmarkToken)reader.ReadByte();
+        }
+
+        private static string GetTypeName(Node node)
+        {
+            if (node == null)
+            {
+                return null;
+            }
+            if (node.Attributes.ContainsKey("className"))
+            {
+                return node.Attributes["className"].Value as string;
+            }
+            if (node.Attributes.ContainsKey("t"))
+            {
+                return node.Attributes["t"].Value as string;
+            }
+            return null;
+        }
+
+        private static Type GetNodeType(Node node)
+        {
+            string typeText = GetTypeName(node);
+            if (!typeText.IsNull())
+            {
+                return typeText.FindType();
+            }
+            return null;
+        }
+
+        private static Type MatchExpectedType(Type found, Type expected)
+        {
+            if (found == null || expected == null || expected.IsAssignableFrom(found))
+            {
+                return found;
+            }
+            return null;
+        }
+
+        private static object CreateInstance(Type type)
+        {
+            if (type == null)
+            {
+                return null;
+            }
+            if (type == typeof(string))
+            {
+                return "";
+            }
+            if (type == typeof(int))
+            {
+                return 0;
+            }
+            if (type == typeof(long))
+            {
+                return 0L;
+            }
+            ConstructorInfo constructor = type.GetConstructor(BindingFlags.CreateInstance | BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic, null, Type.EmptyTypes, null);
+            if (constructor == null || type.IsAbstract)
+            {
+                return null;
+            }
+            return constructor.Invoke(null);
+        }
+
+        private class Node
+        {
+            internal string Name;
+
+            internal string Content;
+
+            internal Dictionary<string, NodeAttribute> Attributes = new Dictionary<string, NodeAttribute>();
+
+            internal List<Node> Nodes = new List<Node>();
+        }
+
+        private class NodeAttribute
+        {
+            internal string Name;
+
+            internal object Value;
+        }
+    }
+}

@@ -1,0 +1,292 @@
+using System.Collections;
+using System.Collections.Generic;
+using System.Windows.Forms;
+using _3DMCore;
+using BaseLyr;
+using ModelManagement;
+using ReportBase;
+using BelleLio;
+
+namespace ReportLibrary;
+
+internal partial class Report3DMacro : ReportBase.ReportBase
+{
+	/// <summary>
+	/// Lazily yields up to two tables, deformable then rigid. Each is built only when the table is
+	/// selected and the model has at least one slab of that kind.
+	/// </summary>
+	private IEnumerable<Table> Read__DispAndForceDeformableFloor()
+	{
+		int idCol = 0;
+		string[] formatType, array;
+		formatType = null;
+		array = null;
+		if (tableselected.Contains(ReportTableEnum.DispAndForceDeformableFloor) && CBPlateCount > 0)
+		{
+			// The column count passed here must match the columns added below: five main headers
+			// over nine sub-columns.
+			Table info = InitArray(ref formatType, ref array, 9);
+			// SetProgressiveMessagges(ref ww) advances ww on each call, so the order of these
+			// calls decides which message each header gets. Inserting a call shifts every later
+			// header and legend entry.
+			ww = 1112;
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, "Id", 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			// The last main header spans five sub-columns: node, u, v, Fx and Fy.
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 5, Alignment.Left);
+			AddColumn(ref info, ref array, ref idCol, result: string.Empty, type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNm);
+			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
+			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
+			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
+			AddColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), ref formatType);
+			AddColumn(ref info, ref array, ref idCol, result: "u", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "v", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "Fx", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "Fy", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			int num = 0;
+			int num2 = 0;
+			// The size starts at 1, so array2 always has at least two slots even when no body
+			// reports plate nodes.
+			int num3 = 1;
+			foreach (var cBody in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
+			{
+				int num4 = ((CompoundBody)cBody).CountPlateNodes();
+				if (num4 > num3)
+				{
+					num3 = num4;
+				}
+			}
+
+			// Slots are doubled so one array can hold a body's computational nodes followed by its
+			// edge mesh nodes.
+			num3 *= 2;
+			foreach (CompoundBody cBody2 in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
+			{
+				// Skips bodies with no format and bodies that are not suspended deformable slabs.
+				if (TeltaZo.ReflectUti.IsNull(cBody2.GetFormat()) ||
+				    cBody2.GetFormat().StructuralBehaviour !=
+				    FloorTemplate.StructuralType.SuspendedDeformableSlab) continue;
+				bool flag2 = true;
+				// num2 is reset only per compound body, so node ids of every element in the same
+				// floor body go into one array.
+				num2 = 0;
+				int[] array2 = new int[num3];
+				foreach (SimpleBody simpleBody in cBody2.Elements)
+				{
+					// num starts at -1 so that after both loops it is the last index used for this
+					// element's nodes.
+					num = -1;
+					bool flag3 = true;
+					foreach (Node node in ((WallElement)simpleBody).ComputationalNode)
+					{
+						num++;
+						array2[num2] = node.Id;
+						num2++;
+					}
+
+					foreach (SimpleBodyEdge sbe in simpleBody.Edge)
+						foreach (Node node in sbe.ComputationalMeshNodes)
+						{
+							num++;
+							array2[num2] = node.Id;
+							num2++;
+						}
+
+					// Row -1 is the barycentre row, so an element writes num*2+3 rows. For
+					// example, num = 3 gives j from -1 to 7, which is 9 rows. This matches the row
+					// span passed to SetRow for the merged cells.
+					for (int j = -1; j <= num * 2 + 1; j++)
+					{
+						// Only the first row of a floor body writes level and id, merged over the
+						// element's rows. Later rows write "@" placeholders that continue the
+						// merged cell.
+						if (flag2)
+						{
+							SetRow(ref info, ref array, ref idCol, cBody2.FloorLevel.Level, num * 2 + 3, 1, 2);
+							SetRow(ref info, ref array, ref idCol, cBody2.Id, num * 2 + 3);
+							flag2 = false;
+						}
+						else
+						{
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+						}
+
+						// The element id and format name work the same way, once per element.
+						if (flag3)
+						{
+							SetRow(ref info, ref array, ref idCol, simpleBody.Id, num * 2 + 3);
+							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name, num * 2 + 3);
+							flag3 = false;
+						}
+						else
+						{
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+						}
+
+						if (j == -1)
+						{
+							SetRow(ref info, ref array, ref idCol, "Baric");
+						}
+						else if (array2[j] != 0)
+						{
+							SetRow(ref info, ref array, ref idCol, array2[j]);
+						}
+						else
+						{
+							// An empty closing slot is filled with the first id, so the last
+							// segment ends on the starting node.
+							if (array2[j - num] == 0)
+							{
+								array2[j - num] = array2[0];
+							}
+
+							SetRow(ref info, ref array, ref idCol, array2[j - num - 1] + " - " + array2[j - num]);
+						}
+
+						// Each call passes j, so row -1 reads the barycentre values and other rows
+						// read node or segment values.
+						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).x,
+							column: 2);
+						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).y,
+							column: 2);
+						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).x, column: 2);
+						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).y, column: 2);
+					}
+				}
+			}
+
+			if (info != null)
+			{
+				// The title and legend are set only after all rows exist. Legend messages are
+				// numbered from 1101 through ww.
+				info.text = SetProgressiveMessagges(1111);
+				ww = 1101;
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				// This entry is added hidden, but it still uses up a message number.
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww), null, hide: true);
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+			}
+
+			yield return info;
+		}
+
+		if (tableselected.Contains(ReportTableEnum.DispAndForceRigidFloor) && CBRigidCount > 0)
+		{
+			// The rigid table has ten columns: six main headers, with the last two spanning three
+			// sub-columns each for displacement and force.
+			Table info = InitArray(ref formatType, ref array, 10);
+			ww = 1132;
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, "Id", 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
+			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
+			AddColumn(ref info, ref array, ref idCol, result: string.Empty, type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNm);
+			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
+			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
+			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
+			AddColumn(ref info, ref array, ref idCol, result: "u", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "v", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "w", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "Fx", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "Fy", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, result: "Fz", type: ref formatType,
+				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			foreach (CompoundBody cBody in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
+			{
+				bool flag2 = true;
+				if (!TeltaZo.ReflectUti.IsNull(cBody.GetFormat()) &&
+				    cBody.GetFormat().StructuralBehaviour == FloorTemplate.StructuralType.SuspendedRigidSlab)
+				{
+					foreach (SimpleBody simpleBody in cBody.Elements)
+					{
+						if (flag2)
+						{
+							// A rigid slab body gets a single set of displacements and forces,
+							// taken from its first element at index -1. These values are merged
+							// over all Count element rows.
+							SetRow(ref info, ref array, ref idCol, cBody.FloorLevel.Level,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							SetRow(ref info, ref array, ref idCol, cBody.Id, ((CollectionBase)cBody.Elements).Count);
+							SetRow(ref info, ref array, ref idCol, simpleBody.Id);
+							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name);
+							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).x,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).y,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).z,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).x,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).y,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).z,
+								((CollectionBase)cBody.Elements).Count, column: 2);
+							flag2 = false;
+						}
+						else
+						{
+							// Later elements add only their own id and name. Every shared column
+							// gets "@" so the merged cell continues.
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, simpleBody.Id);
+							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+						}
+					}
+				}
+			}
+
+			if (info != null)
+			{
+				info.text = SetProgressiveMessagges(1131);
+				ww = 1119;
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww), null, hide: true);
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				// This hidden entry sits between the displacement and force entries and still uses
+				// up a message number.
+				SetLegend(ref info, rient(2) + SetProgressiveMessagges(ref ww), null, hide: true);
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+				SetLegend(ref info, rient(4) + SetProgressiveMessagges(ref ww));
+			}
+
+			yield return info;
+		}
+	}
+}

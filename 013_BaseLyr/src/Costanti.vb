@@ -1,0 +1,270 @@
+Imports System.Drawing.Drawing2D
+Imports System.Drawing
+Imports Microsoft.Office.Interop
+
+''' <summary>
+''' DoNotModify is 0, so a new or unassigned variable of this type means no change to the mesh.
+''' </summary>
+Public Enum MeshOperationType
+    DoNotModify = 0
+    MakeFull = 1
+    MakeVoid = 2
+    SetToBackup = 3
+End Enum
+
+''' <summary>
+''' Values are explicit and jump from 5 to 10. Keep existing numbers when adding modes, because code
+''' that stores or compares them as integers depends on them.
+''' </summary>
+Public Enum ModeOfUseEnum
+    SelectByClick = 1 '         'Seleziona singolo oggetto col mouse 
+    SelectByRect = 2 '          'Seleziona più oggetti con rettangolo. Per il momento questo è tutto quello che facciamo e poi dobbiamo obbligatoriamente tornare a pointer
+
+    EditObject = 3 'attivato un tool di editing
+
+    PasteFormat = 4 '           'Trasmetti bordi, bacchette ecc
+
+    MisureDistance = 5 ' Per misurare le distanze con il righello
+    DesignGuideLine = 10 '      'Uno oppure più click, POi torna a pointer
+    DesignLineaDiPianta = 11 '  'Uno oppure più click, poi torna a pointer
+
+    DesignOpening = 12 '        'Uno oppure più click, poi torna a pointer
+    DesignFrame = 13 '			    'Disegna nuovi telai
+    DesignColumn = 14 '         'Disegna nuovi pilastri
+    DesignSolaioPoligonale = 15 '       'Disegna nuovi solai poligonali
+    DesignRectangle = 16 '   'Disegna un rettangolo. Chiede input e poi torna in modalità pointer
+    DesignSolaioRect = 17 '    'Disegna nuovi solai rettangolari
+    DesignBeam = 18 '           'Disegna nuova trave di fondazione
+    DesignReinforcementDamage = 19 'Disegna nuova riparazione del muro
+    DesignTraceWB = 20 '          'Disegna traccia WB
+    DesignTraceWB4Click = 21 '          'Disegna traccia WB con quattro click
+    DesignMeshLine = 22 'Mesh Fem Design di un Elemento Mesh
+
+    DesignMeshLink = 23 '  'Collegamento tra nodi lungo un collegamento
+
+    StrechObject = 24 '    'Cambia dimensione muro/solaio (che va selezionato
+    StrechObjectRect = 25 'Cambia dimensiona solaio rettangolare
+    StrechPolyObject = 26 'Cambia dimensiona solaio poligonale
+
+    MoveObject = 27 '       'Muove asta o muro.  P.E.
+    RotateObject = 28 ' Ruota un oggetto selezionato secondo una manopola
+
+    DesignPointLoad = 29 '  'Disegna un carico puntuale
+
+    DesignLineLoad = 30 ' 'Agginge una lineload
+    DesignCorner = 31 '' Disengna un Corner di un solaio
+    DesignReferenceLine = 32 ' Disengna una Reference Line
+    UndoRedo = 33 ' per annullare lo sposataemnto
+
+    Wallnavigator = 34 'Abilita la modalità del WallNavigator, quindi accetta il click del muro da navigare
+    DesignLineFoundation = 35 ' Disengo una trave a platea
+    BreakObject = 36 ' break di un elemento
+    DesignPiers = 37
+    CopyObject = 38 ' Copylines
+    DesignPointDisp = 39
+End Enum
+
+Public Enum FrameOperationType
+    DoNotModifyNowIsVarious = 0
+    MakeFull = 1
+    MakeVoid = 2
+    DoNotModifyNowIsFull = 3
+    DoNotModifyNowIsVoid = 4
+    ''' <summary>
+    ''' No member has the value 5. Make is 6.
+    ''' </summary>
+    Make = 6 'Imposto il nuovo modulo e pareti opposte allo stato iniziale
+End Enum
+
+
+''' <summary>
+''' Il nodo è vincolato o no?
+''' </summary>
+Public Enum NodeAmmorsEnum
+    ''' <summary>
+    ''' Auto is the default value 0.
+    ''' </summary>
+    Auto = 0    'Si deduce dalla presenza di elementi finiti
+    Yes = 1     'ammorsato
+    No = 2      'non ammorsato - solo appoggiato
+End Enum
+
+''' <summary>
+''' Il vincolo, se presente, è fisso o può manifestare spostamento?
+''' </summary>
+Public Enum IsDispEnum
+    Null = 0     'no displacement
+    Disp = 1     'Displaceable joint
+    Force = 2    'Elastic joint, to which applied equivalent forces instead of using EF
+End Enum
+
+
+'Modo di usare il pannello
+Public Enum MultiButtonPurposeType
+    None = 0 'non è impostato
+    BasePointOrigin = 1 'Per dare un punto di origine esterno
+    CopyHere = 2 'Abilita il ciclo di copia in sequensa
+    EditDimension = 3 'Editing della dimensione minima
+End Enum
+
+Public Enum InsertPointType
+    DownLeft = 0
+    DownRight = 1
+    ''' <summary>
+    ''' The value 2 is not used: UpLeft is 3 and UpRight is 4.
+    ''' </summary>
+    UpLeft = 3
+    UpRight = 4
+End Enum
+
+
+Public Enum SnapTypeEnum
+    None = 0 'non desidera alcune snap
+    EndPoint = 1 'End point del singolo entità
+    MidlePoint = 2 'Mid point del singolo entità
+    IntersectionPoint = 3  'Intesezione tra due entità
+    NearPoint = 4   'Punto generico sull'entità
+    PerpendicularPoint = 5
+    Ortho = 6
+End Enum
+
+
+''' <summary>
+''' Values are implicit (0, 1, 2) and follow increasing severity. Inserting a member shifts every
+''' value after it.
+''' </summary>
+Public Enum DebugLevel
+    NORMAL
+    WARNING
+    CRITICAL
+End Enum
+
+
+Public Enum FrameConfigurationEnum
+    NoFrames = 0
+    Irregular = 1 'non c'è più una struttura telaio evidente
+    Beams = 2 'aste
+    Frames = 3 'telai isostatici
+    BeamsOrth = 4
+    FramesOrth = 5 'telai isostatici disposti ortogonalmente
+End Enum
+
+Public Enum PurposeType
+    NewInput = 0
+    Edit = 1
+End Enum
+
+Public Enum SolutionType
+    SloveWithO2K = 0
+    SaveAndSolveWithSeismic = 1
+End Enum
+
+
+Public Enum ConnectionType
+    Fillet = 0
+    Risega = 1
+End Enum
+
+
+''' <summary>
+''' Forma di imbarellamento, cioè angolazione rispetto a ortogonale
+''' </summary>
+Public Enum PlumbingType
+    ''' <summary>
+    ''' None is -1, so a variable left at its default value 0 holds DoublePlumbing, not None.
+    ''' </summary>
+    None = -1
+    DoublePlumbing = 0
+    ColumnPlumbing = 1
+    LinePlumbing = 2
+    RectPlumbing = 3
+End Enum
+
+Public Enum PlanLineClassificationEnum
+    ''' <summary>
+    ''' DoNotModify is -1. The default value 0 is StandAlone.
+    ''' </summary>
+    DoNotModify = -1
+    StandAlone = 0
+    PerimetralLeft = 1
+    PerimetralRight = 2
+    Internal = 3
+End Enum
+
+Public Enum KinematicsEnum
+    NoKin
+    KinLeft
+    KinRight
+End Enum
+
+Public Enum PlanLinesLocationEnum
+    CurrentLevel = 0
+    Above = 1
+    Below = 2
+End Enum
+
+Public Enum KinematicsStrategyEnum
+    Minimum
+    DeltaZ
+End Enum
+
+Public Enum WindExpositionEnum
+    NoWind = 0
+    Both = 1
+    Left = 2
+    Right = 3
+End Enum
+
+Public Enum ReportTopic
+    ''' <summary>
+    ''' Values are implicit, from 0 to 4 in declaration order. Reordering members changes their
+    ''' numbers.
+    ''' </summary>
+    Report 'Si scrive il testo del report (per ora lo metto come prima tabella)
+    InputTables 'Si scrivono le tabelle di input
+    OutputTables 'Si scrivono le tabelle di output
+    ReportGeo
+    GeoTables
+End Enum
+
+Public Enum TipoMuroDalterenEnum
+    MuraturaPietra = 0
+    MuraturaMattoni = 1
+    MuraturaSacco = 2
+    MuraturaCiottoli = 3
+    DaMuraturaSottostante = 4
+End Enum
+
+
+''' <summary>
+''' Ok is 0, so a variable that was never assigned reads as Ok rather than NotChecked.
+''' </summary>
+Public Enum CheckOkEnum
+    Ok = 0
+    No = 1
+    NotChecked = 2
+End Enum
+
+
+'Tipo di bottoni su un messaggio box
+Public Enum ShowMsgButtons
+    OkOnly = 0
+    ContinueCancel = 1
+    YesNo = 2
+    YesNoCancel = 3
+End Enum
+
+''' <summary>
+''' Numbering is zero-based: the first button is 0.
+''' </summary>
+Public Enum ShowMsgDefaultButton
+    Button1 = 0
+    Button2 = 1
+    Button3 = 2
+End Enum
+
+Public Enum ProClassifyEnum
+    None = 0
+    Left = 1
+    Right = 2
+End Enum

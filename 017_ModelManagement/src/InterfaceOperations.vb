@@ -1,0 +1,3 @@
+Public Class InterfaceOperations
+
+End Class

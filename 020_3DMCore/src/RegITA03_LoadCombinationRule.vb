@@ -1,0 +1,127 @@
+Imports BaseLyr.BinRead
+Imports BaseLyr.FileUtilities
+Imports BaseLyr.UtilBase
+Imports LicenseUti.GLOB
+
+Partial Public Class RegITA03_LoadCombinationRule
+    Inherits LoadCombinationRule
+
+    ''' <summary>
+    ''' Record tags in the binary file. Saved files depend on these numbers, so they must stay
+    ''' unique and must not be 1, which ends the record.
+    ''' </summary>
+    Const BFILE_PSI0 As Byte = 10
+    Const BFILE_PSI1 As Byte = 11
+    Const BFILE_PSI2 As Byte = 12
+    Const BFILE_PSI2SEISMIC As Byte = 13
+    Const BFILE_PHI As Byte = 14
+
+    Public Psi0 As Single
+    Public Psi1 As Single
+    Public Psi2 As Single
+    Public Psi2seismic As Single
+    Public Phi As Single
+
+    ''' <summary>
+    ''' Unlike the RegEU constructor, Psi2seismic is given directly here, not derived from psi2
+    ''' and phi.
+    ''' </summary>
+    Public Sub New(ByVal psi0_ As Single, ByVal psi1_ As Single, ByVal psi2_ As Single, ByVal psi2seismic_ As Single, ByVal phi_ As Single)
+        Me.Psi0 = psi0_ : Me.Psi1 = psi1_ : Me.Psi2 = psi2_
+        Me.Psi2seismic = psi2seismic_
+        Me.Phi = phi_
+    End Sub
+    ''' <summary>
+    ''' Conversions copy the four Psi values only. Phi keeps 0, the default for Single.
+    ''' </summary>
+    Public Sub New(ByVal other As RegITA18_LoadCombinationRule)
+        Me.Psi0 = other.Psi0 : Me.Psi1 = other.Psi1 : Me.Psi2 = other.Psi2
+        Me.Psi2seismic = other.Psi2seismic
+    End Sub
+    Public Sub New(ByVal other As RegITA08_LoadCombinationRule)
+        Me.Psi0 = other.Psi0 : Me.Psi1 = other.Psi1 : Me.Psi2 = other.Psi2
+        Me.Psi2seismic = other.Psi2seismic
+    End Sub
+    ''' <summary>
+    ''' RegEU's Phi is not carried over.
+    ''' </summary>
+    Public Sub New(ByVal other As RegEU_LoadCombinationRule)
+        Me.Psi0 = other.Psi0 : Me.Psi1 = other.Psi1 : Me.Psi2 = other.Psi2
+        Me.Psi2seismic = other.Psi2seismic
+    End Sub
+    Public Sub New(ByVal other As RegITA05_LoadCombinationRule)
+        Me.Psi0 = other.Psi0 : Me.Psi1 = other.Psi1 : Me.Psi2 = other.Psi2
+        Me.Psi2seismic = other.Psi2seismic
+    End Sub
+    Public Overrides Function GetString() As String
+        Return "Psi0=" & FormatStd(Psi0) & "; Psi1=" & FormatStd(Psi1) & "; Psi2=" & FormatStd(Psi2) & "; Psi2s=" & FormatStd(Psi2seismic) & "; Phi=" & FormatStd(Phi)
+    End Function
+    Public Overrides Sub SetCombination(ByVal it As LoadItemBase)
+        ' With no Condition, or with an unlisted type such as WindPressure, every value keeps
+        ' its current value.
+        If Not it.Condition Is Nothing Then
+            Select Case it.Condition.ConditionType
+                Case LoadCondition.TypeCodeEnum.Gravity
+                    Psi0 = 1.0 : Psi1 = 1.0 : Psi2 = 1.0
+                    Psi2seismic = 1.0 : Phi = 1.0
+                Case LoadCondition.TypeCodeEnum.StructuralPermanent
+                    Psi0 = 1.0 : Psi1 = 1.0 : Psi2 = 1.0
+                    Psi2seismic = 1.0 : Phi = 1.0
+                Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
+                    ' Variable loads take their coefficients from the destination's
+                    ' combination. With no Destination they stay unchanged.
+                    If Not it.Destination Is Nothing Then
+                        CopyFrom(it.Destination.Combination)
+                    End If
+            End Select
+        End If
+    End Sub
+    Public Sub SetCustom(ByVal psi0_ As Single, ByVal psi1_ As Single, ByVal psi2_ As Single, ByVal psi2seismic_ As Single, ByVal phi_ As Single)
+        Me.Psi0 = psi0_ : Me.Psi1 = psi1_ : Me.Psi2 = psi2_
+        Me.Psi2seismic = psi2seismic_
+        Me.Phi = phi_
+    End Sub
+    Public Overrides Sub CopyTo(ByVal other As LoadCombinationRule)
+        ' DirectCast throws InvalidCastException unless other is a
+        ' RegITA03_LoadCombinationRule.
+        DirectCast(other, RegITA03_LoadCombinationRule).Psi0 = Me.Psi0
+        DirectCast(other, RegITA03_LoadCombinationRule).Psi1 = Me.Psi1
+        DirectCast(other, RegITA03_LoadCombinationRule).Psi2 = Me.Psi2
+        DirectCast(other, RegITA03_LoadCombinationRule).Psi2seismic = Me.Psi2seismic
+        DirectCast(other, RegITA03_LoadCombinationRule).Phi = Me.Phi
+    End Sub
+    Public Overrides Sub Serialize(ByVal nfile As System.IO.FileStream)
+        BinaryWrite(nfile, BFILE_PSI0, Me.Psi0)
+        BinaryWrite(nfile, BFILE_PSI1, Me.Psi1)
+        BinaryWrite(nfile, BFILE_PSI2, Me.Psi2)
+        BinaryWrite(nfile, BFILE_PSI2SEISMIC, Me.Psi2seismic)
+        BinaryWrite(nfile, BFILE_PHI, Me.Phi)
+        ' The base class data is written after this class's own tagged fields.
+        MyBase.Serialize(nfile)
+    End Sub
+    Public Overrides Sub inSerialize(ByVal nfile As System.IO.FileStream)
+        ' Tags may come in any order, and a field whose tag is absent keeps its value. An
+        ' unlisted tag reads no value, so the next byte is taken as a tag.
+        Dim f_name As Byte = GetCode(nfile)
+        Do While (True)
+            Select Case f_name
+                Case BFILE_PSI0
+                    Psi0 = GetSingle(nfile)
+                Case BFILE_PSI1
+                    Psi1 = GetSingle(nfile)
+                Case BFILE_PSI2
+                    Psi2 = GetSingle(nfile)
+                Case BFILE_PSI2SEISMIC
+                    Psi2seismic = GetSingle(nfile)
+                Case BFILE_PHI
+                    Phi = GetSingle(nfile)
+                ' Code 1 ends the record. Its integer is read and discarded, and reading
+                ' stops.
+                Case 1
+                    GetInteger(nfile)
+                    Return
+            End Select
+            f_name = BaseLyr.BinRead.GetCode(nfile)
+        Loop
+    End Sub
+End Class

@@ -1,0 +1,44 @@
+Public Class TraceCapElementCollection
+    Inherits CollectionBase
+
+#Region "costruttori"
+    Public Sub New()
+        MyBase.New()
+    End Sub
+#End Region
+
+#Region "metodi"
+    Public Sub Add(ByVal TraceCapElement As TraceCapElement)
+        List.Add(TraceCapElement)
+    End Sub
+
+    ''' <summary>
+    ''' An index outside 0..Count-1 shows a localized message and removes nothing, instead of
+    ''' throwing.
+    ''' </summary>
+    Public Sub Remove(ByVal index As Integer)
+        'Controllo sulla presenza di indici esterni al range permesso
+        If index > Count - 1 Or index < 0 Then
+            ThemeManagementUI.ShowMessage.MessageBox(lang3dm.Language.GetFromDictionary("TraceCapElementCollection", "TraceCapElementCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
+        Else
+            List.RemoveAt(index)
+        End If
+    End Sub
+#End Region
+
+#Region "listemetodi"
+    ''' <summary>
+    ''' An index out of range throws from CollectionBase; only Remove checks the range.
+    ''' </summary>
+    Default Public Property TraceCapElementCollection(ByVal index As Integer) As TraceCapElement
+        Get
+            Return CType(List(index), TraceCapElement)
+        End Get
+        Set(ByVal Value As TraceCapElement)
+            List(index) = Value
+        End Set
+    End Property
+
+#End Region
+
+End Class

@@ -1,0 +1,27 @@
+Public Class TransparentPanel
+  Inherits Panel
+  Public Sub New()
+    MyBase.New()
+    Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+  End Sub
+
+  Protected Overrides ReadOnly Property CreateParams() As CreateParams
+    Get
+      ' This style makes the windows beneath paint first so they show through.
+      Const WS_EX_TRANSPARENT As Integer = 32
+      Dim Params As CreateParams = MyBase.CreateParams
+      Params.ExStyle = WS_EX_TRANSPARENT
+      Return Params
+    End Get
+  End Property
+
+  Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.Blue)), Me.ClientRectangle)
+  End Sub
+
+  ''' <summary>
+  ''' Left empty so the underlying content stays visible beneath the tint.
+  ''' </summary>
+  Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
+  End Sub
+End Class

@@ -1,0 +1,36 @@
+Imports System.Windows.Forms
+Imports ThemeManagementUI
+Imports lang3dm
+
+''' <summary>
+''' Typed list of VectorialDrawingElement, owned by one VectorialDrawing. A bad index in Remove
+''' shows a message instead of throwing.
+''' </summary>
+Public Class VectorialDrawingElementCollection
+    Inherits ElementCollectionBase
+
+    Public Sub Add(ByVal v As VectorialDrawingElement)
+        List.Add(v)
+    End Sub
+
+    ''' <summary>
+    ''' An out-of-range index shows a message box and leaves the list unchanged.
+    ''' </summary>
+    Public Sub Remove(ByVal index As Integer)
+        If index > Count - 1 Or index < 0 Then
+            Call ShowMessage.MessageBox(Language.GetFromDictionary("VectorialDrawingElementCollection", "VectorialDrawingElementCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
+        Else
+            List.RemoveAt(index)
+        End If
+    End Sub
+
+    Default Public Property PanelCollection(ByVal index As Integer) As VectorialDrawingElement
+        Get
+            Return List.Item(index)
+        End Get
+        Set(ByVal Value As VectorialDrawingElement)
+            List.Item(index) = Value
+        End Set
+    End Property
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmDetailsOnFiberTemplates
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents ComboBoxTipoDiMalta As System.Windows.Forms.ComboBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxTipoDiIntervento As System.Windows.Forms.ComboBox
+    Friend WithEvents ReteBox As System.Windows.Forms.GroupBox
+    Friend WithEvents RichLabel6 As _3DMCore.RichLabel
+    Friend WithEvents RichLabel5 As _3DMCore.RichLabel
+    Friend WithEvents RichLabel4 As _3DMCore.RichLabel
+    Friend WithEvents FBUnitsControlDimensioneMaglia As _3DMCore.UnitsControl
+    Friend WithEvents FBUnitsControlRigidezzaAssiale As _3DMCore.UnitsControl
+    Friend WithEvents ComboBoxTipoRete As System.Windows.Forms.ComboBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents FBUnitsControlResistenzaATrazione As _3DMCore.UnitsControl
+    Friend WithEvents ConnettoriBox As System.Windows.Forms.GroupBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxTipoConnettori As System.Windows.Forms.ComboBox
+    Friend WithEvents FBUnitsControlNumeroConnettoriTrasv As _3DMCore.UnitsControl
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents TrefoliBox As System.Windows.Forms.GroupBox
+    Friend WithEvents RichLabel10 As _3DMCore.RichLabel
+    Friend WithEvents RichLabel9 As _3DMCore.RichLabel
+    Friend WithEvents RichLabel8 As _3DMCore.RichLabel
+    Friend WithEvents FBUnitsControlPassoMagliaTrefoli As _3DMCore.UnitsControl
+    Friend WithEvents FBUnitsControlNumeroTrefoli As _3DMCore.UnitsControl
+    Friend WithEvents GroupBoxMuraturaArmata As System.Windows.Forms.GroupBox
+    Friend WithEvents UnitsControlNumArmatureOrizzontali As _3DMCore.UnitsControl
+    Friend WithEvents Label139 As System.Windows.Forms.Label
+    Friend WithEvents UnitsControlDiametroArmaturaOrizzontale As _3DMCore.UnitsControl
+    Friend WithEvents Label123 As System.Windows.Forms.Label
+    Friend WithEvents UnitsControlInterasseArmaturaOrizzontale As _3DMCore.UnitsControl
+    Friend WithEvents Label125 As System.Windows.Forms.Label
+    Friend WithEvents UnitsControlDiamentroArmaturaVerticale As _3DMCore.UnitsControl
+    Friend WithEvents CFormatInputArmatura As _3DMCore.cFormatInput
+    Friend WithEvents Label120 As System.Windows.Forms.Label
+    Friend WithEvents Label119 As System.Windows.Forms.Label
+    Friend WithEvents UnitsControlInterasseArmaturaVerticale As _3DMCore.UnitsControl
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents SplitContainerPictureBox As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxTipoSemp As System.Windows.Forms.ComboBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox15 As System.Windows.Forms.GroupBox
+    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents ArmComboBox_phi As System.Windows.Forms.ComboBox
+    Friend WithEvents RichLabel13 As _3DMCore.RichLabel
+    Friend WithEvents ArmUnitsControl_nbr As _3DMCore.UnitsControl
+End Class

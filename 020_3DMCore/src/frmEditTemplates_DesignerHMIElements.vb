@@ -1,0 +1,4 @@
+Partial Public Class frmEditTemplates
+    Inherits ThemeManagementUI.FormBase
+
+End Class

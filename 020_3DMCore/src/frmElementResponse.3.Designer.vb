@@ -1,0 +1,4 @@
+Partial Class frmElementResponse
+    Inherits ThemeManagementUI.FormBase
+
+End Class

@@ -1,0 +1,6 @@
+Imports BaseLyr
+Imports ThemeManagementUI
+Partial Class frmElementResponse
+    Inherits ThemeManagementUI.FormBase
+
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmModelSettings
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents TextBox30 As TextBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents ComboBox13 As ComboBox
+    Friend WithEvents TextBox29 As TextBox
+    Friend WithEvents Label20 As Label
+    Friend WithEvents ComboBox8 As ComboBox
+    Friend WithEvents TextBox14 As TextBox
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents UnitsControl6 As UnitsControl
+    Friend WithEvents RichLabel9 As RichLabel
+    Friend WithEvents RichLabel8 As RichLabel
+    Friend WithEvents TextBox35 As TextBox
+    Friend WithEvents TabPage7 As TabPage
+    Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
+    Friend WithEvents Td_SL5 As Label
+    Friend WithEvents Tc_SL5 As Label
+    Friend WithEvents Tb_SL5 As Label
+    Friend WithEvents S_SL5 As Label
+    Friend WithEvents Eta_SL5 As Label
+    Friend WithEvents T_SL5 As Label
+    Friend WithEvents Fo_SL5 As Label
+    Friend WithEvents Pga_SL5 As Label
+    Friend WithEvents Tr_SL5 As Label
+    Friend WithEvents P_SL5 As Label
+    Friend WithEvents SL5 As Label
+    Friend WithEvents Td_SL4 As Label
+    Friend WithEvents Tc_SL4 As Label
+    Friend WithEvents Tb_SL4 As Label
+    Friend WithEvents S_SL4 As Label
+    Friend WithEvents Eta_SL4 As Label
+    Friend WithEvents T_SL4 As Label
+    Friend WithEvents Fo_SL4 As Label
+    Friend WithEvents Pga_SL4 As Label
+    Friend WithEvents Tr_SL4 As Label
+    Friend WithEvents P_SL4 As Label
+    Friend WithEvents SL4 As Label
+    Friend WithEvents Td_SL3 As Label
+    Friend WithEvents Tc_SL3 As Label
+    Friend WithEvents Tb_SL3 As Label
+    Friend WithEvents S_SL3 As Label
+    Friend WithEvents Eta_SL3 As Label
+    Friend WithEvents T_SL3 As Label
+    Friend WithEvents Fo_SL3 As Label
+    Friend WithEvents Pga_SL3 As Label
+    Friend WithEvents Tr_SL3 As Label
+    Friend WithEvents P_SL3 As Label
+    Friend WithEvents SL3 As Label
+    Friend WithEvents Td_SL2 As Label
+    Friend WithEvents Tc_SL2 As Label
+End Class

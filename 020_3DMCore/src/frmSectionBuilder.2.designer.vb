@@ -1,0 +1,54 @@
+Partial Class frmSectionBuilder
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents OpenFileDialog2 As OpenFileDialog
+    Friend WithEvents AzioniRegioneToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox4 As ToolStripComboBox
+    Friend WithEvents EliminaToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents SelezionaTipoDiCalcestruzzoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox1 As ToolStripComboBox
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents CorrenteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProprietàToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EliminaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AzioniBarraDiArmaturaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox5 As ToolStripComboBox
+    Friend WithEvents EliminaToolStripMenuItem4 As ToolStripMenuItem
+    Friend WithEvents AzioniRinforzoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox6 As ToolStripComboBox
+    Friend WithEvents EliminaToolStripMenuItem5 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents InfoSuToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents VisualizzaToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents NuovaSezioneToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents ChiudiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RinforzoToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents GrigliaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OrigineXToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents OrigineYToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents PassoXToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents PassoYToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents VisualizzaToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents FattoreDiScalaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ZoomToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents TuttoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RidisegnaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PanXToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents PanYToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents SalvaSuFileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
+    Friend WithEvents ImpostaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ValoreToolStripMenuItem As ToolStripTextBox
+    Friend WithEvents DiametroToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ImpostaTipoDiCalcestruzzoCorrenteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TipoDiAcciaioToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As ToolStripSeparator
+    Friend WithEvents CalcolaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As ToolStripSeparator
+End Class

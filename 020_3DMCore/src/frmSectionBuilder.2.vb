@@ -1,0 +1,4 @@
+Partial Public Class frmSectionBuilder
+    Inherits ThemeManagementUI.FormBase
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmSectionBuilder
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents AggiungiToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelezionaTipoDiAcciaioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AggiungiTipoDiCalcestruzzoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents AggiungiTipoDiRinforzoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AggiungiToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelezionaTipoDiRinforzoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AggiungiRinforzoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AggiungiToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NomeToolStripMenuItem2 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents EToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents DaXToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents DaYToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AXToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AYToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents SpessoreToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents GeometriaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VisualizzaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PosizioneXToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents PosizioneYToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents BToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents HToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents BToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents HToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AggiungiToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportaDaDXFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeformazioneInizioToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ClasseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NomeToolStripMenuItem1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents RckToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AggiungiToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CaratteristicheToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox11 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AggiungiToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FcdToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents EpsilonC0ToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents EpsilonC1ToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ModuloElasticoToolStripMenuItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripComboBox2 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CorrenteToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProprietàToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EliminaToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox3 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents CorrenteToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProprietàToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EliminaToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmSettingSeismicSheet
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents CheckBox66 As CheckBox
+    Friend WithEvents CheckBox67 As CheckBox
+    Friend WithEvents CheckBox68 As CheckBox
+    Friend WithEvents CheckBox69 As CheckBox
+    Friend WithEvents CheckBox70 As CheckBox
+    Friend WithEvents CheckBox71 As CheckBox
+    Friend WithEvents CheckBox72 As CheckBox
+    Friend WithEvents GroupBox68 As GroupBox
+    Friend WithEvents TextBox121 As TextBox
+    Friend WithEvents CheckBox61 As CheckBox
+    Friend WithEvents CheckBox62 As CheckBox
+    Friend WithEvents CheckBox63 As CheckBox
+    Friend WithEvents CheckBox58 As CheckBox
+    Friend WithEvents CheckBox59 As CheckBox
+    Friend WithEvents CheckBox60 As CheckBox
+    Friend WithEvents CheckBox55 As CheckBox
+    Friend WithEvents CheckBox56 As CheckBox
+    Friend WithEvents CheckBox57 As CheckBox
+    Friend WithEvents GroupBox71 As GroupBox
+    Friend WithEvents CheckBox73 As CheckBox
+    Friend WithEvents CheckBox74 As CheckBox
+    Friend WithEvents CheckBox75 As CheckBox
+    Friend WithEvents TextBox130 As TextBox
+    Friend WithEvents Label173 As Label
+    Friend WithEvents TextBox131 As TextBox
+    Friend WithEvents TextBox132 As TextBox
+    Friend WithEvents Label175 As Label
+    Friend WithEvents TextBox133 As TextBox
+    Friend WithEvents TextBox134 As TextBox
+    Friend WithEvents Label176 As Label
+    Friend WithEvents Label177 As Label
+    Friend WithEvents TextBox135 As TextBox
+    Friend WithEvents GroupBox70 As GroupBox
+    Friend WithEvents TextBox128 As TextBox
+    Friend WithEvents Label168 As Label
+    Friend WithEvents Label169 As Label
+    Friend WithEvents TextBox129 As TextBox
+    Friend WithEvents TextBox124 As TextBox
+    Friend WithEvents Label166 As Label
+    Friend WithEvents Label167 As Label
+    Friend WithEvents TextBox125 As TextBox
+    Friend WithEvents TextBox127 As TextBox
+    Friend WithEvents Label170 As Label
+    Friend WithEvents Label171 As Label
+    Friend WithEvents TextBox126 As TextBox
+    Friend WithEvents Label182 As Label
+    Friend WithEvents TextBox138 As TextBox
+    Friend WithEvents Label183 As Label
+    Friend WithEvents Label172 As Label
+    Friend WithEvents TextBox137 As TextBox
+    Friend WithEvents Label174 As Label
+    Friend WithEvents Label181 As Label
+    Friend WithEvents TextBox136 As TextBox
+End Class

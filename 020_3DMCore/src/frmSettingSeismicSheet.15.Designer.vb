@@ -1,0 +1,63 @@
+Partial Class frmSettingSeismicSheet
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents CheckBox83 As CheckBox
+    Friend WithEvents TextBox59 As TextBox
+    Friend WithEvents DataGridViewTextBoxColumn20 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn19 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn17 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn18 As DataGridViewTextBoxColumn
+    Friend WithEvents Label211 As Label
+    Friend WithEvents TextBox152 As TextBox
+    Friend WithEvents Label212 As Label
+    Friend WithEvents TextBox153 As TextBox
+    Friend WithEvents Label213 As Label
+    Friend WithEvents TextBox154 As TextBox
+    Friend WithEvents Label214 As Label
+    Friend WithEvents TextBox155 As TextBox
+    Friend WithEvents Label209 As Label
+    Friend WithEvents Label210 As Label
+    Friend WithEvents TextBox151 As TextBox
+    Friend WithEvents Label201 As Label
+    Friend WithEvents Label202 As Label
+    Friend WithEvents Label203 As Label
+    Friend WithEvents Label204 As Label
+    Friend WithEvents Label205 As Label
+    Friend WithEvents TextBox60 As TextBox
+    Friend WithEvents Label206 As Label
+    Friend WithEvents TextBox61 As TextBox
+    Friend WithEvents Label207 As Label
+    Friend WithEvents TextBox149 As TextBox
+    Friend WithEvents Label208 As Label
+    Friend WithEvents TextBox150 As TextBox
+    Friend WithEvents Label200 As Label
+    Friend WithEvents Label199 As Label
+    Friend WithEvents Label149 As Label
+    Friend WithEvents Label147 As Label
+    Friend WithEvents Label63 As Label
+    Friend WithEvents Label64 As Label
+    Friend WithEvents TextBox48 As TextBox
+    Friend WithEvents Label62 As Label
+    Friend WithEvents Label48 As Label
+    Friend WithEvents Label218 As Label
+    Friend WithEvents Label217 As Label
+    Friend WithEvents Label216 As Label
+    Friend WithEvents Label215 As Label
+    Friend WithEvents DataGridViewTextBoxColumn26 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn27 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn28 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn29 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn30 As DataGridViewTextBoxColumn
+    Friend WithEvents ComboBox4 As ComboBox
+    Friend WithEvents TabPage11 As TabPage
+    Friend WithEvents TextBox139 As TextBox
+    Friend WithEvents ComboBox6 As ComboBox
+    Friend WithEvents ComboBox5 As ComboBox
+    Friend WithEvents CheckBox84 As CheckBox
+    Friend WithEvents ComboBox12 As ComboBox
+    Friend WithEvents ComboBox11 As ComboBox
+    Friend WithEvents ComboBox10 As ComboBox
+    Friend WithEvents ComboBox9 As ComboBox
+    Friend WithEvents ComboBox8 As ComboBox
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmSettingSeismicSheet
+    Inherits ThemeManagementUI.FormBase
+
+    Friend WithEvents RadioButton41 As RadioButton
+    Friend WithEvents RadioButton29 As RadioButton
+    Friend WithEvents RadioButton39 As RadioButton
+    Friend WithEvents RadioButton40 As RadioButton
+    Friend WithEvents TextBox46 As TextBox
+    Friend WithEvents GroupBox21 As GroupBox
+    Friend WithEvents TextBox45 As TextBox
+    Friend WithEvents CheckBox12 As CheckBox
+    Friend WithEvents CheckBox14 As CheckBox
+    Friend WithEvents CheckBox15 As CheckBox
+    Friend WithEvents CheckBox16 As CheckBox
+    Friend WithEvents CheckBox17 As CheckBox
+    Friend WithEvents CheckBox18 As CheckBox
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents GroupBox26 As GroupBox
+    Friend WithEvents GroupBox36 As GroupBox
+    Friend WithEvents TextBox55 As TextBox
+    Friend WithEvents Label59 As Label
+    Friend WithEvents TextBox54 As TextBox
+    Friend WithEvents CheckBox44 As CheckBox
+    Friend WithEvents Label58 As Label
+    Friend WithEvents RadioButton56 As RadioButton
+    Friend WithEvents RadioButton57 As RadioButton
+    Friend WithEvents GroupBox35 As GroupBox
+    Friend WithEvents Label55 As Label
+    Friend WithEvents Label56 As Label
+    Friend WithEvents TextBox53 As TextBox
+    Friend WithEvents GroupBox34 As GroupBox
+    Friend WithEvents Label53 As Label
+    Friend WithEvents Label54 As Label
+    Friend WithEvents TextBox52 As TextBox
+    Friend WithEvents GroupBox33 As GroupBox
+    Friend WithEvents Label51 As Label
+    Friend WithEvents Label50 As Label
+    Friend WithEvents TextBox51 As TextBox
+    Friend WithEvents GroupBox32 As GroupBox
+    Friend WithEvents Label52 As Label
+    Friend WithEvents Label49 As Label
+    Friend WithEvents TextBox50 As TextBox
+    Friend WithEvents GroupBox31 As GroupBox
+    Friend WithEvents CheckBox40 As CheckBox
+    Friend WithEvents CheckBox41 As CheckBox
+    Friend WithEvents GroupBox30 As GroupBox
+    Friend WithEvents CheckBox38 As CheckBox
+    Friend WithEvents CheckBox37 As CheckBox
+    Friend WithEvents TextBox49 As TextBox
+    Friend WithEvents CheckBox28 As CheckBox
+    Friend WithEvents CheckBox29 As CheckBox
+    Friend WithEvents CheckBox30 As CheckBox
+    Friend WithEvents CheckBox34 As CheckBox
+    Friend WithEvents CheckBox35 As CheckBox
+    Friend WithEvents CheckBox36 As CheckBox
+    Friend WithEvents GroupBox29 As GroupBox
+End Class
