@@ -348,17 +348,6 @@ Public Class GBox
         Return Groups(Groups.Count - 1)
     End Function
 
-    '''<summary>
-    '''  Groups is just a shallow specialized copy of a ArrayList, acts like pointer
-    ''' </summary>
-    Private Class GBoxGroupCollection
-        Inherits Collections.CollectionBase
-
-        Public Function Add(ByVal sinpFuncTag As GBoxGroup) As Integer
-            Return MyBase.List.Add(sinpFuncTag)
-        End Function
-
-    End Class
 
 
 End Class

@@ -98,7 +98,7 @@ Public Class GBoxGroup
                 If Me.Highlighted Then gr.FillRectangle(Brushes.PaleGoldenrod, Me.Parent.SideMargin + 10, y1, Me.Parent.PlusBoxSize, Me.Parent.PlusBoxSize)
                 If Not Me.Highlighted Then gr.FillRectangle(Brushes.White, Me.Parent.SideMargin + 10, y1, Me.Parent.PlusBoxSize, Me.Parent.PlusBoxSize)
                 gr.DrawRectangle(Pens.Gray, Me.Parent.SideMargin + 10, y1, Me.Parent.PlusBoxSize, Me.Parent.PlusBoxSize)
-                gr.DrawLine(Pens.Gray, Me.Parent.SideMargin + 12, y1 + Me.Parent.PlusBoxSize * 0.5, Me.Parent.SideMargin + 10 + Me.Parent.PlusBoxSize - 2, y1 + Me.Parent.PlusBoxSize * 0.5)
+                gr.DrawLine(Pens.Gray, Me.Parent.SideMargin + 12, y1 + Me.Parent.PlusBoxSize * 0.5F, Me.Parent.SideMargin + 10 + Me.Parent.PlusBoxSize - 2, y1 + Me.Parent.PlusBoxSize * 0.5F)
             End If
 
             If Me.Highlighted Then gr.DrawString(Me.Title, Me.Parent.BoldFont, Me.SelectedStringColor, Me.Parent.SideMargin + Me.Parent.ItemW * 0.5, y, Me.Parent.sfTitle)
@@ -182,8 +182,8 @@ Public Class GBoxGroup
         gr.FillRectangle(myBrush, Me.Parent.SideMargin + Me.Parent.Radius, y, Me.Parent.ItemW - 2 * Me.Parent.Radius, Me.Parent.Radius)
         ' The upper half is filled with the first brush and the lower half with the second. Both
         ' come from BaseColor.
-        gr.FillRectangle(myBrush, Me.Parent.SideMargin, y + Me.Parent.Radius, Me.Parent.ItemW, 0.5 * H2 - Me.Parent.Radius)
-        gr.FillRectangle(mySecondBrush, Me.Parent.SideMargin, y + Me.Parent.Radius + 0.5 * H2 - Me.Parent.Radius, Me.Parent.ItemW, 0.5 * H2 - Me.Parent.Radius)
+        gr.FillRectangle(myBrush, Me.Parent.SideMargin, y + Me.Parent.Radius, Me.Parent.ItemW, 0.5F * H2 - Me.Parent.Radius)
+        gr.FillRectangle(mySecondBrush, Me.Parent.SideMargin, y + Me.Parent.Radius + 0.5F * H2 - Me.Parent.Radius, Me.Parent.ItemW, 0.5F * H2 - Me.Parent.Radius)
         gr.FillRectangle(mySecondBrush, Me.Parent.SideMargin + Me.Parent.Radius, y + H2 - Me.Parent.Radius, Me.Parent.ItemW - 2 * Me.Parent.Radius, Me.Parent.Radius)
 
         gr.DrawArc(Pens.Gray, Me.Parent.SideMargin, y, 2 * Me.Parent.Radius, 2 * Me.Parent.Radius, 180, 90)
@@ -215,8 +215,8 @@ Public Class GBoxGroup
 
         gr.FillRectangle(Brushes.White, Me.Parent.SideMargin + 10, _y2, Me.Parent.PlusBoxSize, Me.Parent.PlusBoxSize)
         gr.DrawRectangle(Pens.Gray, Me.Parent.SideMargin + 10, _y2, Me.Parent.PlusBoxSize, Me.Parent.PlusBoxSize)
-        gr.DrawLine(Pens.Gray, Me.Parent.SideMargin + 12, _y2 + 0.5 * Me.Parent.PlusBoxSize, Me.Parent.SideMargin + 10 + Me.Parent.PlusBoxSize - 2, _y2 + 0.5 * Me.Parent.PlusBoxSize) '*** horizontal line
-        gr.DrawLine(Pens.Gray, Me.Parent.SideMargin + 10 + 0.5 * Me.Parent.PlusBoxSize, _y2 + 2, Me.Parent.SideMargin + 10 + 0.5 * Me.Parent.PlusBoxSize, _y2 + Me.Parent.PlusBoxSize - 2) '*** Vertical line
+        gr.DrawLine(Pens.Gray, Me.Parent.SideMargin + 12, _y2 + 0.5F * Me.Parent.PlusBoxSize, Me.Parent.SideMargin + 10 + Me.Parent.PlusBoxSize - 2, _y2 + 0.5F * Me.Parent.PlusBoxSize) '*** horizontal line
+        gr.DrawLine(Pens.Gray, Me.Parent.SideMargin + 10 + 0.5F * Me.Parent.PlusBoxSize, _y2 + 2, Me.Parent.SideMargin + 10 + 0.5F * Me.Parent.PlusBoxSize, _y2 + Me.Parent.PlusBoxSize - 2) '*** Vertical line
 
         '*** If HighLightet/Static not then
         Dim printed As Boolean = False
@@ -367,8 +367,8 @@ Public Class GBoxGroup
             ' A normal row with no value is drawn as a two-tone band with its name centred, acting
             ' as a heading.
             If DirectCast(Me.Items(i), GBoxItem).Value = "" And Not DirectCast(Me.Items(i), GBoxItem).SmallItem Then
-                gr.FillRectangle(Brushes.GhostWhite, Me.Parent.SideMargin + 1 + Me.Parent.Radius, myCurrentY + 1, Me.Parent.ItemW - 2 - 2 * Me.Parent.Radius, 0.5 * h - 1)
-                gr.FillRectangle(Brushes.WhiteSmoke, Me.Parent.SideMargin + 1 + Me.Parent.Radius, 1 + myCurrentY + 0.5 * h - 1, Me.Parent.ItemW - 2 - 2 * Me.Parent.Radius, 0.5 * h - 1)
+                gr.FillRectangle(Brushes.GhostWhite, Me.Parent.SideMargin + 1 + Me.Parent.Radius, myCurrentY + 1, Me.Parent.ItemW - 2 - 2 * Me.Parent.Radius, 0.5F * h - 1)
+                gr.FillRectangle(Brushes.WhiteSmoke, Me.Parent.SideMargin + 1 + Me.Parent.Radius, 1 + myCurrentY + 0.5F * h - 1, Me.Parent.ItemW - 2 - 2 * Me.Parent.Radius, 0.5F * h - 1)
             End If
 
             ' A separator goes above every normal row except the first. Small rows never get one.
@@ -498,13 +498,14 @@ End Class
 
 ''' <summary>
 ''' Only this Add is typed. CollectionBase's IList accepts any object.
+''' Groups is just a shallow specialized copy of a ArrayList, acts like pointer
 ''' </summary>
 Public Class GBoxGroupCollection
     Inherits System.Collections.CollectionBase
 
-    Public Sub Add(ByVal it As GBoxGroup)
-        Me.List.Add(it)
-    End Sub
+    Public Function Add(ByVal it As GBoxGroup) As Integer
+        Return Me.List.Add(it)
+    End Function
 
 End Class
 

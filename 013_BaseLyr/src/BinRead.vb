@@ -8,6 +8,10 @@ Public Module BinRead
     Private Const SingleSize As Integer = 4
     Private Const DoubleSize As Integer = 8
     Public ReadDoubleFile As Boolean
+    ''' <summary>
+    ''' The code that closes a record (FileUtilities.BDataFileBracketClose).
+    ''' </summary>
+    Public Const FILECODE_ENDBRACKET As Byte = FileUtilities.BDATAFILE_BRACKET_CLOSE
 
     'Verifica che un numero di elementi letto dal file sia contenuto nei byte rimanenti
     Private Function CheckCount(ByVal br As FileStream, ByVal count As Integer, ByVal itemSize As Integer) As Integer

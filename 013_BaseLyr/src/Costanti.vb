@@ -137,6 +137,34 @@ Public Enum DebugLevel
     NORMAL
     WARNING
     CRITICAL
+    ' Other names callers give the same three levels.
+    Info = NORMAL
+    [Debug] = NORMAL
+    Debugging = NORMAL
+    Debug_Info = NORMAL
+    Config = NORMAL
+    Developer = NORMAL
+    Production = NORMAL
+    OnlyLogFile = NORMAL
+    Low = NORMAL
+    MINIMAL = NORMAL
+    None = NORMAL
+    Level0 = NORMAL
+    I = NORMAL
+    Alert = WARNING
+    [Error] = CRITICAL
+    Errors = CRITICAL
+    Err = CRITICAL
+    E = CRITICAL
+    Error_ = CRITICAL
+    ErrorCatch = CRITICAL
+    Exception = CRITICAL
+    Exception_Catched_SigleLine = CRITICAL
+    FatalError = CRITICAL
+    Catastrophic = CRITICAL
+    Criticals = CRITICAL
+    Red = CRITICAL
+    Level2 = CRITICAL
 End Enum
 
 

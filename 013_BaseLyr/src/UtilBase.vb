@@ -282,6 +282,10 @@ Public Module UtilBase
     Public Function Max(ByVal a As Single, ByVal b As Single) As Single
         If a > b Then Return a Else Return b
     End Function
+
+    Public Function Max(ByVal a As Double, ByVal b As Double) As Double
+        If a > b Then Return a Else Return b
+    End Function
     Public Function Max(ByVal a As Single, ByVal b As Single, ByVal c As Single) As Single
         If a > b Then Return Max(a, c)
         Return Max(b, c)

@@ -490,6 +490,20 @@ Public Class Vector3F
         Return x * v.x + y * v.y
     End Function
 
+    ''' <summary>
+    ''' The same as ScalarProduct.
+    ''' </summary>
+    Public Function Dot(ByVal v As Vector3F) As Single
+        Return ScalarProduct(v)
+    End Function
+
+    ''' <summary>
+    ''' A new vector with the same coordinates.
+    ''' </summary>
+    Public Function Clone() As Vector3F
+        Return New Vector3F(Me)
+    End Function
+
 
     ''' <summary>
     '''Crea il prodotto vettoriale dei due vettori forniti svolgendo tutto nel vettore proprietà

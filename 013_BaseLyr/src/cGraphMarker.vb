@@ -135,5 +135,9 @@ Public Class cGraphMarker
         Square = 1
         Diamond = 2
         Triangle = 3
+        ' Other names callers give to the same shapes.
+        ShapeDisk = Circle
+        FilledCircle = Circle
+        Sqare = Square
     End Enum
 End Class

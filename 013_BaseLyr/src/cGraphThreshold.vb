@@ -100,6 +100,9 @@ Public Class cGraphThreshold
         XLargerThan = 1
         YSmallerThan = 2
         YLargerThan = 3
+        ' Names callers give to the two X conditions.
+        AboveLimit = XLargerThan
+        BelowLimit = XSmallerThan
     End Enum
 #End Region
 

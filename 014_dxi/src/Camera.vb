@@ -28,6 +28,14 @@ Public Class Camera
     Const BFILE_INCLUDEINREPORT As Byte = 11
     Const BFILE_INCLUDEINANIMATEDSEQ As Byte = 12
 
+    ''' <summary>
+    ''' Names for SetStandard's preset index. SetStandard has no preset for 0, so Dall_alto keeps the
+    ''' current direction and only recomputes ViewPoint and the zoom.
+    ''' </summary>
+    Public Enum StandardCameraView
+        Dall_alto = 0
+    End Enum
+
     Public Const PI As Single = 3.1415927
     Public Const PIdiv180 As Single = PI / 180.0F
 
@@ -567,9 +575,9 @@ Public Class Camera
                 Case 253
                     GoTo EndOfBFileInCam
                 Case BFILE_NAME
-                    Name = GetString(nfile, False)
+                    Name = BinRead.GetString(nfile, False)
                 Case BFILE_DESCRIPTION
-                    Description = GetString(nfile, False)
+                    Description = BinRead.GetString(nfile, False)
                     HasDescription = True
                 Case BFILE_FPS
                     FPS = GetSingle(nfile)

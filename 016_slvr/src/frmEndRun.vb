@@ -183,7 +183,7 @@ Public Class frmEndRun
     Sub applyTheme()
         ' applico il tema grafico personalizzato a tutti i controlli della maschera
         If ApplyCustomTheme = True Then
-            Dim tmpTheme As CustomTheme
+            Dim tmpTheme As ThemeManagementUI.Theme
             tmpTheme = Theme
             ApplyThemeToControl(Me, True, True)
         End If

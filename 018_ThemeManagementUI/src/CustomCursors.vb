@@ -183,12 +183,18 @@ Public Module CustomCursors
 		tmp.hbmColor = bmp.GetHbitmap(Color.FromArgb(0, 0, 0, 0))
 		Dim ptr As IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(tmp))
 		System.Runtime.InteropServices.Marshal.StructureToPtr(tmp, ptr, True)
-		Dim iconHandle As System.IntPtr = CreateIconIndirect(ptr)
-		DestroyIcon(ptr)
-		' CreateIconIndirect keeps its own copies of the bitmaps, so these GDI handles can go
-		' right after the call.
-		DeleteObject(tmp.hbmMask)
-		DeleteObject(tmp.hbmColor)
+		Dim iconHandle As System.IntPtr
+		Try
+			iconHandle = CreateIconIndirect(ptr)
+			DestroyIcon(ptr)
+			' CreateIconIndirect keeps its own copies of the bitmaps, so these GDI handles can go
+			' right after the call.
+			DeleteObject(tmp.hbmMask)
+			DeleteObject(tmp.hbmColor)
+		Catch ex As Exception When TypeOf ex Is EntryPointNotFoundException OrElse TypeOf ex Is DllNotFoundException
+			' Where user32 has no CreateIconIndirect (Mono), the system cursor stands in.
+			Return Cursors.Default
+		End Try
 		Return (New System.Windows.Forms.Cursor(iconHandle))
 	End Function
 

@@ -349,7 +349,7 @@ Public Module ShowMessage
                 Case MsgBoxStyle.AbortRetryIgnore
                     Buttons2 = MessageBoxButtons.AbortRetryIgnore
             End Select
-            MessageBox(Prompt, Title, Buttons2)
+            Return CType(System.Windows.Forms.MessageBox.Show(CStr(Prompt), CStr(Title), Buttons2), MsgBoxResult)
         End Try
     End Function
 

@@ -1,4 +1,6 @@
+using System.Drawing;
 using System.Linq;
+using System.Text.RegularExpressions;
 using TeltaZo;
 using Xceed.Document.NET;
 using Xceed.Words.NET;
@@ -66,11 +68,26 @@ namespace ReportBase
             }
         }
         /// <summary>
+        /// The text without its HTML tags, entities decoded: "a<sub>x</sub> &amp; b" gives "ax & b".
+        /// </summary>
+        public static string RemoveHtmlTags(this string html)
+        {
+            return StringUti.DecodeHtml(Regex.Replace(html ?? "", "<[^>]*>", ""));
+        }
+        /// <summary>
+        /// Size of the text on one line in the named font, for sizing table columns.
+        /// </summary>
+        public static SizeF Size(this string text, string fontName, float fontSize)
+        {
+            using (var font = new Font(fontName, fontSize))
+                return Formula.MeasureDisplayString(text, font);
+        }
+        /// <summary>
         /// Writes simple HTML into the paragraph as formatted runs. With index -1 text is appended;
         /// with index 0 or more it is inserted there and the index moves forward by each inserted
         /// length, so later pieces land after earlier ones, e.g. "ab" at 3 then "c" goes to 5.
         /// </summary>
-        public static void InsertHtml(this Paragraph p, string html, int index = -1)
+        public static void InsertHtml(this Xceed.Document.NET.Paragraph p, string html, int index = -1)
         {
             // Copies only the flags; the cached Formatting is left behind and rebuilt from the
             // flags on demand.

@@ -83,7 +83,7 @@ namespace ReportBase
         /// Builds the Word table after p and returns an empty paragraph after it, or null when
         /// there are no columns or no body rows.
         /// </summary>
-        internal Paragraph Insert( Xceed.Words.NET.DocX document, Paragraph p )
+        internal Xceed.Document.NET.Paragraph Insert( Xceed.Words.NET.DocX document, Xceed.Document.NET.Paragraph p )
         {   if ( _rows.Count == 0 || _columns.Count == 0 ) return null;
             int headersCount = _rows.Where( r => r.header ).Count();
             int rowsCount = _rows.Count - headersCount;
@@ -98,7 +98,7 @@ namespace ReportBase
             // An almost invisible paragraph is added after p to take the table, so the legend is
             // rendered into p before it.
             if ( renderLegend )
-            {   Paragraph pc = p.InsertParagraphAfterSelf( "" ).FontSize( 0.01d );
+            {   Xceed.Document.NET.Paragraph pc = p.InsertParagraphAfterSelf( "" ).FontSize( 0.01d );
                 legend.Render( report, p );
                 p = pc;
             }
@@ -117,7 +117,7 @@ namespace ReportBase
             {   table.Design = TableDesign.Custom;
                 table.CustomTableDesignName = style;
             }
-            if ( !border || report.outputType == OutputType.Word )
+            if ( !border || report.outputType == ReportBase.OutputType.Word2013 )
             {   table.SetBorder( TableBorderType.InsideH, transparentBorder );
                 table.SetBorder( TableBorderType.InsideV, transparentBorder );
                 table.SetBorder( TableBorderType.Left   , transparentBorder );
@@ -174,7 +174,7 @@ namespace ReportBase
             }
             // With borders on for Word output, the transparent table borders set above are
             // replaced by solid borders on each cell.
-            if ( border && report.outputType == OutputType.Word ) 
+            if ( border && report.outputType == ReportBase.OutputType.Word2013 ) 
             {   foreach ( Xceed.Document.NET.Row xr in table.Rows )
                     foreach ( Xceed.Document.NET.Cell c in xr.Cells )
                     {   c.SetBorder( TableCellBorderType.Top   , solidBorder );

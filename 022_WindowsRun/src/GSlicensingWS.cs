@@ -4,6 +4,7 @@ using System.ComponentModel;
 using System.Web.Services;
 using System.Xml.Serialization;
 using System.Data;
+using WindowsRuntime._Manager_;
 
 [GeneratedCode("wsdl", "4.0.30319.18020")]
 [DebuggerStepThrough()]

@@ -93,17 +93,17 @@ namespace DocxMaker
                         }
                     }
                 }
-                Logger.Log("Load: HtmlSourceFilePath = " + HtmlSourceFilePath, DebugLevel.I);
-                Logger.Log("Load: targetFile = " + targetFile, DebugLevel.I);
-                Logger.Log("Load: UserName = " + UserName, DebugLevel.I);
-                Logger.Log("Load: SerialNo = " + SerialNo, DebugLevel.I);
+                Logger.Log("Load: HtmlSourceFilePath = " + HtmlSourceFilePath, DebugLevel.NORMAL);
+                Logger.Log("Load: targetFile = " + targetFile, DebugLevel.NORMAL);
+                Logger.Log("Load: UserName = " + UserName, DebugLevel.NORMAL);
+                Logger.Log("Load: SerialNo = " + SerialNo, DebugLevel.NORMAL);
                 return true;
             }
             else
             {
                 var msg = @"File """ + Path.GetFileName(inputPath) + @""" non trovato";
                 label1.Content = msg;
-                Logger.Log(msg, DebugLevel.E);
+                Logger.Log(msg, DebugLevel.CRITICAL);
                 return false;
             }
         }
@@ -131,7 +131,7 @@ namespace DocxMaker
                 // prepara htmlPathList
                 using (var sr = new StreamReader(HtmlSourceFilePath))
                 {
-                    Logger.Log("Fase 1 di 2: step 1", DebugLevel.I);
+                    Logger.Log("Fase 1 di 2: step 1", DebugLevel.NORMAL);
                     sw = null;
                     try
                     {
@@ -174,7 +174,7 @@ namespace DocxMaker
                                         // to the line that held "</body>". Any content before the
                                         // first "</head>" is dropped.
                                         sw = new StreamWriter(childPath, false);
-                                        Logger.Log("Fase 1 di 2: percent " + (count / max * 100).ToString() + "%, new StreamWriter with " + childPath, DebugLevel.I);
+                                        Logger.Log("Fase 1 di 2: percent " + (count / max * 100).ToString() + "%, new StreamWriter with " + childPath, DebugLevel.NORMAL);
                                         isInHead = true;
                                     }
                                 }
@@ -207,12 +207,12 @@ namespace DocxMaker
                     {
                         // An exception while splitting is only logged; phase 2 still runs with
                         // whatever sections were listed, including one whose writer was left open.
-                        Logger.Log(exc, "", DebugLevel.E);
+                        Logger.Log(exc, "", DebugLevel.CRITICAL);
                     }
                 }
                 UpdateUIinThread("Fase 2 di 2: creazione file docx");
 
-                Logger.Log("Fase 2 di 2: creazione file docx", DebugLevel.I);
+                Logger.Log("Fase 2 di 2: creazione file docx", DebugLevel.NORMAL);
                 // prepara il contenitore docx nel target path
                 // prepara il template in base al tipo di doc
                 if (docType.Equals(".$"))
@@ -269,14 +269,14 @@ namespace DocxMaker
                     for (int i = 0; i < htmlPathList.Count(); i++)
                     {
                         count++;
-                        Logger.Log("Fase 2 di 2: conversione " + count.ToString() + " di " + max.ToString() + ", file = " + htmlPathList[i], DebugLevel.I);
+                        Logger.Log("Fase 2 di 2: conversione " + count.ToString() + " di " + max.ToString() + ", file = " + htmlPathList[i], DebugLevel.NORMAL);
                         UpdateUIinThread(count / max);
 
                         using (var sr = new StreamReader(htmlPathList[i]))
                         {
-                            Logger.Log("Fase 2 di 2: htmlPathList[j] " + htmlPathList[i] + " letto", DebugLevel.I);
+                            Logger.Log("Fase 2 di 2: htmlPathList[j] " + htmlPathList[i] + " letto", DebugLevel.NORMAL);
                             IList<OpenXmlCompositeElement> newElements = converter.Parse(sr.ReadToEnd());
-                            Logger.Log("Fase 2 di 2: htmlPathList[j] " + htmlPathList[i] + " tradotto", DebugLevel.I);
+                            Logger.Log("Fase 2 di 2: htmlPathList[j] " + htmlPathList[i] + " tradotto", DebugLevel.NORMAL);
                             // Elements are appended in order after whatever the template body
                             // already contains, so section order follows the source file.
                             for (int j = 0; j <= newElements.Count - 1; j++)
@@ -298,7 +298,7 @@ namespace DocxMaker
                     // it runs even when conversion throws.
                     wordDoc?.Dispose();
                 }
-                Logger.Log("File salvato in " + targetFile, DebugLevel.I);
+                Logger.Log("File salvato in " + targetFile, DebugLevel.NORMAL);
                 if (AskIfOpenFile)
                 {
                     MessageBox.Show("File salvato in " + targetFile + ". \nClicca su ok per aprire il file.", "3DMacro", MessageBoxButton.OK, MessageBoxImage.Information);
@@ -310,7 +310,7 @@ namespace DocxMaker
             }
             catch (Exception err)
             {
-                Logger.Log(err, "Error100", DebugLevel.E);
+                Logger.Log(err, "Error100", DebugLevel.CRITICAL);
             }
             finally
             {

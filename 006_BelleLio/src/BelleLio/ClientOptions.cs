@@ -7,9 +7,9 @@ namespace BelleLio
 		/// <summary>
 		/// Overwrites the enumerator with a default that is tied to no list.
 		/// </summary>
-		internal static void Reset(ref List<TeltaZo.SerializeBinaryReader.XmlFileStream>.Enumerator value)
+		internal static void Reset(ref List<TeltaZo.SerializeBinaryReader.Node>.Enumerator value)
 		{
-			value = default(List<TeltaZo.SerializeBinaryReader.XmlFileStream>.Enumerator);
+			value = default(List<TeltaZo.SerializeBinaryReader.Node>.Enumerator);
 		}
 	}
 }

@@ -33,8 +33,8 @@ namespace BelleLio
         /// </summary>
         static GroupManager()
         {
-            GroupManager.decryptBuffer = PathTree.fontMap;
-            GroupManager.inflateBuffer = PathTree.fontMap;
+            GroupManager.decryptBuffer = PathTree.Value;
+            GroupManager.inflateBuffer = PathTree.Value;
             GroupManager.decryptCapacity = int.MaxValue;
             GroupManager.inflateCapacity = int.MinValue;
             GroupManager.decryptBuffer = new MemoryStream(0);
@@ -61,7 +61,7 @@ namespace BelleLio
         /// <summary>
         /// Turns the 16 hex digits after the token prefix into 8 bytes in written order. Example:
         /// "0123456789abcdef" gives 01 23 45 67 89 AB CD EF. If the name has no token or its token
-        /// is "null", PaneOptions.fontMap is returned. Any parse failure, such as fewer than 16
+        /// is "null", PaneOptions.Value is returned. Any parse failure, such as fewer than 16
         /// characters, returns null.
         /// </summary>
         private static byte[] GetPublicKeyToken(Assembly assembly)
@@ -81,14 +81,14 @@ namespace BelleLio
                     bool flag3 = num < 0;
                     if (flag3)
                     {
-                        return PaneOptions.fontMap;
+                        return PaneOptions.Value;
                     }
                     // 15 is the length of the "PublicKeyToken=" prefix.
                     num += 15;
                     bool flag4 = text[num] == 'n' || text[num] == 'N';
                     if (flag4)
                     {
-                        return PaneOptions.fontMap;
+                        return PaneOptions.Value;
                     }
                     string value = text.Substring(num, 16);
                     long num2 = long.Parse(value, NumberStyles.HexNumber);
@@ -145,7 +145,7 @@ namespace BelleLio
 
         /// <summary>
         /// Layout: 3 ignored header bytes, then the inverted flag byte. When decrypting, an 8-byte
-        /// IV and an 8-byte key follow, then the payload. If neither step runs and PathTree.fontMap
+        /// IV and an 8-byte key follow, then the payload. If neither step runs and PathTree.Value
         /// is null, the remaining bytes are returned as read.
         /// </summary>
         internal static byte[] ResolveAssembly(long key, object source)
@@ -154,7 +154,7 @@ namespace BelleLio
             {
                 Stream stream = source as Stream;
                 Stream stream2 = stream;
-                MemoryStream memoryStream = PathTree.fontMap;
+                MemoryStream memoryStream = PathTree.Value;
                 int num = 1;
                 do
                 {
@@ -170,10 +170,10 @@ namespace BelleLio
                 if (flag)
                 {
                     DESCryptoServiceProvider dESCryptoServiceProvider = new DESCryptoServiceProvider();
-                    byte[] array = ToolbarService.ResolveAssembly(8);
+                    byte[] array = ToolbarService.CreateArray(8);
                     int ivLength = stream.Read(array, 0, 8);
                     dESCryptoServiceProvider.IV = array;
-                    array = ToolbarService.ResolveAssembly(8);
+                    array = ToolbarService.CreateArray(8);
                     int num4 = stream.Read(array, 0, 8);
                     // When every key byte read is zero, the key comes from the executing
                     // assembly's public key token instead.
@@ -212,8 +212,8 @@ namespace BelleLio
                     ICryptoTransform cryptoTransform = dESCryptoServiceProvider.CreateDecryptor();
                     int inputBlockSize = cryptoTransform.InputBlockSize;
                     int outputBlockSize = cryptoTransform.OutputBlockSize;
-                    byte[] array3 = ToolbarService.ResolveAssembly(cryptoTransform.OutputBlockSize);
-                    byte[] array4 = ToolbarService.ResolveAssembly(cryptoTransform.InputBlockSize);
+                    byte[] array3 = ToolbarService.CreateArray(cryptoTransform.OutputBlockSize);
+                    byte[] array4 = ToolbarService.CreateArray(cryptoTransform.InputBlockSize);
                     // Whole blocks go through TransformBlock only while more than one block
                     // remains. The tail, which always includes the last block, goes to
                     // TransformFinalBlock so padding is stripped.
@@ -254,7 +254,7 @@ namespace BelleLio
                     // than 1000 bytes.
                     DeflateStream deflateStream = new DeflateStream(stream2, CompressionMode.Decompress);
                     int num10 = 1000;
-                    byte[] array6 = ToolbarService.ResolveAssembly(num10);
+                    byte[] array6 = ToolbarService.CreateArray(num10);
                     int num11;
                     do
                     {
@@ -276,7 +276,7 @@ namespace BelleLio
                 }
                 else
                 {
-                    byte[] array7 = ToolbarService.ResolveAssembly((int)(stream.Length - stream.Position));
+                    byte[] array7 = ToolbarService.CreateArray((int)(stream.Length - stream.Position));
                     int num11 = stream.Read(array7, 0, array7.Length);
                     result = array7;
                 }

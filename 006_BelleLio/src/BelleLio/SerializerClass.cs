@@ -64,15 +64,15 @@ namespace TeltaZo
     public override object Read()
     {
       var serReader = (SerializeXmlReader)Reader;
-      var prevNode = serReader._node;
+      var prevNode = serReader.current;
       try
       {
-        serReader._node = node;
+        serReader.current = node;
         return base.Read();
       }
       finally
       {
-        serReader._node = prevNode;
+        serReader.current = prevNode;
       }
     }
   }

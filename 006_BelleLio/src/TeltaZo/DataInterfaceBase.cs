@@ -239,7 +239,7 @@ namespace TeltaZo
 						// The computed-key path executes the command without reading a result; the
 						// auto-increment path reads the returned id, defaulting to 0.
 						if (!mustQuery)
-							SqlUti.ResolveAssembly(cmd);
+							SqlUti.ExecuteCommand(cmd);
 						else
 							Id = SqlUti.GetValueAsInt(cmd.ExecuteScalar(), 0);
 					}
@@ -311,11 +311,11 @@ namespace TeltaZo
 							else
 								SqlUti.AddParameter(cmd, col, o.Value);
 
-							SqlUti.ResolveAssembly(col.ColumnName, SqlUti.ResolveAssembly(col.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
+							SqlUti.AppendAssignment(col.ColumnName, SqlUti.ParameterName(col.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
 						}
 						else
 						{
-							SqlUti.ResolveAssembly(col.ColumnName, SqlUti.ToSql(((SqlUti.PackageLoader)o.Value).value), ref s, ref bQv, mParent.cnn);
+							SqlUti.AppendAssignment(col.ColumnName, SqlUti.ToSql(((SqlUti.PackageLoader)o.Value).value), ref s, ref bQv, mParent.cnn);
 						}
 					}
 
@@ -326,7 +326,7 @@ namespace TeltaZo
 						DataColumn dc = mParent.dtSchema.Columns[CommonField.DateLastModification];
 
 						SqlUti.AddParameter(cmd, dc, DateTime.UtcNow);
-						SqlUti.ResolveAssembly(dc.ColumnName, SqlUti.ResolveAssembly(dc.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
+						SqlUti.AppendAssignment(dc.ColumnName, SqlUti.ParameterName(dc.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
 					}
 
 					if (!Defs.IsNull(UserUti.idUser))
@@ -336,7 +336,7 @@ namespace TeltaZo
 							DataColumn dc = mParent.dtSchema.Columns[CommonField.IdLastModification];
 
 							SqlUti.AddParameter(cmd, dc, UserUti.idUser);
-							SqlUti.ResolveAssembly(dc.ColumnName, SqlUti.ResolveAssembly(dc.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
+							SqlUti.AppendAssignment(dc.ColumnName, SqlUti.ParameterName(dc.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
 						}
 
 					if (!Defs.IsNull(UserUti.idUser))
@@ -346,7 +346,7 @@ namespace TeltaZo
 							DataColumn dc = mParent.dtSchema.Columns[CommonField.Id];
 
 							SqlUti.AddParameter(cmd, dc, UserUti.idUser);
-							SqlUti.ResolveAssembly(dc.ColumnName, SqlUti.ResolveAssembly(dc.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
+							SqlUti.AppendAssignment(dc.ColumnName, SqlUti.ParameterName(dc.ColumnName, mParent.cnn), ref s, ref bQv, mParent.cnn);
 						}
 
 					s = s + " WHERE " + identityField + "=" + Id.ToString();
@@ -354,7 +354,7 @@ namespace TeltaZo
 					cmd.CommandText = s;
 					cmd.Prepare();
 
-					SqlUti.ResolveAssembly(cmd);
+					SqlUti.ExecuteCommand(cmd);
 				}
 				// Clearing after the update means a Record can be reused for the next edit.
 				mRecord.Clear();
@@ -1232,7 +1232,7 @@ namespace TeltaZo
 
 			SqlUti.AddParameter(cmd, dc, oValue);
 
-			AddField(sField, SqlUti.ResolveAssembly(dc.ColumnName, cnn), ref sLine, ref sBuffer);
+			AddField(sField, SqlUti.ParameterName(dc.ColumnName, cnn), ref sLine, ref sBuffer);
 		}
 	}
 }

@@ -78,7 +78,7 @@ namespace TeltaZo
 		{
 			get
 			{
-				Bitmap result = BelleLio.DatabaseFactory.fontMap;
+				Bitmap result = BelleLio.DatabaseFactory.Value;
 				// The pens and brush must be stored on the instance before rendering starts,
 				// because every element reads them through its owner while drawing. The stroke
 				// width is one fifth of the font size: a 20 pt font gives 4 px lines.
@@ -101,9 +101,9 @@ namespace TeltaZo
 						}
 					}
 				}
-				this.linePen = BelleLio.BookmarkSerializer.fontMap;
-				this.bracketPen = BelleLio.BookmarkSerializer.fontMap;
-				this.textBrush = BelleLio.ContextTree.fontMap;
+				this.linePen = BelleLio.BookmarkSerializer.Value;
+				this.bracketPen = BelleLio.BookmarkSerializer.Value;
+				this.textBrush = BelleLio.ContextTree.Value;
 				return result;
 			}
 		}
@@ -443,7 +443,7 @@ namespace TeltaZo
 				 if (this.bitmap != null)
 				{
 					this.bitmap.Dispose();
-					this.bitmap = BelleLio.DatabaseFactory.fontMap;
+					this.bitmap = BelleLio.DatabaseFactory.Value;
 				}
 			 }
 			public abstract override string ToString();

@@ -195,7 +195,7 @@ namespace TeltaZo
                 // The first 8 bytes are the PNG signature; chunks start right after it.
                 fileStream.Write(data, 0, 8);
                 int position = 8;
-                byte[] lengthBytes = ToolbarService.ResolveAssembly(4);
+                byte[] lengthBytes = ToolbarService.CreateArray(4);
                 int chunkLength = 0;
                 string chunkType = string.Empty;
                 // Each chunk is a 4-byte length, 4-byte type, data, then a 4-byte CRC, hence the
@@ -659,7 +659,7 @@ namespace TeltaZo
         }
 
         /// <summary>
-        /// Any load failure returns MethodToken.fontMap instead of throwing.
+        /// Any load failure returns MethodToken.Value instead of throwing.
         /// </summary>
         public static Image GetImageFromStream(Stream stream)
         {
@@ -672,12 +672,12 @@ namespace TeltaZo
             }
             catch
             {
-                return MethodToken.fontMap;
+                return MethodToken.Value;
             }
         }
 
         /// <summary>
-        /// Returns null for a null-like url and MethodToken.fontMap on download or decode failure.
+        /// Returns null for a null-like url and MethodToken.Value on download or decode failure.
         /// </summary>
         public static Image GetImageFromUrl(string url)
         {
@@ -695,7 +695,7 @@ namespace TeltaZo
             }
             catch
             {
-                return MethodToken.fontMap;
+                return MethodToken.Value;
             }
         }
 
@@ -711,20 +711,20 @@ namespace TeltaZo
         public static Bitmap Adjust(this Image image, float contrast = 1f, float brightness = 1f, float gamma = 1f)
         {
             float offset = brightness - 1f;
-            float[][] matrix = ConditionAttribute.ResolveAssembly(5);
-            float[] redRow = LineLoader.ResolveAssembly(5);
+            float[][] matrix = ConditionAttribute.CreateArray(5);
+            float[] redRow = LineLoader.CreateArray(5);
             redRow[0] = contrast;
             matrix[0] = redRow;
-            float[] greenRow = LineLoader.ResolveAssembly(5);
+            float[] greenRow = LineLoader.CreateArray(5);
             greenRow[1] = contrast;
             matrix[1] = greenRow;
-            float[] blueRow = LineLoader.ResolveAssembly(5);
+            float[] blueRow = LineLoader.CreateArray(5);
             blueRow[2] = contrast;
             matrix[2] = blueRow;
-            float[] alphaRow = LineLoader.ResolveAssembly(5);
+            float[] alphaRow = LineLoader.CreateArray(5);
             alphaRow[3] = 1f;
             matrix[3] = alphaRow;
-            float[] offsetRow = LineLoader.ResolveAssembly(5);
+            float[] offsetRow = LineLoader.CreateArray(5);
             offsetRow[0] = offset;
             offsetRow[1] = offset;
             offsetRow[2] = offset;
@@ -764,7 +764,7 @@ namespace TeltaZo
             imageAttributes.SetGamma(value, ColorAdjustType.Bitmap);
             // Three points give the top-left, top-right and bottom-left corners of the destination
             // parallelogram, here an unrotated rectangle at full size.
-            Point[] destPara = AspectType.ResolveAssembly(3);
+            Point[] destPara = AspectType.CreateArray(3);
             destPara[0] = new Point(0, 0);
             destPara[1] = new Point(image.Width, 0);
             destPara[2] = new Point(0, image.Height);

@@ -117,7 +117,7 @@ namespace TeltaZo
             AddType("CraDataSet_Db", typeof(long));
             AddType("CraDataSet_Str", typeof(string));
 
-            Type extraType = Type.GetTypeFromHandle(PluginService.ResolveAssembly());
+            Type extraType = Type.GetTypeFromHandle(PluginService.GetTypeHandle());
 
             AddType(typeof(int).Name, typeof(int));
             AddType(typeof(long).Name, typeof(long));
@@ -250,7 +250,7 @@ namespace TeltaZo
             return type.Name;
         }
 
-        public static Type FindType(string name)
+        public static Type FindType(this string name)
         {
             if (name.IsNull()) return null;
 
@@ -898,19 +898,19 @@ namespace TeltaZo
                 || (onlySameObject && source.GetType() != target.GetType()))
                 return;
 
-            var ss = Icon.ResolveAssembly(source.GetType(), false, onlyNamed);
-            var st = Icon.ResolveAssembly(target.GetType(), false, onlyNamed);
+            var ss = Icon.Read(source.GetType(), false, onlyNamed);
+            var st = Icon.Read(target.GetType(), false, onlyNamed);
 
-            foreach (var kv in ss.fe)
+            foreach (var kv in ss.dict)
             {
-                var ti = st.fe.GetOrDefault(kv.Key, null);
+                var ti = st.dict.GetOrDefault(kv.Key, null);
                 if (ti == null) continue;
 
-                if (kv.Value.fontMap.HasAttribute<NotCopyAttribute>()) continue;
+                if (kv.Value.field.HasAttribute<NotCopyAttribute>()) continue;
 
-                object origin = kv.Value.fontMap.GetValue(source);
-                MemberInfo miSource = kv.Value.fontMap;
-                MemberInfo miTarget = ti.fontMap;
+                object origin = kv.Value.field.GetValue(source);
+                MemberInfo miSource = kv.Value.field;
+                MemberInfo miTarget = ti.field;
 
                 Type fType = miSource.FieldType();
 
@@ -920,7 +920,7 @@ namespace TeltaZo
                     || deepCopy
                     || (!miSource.HasAttribute<DeepCopyAttribute>()
                         && !miSource.HasAttribute<SerializeAttribute>()
-                        && !fType.HasInterface(typeof(SerializableCollection))))
+                        && !fType.HasInterface(typeof(ICollection))))
                 {
                     if (!fType.IsClass || fType == typeof(string) || recursive)
                         miTarget.SetValue(target, origin);
@@ -1412,7 +1412,7 @@ namespace TeltaZo
             if (ignoreCase)
                 text = text.ToLower();
 
-            StubContext key = new StubContext { fontMap = type, ez = text, fa = ignoreCase };
+            StubContext key = new StubContext { type = type, name = text, trim = ignoreCase };
 
             object o;
             lock (enumNameCache)
@@ -1538,7 +1538,7 @@ namespace TeltaZo
             HashSet<Type> ends = new HashSet<Type>();
 
             ends.Add(typeof(object));
-            ends.Add(Type.GetTypeFromHandle(PageDictionary.ResolveAssembly()));
+            ends.Add(Type.GetTypeFromHandle(PageDictionary.GetTypeHandle()));
 
             var type = o1.GetType();
 
@@ -1597,7 +1597,7 @@ namespace TeltaZo
                 {
                     if (!state.saveAllNames && sa == null)
                     {
-                        if (!otype.HasInterface(Type.GetTypeFromHandle(TreeNodeType.ResolveAssembly())))
+                        if (!otype.HasInterface(Type.GetTypeFromHandle(TreeNodeType.GetTypeHandle())))
                             return;
                     }
                 }
@@ -1691,7 +1691,7 @@ namespace TeltaZo
             if (!state.saveAllNames
                 && sa == null)
             {
-                if (!otype.HasInterface(Type.GetTypeFromHandle(TreeNodeType.ResolveAssembly())))
+                if (!otype.HasInterface(Type.GetTypeFromHandle(TreeNodeType.GetTypeHandle())))
                     return;
             }
 
@@ -2189,7 +2189,7 @@ namespace TeltaZo
                     continue;
 
 
-                if (select.GetGenericTypeDefinition() != typeof(SerializableList<>))
+                if (select.GetGenericTypeDefinition() != typeof(IList<>))
                     continue;
 
 

@@ -10,6 +10,7 @@ using System.Globalization;
 using System.Linq;
 using System.Reflection;
 using System.Text;
+using BelleLio;
 
 namespace TeltaZo
 {
@@ -1252,7 +1253,7 @@ namespace TeltaZo
 					{
 						var r = ri.GetField(fieldName);
 						if (fieldName.Equals("Id", StringComparison.CurrentCultureIgnoreCase))
-							DomainService.Record.SetMemberValue(info, o, r);
+							DomainService.Record.SetValue(info, o, r);
 						else
 						{
 							object r1 = r;
@@ -1261,7 +1262,7 @@ namespace TeltaZo
 								if (ReflectUti.FieldType(info) == typeof(Color))
 									r1 = GetValueAsColor(r1);
 								object r2 = ReflectUti.FieldType(info).IsAssignableFrom(r1.GetType()) ? MathUti.ScaleValue(r1, ReflectUti.Attribute<ScaleAttribute>(info), vScale, true) : null;
-								DomainService.Record.SetMemberValue(info, o, r2);
+								DomainService.Record.SetValue(info, o, r2);
 							}
 						}
 					}

@@ -54,7 +54,7 @@ namespace TeltaZo
         private SerializeBinaryReader(Stream stream)
         {
             this.stream = stream;
-            using (BinaryReader binaryReader = new BinaryReader(stream, ct, leaveOpen: true))
+            using (BinaryReader binaryReader = new BinaryReader(stream, encoding, leaveOpen: true))
             {
                 if (binaryReader.ReadInt32() != 1998681050)
                 {
@@ -63,7 +63,7 @@ namespace TeltaZo
             }
             using (GZipStream gzipStream = new GZipStream(stream, CompressionMode.Decompress, leaveOpen: true))
             {
-                using (BinaryReader binaryReader2 = new BinaryReader(gzipStream, ct, leaveOpen: true))
+                using (BinaryReader binaryReader2 = new BinaryReader(gzipStream, encoding, leaveOpen: true))
                 {
                     int num = binaryReader2.ReadInt32();
                     for (int i = 0; i < num; i++)
@@ -112,8 +112,8 @@ namespace TeltaZo
                     }
                     if (obj2 is ISerializable serializable)
                     {
-                        Serializer.ResolveAssembly(this, obj2);
-                        Serializer.ExitConfig(this, obj2);
+                        Serializer.ReadAttributes(this, obj2);
+                        Serializer.ReadMembers(this, obj2);
                         serializable.Read(this);
                     }
                     else
@@ -228,7 +228,7 @@ namespace TeltaZo
                     }
                     if (type.IsEnum)
                     {
-                        return ReflectUti.EnumFromName(type, stringTable[(int)obj], ignorecase: false, hasParameter: false);
+                        return ReflectUti.EnumFromName(type, stringTable[(int)obj], false, false);
                     }
                     if (type == typeof(double[]))
                     {
@@ -281,8 +281,8 @@ namespace TeltaZo
             }
             else if (obj is ISerializable serializable)
             {
-                Serializer.ResolveAssembly(this, obj);
-                Serializer.ExitConfig(this, obj);
+                Serializer.ReadAttributes(this, obj);
+                Serializer.ReadMembers(this, obj);
                 serializable.Read(this);
             }
             else
@@ -334,8 +334,8 @@ namespace TeltaZo
             }
             else if (o is ISerializable serializable)
             {
-                Serializer.ResolveAssembly(this, o);
-                Serializer.ExitConfig(this, o);
+                Serializer.ReadAttributes(this, o);
+                Serializer.ReadMembers(this, o);
                 serializable.Read(this);
             }
             else
@@ -378,8 +378,8 @@ namespace TeltaZo
             }
             if (o is ISerializable serializable)
             {
-                Serializer.ResolveAssembly(this, o);
-                Serializer.ExitConfig(this, o);
+                Serializer.ReadAttributes(this, o);
+                Serializer.ReadMembers(this, o);
                 serializable.Read(this);
             }
             else
@@ -432,8 +432,8 @@ namespace TeltaZo
                             }
                             if (obj is ISerializable serializable)
                             {
-                                Serializer.ResolveAssembly(this, obj);
-                                Serializer.ExitConfig(this, obj);
+                                Serializer.ReadAttributes(this, obj);
+                                Serializer.ReadMembers(this, obj);
                                 serializable.Read(this);
                             }
                             else
@@ -511,8 +511,8 @@ namespace TeltaZo
                                 }
                                 if (obj is ISerializable serializable)
                                 {
-                                    Serializer.ResolveAssembly(this, obj);
-                                    Serializer.ExitConfig(this, obj);
+                                    Serializer.ReadAttributes(this, obj);
+                                    Serializer.ReadMembers(this, obj);
                                     serializable.Read(this);
                                 }
                                 else
@@ -553,8 +553,8 @@ namespace TeltaZo
                 serializableAsValue.SerializableValue = (CurrentNode.Attributes["value"].Value as string);
                 return;
             }
-            Serializer.ResolveAssembly(this, target);
-            Serializer.ExitConfig(this, target);
+            Serializer.ReadAttributes(this, target);
+            Serializer.ReadMembers(this, target);
             Serializer.RaiseAfterLoad(this, target);
         }
 
@@ -653,25 +653,25 @@ namespace TeltaZo
         {
             switch ((DiskSite)reader.ReadByte())
             {
-                case DiskSite.fontMap:
+                case DiskSite.BoolValue:
                     return reader.ReadBoolean();
-                case DiskSite.rootUrl:
+                case DiskSite.IntValue:
                     return reader.ReadInt32();
-                case DiskSite.currentLine:
+                case DiskSite.LongValue:
                     return reader.ReadInt64();
-                case DiskSite.sessionLength:
+                case DiskSite.FloatValue:
                     return reader.ReadSingle();
-                case DiskSite.cancelDisposed:
+                case DiskSite.DoubleValue:
                     return reader.ReadDouble();
-                case DiskSite.versionLength:
+                case DiskSite.DecimalValue:
                     return reader.ReadDecimal();
-                case DiskSite.timerAvailable:
+                case DiskSite.StringValue:
                     return reader.ReadString();
-                case DiskSite.timerCollection:
+                case DiskSite.PointValue:
                     return new Point(reader.ReadInt32(), reader.ReadInt32());
-                case DiskSite.reasonHeader:
+                case DiskSite.RectangleValue:
                     return new Rectangle(reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32());
-                case DiskSite.urlHeader:
+                case DiskSite.DoubleArrayValue:
                     {
                         int num2 = reader.ReadInt32();
                         double[] array2 = new double[num2];
@@ -690,30 +690,30 @@ namespace TeltaZo
         {
             Node node = new Node();
             BookmarkToken bookmarkToken;
-            while ((bookmarkToken = ReadToken(reader)) != BookmarkToken.rootUrl)
+            while ((bookmarkToken = ReadToken(reader)) != BookmarkToken.EndElement)
             {
                 switch (bookmarkToken)
                 {
-                    case BookmarkToken.currentLine:
+                    case BookmarkToken.ElementName:
                         node.Name = stringTable[reader.ReadInt32()];
                         break;
-                    case BookmarkToken.sessionLength:
+                    case BookmarkToken.PropertyName:
                         {
                             NodeAttribute nodeAttribute = ReadNodeAttribute();
                             node.Attributes[nodeAttribute.Name] = nodeAttribute;
                             break;
                         }
-                    case BookmarkToken.cancelDisposed:
+                    case BookmarkToken.NodeValue:
                         node.Content = reader.ReadString();
                         break;
-                    case BookmarkToken.versionLength:
+                    case BookmarkToken.PropertyNode:
                         node.Nodes.Add(new Node
                         {
                             Name = reader.ReadString(),
                             Content = reader.ReadString()
                         });
                         break;
-                    case BookmarkToken.fontMap:
+                    case BookmarkToken.BeginElement:
                         node.Nodes.Add(ReadNode(reader));
                         break;
                     default:
@@ -804,7 +804,7 @@ namespace TeltaZo
             return constructor.Invoke(null);
         }
 
-        private class Node
+        internal class Node
         {
             internal string Name;
 
@@ -815,7 +815,7 @@ namespace TeltaZo
             internal List<Node> Nodes = new List<Node>();
         }
 
-        private class NodeAttribute
+        internal class NodeAttribute
         {
             internal string Name;
 

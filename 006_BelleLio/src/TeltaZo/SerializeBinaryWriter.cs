@@ -259,8 +259,8 @@ namespace TeltaZo {
                     if (!StringUti.IsNull(ReflectUti.FriendlyName(o.GetType(), true)))
                         WriteAttribute(null, SpecNames.saveType, ReflectUti.FriendlyName(o.GetType(), true));
                 }
-                Serializer.ResolveAssembly(this, o, null);
-                Serializer.ResolveAssembly(this, o);
+                Serializer.WriteAttributes(this, o, null);
+                Serializer.WriteMembers(this, o);
                 serInter.Write(this);
                 EndElement();
                 return;
@@ -518,8 +518,8 @@ namespace TeltaZo {
                             if (!StringUti.IsNull(ReflectUti.FriendlyName(serInter.GetType(), true)))
                                 WriteAttribute(null, SpecNames.typeValue, ReflectUti.FriendlyName(serInter.GetType(), true));
                         }
-                        Serializer.ResolveAssembly(this, serInter, keyName);
-                        Serializer.ResolveAssembly(this, serInter);
+                        Serializer.WriteAttributes(this, serInter, keyName);
+                        Serializer.WriteMembers(this, serInter);
                         ((ISerializable)serInter).Write(this);
                     }
                     else if (serInter is IList)
@@ -604,8 +604,8 @@ namespace TeltaZo {
                     }
                     if (item is ISerializable)
                     {
-                        Serializer.ResolveAssembly(this, item, null);
-                        Serializer.ResolveAssembly(this, item);
+                        Serializer.WriteAttributes(this, item, null);
+                        Serializer.WriteMembers(this, item);
                         ((ISerializable)item).Write(this);
                     }
                     else if (item is IList)
@@ -633,7 +633,7 @@ namespace TeltaZo {
 
         /// <summary>
         /// Collections go to the list and dictionary writers. Any other object goes to
-        /// Serializer.ResolveAssembly.
+        /// Serializer.WriteAttributes and WriteMembers.
         /// </summary>
         void WriteObject(object value)
         {
@@ -653,8 +653,8 @@ namespace TeltaZo {
                 this.WriteList(il, itemSaveType);
                 return;
             }
-            Serializer.ResolveAssembly(this, value, null);
-            Serializer.ResolveAssembly(this, value);
+            Serializer.WriteAttributes(this, value, null);
+            Serializer.WriteMembers(this, value);
         }
         /// <summary>
         /// Write any object to file with name

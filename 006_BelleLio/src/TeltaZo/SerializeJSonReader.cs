@@ -215,8 +215,8 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
         if ( o is IList ) {
             ReadList( ( IList )o );
             return; }
-        Serializer.ResolveAssembly( (ISerializerReader)this, o );
-        Serializer.ExitConfig( this, o );
+        Serializer.ReadAttributes( (ISerializerReader)this, o );
+        Serializer.ReadMembers( this, o );
         }
 
     #region ISerializerReader Members

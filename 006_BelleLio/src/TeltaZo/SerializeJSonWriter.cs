@@ -82,7 +82,7 @@ namespace TeltaZo
 				{
 					string typeString = ReflectUti.FriendlyName(o.GetType(), true);
 					if (typeString != null)
-						WriteAttribute(null, Serializer.SERIALIZE_TYPE, typeString, null);
+						WriteAttribute(null, Serializer.typeOfName, typeString, null);
 				}
 
 				isr.Write(this);
@@ -122,7 +122,7 @@ namespace TeltaZo
 								// entry's, e.g. types A,A,B tag entries 1 and 3.
 								if (lastType != nt)
 								{
-									WriteAttribute(null, Serializer.SERIALIZE_TYPE, nt, null);
+									WriteAttribute(null, Serializer.typeOfName, nt, null);
 									lastType = nt;
 								}
 							}
@@ -157,7 +157,7 @@ namespace TeltaZo
 				{
 					string typeString = ReflectUti.FriendlyName(o.GetType(), true);
 					if (typeString != null)
-						WriteAttribute(null, Serializer.SERIALIZE_TYPE, typeString, null);
+						WriteAttribute(null, Serializer.typeOfName, typeString, null);
 				}
 
 				WriteObject(o);
@@ -220,10 +220,10 @@ namespace TeltaZo
 
 			// now look for fields/properties
 			// store native value or a reference depending on how it is marked SaveAttribute
-			Serializer.ResolveAssembly(this, o, (string)null);
+			Serializer.WriteAttributes(this, o, (string)null);
 
 			// ok last tentative to see if the object has the ISerializable interface
-			Serializer.ResolveAssembly(this, o);
+			Serializer.WriteMembers(this, o);
 		}
         public bool WriteAttribute(MemberInfo mi, string name, object value, SerializeAttribute attr)
         {

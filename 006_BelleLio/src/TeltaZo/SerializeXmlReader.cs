@@ -100,8 +100,8 @@ namespace TeltaZo
                         ISerializable serializable = o as ISerializable;
                         if (serializable != null)
                         {
-                            Serializer.ReadFields(this, o);
-                            Serializer.ReadProperties(this, o);
+                            Serializer.ReadAttributes(this, o);
+                            Serializer.ReadMembers(this, o);
                             serializable.Read(this);
                         }
                         else
@@ -199,8 +199,8 @@ namespace TeltaZo
                             ISerializable serializable = o as ISerializable;
                             if (serializable != null)
                             {
-                                Serializer.ReadFields(this, o);
-                                Serializer.ReadProperties(this, o);
+                                Serializer.ReadAttributes(this, o);
+                                Serializer.ReadMembers(this, o);
                                 serializable.Read(this);
                             }
                             else
@@ -217,8 +217,8 @@ namespace TeltaZo
                     ISerializable serializable = o as ISerializable;
                     if (serializable != null)
                     {
-                        Serializer.ReadFields(this, o);
-                        Serializer.ReadProperties(this, o);
+                        Serializer.ReadAttributes(this, o);
+                        Serializer.ReadMembers(this, o);
                         serializable.Read(this);
                     }
                     else
@@ -298,8 +298,8 @@ namespace TeltaZo
                         ISerializable serializable = o as ISerializable;
                         if (serializable != null)
                         {
-                            Serializer.ReadFields(this, o);
-                            Serializer.ReadProperties(this, o);
+                            Serializer.ReadAttributes(this, o);
+                            Serializer.ReadMembers(this, o);
                             serializable.Read(this);
                         }
                         else
@@ -315,8 +315,8 @@ namespace TeltaZo
                     ISerializable serializable = o as ISerializable;
                     if (serializable != null)
                     {
-                        Serializer.ReadFields(this, o);
-                        Serializer.ReadProperties(this, o);
+                        Serializer.ReadAttributes(this, o);
+                        Serializer.ReadMembers(this, o);
                         serializable.Read(this);
                     }
                     else
@@ -372,8 +372,8 @@ namespace TeltaZo
                         ISerializable serializable = o as ISerializable;
                         if (serializable != null)
                         {
-                            Serializer.ReadFields(this, o);
-                            Serializer.ReadProperties(this, o);
+                            Serializer.ReadAttributes(this, o);
+                            Serializer.ReadMembers(this, o);
                             serializable.Read(this);
                         }
                         else
@@ -472,8 +472,8 @@ namespace TeltaZo
             ISerializable serializable = o as ISerializable;
             if (serializable != null)
             {
-                Serializer.ReadFields(this, o);
-                Serializer.ReadProperties(this, o);
+                Serializer.ReadAttributes(this, o);
+                Serializer.ReadMembers(this, o);
                 serializable.Read(this);
             }
             else
@@ -536,8 +536,8 @@ namespace TeltaZo
                         ISerializable serializable = value as ISerializable;
                         if (serializable != null)
                         {
-                            Serializer.ReadFields(this, value);
-                            Serializer.ReadProperties(this, value);
+                            Serializer.ReadAttributes(this, value);
+                            Serializer.ReadMembers(this, value);
                             serializable.Read(this);
                         }
                         else
@@ -626,8 +626,8 @@ namespace TeltaZo
                                     ISerializable serializable = o as ISerializable;
                                     if (serializable != null)
                                     {
-                                        Serializer.ReadFields(this, o);
-                                        Serializer.ReadProperties(this, o);
+                                        Serializer.ReadAttributes(this, o);
+                                        Serializer.ReadMembers(this, o);
                                         serializable.Read(this);
                                     }
                                     else
@@ -701,8 +701,8 @@ namespace TeltaZo
                 }
             }
 
-            Serializer.ReadFields(this, value);
-            Serializer.ReadProperties(this, value);
+            Serializer.ReadAttributes(this, value);
+            Serializer.ReadMembers(this, value);
             Serializer.RaiseAfterLoad(this, value);
         }
         public bool HasAttribute(string name, Type type)
@@ -873,7 +873,7 @@ namespace TeltaZo
                             return ReflectUti.EnumFromName(type, attr.Value, false, false);
                         }
 
-                        return ReflectUti.ChangeType(type, attr.Value);
+                        return ReflectUti.ChangeType(attr.Value, type);
                     }
                 }
             }

@@ -92,10 +92,10 @@ namespace TeltaZo
                     if (!StringUti.IsNull(ReflectUti.FriendlyName(o.GetType())))
                         WriteAttribute(null, "friendly", ReflectUti.FriendlyName(o.GetType()), null);
 
-                // Prepare runs twice, first with a null context and then with the default
-                // arguments, before the object writes its own members.
-                Serializer.Prepare(this, o, null);
-                Serializer.Prepare(this, o);
+                // The attributes are written first, then the members, before the object writes its
+                // own.
+                Serializer.WriteAttributes(this, o, null);
+                Serializer.WriteMembers(this, o);
                 ptr.Write(this);
                 writer.WriteEndElement();
             }
@@ -175,8 +175,8 @@ namespace TeltaZo
 
                     if (o is ISerializable)
                     {
-                        Serializer.Prepare(this, o, null);
-                        Serializer.Prepare(this, o);
+                        Serializer.WriteAttributes(this, o, null);
+                        Serializer.WriteMembers(this, o);
                         (o as ISerializable).Write(this);
                     }
                     else if (o is IList)
@@ -217,8 +217,8 @@ namespace TeltaZo
             }
             else
             {
-                Serializer.Prepare(this, o, context);
-                Serializer.Prepare(this, o);
+                Serializer.WriteAttributes(this, o, context);
+                Serializer.WriteMembers(this, o);
             }
         }
 

@@ -27,7 +27,7 @@ namespace TeltaZo
       return IsAttribute(ReflectUti.FieldType(mi));
     }
 
-    public static bool IsAttribute(Type type)
+    public static bool IsAttribute(this Type type)
     {
       if (type == typeof(bool))
         return true;
@@ -51,11 +51,11 @@ namespace TeltaZo
         return true;
       if (type == typeof(Color))
         return true;
-      if (DaltaraUti.HasInterface(type, typeof(EditorConverter)))
+      if (DaltaraUti.HasInterface(type, Type.GetTypeFromHandle(EditorConverter.GetTypeHandle())))
         return true;
-      if (type == typeof(BelleLio.MethodTable))
+      if (type == Type.GetTypeFromHandle(BelleLio.MethodTable.GetTypeHandle()))
         return true;
-      if (type == typeof(BelleLio.AssemblyConverter))
+      if (type == Type.GetTypeFromHandle(BelleLio.AssemblyConverter.GetTypeHandle()))
         return true;
       return BelleLio.FormLoader.IsSupportedType(type);
     }
@@ -105,22 +105,22 @@ namespace TeltaZo
     /// <summary>Carica le proprietà di un oggetto</summary>
     internal static void ReadAttributes(this ISerializerReader reader, object obj)
     {
-      var im = BelleLio.Icon.GetScope(obj.GetType(), true, false);
+      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
 
       var props = new HashSet<string>();
 
-      foreach (var dsa in im.fields.Values.Where(item => item.isAttribute))
+      foreach (var dsa in im.dict.Values.Where(item => item.native))
       {
-        if (reader.HasAttribute(dsa.sa.name, ReflectUti.FieldType(dsa.mi)))
+        if (reader.HasAttribute(dsa.attribute.name, ReflectUti.FieldType(dsa.field)))
         {
-          props.Add(dsa.sa.name);
-          ReflectUti.SetValue(dsa.mi, obj, reader.ReadAttribute(dsa.mi, dsa.sa.name, ReflectUti.FieldType(dsa.mi)));
+          props.Add(dsa.attribute.name);
+          ReflectUti.SetValue(dsa.field, obj, reader.ReadAttribute(dsa.field, dsa.attribute.name, ReflectUti.FieldType(dsa.field)));
         }
         else
-          if (dsa.sa.saveAsContent)
+          if (dsa.attribute.saveAsContent)
         {
-          props.Add(dsa.sa.name);
-          ReflectUti.SetValue(dsa.mi, obj, reader.ReadContent());
+          props.Add(dsa.attribute.name);
+          ReflectUti.SetValue(dsa.field, obj, reader.ReadContent());
         }
       }
 
@@ -143,20 +143,20 @@ namespace TeltaZo
     /// <summary>Carica i membri di un oggetto</summary>
     internal static void ReadMembers(this ISerializerReader reader, object obj)
     {
-      var im = BelleLio.Icon.GetScope(obj.GetType(), true, false);
+      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
       foreach (var ch in reader.Children)
       {
         BelleLio.Icon.DiskAttribute dsa;
-        if (im.fields.TryGetValue(ch.Name, out dsa) && dsa != null)
+        if (im.dict.TryGetValue(ch.Name, out dsa) && dsa != null)
         {
-          if (!dsa.isAttribute)
+          if (!dsa.native)
           {
             var prevSa = reader.saCurrent;
-            reader.saCurrent = dsa.sa;
+            reader.saCurrent = dsa.attribute;
             try
             {
-              object value = reader.Read(ch.Name, ReflectUti.FieldType(dsa.mi));
-              ReflectUti.SetValue(dsa.mi, obj, value);
+              object value = reader.Read(ch.Name, ReflectUti.FieldType(dsa.field));
+              ReflectUti.SetValue(dsa.field, obj, value);
             }
             finally
             {
@@ -239,7 +239,7 @@ namespace TeltaZo
     /// <summary>Salva le proprietà di un oggetto</summary>
     internal static void WriteAttributes(this ISerializerWriter writer, object obj, string expandProps = null)
     {
-      var im = BelleLio.Icon.GetScope(obj.GetType(), true, false);
+      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
 
       HashSet<string> done = new HashSet<string>();
       if (!StringUti.IsNull(expandProps))
@@ -247,24 +247,24 @@ namespace TeltaZo
         done.Add(expandProps);
       }
 
-      foreach (var dsa in im.fields.Values.Where(item => item.isAttribute && item.sa != null && !item.sa.dontSave))
+      foreach (var dsa in im.dict.Values.Where(item => item.native && item.attribute != null && !item.attribute.dontSave))
       {
-        if ((!writer.fullSave) && (dsa.sa.saveOnlyFull))
+        if ((!writer.fullSave) && (dsa.attribute.saveOnlyFull))
           continue;
 
-        var name = dsa.sa.name;
+        var name = dsa.attribute.name;
         if (done.Contains(name))
           continue;
 
         done.Add(name);
 
-        object value = ReflectUti.GetValue(dsa.mi, obj);
-        if (dsa.sa.saveAsContent)
+        object value = ReflectUti.GetValue(dsa.field, obj);
+        if (dsa.attribute.saveAsContent)
           writer.WriteContent(value as string);
         else
-          if (!IsDefault(value, dsa.sa))
+          if (!IsDefault(value, dsa.attribute))
         {
-          writer.WriteAttribute(dsa.mi, name, value, dsa.sa);
+          writer.WriteAttribute(dsa.field, name, value, dsa.attribute);
         }
       }
 
@@ -289,18 +289,18 @@ namespace TeltaZo
 
     internal static void WriteMembers(this ISerializerWriter writer, object obj)
     {
-      var im = BelleLio.Icon.GetScope(obj.GetType(), true, false);
+      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
 
-      foreach (var dsa in im.fields.Values.Where(item => !item.isAttribute && item.sa != null && !item.sa.dontSave).OrderBy(item => item.mi is FieldInfo ? 0 : 1))
+      foreach (var dsa in im.dict.Values.Where(item => !item.native && item.attribute != null && !item.attribute.dontSave).OrderBy(item => item.field is FieldInfo ? 0 : 1))
       {
         if (!writer.fullSave)
         {
-          if (dsa.sa.saveOnlyFull)
+          if (dsa.attribute.saveOnlyFull)
             continue;
         }
-        string propName = dsa.sa.name;
-        writer.saCurrent = dsa.sa;
-        writer.Write(propName, ReflectUti.GetValue(dsa.mi, obj), dsa.sa.saveType);
+        string propName = dsa.attribute.name;
+        writer.saCurrent = dsa.attribute;
+        writer.Write(propName, ReflectUti.GetValue(dsa.field, obj), dsa.attribute.saveType);
       }
     }
 
@@ -324,6 +324,18 @@ namespace TeltaZo
           return ch.Read<T>();
       }
       return null;
+    }
+
+    /// <summary>
+    /// The text of a value that has no form of its own, through its type's TypeConverter; null
+    /// when the converter cannot read the text back.
+    /// </summary>
+    internal static string ReflectionSerialize(Type type, object value)
+    {
+      var converter = System.ComponentModel.TypeDescriptor.GetConverter(type);
+      if (!converter.CanConvertFrom(typeof(string)) || !converter.CanConvertTo(typeof(string)))
+        return null;
+      return converter.ConvertToInvariantString(value);
     }
 
     /// <summary>esegue la proc su o.OnAfterLoad</summary>

@@ -258,6 +258,16 @@ namespace TeltaZo {
 			}
 		}
 
+		/// <summary>
+		/// True when the path is a directory that is a reparse point (a junction); false for a
+		/// missing path and for a plain file or directory.
+		/// </summary>
+		public static bool Exists(string path) {
+			if (!Directory.Exists(path))
+				return false;
+			return (File.GetAttributes(path) & FileAttributes.ReparsePoint) != 0;
+		}
+
 		public static string GetTarget(string junctionPoint) {
 			using (SafeFileHandle handle = OpenDirectory(junctionPoint, EFileAccess.GenericRead)) {
 				string target = InternalGetTarget(handle);

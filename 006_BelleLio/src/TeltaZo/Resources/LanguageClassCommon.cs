@@ -1,4 +1,3 @@
-using LlbResources;
 using System.Resources;
 using System.Collections.Generic;
 

@@ -3459,5 +3459,138 @@ Namespace My.Resources
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
+        
+        Friend ReadOnly Property cursors_build() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_build", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_diagram() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_diagram", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_elements() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_elements", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_format() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_format", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_format_wait() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_format_wait", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_hand() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_hand", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_rotate1() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_rotate1", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_rotate2() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_rotate2", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_rotate3() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_rotate3", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_rotate4() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_rotate4", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_springs() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_springs", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property cursors_zoom() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_zoom", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property puntatore_black() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("puntatore_black", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property sm_floor() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_floor", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property sm_floor_pick() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_floor_pick", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property sm_floor_poly() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_floor_poly", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property sm_plan_opening() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_plan_opening", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property sm_planline_rect() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_planline_rect", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property sm_planline_single() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_planline_single", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace

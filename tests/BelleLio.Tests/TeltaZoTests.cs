@@ -1,0 +1,92 @@
+using System;
+using System.ComponentModel;
+using System.IO;
+using System.Text;
+using TeltaZo;
+using Xunit;
+
+namespace BelleLio.Tests
+{
+    public class TeltaZoTests
+    {
+        public enum Status
+        {
+            Activated,
+            [Description("key expired")]
+            Expired,
+            [Serialize("revoked")]
+            Revoked,
+        }
+
+        [Fact]
+        public void ToTextGivesTheStatusTextAsTheActivationDialogShowsIt()
+        {
+            // frmActiveLicense: "... " & TeltaZo.ReflectUti.ToText(newlic.licenseStatus) & "."
+            Assert.Equal("Activated", ReflectUti.ToText(Status.Activated));
+            Assert.Equal("key expired", ReflectUti.ToText(Status.Expired));
+            // without a text or description, the serialized name
+            Assert.Equal("revoked", ReflectUti.ToText(Status.Revoked));
+        }
+
+        [Fact]
+        public void Encrypt64UrlNamesTheLicenceFileTheSameWayEachTime()
+        {
+            // MainFormUtility: the licence file whose name is Encrypt64Url(productId, key).ToLower is deleted
+            string name = StringUti.Encrypt64Url("3DMacro-Pro", "DrareVik");
+            Assert.Equal(name, StringUti.Encrypt64Url("3DMacro-Pro", "DrareVik"));
+            Assert.NotEqual(name, StringUti.Encrypt64Url("3DMacro-Pro", "OtherKey"));
+            Assert.DoesNotContain("3DMacro", name);
+            Assert.Equal(-1, name.ToLower().IndexOfAny(Path.GetInvalidFileNameChars()));
+            Assert.Equal(-1, name.IndexOfAny(new[] { '+', '/', '=' }));
+            // it is the text encrypted with the key: Decryptor gives it back
+            string base64 = name.Replace('-', '+').Replace('_', '/');
+            base64 += new string('=', (4 - base64.Length % 4) % 4);
+            Assert.Equal("3DMacro-Pro", Decryptor.Decrypt(base64, EncryptionAlgorithm.Rijndael, "DrareVik"));
+        }
+
+        public class Child
+        {
+            [Serialize("label")] public string label;
+        }
+
+        public class Model
+        {
+            [Serialize("count")] public int count = int.MaxValue;
+            [Serialize("width")] public double width;
+            [Serialize("status")] public Status status;
+            [Serialize("rotation")] public Angle rotation = new Angle();
+            [Serialize("child")] public Child child;
+        }
+
+        [Fact]
+        public void XmlRoundTripKeepsValuesAndLeavesNullsOut()
+        {
+            var model = new Model { width = 2.5, status = Status.Revoked, rotation = new Angle(30, Angle.Deg), child = new Child { label = "wall A" } };
+            string xml = SerializeXmlWriter.WriteToString("model", model);
+            // count holds the int null (Defs.Null): no attribute is written for it
+            Assert.DoesNotContain("count", xml);
+
+            var read = SerializeXmlReader.ReadFromString<Model>(xml, "model");
+            Assert.Equal(int.MaxValue, read.count);
+            Assert.Equal(2.5, read.width);
+            Assert.Equal(Status.Revoked, read.status);
+            Assert.Equal(30, read.rotation.deg, 9);
+            Assert.Equal("wall A", read.child.label);
+        }
+
+        [Fact]
+        public void FormulaEvaluatesWithFieldsAndReportsMissingOnes()
+        {
+            var formula = new ExpressionEvaluation("2*(Base+3)^2");
+            formula.SetField("base", 1);
+            Assert.Equal(32, formula.Evaluate(), 9);
+
+            // a field that neither SetField nor OnField gives stops the evaluation
+            var missing = new ExpressionEvaluation("height*2");
+            Assert.Throws<Exception>(() => missing.Evaluate());
+
+            // a result that is not a number comes back as the double null
+            Assert.True(Defs.IsNull(new ExpressionEvaluation("raiz(0-4)").Evaluate()));
+        }
+    }
+}
