@@ -23,6 +23,7 @@ Module Main
 
     Private versionCode As VersionCodeEnum
     Private isRunningAppDoEvents As Boolean
+    Private tr As Threading.Thread
 
 
     Sub Main()

@@ -596,10 +596,7 @@ Partial Public Class MainForm
         GBox1.CompressAll()
     End Sub
 
-    ''' <summary>
-    ''' This handler has no Handles clause, so it runs only if it is attached with AddHandler.
-    ''' </summary>
-    Private Sub ToolStripStatusLabel4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripStatusLabel4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripStatusLabel4.Click
         AskToUnlockModel(False)
     End Sub
 

@@ -555,10 +555,10 @@ Partial Public Class MainForm
         ' Tag is read late-bound through Object, which works because Option Strict is Off.
         Dim tFormatInfo As ThirdPartyFormatInfo = sender.tag
         Select Case tFormatInfo.tpModel.GetID
-            Case Model.ThirdPartyID.EdificiCore
+            Case Model.ThirdPartyID.Base
                 ShowMessage.ShowMsg(LM.GetFromDictionary("MainForm", "MainForm_Msg160"), MsgBoxStyle.OkOnly, "3DMacro")
 
-            Case Model.ThirdPartyID.GeologicModel
+            Case Model.ThirdPartyID.Geo
                 ' Geologic formats open only under these two regulation types. Under any other
                 ' type a warning is shown, and line foundations are not updated.
                 If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.eurocode602015 _
@@ -578,10 +578,10 @@ Partial Public Class MainForm
     Private Sub ClickOnThirdPartyOptions(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim tm As ThirdPartyModel = sender.tag
         Select Case tm.GetID
-            Case Model.ThirdPartyID.EdificiCore
+            Case Model.ThirdPartyID.Base
                 ShowMessage.ShowMsg(LM.GetFromDictionary("MainForm", "MainForm_Msg161"), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "3DMacro")
 
-            Case Model.ThirdPartyID.GeologicModel
+            Case Model.ThirdPartyID.Geo
                 If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.eurocode602015 _
                     Or model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.geo2008 Then
                     _3DMGeoUI.Main.OpenOptions(tm).ShowDialog(Me)
@@ -595,10 +595,10 @@ Partial Public Class MainForm
 
     Sub ProcessThirdPartyMenuItem(ByVal tpm As ThirdPartyModel, ByVal tpmi As ThirdPartyMenuItem, ByVal data() As ThirdPartyData, ByVal obj() As Object)
         Select Case tpmi.tpModel.GetID()
-            Case Model.ThirdPartyID.EdificiCore
+            Case Model.ThirdPartyID.Base
                 ShowMessage.ShowMsg(LM.GetFromDictionary("MainForm", "MainForm_Msg162"), MsgBoxStyle.OkOnly, "3DMacro")
 
-            Case Model.ThirdPartyID.GeologicModel
+            Case Model.ThirdPartyID.Geo
                 _3DMGeoUI.Main.ProcessMenuItem(model, tpm, tpmi, data, obj)
         End Select
     End Sub

@@ -95,7 +95,7 @@ Partial Public Class MainForm
 
 #Region "APPEARANCE UI"
 
-    Private Sub ToolStripStatusLabel5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripStatusLabel5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripStatusLabel5.Click
         SplitContainer1.Panel2Collapsed = False
     End Sub
 
@@ -277,7 +277,7 @@ Partial Public Class MainForm
 
 #End Region
 
-    Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_DebugBtn_temp.Click
 
         'verifica della attendibilità di Elem3D.CalculateGCentre
 

@@ -296,7 +296,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ToolStripStatusLabel9_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripStatusLabel9_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripStatusLabel9.Click
         If ToolStrip15.Visible Then
             Call HideLegend()
         Else
@@ -490,7 +490,7 @@ Partial Public Class MainForm
             Dim NextOrder As UIOrder
 
             ' Takes the last order in the collection, so orders run newest first. Example: with
-            ' [Regenerate, WarningsClear] queued, WarningsClear runs on this tick and Regenerate
+            ' [RegenAll, ClearWarnings] queued, ClearWarnings runs on this tick and RegenAll
             ' on a later one.
             NextOrder = MainUISettings.UIOrders.Orders.UIOrderCollection(MainUISettings.UIOrders.Orders.Count - 1)
             ' The order is removed before it is executed, so an order that throws or falls into
@@ -498,27 +498,27 @@ Partial Public Class MainForm
             If MainUISettings.UIOrders.Orders.Count > 0 Then MainUISettings.UIOrders.Orders.RemoveAt(MainUISettings.UIOrders.Orders.Count - 1)
 
             Select Case NextOrder.Type
-                Case _3DMCore.UIOrders.UIOrdersEnum.ChangeModel
+                Case _3DMCore.UIOrders.UIOrdersEnum.SetModel
                     ' Replaces the form's model reference, and every order handled after this one
                     ' uses the new model.
                     Me.model = CType(CType(NextOrder.Arguments, System.Array).GetValue(0), Model)
 
-                Case UIOrders.UIOrdersEnum.Regenerate
+                Case UIOrders.UIOrdersEnum.RegenAll
                     Me.RigeneraTutto(model.ShowfrmwaitRegenAll, model.UpdateControl)
 
-                Case UIOrders.UIOrdersEnum.GraphCreateNewTnh
+                Case UIOrders.UIOrdersEnum.InitSlider
                     Me.StepSlider2.VoidModel(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), _3DMCore.Model), Me, Me.FormatRepositories, StepSlider.BehaviourType.Default)
-                Case UIOrders.UIOrdersEnum.GraphAddAnalysis
+                Case UIOrders.UIOrdersEnum.AddAnalysis
                     Me.StepSlider2.AddAnalysis(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), String), CType(CType(NextOrder.Arguments, System.Array).GetValue(1), Analysis), CType(CType(NextOrder.Arguments, System.Array).GetValue(2), System.Drawing.Image))
-                Case UIOrders.UIOrdersEnum.GraphAUSelected
+                Case UIOrders.UIOrdersEnum.SetAnalysis
                     ' Switches to the Response tab before the analysis is loaded into the step
                     ' slider.
                     TabControl1.SelectedTab = Response
                     Me.StepSlider2.SetAnalysis(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), _3DMCore.AUStatic), CInt(CType(NextOrder.Arguments, System.Array).GetValue(1)))
-                Case UIOrders.UIOrdersEnum.GraphAnalysisSelected
+                Case UIOrders.UIOrdersEnum.AnalysisSelected
                     Me.AnalysisSelected(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), _3DMCore.Analysis), CInt(CType(NextOrder.Arguments, System.Array).GetValue(1)))
 
-                Case UIOrders.UIOrdersEnum.GraphSetCurrentPoint
+                Case UIOrders.UIOrdersEnum.SetCurrentPointInGraph
                     Dim iRes As Integer
                     Dim iStep As Integer
                     iRes = CInt(CType(NextOrder.Arguments, System.Array).GetValue(0))
@@ -531,8 +531,8 @@ Partial Public Class MainForm
                         Me.CGraphDyn.SetCurrentPoint(iRes, iStep)
                     End If
 
-                Case UIOrders.UIOrdersEnum.WarningsAdd
-                    ' When AddWarning returns True, every other WarningsAdd still queued is
+                Case UIOrders.UIOrdersEnum.AddWarning
+                    ' When AddWarning returns True, every other AddWarning order still queued is
                     ' discarded, which collapses a burst of warnings into one pass. When it
                     ' returns False, the other queued warnings stay.
                     If AddWarning(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), String)) = True Then
@@ -541,68 +541,68 @@ Partial Public Class MainForm
                         ' Walks from the end towards index 0, so RemoveAt only shifts entries that
                         ' have already been checked and no order is skipped.
                         Do While ic >= 0
-                            If MainUISettings.UIOrders.Orders.UIOrderCollection(ic).Type = UIOrders.UIOrdersEnum.WarningsAdd Then MainUISettings.UIOrders.Orders.RemoveAt(ic)
+                            If MainUISettings.UIOrders.Orders.UIOrderCollection(ic).Type = UIOrders.UIOrdersEnum.AddWarning Then MainUISettings.UIOrders.Orders.RemoveAt(ic)
                             ic -= 1
                         Loop
                     End If
 
-                Case UIOrders.UIOrdersEnum.WarningsClear
+                Case UIOrders.UIOrdersEnum.ClearWarnings
                     ClearWarnings()
 
-                Case UIOrders.UIOrdersEnum.VisibileBlock
+                Case UIOrders.UIOrdersEnum.BlockAll
                     BlockAll()
-                Case UIOrders.UIOrdersEnum.VisibileUnblock
+                Case UIOrders.UIOrdersEnum.BlockNone
                     BlockNone()
-                Case UIOrders.UIOrdersEnum.VisibileGeometry
+                Case UIOrders.UIOrdersEnum.BlockGeometry
                     BlockGeometry()
 
-                Case UIOrders.UIOrdersEnum.TrackScroll
+                Case UIOrders.UIOrdersEnum.TrackStepScrolled
                     TrackStepScrolled(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), Integer))
 
-                Case UIOrders.UIOrdersEnum.UpdatePropBoxForTV
+                Case UIOrders.UIOrdersEnum.UpdatePropertyBoxForTreeView
                     UpdatePropertyBoxForTreeView()
-                Case UIOrders.UIOrdersEnum.UpdatePropBoxNode
+                Case UIOrders.UIOrdersEnum.UpdatePropertyBox
                     UpdatePropertyBox(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), TreeNode))
 
-                Case UIOrders.UIOrdersEnum.UpdateControlsExecution
+                Case UIOrders.UIOrdersEnum.UpdateControlsForExecutionMode
                     UpdateControlsForExecutionMode()
-                Case UIOrders.UIOrdersEnum.UpdateUnits
+                Case UIOrders.UIOrdersEnum.UnitsModified
                     ToolStripDropDownButton1.Text = Model.CurrentUnits.Name
 
-                Case UIOrders.UIOrdersEnum.GBoxShowProps
+                Case UIOrders.UIOrdersEnum.ShowProps
                     ShowProps(GBox1)
 
-                Case UIOrders.UIOrdersEnum.GBoxShowSelectionInfo
+                Case UIOrders.UIOrdersEnum.ShowSelectionProps
                     ShowSelectionInfo()
 
-                Case UIOrders.UIOrdersEnum.TVShowContextMenu
+                Case UIOrders.UIOrdersEnum.ShowContextMenu
                     ' This is the only case that casts Arguments to Object() instead of
                     ' System.Array, so the sender must queue a real Object array with at least
                     ' three items.
                     ShowContextMenu(CType(NextOrder.Arguments, Object())(0), CType(NextOrder.Arguments, Object())(1), CType(NextOrder.Arguments, Object())(2))
 
-                Case UIOrders.UIOrdersEnum.ModelToUpdate
+                Case UIOrders.UIOrdersEnum.UpdateModelByWallBuilder
                     ' The update flag is set before UpdateModel runs.
                     Model.IsToUpdate = True
                     UpdateModel()
-                Case UIOrders.UIOrdersEnum.ModelRemoveLevel
+                Case UIOrders.UIOrdersEnum.RemoveLevelByPlanBuilder
                     RemoveLevelByPlanBuilder(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), Integer))
 
-                Case UIOrders.UIOrdersEnum.PostProcGraphOnElementPath
+                Case UIOrders.UIOrdersEnum.ShowGBoxElement
                     ShowCurrentElementPath()
 
-                Case UIOrders.UIOrdersEnum.ThirdPartyMenuItem
+                Case UIOrders.UIOrdersEnum.ProcessThirdPartyMenuItem
                     ProcessThirdPartyMenuItem(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), ThirdPartyModel), CType(CType(NextOrder.Arguments, System.Array).GetValue(1), ThirdPartyMenuItem), CType(CType(NextOrder.Arguments, System.Array).GetValue(2), ThirdPartyData()), CType(CType(NextOrder.Arguments, System.Array).GetValue(3), Object()))
 
-                Case UIOrders.UIOrdersEnum.ThirdPartyBeginEdit
+                Case UIOrders.UIOrdersEnum.CreateGeoModel
                     Model.ThirdPartyModels.Add(_3DMGeoUI.Main.CreateModel(Model, CBool(CType(NextOrder.Arguments, System.Array).GetValue(0))))
 
-                Case UIOrders.UIOrdersEnum.SetModelPostProcessor
+                Case UIOrders.UIOrdersEnum.CreateModelPostProcessor
                     Dim modello As Model = CType(CType(NextOrder.Arguments, System.Array).GetValue(0), Model)
 
                     modello.PostProcessor = MainPushSetUI.CreateModelPostProcessor(modello)
 
-                Case UIOrders.UIOrdersEnum.TakePictureForModelViewReport
+                Case UIOrders.UIOrdersEnum.CapturePushSet
                     CapturePushoverAndVulnerabilityImages()
 
                 ' Unknown order types show a message rather than being ignored silently.
@@ -652,7 +652,7 @@ Partial Public Class MainForm
     ''' Looks only at the first wall in the collection, so that wall must exist. Each frame with Len
     ''' of 300 or more gets its own message, followed by one closing message.
     ''' </summary>
-    Private Sub TrovaFrames300ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrovaFrames300ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem30.Click
         For Each f As Frame In CType(Me.model.Elements.Walls.WallCollection(0), Surface).Elements.Frames
             If f.Len >= 300 Then ShowMessage.ShowMsg(f.ElementName(False), 0, "3DMacro")
         Next

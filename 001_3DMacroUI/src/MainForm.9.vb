@@ -341,7 +341,7 @@ Partial Public Class MainForm
     End Sub
     Private Sub UpdateGeo(ByVal reg As RegulationITA18)
         For Each m As ThirdPartyModel In Model.ThirdPartyModels
-            If m.GetID() = Model.ThirdPartyID.GeoModel Then
+            If m.GetID() = Model.ThirdPartyID.Geo Then
                 CType(m, ModelGeo).Approccio = ModelGeo.ApproccioEnum.Approccio2
             End If
         Next

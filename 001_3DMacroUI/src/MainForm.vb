@@ -170,8 +170,8 @@ Partial Public Class MainForm
     Private frmAdvancedOptions As frmAdvancedOptions
     Private frmListView As frmListView
     Private frmRecorder As frmRecorder
-    Private frmMesh As frmMesh
-    Private frmFilePreferences As frmFilePreferences
+    Private frmMesh As frmModelOptions
+    Private frmFilePreferences As frmFileOpt
     Private frmFindElement As frmFindElement
     Public frmLegend As frmLegend
     Private frmDistances As frmDistances

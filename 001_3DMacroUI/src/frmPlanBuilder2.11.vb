@@ -12,7 +12,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Function IsGroupable(ByVal lista As List(Of LineFoundation), ByRef s1 As String, ByRef s2 As String, ByRef s3 As String, ByRef s4 As String) As Boolean
 
-        Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.ModelGeo), ModelGeo)
+        Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.Geo), ModelGeo)
         Dim data(lista.Count - 1) As ThirdPartyData
 
         ' Zero or one strip is never groupable. On failure only the matching message among s1..s4
@@ -96,7 +96,7 @@ Partial Public Class frmPlanBuilder2
 
         If lista IsNot Nothing AndAlso lista.Count > 0 Then
 
-            Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.ModelGeo), ModelGeo)
+            Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.Geo), ModelGeo)
             If ModelGeo IsNot Nothing Then
                 ' Passing fromGroup False enables the whole-group prompt. The list returned
                 ' through the ByRef argument is not used.
@@ -123,7 +123,7 @@ Partial Public Class frmPlanBuilder2
         Dim lista = ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
 
         If lista IsNot Nothing AndAlso lista.Count > 0 Then
-            Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.ModelGeo), ModelGeo)
+            Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.Geo), ModelGeo)
 
             If ModelGeo IsNot Nothing Then
 

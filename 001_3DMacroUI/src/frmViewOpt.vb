@@ -826,7 +826,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
         Dim i1 As Integer = -1
         For Each m As ThirdPartyModel In frm.model.ThirdPartyModels
             i1 = i1 + 1
-            If m.GetID = Model.ThirdPartyID.ObjVis3D Then
+            If m.GetID = Model.ThirdPartyID.Geo Then
                 Try
                     ' ItemCheck fires before the check state changes, so GetItemChecked still
                     ' returns the old state and its negation is the new one. Any exception from

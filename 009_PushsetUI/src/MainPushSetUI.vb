@@ -4,7 +4,7 @@ Imports ThemeManagementUI
 Imports lang3dm
 
 
-Module MainPushSetUI
+Public Module MainPushSetUI
 
 #Region "Richiesta info e aggiornamento versione"
 
@@ -132,7 +132,7 @@ Module MainPushSetUI
 		Dim FormsVulnerability As New FormsVulnerability(UIForm, model, FormatRepositories)
 		' Under NTC 2018, frmPOvr18 is used, and its InitPushsets takes one more argument. The
 		' graph setup is otherwise identical in both branches, so the two must be kept in step.
-		If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = Regulation.RegulationType.regNTC2018 Then
+		If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 Then
 			Dim frmPOvr18 As New frmPOvr18
 			If (frmPOvr18.Prepare(model, UIForm, FormsVulnerability, FormatRepositories)) Then
 				frmPOvr18.CGraph1.Prepare(Color.LightYellow, lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg013"), lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg014"), False, True)

@@ -577,7 +577,7 @@ Partial Public Class frmEventLog
         Dim f As New frmBackToForm(model)
         f.SetBackForm(Me, Language.GetFromDictionary("frmEventLog", "frmEventLog_Msg021"), model.ViewOptions.ShowNodesID)
         Me.WindowState = FormWindowState.Minimized
-        f.Show(localui.UIForm())
+        f.Show(localui.UIForm)
 
     End Sub
 

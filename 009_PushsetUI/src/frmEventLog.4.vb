@@ -374,7 +374,7 @@ Partial Public Class frmEventLog
                 If (CurAus.CurrentState = 2 Or CurAus.CurrentState = 1) AndAlso Not CurAus.PushSet Is Nothing Then
                     ' NTC18 regulations use their own assessment routine; every other regulation
                     ' type uses AssessmentProcess.
-                    If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMcore.Regulation.RegulationType.NTC18 Then
+                    If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMcore.Regulation.RegulationType.ITA18 Then
                         CurAus.PushSet.AssessmentProcess(True)
                     Else
                         CurAus.PushSet.AssessmentProcessNTC18(True)

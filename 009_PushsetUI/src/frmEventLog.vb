@@ -96,7 +96,7 @@ Partial Public Class frmEventLog
                 If aus.PushSet IsNot Nothing Then
                     ' NTC2018 regulations use their own assessment routine. All other regulations
                     ' use the generic one.
-                    If m.Regulations.RegulationCollection(m.CurrentRegulation).Type = Regulation.RegulationType.NTC2018 Then
+                    If m.Regulations.RegulationCollection(m.CurrentRegulation).Type = Regulation.RegulationType.ITA18 Then
                         aus.PushSet.AssessmentProcessNTC18(True)
                     Else
                         aus.PushSet.AssessmentProcess(True)

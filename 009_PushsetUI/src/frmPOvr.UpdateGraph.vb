@@ -26,7 +26,7 @@ Partial Public Class frmPOvr18
         'estraggo gsli LS di utente e traccio su ascisse con Du ordinate Fu
         'sugli stessi punto estraggoe il valore Fl da cui estraggo Fl/Fu
 
-        CurrentPushSet.CheckLimitStatesSameValues()
+        CurrentPushSet.CheckLimitStatesSameValues(True, True)
 
 
         CGraph1.ShowLegendDocked()
@@ -50,7 +50,7 @@ Partial Public Class frmPOvr18
         CGraph2.Area.YAxis.NoExponent = True
 
         'titolo grafico
-        CGraph1.Area.Title = GetFromDictionary("frmPOvr", "TabPage8", "Text") + " - " + CurrentPushSet.Name
+        CGraph1.Area.Title = GetFromDictionary("frmPOvr", "TabPage8", "Text", "Controls") + " - " + CurrentPushSet.Name
 
         ' Visibility is reset to all shown on every call. Tabs 2 and 3 then hide everything again
         ' and re-show only their own series.

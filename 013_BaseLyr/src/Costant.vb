@@ -47,4 +47,11 @@ Public Enum DetailedGeometricModificationsEnum
     Tympanum = 2
     SameWall = 3
     ChangedWall = 4
+    ' The levels TDBPlanLine records, kept with UtilBase.Max, so a later member never gives way to
+    ' an earlier one.
+    NoModification = None
+    OnlySnapShot = 5
+    Slope = 6
+    Geometry = 7
+    Regen = 8
 End Enum

@@ -10,6 +10,18 @@ Public Enum MeshOperationType
     MakeFull = 1
     MakeVoid = 2
     SetToBackup = 3
+    ' Names TDBPlanLine and TDBPlan use for the same operations.
+    None = DoNotModify
+    Normal = DoNotModify
+    Full = MakeFull
+    AsFull = MakeFull
+    ADD = MakeFull
+    Void = MakeVoid
+    AsVoid = MakeVoid
+    InteractiveBackup = SetToBackup
+    _3DM_operazioni_maglia_void = MakeVoid
+    _3DM_operazioni_maglia_void_su_muro = SetToBackup
+    _3DM_operazioni_maglia_draw_Mesh_bianca_se_non_ci_sono_pannelli = DoNotModify
 End Enum
 
 ''' <summary>
@@ -74,6 +86,25 @@ Public Enum FrameOperationType
     ''' No member has the value 5. Make is 6.
     ''' </summary>
     Make = 6 'Imposto il nuovo modulo e pareti opposte allo stato iniziale
+    ' Names TDBPlanLine and TDBPlan use. None, Full and Void are the states above; the others are
+    ' states of their own.
+    None = DoNotModifyNowIsVarious
+    Full = MakeFull
+    AsFull = MakeFull
+    [SET] = MakeFull
+    Void = MakeVoid
+    AsVoid = MakeVoid
+    InteractiveBackup = 7
+    Ignore = 8
+    Remove = 9
+    WindBracing = 10
+    InsideMasonry = 11
+    AsStar = 12
+    AsHole = 13
+    ' The three states in which a line carries its frame (Full, InteractiveBackup, Ignore).
+    _3DM_operazioni_frame_Make_Frame_da_frames = MakeFull
+    _3DM_operazioni_frame_Spazzatura_Di_Default = InteractiveBackup
+    _3DM_operazioni_frame_Draw_Frame_solo_linea = Ignore
 End Enum
 
 
@@ -175,6 +206,21 @@ Public Enum FrameConfigurationEnum
     Frames = 3 'telai isostatici
     BeamsOrth = 4
     FramesOrth = 5 'telai isostatici disposti ortogonalmente
+    ' Frame layouts the out-of-plane form derives and shows.
+    Parallel = 6
+    ParallelAboveConstraints = 7
+    Perpendicular = 8
+    Diagonals = 9
+    Truss = 10
+    WithTruss = 11
+    RoofTrussWithTruss = 12
+    RoofTrussWithOutTruss = 13
+    ending_floor = 14
+    starting_ground_floor = 15
+    starting_first_floor = 16
+    ending_ground_floor = 17
+    infill_floorfloor = 18
+    unique_roof = 19
 End Enum
 
 Public Enum PurposeType
@@ -217,12 +263,32 @@ Public Enum PlanLineClassificationEnum
     PerimetralLeft = 1
     PerimetralRight = 2
     Internal = 3
+    ' Side(s) of the line whose mechanisms are checked, and the restraint cases of the line.
+    BothSides = 10
+    OnlyLeftLine = 11
+    OnlyRightLine = 12
+    Undefined = 13
+    Abutment = 14
+    WithRestraints = 15
+    Isolated = 16
+    WithDiagonal = 17
+    ' Classes TDBPlanLine.CombineClassification combines: IsIn yields to any other, IsNotUsed wins.
+    IsUndefined = Undefined
+    IsNotUsed = 20
+    IsIn = 21
 End Enum
 
 Public Enum KinematicsEnum
     NoKin
     KinLeft
     KinRight
+    ' Other names the out-of-plane forms use for the same three values.
+    None = NoKin
+    Left = KinLeft
+    Right = KinRight
+    LeftVerse = KinLeft
+    SINISTRO = KinLeft
+    DESTRO = KinRight
 End Enum
 
 Public Enum PlanLinesLocationEnum
@@ -234,6 +300,7 @@ End Enum
 Public Enum KinematicsStrategyEnum
     Minimum
     DeltaZ
+    SINGLE_STOREY
 End Enum
 
 Public Enum WindExpositionEnum
@@ -241,6 +308,11 @@ Public Enum WindExpositionEnum
     Both = 1
     Left = 2
     Right = 3
+    ' Names TDBPlanLine uses: wind on no face, on both, on face A only, on face B only.
+    NotDefined = NoWind
+    SectionAB = Both
+    SectionA = Left
+    SectionB = Right
 End Enum
 
 Public Enum ReportTopic
@@ -261,6 +333,29 @@ Public Enum TipoMuroDalterenEnum
     MuraturaSacco = 2
     MuraturaCiottoli = 3
     DaMuraturaSottostante = 4
+    ' The same five simplified wall types under the names FibersTemplate uses.
+    SaccoPietra = MuraturaPietra
+    SaccoMattonipieni = MuraturaMattoni
+    SaccoMurariosconnesso = MuraturaSacco
+    SaccoCiottoliondulati = MuraturaCiottoli
+    MuroSottostante = DaMuraturaSottostante
+    ' Wall types of the regulations' masonry typologies and of the reinforcement rules.
+    NONDEFINITO = -1
+    Omogeneo = 5
+    AMacceteria = 6
+    CiottoliSbozzati = 7
+    PietraLavorata = 8
+    PietraRegolare = 9
+    PietrameDisordinato = 10
+    Fibrene = 11
+    BuonaTessitura = 12
+    MultiStrato_PietraArrotondata_Sfalsato = 13
+    GeneralDalteRen = 14
+    Nessuno = 15
+    All = 16
+    AllButDiagonals = 17
+    OnlyInnerVertifals = 18
+    OnlyReinforcedInjectionsGrid = 19
 End Enum
 
 
@@ -271,6 +366,7 @@ Public Enum CheckOkEnum
     Ok = 0
     No = 1
     NotChecked = 2
+    NotOK = No
 End Enum
 
 
@@ -295,4 +391,11 @@ Public Enum ProClassifyEnum
     None = 0
     Left = 1
     Right = 2
+    ' The side of a point against a line's normal that TDBPlanLine and Trace classify: on the
+    ' line, on the minus side, on the plus side.
+    IsIn = None
+    IsMinus = Left
+    IsPlus = Right
+    ProClassifyBayonet = IsMinus
+    ProClassifyPoligonArea = IsPlus
 End Enum

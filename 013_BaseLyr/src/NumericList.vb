@@ -87,6 +87,15 @@ Public Class NumericList
         End Set
     End Property
 
+    ''' <summary>
+    ''' The value of the last point of the list.
+    ''' </summary>
+    Public ReadOnly Property LastData() As Single
+        Get
+            Return Data(NumOfData - 1)
+        End Get
+    End Property
+
     Public Overrides Function GetNumeric(ByVal index As Integer) As Single
         Return Data(index)
     End Function

@@ -21,13 +21,35 @@ Public Module UtilBase
         InBrakett
         NoBrackett
         WithoutCompletion
+        [Short]
     End Enum
 
+    ''' <summary>
+    ''' Edge of an element an interface lies on, for drawing its spring states: the bottom edge
+    ''' is drawn as is (Straight), the others rotated (SpringStateSimpleIndexCode). The other names
+    ''' are the ones the element drawers use for the same four edges.
+    ''' </summary>
     Public Enum EdgeMappingOrientation
         NegativeY
         PositiveY
         NegativeX
         PositiveX
+        Straight = NegativeY
+        Reversed = PositiveY
+        Left = NegativeX
+        Right = PositiveX
+        TD = NegativeY
+        BU = PositiveY
+        LR = NegativeX
+        RL = PositiveX
+        FaceDown = NegativeY
+        FaceUp = PositiveY
+        FaceLeft = NegativeX
+        FaceRight = PositiveX
+        HorizontalBottomEdge = NegativeY
+        HorizontalTopEdge = PositiveY
+        VerticalLeftEdge = NegativeX
+        VerticalRightEdge = PositiveX
     End Enum
 
     Public Enum GenderEnum
@@ -46,6 +68,18 @@ Public Module UtilBase
         External = 1
         ExtendFirst = 2
         ExtendSecond = 3
+        ' Other names callers use: the crossing lies within both segments (Internal), on the first
+        ' segment only (ExtendSecond), on the second only (ExtendFirst) or on neither (External).
+        Intersect = Internal
+        LineIntersection = Internal
+        Ok = Internal
+        GoodAndParallelCoincident = Internal
+        IntersectAndOverlap = ExtendSecond
+        IntersectionAndOverlap = ExtendSecond
+        OverlapAndIntersection = ExtendFirst
+        Coaxial = ExtendFirst
+        ParallelNotCoincident = ExtendFirst
+        OverlapAndOverlap = External
     End Enum
 
     ''' <summary>
@@ -66,6 +100,17 @@ Public Module UtilBase
         CounterClockWise
         ClockWise
         Complete
+        ' Other names callers use. VectorialDrawingMappedElement.Sett turns a drawing by a
+        ' quarter counterclockwise for Rot90, a quarter clockwise for Rot180 and by half a turn
+        ' for Rot270.
+        Rot0 = None
+        NoRotation = None
+        Rot90 = CounterClockWise
+        Rotate90Degree = CounterClockWise
+        Rot180 = ClockWise
+        Rotate270Degree = ClockWise
+        Rot270 = Complete
+        OneEighty = Complete
     End Enum
 
 #Region "Swap"

@@ -14,6 +14,8 @@ Public Class VLegendBase
         UpRight
         DownLeft
         DownRight
+        ' Another name callers use for the top-left placement.
+        Left = UpLeft
     End Enum
     Private BorderPen As Pen
     Private Font As Font
@@ -362,6 +364,11 @@ Public Class VLegendBaseItem
         Column
 
         Foundation
+
+        TextureItem
+        ImageItem
+        ' The item built with no format given.
+        [Default] = None
     End Enum
 
 
@@ -394,6 +401,13 @@ Public Class VLegendBaseItem
         Area
         Line
         AreaWithArrow
+        ' Other names callers use for a filled square (a hatched one when the item is not solid).
+        SingleColor = Area
+        Simple = Area
+        RegularElement = Area
+        TextureItem = Area
+        Rectangle = Area
+        Hatching = Area
     End Enum
 
 End Class

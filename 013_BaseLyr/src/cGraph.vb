@@ -205,10 +205,10 @@ Public Class cGraph
         Redraw()
     End Sub
 
-    Public Sub Add(ByVal name As String, ByVal x As DataList, ByVal y As DataList, ByVal color As cGraphColor, Optional ByVal XMult As Single = 1.0!,
+    Public Function Add(ByVal name As String, ByVal x As DataList, ByVal y As DataList, ByVal color As cGraphColor, Optional ByVal XMult As Single = 1.0!,
             Optional ByVal YMult As Single = 1.0!, Optional ByVal dashed As Boolean = False, Optional ByVal description As String = "",
             Optional ByVal FillBrush As System.Drawing.Brush = Nothing, Optional ByVal data As Single = 0, Optional thickness As Single = 4, Optional i1 As Integer = -1, Optional i2 As Integer = -1,
-            Optional mark As Integer = 0, Optional Shadow As Vector2F = Nothing, Optional AnDescription As String = "", Optional RelativeMarker As cGraphMarker = Nothing, Optional visible As Boolean = True)
+            Optional mark As Integer = 0, Optional Shadow As Vector2F = Nothing, Optional AnDescription As String = "", Optional RelativeMarker As cGraphMarker = Nothing, Optional visible As Boolean = True) As OutputPlotSeries
         Dim s As New OutputPlotSeries(Me, Series.Count, Series.Count, name, color, visible, dashed, False, description,
                                       OutputPlotSeries.SeriesTypeEnum.Data, data, thickness, Shadow, AnDescription)
         Dim px As NumericList = ToNumericList(x, i1, i2)
@@ -219,7 +219,8 @@ Public Class cGraph
         If FillBrush IsNot Nothing Then s.SetFill(FillBrush)
         Series.Add(s)
         Redraw()
-    End Sub
+        Return s
+    End Function
 
     ''' <summary>
     ''' A series of n + 1 points, all 0, whose data the caller fills afterwards.

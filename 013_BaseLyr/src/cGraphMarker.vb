@@ -115,6 +115,17 @@ Public Class cGraphMarker
                         pt(2) = New PointF(x + radius_, y - radius_ * 2 / 3)
                         gr.FillPolygon(Brush, pt)
                         gr.DrawPolygon(Pen, pt)
+                    Case ShapeEnum.Star
+                        ' Five points on the radius alternating with five at 40% of it, the first
+                        ' pointing up.
+                        Dim pt(9) As PointF
+                        For k As Integer = 0 To 9
+                            Dim r As Single = If(k Mod 2 = 0, radius_, radius_ * 0.4F)
+                            Dim a As Double = -Math.PI / 2 + k * Math.PI / 5
+                            pt(k) = New PointF(x + r * CSng(Math.Cos(a)), y + r * CSng(Math.Sin(a)))
+                        Next
+                        gr.FillPolygon(Brush, pt)
+                        gr.DrawPolygon(Pen, pt)
 
                     ' Any other shape value draws nothing.
                     Case Else
@@ -135,6 +146,7 @@ Public Class cGraphMarker
         Square = 1
         Diamond = 2
         Triangle = 3
+        Star = 4
         ' Other names callers give to the same shapes.
         ShapeDisk = Circle
         FilledCircle = Circle

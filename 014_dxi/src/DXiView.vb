@@ -187,12 +187,67 @@ Public Class DXiView
         BlueLine
         YellowLine
         MagentaLine
+        BaseMaterial
+        Material
+        Material1
+        MaterialDifColor
+        PolygonDifColor
+        NoMaterial
+        NotAssigned
+        NotSet
+        mtUndefined
+        Color1
+        Concrete
+        Wall
+        FalseFloor
+        FeSlab
+        TsRectanMat
+        Vision
+        RCFilling
+        RegionSoil
+        ShortFiberedMat
+        GraphShaded
+        SuperficeContour
+        Ferro
+        AluminiumCharcoalGrey
+        bump_map_wallsurface
+        bump_map_slabsurface
+        CLEARGLASS
+        CL_GHOSTCOLOR
+        CL_GRAY
+        CL_GREEN
+        DK_GREENTE
+        LIGHTBLUR
+        LIGHTYELLOW
+        iBLACKM
+        Red
+        Green
+        Yellow
+        Orange
+        Pink
+        RedArrow
+        RedArrow2
+        RedArrowUp
+        LoadX
+        LoadY
+        LoadZ
+        LoadX2
+        LoadZ2
+        LineX2
+        LineY2
+        LineZ2
+        LineX3
+        axis_x
+        axis_y
+        axis_z
+        text_White
+        text_Yellow
         NumOfMaterials
     End Enum
 
     ''' <summary>
     ''' NumOfTextures sizes the textures array, so it must stay one past the highest explicit
-    ''' value. Every index 0..25 is filled in SetupTextures.
+    ''' value. Every index 0..40 is filled in SetupTextures.
     ''' </summary>
     Public Enum TextureEnum
         None = -1
@@ -222,7 +277,22 @@ Public Class DXiView
         Armox = 23
         ArmoxMask = 24
         CLT = 25
-        NumOfTextures = 26
+        Hatching = 26
+        Lawn = 27
+        Earth = 28
+        Asphalt = 29
+        Soil = 30
+        ReinforceMasonryLong = 31
+        ReinforceMasonryTrasv = 32
+        ReinforceSteelLong = 33
+        ReinforceSteelTrasv = 34
+        ReinforceSteelMeshLong = 35
+        ReinforceSteelMeshTrasv = 36
+        TransparentForAlpha = 37
+        carbon = 38
+        carbon2 = 39
+        wood_core = 40
+        NumOfTextures = 41
     End Enum
 
 
@@ -578,6 +648,69 @@ Public Class DXiView
         mat = MaterialEnum.MagentaLine
         materials(mat) = New Material()
         materials(mat).Ambient = Color.Magenta
+        materials(mat).Diffuse = Color.White
+
+        ' Names the 3DM views use, each in its own color under a white diffuse.
+        SetupMaterial(MaterialEnum.BaseMaterial, Color.Black)
+        SetupMaterial(MaterialEnum.Material, Color.Gray)
+        SetupMaterial(MaterialEnum.Material1, Color.Gray)
+        SetupMaterial(MaterialEnum.MaterialDifColor, Color.DarkGray)
+        SetupMaterial(MaterialEnum.PolygonDifColor, Color.DarkGray)
+        SetupMaterial(MaterialEnum.NoMaterial, Color.White)
+        SetupMaterial(MaterialEnum.NotAssigned, Color.White)
+        SetupMaterial(MaterialEnum.NotSet, Color.White)
+        SetupMaterial(MaterialEnum.mtUndefined, Color.Black)
+        SetupMaterial(MaterialEnum.Color1, Color.Gray)
+        SetupMaterial(MaterialEnum.Concrete, Color.LightGray)
+        SetupMaterial(MaterialEnum.Wall, Color.FromArgb(255, Color.Brown.R / 10, Color.Brown.G / 10, Color.Brown.B / 10))
+        SetupMaterial(MaterialEnum.FalseFloor, Color.FromArgb(255, 128, 128, 128))
+        SetupMaterial(MaterialEnum.FeSlab, Color.FromArgb(255, 51, 51, 51))
+        SetupMaterial(MaterialEnum.TsRectanMat, Color.LightGray)
+        SetupMaterial(MaterialEnum.Vision, Color.White)
+        SetupMaterial(MaterialEnum.RCFilling, Color.Gray)
+        SetupMaterial(MaterialEnum.RegionSoil, Color.SaddleBrown)
+        SetupMaterial(MaterialEnum.ShortFiberedMat, Color.Gray)
+        SetupMaterial(MaterialEnum.GraphShaded, Color.LightGray)
+        SetupMaterial(MaterialEnum.SuperficeContour, Color.Black)
+        SetupMaterial(MaterialEnum.Ferro, Color.SlateGray)
+        SetupMaterial(MaterialEnum.AluminiumCharcoalGrey, Color.FromArgb(255, 54, 69, 79))
+        SetupMaterial(MaterialEnum.bump_map_wallsurface, Color.Gray)
+        SetupMaterial(MaterialEnum.bump_map_slabsurface, Color.Gray)
+        SetupMaterial(MaterialEnum.CLEARGLASS, Color.LightCyan)
+        SetupMaterial(MaterialEnum.CL_GHOSTCOLOR, Color.Gainsboro)
+        SetupMaterial(MaterialEnum.CL_GRAY, Color.Gray)
+        SetupMaterial(MaterialEnum.CL_GREEN, Color.Green)
+        SetupMaterial(MaterialEnum.DK_GREENTE, Color.DarkGreen)
+        SetupMaterial(MaterialEnum.LIGHTBLUR, Color.LightBlue)
+        SetupMaterial(MaterialEnum.LIGHTYELLOW, Color.LightYellow)
+        SetupMaterial(MaterialEnum.iBLACKM, Color.Black)
+        SetupMaterial(MaterialEnum.Red, Color.Red)
+        SetupMaterial(MaterialEnum.Green, Color.Green)
+        SetupMaterial(MaterialEnum.Yellow, Color.Yellow)
+        SetupMaterial(MaterialEnum.Orange, Color.Orange)
+        SetupMaterial(MaterialEnum.Pink, Color.Pink)
+        SetupMaterial(MaterialEnum.RedArrow, Color.FromArgb(255, Color.Red.R / 2, Color.Red.G / 2, Color.Red.B / 2))
+        SetupMaterial(MaterialEnum.RedArrow2, Color.DarkRed)
+        SetupMaterial(MaterialEnum.RedArrowUp, Color.FromArgb(255, Color.Red.R / 1.5, Color.Red.G / 1.5, Color.Red.B / 1.5))
+        SetupMaterial(MaterialEnum.LoadX, Color.FromArgb(255, Color.Yellow.R / 1.5, Color.Yellow.G / 1.5, Color.Yellow.B / 1.5))
+        SetupMaterial(MaterialEnum.LoadY, Color.FromArgb(255, Color.LightYellow.R / 2, Color.LightYellow.G / 2, Color.LightYellow.B / 2))
+        SetupMaterial(MaterialEnum.LoadZ, Color.FromArgb(255, Color.Yellow.R / 2, Color.Yellow.G / 2, Color.Yellow.B / 2))
+        SetupMaterial(MaterialEnum.LoadX2, Color.FromArgb(255, Color.Red.R / 1.5, Color.Red.G / 1.5, Color.Red.B / 1.5))
+        SetupMaterial(MaterialEnum.LoadZ2, Color.FromArgb(255, Color.Red.R / 2, Color.Red.G / 2, Color.Red.B / 2))
+        SetupMaterial(MaterialEnum.LineX2, Color.Red)
+        SetupMaterial(MaterialEnum.LineY2, Color.Green)
+        SetupMaterial(MaterialEnum.LineZ2, Color.Blue)
+        SetupMaterial(MaterialEnum.LineX3, Color.Gray)
+        SetupMaterial(MaterialEnum.axis_x, Color.Red)
+        SetupMaterial(MaterialEnum.axis_y, Color.Green)
+        SetupMaterial(MaterialEnum.axis_z, Color.Blue)
+        SetupMaterial(MaterialEnum.text_White, Color.White)
+        SetupMaterial(MaterialEnum.text_Yellow, Color.Yellow)
+    End Sub
+
+    Private Sub SetupMaterial(ByVal mat As MaterialEnum, ByVal ambient As Color)
+        materials(mat) = New Material()
+        materials(mat).Ambient = ambient
         materials(mat).Diffuse = Color.White
 
     End Sub
@@ -1316,6 +1449,21 @@ Public Class DXiView
         textures(TextureEnum.drapeMask) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_drape_mask, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
         textures(TextureEnum.MasonrySteelMask) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_drape_mask, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
         textures(TextureEnum.ArmoxMask) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_drape_mask, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.Hatching) = New TextureWithScale(Texture.FromBitmap(device, CreateRigidFoundationBitmap, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.Lawn) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.grass, Usage.None, Pool.Managed), 600, 600, 0, 0, False)
+        textures(TextureEnum.Earth) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.dried_mud, Usage.None, Pool.Managed), 200, 200, 0, 0, False)
+        textures(TextureEnum.Asphalt) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_concrete, Usage.None, Pool.Managed), 200, 200, 0, 0, False)
+        textures(TextureEnum.Soil) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_subfoundation, Usage.None, Pool.Managed), 600, 600, 0, 0, False)
+        textures(TextureEnum.ReinforceMasonryLong) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_masonrysteel, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.ReinforceMasonryTrasv) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_masonrysteel, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.ReinforceSteelLong) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_steel, Usage.None, Pool.Managed), 50, 100, 0, 0, False)
+        textures(TextureEnum.ReinforceSteelTrasv) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_steel, Usage.None, Pool.Managed), 100, 50, 0, 0, False)
+        textures(TextureEnum.ReinforceSteelMeshLong) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_armox, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.ReinforceSteelMeshTrasv) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_armox, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.TransparentForAlpha) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_drape_mask, Usage.None, Pool.Managed), 100, 100, 0, 0, False)
+        textures(TextureEnum.carbon) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_concrete_frp_L, Usage.None, Pool.Managed), 50, 100, 0, 0, False)
+        textures(TextureEnum.carbon2) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_concrete_frp_T, Usage.None, Pool.Managed), 50, 100, 0, 0, False)
+        textures(TextureEnum.wood_core) = New TextureWithScale(Texture.FromBitmap(device, My.Resources.tex_wood, Usage.None, Pool.Managed), 80, 120, 0, 0, False)
 
     End Sub
 

@@ -644,6 +644,20 @@ Public Class MouseModeManager
         PointInput = 40
         DragNode = 60
         DragNode2 = 61
+
+        ' Other names the callers use: the first seven stand for the modes above.
+        ZoomDynamic = ZoomPoint
+        ZoomRegion = ZoomWindowFirst
+        FreeRotation = RotateViewFree
+        RotateView = RotateViewPressed
+        ElementSelection = ElementSelect
+        Modeller = Modelling3DBuilding
+        Points = PointInput
+        Selec3DM = 52
+        ImpostaNodiSuPanello = 62
+        Body = 70
+        mmtFst_Free = 71
+        PanX = 80
     End Enum
 
 

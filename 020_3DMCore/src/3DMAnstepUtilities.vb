@@ -152,20 +152,20 @@ Public Class AnStepRef
         Do
             code = GetCode(nfile)
             Select Case code
-                Case EfileTag.BFILE_CBRACKET
+                Case BFILE_ENDBRACKET
                     Exit Do
                 Case BFILE_ANNAME
-                    AnName = GetString(nfile, False)
+                    AnName = BinRead.GetString(nfile, False)
                     ' A record carrying a step name is always treated as a single step.
                     Envelope = False
                 Case BFILE_STEP
                     AnStep = GetInteger(nfile)
                 Case BFILE_LSNAME
-                    lsName = GetString(nfile, False)
+                    lsName = BinRead.GetString(nfile, False)
                 Case BFILE_ENVELOPE
                     Envelope = GetBoolean(nfile)
                 Case BFILE_ENVELOPENAME
-                    EnvelopeName = GetString(nfile, False)
+                    EnvelopeName = BinRead.GetString(nfile, False)
                 Case BFILE_ENVELOPEREF
                     nEnvelope = GetInteger(nfile)
                     ' A count of 0 gives an empty array and no child records are read.

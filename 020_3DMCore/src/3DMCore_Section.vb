@@ -91,10 +91,10 @@ Public Class SectionShapeRevT
         ' The regions are the slab, the web over its full height above the slab, and the two
         ' fillet triangles. The triangles lie outside x = ±hw/2, so they only touch the web
         ' rectangle.
-        s.Regions.Add(New SectionRegion(s, -b / 2, -(Baric(s) + bw / 2), b / 2, -(Baric(s) - bw / 2)))
-        s.Regions.Add(New SectionRegion(s, -hw / 2, -(Baric(s) - bw / 2), hw / 2, h - bw / 2 - Baric(s)))
-        s.Regions.Add(New SectionRegion(s, -b / 2, -(Baric(s) - bw / 2), -hw / 2, -(Baric(s) - bw / 2), -hw / 2, -(Baric(s) - bw / 2) + hf))
-        s.Regions.Add(New SectionRegion(s, hw / 2, -(Baric(s) - bw / 2), b / 2, -(Baric(s) - bw / 2), hw / 2, -(Baric(s) - bw / 2) + hf))
+        s.Regions.Add(New SectionRegion(s, -b / 2, -(Baric(s) + bw / 2), b / 2, -(Baric(s) - bw / 2), Nothing))
+        s.Regions.Add(New SectionRegion(s, -hw / 2, -(Baric(s) - bw / 2), hw / 2, h - bw / 2 - Baric(s), Nothing))
+        s.Regions.Add(New SectionRegion(s, -b / 2, -(Baric(s) - bw / 2), -hw / 2, -(Baric(s) - bw / 2), -hw / 2, -(Baric(s) - bw / 2) + hf, Nothing))
+        s.Regions.Add(New SectionRegion(s, hw / 2, -(Baric(s) - bw / 2), b / 2, -(Baric(s) - bw / 2), hw / 2, -(Baric(s) - bw / 2) + hf, Nothing))
         ' Bounds are 1.5 times the half-sizes around the origin, not around the section. With the
         ' defaults y runs from −90 to 90, while the section spans −48.05 to 71.95.
         s.RegionXMin = -b / 2 * 1.5

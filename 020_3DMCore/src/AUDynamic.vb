@@ -139,7 +139,7 @@ Public Class AUDynamic
     Public Sub SetInitial(ByVal init As Analysis)
         If init Is Nothing And AUAnalysisType = AUAnalysisTypeEnum.SeismicOrDynamic Then
             For Each u As AUDynamic In model.Elements.AUDynamics
-                If u.AUAnalysisType = AUAnalysisTypeEnum.StaticOrNonlinear Then Initial = u : Exit Sub
+                If u.AUAnalysisType = AUAnalysisTypeEnum.NotSeismic Then Initial = u : Exit Sub
             Next
             Initial = Nothing
         End If
@@ -312,10 +312,10 @@ EndSub:
         ExecutionState = AUExecutionStateType.NoneIsMissing
         If Not (Initial Is Nothing) Then
             ct0 = 1
-            If Initial.CurrentState = AUExecutionStateType.SolutionOk Then ct += 1 : ExecutionState += AUExecutionStateType.InitialIsMissing
+            If Initial.CurrentState = Analysis.anNotExec Then ct += 1 : ExecutionState += AUExecutionStateType.InitialIsMissing
         End If
         ct0 += 1
-        If CurrentState = AUExecutionStateType.SolutionOk Then ExecutionState += AUExecutionStateType.SolutionIsMissing : ct += 1
+        If CurrentState = Analysis.anNotExec Then ExecutionState += AUExecutionStateType.ForceIsMissing : ct += 1
         If ct = 0 Then Return lang3dm.Language.GetFromDictionary("AUDynamic", "AUDynamic_Msg007") Else Return lang3dm.Language.GetFromDictionary("AUDynamic", "AUDynamic_Msg008")
     End Function
     Public Overrides Function type() As Integer

@@ -55,31 +55,31 @@ Public Class AUDynamicCollection
     ''' </summary>
     Public Function FindVert() As AUStatic
         For Each c As AUStatic In List
-            If c.AUAnalysisType = AUAnalysisTypeEnum.StaticOrNonlinear AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.ProRalsalix Then Return c
+            If c.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.ProRalsalix Then Return c
         Next
         Return Nothing
     End Function
     Public Function FindSLU() As AUStatic
         For Each c As AUStatic In List
-            If c.AUAnalysisType = AUAnalysisTypeEnum.StaticOrNonlinear AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then Return c
+            If c.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then Return c
         Next
         Return Nothing
     End Function
     Public Function FindSLEqp() As AUStatic
         For Each c As AUStatic In List
-            If c.AUAnalysisType = AUAnalysisTypeEnum.StaticOrNonlinear AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEQuasiPermanente Then Return c
+            If c.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEQuasiPermanente Then Return c
         Next
         Return Nothing
     End Function
     Public Function FindSLEfr() As AUStatic
         For Each c As AUStatic In List
-            If c.AUAnalysisType = AUAnalysisTypeEnum.StaticOrNonlinear AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEFrequente Then Return c
+            If c.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEFrequente Then Return c
         Next
         Return Nothing
     End Function
     Public Function FindSLEr() As AUStatic
         For Each c As AUStatic In List
-            If c.AUAnalysisType = AUAnalysisTypeEnum.StaticOrNonlinear AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLERara Then Return c
+            If c.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso c.LoadCombination IsNot Nothing AndAlso c.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLERara Then Return c
         Next
         Return Nothing
     End Function

@@ -352,7 +352,7 @@ Public Class AUModal
         Return lang3dm.Language.GetFromDictionary("AUModal", "AUModal_Msg003")
     End Function
     Public Overrides Function type() As Integer
-        Return AnalysisTypeCode.Modal
+        Return AnalysisType.Modal
     End Function
     ''' <summary>
     ''' Rebuilds ForceLoad from CustomLoadCombination, and fills Loads with it at factor 1 only when
@@ -961,7 +961,7 @@ Public Class AUModal
             ct0 = 1
 
             If Initial.ForceAnalysis.CurrentState = AnalysisState.Empty Then
-                ct += 1 : ExecutionState = ExecutionState + AUExecutionStateType.Initial
+                ct += 1 : ExecutionState = ExecutionState + AUExecutionStateType.InitialIsMissing
             End If
         End If
         If CurrentState = AnalysisState.Empty Or CurrentState = AnalysisState.UpToDate_with_Errors Then
@@ -1020,7 +1020,7 @@ Public Class AUModal
     End Function
 
     Public Sub SetDefaultModelPoints(ByVal SetIf As SetIfEnum)
-        UtilModel.SetDefaultModelPoints(SetIf, model, Name, Analysis.AUAnalysisTypeEnum.AUModal, Nothing, ToBeExecuted, CurrentState, Nothing, Nothing, False, 0, Nothing, Nothing, ModelPoints, True)
+        UtilModel.SetDefaultModelPoints(SetIf, model, Name, Analysis.AUAnalysisTypeEnum.SeismicOrDynamic, Nothing, ToBeExecuted, CurrentState, Nothing, Nothing, False, 0, Nothing, Nothing, ModelPoints, True)
     End Sub
     ''' <summary>
     ''' The displacement analysis is preferred. If it exists but has no Vz, 0 is returned without

@@ -340,7 +340,7 @@ Public Class AUStatic
         LoadCombination = New LoadCombination(combtype)
 
         For Each con As LoadCondition In model.Elements.LoadConditions
-            If Not con.ConditionType = LoadCondition.TypeCodeEnum.NotAssigned Then
+            If [Enum].IsDefined(GetType(LoadCondition.TypeCodeEnum), con.ConditionType) Then
                 ' AUAnalysisType is NotSeismic here, set just above, so only conditions that are
                 ' neither Displacement nor UserDisplacement are added.
                 If Not AUAnalysisType = AUAnalysisTypeEnum.Displacement And (Not con.ConditionType = LoadCondition.TypeCodeEnum.Displacement And Not con.ConditionType = LoadCondition.TypeCodeEnum.UserDisplacement) Then
@@ -1524,7 +1524,7 @@ Public Class AUStatic
                                         End If
                                     Else
                                         Select Case e.Type
-                                            Case Element.ElementTypeEnum.Frame
+                                            Case ElementType.Frame
                                                 Dim fr As Frame
                                                 fr = e.GetAsFrame
 
@@ -1541,7 +1541,7 @@ Public Class AUStatic
                                                 End If
                                                 Combo.Add(fr, Model.LoadDistributionType.Uniform, Nothing, False, LoadElement.LoadTypeEnum.ForceOrDisplacement, lp1.x, lp1.y, lp1.z, sb, True, cidx)
 
-                                            Case Element.ElementTypeEnum.Panel
+                                            Case ElementType.Panel
                                                 Dim pn As Panel
                                                 pn = e
                                                 ' Looks for the panel edge at floor level ±extfrt,
@@ -1580,7 +1580,7 @@ Public Class AUStatic
                                                     update_eccentricity_data(p1frc.z, pn.ComputationalNode(pn.nxt(pe)), sb.GetComputationalGCentre, Combo.Loads.Count - ccd, sb)
                                                 End If
                                                 Combo.Add(pn, Model.LoadDistributionType.Joint, rp1, False, LoadElement.LoadTypeEnum.ForceOrDisplacement, p1frc.x, p1frc.y, p1frc.z, sb, True, cidx)
-                                            Case Element.ElementTypeEnum.Body
+                                            Case ElementType.Body
                                                 Dim tbd As Body
                                                 tbd = e
                                                 If tbd.ComputationalNode Is Nothing Then

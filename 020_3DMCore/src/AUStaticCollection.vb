@@ -70,7 +70,7 @@ Public Class AUStaticCollection
     End Function
     Public Function FindVert() As AUStatic
         For Each a As AUStatic In Me.List
-            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.HStaticLC Then
+            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic Then
                 If Not a.LoadCombination Is Nothing Then
                     If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.ProRalsalix Then
                         Return a
@@ -82,7 +82,7 @@ Public Class AUStaticCollection
     End Function
     Public Function FindSLU(Optional ByVal GenerateCombinationsOnly = False) As AUStatic
         For Each a As AUStatic In Me.List
-            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.HStaticLC Then
+            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic Then
                 If Not a.LoadCombination Is Nothing Then
                     If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then
                         ' When GenerateCombinationsOnly is set, SLU combinations not flagged
@@ -98,7 +98,7 @@ Public Class AUStaticCollection
     End Function
     Public Function FindSLEqp() As AUStatic
         For Each a As AUStatic In Me.List
-            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.HStaticLC Then
+            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic Then
                 If Not a.LoadCombination Is Nothing Then
                     If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEQuasiPermanente Then
                         Return a
@@ -110,7 +110,7 @@ Public Class AUStaticCollection
     End Function
     Public Function FindSLEfr() As AUStatic
         For Each a As AUStatic In Me.List
-            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.HStaticLC Then
+            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic Then
                 If Not a.LoadCombination Is Nothing Then
                     If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEFrequente Then
                         Return a
@@ -122,7 +122,7 @@ Public Class AUStaticCollection
     End Function
     Public Function FindSLEr() As AUStatic
         For Each a As AUStatic In Me.List
-            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.HStaticLC Then
+            If a.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic Then
                 If Not a.LoadCombination Is Nothing Then
                     If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLERara Then
                         Return a
@@ -231,7 +231,7 @@ Public Class AUStaticCollection
             ' Only analyses still to be executed and whose shape comes from modal results make
             ' this true.
             If a.ForceAnalysis IsNot Nothing AndAlso a.ForceAnalysis.ToBeExecuted AndAlso
-            a.ShapeDetails = AUStatic.BuildDetails.FromModMes Then
+            a.ShapeDetails = AUStatic.ShapeDetailsGroup1.Modal Then
                 Return True
             End If
         Next
@@ -269,7 +269,7 @@ Public Class AUStaticCollection
                 ' Only analyses built from modal shapes count, and not those using a single mode
                 ' or those driven by participating mass. For example, NumModes of 3 and 12 give
                 ' 12.
-                If a.ShapeDetails = AUStatic.BuildDetails.FromModMes AndAlso a.SingleMode = False _
+                If a.ShapeDetails = AUStatic.ShapeDetailsGroup1.Modal AndAlso a.SingleMode = False _
                 AndAlso a.PartecipatingMassOrNumModes = False _
                 AndAlso a.NumModes > maxModes Then maxModes = a.NumModes
             End If

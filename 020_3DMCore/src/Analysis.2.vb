@@ -348,9 +348,9 @@ Public Class Analysis
     End Function
     Function ElementResponse(ByVal spr As Spring) As SpringResponse
         ' Only Interface and Panel owners are handled here. Any other owner raises error 200.
-        If spr.Owner.Type = WallTypes.Interface Then
+        If spr.Owner.Type = ElementType.Interface Then
             Return Me.ElementResponse(CType(spr.Owner, _Interface)).GetSpringResponse(spr)
-        ElseIf spr.Owner.Type = WallTypes.Panel Then
+        ElseIf spr.Owner.Type = ElementType.Panel Then
             Return Me.ElementResponse(CType(spr.Owner, Panel)).GetSpringResponse(spr)
         Else
             Error 200

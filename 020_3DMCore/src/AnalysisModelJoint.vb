@@ -272,7 +272,7 @@ Public Class AnalysisModelJoint
 
         Else
             If Element IsNot Nothing Then
-                If Element.Type = Types3DMacro.eTypeOf3DObject.CompoundBody Then
+                If Element.Type = ElementType.CompoundBody Then
                     ' On a CompoundBody, NodeIndex -1 stands for its centre G. Any other index
                     ' addresses AllComputationalNodes of the first SimpleBody in the compound.
                     If NodeIndex = -1 Then
@@ -313,7 +313,7 @@ Public Class AnalysisModelJoint
 
         Else
             If Element IsNot Nothing Then
-                If Element.Type = Types3DMacro.eTypeOf3DObject.CompoundBody Then
+                If Element.Type = ElementType.CompoundBody Then
                     If NodeIndex = -1 Then
                         Return CType(Element, CompoundBody).G.y
                     Else
@@ -350,7 +350,7 @@ Public Class AnalysisModelJoint
 
         Else
             If Element IsNot Nothing Then
-                If Element.Type = Types3DMacro.eTypeOf3DObject.CompoundBody Then
+                If Element.Type = ElementType.CompoundBody Then
                     ' For a CompoundBody, Z is G.z for every NodeIndex, including indices for
                     ' which X and Y read a single node.
                     Return CType(Element, CompoundBody).G.z
@@ -413,7 +413,7 @@ Public Class AnalysisModelJoint
                 Return lang3dm.Language.GetFromDictionary("AnalysisModelJoint.vb", "AnalysisModelJoint_Msg011")
             Else
                 Select Case Element.Type
-                    Case Types3DMacro.eTypeOf3DObject.CompoundBody
+                    Case ElementType.CompoundBody
                         If NodeIndex = -1 Then
                             Return lang3dm.Language.GetFromDictionary("AnalysisModelJoint.vb", "AnalysisModelJoint_Msg006") & " " & Element.ElementName
                         Else
@@ -441,13 +441,13 @@ Public Class AnalysisModelJoint
                         Return "Gruppo Solai " & Trim(Str(CBAggregate.ID)) & lang3dm.Language.GetFromDictionary("AnalysisModelJoint.vb", "AnalysisModelJoint_Msg004") & BaseLyr.UtilBase.FormatStd(CBAggregate.CBodies.CompoundBodyCollection(0).FloorLevel.Level) & " cm"
                     End If
                 Else
-                    Return Me.WallGroup.ElementName & lang3dm.Language.GetFromDictionary("AnalysisModelJoint.vb", "AnalysisModelJoint_Msg005") & " " & BaseLyr.UtilBase.FormatUnits(GetZ(), BaseLyr.DimensionalFiguresLibrary.dfLen, WallGroup.model.UnitSets(BaseLyr.DimensionalFiguresLibrary.UnitSet.eGeometry))
+                    Return Me.WallGroup.ElementName & lang3dm.Language.GetFromDictionary("AnalysisModelJoint.vb", "AnalysisModelJoint_Msg005") & " " & BaseLyr.UtilBase.FormatUnits(GetZ(), BaseLyr.DimensionalFiguresLibrary.dfLen, WallGroup.model.CurrentUnits)
                 End If
             ElseIf Element Is Nothing Then
                 Return lang3dm.Language.GetFromDictionary("AnalysisModelJoint.vb", "AnalysisModelJoint_Msg011")
             Else
                 Select Case Element.Type
-                    Case Types3DMacro.eTypeOf3DObject.CompoundBody
+                    Case ElementType.CompoundBody
                         If NodeIndex = -1 Then
                             Return Element.ElementName
                         Else
@@ -674,15 +674,15 @@ Public Class AnalysisModelJointCollection
     Private Function IsNot2DFrame(ByVal mj As AnalysisModelJoint) As Boolean
         ' For a virtual joint the test uses the first VirtualList entry, which must exist and have
         ' an Element.
-        If mj.Virtual AndAlso mj.VirtualList(0).Element.Type = Types3DMacro.eTypeOf3DObject.Frame Then
+        If mj.Virtual AndAlso mj.VirtualList(0).Element.Type = ElementType.Frame Then
             'Il primo elemento della lista a cui è associato il virtualJoint è un elemento Frame
-            If mj.VirtualList(0).Element.model.Behaviour = Model.BehaviourType.Rect3D AndAlso mj.Direction.IsParallel(mj.VirtualList(0).Element.Wall.Normal) AndAlso CType(mj.VirtualList(0).Element, Frame).Beh <> Frame.Behaviour.Undeformable Then
+            If mj.VirtualList(0).Element.model.Behaviour = Model.BehaviourType.Rect3D AndAlso mj.Direction.IsParallel(mj.VirtualList(0).Element.Wall.Normal) AndAlso CType(mj.VirtualList(0).Element, Frame).Beh <> FrameTemplate.BehaviourType.F3D Then
                 Return False
             End If
         Else
-            If mj.Element IsNot Nothing AndAlso mj.Element.Type = Types3DMacro.eTypeOf3DObject.Frame Then
+            If mj.Element IsNot Nothing AndAlso mj.Element.Type = ElementType.Frame Then
                 'L'elemento con cui è associato il joint è un Frame
-                If mj.Element.model.Behaviour = Model.BehaviourType.Rect3D AndAlso mj.Direction.IsParallel(mj.Element.Wall.Normal) AndAlso CType(mj.Element, Frame).Beh <> Frame.Behaviour.Undeformable Then
+                If mj.Element.model.Behaviour = Model.BehaviourType.Rect3D AndAlso mj.Direction.IsParallel(mj.Element.Wall.Normal) AndAlso CType(mj.Element, Frame).Beh <> FrameTemplate.BehaviourType.F3D Then
                     Return False
                 End If
             End If

@@ -125,7 +125,7 @@ Public Class BodyResponse
             ' Lists that were never allocated are skipped. Every list that is shown must already
             ' hold an entry at step index n.
             If Not (ugdl(i) Is Nothing) Then
-                lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg009") & Trim(Str(i)), IconIndex.STATUS_WARNING)
+                lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg009") & Trim(Str(i)), 7)
                 lst.Items(lst.Items.Count - 1).SubItems.Add(Str(ugdl(i).Data(n)))
                 lst.Items(lst.Items.Count - 1).BackColor = back
                 lst.Items(lst.Items.Count - 1).ForeColor = ford
@@ -133,7 +133,7 @@ Public Class BodyResponse
         Next
         'body displacement
         If Not (ugx Is Nothing Or ugy Is Nothing Or ugz Is Nothing) Then
-            lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg010"), IconIndex.STATUS_WARNING)
+            lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg010"), 7)
             lst.Items(lst.Items.Count - 1).SubItems.Add("(" & Trim(Str(ugx.Data(n))) & "," & Str(ugy.Data(n)) & "," & Str(ugz.Data(n)) & ")")
             lst.Items(lst.Items.Count - 1).BackColor = back
             lst.Items(lst.Items.Count - 1).ForeColor = ford
@@ -142,7 +142,7 @@ Public Class BodyResponse
         For i As Integer = 0 To nNodes - 1
             If Not (ux(i) Is Nothing Or uy(i) Is Nothing Or uz(i) Is Nothing) Then
                 ' Node rows are numbered from 1, although the arrays are indexed from 0.
-                lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg011") & Str(i + 1), IconIndex.STATUS_WARNING)
+                lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg011") & Str(i + 1), 7)
                 lst.Items(lst.Items.Count - 1).SubItems.Add("(" & Trim(Str(ux(i).Data(n))) & "," & Str(uy(i).Data(n)) & "," & Str(uz(i).Data(n)) & ")")
                 lst.Items(lst.Items.Count - 1).BackColor = back
                 lst.Items(lst.Items.Count - 1).ForeColor = ford
@@ -155,17 +155,17 @@ Public Class BodyResponse
             If Not (ugdl(i) Is Nothing) Then
                 Select Case i
                     Case 0
-                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg012"), IconIndex.STATUS_WARNING)
+                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg012"), 7)
                     Case 1
-                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg013"), IconIndex.STATUS_WARNING)
+                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg013"), 7)
                     Case 2
-                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg014"), IconIndex.STATUS_WARNING)
+                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg014"), 7)
                     Case 3
-                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg015"), IconIndex.STATUS_WARNING)
+                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg015"), 7)
                     Case 4
-                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg016"), IconIndex.STATUS_WARNING)
+                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg016"), 7)
                     Case 5
-                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg017"), IconIndex.STATUS_WARNING)
+                        lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg017"), 7)
                 End Select
                 lst.Items(lst.Items.Count - 1).SubItems.Add(Trim(Str(ugdl(i).Data(n))))
                 lst.Items(lst.Items.Count - 1).BackColor = back

@@ -647,10 +647,10 @@ Public Class Body
             ' override shows that material, and any other override shows the format's own
             ' material.
             If OverridingFeatures Is Nothing OrElse Not OverridingFeatures.SomeOverride Then
-                If Format.FormatType = BaseLyr.formatType.MasonryPanel Then
+                If Format.FormatType = formatType.MasonryPanel Then
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg019"), s, False)
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg020"), "", True)
-                ElseIf Format.FormatType = BaseLyr.formatType.RCWall Then
+                ElseIf Format.FormatType = formatType.RCWall Then
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg021"), s, False)
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg022"), DirectCast(Format, RCWallTemplate).ReinforcementMaterial.Name, False)
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg023"), "", True)
@@ -662,9 +662,9 @@ Public Class Body
                 lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg026"), OverridingFeatures.Material.Name, False)
                 lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg027"), "", True)
             Else
-                If Format.FormatType = BaseLyr.formatType.MasonryPanel Then
+                If Format.FormatType = formatType.MasonryPanel Then
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg028"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, False)
-                ElseIf Format.FormatType = BaseLyr.formatType.RCWall Then
+                ElseIf Format.FormatType = formatType.RCWall Then
                     lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg028"), DirectCast(Format, RCWallTemplate).ConcreteMaterial.Name, False)
                 End If
                 lst.AddItem(Language.GetFromDictionary("Body", "Body_Msg029"), "", True)
@@ -2292,7 +2292,7 @@ Public Class Body
     ''' <summary>
     ''' Format must be set.
     ''' </summary>
-    Public Overrides Function GetFormatType() As BaseLyr.formatType
+    Public Overrides Function GetFormatType() As formatType
         Return Format.FormatType
     End Function
 

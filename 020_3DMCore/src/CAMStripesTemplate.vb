@@ -24,7 +24,7 @@ Public Class CAMStripesTemplate
 
     ''' <summary>
     ''' Each constant tags one field on disk. Values must stay unique and differ from
-    ''' FILE_ENDOFDATA. Changing one makes existing files load that value into another field or hit
+    ''' BDATAFILE_BRACKET_CLOSE (253). Changing one makes existing files load that value into another field or hit
     ''' the unknown-tag error.
     ''' </summary>
     Private Const BFILE_HSTEP As Byte = 10
@@ -238,7 +238,7 @@ Public Class CAMStripesTemplate
                     Ductility = BinRead.GetSingle(nfile)
                 Case BFILE_PROCEDURE
                     Procedure = BinRead.GetString(nfile)
-                Case FILE_ENDOFDATA
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                     ' One more code follows the end marker and is consumed here before leaving the
                     ' loop.
                     Dim idc As Integer = BinRead.GetCode(nfile)

@@ -110,7 +110,7 @@ Public Class ChosenPoint
             Case ChosenPointType.Floor
                 GetNode = Nothing
             Case ChosenPointType.Element
-                GetNode = Element.ComputationalNode.Item(ElementNodeIndex)
+                GetNode = Element.ComputationalNode(ElementNodeIndex)
         End Select
     End Function
 
@@ -120,7 +120,7 @@ Public Class ChosenPoint
     ''' </summary>
     Public Sub Assign(ByVal mj As AnalysisModelJoint)
         Select Case mj.Element.Type
-            Case ObjectType.tCompoundBody
+            Case ElementType.CompoundBody
                 SetFloor(CType(mj.Element, CompoundBody))
             Case Else
                 SetElement(mj.Element, mj.NodeIndex)
@@ -198,7 +198,7 @@ Public Class ChosenPoint
                     IsValid = False
                     Exit Function
                 End If
-                If Floor.Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = BaseFormat.ElementStructuralBehaviour.sbNone Then
+                If Floor.Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Undefined Then
                     IsValid = False
                     Exit Function
                 End If

@@ -41,17 +41,17 @@ Public Class ColorMapItem
     ''' </summary>
     Public Sub SetValue(ByVal elem_type As Integer, ByVal value_code As Integer, ByVal sub_value_code As Integer)
         Select Case elem_type
-            Case Is = Element.EType.PANEL_T
+            Case Is = ElementType.Panel
                 PanelValue.Sett(value_code, sub_value_code)
-            Case Is = Element.EType.BODY_T
+            Case Is = ElementType.Body
                 BodyValue.Sett(value_code, sub_value_code)
-            Case Is = Element.EType.FRAME_T
+            Case Is = ElementType.Frame
                 FrameValue.Sett(value_code, sub_value_code)
-            Case Is = Element.EType.RESTRAINT_T
+            Case Is = ElementType.Restraint
                 RestraintValue.Sett(value_code, sub_value_code)
-            Case Is = Element.EType.INTERFACE_T
+            Case Is = ElementType.Interface
                 InterfaceValue.Sett(value_code, sub_value_code)
-            Case Is = Element.EType.SPRING_T
+            Case Is = ElementType.Spring
                 SpringValue.Sett(value_code, sub_value_code)
         End Select
     End Sub
@@ -62,17 +62,17 @@ Public Class ColorMapItem
     ''' </summary>
     Public Function HasValueFor(ByVal e As Element)
         Select Case e.Type
-            Case Is = Element.EType.PANEL_T
+            Case Is = ElementType.Panel
                 If PanelValue.id = -1 Then Return False Else Return True
-            Case Is = Element.EType.BODY_T
+            Case Is = ElementType.Body
                 If BodyValue.id = -1 Then Return False Else Return True
-            Case Is = Element.EType.FRAME_T
+            Case Is = ElementType.Frame
                 If FrameValue.id = -1 Then Return False Else Return True
-            Case Is = Element.EType.INTERFACE_T
+            Case Is = ElementType.Interface
                 If InterfaceValue.id = -1 Then Return False Else Return True
-            Case Is = Element.EType.RESTRAINT_T
+            Case Is = ElementType.Restraint
                 If RestraintValue.id = -1 Then Return False Else Return True
-            Case Is = Element.EType.SPRING_T
+            Case Is = ElementType.Spring
                 If SpringValue.id = -1 Then Return False Else Return True
             Case Else
                 Return False
@@ -193,14 +193,14 @@ Public Class ColorMapItem
     ''' </summary>
     Public Function GetValue(ByVal elem_type As Integer) As ResponseParameterId
         Select Case elem_type
-            Case Is = Element.EType.PANEL_T
+            Case Is = ElementType.Panel
                 Return PanelValue
 
-            Case Is = Element.EType.BODY_T
+            Case Is = ElementType.Body
                 Return BodyValue
-            Case Is = Element.EType.RESTRAINT_T
+            Case Is = ElementType.Restraint
                 Return RestraintValue
-            Case Is = Element.EType.INTERFACE_T
+            Case Is = ElementType.Interface
                 Return InterfaceValue
             Case Else
                 Error 200
@@ -214,31 +214,29 @@ Public Class ColorMapItem
         Dim w As Surface = Nothing, dl As DataList = Nothing
         If e.BelongsTo = Element.BelongsToType.TheWall Then
             w = e.GetAsWallElement.Wall
-        ElseIf e.Type = Element.EType.SPRING_T Then
+        ElseIf e.Type = ElementType.Spring Then
             w = e.GetAsSpring.Owner.Wall
         Else
             Error 200
         End If
         Select Case e.Type
-            Case Is = Element.EType.PANEL_T
+            Case Is = ElementType.Panel
                 dl = model.Response.WallResponses(w.ModelIndex).PanelResponses(e.GetAsWallElement.WallIndex).GetDataList(PanelValue)
-            Case Is = Element.EType.BODY_T
+            Case Is = ElementType.Body
                 dl = model.Response.WallResponses(w.ModelIndex).BodyResponses(e.GetAsWallElement.WallIndex).GetDataList(BodyValue)
             Case Is = 152
                 dl = model.Response.WallResponses(w.ModelIndex).CBodyResponses(e.GetAsWallElement.WallIndex).GetDataList(BodyValue)
-            Case Is = Element.EType.INTERFACE_T
+            Case Is = ElementType.Interface
                 dl = model.Response.WallResponses(w.ModelIndex).InterfaceResponses(e.GetAsWallElement.WallIndex).GetDataList(InterfaceValue)
-            Case Is = Element.EType.FRAME_T
+            Case Is = ElementType.Frame
                 dl = model.Response.WallResponses(w.ModelIndex).FrameResponses(e.GetAsWallElement.WallIndex).GetDataList(FrameValue)
-            Case Is = Element.EType.RESTRAINT_T
+            Case Is = ElementType.Restraint
                 ' Restraints have no data list here, so their value is always 0.
                 dl = Nothing
-            Case Is = Element.EType.SPRING_T
+            Case Is = ElementType.Spring
                 Dim spr As SpringResponse = model.Response.WallResponses(w.ModelIndex).GetSpringResponse(e.GetAsSpring)
                 ' A spring with no response gives no data list and so a value of 0.
                 If spr Is Nothing Then dl = Nothing Else dl = spr.GetDataList(SpringValue)
-            Case Is = Element.EType.SLAB_T
-            Case Is = Element.EType.STAIR_T
         End Select
         ' Any element without a data list yields 0, and that 0 also counts toward Min and Max.
         If dl Is Nothing Then Return 0.0 Else Return dl.GetNumeric(nStep)

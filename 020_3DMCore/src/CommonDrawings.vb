@@ -341,13 +341,13 @@ Public Class CommonDrawings
             Return PenGeneric
         Else
             Select Case element.Type
-                Case Element.enumElementType.TList_Wall
+                Case ElementType.Wall
                     If element.IsSelectedWall = True Then
                         Return PenSelWall
                     Else
                         Return PenWall
                     End If
-                Case Element.enumElementType.TList_Node
+                Case ElementType.Node
                     If element.IsSelectedWall = True Then
                         Return PenSelNode
                     Else
@@ -356,7 +356,7 @@ Public Class CommonDrawings
                 ' A face counts as a wall face only when its wall reference is set and WallIndex
                 ' is above 0. A face with no wall, or with WallIndex 0 or less, is drawn with the
                 ' Face0 pens.
-                Case Element.enumElementType.TList_Face, Element.enumElementType.TList_Face3, Element.enumElementType.TRC3_Face
+                Case ElementType.Panel, ElementType.Body, ElementType.Quad
                     If Not (element.GetAsWallElement().Wall Is Nothing) AndAlso (element.GetAsWallElement().WallIndex > 0) Then
                         If element.IsSelectedWall = True Then
                             Return PenSelFace
@@ -370,31 +370,31 @@ Public Class CommonDrawings
                             Return PenFace0
                         End If
                     End If
-                Case Element.enumElementType.TList_Frame
+                Case ElementType.Frame
                     If element.IsSelectedWall = True Then
                         Return PenSelFrame
                     Else
                         Return PenFrame
                     End If
-                Case Element.enumElementType.TList_Corner
+                Case ElementType.Vertex
                     If element.IsSelectedWall = True Then
                         Return PenSelCorner
                     Else
                         Return PenCorner
                     End If
-                Case Element.enumElementType.TList_Relation
+                Case ElementType.Interface
                     If element.IsSelectedWall = True Then
                         Return PenSelInterface
                     Else
                         Return PenInterface
                     End If
-                Case Element.enumElementType.TList_Restraint
+                Case ElementType.Restraint
                     If element.IsSelectedWall = True Then
                         Return PenSelRestraint
                     Else
                         Return PenRestraint
                     End If
-                Case Element.enumElementType.TList_Spring
+                Case ElementType.Spring
                     ' Spring types 7 to 10 use the darker Spring0 pens. Every other spring type,
                     ' including values not listed, uses the normal spring pens.
                     Select Case element.GetAsSpring().SpringType
@@ -433,48 +433,48 @@ Public Class CommonDrawings
             Return BrushGeneric
         Else
             Select Case element.Type
-                Case Element.enumElementType.TList_Wall
+                Case ElementType.Wall
                     If element.IsSelectedWall = True Then
                         Return BrushSelWall
                     Else
                         Return BrushWall
                     End If
-                Case Element.enumElementType.TList_Node
+                Case ElementType.Node
                     If element.IsSelectedWall = True Then
                         Return BrushSelNode
                     Else
                         Return BrushNode
                     End If
-                Case Element.enumElementType.TList_Face, Element.enumElementType.TList_Face3, Element.enumElementType.TRC3_Face
+                Case ElementType.Panel, ElementType.Body, ElementType.Quad
                     ' Face types raise run-time error 200 here instead of returning a brush, so
                     ' face brushes cannot be obtained through this method.
                     Error 200
-                Case Element.enumElementType.TList_Frame
+                Case ElementType.Frame
                     If element.IsSelectedWall = True Then
                         Return BrushSelFrame
                     Else
                         Return BrushFrame
                     End If
-                Case Element.enumElementType.TList_Corner
+                Case ElementType.Vertex
                     If element.IsSelectedWall = True Then
                         Return BrushSelCorner
                     Else
                         Return BrushCorner
                     End If
-                Case Element.enumElementType.TList_Relation
+                Case ElementType.Interface
                     If element.IsSelectedWall = True Then
                         Return BrushSelInterface
                     Else
                         Return BrushInterface
                     End If
-                Case Element.enumElementType.TList_Restraint
+                Case ElementType.Restraint
                     If element.IsSelectedWall = True Then
                         Return BrushSelRestraint
                     Else
                         Return BrushRestraint
                     End If
                 ' Springs get one brush pair whatever their SpringType, unlike GetPen.
-                Case Element.enumElementType.TList_Spring
+                Case ElementType.Spring
                     If element.IsSelectedWall = True Then
                         Return BrushSelSpring
                     Else

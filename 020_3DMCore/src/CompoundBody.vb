@@ -436,10 +436,10 @@ Public Class CompoundBody
 	Public Function CurrentPointRigidDisplacement(p As Vector3F) As Vector3F
 		Dim dgl(GetNParamD() - 1) As Single
 		If model.CurrentAn Is Nothing Then Return New Vector3F(0, 0, 0)
-		If model.CurrentAn.AnType = AnalysisCollection.AnalysisPar.atDefault Then Return New Vector3F(0, 0, 0)
+		If model.CurrentAn.AnType = AnalysisType.None Then Return New Vector3F(0, 0, 0)
 		' For a modal analysis, the six values from GdlResponse are loaded first. The state check
 		' below overwrites them whenever the analysis state is success or warning.
-		If model.CurrentAn.AnType = AnalysisCollection.AnalysisPar.atModal Then
+		If model.CurrentAn.AnType = AnalysisType.Pushover Then
 			If model.GdlResponse Is Nothing Then Return New Vector3F(0, 0, 0)
 			If model.GdlResponse.WallResponses(Me.Wall.ModelIndex) Is Nothing Then Return New Vector3F(0, 0, 0)
 			If model.GdlResponse.WallResponses(Me.Wall.ModelIndex).CBodyResponses(WallIndex) Is Nothing Then Return New Vector3F(0, 0, 0)
@@ -453,9 +453,9 @@ Public Class CompoundBody
 		If model.CurrentAn Is Nothing Then Return New Vector3F(0, 0, 0)
 		If model.CurrentAn.An Is Nothing Then Return New Vector3F(0, 0, 0)
 		Select Case model.CurrentAn.An.CurrentState
-			Case StaticAnalysis.States.spsUndefined
+			Case Analysis.anNotExec
 				Return New Vector3F(0, 0, 0)
-			Case StaticAnalysis.States.spsSuccess, StaticAnalysis.States.spsWarning
+			Case Analysis.anIncomplete, Analysis.anExec
 				If model.Response Is Nothing Then Return New Vector3F(0, 0, 0)
 				If model.Response.WallResponses Is Nothing Then Return New Vector3F(0, 0, 0)
 				If model.Response.WallResponses(Me.Wall.ModelIndex) Is Nothing Then Return New Vector3F(0, 0, 0)
@@ -541,8 +541,8 @@ Public Class CompoundBody
     Public Function CurrentPointRigidForce(p As Vector3F) As Vector3F
         Dim dgl(GetNParamF() - 1) As Single
         If model.CurrentAn Is Nothing Then Return New Vector3F(0, 0, 0)
-        If model.CurrentAn.AnType = AnalysisCollection.AnalysisPar.atDefault Then Return New Vector3F(0, 0, 0)
-        If model.CurrentAn.AnType = AnalysisCollection.AnalysisPar.atModal Then
+        If model.CurrentAn.AnType = AnalysisType.None Then Return New Vector3F(0, 0, 0)
+        If model.CurrentAn.AnType = AnalysisType.Pushover Then
             If model.GdlResponse Is Nothing Then Return New Vector3F(0, 0, 0)
             If model.GdlResponse.WallResponses(Me.Wall.ModelIndex) Is Nothing Then Return New Vector3F(0, 0, 0)
             If model.GdlResponse.WallResponses(Me.Wall.ModelIndex).CBodyResponses(WallIndex) Is Nothing Then Return New Vector3F(0, 0, 0)
@@ -556,9 +556,9 @@ Public Class CompoundBody
         If model.CurrentAn Is Nothing Then Return New Vector3F(0, 0, 0)
         If model.CurrentAn.An Is Nothing Then Return New Vector3F(0, 0, 0)
         Select Case model.CurrentAn.An.CurrentState
-            Case StaticAnalysis.States.spsUndefined
+            Case Analysis.anNotExec
                 Return New Vector3F(0, 0, 0)
-            Case StaticAnalysis.States.spsSuccess, StaticAnalysis.States.spsWarning
+            Case Analysis.anIncomplete, Analysis.anExec
                 If model.Response Is Nothing Then Return New Vector3F(0, 0, 0)
                 If model.Response.WallResponses Is Nothing Then Return New Vector3F(0, 0, 0)
                 If model.Response.WallResponses(Me.Wall.ModelIndex) Is Nothing Then Return New Vector3F(0, 0, 0)
@@ -823,9 +823,9 @@ Public Class CompoundBody
         If model.CurrentAn Is Nothing Then Return Nothing
         If model.CurrentAn.An Is Nothing Then Return Nothing
         Select Case model.CurrentAn.An.CurrentState
-            Case StaticAnalysis.States.spsUndefined
+            Case Analysis.anNotExec
                 Return Nothing
-            Case StaticAnalysis.States.spsSuccess, StaticAnalysis.States.spsWarning
+            Case Analysis.anIncomplete, Analysis.anExec
                 If model.Response Is Nothing Then Return Nothing
                 If model.Response.WallResponses Is Nothing Then Return Nothing
                 If model.Response.WallResponses(Me.Wall.ModelIndex) Is Nothing Then Return Nothing

@@ -357,7 +357,7 @@ Partial Public Module DataFile
                 FileUtilities.DataFileAssign(nfile, "PROCEDURA", "2")
             End If
 
-            If wt.Collocation = CAMCollocationEnum.Staggered Then
+            If wt.Collocation = CAMStripesTemplate.CAMCollocationEnum.Quinconce Then
                 FileUtilities.DataFileAssign(nfile, "QUINCONCE", ConvertToString(1)) '0 non quinc. 1 quinc.
             Else
                 FileUtilities.DataFileAssign(nfile, "QUINCONCE", ConvertToString(0))

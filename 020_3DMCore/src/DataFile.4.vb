@@ -435,12 +435,12 @@ Partial Public Module DataFile
 
                 ' Without a format, only ID and Joints are written.
                 If b.Format IsNot Nothing Then
-                    If b.Format.FoundationType = FrameTemplate.ModelTypeEnum.Elastic Then
+                    If b.Format.FoundationType = FoundationTemplate.FoundationTypeEnum.RigidRestraint Then
                         'modello classico in worksheet
                         For i As Integer = 0 To 5
                             write_restraint_DOF(nfile, i, b.Format, b)
                         Next
-                    ElseIf b.Format.FoundationShape = FrameTemplate.ShapeEnum.Surface Then
+                    ElseIf b.Format.FoundationShape = FoundationTemplate.FoundationShapeEnum.Line Then
                         ' If either point load is present, Y and RZ get 1E+20 instead of Fix.
                         If b.PointLoad(0) Is Nothing AndAlso b.PointLoad(1) Is Nothing Then
                             FileUtilities.DataFileAssign(nfile, "X", "Fix", False, False)

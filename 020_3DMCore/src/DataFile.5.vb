@@ -229,7 +229,7 @@ Partial Public Module DataFile
                     ' SelfMass is stored here because the ShearWithComputationalNode pass below
                     ' reads p.SelfMass and b.SelfMass, so that pass must run after this loop.
                     p.SelfMass = mass
-                    If model.Behaviour = Model.BehaviourType.ShearWithComputationalNode Then
+                    If model.Behaviour = Model.BehaviourType.Quad3D Then
                         DataFileBracketOpen(nfile, "AddMassElement")
                         DataFileAssign(nfile, "Type", p.ElementTypeName(True), False, False)
                         DataFileAssign(nfile, "Elem", p.ElementIdString, False, False)
@@ -260,7 +260,7 @@ Partial Public Module DataFile
                 For Each b As Body In w.Elements.Bodies
                     mass = b.GetWeight / 9807 * 100 * coeffMass
                     b.SelfMass = mass
-                    If model.Behaviour = Model.BehaviourType.ShearWithComputationalNode Then
+                    If model.Behaviour = Model.BehaviourType.Quad3D Then
                         DataFileBracketOpen(nfile, "AddMassElement")
                         DataFileAssign(nfile, "Type", b.ElementTypeName(True), False, False)
                         DataFileAssign(nfile, "Elem", b.ElementIdString, False, False)
@@ -288,7 +288,7 @@ Partial Public Module DataFile
 
             ' This pass spreads the out-of-plane mass onto compound bodies and only runs in
             ' ShearWithComputationalNode mode.
-            If model.Behaviour = Model.BehaviourType.ShearWithComputationalNode Then
+            If model.Behaviour = Model.BehaviourType.Quad3D Then
                 For Each w As Wall In model.Elements.Walls
                     ' dir is set again for each wall because the frame loop below overwrites it
                     ' with the frame's own axis.

@@ -78,7 +78,7 @@ Partial Public Module DataFile
                     ' |DirZ| component. For example, DirZ (0, 0.6, 0.8) gives X the full density,
                     ' Y 0.4 of it and Z 0.2 of it. Footing and above add the full density to every
                     ' axis.
-                    If frame.GetBehaviour < FloorTemplate.StructuralType.Footing Then
+                    If frame.GetBehaviour < FrameTemplate.BehaviourType.F3D Then
                         mass.X += density * (1.0F - Math.Abs(frame.GetReferenceSystem.DirZ.X))
                         mass.Y += density * (1.0F - Math.Abs(frame.GetReferenceSystem.DirZ.Y))
                         mass.Z += density * (1.0F - Math.Abs(frame.GetReferenceSystem.DirZ.Z))
@@ -118,7 +118,7 @@ Partial Public Module DataFile
                     '   Frames
                     '
                     For Each frame As Frame In wall.Elements.Frames
-                        If frame.GetBehaviour < FloorTemplate.StructuralType.Footing Then
+                        If frame.GetBehaviour < FrameTemplate.BehaviourType.F3D Then
                             density = frame.GetWeight() * coeff5
                             masscombo = frame.GetReferenceSystem.DirZ
                             Dim CB As List(Of CompoundBody) = GetCB(frame.model, frame.GetComputationalGCentre)
@@ -181,7 +181,7 @@ Partial Public Module DataFile
             For Each s As SimpleBody In CompBody.Elements
                 ' Only structural simple bodies can claim the point. NotStructural and Undefined
                 ' outlines are ignored even if they enclose it.
-                If s.Format.StructuralBehaviour = FloorTemplate.StructuralType.NotStructural OrElse s.Format.StructuralBehaviour = FloorTemplate.StructuralType.Undefined Then Continue For
+                If s.Format.StructuralBehaviour = FloorTemplate.StructuralType.LoadArea OrElse s.Format.StructuralBehaviour = FloorTemplate.StructuralType.Undefined Then Continue For
                 Dim nodes As NodeCollection = s.AllComputationalNodes()
                 Dim points(nodes.Count - 1) As PointF
 
@@ -291,9 +291,9 @@ Partial Public Module DataFile
                         ThemeManagementUI.ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "3DMacro", loadmine.Element.ElementName(False))
                     End If
                     FileUtilities.DataFileAssign(nfile, "Elem", CType(loadmine.Element, StructuralElement).ElementIdString(), False, False)
-                    If loadmine.Distribution = Model.LoadDistributionType.JointLoad Then
+                    If loadmine.Distribution = Model.LoadDistributionType.Joint Then
                         ' Foundation elements always get joint 0, whatever Joint holds.
-                        If loadmine.Element.Type = ElementType.FoundationElement Then
+                        If loadmine.Element.Type = ElementType.FoundationSimBeam Then
                             FileUtilities.DataFileAssign(nfile, "Distribution", "Joint", False, False)
                             FileUtilities.DataFileAssign(nfile, "ElemJoint", "0", False, False)
                         Else
@@ -305,7 +305,7 @@ Partial Public Module DataFile
                     End If
                     ' ForceLoad selects translational components, as U for displacements or F for
                     ' forces. Any other load type writes rotations as R or moments as M.
-                    If loadmine.LoadType = Model.LoadElementType.ForceLoad Then
+                    If loadmine.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
                         If loadmine.Displacement Then
                             FileUtilities.DataFileAssign(nfile, "Ux", ConvertToString(loadmine.X), False, False)
                             FileUtilities.DataFileAssign(nfile, "Uy", ConvertToString(loadmine.Y), False, False)
@@ -345,14 +345,14 @@ Partial Public Module DataFile
                         ' load condition is seismic. Other bodies are not redirectable. Without a
                         ' source body, frame, panel and foundation loads are fixed, and all other
                         ' elements are redirectable.
-                        If loadmine.SourceSimpleBody.CBody.GetCBType() = CompoundBodyType.GenericLinear Then
+                        If loadmine.SourceSimpleBody.CBody.GetCBType() = FloorTemplate.StructuralType.Plate Then
                             Dim IsSeismic As String = If(loadmine.model.Elements.LoadConditions.FindIndex(loadmine.ConditionInfo).IsSeismic, "Yes", "No")
                             FileUtilities.DataFileAssign(nfile, "Redirectable", IsSeismic, False, False)
                         Else
                             FileUtilities.DataFileAssign(nfile, "Redirectable", "No", False, False)
                         End If
                     Else
-                        If loadmine.Element.Type = ElementType.Frame Or loadmine.Element.Type = ElementType.Panel Or loadmine.Element.Type = ElementType.FoundationElement Then
+                        If loadmine.Element.Type = ElementType.Frame Or loadmine.Element.Type = ElementType.Panel Or loadmine.Element.Type = ElementType.FoundationSimBeam Then
                             FileUtilities.DataFileAssign(nfile, "Redirectable", "No", False, False)
                         Else
                             FileUtilities.DataFileAssign(nfile, "Redirectable", "Yes", False, False)
@@ -451,7 +451,7 @@ Partial Public Module DataFile
                     LoadCounter += 1
                     FileUtilities.DataFileBracketOpen(nfile, "AddLoadElement")
                     ' Foundation elements and springs are written with element type Panel.
-                    If loadmine.Element.Type = ElementType.FoundationElement Or loadmine.Element.Type = ElementType.Springs Then
+                    If loadmine.Element.Type = ElementType.FoundationSimBeam Or loadmine.Element.Type = ElementType.Spring Then
                         FileUtilities.DataFileAssign(nfile, "Type", "Panel", False, False)
                     Else
                         FileUtilities.DataFileAssign(nfile, "Type", loadmine.Element.ElementTypeName(True), False, False)
@@ -460,13 +460,13 @@ Partial Public Module DataFile
                         ThemeManagementUI.ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "3DMacro", loadmine.Element.ElementName(False))
                     End If
                     FileUtilities.DataFileAssign(nfile, "Elem", CType(loadmine.Element, StructuralElement).ElementIdString(), False, False)
-                    If loadmine.Distribution = Model.LoadDistributionType.JointLoad Then
+                    If loadmine.Distribution = Model.LoadDistributionType.Joint Then
                         FileUtilities.DataFileAssign(nfile, "Distribution", "Joint", False, False)
                         FileUtilities.DataFileAssign(nfile, "ElemJoint", ConvertToString(loadmine.Joint), False, False)
                     Else
                         FileUtilities.DataFileAssign(nfile, "Distribution", "Uniform", False, False)
                     End If
-                    If loadmine.LoadType = Model.LoadElementType.ForceLoad Then
+                    If loadmine.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
                         If loadmine.Displacement Then
                             FileUtilities.DataFileAssign(nfile, "Ux", ConvertToString(loadmine.X), False, False)
                             FileUtilities.DataFileAssign(nfile, "Uy", ConvertToString(loadmine.Y), False, False)
@@ -503,7 +503,7 @@ Partial Public Module DataFile
                         ' Unlike write_load_combo1, a generic-linear source is always redirectable
                         ' here, with no seismic check. Loads without a source body are always
                         ' redirectable.
-                        If loadmine.SourceSimpleBody.CBody.GetCBType = CompoundBodyType.GenericLinear Then
+                        If loadmine.SourceSimpleBody.CBody.GetCBType = FloorTemplate.StructuralType.Plate Then
                             FileUtilities.DataFileAssign(nfile, "Redirectable", "Yes", False, False)
                         Else
                             FileUtilities.DataFileAssign(nfile, "Redirectable", "No", False, False)

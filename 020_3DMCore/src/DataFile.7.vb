@@ -62,7 +62,7 @@ Partial Public Module DataFile
           If le.Element.Type <> 6 And le.Distribution = Model.LoadDistributionType.Uniform Then
             ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation, "3DMacro", le.Element.ElementName(False))
           End If
-          If le.LoadType = Model.LoadType.Gravity Then
+          If le.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
             If Not le.Displacement Then
               Dim CoeffMass As Single = p.model.Elements.AUModal.LoadMassesCoefficient
               ' A uniform load on a type 6 element is scaled by the Frame length, so the
@@ -152,7 +152,7 @@ Partial Public Module DataFile
           ToBeCalculated = False
           different_displacements = True
         End If
-        If ToBeCalculated AndAlso le.LoadType = Model.LoadType.Gravity Then
+        If ToBeCalculated AndAlso le.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
           If Not le.Displacement Then
             mass.x += CoeffMass * Math.Abs(le.X / 980.7!)
             mass.y += CoeffMass * Math.Abs(le.Y / 980.7!)
@@ -239,7 +239,7 @@ Partial Public Module DataFile
             ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation, "3DMacro", le.Element.ElementName(False))
           End If
           DataFileAssign(nfile, "Elem", CType(le.Element, StructuralElement).ElementIdString, False, False)
-          If le.LoadType = Model.LoadType.Gravity Then
+          If le.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
             If Not le.Displacement Then
               Dim CoeffMass As Single = p.model.Elements.AUModal.LoadMassesCoefficient
               If le.Element.Type = 6 AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
@@ -249,7 +249,7 @@ Partial Public Module DataFile
                 ' AndAlso binds tighter than OrElse. This branch is taken for loads whose source
                 ' body is a polyhedron, or for distributed loads on type 6 elements. These write
                 ' |Z| in all three directions.
-                If Not le.SourceSimpleBody Is Nothing AndAlso le.SourceSimpleBody.CBody.GetCBType = CollisionDetection.CBTypeEnum.Polyhedron OrElse le.Element.Type = 6 AndAlso le.Distribution = Model.LoadDistributionType.Distribuited Then
+                If Not le.SourceSimpleBody Is Nothing AndAlso le.SourceSimpleBody.CBody.GetCBType = FloorTemplate.StructuralType.Rigid OrElse le.Element.Type = 6 AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
                   DataFileAssign(nfile, "Mx", ConvertToString(Math.Abs(le.Z * CoeffMass / 980.7!)), False, False)
                   DataFileAssign(nfile, "My", ConvertToString(Math.Abs(le.Z * CoeffMass / 980.7!)), False, False)
                   DataFileAssign(nfile, "Mz", ConvertToString(Math.Abs(le.Z * CoeffMass / 980.7!)), False, False)
@@ -376,7 +376,7 @@ Partial Public Module DataFile
           Else
             DataFileAssign(nfile, "Distribution", "Uniform", False, False)
           End If
-          If le.LoadType = Model.LoadType.Gravity Then
+          If le.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
             If le.Displacement = False Then
               DataFileAssign(nfile, "Mx", ConvertToString(CoeffMass * Math.Abs(le.X / 980.7!)), False, False)
               DataFileAssign(nfile, "My", ConvertToString(CoeffMass * Math.Abs(le.Y / 980.7!)), False, False)
@@ -510,21 +510,21 @@ Partial Public Module DataFile
             DataFileBracketOpen(nfile, "AddModelJoint")
             DataFileAssign(nfile, "ID_J", RigidLinkIndex.ToString, False, False)
             ' Simple bodies are identified by their collision body Id rather than the element Id.
-            If mpj.Element.Type = Model.StructuralElementType.SimpleBody Then
+            If mpj.Element.Type = ElementType.SimpleBody Then
               DataFileAssign(nfile, "Elem_J", ConvertToString(CType(mpj.Element, SimpleBody).CBody.Id), False, False)
             Else
               DataFileAssign(nfile, "Elem_J", ConvertToString(mpj.Element.Id), False, False)
             End If
             Select Case mpj.Element.Type
-              Case Model.StructuralElementType.Panel
+              Case ElementType.Panel
                 DataFileAssign(nfile, "ElemType_J", "Panel", False, False)
-              Case Model.StructuralElementType.EdgeNode
+              Case ElementType.Quad
                 DataFileAssign(nfile, "ElemType_J", "Quad", False, False)
-              Case Model.StructuralElementType.Spring
+              Case ElementType.Vertex
                 DataFileAssign(nfile, "ElemType_J", "Vertex", False, False)
-              Case Model.StructuralElementType.SimpleBody, Model.StructuralElementType.CompoundBody, Model.StructuralElementType.CompoundBodies
+              Case ElementType.SimpleBody, ElementType.Body, ElementType.CompoundBody
                 DataFileAssign(nfile, "ElemType_J", "Body", False, False)
-              Case Model.StructuralElementType.Frame
+              Case ElementType.Frame
                 DataFileAssign(nfile, "ElemType_J", "Frame", False, False)
               Case Else
                 ' Any other element type raises run-time error 200 and stops the export.
@@ -536,7 +536,7 @@ Partial Public Module DataFile
             DataFileAssign(nfile, "DirY_J", ConvertToString(mpj.Direction.y), False, False)
             DataFileAssign(nfile, "DirZ_J", ConvertToString(mpj.Direction.z), False, False)
             Dim cbaggid As Integer
-            If mpj.Element.Type = Model.StructuralElementType.CompoundBodies Then
+            If mpj.Element.Type = ElementType.CompoundBody Then
               If CType(mpj.Element, CompoundBody).CBAggregate IsNot Nothing Then
                 ' An aggregate holding a single body gets group 0, like a body with no aggregate.
                 If CType(mpj.Element, CompoundBody).CBAggregate.CBodies.Count() > 1 Then
@@ -548,7 +548,7 @@ Partial Public Module DataFile
               Else
                 cbaggid = 0
               End If
-            ElseIf mpj.Element.Type = Model.StructuralElementType.CompoundBody Or mpj.Element.Type = Model.StructuralElementType.Panel Or mpj.Element.Type = Model.StructuralElementType.Frame Or mpj.Element.Type = Model.StructuralElementType.EdgeNode Or mpj.Element.Type = Model.StructuralElementType.Spring Then
+            ElseIf mpj.Element.Type = ElementType.Body Or mpj.Element.Type = ElementType.Panel Or mpj.Element.Type = ElementType.Frame Or mpj.Element.Type = ElementType.Quad Or mpj.Element.Type = ElementType.Vertex Then
               ' Wall Id 0 is a floor slab. Its group adds the index of the last level within 5 of
               ' the point's Z. Example: largest aggregate 10 and level index 2 give 13.
               If mpj.Element.Wall.Id = 0 Then
@@ -603,7 +603,7 @@ Partial Public Module DataFile
 
     Dim first As Boolean = True
     For Each an In model.Elements.Analyses
-      If an.type = Model.AnalysisType.StaticAnalysis Then
+      If an.type = AnalysisType.StaticAnalysis Then
         write_static_analysis(CType(an, StaticAnalysis), nfile, Nothing, False, model, first)
       End If
     Next
@@ -626,7 +626,7 @@ Partial Public Module DataFile
           If p.DisplacementAnalysis IsNot Nothing Then
             ' The displacement analysis is written only when its control point is assigned, and it
             ' is never flagged for execution.
-            If p.DisplacementAnalysis.PushFromControlPoint.Type <> ModelJointType.NotAssigned Then
+            If p.DisplacementAnalysis.PushFromControlPoint.Type <> ChosenPoint.ChosenPointType.None Then
               write_static_analysis(p.DisplacementAnalysis, nfile, p, False, model, first)
             End If
           End If

@@ -408,7 +408,7 @@ Public Class FormsCheckers
                 Case Model.OutOfPlaneNTC18Enum.A, Model.OutOfPlaneNTC18Enum.B
                     Dim mtest As Boolean = False
                     If Me.model.Elements.AUModal IsNot Nothing Then
-                        If Me.model.Elements.AUModal.CurrentState = AnalysisUnit.Completion.Completed Then
+                        If Me.model.Elements.AUModal.CurrentState = Analysis.anExec Then
                             mtest = Me.model.Elements.AUModal.GetNumModes() > 0
                         End If
                     End If

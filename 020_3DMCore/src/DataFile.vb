@@ -489,7 +489,7 @@ Partial Public Module DataFile
 
         FileUtilities.DataFileStartBlock(nfile, "Materials")
         ' A linear-elastic material with index 0 is always written first.
-        GenericSimpleMaterial = New SimpleMaterial(model, 0, "__dontcare__", model.MatTypeLinearElastic)
+        GenericSimpleMaterial = New SimpleMaterial(model, 0, "__dontcare__", model.MatTypeLinearElastic, Nothing)
         write_simple_material(nfile, GenericSimpleMaterial)
 
 

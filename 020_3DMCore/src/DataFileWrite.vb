@@ -194,7 +194,7 @@ Partial Public Module DataFile
                 ' model-joint brackets follow for this analysis. The message is shown only if the
                 ' analysis was meant to run.
                 If Not ans.PushFromControlPoint Is Nothing Then
-                    If ans.PushFromControlPoint.Type = AnalysisModelJoint.EAnalysisModelPointType.amptNone Then
+                    If ans.PushFromControlPoint.Type = ChosenPoint.ChosenPointType.None Then
                         DataFileAssign(nfile, "Exec", "0")
                         DataFileBracketClose(nfile)
                         If ans.ToBeExecuted Then _
@@ -406,7 +406,7 @@ Partial Public Module DataFile
                     DataFileBracketOpen(nfile, "AddModelJoint")
 
                     DataFileAssign(nfile, "ID_J", ConvertToString(tmpModelPoint.ID))
-                    If tmpModelPoint.Element.Type = Element.EEType.etTriangularParetoEdgeDisc Then
+                    If tmpModelPoint.Element.Type = ElementType.SimpleBody Then
                         ' Joints on this element type are reported against their compound body's
                         ' Id rather than the element's own.
                         DataFileAssign(nfile, "Elem_J", ConvertToString(CType(tmpModelPoint.Element, SimpleBody).CBody.Id))
@@ -416,15 +416,15 @@ Partial Public Module DataFile
                     End If
 
                     Select Case tmpModelPoint.Element.Type
-                        Case Element.EEType.etQuadrilateral
+                        Case ElementType.Panel
                             DataFileAssign(nfile, "ElemType_J", "Panel")
-                        Case Element.EEType.etTriangle, Element.EEType.etTriangularParetoEdgeDisc, Element.EEType.etPlanarBody
+                        Case ElementType.Body, ElementType.SimpleBody, ElementType.CompoundBody
                             DataFileAssign(nfile, "ElemType_J", "Body")
-                        Case Element.EEType.etFrame
+                        Case ElementType.Frame
                             DataFileAssign(nfile, "ElemType_J", "Frame")
-                        Case Element.EEType.etQuad2D
+                        Case ElementType.Quad
                             DataFileAssign(nfile, "ElemType_J", "Quad")
-                        Case Element.EEType.etVtx2D
+                        Case ElementType.Vertex
                             DataFileAssign(nfile, "ElemType_J", "Vertex")
                         Case Else
                             ' Any other element type raises runtime error 200 with this bracket
@@ -441,7 +441,7 @@ Partial Public Module DataFile
 
                     'STIMA GRUPPI RIGIDI e VINCOLI
                     'solo se è una piastra analizzo gli elementi di bordo.
-                    If tmpModelPoint.Element.Type = Element.EEType.etPlanarBody Then
+                    If tmpModelPoint.Element.Type = ElementType.CompoundBody Then
                         ' On a planar body the joint joins its aggregate's group only when that
                         ' aggregate holds more than one body. A lone body or no aggregate gives
                         ' group 0.
@@ -455,7 +455,7 @@ Partial Public Module DataFile
                             gNum = 0
                         End If
 
-                    ElseIf tmpModelPoint.Element.Type = Element.EEType.etTriangle Or tmpModelPoint.Element.Type = Element.EEType.etQuadrilateral Or tmpModelPoint.Element.Type = Element.EEType.etFrame Or tmpModelPoint.Element.Type = Element.EEType.etQuad2D Or tmpModelPoint.Element.Type = Element.EEType.etVtx2D Then
+                    ElseIf tmpModelPoint.Element.Type = ElementType.Body Or tmpModelPoint.Element.Type = ElementType.Panel Or tmpModelPoint.Element.Type = ElementType.Frame Or tmpModelPoint.Element.Type = ElementType.Quad Or tmpModelPoint.Element.Type = ElementType.Vertex Then
                         ' A wall with Id 0 gets a group from its floor level instead: highest
                         ' aggregate ID + 1 + level index. A level matches when the joint Z is
                         ' within 5 of it, and the last matching level wins. If no level matches,

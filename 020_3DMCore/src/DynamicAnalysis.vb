@@ -149,7 +149,7 @@ Public Class DynamicAnalysis
         BDataFileBracketAdd(nfile)
 
         ' Serialization Version
-        BinaryWrite(nfile, 1, 2)
+        BinaryWrite(nfile, CByte(1), 2)
 
         MyBase.BaseSerialize(nfile)
 

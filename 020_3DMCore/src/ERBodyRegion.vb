@@ -186,14 +186,14 @@ Done:
         Dim fail As Boolean = False
         Dim x1, y1, z1, x2, y2, z2 As Single
         While (Not Body.Interfaces(InterfaceIndex).Interf.NoTransversalSprings)
-            Dim p1 As Point = inf.Vertex(0).GetPoint
-            Dim p2 As Point = inf.Vertex(1).GetPoint
+            Dim p1 As LinearPoint = inf.Vertex(0).GetPoint
+            Dim p2 As LinearPoint = inf.Vertex(1).GetPoint
             p1.GetCoords(x1, y1, z1)
             p2.GetCoords(x2, y2, z2)
             Dim L As Single = BaseLyr.UtilBase.DistanceBetween(x1, y1, z1, x2, y2, z2)
             ' Theta mode returns each spring's position as Distance(0) divided by the interface
             ' length. For example, 0.5 on L = 2 gives 0.25. It reads no force data.
-            If datatype = PanelHistory.DataType.ThetaHistory Then
+            If datatype = PanelHistory.DataType.Abscissa Then
                 For i = 0 To nnodes - 1
                     If i < inf.NTransversalSprings Then
                         n1.Add(Body.GetInterfaceTransversalSprings(inf)(i).Distance(0) / L)

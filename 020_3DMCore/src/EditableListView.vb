@@ -15,7 +15,7 @@ Inherits UserControl
 
 
     Public SourceElement As Element
-    Public ElementType As Integer
+    Public ElementType As Integer ' Type of the element shown: 0 for none, -1 for the model
     Public Editable As Boolean
     Public LastGroup As cEditableGroup
     Public LastModifiedItem As PropBoxItem
@@ -74,7 +74,7 @@ Inherits UserControl
 
     Public Sub SetElementNone()
         SourceElement = Nothing
-        ElementType = eElementType.etNull
+        ElementType = 0
         PBElement.Text = Language.GetFromDictionary("EditableListView", "EditableListView_Msg001")
         PBParent1.Visible = False
         PBParent2.Visible = False
@@ -86,7 +86,7 @@ Inherits UserControl
     Public Sub SetModel()
         If Not Me.model Is Nothing Then
             SourceElement = Nothing
-            ElementType = eElementType.etModel
+            ElementType = -1
             If model IsNot Nothing Then
                 PBElement.Text = model.Name
             Else
@@ -115,7 +115,7 @@ Inherits UserControl
                 Exit Sub
             End If
             If CType(el, WallElement).Wall.ModelIndex = 0 Then
-                If el.Type = eElementType.etSimpleBodyOnWall Then
+                If el.Type = _3DMCore.ElementType.SimpleBody Then
                     PBParent1.Text = CType(el, SimpleBody).CBody.ElementName(False)
                     ' A parent label's Tag holds the element it stands for, and Nothing when the
                     ' label shows the model.

@@ -168,7 +168,7 @@ Public MustInherit Class Element
 
     Public Overridable Sub ShowProps(ByVal lst As EditableListView)
         ' The unblock command is offered only while the model is blocked at some level.
-        If model.BlockLevel <> Model.BlockLvlType.NoBlock Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             lst.AddCommandItem(PropertyBoxCommand.BlockNone, "Sblocca_modello")
         End If
     End Sub

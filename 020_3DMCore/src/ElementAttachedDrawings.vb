@@ -101,7 +101,7 @@ Public Class ElementAttachedDrawings
         End If
         For i = 0 To nFaces - 1
             If SourceTrace Is Nothing Then
-                Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N, , showString, ColorFill, ColorBorder)
+                Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N, "", showString, ColorFill, ColorBorder)
             Else
                 Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceTrace, Whats, N)
             End If
@@ -130,9 +130,9 @@ Public Class ElementAttachedDrawings
         End If
         For i = 0 To nFaces - 1
             If Polygon(i) Is Nothing Then
-                Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N(i), , showString, ColorFill, ColorBorder)
+                Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N(i), "", showString, ColorFill, ColorBorder)
             Else
-                Polygon(i).Prepare(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N(i), , showString, ColorFill, ColorBorder)
+                Polygon(i).Prepare(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N(i), "", showString, ColorFill, ColorBorder)
             End If
         Next i
     End Sub
@@ -159,10 +159,10 @@ Public Class ElementAttachedDrawings
             Polygon = Nothing
         End If
         For i = 0 To (nFaces - 3)
-            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N, , showString, ColorFill, ColorBorder)
+            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N, "", showString, ColorFill, ColorBorder)
         Next i
-        Polygon(nFaces - 2) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, nFac, , showString, ColorFill, ColorBorder)
-        Polygon(nFaces - 1) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, nFac, , showString, ColorFill, ColorBorder)
+        Polygon(nFaces - 2) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, nFac, "", showString, ColorFill, ColorBorder)
+        Polygon(nFaces - 1) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, nFac, "", showString, ColorFill, ColorBorder)
     End Sub
 
     ''' <summary>
@@ -178,8 +178,8 @@ Public Class ElementAttachedDrawings
             ReDim Polygon(0 To nFaces - 1)
         End If
 
-        Polygon(0) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, 4, , showString, ColorFill, ColorBorder, True)
-        Polygon(1) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, 3, , showString, ColorFill, ColorBorder, True)
+        Polygon(0) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, 4, "", showString, ColorFill, ColorBorder, True)
+        Polygon(1) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, 3, "", showString, ColorFill, ColorBorder, True)
     End Sub
     ''' <summary>
     ''' Inizializza le superfici piane e sferiche dell'elemento
@@ -205,7 +205,7 @@ Public Class ElementAttachedDrawings
             Polygon = Nothing
         End If
         For i = 0 To nFaces - 1
-            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N, , , ColorFill, ColorBorder)
+            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, Whats, N, "", False, ColorFill, ColorBorder)
         Next i
 
         For i = 0 To nPoints - 1
@@ -234,7 +234,7 @@ Public Class ElementAttachedDrawings
             Polygon = Nothing
         End If
         For i = 0 To nLines - 1
-            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Line, model, SourceElement, whats, LineStep, , , Color, Arrow)
+            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Line, model, SourceElement, whats, LineStep, "", False, Color, Arrow)
         Next i
     End Sub
     ''' <summary>
@@ -249,7 +249,7 @@ Public Class ElementAttachedDrawings
     Public Sub SetLines(Start As Integer, NumOfLines As Integer, ByVal whats As Polygon.WhatsInSourceElementType, ByVal LineStep As Integer, Color As System.Drawing.Color, Optional Arrow As Boolean = False)
         Dim i As Integer
         For i = Start To Start + NumOfLines - 1
-            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Line, model, SourceElement, whats, LineStep, , , Color, Arrow)
+            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Line, model, SourceElement, whats, LineStep, "", False, Color, Arrow)
         Next i
     End Sub
 
@@ -355,11 +355,11 @@ Public Class ElementAttachedDrawings
             Polygon = Nothing
         End If
         For i = 0 To nFaces - 1
-            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, whatsFaces, N, , , ColorFill, ColorBorder)
+            Polygon(i) = New Polygon(_3DMCore.Polygon.PolygonType.Face, model, SourceElement, whatsFaces, N, "", False, ColorFill, ColorBorder)
         Next i
 
         For i = 0 To nLines - 1
-            Polygon(nFaces + i) = New Polygon(_3DMCore.Polygon.PolygonType.Line, model, SourceElement, whatsLines, LineStep, , , ColorLines, Arrow)
+            Polygon(nFaces + i) = New Polygon(_3DMCore.Polygon.PolygonType.Line, model, SourceElement, whatsLines, LineStep, "", False, ColorLines, Arrow)
         Next i
     End Sub
 
@@ -458,7 +458,7 @@ Public Class ElementAttachedDrawings
                     Next
                     ' For a panel, every node in the model is tested, so this costs one
                     ' IsInternalToMe call per model node.
-                    If SourceElement.Type = Element.ElementType.Panel Then
+                    If SourceElement.Type = ElementType.Panel Then
                         p = SourceElement.GetAsPanel
                         For Each nd In model.Elements.Nodes
                             If p.IsInternalToMe(nd) Then nd.AttachedDrawings.Draw(DXView, DrawingMode, True)
@@ -474,10 +474,10 @@ Public Class ElementAttachedDrawings
 
             '---disegna la traccia di un frame o di una wall
             If model.ShowComputationalModel And model.ViewOptions.ShowAttach Then
-                If TypeOf SourceElement Is Frame AndAlso CType(SourceElement, Frame).SearchAttachType(0) <> Frame.SearchType.NotormalFrame Then
+                If TypeOf SourceElement Is Frame AndAlso CType(SourceElement, Frame).SearchAttachType(0) <> Frame.AttachType.None Then
                     DXView.DrawAttachframe(SourceElement, 0)
                 End If
-                If TypeOf SourceElement Is Frame AndAlso CType(SourceElement, Frame).SearchAttachType(1) <> Frame.SearchType.NotormalFrame Then
+                If TypeOf SourceElement Is Frame AndAlso CType(SourceElement, Frame).SearchAttachType(1) <> Frame.AttachType.None Then
                     DXView.DrawAttachframe(SourceElement, 1)
                 End If
             End If
@@ -742,7 +742,7 @@ Public Class ElementAttachedDrawings
                     px(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(l2).Position.X : py(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(l2).Position.Y : pz(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(l2).Position.Z
                     px(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(l2).Position.X : py(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(l2).Position.Y : pz(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(l2).Position.Z
                     px(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(l1).Position.X : py(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(l1).Position.Y : pz(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(l1).Position.Z
-                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, , , System.Drawing.Color.Black, System.Drawing.Color.Black))
+                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.Black, System.Drawing.Color.Black))
                     AdditionalFaces.PolygonCollection(f + l1).Update(px, py, pz, 1.0F, 1.0F, Nothing, Nothing, 4)
                 Next l1
 
@@ -762,7 +762,7 @@ Public Class ElementAttachedDrawings
                     px(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(cy).Position.X : py(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(cy).Position.Y : pz(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(cy).Position.Z
                     px(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(cy + 1).Position.X : py(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(cy + 1).Position.Y : pz(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(cy + 1).Position.Z
                     px(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(cy).Position.X : py(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(cy).Position.Y : pz(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(cy).Position.Z
-                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, , , System.Drawing.Color.Black, System.Drawing.Color.Black))
+                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.Black, System.Drawing.Color.Black))
                     AdditionalFaces.PolygonCollection(f + cx).Update(px, py, pz, 1.0F, 1.0F, D, Nothing, 4)
                     cx += 1
                 Next cy
@@ -775,7 +775,7 @@ Public Class ElementAttachedDrawings
                 ' When the side normal is Nothing, only the top and bottom faces are appended
                 ' and no warning is added.
                 If D IsNot Nothing Then
-                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, , , System.Drawing.Color.Black, System.Drawing.Color.Black))
+                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.Black, System.Drawing.Color.Black))
                     AdditionalFaces.PolygonCollection(f + cx).Update(px, py, pz, 1.0F, 1.0F, D, Nothing, 4)
                     cx += 1
 
@@ -783,7 +783,7 @@ Public Class ElementAttachedDrawings
                     px(1) = AdditionalFaces.PolygonCollection(p2).LineVertices(1).Position.X : py(1) = AdditionalFaces.PolygonCollection(p2).LineVertices(1).Position.Y : pz(1) = AdditionalFaces.PolygonCollection(p2).LineVertices(1).Position.Z
                     px(2) = AdditionalFaces.PolygonCollection(p1).LineVertices(0).Position.X : py(2) = AdditionalFaces.PolygonCollection(p1).LineVertices(0).Position.Y : pz(2) = AdditionalFaces.PolygonCollection(p1).LineVertices(0).Position.Z
                     px(3) = AdditionalFaces.PolygonCollection(p1).LineVertices(3).Position.X : py(3) = AdditionalFaces.PolygonCollection(p1).LineVertices(3).Position.Y : pz(3) = AdditionalFaces.PolygonCollection(p1).LineVertices(3).Position.Z
-                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, , , System.Drawing.Color.Black, System.Drawing.Color.Black))
+                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.Black, System.Drawing.Color.Black))
                     AdditionalFaces.PolygonCollection(f + cx).Update(px, py, pz, 1.0F, 1.0F, D.MultipliedBy(-1), Nothing, 4)
                     cx += 1
                 End If
@@ -804,7 +804,7 @@ Public Class ElementAttachedDrawings
                     px(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(ln1).Position.X : py(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(ln1).Position.Y : pz(1) = AdditionalFaces.PolygonCollection(p1).LineVertices(ln1).Position.Z
                     px(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(nf - 1 - ln1).Position.X : py(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(nf - 1 - ln1).Position.Y : pz(2) = AdditionalFaces.PolygonCollection(p2).LineVertices(nf - 1 - ln1).Position.Z
                     px(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(nf - 1 - ln2).Position.X : py(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(nf - 1 - ln2).Position.Y : pz(3) = AdditionalFaces.PolygonCollection(p2).LineVertices(nf - 1 - ln2).Position.Z
-                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, , , System.Drawing.Color.Black, System.Drawing.Color.Black))
+                    AdditionalFaces.Add(New Polygon(_3DMCore.Polygon.PolygonType.Face, model, parent, _3DMCore.Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.Black, System.Drawing.Color.Black))
                     AdditionalFaces.PolygonCollection(f + ln1).Update(px, py, pz, 1.0F, 1.0F, Nothing, Nothing, 5)
                 Next ln1
         End Select

@@ -1952,26 +1952,26 @@ termina:
     Private Sub RemoveAllElements()
         Dim i As Integer
         For i = Panels.Count - 1 To 0 Step -1
-            model.Elements.RemovePanel(Panels(i))
+            model.Elements.RemovePanel(Panels(i), False)
             Panels.Remove(i)
         Next
         For i = Bodies.Count - 1 To 0 Step -1
-            model.Elements.RemoveBody(Bodies(i))
+            model.Elements.RemoveBody(Bodies(i), False)
             Bodies.Remove(i)
         Next
         For i = CompoundBodies.Count - 1 To 0 Step -1
-            model.Elements.RemoveCompoundBody(CompoundBodies(i))
+            model.Elements.RemoveCompoundBody(CompoundBodies(i), False)
             CompoundBodies.Remove(i)
         Next
         For i = SimpleBodies.Count - 1 To 0 Step -1
             SimpleBodies.Remove(i)
         Next
         For i = Frames.Count - 1 To 0 Step -1
-            model.Elements.RemoveFrame(Frames(i))
+            model.Elements.RemoveFrame(Frames(i), False)
             Frames.Remove(i)
         Next
         For i = Restraints.Count - 1 To 0 Step -1
-            model.Elements.RemoveRestraint(Restraints(i))
+            model.Elements.RemoveRestraint(Restraints(i), False)
             Restraints.Remove(i)
         Next
         If Interfaces.Count > 0 Or Nodes.Count > 0 Or Walls.Count > 0 _
@@ -2069,7 +2069,7 @@ termina:
     ''' </summary>
     Public Sub AssignColor(index As Object)
         Dim cd As New ColorDispenser
-        Me.MyColor = cd.GetColor(index, ColorDispenser.DispenserOptions.Default)
+        Me.MyColor = cd.GetColor(index, ColorDispenser.DispenserOptions.Default_)
     End Sub
 
     Private my_color As System.Drawing.Color
@@ -2209,7 +2209,7 @@ termina:
         Next
         For Each b As Body In Bodies
             For i = 0 To b.ComputationalNode.Count - 1
-                listaPunti.Add(b.Wall.GetReferenceSystem.ConvertFromGlobal(b.ComputationalNode.Item(i).GetAsVector3F))
+                listaPunti.Add(b.Wall.GetReferenceSystem.ConvertFromGlobal(b.ComputationalNode(i).GetAsVector3F))
             Next
         Next
         If listaPunti.Count = 0 Then
@@ -2276,7 +2276,7 @@ termina:
         For Each b As Body In Bodies
             If tr Is Nothing OrElse b.Trace Is tr Then
                 For i = 0 To b.Node.Count - 1
-                    listaPunti.Add(b.Wall.GetReferenceSystem.ConvertFromGlobal(b.Node.Item(i).GetAsVector3F))
+                    listaPunti.Add(b.Wall.GetReferenceSystem.ConvertFromGlobal(b.Node(i).GetAsVector3F))
                 Next
             End If
         Next

@@ -36,12 +36,12 @@ Public Class ElementOnCE
 
         Position = CEPositionType.Undefined
         Select Case elem.Type
-            Case Surface.ofType_SimpleFoundation
+            Case ElementType.FoundationSimBeam
                 Position = CEPositionType.Same
                 ' Len is set before the position scan in each case, because the scan can leave
                 ' with Exit Sub.
                 Len = DistanceBetween(elem.Node(node1), elem.Node(node2))
-            Case Surface.ofType_Panel
+            Case ElementType.Panel
                 Len = DistanceBetween(elem.Node(node1), elem.Node(node2))
                 ' Panels have four nodes, 0 to 3. Only the two nodes off the edge are tested, and
                 ' the first one outside zmin..zmax decides Up or Down.
@@ -57,7 +57,7 @@ Public Class ElementOnCE
                     End If
                 Next
                 Position = CEPositionType.Same
-            Case Surface.ofType_Body
+            Case ElementType.Body
                 Len = DistanceBetween(elem.GetAsBody.Elementary.BodyElementaryCollection(subelem).Node(node1), elem.GetAsBody.Elementary.BodyElementaryCollection(subelem).Node(node2))
                 For i = 0 To elem.GetAsBody.Elementary.BodyElementaryCollection(SubElement).nNodes - 1
                     If i <> node1 And i <> node2 Then

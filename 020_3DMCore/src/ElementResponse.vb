@@ -75,14 +75,14 @@ Public MustInherit Class ElementResponse
         ' Each case casts Me to the response subclass matching the owner type, so the two must
         ' agree or DirectCast throws. Owner types not listed store nothing.
         Select Case (Owner.Type)
-            Case Model.ElementType.Panel
+            Case ElementType.Panel
                 Dim rp As PanelResponse = DirectCast(Me, PanelResponse)
 
                 ' Storage must be allocated before the first value is added.
                 rp.AllocDisplacementParameters()
 
                 rp.AddDisplacementParameters(DirectCast(Owner, Panel), gdl, gdlout)
-            Case Model.ElementType.Body
+            Case ElementType.Body
                 Dim _ux() As Single
                 Dim _uy() As Single
                 Dim _uz() As Single
@@ -114,31 +114,31 @@ Public MustInherit Class ElementResponse
                     rp.uy(i).Add(_uy(i))
                     rp.uz(i).Add(_uz(i))
                 Next
-            Case Model.ElementType._Interface
+            Case ElementType.Interface
                 Dim rp As InterfaceResponse = DirectCast(Me, InterfaceResponse)
 
                 rp.AllocDisplacementParameters()
 
                 rp.AddDisplacementParameters(DirectCast(Owner, _Interface), gdl, gdlout)
 
-            Case Model.ElementType.Frame
+            Case ElementType.Frame
                 Dim rp As FrameResponse = DirectCast(Me, FrameResponse)
 
                 ' External(0) and External(1) hold the two frame ends.
                 rp.Alloc(FrameResponseParameterGroupId.External, 0)
 
-                Dim b As Model.FrameBehaviourType = Owner.GetAsFrame.GetBehaviour
+                Dim b As Integer = Owner.GetAsFrame.GetBehaviour
 
                 ' The gdl layout depends on the behaviour. Truss uses 2 entries (axial per end).
                 ' Beam2D uses 6: per-end shear/bending pairs, then axial. Beam3D uses 12:
                 ' y-shear/z-bending, z-shear/y-bending, axial, then torsion, each as end 0 then
                 ' end 1. Any other behaviour stores nothing.
                 Select Case b
-                    Case Model.FrameBehaviourType.Truss
+                    Case 1 ' truss (tie)
                         rp.External(0).xAxial.Add(gdl(0))
                         rp.External(1).xAxial.Add(gdl(1))
 
-                    Case Model.FrameBehaviourType.Beam2D
+                    Case FrameTemplate.BehaviourType.BH
                         rp.External(0).yShearing.Add(gdl(0))
                         rp.External(0).zBending.Add(gdl(1))
                         rp.External(1).yShearing.Add(gdl(2))
@@ -147,7 +147,7 @@ Public MustInherit Class ElementResponse
                         rp.External(0).xAxial.Add(gdl(4))
                         rp.External(1).xAxial.Add(gdl(5))
 
-                    Case Model.FrameBehaviourType.Beam3D
+                    Case FrameTemplate.BehaviourType.F3D
                         rp.External(0).yShearing.Add(gdl(0))
                         rp.External(0).zBending.Add(gdl(1))
                         rp.External(1).yShearing.Add(gdl(2))

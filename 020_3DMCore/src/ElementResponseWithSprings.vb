@@ -21,9 +21,9 @@ Public MustInherit Class ElementResponseWithSprings
         Dim i As Integer
 
         Select Case (Owner.Type)
-            Case Model.ElementType.Frame
+            Case ElementType.Frame
 
-            Case Model.ElementType.Body
+            Case ElementType.Body
 
         End Select
 

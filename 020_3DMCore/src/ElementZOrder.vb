@@ -82,29 +82,29 @@ Public Class ElementTypeFilter
         v = Not Subtract
 
         Select Case (t)
-            Case Model.ElementType.Node
+            Case ElementType.Node
                 Me.Nodes = v
-            Case Model.ElementType.Wall
+            Case ElementType.Wall
                 Me.Walls = v
-            Case Model.ElementType.Mesh
+            Case ElementType.Mesh
                 Me.Panels = v : Me.Bodies = v
-            Case Model.ElementType.Panel
+            Case ElementType.Panel
                 Me.Panels = v
-            Case Model.ElementType.Body
+            Case ElementType.Body
                 Me.Bodies = v
-            Case Model.ElementType.Frame
+            Case ElementType.Frame
                 Me.Frames = v
-            Case Model.ElementType._Interface
+            Case ElementType.Interface
                 Me.Interfaces = v
-            Case Model.ElementType.Restraint
+            Case ElementType.Restraint
                 Me.Restraints = v
-            Case Model.ElementType.Link
+            Case ElementType.NLink
                 Me.NLinks = v
-            Case Model.ElementType.LoadCombo
+            Case ElementType.LoadCombo
                 Me.LoadCombos = v
-            Case Model.ElementType.Load
+            Case ElementType.LoadElement
                 Me.LoadElements = v
-            Case Model.ElementType.TempPoint
+            Case ElementType.TempPoint
                 Me.TempPoints = v
         End Select
 
@@ -112,30 +112,30 @@ Public Class ElementTypeFilter
 
     Public Sub Toggle(ByVal t As Integer)
         Select Case t
-            Case Model.ElementType.Node
+            Case ElementType.Node
                 Me.Nodes = Not Me.Nodes
-            Case Model.ElementType.Wall
+            Case ElementType.Wall
                 Me.Walls = Not Me.Walls
-            Case Model.ElementType.Mesh
+            Case ElementType.Mesh
                 ' Mesh covers two flags, so toggling it raises error 200 instead.
                 Error 200
-            Case Model.ElementType.Panel
+            Case ElementType.Panel
                 Me.Panels = Not Me.Panels
-            Case Model.ElementType.Body
+            Case ElementType.Body
                 Me.Bodies = Not Me.Bodies
-            Case Model.ElementType.Frame
+            Case ElementType.Frame
                 Me.Frames = Not Me.Frames
-            Case Model.ElementType._Interface
+            Case ElementType.Interface
                 Me.Interfaces = Not Me.Interfaces
-            Case Model.ElementType.Restraint
+            Case ElementType.Restraint
                 Me.Restraints = Not Me.Restraints
-            Case Model.ElementType.Link
+            Case ElementType.NLink
                 Me.NLinks = Not Me.NLinks
-            Case Model.ElementType.LoadCombo
+            Case ElementType.LoadCombo
                 Me.LoadCombos = Not Me.LoadCombos
-            Case Model.ElementType.Load
+            Case ElementType.LoadElement
                 Me.LoadElements = Not Me.LoadElements
-            Case Model.ElementType.TempPoint
+            Case ElementType.TempPoint
                 Me.TempPoints = Not Me.TempPoints
         End Select
     End Sub
@@ -199,29 +199,29 @@ Public Class ElementTypeFilter
     ''' </summary>
     Public Function Test(ByVal t As Integer) As Boolean
         Select Case (t)
-            Case Model.ElementType.Node
+            Case ElementType.Node
                 Test = Me.Nodes
-            Case Model.ElementType.Wall
+            Case ElementType.Wall
                 Test = Me.Walls
-            Case Model.ElementType.Mesh
+            Case ElementType.Mesh
                 Test = Me.Panels And Me.Bodies
-            Case Model.ElementType.Panel
+            Case ElementType.Panel
                 Test = Me.Panels
-            Case Model.ElementType.Body
+            Case ElementType.Body
                 Test = Me.Bodies
-            Case Model.ElementType.Frame
+            Case ElementType.Frame
                 Test = Me.Frames
-            Case Model.ElementType._Interface
+            Case ElementType.Interface
                 Test = Me.Interfaces
-            Case Model.ElementType.Restraint
+            Case ElementType.Restraint
                 Test = Me.Restraints
-            Case Model.ElementType.Link
+            Case ElementType.NLink
                 Test = Me.NLinks
-            Case Model.ElementType.LoadCombo
+            Case ElementType.LoadCombo
                 Test = Me.LoadCombos
-            Case Model.ElementType.Load
+            Case ElementType.LoadElement
                 Test = Me.LoadElements
-            Case Model.ElementType.TempPoint
+            Case ElementType.TempPoint
                 Test = Me.TempPoints
         End Select
     End Function
@@ -232,27 +232,27 @@ Public Class ElementTypeFilter
     ''' </summary>
     Public Function GetFilter() As Integer
         If Me.Nodes Then
-            GetFilter = Model.ElementType.Node
+            GetFilter = ElementType.Node
         ElseIf Me.Walls Then
-            GetFilter = Model.ElementType.Wall
+            GetFilter = ElementType.Wall
         ElseIf Me.Panels Then
-            GetFilter = Model.ElementType.Panel
+            GetFilter = ElementType.Panel
         ElseIf Me.Bodies Then
-            GetFilter = Model.ElementType.Body
+            GetFilter = ElementType.Body
         ElseIf Me.Frames Then
-            GetFilter = Model.ElementType.Frame
+            GetFilter = ElementType.Frame
         ElseIf Me.Interfaces Then
-            GetFilter = Model.ElementType._Interface
+            GetFilter = ElementType.Interface
         ElseIf Me.Restraints Then
-            GetFilter = Model.ElementType.Restraint
+            GetFilter = ElementType.Restraint
         ElseIf Me.NLinks Then
-            GetFilter = Model.ElementType.Link
+            GetFilter = ElementType.NLink
         ElseIf Me.LoadCombos Then
-            GetFilter = Model.ElementType.LoadCombo
+            GetFilter = ElementType.LoadCombo
         ElseIf Me.LoadElements Then
-            GetFilter = Model.ElementType.Load
+            GetFilter = ElementType.LoadElement
         ElseIf Me.TempPoints Then
-            GetFilter = Model.ElementType.TempPoint
+            GetFilter = ElementType.TempPoint
         Else
             GetFilter = 0
         End If
@@ -302,25 +302,25 @@ Public Class ElementZOrder
         ' Node, Frame and Load always use polygon 0 and ignore Polygon. The other listed types
         ' index with Polygon. Unlisted types such as Link or TempPoint return Nothing.
         Select Case (Me.Element.Type)
-            Case Model.ElementType.Node
+            Case ElementType.Node
                 GetPolygon = Me.Element.GetAsNode.AttachedDrawings.Polygon(0)
-            Case Model.ElementType.Wall
+            Case ElementType.Wall
                 GetPolygon = Me.Element.GetAsWall.AttachedDrawings.Polygon(Me.Polygon)
-            Case Model.ElementType.Panel
+            Case ElementType.Panel
                 GetPolygon = Me.Element.GetAsPanel.AttachedDrawings.Polygon(Me.Polygon)
-            Case Model.ElementType.Body
+            Case ElementType.Body
                 GetPolygon = Me.Element.GetAsBody.AttachedDrawings.Polygon(Me.Polygon)
-            Case Model.ElementType.Frame
+            Case ElementType.Frame
                 GetPolygon = Me.Element.GetAsFrame.AttachedDrawings.Polygon(0)
-            Case Model.ElementType._Interface
+            Case ElementType.Interface
                 GetPolygon = Me.Element.GetAsInterface.AttachedDrawings.Polygon(Me.Polygon)
-            Case Model.ElementType.Restraint
+            Case ElementType.Restraint
                 GetPolygon = Me.Element.GetAsRestraint.AttachedDrawings.Polygon(Me.Polygon)
-            Case Model.ElementType.Load
+            Case ElementType.LoadElement
                 GetPolygon = Me.Element.GetAsLoadElement.AttachedDrawings.Polygon(0)
-            Case Model.ElementType.DrawingFace
+            Case ElementType.DrawingFace
                 GetPolygon = Me.Element.GetAsDrawingFace.AttachedDrawings.Polygon(Me.Polygon)
-            Case Model.ElementType.Spring
+            Case ElementType.Spring
                 GetPolygon = Me.Element.GetAsSpring.AttachedDrawings.Polygon(Me.Polygon)
         End Select
     End Function

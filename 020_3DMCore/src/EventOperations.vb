@@ -27,14 +27,14 @@ Public Class EventOperations
 
 			If (OneAStatic.ForceAnalysis IsNot Nothing AndAlso (Not UtilBase.FileExists(ForceFileName))) Then
 				With OneAStatic.ForceAnalysis
-					If .CurrentState = AnState.enCompleted OrElse .CurrentState = AnState.enPostProcessPerformed Then
+					If .CurrentState = Analysis.anExec OrElse .CurrentState = Analysis.anIncomplete Then
 						EventOperations.SetAngularDeformationsEvents(Model, OneAStatic.ForceAnalysis, 0, EventsInfovertical)
 					End If
 				End With
 			End If
 			If (OneAStatic.DisplacementAnalysis IsNot Nothing AndAlso (Not UtilBase.FileExists(DisplFileName))) Then
 				With OneAStatic.DisplacementAnalysis
-					If .CurrentState = AnState.enCompleted OrElse .CurrentState = AnState.enPostProcessPerformed Then
+					If .CurrentState = Analysis.anExec OrElse .CurrentState = Analysis.anIncomplete Then
 						' Displacement-analysis steps are numbered after the force analysis, so
 						' its step indices are offset by the force analysis step count.
 						EventOperations.SetAngularDeformationsEvents(Model, OneAStatic.DisplacementAnalysis, OneAStatic.ForceAnalysis.nStep, EventsInfoPier)
@@ -44,14 +44,14 @@ Public Class EventOperations
 			End If
 			If (OneAStatic.ForceAnalysis IsNot Nothing AndAlso (Not UtilBase.FileExists(ForceFileName))) Then
 				With OneAStatic.ForceAnalysis
-					If .CurrentState = AnState.enCompleted OrElse .CurrentState = AnState.enPostProcessPerformed Then
+					If .CurrentState = Analysis.anExec OrElse .CurrentState = Analysis.anIncomplete Then
 						EventOperations.SetLimitShearOfGroupOfPanelsEvents(Model, OneAStatic.ForceAnalysis, 0, EventsInfovertical)
 					End If
 				End With
 			End If
 			If (OneAStatic.DisplacementAnalysis IsNot Nothing AndAlso (Not UtilBase.FileExists(DisplFileName))) Then
 				With OneAStatic.DisplacementAnalysis
-					If .CurrentState = AnState.enCompleted OrElse .CurrentState = AnState.enPostProcessPerformed Then
+					If .CurrentState = Analysis.anExec OrElse .CurrentState = Analysis.anIncomplete Then
 						EventOperations.SetLimitShearOfGroupOfPanelsEvents(Model, OneAStatic.DisplacementAnalysis, OneAStatic.ForceAnalysis.nStep, EventsInfoPier)
 					End If
 				End With
@@ -59,10 +59,10 @@ Public Class EventOperations
 
 			' A file is written even when no event was found, so an empty file with only the
 			' terminator still marks the analysis as scanned.
-			If (Not UtilBase.FileExists(ForceFileName)) AndAlso OneAStatic.ForceAnalysis IsNot Nothing AndAlso OneAStatic.ForceAnalysis.CurrentState <> AnState.enToBeAnalyzed Then
+			If (Not UtilBase.FileExists(ForceFileName)) AndAlso OneAStatic.ForceAnalysis IsNot Nothing AndAlso OneAStatic.ForceAnalysis.CurrentState <> Analysis.anNotExec Then
 				EventOperations.WriteFilePiersEvent(Model, ForceFileName, EventsInfovertical)
 			End If
-			If (Not UtilBase.FileExists(DisplFileName)) AndAlso OneAStatic.DisplacementAnalysis IsNot Nothing AndAlso OneAStatic.DisplacementAnalysis.CurrentState <> AnState.enToBeAnalyzed Then
+			If (Not UtilBase.FileExists(DisplFileName)) AndAlso OneAStatic.DisplacementAnalysis IsNot Nothing AndAlso OneAStatic.DisplacementAnalysis.CurrentState <> Analysis.anNotExec Then
 				EventOperations.WriteFilePiersEvent(Model, DisplFileName, EventsInfoPier)
 			End If
 		Next

@@ -13,6 +13,15 @@ Public Class FULaw
 
     Const BFILE_K As Byte = 12
 
+    ''' <summary>
+    ''' Index of a material property for the two directions of a law (SimpleMaterialType.AddProp
+    ''' gives them 0 and 1), passed to SimpleMaterial.SetProp by GenerateMaterials.
+    ''' </summary>
+    Protected Enum directionType
+        Positive = 0
+        Negative = 1
+    End Enum
+
     Public Rotational As Boolean
     Public k As Single
 

@@ -297,11 +297,11 @@ Public MustInherit Class FaceElement
         ' returns 0.
         If Format Is Nothing Then
             If model.Elements.PanelTemplates.Count > 0 Then
-                MessageBox.Show(Language.GetFromDictionary("FaceElement", "FaceElement_Msg001") + Me.ElementName() + Language.GetFromDictionary("FaceElement", "FaceElement_Msg002") + model.Elements.PanelTemplates.PastableFormatCollection(0).Name + ".", "3DMacro", MessageBoxButtons.OK)
+                MessageBox(Language.GetFromDictionary("FaceElement", "FaceElement_Msg001") + Me.ElementName() + Language.GetFromDictionary("FaceElement", "FaceElement_Msg002") + model.Elements.PanelTemplates.PastableFormatCollection(0).Name + ".", "3DMacro", MessageBoxButtons.OK)
                 Format = model.Elements.PanelTemplates.PastableFormatCollection(0)
                 If Format IsNot Nothing Then Return GetThickness()
             Else
-                MessageBox.Show(Language.GetFromDictionary("FaceElement", "FaceElement_Msg003") + Me.ElementName(), "3DMacro", MessageBoxButtons.OK)
+                MessageBox(Language.GetFromDictionary("FaceElement", "FaceElement_Msg003") + Me.ElementName(), "3DMacro", MessageBoxButtons.OK)
                 ' Used as the fallback thickness when no template exists. The message appears
                 ' on every call.
                 Return 30.0!
@@ -372,12 +372,12 @@ Public MustInherit Class FaceElement
         ' thickness of 30 gives +15 for face A and -15 for face B. Other types use offsets of
         ' 0.
         If Trace Is Nothing Then
-            If Me.Type = Element.ElementType.Quad Or Me.Type = ElementType.Verte Then
+            If Me.Type = ElementType.Quad Or Me.Type = ElementType.Vertex Then
                 For i = 0 To nNodes - 1
-                    If Me.Type = Element.ElementType.Quad Then
+                    If Me.Type = ElementType.Quad Then
                         off1 = CType(Me, Quad).Node(i).thickness / 2
                         off2 = -CType(Me, Quad).Node(i).thickness / 2
-                    ElseIf Me.Type = Element.ElementType.Verte Then
+                    ElseIf Me.Type = ElementType.Vertex Then
                         off1 = CType(Me, Vertex).Node(i).thickness / 2
                         off2 = -CType(Me, Vertex).Node(i).thickness / 2
                     End If

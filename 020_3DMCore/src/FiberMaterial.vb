@@ -29,7 +29,7 @@ Public Class FiberMaterial
     Public Sub New(ByVal name_ As String, ByVal m As Model, Optional ByVal txt1 As String = "", Optional ByVal txt2 As String = "")
         MyBase.New(name_, m, txt1, txt2)
         If Text1 = "" Then Text1 = Language.GetFromDictionary("FiberMaterial", "FiberMaterial_Msg001")
-        FormatType = SectionMaterial.formatType.FiberMaterial
+        FormatType = formatType.FiberMaterial
         'inizializzazione delle istanziazioni
         SteelType = 0
         UseGammaForExisting = True
@@ -44,7 +44,7 @@ Public Class FiberMaterial
     Public Sub New(ByVal name_ As String, ByVal m As Model, ByVal reg As Regulation, Optional ByVal txt1 As String = "", Optional ByVal txt2 As String = "", Optional ByVal purpose_ As SteelPurpose = SteelPurpose.ReinforcedConcrete)
         MyBase.New(name_, m, txt1, txt2)
         If Text1 = "" Then Text1 = Language.GetFromDictionary("FiberMaterial", "FiberMaterial_Msg002")
-        FormatType = SectionMaterial.formatType.SteelMaterial
+        FormatType = formatType.SteelMaterial
         Regulation = reg
         UseGammaForExisting = True
         NewMaterial = Not Model.ExistingBuilding

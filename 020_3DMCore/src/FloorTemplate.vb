@@ -75,7 +75,7 @@ Public Class FloorTemplate
         Text2 = txt2
         If Text1 = "" Then Text1 = lang3dm.Language.GetFromDictionary("FloorTemplate", "FloorTemplate_Msg001")
         StructuralBehaviour = StructuralType.Rigid
-        FormatType = PastableFormat.formatType.Floor
+        FormatType = formatType.Floor
         ' The model must already hold at least one floor section. The first one supplies both the
         ' section and the starting own weight.
         Section = Model.Elements.FloorSections.PastableFormatCollection(0)

@@ -124,7 +124,7 @@ Public Class FloorTexture
     '''Ruota il vettore Direction
     '''</summary>
     Public Sub Rotate(ByVal Angle As Single)
-        Me.Direction.RotateAbout(Vector3F.AxisSpecification.aszz, Angle)
+        Me.Direction.RotateAbout(Vector3F.AxisSpecification.z, Angle)
         Me.Type = TextureTypes.Direction ' Poichè la direzione viene ruotata, diventa custom
         UpdateQuota()
     End Sub

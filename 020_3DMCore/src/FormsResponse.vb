@@ -74,7 +74,7 @@ Public Class FormsResponse
         frmElementResponse = New frmElementResponse
         If Not el Is Nothing Then
             ' A surface is replaced by one of its elements before Prepare.
-            If el.Type = Element.ElementType.TnSurface Then el = CType(el, Surface).GetAnElement
+            If el.Type = ElementType.Wall Then el = CType(el, Surface).GetAnElement
         End If
             'Ogni riferimento al resto del modello è fittizio
             If frmElementResponse.Prepare(el, Me, False, Nothing, False, wall) Then

@@ -180,7 +180,7 @@ Public Class FoundationTemplate
                 Case BFILE_RIGIDFOUNDATIONWIDTH
                     RigidFoundationWidth = BinRead.GetSingle(nfile)
 
-                Case FILE_ENDOFDATA
+                Case FileUtilities.BFILE_EOD
                     Dim idc As Integer = BinRead.GetCode(nfile)
                     ' A name matching another template, ignoring case, triggers a warning and a
                     ' rename, e.g. "Base" becomes "Base_rinominato".

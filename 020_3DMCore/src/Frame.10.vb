@@ -255,7 +255,7 @@ Partial Public Class Frame
                         If Section.IsInSegment(abs0, abs1) Then
                             ' For example, abs0=0, abs1=300, SegmentEnd=120 and Len=300 give
                             ' segLen 120 and Asc 0.4. The last section always gets "1".
-                            segLen = Min(abs1, Section.SegmentEnd) - abs0
+                            segLen = Math.Min(abs1, Section.SegmentEnd) - abs0
                             strSec = GetSectionSpecificName(Section)
 
                             DataFileBracketOpen(buffer, "AddSection")
@@ -321,7 +321,7 @@ Partial Public Class Frame
         Dim H As Single = Sec.GetMaxY - Sec.GetMinY
         Dim b As Single = Sec.GetMaxX - Sec.GetMinX
 
-        Me.Divide(Min(H, b))
+        Me.Divide(Math.Min(H, b))
     End Sub
 
 
@@ -382,7 +382,7 @@ Partial Public Class Frame
         TotalSpringParameters = 0
         TotalSpringCount = 0
         Dim SC As SpringCollection
-        For S As Integer = 1 To Model.SpringType.Max
+        For S As Integer = 1 To Model.SpringType.NumberOfSpringTypes
             SC = GetSpringsOfType(CType(S, Model.SpringType))
             If SC IsNot Nothing Then
                 TotalSpringCount += SC.Count
@@ -518,7 +518,7 @@ Partial Public Class Frame
         ' is Nothing.
         If ints.Count = 1 Then
             If ints.int1.IsCloserToBeginning(New AbscissaInterval(0.0F, Len)) Then
-                node0 = New AbscissaInterval(0.0F, Min(ints.int1.x1 / Len, 1.0F))
+                node0 = New AbscissaInterval(0.0F, Math.Min(ints.int1.x1 / Len, 1.0F))
                 If ints.int1.x1 < Len Then
                     mid = New AbscissaInterval(ints.int1.x1 / Len, 1.0F)
                 Else
@@ -532,7 +532,7 @@ Partial Public Class Frame
                 Else
                     mid = Nothing
                 End If
-                node1 = New AbscissaInterval(Max(ints.int1.x0 / Len, 0.0F), 1.0F)
+                node1 = New AbscissaInterval(Math.Max(ints.int1.x0 / Len, 0.0F), 1.0F)
             End If
             Exit Sub
         End If
@@ -685,7 +685,7 @@ Partial Public Class Frame
                 ' height, so it is the depth that frame occupies along this one. Perpendicular
                 ' frames give a dot product of 0, so a 40-high section gives 40.
                 Val = Sqrt(1.0 - (V1.ScalarProduct(V2)) ^ 2) * f.GetSection.GetH
-                NodeSize(0) = Max(NodeSize(0), Val)
+                NodeSize(0) = Math.Max(NodeSize(0), Val)
             End If
 
         ElseIf ComputationalNode(0) Is f.ComputationalNode(1) Then
@@ -695,7 +695,7 @@ Partial Public Class Frame
                 Dim V2 As Vector3F = New Vector3F(f.ComputationalNode(1).GetAsVector3F, f.ComputationalNode(0).GetAsVector3F).Normalize()
 
                 Val = Sqrt(1.0 - (V1.ScalarProduct(V2)) ^ 2) * f.GetSection.GetH
-                NodeSize(0) = Max(NodeSize(0), Val)
+                NodeSize(0) = Math.Max(NodeSize(0), Val)
             End If
 
         ElseIf ComputationalNode(1) Is f.ComputationalNode(0) Then
@@ -705,7 +705,7 @@ Partial Public Class Frame
                 Dim V2 As Vector3F = New Vector3F(f.ComputationalNode(1).GetAsVector3F, f.ComputationalNode(0).GetAsVector3F).Normalize()
 
                 Val = Sqrt(1.0 - (V1.ScalarProduct(V2)) ^ 2) * f.GetSection.GetH
-                NodeSize(1) = Max(NodeSize(1), Val)
+                NodeSize(1) = Math.Max(NodeSize(1), Val)
             End If
 
         ElseIf ComputationalNode(1) Is f.ComputationalNode(1) Then
@@ -715,7 +715,7 @@ Partial Public Class Frame
                 Dim V2 As Vector3F = New Vector3F(f.ComputationalNode(1).GetAsVector3F, f.ComputationalNode(0).GetAsVector3F).Normalize()
 
                 Val = Sqrt(1.0 - (V1.ScalarProduct(V2)) ^ 2) * f.GetSection.GetH
-                NodeSize(1) = Max(NodeSize(1), Val)
+                NodeSize(1) = Math.Max(NodeSize(1), Val)
             End If
         End If
 
@@ -734,18 +734,18 @@ Partial Public Class Frame
 
     Public Function GetNSegmentForDrawing() As Integer
         ' At Block_0 the element is drawn as one segment spanning its whole length.
-        If model.BlockLevel = Model.BlockLevelEnum.Block_0 Then Return 1
+        If model.BlockLevel = Model.BlockLevels.None Then Return 1
 
         Return nSegment
     End Function
     Public Function SegLenForDrawing(ByVal i As Integer) As Single
-        If model.BlockLevel = Model.BlockLevelEnum.Block_0 Then Return Len
+        If model.BlockLevel = Model.BlockLevels.None Then Return Len
 
         Return SegLen(i)
     End Function
     Public Function SegEndForDrawing(ByVal i As Integer) As Single
         ' This is a fraction of the length, so 1.0 means the full element.
-        If model.BlockLevel = Model.BlockLevelEnum.Block_0 Then Return 1.0F
+        If model.BlockLevel = Model.BlockLevels.None Then Return 1.0F
 
         Return SegEnd(i)
     End Function

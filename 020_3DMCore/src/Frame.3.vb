@@ -44,7 +44,7 @@ Partial Public Class Frame
         Dim df1_z, df2_z, dm1_z, dm2_z As Single
 
 
-        Dim more As Integer = modANSYS.GetNSegmentForDrawing 'Computes the number of segments into which the longitudinal axis needs to be divided to represent deformation based on the number of isoparametric lines into which each side of  the panel needs to be divided.
+        Dim more As Integer = GetNSegmentForDrawing() 'Computes the number of segments into which the longitudinal axis needs to be divided to represent deformation based on the number of isoparametric lines into which each side of  the panel needs to be divided.
 
         Dim [xOr](1) As Single
         Dim yOr(1) As Single

@@ -264,8 +264,8 @@ FineAree:
         lst.AddItem(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg035"), AttachTypeString(Me.SearchAttachType(0)), True)
 
         ' The attached element rows are shown only when the start node has an attach type other
-        ' than NoneConstraint. A Nothing element still gets the Msg036 row with an empty value.
-        If Me.SearchAttachType(0) <> AttachType.NoneConstraint Then
+        ' than None. A Nothing element still gets the Msg036 row with an empty value.
+        If Me.SearchAttachType(0) <> AttachType.None Then
 
             If Me.Elem(0) Is Nothing Then
                 lst.AddItem(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg036"), "", True)
@@ -308,7 +308,7 @@ FineAree:
         'Elemento al quale è associato il nodo finale
         lst.AddItem(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg042"), AttachTypeString(Me.SearchAttachType(1)), True)
 
-        If Me.SearchAttachType(1) <> AttachType.NoneConstraint Then
+        If Me.SearchAttachType(1) <> AttachType.None Then
 
             If Me.Elem(1) Is Nothing Then
                 lst.AddItem(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg043"), "", True)

@@ -10,10 +10,10 @@ Partial Public Class Frame
 	''' are tested before CurrentAn.An, so they are returned even when An is Nothing.
 	''' </summary>
 	Public Function CurrentSpringStatus(ByVal type As Model.SpringType, ByVal i As Integer) As SpringState
-		If model.CurrentAn Is Nothing OrElse model.CurrentAn.AnType = LoadType.NotDefined Then
+		If model.CurrentAn Is Nothing OrElse model.CurrentAn.AnType = AnalysisType.None Then
 			Return SpringState.Unloaded
 		End If
-		If model.CurrentAn.AnType = LoadType.Seismic Then
+		If model.CurrentAn.AnType = AnalysisType.GDL Then
 			' This path has no Nothing tests, so the seismic wall, frame, spring and State entries
 			' must all exist for this element.
 			Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i).State.data(0)
@@ -36,16 +36,16 @@ Partial Public Class Frame
 		' Clear and WasDone both return the stored state. Only NotExisting is treated as having no
 		' results.
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return SpringState.Unloaded
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i).State IsNot Nothing Then
 					Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i).State.data(0)
 				Else
 					Return SpringState.Unloaded
 				End If
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i).State IsNot Nothing Then
 					Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i).State.data(0)
 				Else
@@ -72,7 +72,7 @@ Partial Public Class Frame
 			End If
 		End If
 
-		' AnType is compared here with raw numbers rather than LoadType members, and either value
+		' AnType is compared here with raw numbers rather than AnalysisType members, and either value
 		' gives zero. CurrentAn must be set before calling, since it is read without a Nothing
 		' test.
 		If Not model.CurrentAn.AnType = 0 Then
@@ -83,10 +83,10 @@ Partial Public Class Frame
 					Return 0
 				End If
 				Select Case model.CurrentAn.An.CurrentState
-					Case _3DMC.AnalysisStates.NotExisting
+					Case Analysis.anNotExec
 						'Non ci sono risposte poichè l'analysys non esiste
 						Return 0
-					Case _3DMC.AnalysisStates.Clear
+					Case Analysis.anIncomplete
 						' For PMM springs, Elongation only serves as a presence test. The value
 						' returned comes from Rot3 or Rot2 of the SpringResponsePMM.
 						If GetSpring(type,i).SpringModel = Spring.SpringModelType.PMM Then
@@ -124,7 +124,7 @@ Partial Public Class Frame
 							End If
 						End If
 					' Same logic as the Clear branch. Both must be changed together.
-					Case _3DMC.AnalysisStates.WasDone
+					Case Analysis.anExec
 						If GetSpring(type,i).SpringModel = Spring.SpringModelType.PMM Then
 							Dim s As Single = 0
 							If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i).Elongation IsNot Nothing Then
@@ -173,15 +173,15 @@ Partial Public Class Frame
 			End If
 		End If
 
-		If Not model.CurrentAn.AnType = LoadType.NotDefined Then
-			If Not model.CurrentAn.AnType = LoadType.Seismic Then
+		If Not model.CurrentAn.AnType = AnalysisType.None Then
+			If Not model.CurrentAn.AnType = AnalysisType.GDL Then
 				If model.CurrentAn.An Is Nothing OrElse model.Response.WallResponses(Wall.ModelIndex) Is Nothing OrElse model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex) Is Nothing OrElse model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).GetSpringResponse(type,i) Is Nothing Then
 					Return 0
 				End If
 				Select Case model.CurrentAn.An.CurrentState
-					Case _3DMC.AnalysisStates.NotExisting
+					Case Analysis.anNotExec
 						Return 0
-					Case _3DMC.AnalysisStates.Clear, _3DMC.AnalysisStates.WasDone
+					Case Analysis.anIncomplete, Analysis.anExec
 						' The response is cast to the class that matches the spring model of the
 						' requested type. CType raises InvalidCastException if the stored response
 						' is of another class.
@@ -268,26 +268,26 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentXAxialExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xAxial.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xAxial.Data(0)
 
 
 		' For Clear and WasDone the stored value is returned. The repeated Nothing test below is
 		' already satisfied by the check above.
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) IsNot Nothing Then
 					Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xAxial.Data(0)
 				Else
 					Return 0
 				End If
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) IsNot Nothing Then
 					Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xAxial.Data(0)
 				Else
@@ -304,20 +304,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentYShearingExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yShearing.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yShearing.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yShearing.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yShearing.Data(0)
 
 			Case Else
@@ -332,20 +332,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentZShearingExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zShearing.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zShearing.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zShearing.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zShearing.Data(0)
 
 			Case Else
@@ -361,20 +361,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentXTorsionalExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xTorsional.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xTorsional.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xTorsional.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).xTorsional.Data(0)
 
 			Case Else
@@ -389,20 +389,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentYBendingExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yBending.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yBending.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yBending.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).yBending.Data(0)
 
 			Case Else
@@ -416,20 +416,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentZBendingExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zBending.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zBending.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zBending.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).External(i).zBending.Data(0)
 
 			Case Else
@@ -443,20 +443,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentXAxialInternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i) Is Nothing Then Return 0
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).xAxial.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).xAxial.Data(0)
 
 			Case Else
@@ -469,20 +469,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentYShearingInternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i) Is Nothing Then Return 0
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).yShearing.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).yShearing.Data(0)
 
 			Case Else
@@ -495,20 +495,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentZShearingInternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i) Is Nothing Then Return 0
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).zShearing.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).zShearing.Data(0)
 
 			Case Else
@@ -521,20 +521,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentXTorsionalInternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i) Is Nothing Then Return 0
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).xTorsional.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).xTorsional.Data(0)
 
 			Case Else
@@ -547,19 +547,19 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentYBendingInternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i) Is Nothing Then Return 0
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).yBending.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).yBending.Data(0)
 
 			Case Else
@@ -572,20 +572,20 @@ Partial Public Class Frame
 	''' </summary>
 	Public Function CurrentZBendingInternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i) Is Nothing Then Return 0
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).zBending.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).Internal(i).zBending.Data(0)
 
 			Case Else
@@ -596,7 +596,7 @@ Partial Public Class Frame
 	Public Function CurrentForceXAxialExternal(ByVal i As Integer) As Single
 
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		' An index i at or beyond ExternalForces.Count returns zero. OrElse keeps
@@ -607,20 +607,20 @@ Partial Public Class Frame
 
 		' The seismic value is read from GdlResponse at the same index, so that list must hold at
 		' least i + 1 entries.
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).xAxial.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).xAxial.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i) IsNot Nothing Then
 					Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).xAxial.Data(0)
 				Else
 					Return 0
 				End If
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i) IsNot Nothing Then
 					Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).xAxial.Data(0)
 				Else
@@ -634,22 +634,22 @@ Partial Public Class Frame
 	Public Function CurrentForceYShearingExternal(ByVal i As Integer) As Single
 
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		' ExternalForces(i) is read with no count test, so i must be below ExternalForces.Count. A
 		' non-seismic entry there must exist before the seismic value is read.
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).yShearing.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).yShearing.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).yShearing.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).yShearing.Data(0)
 
 			Case Else
@@ -659,22 +659,22 @@ Partial Public Class Frame
 
 	Public Function CurrentForceZShearingExternal(ByVal i As Integer) As Single
 		If model.CurrentAn Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.NotDefined Then Return 0
+		If model.CurrentAn.AnType = AnalysisType.None Then Return 0
 		If model.CurrentAn.An Is Nothing Then Return 0
 		If model.Response Is Nothing Then Return 0
 		' ExternalForces(i) is read with no count test, so i must be below ExternalForces.Count. A
 		' non-seismic entry there must exist before the seismic value is read.
 		If model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i) Is Nothing Then Return 0
-		If model.CurrentAn.AnType = LoadType.Seismic Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).zShearing.Data(0)
+		If model.CurrentAn.AnType = AnalysisType.GDL Then Return model.GdlResponse.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).zShearing.Data(0)
 
 
 		Select Case model.CurrentAn.An.CurrentState
-			Case _3DMC.AnalysisStates.NotExisting
+			Case Analysis.anNotExec
 				'Non ci sono risposte poichè l'analysys non esiste
 				Return 0
-			Case _3DMC.AnalysisStates.Clear
+			Case Analysis.anIncomplete
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).zShearing.Data(0)
-			Case _3DMC.AnalysisStates.WasDone
+			Case Analysis.anExec
 				Return model.Response.WallResponses(Wall.ModelIndex).FrameResponses(WallIndex).ExternalForces(i).zShearing.Data(0)
 
 			Case Else

@@ -2,6 +2,12 @@ Imports System.IO
 
 Partial Public Class Frame
     Inherits WallElement
+    ' The Analysis.CurrentState values read below (anNotExec, anIncomplete, anExec).
+    Private Enum TDBState
+        Undeformed = Analysis.anNotExec
+        Deformed = Analysis.anIncomplete
+        PostProcessing = Analysis.anExec
+    End Enum
 
     '-----------Carichi---------15/09/2010-----------
     '-------------------------------------------------

@@ -154,7 +154,7 @@ Partial Public Class Frame
                 Case 16
                     SectionBiasAngle = BinRead.GetSingle(nfile)
                 Case 251
-                    sectionsURI = CType(model.Elements.FrameSections.PastableFormatCollection(BinRead.GetInteger(nfile)), Section).URI()
+                    sectionsURI = CType(model.Elements.FrameSections.PastableFormatCollection(BinRead.GetInteger(nfile)), Section).Name
                     inSerializeOrient(nfile)
                 Case 21
                     Dim lSpan As Integer
@@ -327,8 +327,8 @@ Partial Public Class Frame
                 End Select
                 Dim yC As New Vector3F(0, 1, 0)
                 Dim xC As New Vector3F(1, 0, 0)
-                yC.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, -anginCFRad)
-                xC.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, -anginCFRad)
+                yC.RotateAbout(Vector3F.AxisSpecification.z, -anginCFRad)
+                xC.RotateAbout(Vector3F.AxisSpecification.z, -anginCFRad)
                 'MACM_13511 Plates and plinthguides
                 y.Assign(yC)
                 z.Assign(xC)
@@ -394,8 +394,8 @@ Partial Public Class Frame
                 Dim zC As New Vector3F(0, 0, 1)
                 ' Unit y and z are turned about local x by the section angle, then expressed in
                 ' the x, y, z frame just built.
-                yC.RotateAbout(Vector3F.AxisSpecification.X_AXIS, anginFRmRad).ConvertDispTo(x, y, z)
-                zC.RotateAbout(Vector3F.AxisSpecification.X_AXIS, anginFRmRad).ConvertDispTo(x, y, z)
+                yC.RotateAbout(Vector3F.AxisSpecification.x, anginFRmRad).ConvertDispTo(x, y, z)
+                zC.RotateAbout(Vector3F.AxisSpecification.x, anginFRmRad).ConvertDispTo(x, y, z)
                 y.Assign(yC)
                 z.Assign(zC)
             End If

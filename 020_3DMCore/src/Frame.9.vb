@@ -537,7 +537,7 @@ Partial Public Class Frame
     ''' </summary>
     Public Overrides Function ReferenceParent() As ReferenceSystem
         If Me.GetBehaviour() = FrameTemplate.BehaviourType.SpandrelBH Then
-            Dim w As BaseLyr.Surface = Me.GetReferenceWall()
+            Dim w As Surface = Me.GetReferenceWall()
             If w Is Nothing Then Return Nothing
             Return w.MainReferenceSystem
         ElseIf Not Me.Wall Is Nothing Then

@@ -627,7 +627,7 @@ Partial Public Class Frame
 
         col = GetSpringsOfType(type)
 
-        Dim s As Spring = New Spring(model, Me, type, index)
+        Dim s As Spring = New Spring(model, Me, type, index, 0)
         col.Add(s)
 
         If type = Model.SpringType.FrameAxial Then
@@ -648,11 +648,11 @@ Partial Public Class Frame
         End If
 
         ' The points are stored as distances along the frame: fractions times Len.
-        s.SetPoint(0, 0, 1, x1 * Len)
-        s.SetPoint(1, 0, 1, x2 * Len)
+        s.SetPoint(0, 0, 1, x1 * Len, 0, 0)
+        s.SetPoint(1, 0, 1, x2 * Len, 0, 0)
 
         Dim tn As New TreeNode(s.ElementName())
-        tn.ImageIndex = model.InfoProvider.ElementTypeIconIndex(ElementNameEnum.Spring)
+        tn.ImageIndex = model.InfoProvider.ElementTypeIconIndex(Model.elemSpring)
         tn.SelectedImageIndex = tn.ImageIndex
 
 
@@ -694,7 +694,7 @@ Partial Public Class Frame
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Type = ElementTypeEnum.GeometricFrame
+            Type = Model.elemFrame
         End Get
     End Property
 

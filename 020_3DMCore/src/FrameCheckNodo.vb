@@ -205,7 +205,7 @@ Public Class FrameCheckNodo
         Do
             Dim request_code As Byte = BinRead.GetCode(nfile)
             Select Case request_code
-                Case BFILE_DATA_END : Exit Do
+                Case FileUtilities.BFILE_EOD : Exit Do
                 Case BFILE_Analysis : Analysis = model.Elements.AUStatics(BinRead.GetInteger(nfile))
                 Case BFILE_CurrentStep : CurrentStep = BinRead.GetInteger(nfile)
                 Case BFILE_LimitState : LimitState = BinRead.GetString(nfile)
@@ -1292,7 +1292,7 @@ Public Class FrameCheckNodo
             ' Steel marked NewMaterial uses fy unfactored unless it is Allumino_Lega; all other
             ' steel uses fy/Gamma.
             If CType(fr.GetSection.MaterialReinforcement, SteelMaterial).NewMaterial Then
-                If CType(fr.GetSection.MaterialReinforcement, SteelMaterial).SteelType <> Material.MaterialSteelTypeEnum.Allumino_Lega Then
+                If CType(fr.GetSection.MaterialReinforcement, SteelMaterial).SteelType <> SteelMaterial.SteelTypeEnum.Allumino_Lega Then
                     fywd = Math.Min(fywd, CType(fr.GetSection.MaterialReinforcement, SteelMaterial).fy)
                 Else
                     fywd = Math.Min(fywd, CType(fr.GetSection.MaterialReinforcement, SteelMaterial).fy / CType(fr.GetSection.MaterialReinforcement, SteelMaterial).Gamma)

@@ -9,6 +9,11 @@ Public Class FrameResponse
     Inherits ElementResponseWithSprings
 
 #Region "Members"
+    ' Frame.GetBehaviour values: 1D (axial only), 2D (plane beam with shear), 3D (space beam, with
+    ' shear in both planes and torsion).
+    Private Const CNT_AXIALONLY As Integer = 1
+    Private Const CNT_BEAMSHEARDEFORMABLE As Integer = 2
+    Private Const CNT_BEAMSHEARDEFORMABLEWITHWARPING As Integer = 3
     Private nSegment As Integer
     ''' <summary>
     ''' Index 0 and 1 are the two element ends, in displacements here and in forces in

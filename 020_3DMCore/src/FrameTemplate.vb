@@ -66,6 +66,17 @@ Public Class FrameTemplate
         End Get
     End Property
 
+    ''' <summary>
+    ''' Values of Behaviour that Frame.GetBehaviour callers test: BH is the plane beam (2, also the
+    ''' fallback with no template), F3D the space frame (3); SpandrelBH, a spandrel beam, is no
+    ''' Behaviour any template gives.
+    ''' </summary>
+    Enum BehaviourType
+        BH = 2
+        F3D = 3
+        SpandrelBH = 4
+    End Enum
+
     Enum FrameTypeEnum
         Beam2D = 0
         Tie = 1

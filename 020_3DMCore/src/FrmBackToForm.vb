@@ -44,7 +44,7 @@ Public Class frmBackToForm
     End Sub
     Private Sub ShowAll()
         If model IsNot Nothing Then
-            model.UI.Camera.SetStandard(WindowsFrame.Direzione.Assonometria)
+            model.UI.Camera.SetStandard(1) ' the first axonometric preset
             model.UI.ViewAllWalls()
             For Each lev As TDBFloorLevel In model.Levels
                 lev.Show = True

@@ -29,7 +29,7 @@ Public Class frmRebarBox
             Return RebarBox1.UnitsControl1.GetValue(0)
         End Get
         Set(value As Single)
-            RebarBox1.UnitsControl1.Assign(value, True, UnitsControl.MacroUnitType.length)
+            RebarBox1.UnitsControl1.Assign(value, True)
         End Set
     End Property
 

@@ -36,7 +36,7 @@ Partial Class frmRun
     Friend WithEvents ToolStripButton13 As ToolStripButton
     Friend WithEvents GroupBox5 As GroupBox
     Friend WithEvents PictureBox1 As PictureBox
-    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label2 As Label
     Friend WithEvents SplitContainer2 As SplitContainer
     Friend WithEvents Label17 As Label

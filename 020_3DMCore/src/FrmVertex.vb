@@ -42,7 +42,7 @@ Public Class FrmVertex
 
         ' Needs at least one wall and one pastable format. If either collection is empty, the
         ' index 0 lookup fails after the three nodes were already caught.
-        m.Elements.Walls.WallCollection(0).AddVertex(1, n1, n2, n3).Format = m.Elements.PanelTemplates.PastableFormatCollection(0)
+        m.Elements.Walls.WallCollection(0).AddVertex(1, n1, n2, n3, 0, 0).Format = m.Elements.PanelTemplates.PastableFormatCollection(0)
         m.UpdateGeometricModel()
 
         m.RigeneraTutto()

@@ -22,8 +22,8 @@ Public Class ImageCapturer
         ' The wait form is shown, and IgnoreFrmWait set, only when the caller does not ignore it.
         ' The same flag gates clearing both at the end.
         If Not frmWaitIgnore Then
-            Call ThemeManagementUI.FormWait.ShowFrmWait(UIForm, False, "3DMacro", 100, Nothing, True)
-            ThemeManagementUI.FormWait.IgnoreFrmWait = True
+            Call FormWait.ShowFrmWait(UIForm, False, "3DMacro", 100, Nothing, True)
+            FormWait.IgnoreFrmWait = True
         End If
         If Not (model.Selector Is Nothing) Then
             Call model.Selector.UnselectAll()
@@ -56,8 +56,8 @@ Public Class ImageCapturer
             Call FormWait.frmWait.SetString(lang3dm.Language.GetFromDictionary("ImageCapturer", "ImageCapturer_Msg001"), 100, 100)
         End If
         If Not frmWaitIgnore Then
-            ThemeManagementUI.FormWait.IgnoreFrmWait = False
-            Call ThemeManagementUI.FormWait.HideFrmWait()
+            FormWait.IgnoreFrmWait = False
+            Call FormWait.HideFrmWait()
         End If
     End Sub
     Private Sub CapturePushoverAndVulnerabilityImages()
@@ -108,11 +108,11 @@ Public Class ImageCapturer
             model.RigeneraTutto(False)
             ' Cleared so that the progress form for the views is shown even if CaptureImages left
             ' it ignored.
-            ThemeManagementUI.FormWait.IgnoreFrmWait = False
+            FormWait.IgnoreFrmWait = False
             ' One plan view, two standard views and two computational views, plus one step per
             ' saved view. With 3 saved views the total is 8.
             Dim numViewToCapture As Integer = 5 + model.SavedViews.Count
-            Call ThemeManagementUI.FormWait.ShowFrmWait(UIForm, False, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg001"), numViewToCapture, Nothing, False)
+            Call FormWait.ShowFrmWait(UIForm, False, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg001"), numViewToCapture, Nothing, False)
             Dim n_viewTocapt = 0
             Call model.UI.Camera.SetXY(False)
             Call model.UI.Camera.zoom_all_nomoving()
@@ -172,8 +172,8 @@ Public Class ImageCapturer
             model.ViewOptions.SkyColor = copyShading
             model.ViewOptions.ShowGround = copyLightonly
             model.ViewOptions.IncludeHiddenWallsInZoom = copyIncludeHiddenWallsInZoom
-            ThemeManagementUI.FormWait.suspendHide = False
-            Call ThemeManagementUI.FormWait.HideFrmWait()
+            FormWait.suspendHide = False
+            Call FormWait.HideFrmWait()
         End If
 
     End Sub

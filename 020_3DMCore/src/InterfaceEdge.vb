@@ -103,7 +103,7 @@ Public Class InterfaceEdge
     ''' </summary>
     Public Sub InterfaceAbscissa(ByVal i As Integer, ByRef x1 As Single, ByRef x2 As Single)
         ' Determina su un generico spigolo della parete quali sono le ascisse di inizio e di fine interfaccia
-        If Owner.Type = eElementType.ePanel Then
+        If Owner.Type = ElementType.Panel Then
             Dim Pa As Panel = Owner    ' Cast to Panel
             Dim j As Integer = i + 1
             Dim Count As Integer = 0
@@ -161,17 +161,17 @@ Public Class InterfaceEdge
         If o IsNot Nothing Then ConnectedIcon = o.IconIndex
     End Function
     ''' <summary>
-    ''' Returns 2 when nothing is connected, when the connected element is a panel element or hole,
-    ''' or when its wall uses the simple beam model. Every other case returns 1.
+    ''' Returns 2 when nothing is connected, when the connected element is a panel,
+    ''' or when it lies in the wall with ModelIndex 0. Every other case returns 1.
     ''' </summary>
     Public Function Thickness() As Integer
         Thickness = 2
         Dim o As WallElement = ConnectsTo()
         If o IsNot Nothing Then
-            If o.Type = eElementType.ePanelEl Or o.Type = eElementType.eHole Then
+            If o.Type = ElementType.Panel Then
                 ' do Nothing so Thicjness = 2
             Else
-                If o.Wall.ModelIndex = eBeamModel.eSimpleBeam Then
+                If o.Wall.ModelIndex = 0 Then
                     ' do Nothing so Thicjness = 2
                 Else
                     Thickness = 1
@@ -196,7 +196,7 @@ Public Class InterfaceEdge
         If Interf.Node(0) Is Nothing Or Interf.Node(1) Is Nothing Then Return Nothing
         ' The interface lies on the lower edge when it has the same two nodes in either order. It
         ' also does when IsAlignedWith is positive for both of its nodes against the lower nodes.
-        If Owner IsNot Nothing AndAlso Owner.Type = eElementType.ePanel Then ' PANNEX
+        If Owner IsNot Nothing AndAlso Owner.Type = ElementType.Panel Then ' PANNEX
             Dim Pa As Panel = Owner    ' Cast to Panel
             Dim nod0 As Node, nod1 As Node
             Pa.GetLowerNodes(nod0, nod1)
@@ -231,7 +231,7 @@ Public Class InterfaceEdge
     Public Function IsUpper() As Boolean
         If Interf Is Nothing Then Return Nothing
         If Interf.Node(0) Is Nothing Or Interf.Node(1) Is Nothing Then Return Nothing
-        If Owner IsNot Nothing AndAlso Owner.Type = eElementType.ePanel Then ' PANNEX
+        If Owner IsNot Nothing AndAlso Owner.Type = ElementType.Panel Then ' PANNEX
             Dim Pa As Panel = Owner    ' Cast to Panel
             Dim nod0 As Node, nod1 As Node
             Pa.GetUpperNodes(nod0, nod1)

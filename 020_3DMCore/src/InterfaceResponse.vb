@@ -352,14 +352,14 @@ Public Class InterfaceResponse
         Dim n As BaseLyr.Vector3F
         Dim _Interf As _Interface
         _Interf = Owner
-        If p.Type = ElementType.FACEELEMENT1 Or p.Type = ElementType.FACEELEMENT7 Or p.Type = ElementType.FACEELEMENT3MURREST2 Or p.Type = ElementType.FACEELEMENTFEM3D Then
+        If p.Type = ElementType.Panel Or p.Type = ElementType.Body Or p.Type = ElementType.SimpleBody Or p.Type = ElementType.Quad Then
             n = p.GetAsFaceElement.ExitingNormal(j)
         ElseIf p.Type = ElementType.RESTRAINT Then
             n = p.GetAsRestraint.NormalToward(Owner)
         Else
             Error 200
         End If
-        If p.Type = ElementType.FACEELEMENT1 Or p.Type = ElementType.FACEELEMENT7 Or p.Type = ElementType.FACEELEMENT3MURREST2 Or p.Type = ElementType.FACEELEMENTFEM3D Then
+        If p.Type = ElementType.Panel Or p.Type = ElementType.Body Or p.Type = ElementType.SimpleBody Or p.Type = ElementType.Quad Then
             Norm = p.GetAsFaceElement.Normal
         ElseIf p.Type = ElementType.RESTRAINT Then
             ' For a restraint, the moment axis is the normal of the other element of the
@@ -809,9 +809,9 @@ Public Class InterfaceResponse
         SigmaMin = Single.PositiveInfinity
         SigmaMax = Single.NegativeInfinity
         Dim n As BaseLyr.Vector3F
-        If p.Type = ElementType.FACEELEMENT1 Or p.Type = ElementType.FACEELEMENT7 _
-                                             Or p.Type = ElementType.FACEELEMENT3MURREST2 _
-                                             Or p.Type = ElementType.FACEELEMENTFEM3D Then
+        If p.Type = ElementType.Panel Or p.Type = ElementType.Body _
+                                             Or p.Type = ElementType.SimpleBody _
+                                             Or p.Type = ElementType.Quad Then
             n = p.GetAsFaceElement.ExitingNormal(j)
         ElseIf p.Type = ElementType.RESTRAINT Then
             n = p.GetAsRestraint.NormalToward(Owner)

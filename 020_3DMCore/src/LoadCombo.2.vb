@@ -101,10 +101,10 @@ Public Class LoadCombo
         Dim ret_title As String
         Dim sio_bool As Boolean
 
-        ' A Joint load needs a node unless the element is a Body_, a ColumnBody or a LoadSlab.
+        ' A Joint load needs a node unless the element is a body, a restraint or a compound body.
         ' Otherwise the user is warned, nothing is added and Nothing is returned, so callers must
         ' check the result.
-        If Distribution = Model.LoadDistributionType.Joint And Node Is Nothing AndAlso (Element.Type <> ElementType.Body_ And Element.Type <> ElementType.ColumnBody And Element.Type <> ElementType.LoadSlab) Then
+        If Distribution = Model.LoadDistributionType.Joint And Node Is Nothing AndAlso (Element.Type <> ElementType.Body And Element.Type <> ElementType.Restraint And Element.Type <> ElementType.CompoundBody) Then
             ret_msg = lang3dm.Language.GetFromDictionary("LoadCombo", "LoadCombo_Msg004")
             ret_val = MsgBoxStyle.Exclamation
             ret_title = "3DMacro"
@@ -116,7 +116,7 @@ Public Class LoadCombo
             nl.SetSource(BodySource)
             ' EnableBoth is set only when eccentricity is on and the source is a SimpleBody whose
             ' Format has Continuum behaviour.
-            If enable_eccentricity AndAlso BodySource IsNot Nothing AndAlso BodySource.Type = ElementType.SimpleBody AndAlso CType(BodySource, SimpleBody).Format IsNot Nothing AndAlso CType(BodySource, SimpleBody).Format.StructuralBehaviour = Model.structuralBehaviourEnum.Continuum Then
+            If enable_eccentricity AndAlso BodySource IsNot Nothing AndAlso BodySource.Type = ElementType.SimpleBody AndAlso CType(BodySource, SimpleBody).Format IsNot Nothing AndAlso CType(BodySource, SimpleBody).Format.StructuralBehaviour = FloorTemplate.StructuralType.Plate Then
                 nl.EnableBoth = True
             Else
                 nl.EnableBoth = False

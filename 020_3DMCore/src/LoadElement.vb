@@ -227,9 +227,9 @@ Public Class LoadElement
         End Select
 
 
-        FaceFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_FACE Or Z3DMTypeEnum.OBJ_FACESTRESS Or Z3DMTypeEnum.OBJ_FACEPRESSURE)
-        FrameFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_FRAME)
-        NodeFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_NODE Or Z3DMTypeEnum.OBJ_NODE_STRESS_PRESSURE)
+        FaceFilter = New ElementTypeFilter(ElementType.Mesh)
+        FrameFilter = New ElementTypeFilter(ElementType.Frame)
+        NodeFilter = New ElementTypeFilter(ElementType.Node)
 
         SourceBody = Nothing
         SourceSimpleBody = Nothing
@@ -263,7 +263,7 @@ Public Class LoadElement
             If Node Is Nothing Then
                 Joint = 0
             Else
-                If Element.Type = Z3DMTypeEnum.CMBODY Then ': Rel11.1.14
+                If Element.Type = ElementType.CompoundBody Then ': Rel11.1.14
                     If CType(Element, CompoundBody).Elements.Count > 0 Then ': Rel11.0.03
                         Dim i As Integer = 0 ': Rel11.0.03
                         ' The search stops at the first simple body that gives a nonzero
@@ -331,9 +331,9 @@ Public Class LoadElement
         End Select
 
 
-        FaceFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_FACE Or Z3DMTypeEnum.OBJ_FACESTRESS Or Z3DMTypeEnum.OBJ_FACEPRESSURE)
-        FrameFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_FRAME)
-        NodeFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_NODE Or Z3DMTypeEnum.OBJ_NODE_STRESS_PRESSURE)
+        FaceFilter = New ElementTypeFilter(ElementType.Mesh)
+        FrameFilter = New ElementTypeFilter(ElementType.Frame)
+        NodeFilter = New ElementTypeFilter(ElementType.Node)
 
         SourceBody = Nothing
         SourceSimpleBody = Nothing
@@ -365,9 +365,9 @@ Public Class LoadElement
         Yloc = 0
         Zloc = 0
 
-        FaceFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_FACE Or Z3DMTypeEnum.OBJ_FACESTRESS Or Z3DMTypeEnum.OBJ_FACEPRESSURE)
-        FrameFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_FRAME)
-        NodeFilter = New ElementTypeFilter(Z3DMTypeEnum.OBJ_NODE Or Z3DMTypeEnum.OBJ_NODE_STRESS_PRESSURE)
+        FaceFilter = New ElementTypeFilter(ElementType.Mesh)
+        FrameFilter = New ElementTypeFilter(ElementType.Frame)
+        NodeFilter = New ElementTypeFilter(ElementType.Node)
 
         SourceBody = Nothing
         SourceSimpleBody = Nothing
@@ -384,11 +384,11 @@ Public Class LoadElement
         SourceLineLoad = Nothing
 
         If e IsNot Nothing Then
-            If e.Type = Z3DMTypeEnum.LINELOAD Then ': RVLT4.1.10
+            If e.Type = ElementType.LineLoad Then ': RVLT4.1.10
                 SetSourceLine(e)
-            ElseIf e.Type = Z3DMTypeEnum.SIMPLEBODY Then ': RVLT4.1.12
+            ElseIf e.Type = ElementType.SimpleBody Then ': RVLT4.1.12
                 SetSourceSimpleBody(e)
-            ElseIf e.Type = Z3DMTypeEnum.BODY Then ': RVLT4.1.12
+            ElseIf e.Type = ElementType.Body Then ': RVLT4.1.12
                 SetSourceBody(e) ': RVLT4.1.10
             Else
                 Error 200
@@ -543,7 +543,7 @@ Public Class LoadElement
 
     Public Overloads Overrides ReadOnly Property Type() As Integer
         Get
-            Return Z3DMTypeEnum.LOADELEMENT ': RVLT4.1.00
+            Return ElementType.LoadElement ': RVLT4.1.00
         End Get
     End Property
 
@@ -814,7 +814,7 @@ Public Class LoadElement
         ' a frame shorter than 0.01 also counts as null.
         If X = 0 And Y = 0 And Z = 0 Then
             IsNull = True
-        ElseIf Element.Type = Z3DMTypeEnum.FRAME And Distribution = Model.LoadDistributionType.Uniform Then
+        ElseIf Element.Type = ElementType.Frame And Distribution = Model.LoadDistributionType.Uniform Then
             If CType(Element, Frame).Len < 0.01 Then ': Rel11.1.59
                 IsNull = True
             Else

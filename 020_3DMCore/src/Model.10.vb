@@ -256,8 +256,8 @@ Partial Public Class Model
         If Not p.ForceAnalysis Is Nothing Then p.ForceAnalysis.RemoveResults(True)
         ' The state falls back to NotGenerated only when neither sub-analysis still holds a
         ' generated state after its results are removed.
-        If (p.DisplacementAnalysis Is Nothing OrElse p.DisplacementAnalysis.CurrentState = Analysis.ProcessState.NotGenerated) AndAlso
-           (p.ForceAnalysis Is Nothing OrElse p.ForceAnalysis.CurrentState = Analysis.ProcessState.NotGenerated) Then
+        If (p.DisplacementAnalysis Is Nothing OrElse p.DisplacementAnalysis.CurrentState = Analysis.anNotExec) AndAlso
+           (p.ForceAnalysis Is Nothing OrElse p.ForceAnalysis.CurrentState = Analysis.anNotExec) Then
             p.CurrentState = AUStatic.CurrentStateEnum.NotGenerated
         End If
 

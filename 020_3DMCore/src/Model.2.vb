@@ -15,86 +15,9 @@ Imports ThemeManagementUI
 Partial Public Class Model
 
     Public ClosedByLkeyPress As Boolean
-    Public UserInfo As UserInfo = New UserInfo
-
-    ''' <summary>
-    ''' Field initializers that pass Me run before the constructor body, so these objects get a
-    ''' model whose Sub New members are still unset.
-    ''' </summary>
-    Public WindSettings As WindSettings = New WindSettings(Me)
-
-    Public GlobalReferenceSystem As New ReferenceSystem("globale", Me, RSCollectionType.Global, 0, 0, New Vector3F(0, 0, 0), New Vector3F(1, 0, 0), New Vector3F(0, 1, 0), Nothing)
-
     Public ElementBuffer_Regions As Point()()
 
-    ''' <summary>
-    ''' The frame-division step counter starts from anUserPushover.
-    ''' </summary>
-    Public MaxFrameDivision As Integer = anUserPushover ' valore di step a cui è stata portata la divisione dei frame
-
-    Public GeneralResponseScheme As New GeneralResponse
-    Public PanelResponseScheme As New PanelResponseScheme(Me)
-    Public BodyResponseScheme As New BodyResponseScheme(Me)
-    Public FrameResponseScheme As New FrameResponseScheme(Me)
-    Public InterfaceResponseScheme As New InterfaceResponseScheme(Me)
-    Public RestraintResponseScheme As New RestraintResponseScheme(Me)
-    Public JointResponseScheme As New JointResponseScheme(Me)
-    Public SpringResponseScheme As New SpringResponseScheme(Me)
-
-    Public OutOfPlaneQFactor As Single = 2.0F
-    ''' <summary>
-    ''' The / operator always divides in floating point in Visual Basic, so this is 0.5, not 0.
-    ''' </summary>
-    Public OutOfPlaneBeta As Single = 1 / 2
-
     Public IsReportSaved As Boolean
-    Public SectionLibraryFormat As New LibraryFormatSection
-    Public TDBTolerance As Single = 1.0F
-
-    ' Push Over Curves
-    Public CCPushsetName(elemLoadCombo - 1) As String
-    Public CCPushsetLSIndex(elemLoadCombo - 1) As Integer
-    Public CCPushsetCustomStep(elemLoadCombo - 1) As Integer
-
-    Public ColorPanel As Drawing.Color = Drawing.Color.FromArgb(elemVault, 128, 128, elemVault)
-    Public ColorBody As Drawing.Color = Drawing.Color.FromArgb(elemVault, elemJoint, 60, 60)
-    Public ColorQuad As Drawing.Color = Drawing.Color.FromArgb(elemVault, 128, 128, elemVault)
-    Public ColorVertex As Drawing.Color = Drawing.Color.FromArgb(elemVault, 128, 128, elemVault)
-    Public ColorFrame2D As Drawing.Color = Drawing.Color.FromArgb(elemVault, 242, 242, 128)
-    Public ColorFrame3D As Drawing.Color = Drawing.Color.FromArgb(elemVault, 128, 242, 128)
-    Public ColorFrame1D As Drawing.Color = Drawing.Color.FromArgb(elemVault, elemVault, elemVault, elemWallNode)
-    Public ColorFrameColumn As Drawing.Color = Drawing.Color.FromArgb(elemVault, 110, 128, 50)
-    Public ColorFloor As Drawing.Color = Drawing.Color.Wheat
-
-    Public ColorPanelAlt As Drawing.Color = Drawing.Color.FromArgb(elemVault, elemSpring, elemSpring, elemWallNode)
-    Public ColorBodyAlt As Drawing.Color = Drawing.Color.FromArgb(elemVault, elemJoint, 60, 60)
-    Public ColorQuadAlt As Drawing.Color = Drawing.Color.FromArgb(elemVault, elemSpring, elemSpring, elemWallNode)
-    Public ColorError As Drawing.Color = Drawing.Color.Red
-    Public ColorErrorDebug As Drawing.Color = Drawing.Color.Orange
-
-    ''' <summary>
-    ''' These brushes copy the MainUISettings colours once, when the model is created. Later changes
-    ''' to those colours do not reach them. The alpha is 80 here and 120 for compression.
-    ''' </summary>
-    Public ERTractionBrush As SolidBrush = New SolidBrush(Drawing.Color.FromArgb(80, MainUISettings.VDColorTraction.R, MainUISettings.VDColorTraction.G, MainUISettings.VDColorTraction.B))
-    Public ERCompressionBrush As SolidBrush = New SolidBrush(Drawing.Color.FromArgb(120, MainUISettings.VDColorCompression.R, MainUISettings.VDColorCompression.G, MainUISettings.VDColorCompression.B))
-    Public ERTractionBrushHi As SolidBrush = New SolidBrush(Drawing.Color.FromArgb(elemVault, MainUISettings.VDColorTraction.R, MainUISettings.VDColorTraction.G, MainUISettings.VDColorTraction.B))
-    Public ERCompressionBrushHi As SolidBrush = New SolidBrush(Drawing.Color.FromArgb(elemVault, MainUISettings.VDColorCompression.R, MainUISettings.VDColorCompression.G, MainUISettings.VDColorCompression.B))
-    Public SpringColorC0 As System.Drawing.Color = Color.Gray
-    Public SpringColorC1 As System.Drawing.Color = Color.Orange
-    Public SpringColorC2 As System.Drawing.Color = Color.Red
-    ''' <summary>
-    ''' Color is a structure, so the tension colours copy the compression values now. Changing
-    ''' SpringColorC0 to C2 later does not change T0 to T2.
-    ''' </summary>
-    Public SpringColorT0 As System.Drawing.Color = SpringColorC0
-    Public SpringColorT1 As System.Drawing.Color = SpringColorC1
-    Public SpringColorT2 As System.Drawing.Color = SpringColorC2
-
-    Public Model_Msg As New SortedList(Of Integer, String)
-
-    Public CurrentVersList As New Collection()
-
 
 
     '################## CONSTRUCTOR ###########################################################

@@ -7,7 +7,6 @@ Imports lang3dm.Language
 
 Partial Public Class Model
 
-    Public Const MasonryDefaultLimitRotation As Single = 0.006!
 #Region "MATERIALI TYPES e TEXTURES"
     ''' <summary>
     ''' Loads the texture files first, then builds the three default material types. A texture file

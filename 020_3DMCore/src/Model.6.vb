@@ -9,7 +9,6 @@ Imports lang3dm
 
 Partial Public Class Model
 
-    Public Const tolRectangularity As Single = 0.01!
 
     Public Function BodiesCount() As Integer
         Dim n As Integer = 0
@@ -304,7 +303,7 @@ Partial Public Class Model
     End Sub
 
     Public Sub UpdateSimpleAnalyses()
-        If BlockLevel = BlockLevels.Geometry Then UpdateModelByWallBuilder()
+        If BlockLevel = BlockLevels.Generated Then UpdateModelByWallBuilder()
         ' Envelope analyses are updated before all the others in both branches. In results view
         ' only Envelope and SeismicOrDynamic analyses are updated, and the locked force or
         ' displacement part is not recomputed.
@@ -480,7 +479,7 @@ Partial Public Class Model
     ''' </summary>
     Public Sub UpdateModelByWallBuilder(Optional ByVal walls_to_update() As Boolean = Nothing)
         If NeedsUpdating Then
-            If BlockLevel = BlockLevels.Geometry Then UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.UpdateModelByWallBuilder, New Object() {walls_to_update})
+            If BlockLevel = BlockLevels.Generated Then UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.UpdateModelByWallBuilder, New Object() {walls_to_update})
         End If
     End Sub
 

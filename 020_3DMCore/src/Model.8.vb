@@ -147,7 +147,7 @@ Partial Public Class Model
 
         ' A pushover period needs a set block level and at least one pushover set. Otherwise it is
         ' reported as not found.
-        If Me.BlockLevel = BlockLevels.NotSet Then
+        If Me.BlockLevel = BlockLevels.None Then
             Return T1FoundEnum.NotFound
         End If
 
@@ -181,7 +181,7 @@ Partial Public Class Model
         If ThisSoftware = SoftwareEnum.Stru6 Then Exit Sub
         ' Strips are rebuilt only while no block level is set. Once one is set, the existing
         ' strips are kept.
-        If Me.BlockLevel <> BlockLevels.NotSet Then Exit Sub
+        If Me.BlockLevel <> BlockLevels.None Then Exit Sub
 
         ' The old strips are discarded. Every trace is reassigned below.
         Strips = New StripCollection
@@ -243,7 +243,7 @@ Partial Public Class Model
                             'is just substituting the old one. But we want to check
                             'if the trace limits are within the basic 
                             'walls range
-                            xOnMinList.Item(xmin) = Max(xmax, xOnMinList.Item(xmin))
+                            xOnMinList.Item(xmin) = Math.Max(xmax, xOnMinList.Item(xmin))
                         Else
                             xOnMinList.Add(xmin, xmax)
                         End If

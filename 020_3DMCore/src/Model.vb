@@ -116,38 +116,12 @@ Partial Public Class Model
     Public ExistingBuilding As Boolean
     Public DefaultKnowledgeLevel As Integer
 
-    Public Enum BuildingStructureType
-        Masonry = 0
-        Concrete = 1
-        Steel = 2
-    End Enum
     Public BuildingStructure As BuildingStructureType
 
-    Public Enum BuildingPositioningType
-        StandAlone = 0
-        InLine = 1
-        Corner = 2
-        Adjacent = 3
-    End Enum
     Public BuildingPositioning As BuildingPositioningType
 
     Public Loaded As Boolean
 
-    Public Enum BehaviourType
-        Cylindrical = 0
-        Foundation
-        InPlane
-        InPlaneBeams
-        Generic
-        ThreeDimensional
-        GenericOnlyZ
-        ''' <summary>
-        ''' The explicit 7 and 8 match what numbering from Cylindrical = 0 already gives. They keep
-        ''' these two values fixed if a member is inserted above them.
-        ''' </summary>
-        Verticals = 7
-        VerticalsOnlyZ = 8
-    End Enum
 
     Enum OutParamCombines
         Max = 0
@@ -169,10 +143,6 @@ Partial Public Class Model
     Public DampZ1 As Single
     Public DampT2 As Single
     Public DampZ2 As Single
-    Public Enum DampValidType
-        Coefficients
-        Frequencies
-    End Enum
     Public DampValid As DampValidType
 
 
@@ -180,27 +150,12 @@ Partial Public Class Model
     Public UnitSetsNames As StringCollection
 
     Public CurrentUnits As UnitSet
-    Public Enum LoadsUnitsEnum
-        kN = 0
-        kNcm
-        kgcm
-        kNm
-        Mg
-    End Enum
     Public LoadsDefaultUnits As LoadsUnitsEnum
     Public UnitskNcm As UnitSet
 
     Public Regulations As RegulationCollection
     Public CurrentRegulation As Integer
 
-    Public Enum DirectionType
-        Xp
-        Xn
-        Yp
-        Yn
-        Zp
-        Zn
-    End Enum
     Public VerticalDirection As DirectionType
 
     Public Levels As TDBFloorLevelCollection
@@ -259,15 +214,6 @@ Partial Public Class Model
     Public maxMeshLen As Single
 
     'Metodo di Ammors
-    Public Enum AmmorsStrategyEnum
-
-        RigidOneNode
-        GeneralizedOneNode
-
-
-        GeneralizedTwoNodes 'Not Used
-
-    End Enum
     Public AmmorsStrategy As AmmorsStrategyEnum
     'Controllo automatico dimensione fascia
     Public AutoCornerEffective As Boolean = True
@@ -389,12 +335,6 @@ Partial Public Class Model
 
     'Execution type================================================
 
-    Public Enum PartialExecutionType
-        ANSTEP_STATIC
-        ANSTEP_DYNAMIC
-        ANSTEP_GEOMETRIC_NLA
-        Complete
-    End Enum
 
     Public PartialExecution As PartialExecutionType
 
@@ -407,19 +347,10 @@ Partial Public Class Model
     Public MaxOutOfPlaneBlock As Single = 50
     Public OutOfPlaneQFactor As Single = 2
 
-    Enum OutOfPlaneT1Enum
-        Assigned
-        Std
-        Bet
-    End Enum
 
     Public OutOfPlaneT1 As OutOfPlaneT1Enum
     Public OutOfPlaneT1Assigned As Single
 
-    Enum OutOfPlaneSLVStrategyEnum
-        perTret
-        fNonLin
-    End Enum
     Public OutOfPlaneSLVStrategy As OutOfPlaneSLVStrategyEnum
 
     ''' <summary>
@@ -431,11 +362,6 @@ Partial Public Class Model
     Public OutOfPlaneBeta As Single = 0.5
     Public OutOfPlaneNumModi As Integer = 1
 
-    Enum OutOfPlaneNTC18Enum
-        C
-        D
-        G
-    End Enum
     Public OutOfPlaneNTC18 As OutOfPlaneNTC18Enum = OutOfPlaneNTC18Enum.C
 
     Public Assigned_T1 As Boolean = False
@@ -963,11 +889,6 @@ Partial Public Class Model
     Public IsParallel As Boolean
     Public MinNumItemsParallel As Integer
 
-    Enum SolverTypeEnum
-        Standard
-        Parallel
-        MC2
-    End Enum
     Public SolverType As SolverTypeEnum
 
     Public IsSimpleMode As Boolean

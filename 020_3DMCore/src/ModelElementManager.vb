@@ -385,19 +385,19 @@ Public Class ModelElementManager
         Walls.Add(w)
         If Not mistake Then
             CType(tn_w.Tag, TreeNodeTag).Tag = w
-            tn_w.ImageIndex = model.InfoProvider.ElementTypeIconIndex(dxfParser.dxfItem.CodiceElemento.Wall)
-            tn_w.SelectedImageIndex = model.InfoProvider.ElementTypeIconIndex(dxfParser.dxfItem.CodiceElemento.Wall)
+            tn_w.ImageIndex = model.InfoProvider.ElementTypeIconIndex(ElementType.Wall)
+            tn_w.SelectedImageIndex = model.InfoProvider.ElementTypeIconIndex(ElementType.Wall)
         End If
         ' When not reading from a file, an id-0 wall gets a default unit trace between corner
         ' stones at (0, 0) and (1, 0). While reading, the trace is left to the file.
         If id = 0 And Not IsReading Then
             Dim newindext As Integer = w.Traces.GetLastIndex + 1
-            Dim tr As Trace = w.AddTrace(0, 1, 0, 1)
+            Dim tr As Trace = w.AddTrace(0, 1, 0, 1, Nothing, Nothing, False)
             tr.Index = newindext
             Dim cs1, cs2 As CornerStone
             cs1 = tr.model.Elements.AddCornerStone(New TDBPoint(0, 0))
             cs2 = tr.model.Elements.AddCornerStone(New TDBPoint(1, 0))
-            tr.SetCornerStones(cs1, cs2)
+            tr.SetCornerStones(cs1, cs2, False)
             tr.wall = w
             tr.ModifiedState.SetModifiedGeometry()
         End If
@@ -1229,19 +1229,19 @@ Public Class ModelElementManager
         Dim lcond As LoadCondition
         For Each [Static] As AUStatic In model.Elements.AUStatics
             If [Static].AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement And Not [Static].ForceLoad Is Nothing Then
-                ' This is Exit Sub, not a skip: once one such analysis is executing or
-                ' waiting, the analyses after it get no loads either.
-                If [Static].ForceAnalysis.CurrentState = Analysis.State.Executing Or [Static].ForceAnalysis.CurrentState = Analysis.State.Waiting Then Exit Sub
+                ' This is Exit Sub, not a skip: once one such force analysis is executed or
+                ' incomplete, the analyses after it get no loads either.
+                If [Static].ForceAnalysis.CurrentState = Analysis.anExec Or [Static].ForceAnalysis.CurrentState = Analysis.anIncomplete Then Exit Sub
                 For Each item As LoadCombinationItem In [Static].LoadCombination.Items
                     Dim ilc As Integer = model.Finder.FindLoadConditionIndex(item.Condition)
                     For Each w As Surface In model.Elements.Walls
                         For Each r As Restraint In w.Elements.Restraints
-                            If r.RestraintType = Restraint.types.Internal Then
+                            If r.RestraintType = Restraint.ResType.Line Then
                                 ' Internal restraints on a surface foundation get a mean
                                 ' vertical force plus a moment from the difference of the two
                                 ' end loads. Other internal restraints get each end load at
                                 ' its own node.
-                                If Not r.Foundation Is Nothing AndAlso r.Foundation.Format.FoundationType = FoundationTemplate.FoundationTypeEnum.SurfaceFoundation Then
+                                If Not r.Foundation Is Nothing AndAlso r.Foundation.Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement Then
                                     If Not r.PointLoad(0) Is Nothing Or Not r.PointLoad(1) Is Nothing Then
                                         ' CARICHI IN Z  Qz,ass+-
                                         Dim Kqzass As Single = 0
@@ -1287,12 +1287,12 @@ Public Class ModelElementManager
                                             ' negative coefficients add nothing. Example: Kqzass
                                             ' = 20 with coefficient 1.3 adds a vertical force of
                                             ' 26.
-                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, Nothing, Dsp, dxi.LoadElement.LoadTypeEnum.ForceOrDisplacement, 0, 0, Kqzass * item.Coefficient)
+                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, Nothing, Dsp, LoadElement.LoadTypeEnum.ForceOrDisplacement, 0, 0, Kqzass * item.Coefficient)
                                         End If
                                         ' Equal end loads give Kmyass = 0, so no moment entry
                                         ' is written.
                                         If Not Kmyass = 0 Then
-                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, Nothing, Dsp, dxi.LoadElement.LoadTypeEnum.MomentOrRotation, Kmyass * CosDir2 * item.Coefficient, Kmyass * CosDir1 * item.Coefficient, 0)
+                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, Nothing, Dsp, LoadElement.LoadTypeEnum.MomentOrRotation, Kmyass * CosDir2 * item.Coefficient, Kmyass * CosDir1 * item.Coefficient, 0)
                                         End If
                                     End If
                                 Else
@@ -1304,7 +1304,7 @@ Public Class ModelElementManager
                                             Dim val As Single = r.PointLoad(i).ZValue
                                             If val = 0 Then val = 0.00001
                                             'scrivo
-                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, r.Node(i), Dsp, dxi.LoadElement.LoadTypeEnum.ForceOrDisplacement, 0, 0, val * item.Coefficient)
+                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, r.Node(i), Dsp, LoadElement.LoadTypeEnum.ForceOrDisplacement, 0, 0, val * item.Coefficient)
                                         End If
                                     Next
                                 End If
@@ -1317,7 +1317,7 @@ Public Class ModelElementManager
                                             lcond = r.PointLoad(0).LoadCondition
                                             Dsp = r.PointLoad(0).Displacement
                                             Dim val As Single = r.PointLoad(0).ZValue
-                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, r.Node(0), Dsp, dxi.LoadElement.LoadTypeEnum.ForceOrDisplacement, 0, 0, val * item.Coefficient)
+                                            If lcond Is item.Condition AndAlso item.Coefficient > 0 AndAlso Not [Static].ForceLoad Is Nothing Then [Static].ForceLoad.Add(r, Model.LoadDistributionType.Joint, r.Node(0), Dsp, LoadElement.LoadTypeEnum.ForceOrDisplacement, 0, 0, val * item.Coefficient)
                                         End If
                                     End If
                                 End If
@@ -1404,7 +1404,7 @@ Public Class ModelElementManager
         ' body with a mesh conditioner takes its height from its z extent. With an explicit
         ' region, p and b stay Nothing, so only the region's own overrides can apply.
         If r Is Nothing Then
-            If fe.Type = TDBWallElementType.Body Then
+            If fe.Type = ElementType.Body Then
                 b = fe.GetAsBody
                 If b.MeshConditioner IsNot Nothing Then
                     r = b.MeshConditioner
@@ -1467,7 +1467,7 @@ Public Class ModelElementManager
                 ' Precedence is region overrides first, then panel overrides, both only when
                 ' nothing or a wall is selected. Body overrides come last, only when nothing
                 ' or a body is selected.
-                If Not r.OverridingFeatures Is Nothing AndAlso (model.Selector.Selection Is Nothing OrElse model.Selector.Selection.Type = TDBWallElementType.Wall) Then
+                If Not r.OverridingFeatures Is Nothing AndAlso (model.Selector.Selection Is Nothing OrElse model.Selector.Selection.Type = ElementType.Wall) Then
                     If r.OverridingFeatures.OverrideMaterial Then
                         masonryBase = r.OverridingFeatures.Material
                     Else
@@ -1485,7 +1485,7 @@ Public Class ModelElementManager
                             Exit Function
                         End If
                     End If
-                ElseIf Not (p Is Nothing) AndAlso Not p.OverridingFeatures Is Nothing AndAlso (model.Selector.Selection Is Nothing OrElse model.Selector.Selection.Type = TDBWallElementType.Wall) Then
+                ElseIf Not (p Is Nothing) AndAlso Not p.OverridingFeatures Is Nothing AndAlso (model.Selector.Selection Is Nothing OrElse model.Selector.Selection.Type = ElementType.Wall) Then
                     If p.OverridingFeatures.OverrideMaterial Then
                         masonryBase = p.OverridingFeatures.Material
                     Else
@@ -1503,7 +1503,7 @@ Public Class ModelElementManager
                             Exit Function
                         End If
                     End If
-                ElseIf Not (b Is Nothing) AndAlso Not b.OverridingFeatures Is Nothing AndAlso (model.Selector.Selection Is Nothing OrElse model.Selector.Selection.Type = TDBWallElementType.Body) Then
+                ElseIf Not (b Is Nothing) AndAlso Not b.OverridingFeatures Is Nothing AndAlso (model.Selector.Selection Is Nothing OrElse model.Selector.Selection.Type = ElementType.Body) Then
                     If b.OverridingFeatures.OverrideMaterial Then
                         masonryBase = b.OverridingFeatures.Material
                     Else
@@ -1568,7 +1568,7 @@ Public Class ModelElementManager
             ms.SetMuraturaArmataProperties(Fibers, thickness)
         ElseIf Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Armox Then
             ms.SetArmoxProperties(Fibers, thickness, H, B, False)
-        ElseIf Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.FRP Or Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Strip Then
+        ElseIf Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Or Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Strip Then
             ms.SetFRPProperties(Fibers, thickness)
         End If
         Return ms
@@ -1662,17 +1662,17 @@ Public Class ModelElementManager
 
     Public Sub ProcessSections_old(ByVal frm As _3DMCore.frmRun) 'Controllo solo sezioni telai
         If Not frm Is Nothing Then
-            frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg018"))
+            frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg018"), 0)
         End If
         Dim counter As Integer = 0
         For Each sec As Section In FrameSections
             If sec.IsUsed Then
                 If sec.NeedsNonLinear Then
                     If sec.IsUsedNonlinear(Section.SectionVersionEnum.PMMInteraction) Then
-                        If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg019") & sec.Name & Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg020"))
+                        If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg019") & sec.Name & Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg020"), 0)
                         sec.UpdateNMVProperties(FrameTemplate.NMInteractionType.PMM, Nothing, Nothing)
                     Else
-                        If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg021") & sec.Name)
+                        If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg021") & sec.Name, 0)
                         sec.UpdateNMVProperties(FrameTemplate.NMInteractionType.None, Nothing, Nothing)
                     End If
                 End If
@@ -1688,10 +1688,10 @@ Public Class ModelElementManager
                         For Each sec As Section In fr.SegmentGeneratedSections
                             If sec.NeedsNonLinear Then
                                 If sec.IsUsedNonlinear(Section.SectionVersionEnum.PMMInteraction) Then
-                                    If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg022") & sec.Name & Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg023"))
+                                    If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg022") & sec.Name & Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg023"), 0)
                                     sec.UpdateNMVProperties(FrameTemplate.NMInteractionType.PMM, Nothing, Nothing)
                                 Else
-                                    If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg024") & sec.Name)
+                                    If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg024") & sec.Name, 0)
                                     sec.UpdateNMVProperties(FrameTemplate.NMInteractionType.None, Nothing, Nothing)
                                 End If
                             End If
@@ -1702,7 +1702,7 @@ Public Class ModelElementManager
                 Next
             Next
         Next
-        If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg025"))
+        If Not frm Is Nothing Then frm.SendToOutput(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg025"), 0)
     End Sub
 
     ''' <summary>
@@ -1832,10 +1832,10 @@ Public Class ModelElementManager
     Public Function CountExecAnalyses() As Integer
         Dim counter As Integer = 0
         For Each a As AUStatic In AUStatics
-            If a.CurrentState <> Analysis.State.NotGenerated Then counter += 1
+            If a.CurrentState <> Analysis.anNotExec Then counter += 1
         Next
         For Each a As Analysis In Analyses
-            If a.CurrentState <> Analysis.State.NotGenerated Then counter += 1
+            If a.CurrentState <> Analysis.anNotExec Then counter += 1
         Next
         Return counter
     End Function
@@ -1921,7 +1921,7 @@ Public Class ModelElementManager
 
     ''' <summary>
     ''' The slider is re-initialised first. Static analyses are listed only when a response
-    ''' exists; dynamic and modal analyses only while executing or waiting. The icon tells
+    ''' exists; dynamic and modal analyses only once executed or incomplete. The icon tells
     ''' displacement statics apart from the other kind.
     ''' </summary>
     Public Sub RecompileAnalysisCombo()
@@ -1936,13 +1936,13 @@ Public Class ModelElementManager
             End If
         Next
         For Each AUDynamic As AUDynamic In model.Elements.AUDynamics
-            If AUDynamic.CurrentState = Analysis.State.Executing Or AUDynamic.CurrentState = Analysis.State.Waiting Then
+            If AUDynamic.CurrentState = Analysis.anExec Or AUDynamic.CurrentState = Analysis.anIncomplete Then
                 model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.AddAnalysis, New Object() {AUDynamic.Name, AUDynamic, My.Resources.an_dyn})
             End If
         Next
         Dim AUModal As AUModal = model.Elements.AUModal
         If Not AUModal Is Nothing Then
-            If AUModal.CurrentState = Analysis.State.Executing Or AUModal.CurrentState = Analysis.State.Waiting Then
+            If AUModal.CurrentState = Analysis.anExec Or AUModal.CurrentState = Analysis.anIncomplete Then
                 model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.AddAnalysis, New Object() {AUModal.Name, AUModal, My.Resources.an_dyn})
             End If
         End If

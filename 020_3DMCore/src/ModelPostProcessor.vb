@@ -88,7 +88,7 @@ Public Class ModelPostProcessor
 
 
         ' aus.PushSet is left unchanged when the analysis does not exist.
-        If aus.CurrentState = Analysis.StateEnum.notexists Then Exit Sub
+        If aus.CurrentState = Analysis.anNotExec Then Exit Sub
 
         aus.PushSet = New PushSet(aus, Me, Nothing)
         UserPushSets.Add(aus.PushSet)
@@ -98,7 +98,7 @@ Public Class ModelPostProcessor
     Public Function CreateWallPushSet(ByVal aus As AUStatic, ByVal wall As Surface)
         ' Returns Nothing when the analysis does not exist. Otherwise the pushset goes into both
         ' the wall collection and UserPushSets.
-        If aus.CurrentState = Analysis.StateEnum.notexists Then Exit Function
+        If aus.CurrentState = Analysis.anNotExec Then Exit Function
 
         Dim psh As PushSet
         psh = New PushSet(aus, Me, wall)
@@ -403,7 +403,7 @@ Public Class ModelPostProcessor
     Public Sub UpdatePushSets()
         For Each aus As AUStatic In Model.Elements.AUStatics
             If Not aus.ForceAnalysis Is Nothing Then
-                If Not aus.ForceAnalysis.CurrentState = Analysis.StateEnum.notexists Then
+                If Not aus.ForceAnalysis.CurrentState = Analysis.anNotExec Then
                     If aus.PushSet Is Nothing Then CreateDefaultPushSet(aus)
                 End If
             End If
@@ -465,7 +465,7 @@ Public Class ModelPostProcessor
         For Each Ps As PushSet In UserPushSets
             ' Imported pushsets have no AUStatic and are always included. Others count only when
             ' their analysis is Effettuata or ModhalVerif1.
-            If Ps.AUStatic Is Nothing OrElse Ps.AUStatic.CurrentState = Analysis.StateEnum.Effettuata OrElse Ps.AUStatic.CurrentState = Analysis.StateEnum.ModhalVerif1 Then
+            If Ps.AUStatic Is Nothing OrElse Ps.AUStatic.CurrentState = Analysis.anExec OrElse Ps.AUStatic.CurrentState = Analysis.anIncomplete Then
                 If Not Ps.LimitStates Is Nothing Then
                     For Each LS As LimitState In Ps.LimitStates
                         ' ltmp is filled by the call and stored next to the capacity it belongs
@@ -506,7 +506,7 @@ Public Class ModelPostProcessor
         Dim ltmp As Single
 
         For Each Ps As PushSet In UserPushSets
-            If Ps.AUStatic Is Nothing OrElse Ps.AUStatic.CurrentState = Analysis.StateEnum.Effettuata OrElse Ps.AUStatic.CurrentState = Analysis.StateEnum.ModhalVerif1 Then
+            If Ps.AUStatic Is Nothing OrElse Ps.AUStatic.CurrentState = Analysis.anExec OrElse Ps.AUStatic.CurrentState = Analysis.anIncomplete Then
                 If Not Ps.LimitStates Is Nothing Then
                     ' Only the highest-order limit state is compared. Under ITA18 the SLV state is
                     ' compared as well.
@@ -621,7 +621,7 @@ Public Class ModelPostProcessor
                             End If
                             ' The stored control point is restored only for an analysis that was
                             ' not just run, and the first matching name wins.
-                            If (Not model.ControlPoints Is Nothing AndAlso model.ControlPoints.Count > 0 AndAlso aus.CurrentState <> Analysis.StateEnum.notexists) And Not newanalysis Then
+                            If (Not model.ControlPoints Is Nothing AndAlso model.ControlPoints.Count > 0 AndAlso aus.CurrentState <> Analysis.anNotExec) And Not newanalysis Then
                                 'for one element only one (first) control point!!
                                 For j = 0 To model.ControlPoints.Count - 1
                                     If aus.PushSet Is CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Find(model.CPPushsetName(j)) Then
@@ -639,7 +639,7 @@ Public Class ModelPostProcessor
                         CType(model.PostProcessor, ModelPostProcessor).CreatePushSet(aus)
 
                         'for one element only one (first) control point!!
-                        If (Not model.ControlPoints Is Nothing AndAlso model.ControlPoints.Count > 0 AndAlso aus.CurrentState <> Analysis.StateEnum.notexists) And Not newanalysis Then
+                        If (Not model.ControlPoints Is Nothing AndAlso model.ControlPoints.Count > 0 AndAlso aus.CurrentState <> Analysis.anNotExec) And Not newanalysis Then
                             For j = 0 To model.ControlPoints.Count - 1
                                 If aus.PushSet Is CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Find(model.CPPushsetName(j)) Then
                                     If model.ControlPoints(j) Is Nothing Then Exit For
@@ -875,7 +875,7 @@ Public Class ModelPostProcessor
 
         ' Writes nothing unless the modal analysis has been run.
         If model.Elements.AUModal Is Nothing Then Exit Sub
-        If Not model.Elements.AUModal.CurrentState = Analysis.StateEnum.Effettuata Then Exit Sub
+        If Not model.Elements.AUModal.CurrentState = Analysis.anExec Then Exit Sub
         nfile = FileUtilities.BDataFileOpenWrite(_3DOutFile.GetFileName(model.Elements.AUModal, "ModP2", -1))
 
         nummodes = model.Elements.AUModal.GetNumModes
@@ -884,7 +884,7 @@ Public Class ModelPostProcessor
             If Not aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then Continue For
             ' ForceAnalysis and PushSet must be set for every seismic analysis reaching this
             ' point.
-            If Not aus.ForceAnalysis.CurrentState = Analysis.StateEnum.Effettuata And Not aus.ForceAnalysis.CurrentState = Analysis.StateEnum.ModhalVerif1 Then Continue For
+            If Not aus.ForceAnalysis.CurrentState = Analysis.anExec And Not aus.ForceAnalysis.CurrentState = Analysis.anIncomplete Then Continue For
 
             ' For each mode, Gamma and Meff are computed for the pushset direction. One record is
             ' then written per model point: analysis index, joint ID, mode number, Meff and Gamma,

@@ -38,47 +38,47 @@ Public Class ModelSelector
 
     Public Sub SelectElement(ByVal element As Element, ByVal mode As SelectionModeType)
         Select Case element.Type
-            Case Model.ETypes.Node
+            Case ElementType.Node
                 SelectNode(element.GetAsNode, mode)
-            Case Model.ETypes.Joint
+            Case ElementType.Joint
                 SelectJoint(element.GetAsJoint, mode)
-            Case Model.ETypes.Wall
+            Case ElementType.Wall
                 SelectWall(element.GetAsWall, mode)
-            Case Model.ETypes.Panel
+            Case ElementType.Panel
                 SelectPanel(element.GetAsPanel, mode)
-            Case Model.ETypes.Quad
+            Case ElementType.Quad
                 SelectQuad(element.GetAsQuad, mode)
-            Case Model.ETypes.Vertex
+            Case ElementType.Vertex
                 SelectVertex(element.GetAsVertex, mode)
-            Case Model.ETypes.Body
+            Case ElementType.Body
                 SelectBody(element.GetAsBody, mode)
-            Case Model.ETypes.CompoundBody
+            Case ElementType.CompoundBody
                 SelectCompoundBody(element.GetAsCompoundBody, mode)
-            Case Model.ETypes.SimpleBody
+            Case ElementType.SimpleBody
                 SelectSimpleBody(element.GetAsSimpleBody, mode)
-            Case Model.ETypes.Frame
+            Case ElementType.Frame
                 SelectFrame(element.GetAsFrame, mode)
-            Case Model.ETypes.Restraint
+            Case ElementType.Restraint
                 SelectRestraint(element.GetAsRestraint, mode)
-            Case Model.ETypes.GeneralRestraint
+            Case ElementType.GRestraint
                 SelectGRestraint(element.GetAsGRestraint, mode)
-            Case Model.ETypes.NLink
+            Case ElementType.NLink
                 SelectNLink(element.GetAsNLink, mode)
-            Case Model.ETypes.Interface
+            Case ElementType.Interface
                 SelectInterface(element.GetAsInterface, mode)
-            Case Model.ETypes.Spring
+            Case ElementType.Spring
                 SelectSpring(element.GetAsSpring, mode)
-            Case Model.ETypes.LineLoad
+            Case ElementType.LineLoad
                 SelectLineLoad(element.GetAsLineLoad, mode)
-            Case Model.ETypes.LoadElement
+            Case ElementType.LoadElement
                 SelectLoadElement(element.GetAsLoadElement, mode)
             ' A custom macro is never selected; the user only gets a message.
-            Case Model.ETypes.CustomMacro
+            Case ElementType.CustomMacro
                 Dim tstring As String
                 tstring = lang3dm.Language.GetFromDictionary("ModelSelector", "ModelSelector_Msg001")
                 ThemeManagementUI.ShowMessage.ShowMsg(tstring, vbOKOnly, "3DMacro", False, False, -1)
             ' LoadCombo elements are ignored without a message.
-            Case Model.ETypes.LoadCombo
+            Case ElementType.LoadCombo
             ' Group and FloorLoad elements land here even though SelectGroup and
             ' SelectFloorLoad exist; call those directly.
             Case Else
@@ -136,7 +136,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Node Then
+                        If Selection.Type = ElementType.Node Then
                             If Selection.GetAsNode Is node Then
                                 ' The removed node was the primary Selection, so another
                                 ' member of the group takes its place. Which member that is
@@ -170,7 +170,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Joint Then
+                        If Selection.Type = ElementType.Joint Then
                             If Selection.GetAsJoint Is joint Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -201,7 +201,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Panel Then
+                        If Selection.Type = ElementType.Panel Then
                             If Selection.GetAsPanel Is panel Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -232,7 +232,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Quad Then
+                        If Selection.Type = ElementType.Quad Then
                             If Selection.GetAsQuad Is quad Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -263,7 +263,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Vertex Then
+                        If Selection.Type = ElementType.Vertex Then
                             If Selection.GetAsVertex Is vertex Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -294,7 +294,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Body Then
+                        If Selection.Type = ElementType.Body Then
                             If Selection.GetAsBody Is panel Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -325,7 +325,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.CompoundBody Then
+                        If Selection.Type = ElementType.CompoundBody Then
                             If Selection.GetAsCompoundBody Is panel Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -356,7 +356,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.SimpleBody Then
+                        If Selection.Type = ElementType.SimpleBody Then
                             If Selection.GetAsSimpleBody Is panel Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -387,7 +387,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Frame Then
+                        If Selection.Type = ElementType.Frame Then
                             If Selection.GetAsFrame Is frame Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -418,7 +418,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Restraint Then
+                        If Selection.Type = ElementType.Restraint Then
                             If Selection.GetAsRestraint Is res Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -449,7 +449,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.GeneralRestraint Then
+                        If Selection.Type = ElementType.GRestraint Then
                             If Selection.GetAsGRestraint Is res Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -480,7 +480,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.NLink Then
+                        If Selection.Type = ElementType.NLink Then
                             If Selection.GetAsNLink Is nl Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -511,7 +511,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Restraint Then
+                        If Selection.Type = ElementType.Restraint Then
                         End If
                     End If
                 End If
@@ -541,7 +541,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Interface Then
+                        If Selection.Type = ElementType.Interface Then
                             If Selection.GetAsInterface Is int Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -573,7 +573,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Spring Then
+                        If Selection.Type = ElementType.Spring Then
                             If Selection.GetAsSpring Is Spr Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -604,7 +604,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Wall Then
+                        If Selection.Type = ElementType.Wall Then
                             If Selection.GetAsWall Is wall Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -639,7 +639,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.Group Then
+                        If Selection.Type = ElementType.Group Then
                             If Selection.GetAsGroup Is gr Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -670,7 +670,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.LoadElement Then
+                        If Selection.Type = ElementType.LoadElement Then
                             If Selection.GetAsLoadElement Is load Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -700,7 +700,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.FloorLoad Then
+                        If Selection.Type = ElementType.FloorLoad Then
                             If Selection.GetAsFloorLoad Is load Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -731,7 +731,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.LineLoad Then
+                        If Selection.Type = ElementType.LineLoad Then
                             If Selection.GetAsLineLoad Is load Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -762,7 +762,7 @@ Public Class ModelSelector
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
-                        If Selection.Type = Model.ETypes.LoadElement Then
+                        If Selection.Type = ElementType.LoadElement Then
                             If Selection.GetAsLoadElement Is load Then
                                 Selection = MultipleSelection.GetAnElement
                             End If
@@ -988,7 +988,7 @@ Public Class ModelSelector
         If Selection Is Nothing Then
             SelectionCount = 0
         Else
-            If Selection.Type = Model.ETypes.Undefined Then
+            If Selection.Type = ElementType.Undefined Then
                 SelectionCount = 0
             Else
                 SelectionCount = MultipleSelection.Count
@@ -1335,7 +1335,7 @@ Public Class ModelSelector
             ThemeManagementUI.ShowMessage.CustomBoxMsgs("ModelSelector_selectneed1", MsgBoxStyle.OkOnly, "3DMacro")
             Exit Sub
         End If
-        If model.Selector.Selection.Type <> Model.ETypes.Panel Then
+        If model.Selector.Selection.Type <> ElementType.Panel Then
             ThemeManagementUI.ShowMessage.CustomBoxMsgs("ModelSelector_selectneed2", MsgBoxStyle.OkOnly, "3DMacro")
             Exit Sub
         End If

@@ -273,7 +273,7 @@ Public Class NLink
 
         lst.AddGroup(NN, PropertyBoxGroup.NLinkData, PropertyBoxPreferences)
         lst.AddShowItem("ID NLink", Str(Id), 24)
-        lst.AddComboItem(PropertyBoxItem.Wall, Language.GetFromDictionary("NLink", "NLink_Msg002"), Wall.ModelIndex, model.InfoProvider.ElementTypeIcon(Element.ElementType.Link)).SetWallList(model, False)
+        lst.AddComboItem(PropertyBoxItem.Wall, Language.GetFromDictionary("NLink", "NLink_Msg002"), Wall.ModelIndex, model.InfoProvider.ElementTypeIcon(ElementType.NLink)).SetWallList(model, False)
         ' With a Format assigned, the panel shows the Format's control, laws and damping, not this
         ' link's own fields.
         If Format Is Nothing Then
@@ -1058,8 +1058,8 @@ Public Class NLink
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return 0
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return 0
+                Case Analysis.anIncomplete, Analysis.anExec
                     Return model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex).GetUX(i).Data(model.CurrentAn.AnRelativeStep)
                 ' Any other state leaves the Select and the function returns the default 0.
                 Case Else
@@ -1083,8 +1083,8 @@ Public Class NLink
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return 0
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return 0
+                Case Analysis.anIncomplete, Analysis.anExec
                     Return model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex).GetUY(i).Data(model.CurrentAn.AnRelativeStep)
                 Case Else
             End Select
@@ -1107,8 +1107,8 @@ Public Class NLink
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return 0
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return 0
+                Case Analysis.anIncomplete, Analysis.anExec
                     Return model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex).GetUZ(i).Data(model.CurrentAn.AnRelativeStep)
                 Case Else
             End Select
@@ -1131,8 +1131,8 @@ Public Class NLink
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return 0
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return 0
+                Case Analysis.anIncomplete, Analysis.anExec
                     Return model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex).GetRX(i).Data(model.CurrentAn.AnRelativeStep)
                 Case Else
             End Select
@@ -1155,8 +1155,8 @@ Public Class NLink
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return 0
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return 0
+                Case Analysis.anIncomplete, Analysis.anExec
                     Return model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex).GetRY(i).Data(model.CurrentAn.AnRelativeStep)
                 Case Else
             End Select
@@ -1179,8 +1179,8 @@ Public Class NLink
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return 0
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return 0
+                Case Analysis.anIncomplete, Analysis.anExec
                     Return model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex).GetRZ(i).Data(model.CurrentAn.AnRelativeStep)
                 Case Else
             End Select
@@ -1209,8 +1209,8 @@ Public Class NLink
             Return New Vector3F(0, 0, 0)
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case AnalysisDef.StatoCarichi.Null : Return New Vector3F(0, 0, 0)
-                Case AnalysisDef.StatoCarichi.Undeformed, AnalysisDef.StatoCarichi.Deformed
+                Case Analysis.anNotExec : Return New Vector3F(0, 0, 0)
+                Case Analysis.anIncomplete, Analysis.anExec
                     Resp = model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(WallIndex)
                     ' UY and UZ are read without their own null checks; only GetUX(i) is tested
                     ' above.

@@ -124,7 +124,7 @@ Public Class Node
 
     End Enum
 
-    Public Sub New(ByVal m As Model, ByVal id1 As Integer, ByVal idx As Integer, ByVal x1 As Single, ByVal y1 As Single, ByVal z1 As Single, ByVal tn As TreeNode)
+    Public Sub New(ByVal m As Model, ByVal id1 As Integer, ByVal idx As Integer, ByVal x1 As Single, ByVal y1 As Single, ByVal z1 As Single, Optional ByVal tn As TreeNode = Nothing)
         Id = id1
         model = m
         ModelIndex = idx
@@ -487,7 +487,7 @@ Public Class Node
                 ' Entries that are Nothing or have type None are saved under the name "None".
                 ' On load, every entry comes back as a new template that carries only its
                 ' name.
-                Dim NameReinf As String = If(Me.ReinforcementNodeLista(j) Is Nothing OrElse Me.ReinforcementNodeLista(j).ReinforcementType = ReinforcementNodeTemplate.ReinforcementType.None, "None", Me.ReinforcementNodeLista(j).Name)
+                Dim NameReinf As String = If(Me.ReinforcementNodeLista(j) Is Nothing OrElse Me.ReinforcementNodeLista(j).ReinforcementType = ReinforcementNodeTemplate.ReinforcementTypeEnum.None, "None", Me.ReinforcementNodeLista(j).Name)
                 BinWrite.Put(nfile, Len(NameReinf))
                 BinWrite.Put(nfile, NameReinf)
             Next
@@ -1058,7 +1058,7 @@ Public Class Node
         ' DirIndex must be within ReinforcementNodeLista. A Nothing entry or one with type
         ' None counts as not reinforced.
         If Me.ReinforcementNodeLista IsNot Nothing AndAlso Me.ReinforcementNodeLista(DirIndex) IsNot Nothing Then
-            If Me.ReinforcementNodeLista(DirIndex).ReinforcementType <> ReinforcementNodeTemplate.ReinforcementType.None Then
+            If Me.ReinforcementNodeLista(DirIndex).ReinforcementType <> ReinforcementNodeTemplate.ReinforcementTypeEnum.None Then
                 Return True
             End If
         End If

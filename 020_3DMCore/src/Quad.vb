@@ -19,6 +19,16 @@ Public Class Quad
     Dim NodeAsPointOfElement() As PointOfElement
 
     Public matShearing As SimpleMaterial
+    ''' <summary>
+    ''' Joint responses of the quad's own element when it is computed apart from its interfaces;
+    ''' while Nothing the quad moves as a rigid body (ComputeAsRigid).
+    ''' </summary>
+    Public UnitaryElement As JointResponseCollection
+    Public ReadOnly Property ComputeAsRigid As Boolean
+        Get
+            Return UnitaryElement Is Nothing
+        End Get
+    End Property
     Public SpecificMaterialCC As MasonryMaterial
     Public Mat As MasonryMaterial
     ''' <summary>
@@ -529,7 +539,7 @@ Public Class Quad
         'test inizialise lista SectionsForLayers
         For i = 0 To Wall.Traces.Count - 1
             Dim trace01 As Trace = Wall.Traces(i)
-            Dim SS01 As Section = Trace
+            Dim SS01 As Section = Nothing
         Next
 
 
@@ -538,20 +548,20 @@ Public Class Quad
 
 
         O = lst.AddGroup(Language.GetFromDictionary("Quad", "Quad_Msg001"), PropertyBoxGroup.Props, PropertyBoxPreferences)
-        lst.AddShowItem("ID", Str(Id), lst.DefBaseState)
-        If BaseMain.ExecutionMode = BaseMain.ExecutionModeType.EvoMeccV2 Then lst.AddShowItem("UID", UniversalID, lst.DefBaseState)
-        lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg002"), Wall, lst.DefBaseState)
+        lst.AddShowItem("ID", Str(Id), cEditableItem.DataItemIntegerNumberType.Unspecified)
+        If BaseMain.ExecutionMode = BaseMain.ExecutionModeType.EvoMeccV2 Then lst.AddShowItem("UID", UniversalID, cEditableItem.DataItemIntegerNumberType.Unspecified)
+        lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg002"), Wall, cEditableItem.DataItemIntegerNumberType.Unspecified)
         If Format Is Nothing Then
-            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Language.GetFromDictionary("Quad", "Quad_Msg003"), lst.DefBaseState)
+            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Language.GetFromDictionary("Quad", "Quad_Msg003"), cEditableItem.DataItemIntegerNumberType.Unspecified)
         Else
             If Format.FormatType = formatType.MasonryPanel Then
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg004"), "Quad", lst.DefBaseState)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg004"), "Quad", cEditableItem.DataItemIntegerNumberType.Unspecified)
             ElseIf Format.FormatType = formatType.RCWall Then
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg005"), Language.GetFromDictionary("Quad", "Quad_Msg006"), lst.DefBaseState)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg005"), Language.GetFromDictionary("Quad", "Quad_Msg006"), cEditableItem.DataItemIntegerNumberType.Unspecified)
             Else
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg007"), Language.GetFromDictionary("Quad", "Quad_Msg008"), lst.DefBaseState)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg007"), Language.GetFromDictionary("Quad", "Quad_Msg008"), cEditableItem.DataItemIntegerNumberType.Unspecified)
             End If
-            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Format.Name, lst.DefBaseState)
+            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Format.Name, cEditableItem.DataItemIntegerNumberType.Unspecified)
         End If
         O.RealisePref()
 
@@ -560,27 +570,27 @@ Public Class Quad
         ' computational model is shown, the links point at ComputationalNode instead of Node.
         If BaseMain.ExecutionMode = BaseMain.ExecutionModeType.EvoMeccV2 Then
             If Not model.ShowComputationalModel Then
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg010") & Me.Node(0).GetEvoNodeString, Me.Node(0), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg011") & Me.Node(1).GetEvoNodeString, Me.Node(1), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg012") & Me.Node(2).GetEvoNodeString, Me.Node(2), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg013") & Me.Node(3).GetEvoNodeString, Me.Node(3), lst.DefBaseState)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg010") & Me.Node(0).GetEvoNodeString, Me.Node(0), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg011") & Me.Node(1).GetEvoNodeString, Me.Node(1), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg012") & Me.Node(2).GetEvoNodeString, Me.Node(2), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg013") & Me.Node(3).GetEvoNodeString, Me.Node(3), cEditableItem.DataItemIntegerNumberType.Unspecified)
             Else
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg014") & ComputationalNode(0).GetEvoNodeString, ComputationalNode(0), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg015") & ComputationalNode(1).GetEvoNodeString, ComputationalNode(1), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg016") & ComputationalNode(2).GetEvoNodeString, ComputationalNode(2), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg017") & ComputationalNode(3).GetEvoNodeString, ComputationalNode(3), lst.DefBaseState)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg014") & ComputationalNode(0).GetEvoNodeString, ComputationalNode(0), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg015") & ComputationalNode(1).GetEvoNodeString, ComputationalNode(1), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg016") & ComputationalNode(2).GetEvoNodeString, ComputationalNode(2), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg017") & ComputationalNode(3).GetEvoNodeString, ComputationalNode(3), cEditableItem.DataItemIntegerNumberType.Unspecified)
             End If
         Else
             If Not model.ShowComputationalModel Then
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg018"), Me.Node(0), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg019"), Me.Node(1), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg020"), Me.Node(2), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg021"), Me.Node(3), lst.DefBaseState)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg018"), Me.Node(0), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg019"), Me.Node(1), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg020"), Me.Node(2), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg021"), Me.Node(3), cEditableItem.DataItemIntegerNumberType.Unspecified)
             Else
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg022"), ComputationalNode(0), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg023"), ComputationalNode(1), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg024"), ComputationalNode(2), lst.DefBaseState)
-                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg025"), ComputationalNode(3), lst.DefBaseState)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg022"), ComputationalNode(0), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg023"), ComputationalNode(1), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg024"), ComputationalNode(2), cEditableItem.DataItemIntegerNumberType.Unspecified)
+                lst.AddElementLinkItem(Language.GetFromDictionary("Quad", "Quad_Msg025"), ComputationalNode(3), cEditableItem.DataItemIntegerNumberType.Unspecified)
             End If
         End If
         O.RealisePref()
@@ -588,12 +598,12 @@ Public Class Quad
         '*************************************************************************************
         O = lst.AddGroup(Language.GetFromDictionary("Quad", "Quad_Msg026"), PropertyBoxGroup.Geometry, PropertyBoxPreferences)
         If Format Is Nothing Then
-            lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg027"), Language.GetFromDictionary("Quad", "Quad_Msg028"), lst.DefBaseState)
+            lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg027"), Language.GetFromDictionary("Quad", "Quad_Msg028"), cEditableItem.DataItemIntegerNumberType.Unspecified)
         Else
             If OverridingFeatures Is Nothing Then
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg029"), UtilBase.FormatStd(Format.Thickness), lst.DefBaseState)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg029"), UtilBase.FormatStd(Format.Thickness), cEditableItem.DataItemIntegerNumberType.Unspecified)
             Else
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg030"), UtilBase.FormatStd(Format.Thickness), lst.DefBaseState)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg030"), UtilBase.FormatStd(Format.Thickness), cEditableItem.DataItemIntegerNumberType.Unspecified)
             End If
         End If
         O.RealisePref()
@@ -601,16 +611,16 @@ Public Class Quad
         '*************************************************************************************
         O = lst.AddGroup(Language.GetFromDictionary("Quad", "Quad_Msg031"), PropertyBoxGroup.Materials, PropertyBoxPreferences)
         If Format Is Nothing Then
-            lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg032"), Language.GetFromDictionary("Quad", "Quad_Msg033"), lst.DefBaseState)
+            lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg032"), Language.GetFromDictionary("Quad", "Quad_Msg033"), cEditableItem.DataItemIntegerNumberType.Unspecified)
         Else
             If OverridingFeatures Is Nothing Then
                 If Format.FormatType = formatType.MasonryPanel Then
-                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg034"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, lst.DefBaseState)
+                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg034"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, cEditableItem.DataItemIntegerNumberType.Unspecified)
                 Else
-                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg035"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, lst.DefBaseState)
+                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg035"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, cEditableItem.DataItemIntegerNumberType.Unspecified)
                 End If
             Else
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg036"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, lst.DefBaseState)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg036"), DirectCast(Format, MasonryWallTemplate).MasonryMaterial.Name, cEditableItem.DataItemIntegerNumberType.Unspecified)
             End If
         End If
         O.RealisePref()
@@ -619,23 +629,23 @@ Public Class Quad
         If BaseMain.ExecutionMode = BaseMain.ExecutionModeType.EvoMeccV2 Then
             O = lst.AddGroup(Language.GetFromDictionary("Quad", "Quad_Msg037"), PropertyBoxGroup.Region, PropertyBoxPreferences)
             If Me.Trace Is Nothing Then
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg038"), Language.GetFromDictionary("Quad", "Quad_Msg039"), lst.DefSubsubItem)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg038"), Language.GetFromDictionary("Quad", "Quad_Msg039"), cEditableItem.DataItemIntegerNumberType.Real)
             Else
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg040"), Trace.cs1.Point.GetAsString(), lst.DefSubsubItem)
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg041"), Trace.cs2.Point.GetAsString(), lst.DefSubsubItem)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg040"), Trace.cs1.Point.GetAsString(), cEditableItem.DataItemIntegerNumberType.Real)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg041"), Trace.cs2.Point.GetAsString(), cEditableItem.DataItemIntegerNumberType.Real)
             End If
             If Me.Region Is Nothing Then
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg042"), Language.GetFromDictionary("Quad", "Quad_Msg043"), lst.DefSubsubItem)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg042"), Language.GetFromDictionary("Quad", "Quad_Msg043"), cEditableItem.DataItemIntegerNumberType.Real)
             Else
                 For i = 0 To Region.Points.Count - 1
-                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg044") & Trim(Str(i + 1)), Region.Points(i).GetAsString(), lst.DefSubsubItem)
+                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg044") & Trim(Str(i + 1)), Region.Points(i).GetAsString(), cEditableItem.DataItemIntegerNumberType.Real)
                 Next
             End If
             If Me.MeshConditioner Is Nothing Then
-                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg045"), Language.GetFromDictionary("Quad", "Quad_Msg046"), lst.DefSubsubItem)
+                lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg045"), Language.GetFromDictionary("Quad", "Quad_Msg046"), cEditableItem.DataItemIntegerNumberType.Real)
             Else
                 For i = 0 To MeshConditioner.Points.Count - 1
-                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg047") & Trim(Str(i + 1)), MeshConditioner.Points(i).GetAsString(), lst.DefSubsubItem)
+                    lst.AddShowItem(Language.GetFromDictionary("Quad", "Quad_Msg047") & Trim(Str(i + 1)), MeshConditioner.Points(i).GetAsString(), cEditableItem.DataItemIntegerNumberType.Real)
                 Next
             End If
             O.RealisePref()
@@ -657,10 +667,10 @@ Public Class Quad
         If model.CurrentAn Is Nothing Then
             GetResponse = Nothing
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             GetResponse = Nothing
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             GetResponse = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex)
             Exit Function
 
@@ -681,10 +691,10 @@ Public Class Quad
         End If
         Dim State As Integer = model.CurrentAn.An.CurrentState 'td
         Select Case State
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 GetResponse = Nothing
                 Exit Function
-            Case AnState.PreRES, AnState.PostRES
+            Case Analysis.anIncomplete, Analysis.anExec
                 GetResponse = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex)
                 Exit Function
         End Select
@@ -709,10 +719,10 @@ Public Class Quad
         If i < 0 Then
             CurrentXDeformation = 0.25 * (CurrentXDeformation(0) + CurrentXDeformation(1) + CurrentXDeformation(2) + CurrentXDeformation(3))
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             CurrentXDeformation = 0
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentXDeformation = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetUx(i).Data(0)
             Exit Function
         End If
@@ -734,10 +744,10 @@ Public Class Quad
             Exit Function
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentXDeformation = 0
                 Exit Function
-            Case AnState.PreRES, AnState.PostRES
+            Case Analysis.anIncomplete, Analysis.anExec
                 ' Small-rotation rigid-body motion about G. ugdl(0..2) are translations and
                 ' ugdl(3..5) are rotations about x, y and z, so ux = u0x + ry*(z - Gz) - rz*(y -
                 ' Gy). Example: with only rz = 0.001 and the corner 500 above G in y, ux = -0.5.
@@ -753,10 +763,10 @@ Public Class Quad
         If i < 0 Then
             CurrentYDeformation = 0.25 * (CurrentYDeformation(0) + CurrentYDeformation(1) + CurrentYDeformation(2) + CurrentYDeformation(3))
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             CurrentYDeformation = 0
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentYDeformation = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetUy(i).Data(0)
             Exit Function
         End If
@@ -778,10 +788,10 @@ Public Class Quad
         End If
 
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentYDeformation = 0
                 Exit Function
-            Case AnState.PreRES, AnState.PostRES
+            Case Analysis.anIncomplete, Analysis.anExec
                 ' uy = u0y - rx*(z - Gz) + rz*(x - Gx), the y component of rotation times arm.
                 CurrentYDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(1).Data(0) + model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(3).Data(0) * (-Node(i).z + G.z) + model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(5).Data(0) * (Node(i).x - G.x)
                 Exit Function
@@ -795,10 +805,10 @@ Public Class Quad
         ElseIf i < 0 Then
             CurrentZDeformation = 0.25 * (CurrentZDeformation(0) + CurrentZDeformation(1) + CurrentZDeformation(2) + CurrentZDeformation(3))
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             CurrentZDeformation = 0
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentZDeformation = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetUz(i).Data(0)
             Exit Function
         End If
@@ -819,14 +829,14 @@ Public Class Quad
             Exit Function
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentZDeformation = 0
                 Exit Function
-            Case AnState.PreRES
+            Case Analysis.anIncomplete
                 ' uz = u0z + rx*(y - Gy) - ry*(x - Gx). PreRES and PostRES use the same
                 ' expression.
                 CurrentZDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(2).Data(0) + model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(3).Data(0) * (Node(i).y - G.y) + model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(4).Data(0) * (-Node(i).x + G.x)
-            Case AnState.PostRES
+            Case Analysis.anExec
                 CurrentZDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(2).Data(0) + model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(3).Data(0) * (Node(i).y - G.y) + model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).ugdl(4).Data(0) * (-Node(i).x + G.x)
         End Select
     End Function
@@ -840,10 +850,10 @@ Public Class Quad
         If i < 0 Then
             CurrentXLocalDeformation = 0.25 * (CurrentXLocalDeformation(0) + CurrentXLocalDeformation(1) + CurrentXLocalDeformation(2) + CurrentXLocalDeformation(3))
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             CurrentXLocalDeformation = 0
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentXLocalDeformation = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuxLoc(i).Data(0)
             Exit Function
         End If
@@ -864,10 +874,10 @@ Public Class Quad
             Exit Function
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentXLocalDeformation = 0
                 Exit Function
-            Case AnState.PreRES, AnState.PostRES
+            Case Analysis.anIncomplete, Analysis.anExec
                 CurrentXLocalDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuxLoc(i).Data(0)
                 Exit Function
         End Select
@@ -876,10 +886,10 @@ Public Class Quad
         If i < 0 Then
             CurrentYLocalDeformation = 0.25 * (CurrentYLocalDeformation(0) + CurrentYLocalDeformation(1) + CurrentYLocalDeformation(2) + CurrentYLocalDeformation(3))
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             CurrentYLocalDeformation = 0
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentYLocalDeformation = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuyLoc(i).Data(0)
             Exit Function
         End If
@@ -901,10 +911,10 @@ Public Class Quad
             Exit Function
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentYLocalDeformation = 0
                 Exit Function
-            Case AnState.PreRES, AnState.PostRES
+            Case Analysis.anIncomplete, Analysis.anExec
                 CurrentYLocalDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuyLoc(i).Data(0)
                 Exit Function
         End Select
@@ -913,10 +923,10 @@ Public Class Quad
         If i < 0 Then
             CurrentZLocalDeformation = 0.25 * (CurrentZLocalDeformation(0) + CurrentZLocalDeformation(1) + CurrentZLocalDeformation(2) + CurrentZLocalDeformation(3))
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.None Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             CurrentZLocalDeformation = 0
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentZLocalDeformation = model.GdlResponse.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuzLoc(i).Data(0)
             Exit Function
         End If
@@ -938,13 +948,13 @@ Public Class Quad
             Exit Function
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentZLocalDeformation = 0
                 Exit Function
-            Case AnState.PreRES
+            Case Analysis.anIncomplete
                 CurrentZLocalDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuzLoc(i).Data(0)
                 Exit Function
-            Case AnState.PostRES
+            Case Analysis.anExec
                 CurrentZLocalDeformation = model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).GetuzLoc(i).Data(0)
                 Exit Function
         End Select
@@ -973,10 +983,10 @@ Public Class Quad
         End If
 
         If i <> 0 Then Error 200
-        If model.CurrentAn.AnType = AnalysesType.None Then
+        If model.CurrentAn.AnType = AnalysisType.None Then
             CurrentSpringStatus = SpringState.Unloaded
             Exit Function
-        ElseIf model.CurrentAn.AnType = AnalysesType.Gdl Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.GDL Then
             CurrentSpringStatus = SpringState.Unloaded
             Exit Function
         End If
@@ -992,10 +1002,10 @@ Public Class Quad
         End If
         ' A state not listed here leaves the result at the enum's default value 0.
         Select Case model.CurrentAn.An.CurrentState
-            Case AnState.NoRES
+            Case Analysis.anNotExec
                 CurrentSpringStatus = SpringState.Unloaded
                 Exit Function
-            Case AnState.PreRES, AnState.PostRES
+            Case Analysis.anIncomplete, Analysis.anExec
                 If model.Response.WallResponses(Wall.ModelIndex).QuadResponses(WallIndex).SpringGroupResponses(Model.SpringType.Diagonal) Is Nothing Then
                     CurrentSpringStatus = SpringState.Unloaded
                     Exit Function
@@ -1014,9 +1024,10 @@ Public Class Quad
 
     ''' <summary>
     ''' Applies the rigid-body expressions of CurrentXDeformation to all four corners from one
-    ''' six-value gdl vector. ux, uy and uz need four slots each.
+    ''' six-value gdl vector, and gives the same displacements in the element's own axes. ux, uy,
+    ''' uz and the local arrays need four slots each.
     ''' </summary>
-    Public Sub DisplacementsFromGdl(ByVal gdl() As Single, ByRef ux() As Single, ByRef uy() As Single, ByRef uz() As Single, ByRef uxloc() As Single, ByRef uyloc() As Single)
+    Public Sub DisplacementsFromGdl(ByVal gdl() As Single, ByRef ux() As Single, ByRef uy() As Single, ByRef uz() As Single, ByRef uxloc() As Single, ByRef uyloc() As Single, ByRef uzloc() As Single)
         ux(0) = gdl(0) + gdl(4) * (Node(0).z - G.z) + gdl(5) * (-Node(0).y + G.y)
         uy(0) = gdl(1) + gdl(3) * (-Node(0).z + G.z) + gdl(5) * (Node(0).x - G.x)
         uz(0) = gdl(2) + gdl(3) * (Node(0).y - G.y) + gdl(4) * (-Node(0).x + G.x)
@@ -1029,6 +1040,9 @@ Public Class Quad
         ux(3) = gdl(0) + gdl(4) * (Node(3).z - G.z) + gdl(5) * (-Node(3).y + G.y)
         uy(3) = gdl(1) + gdl(3) * (-Node(3).z + G.z) + gdl(5) * (Node(3).x - G.x)
         uz(3) = gdl(2) + gdl(3) * (Node(3).y - G.y) + gdl(4) * (-Node(3).x + G.x)
+        For i As Integer = 0 To 3
+            ConvertDispFromGlobal(ux(i), uy(i), uz(i), uxloc(i), uyloc(i), uzloc(i))
+        Next
     End Sub
 
     ''' <summary>
@@ -1923,7 +1937,7 @@ fine_tFrame:
     ''' </summary>
     Public Overrides Sub ComputeNodeOffset()
         ' At this block level no offsets are applied.
-        If model.BlockLevel = Model.BlockLevelType.Block_3DMacro Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             Me.NodeOffset(0).Sett(0.0, 0.0, 0.0)
             Me.NodeOffset(1).Sett(0.0, 0.0, 0.0)
             Me.NodeOffset(2).Sett(0.0, 0.0, 0.0)

@@ -531,6 +531,9 @@ Public Class RegITA18_MasonryTypology
 	Public CCRistillaturaArmata As Single
 
     Public MaxCCComplessivo As Single
+    Public fv0min As Single
+    Public fv0max As Single
+    Public Regular As Boolean
 
     Public ValidCCMaltaBuona As Boolean
     Public ValidCCGiuntiSottili As Boolean

@@ -1007,11 +1007,11 @@ Public Class RegulationEU
             Else
                 st.Gamma = 1
                 Select Case st.KnowledgeLevel
-                    Case LevelOfKnowledge.KL1
+                    Case KnowledgeLevelEnum.LimitedEnumeration
                         st.ConfidenceFactor = 1.35
-                    Case LevelOfKnowledge.KL2
+                    Case KnowledgeLevelEnum.ReducedEnumeration
                         st.ConfidenceFactor = 1.2
-                    Case LevelOfKnowledge.KL3
+                    Case KnowledgeLevelEnum.FullEnumeration
                         st.ConfidenceFactor = 1.0
                 End Select
                 st.fy = st.fyk / st.ConfidenceFactor
@@ -1742,11 +1742,11 @@ Public Class RegulationEU
     Public Overrides Function GetConfidenceFactor(LC As Integer, Optional FromUC As Boolean = False, Optional value As Single = Nothing) As Single
         If FromUC Then Return value
         Select Case LC
-            Case LevelOfKnowledge.KL1
+            Case KnowledgeLevelEnum.LimitedEnumeration
                 Return 1.35
-            Case LevelOfKnowledge.KL2
+            Case KnowledgeLevelEnum.ReducedEnumeration
                 Return 1.2
-            Case LevelOfKnowledge.KL3
+            Case KnowledgeLevelEnum.FullEnumeration
                 Return 1.0
             Case Else
                 Error 200
@@ -1817,11 +1817,11 @@ Public Class RegulationEU
     ''' </summary>
     Public Overrides Function GetConfidenceFactor(LC As Single) As Single
         Select Case LC
-            Case LevelOfKnowledge.KL1
+            Case KnowledgeLevelEnum.LimitedEnumeration
                 Return 1.35
-            Case LevelOfKnowledge.KL2
+            Case KnowledgeLevelEnum.ReducedEnumeration
                 Return 1.2
-            Case LevelOfKnowledge.KL3
+            Case KnowledgeLevelEnum.FullEnumeration
                 Return 1.0
         End Select
     End Function

@@ -466,17 +466,17 @@ Public Class RegulationITA03
         Dim LoadType As LoadItemType
 
         'Own
-        LoadType = New LoadItemType(Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg035"), Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg036"), LoadItemType.ItemSpecEnum.Own)
+        LoadType = New LoadItemType(Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg035"), Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg036"), LoadItemType.ItemSpecEnum.Own, False, 0)
         Me.FLAreaItemTypes.Add(LoadType)
         SetLoadCombination(LoadType, 1.0, 1.0, 1.0, 1.0)
 
         'Permanent Structural
-        LoadType = New LoadItemType(Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg037"), Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg038"), LoadItemType.ItemSpecEnum.PermanentStructural)
+        LoadType = New LoadItemType(Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg037"), Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg038"), LoadItemType.ItemSpecEnum.PermanentStructural, False, 0)
         Me.FLAreaItemTypes.Add(LoadType)
         SetLoadCombination(LoadType, 1.0, 1.0, 1.0, 1.0)
 
         'Permanent Non Structural
-        LoadType = New LoadItemType(Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg039"), Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg040"), LoadItemType.ItemSpecEnum.PermanentNonStructuralCD)
+        LoadType = New LoadItemType(Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg039"), Language.GetFromDictionary("RegulationITA03", "RegulationITA03_Msg040"), LoadItemType.ItemSpecEnum.PermanentNonStructuralCD, False, 0)
         Me.FLAreaItemTypes.Add(LoadType)
         SetLoadCombination(LoadType, 1.0, 1.0, 1.0, 1.0)
 
@@ -1034,7 +1034,7 @@ Public Class RegulationITA03
         Dim fm As Single = lt.LookFor(mt.fbk, rangeType)
         ' The warning does not stop the assignment. fm is still what LookFor returned for an
         ' under-range fbk.
-        If rangeType = BaseLyr.LookupTable.RangeEnum.UnderRange Then _
+        If rangeType = BaseLyr.LookupTable.RangeEnum.LessThanMin Then _
             ThemeManagementUI.ShowMessage.CustomBoxMsgs("RegulationITA03_resistencetooless", _
                                                         MsgBoxStyle.Exclamation, "3DMacro")
 

@@ -827,7 +827,7 @@ datafileend:
 
                 ' gammam is 2.0 only for category-1 non-stone elements. Every other element,
                 ' including every stone element, uses 2.5.
-                If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.Cat1 Then
+                If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.I Then
                     gammam = 2.0
                 Else
                     gammam = 2.5

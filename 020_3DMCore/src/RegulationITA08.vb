@@ -1676,32 +1676,32 @@ Public Class RegulationITA08
             End If
 
             Dim valuebounds As LookupTable.RangeEnum
-            ' A CUP range result from the lookup increments ErrorState. Example: fbk = 1.0 with
+            ' A LargerThanMax range result from the lookup increments ErrorState. Example: fbk = 1.0 with
             ' M10 gives fm = 0.53.
             fm = lut.LookFor(mt.fbk, valuebounds)
-            If valuebounds = LookupTable.RangeEnum.CUP Then
+            If valuebounds = LookupTable.RangeEnum.LargerThanMax Then
                 mt.ErrorState += 1
             End If
 
             ' Simple elements get 2.0 or 2.5 by execution class, or 2.2 or 2.7 when the mortar is
             ' given by composition. Other categories get 2.5 or 3.0.
             Dim factor As Single
-            If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.Simple Then
+            If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.I Then
                 If mt.MortarCompositionSpec = True Then
-                    If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.Low Then
+                    If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.First Then
                         factor = 2.2F
                     Else
                         factor = 2.7F
                     End If
                 Else
-                    If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.Low Then
+                    If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.First Then
                         factor = 2.0F
                     Else
                         factor = 2.5F
                     End If
                 End If
             Else
-                If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.Low Then
+                If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.First Then
                     factor = 2.5F
                 Else
                     factor = 3.0F

@@ -15,25 +15,25 @@ Partial Public Class RegulationITA18
         Dim Litem As LoadItemType
 
         'creo linea carico proprio
-        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg130"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg131"), LoadItemType.ItemSpecEnum.Own)
+        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg130"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg131"), LoadItemType.ItemSpecEnum.Own, False, 0)
         Me.FLAreaItemTypes.Add(Litem)
         ' Every item type here gets 1 for all four factors. The reduced factors are carried by the
         ' destination rules in SetDestinations.
         SetLoadCombination(Litem, 1, 1, 1, 1)
 
         'creo linea carico permanente
-        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg132"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg133"), LoadItemType.ItemSpecEnum.PermanentStructural)
+        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg132"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg133"), LoadItemType.ItemSpecEnum.PermanentStructural, False, 0)
         Me.FLAreaItemTypes.Add(Litem)
         SetLoadCombination(Litem, 1, 1, 1, 1)
 
         'creo linea carico solaio fine lavori 
-        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg134"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg135"), LoadItemType.ItemSpecEnum.PermanentNonStructural)
+        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg134"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg135"), LoadItemType.ItemSpecEnum.PermanentNonStructural, False, 0)
         Me.FLAreaItemTypes.Add(Litem)
         SetLoadCombination(Litem, 1, 1, 1, 1)
 
 
         'creo linea solaio fase costruzione 
-        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg136"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg137"), LoadItemType.ItemSpecEnum.PermanentNonStructuralCD)
+        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg136"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg137"), LoadItemType.ItemSpecEnum.PermanentNonStructuralCD, False, 0)
         Me.FLAreaItemTypes.Add(Litem)
         SetLoadCombination(Litem, 1, 1, 1, 1)
 
@@ -126,7 +126,7 @@ Partial Public Class RegulationITA18
 
 
         'definizione spinta vento (2 componenti)
-        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg180"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg181"), LoadItemType.ItemSpecEnum.WindPressure, False)
+        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg180"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg181"), LoadItemType.ItemSpecEnum.WindPressure, False, 0)
         ' The wind and terrain thrust items are kept both in FLAreaItemTypes and in their own
         ' references. Whichever object is assigned here must also be the one added to the
         ' collection.
@@ -136,7 +136,7 @@ Partial Public Class RegulationITA18
 
 
         'definizione spinta terreni (2 componenti)
-        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg182"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg183"), LoadItemType.ItemSpecEnum.TerrainThrust, False)
+        Litem = New LoadItemType(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg182"), lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg183"), LoadItemType.ItemSpecEnum.TerrainThrust, False, 0)
         Me.TerrainThrustType = Litem
         Me.FLAreaItemTypes.Add(Litem)
         SetLoadCombination(Litem, 1, 1, 1, 1)

@@ -336,22 +336,22 @@ Partial Public Class RegulationITA18
         End If
 
         ' Dfb is keyed on ElementCategory, while the tables above are keyed on ElementType.
-        If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.Lapidea Then
+        If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.I Then
             If mt.MortarCompositionSpec Then
-                If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.Buona Then
+                If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.First Then
                     Dfb = 2.2
                 Else
                     Dfb = 2.7
                 End If
             Else
-                If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.Buona Then
+                If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.First Then
                     Dfb = 2.0
                 Else
                     Dfb = 2.5
                 End If
             End If
         Else
-            If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.Buona Then
+            If mt.ExecutionClass = MasonryMaterial.ExecutionClassEnum.First Then
                 Dfb = 2.5
             Else
                 Dfb = 3
@@ -583,7 +583,7 @@ Partial Public Class RegulationITA18
 
         cb.Items.Clear()
 
-        If Pupose = SteelMaterial.SteelPurpose.ReinforcementBar Then
+        If Pupose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
             cb.Items.Add("B 450 C")
             cb.Items.Add("B 450 A")
             cb.Items.Add(lang3dm.Language.GetFromDictionary("RegulationITA18", "RegulationITA18_Msg097"))
@@ -622,7 +622,7 @@ Partial Public Class RegulationITA18
         End If
 
 
-        If st.Purpose = SteelMaterial.SteelPurpose.ReinforcementBar Then
+        If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
             ' Offsets 0 to 6 from B450C are bar types. The count test and the shift assume the
             ' combo was filled with old equal to Not st.NewMaterial. Any other type gives -1.
             If st.SteelType - SteelTypeEnum.B450C >= 0 And st.SteelType - SteelTypeEnum.B450C < 7 Then
@@ -656,7 +656,7 @@ Partial Public Class RegulationITA18
 
     Public Overrides Function GetSteelTypeFromComboIndex(ByVal index As Integer, ByVal st As SteelMaterial) As Integer
         Dim T As Integer
-        If st.Purpose = SteelMaterial.SteelPurpose.ReinforcementBar Then
+        If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
             ' This reverses the shift in GetSteelComboIndex: for new material an index above 3
             ' skips the two types listed only for old material, e.g. index 4 becomes B450C + 6.
             If st.NewMaterial And index > 3 Then
@@ -738,14 +738,14 @@ Partial Public Class RegulationITA18
 
     Public Overrides Sub SetDefaultGammaForSteel(ByVal st As SteelMaterial)
         If st.NewMaterial Then
-            If st.Purpose = SteelMaterial.SteelPurpose.ReinforcementBar Then
+            If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
                 st.Gamma = 1.15
             Else
                 st.Gamma = 1.05
             End If
         Else
             If st.UseGammaForExisting Then
-                If st.Purpose = SteelMaterial.SteelPurpose.ReinforcementBar Then
+                If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
                     st.Gamma = 1.15
                 Else
                     st.Gamma = 1.05
@@ -798,7 +798,7 @@ Partial Public Class RegulationITA18
     End Function
 
     Public Overrides Function GetDefaultSteelType(ByVal purpose As SteelMaterial.SteelPurpose) As Integer
-        If purpose = SteelMaterial.SteelPurpose.ReinforcementBar Then
+        If purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
             Return SteelTypeEnum.B450C
         Else
             Return 105

@@ -578,7 +578,7 @@ Partial Public Class RegulationITA18
                 Dim Changed1 As Boolean = False
                 ' The reinforcement list comes from the target regulation. A fresh CC is built for
                 ' each material that is reset below.
-                Dim Reinforces As Reinforces = newReg.Reinforces, CC As OverridingReinforceCollection
+                Dim Reinforces As ReinforceCollection = newReg.Reinforces, CC As OverridingReinforceCollection
                 For Each mm As MasonryMaterial In model.Elements.MasonryMaterials
                     If Not (mm.Typology Is Nothing) Then mm.Typology = newReg.MasonryTypologies.MasonryTypologyCollection(mm.Typology.Index)
 

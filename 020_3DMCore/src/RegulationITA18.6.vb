@@ -1,6 +1,6 @@
 Imports Microsoft.DirectX.Direct3D
 Imports Microsoft.DirectX
-Imports _3DMCore.BaseLyr
+Imports BaseLyr
 Imports Res3dm
 Imports lang3dm
 Partial Public Class RegulationITA18

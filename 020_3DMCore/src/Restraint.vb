@@ -167,7 +167,7 @@ Public Class Restraint : Inherits WallElement
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return ElementType.RestraintType
+            Return ElementType.Restraint
         End Get
     End Property
 
@@ -247,22 +247,22 @@ Public Class Restraint : Inherits WallElement
         Dim m As cEditableGroup
         Dim it As PropBoxItem
         m = lst.AddGroup(Language.GetFromDictionary("Restraint", "Restraint_Msg004"), PropertyBoxGroup.Props, PropertyBoxPreferences)
-        lst.AddTextItem(PropertyBoxItem.Id, "ID", Str(Id))
+        lst.AddTextItem(PropertyBoxItem.Id, "ID", Str(Id), 0)
         ' Combo entries are added in ResType order: index 0 is Line and index 1 is Point.
-        it = lst.AddComboItem(PropertyBoxItem.ResType, Language.GetFromDictionary("Restraint", "Restraint_Msg005"), CInt(RestraintType), model.InfoProvider.ElementTypeIcon(ElementType.RestraintType))
+        it = lst.AddComboItem(PropertyBoxItem.ResType, Language.GetFromDictionary("Restraint", "Restraint_Msg005"), CInt(RestraintType), model.InfoProvider.ElementTypeIcon(ElementType.Restraint))
         it.AddToComboList(Language.GetFromDictionary("Restraint", "Restraint_Msg006"))
         it.AddToComboList(Language.GetFromDictionary("Restraint", "Restraint_Msg007"))
 
-        lst.AddElementLinkItem(Language.GetFromDictionary("Restraint", "Restraint_Msg008"), Wall, model.InfoProvider.ElementTypeIconIndex(ElementType.WALLTYPE))
+        lst.AddElementLinkItem(Language.GetFromDictionary("Restraint", "Restraint_Msg008"), Wall, model.InfoProvider.ElementTypeIconIndex(ElementType.Wall))
         If Format IsNot Nothing Then
-            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Format.Name)
+            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Format.Name, 0)
         Else
-            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Language.GetFromDictionary("Restraint", "Restraint_Msg009"))
+            lst.AddShowItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Language.GetFromDictionary("Restraint", "Restraint_Msg009"), 0)
         End If
         If Generated Then
-            lst.AddShowItem(Language.GetFromDictionary("Restraint", "Restraint_Msg010"), Language.GetFromDictionary("Restraint", "Restraint_Msg011"))
+            lst.AddShowItem(Language.GetFromDictionary("Restraint", "Restraint_Msg010"), Language.GetFromDictionary("Restraint", "Restraint_Msg011"), 0)
         Else
-            lst.AddShowItem(Language.GetFromDictionary("Restraint", "Restraint_Msg010"), Language.GetFromDictionary("Restraint", "Restraint_Msg012"))
+            lst.AddShowItem(Language.GetFromDictionary("Restraint", "Restraint_Msg010"), Language.GetFromDictionary("Restraint", "Restraint_Msg012"), 0)
         End If
         m.RealisePref()
         m = lst.AddGroup(Language.GetFromDictionary("Restraint", "Restraint_Msg013"), PropertyBoxGroup.Node, PropertyBoxPreferences)
@@ -271,10 +271,10 @@ Public Class Restraint : Inherits WallElement
         m.AddLink(103, Language.GetFromDictionary("Restraint", "Restraint_Msg014"))
 
         For k = 0 To nNodes - 1
-            lst.AddElementLinkItem(Language.GetFromDictionary("Restraint", "Restraint_Msg015") & Trim(Str(k + 1)), Node(k), model.InfoProvider.ElementTypeIconIndex(ElementType.NODETYPE))
+            lst.AddElementLinkItem(Language.GetFromDictionary("Restraint", "Restraint_Msg015") & Trim(Str(k + 1)), Node(k), model.InfoProvider.ElementTypeIconIndex(ElementType.Node))
         Next
         If nNodes = 0 Then
-            lst.AddShowItem(Language.GetFromDictionary("Restraint", "Restraint_Msg016"), Language.GetFromDictionary("Restraint", "Restraint_Msg017"), model.InfoProvider.ElementTypeIcon(ElementType.NODETYPE))
+            lst.AddShowItem(Language.GetFromDictionary("Restraint", "Restraint_Msg016"), Language.GetFromDictionary("Restraint", "Restraint_Msg017"), model.InfoProvider.ElementTypeIcon(ElementType.Node))
         End If
         m.RealisePref()
         AddDirectionProps(lst)
@@ -343,11 +343,11 @@ Public Class Restraint : Inherits WallElement
                     ' is not lifted.
                     If TypeOf model.CurrentAn.An Is AUModal Then sc = 1
                     If Not model.CurrentAn.An Is Nothing And Not TypeOf model.CurrentAn.An Is AUModal Then
-                        If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = AUAnalysisTypeEnum.Displacement _
+                        If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement _
                             Or (Not CType(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial Is Nothing _
-                                AndAlso CType(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial.AUAnalysisType = AUAnalysisTypeEnum.Displacement) _
+                                AndAlso CType(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement) _
                             Then
-                            If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = AUAnalysisTypeEnum.Displacement Then
+                            If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement Then
                                 ' A displacement-controlled run scales by the time value of
                                 ' the current step. Steps count from 1, hence the -1. Example:
                                 ' DefScaleTotal 10, time 0.3, ZValue 2 gives a lift of 6.
@@ -416,11 +416,11 @@ Public Class Restraint : Inherits WallElement
             ' Same scale rule as the line case. Only Node(0) exists, so only PointLoad(0)
             ' lifts the plate.
             If Not model.CurrentAn Is Nothing AndAlso Not model.CurrentAn.An Is Nothing And Not TypeOf model.CurrentAn.An Is AUModal Then
-                If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = AUAnalysisTypeEnum.Displacement _
+                If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement _
                     Or (Not CType(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial Is Nothing _
-                    AndAlso CType(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial.AUAnalysisType = AUAnalysisTypeEnum.Displacement) _
+                    AndAlso CType(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement) _
                 Then
-                    If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = AUAnalysisTypeEnum.Displacement Then
+                    If CType(model.CurrentAn.An, StaticAnalysis).ParentPush.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement Then
                         sc = model.DefScaleTotal * model.CurrentAn.An.Time.NumericList(model.CurrentAn.AUStaticStep - 1)
                     Else
                         sc = model.DefScaleTotal
@@ -456,7 +456,7 @@ Public Class Restraint : Inherits WallElement
     End Sub
 
     Public Overrides Sub InitPolygons()
-        AttachedDrawings.InitFaces(1, Polygon.WhatsInSourceElementType.ElementDrawing, 4)
+        AttachedDrawings.InitFaces(1, Polygon.WhatsInSourceElementType.ElementDrawing, 4, Color.White, Color.Black)
         AttachedDrawings.InitText()
     End Sub
 
@@ -528,7 +528,7 @@ Public Class Restraint : Inherits WallElement
         Dim n As Integer, k As Integer
         Dim X As Single, y As Single, z As Single
 
-        ' Reads tagged records until BFILE_EOF. Records may arrive in any order, but an
+        ' Reads tagged records until BFILE_EOD. Records may arrive in any order, but an
         ' unknown code raises error 200 and stops the load.
         FileUtilities.BFileCheckAdd(nfile)
         Do
@@ -578,13 +578,13 @@ Public Class Restraint : Inherits WallElement
                     For k = 0 To n - 1
                     Next
                     nNodes = n
-                Case INCLUDED_ELEMENT_PLANAR_ORIENTV
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
                     k = BinRead.GetInteger(nfile)
                     inSerializeOrient(nfile)
                 Case BFILE_DUMMY
                     Dim b = BinRead.GetBoolean(nfile)
 
-                Case BFILE_EOF
+                Case FileUtilities.BFILE_EOD
                     Call BinRead.GetCode(nfile)
                     ' Offsets and drawings are built only here, after the node count and model
                     ' are known.

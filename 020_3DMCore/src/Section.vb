@@ -339,7 +339,7 @@ Public Class Section
                 Me.Material = Me.Model.Elements.HLEMaterials.PastableFormatCollection(0)
             End If
             For Each s As SteelMaterial In Model.Elements.SteelMaterials
-                If s.Purpose = SteelMaterial.PurposeType.RebarsMaterial Then
+                If s.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
                     Me.MaterialReinforcement = s
                     ' MaterialFiber is created only when a rebar steel is found; on the fallback
                     ' path it stays Nothing.
@@ -950,7 +950,7 @@ Fine:
             Dim pxLen As New TDBPoint(aLen * aSize, 0, 0, False)
             UtilDrawing.DrawArrow(gr, New Vector2F(0, 0, 0, False), pxLen.Point, 0.3, -0.3, -0.1, Axis3Brush, Nothing)
             UtilDrawing.DrawArrow(gr, New Vector2F(0, 0, 0, False), pyLen.Point, 0.3, -0.3, -0.1, Axis2Brush, Nothing)
-            gr.FillRectangle(Brushes.Green, -0.1 * pxLen.x, -0.1 * pyLen.y, 0.2 * pxLen.x, 0.2 * pyLen.y)
+            gr.FillRectangle(Brushes.Green, -0.1F * pxLen.x, -0.1F * pyLen.y, 0.2F * pxLen.x, 0.2F * pyLen.y)
         End If
 
         gr.Transform = oldMatrix
@@ -2337,8 +2337,8 @@ Trovato:
         Next
         Me.RebarSets = New SectionShapeRebarSetCollection
         For Each ssrs As SectionShapeRebarSet In CType(PF, Section).RebarSets
-            ' Any rebar set that is not NormalLine is copied as a circular set.
-            If ssrs.GetSetType = SectionShapeRebarSet.SetTypeEnum.NormalLine Then
+            ' Any rebar set that is not Line is copied as a circular set.
+            If ssrs.GetSetType = SectionShapeRebarSet.SetTypeEnum.Line Then
                 Me.RebarSets.Add(New SectionShapeRebarLine(ssrs))
             Else
                 Me.RebarSets.Add(New SectionShapeRebarCircular(ssrs))
@@ -2377,8 +2377,8 @@ Trovato:
         Me.ReinforcementType = CType(PF, Section).ReinforcementType
         Me.FiberSets = New SectionShapeFibersetCollection
         For Each ssfs As SectionShapeFiberSet In CType(PF, Section).FiberSets
-            ' Only FiberLine sets are copied; other fiber set types are dropped.
-            If ssfs.GetSetType() = SectionShapeFiberSet.SetTypeEnum.FiberLine Then
+            ' Only Line sets are copied; other fiber set types are dropped.
+            If ssfs.GetSetType() = SectionShapeFiberSet.SetTypeEnum.Line Then
                 Me.FiberSets.Add(New SectionShapeFiberLine(ssfs))
             End If
         Next

@@ -5,6 +5,7 @@ Imports BaseLyr.BaseMain
 Imports BaseLyr.UtilDrawing
 Imports BaseLyr.UtilBase
 Imports lang3dm.Language
+Imports lang3dm
 Imports Microsoft.DirectX
 Imports Microsoft.DirectX.Direct3D
 Imports System.Collections
@@ -230,8 +231,8 @@ Public Class SectionCutBlock
 
     Public Sub DrawBar(ByVal gr As Graphics, ByVal zf As Single)
 
-        Dim fontsml As Font = SectionCut.dObj.Adopt(SectionCut.dObj.smallFont, CSng(zf * 1.2))
-        Dim font As Font = SectionCut.dObj.Adopt(SectionCut.dObj.stdFont, zf)
+        Dim fontsml As System.Drawing.Font = SectionCut.dObj.Adopt(SectionCut.dObj.smallFont, CSng(zf * 1.2))
+        Dim font As System.Drawing.Font = SectionCut.dObj.Adopt(SectionCut.dObj.stdFont, zf)
         Dim x0, x1, barwidth As Single
         Dim couberta, bianco As Brush
         ' Dividing by zf keeps the bar 22 pixels high at any zoom; for example, zf = 2 gives 11

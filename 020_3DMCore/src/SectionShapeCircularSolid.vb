@@ -267,9 +267,9 @@ Public Class SectionShapeCircularSolid
         Select Case direction
             Case 2, 3 ' TAGLIO Y
                 Select Case i
-                    Case ShearDimensionEnum.h
+                    Case ShearDimensionEnum.d
                         Return f - s.Dimensions(1)
-                    Case ShearDimensionEnum.bw, ShearDimensionEnum.bc
+                    Case ShearDimensionEnum.bw, ShearDimensionEnum.hw
                         Return f
                     Case Else
                         ' Any combination not handled here raises runtime error 200.

@@ -89,7 +89,7 @@ Public Class Spring
                     ' material. With neither template nor shear material the spring is Coulomb; a
                     ' template lacking shear gives Elastic.
                     If .Format Is Nothing Then
-                        If model.Elements.DefaultPanelTemplate() Is Nothing Then
+                        If model.Elements.DefaultPanelTemplate Is Nothing Then
                             If .matShearing IsNot Nothing Then
                                 If .matShearing.IsCoulomb Then
                                     SpringModel = SpringModelType.Coulomb
@@ -153,7 +153,7 @@ Public Class Spring
                     If .GetNMInteraction = FrameTemplate.NMInteractionType.PMM Then
                         SpringModel = SpringModelType.PMM
                     Else
-                        If .GetSection.Material.GetSectionMaterialType = Material.MaterialBehaviour.Linear Then
+                        If .GetSection.Material.GetSectionMaterialType = SectionMaterial.SectionMaterialType.HLE Then
                             SpringModel = SpringModelType.Elastic
                         Else
                             SpringModel = SpringModelType.ElastoPlastic
@@ -658,10 +658,10 @@ Public Class Spring
         lst.AddGroup(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg001"))
         lst.AddElementLinkItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg002"), Me) '"Molla ")
         lst.AddElementLinkItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg003"), Owner)
-        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg004"), GetSpringModelString)
-        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg005"), SpringType)
-        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg006"), SpringIndex)
-        If SpringRow > 0 Then lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg007"), SpringRow)
+        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg004"), GetSpringModelString, 0)
+        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg005"), SpringType, 0)
+        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg006"), SpringIndex, 0)
+        If SpringRow > 0 Then lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg007"), SpringRow, 0)
         If SpringCompanion IsNot Nothing Then
             lst.AddElementLinkItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg008"), SpringCompanion)
         End If
@@ -693,24 +693,24 @@ Public Class Spring
                 ' Node names and the source element are listed only when both vertices come from
                 ' the same element.
                 If Source(i, 0) Is Source(i, 1) Then
-                    lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg014"), Node(i, 0).ElementName)
-                    lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg015"), Node(i, 1).ElementName)
+                    lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg014"), Node(i, 0).ElementName, 0)
+                    lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg015"), Node(i, 1).ElementName, 0)
                     lst.AddElementLinkItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg016"), Source(i, 0))
                 Else
-                    lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg017"), lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg018"))
+                    lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg017"), lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg018"), 0)
                 End If
-                lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg019") & Node(i, 0).ElementName, BaseLyr.UtilBase.FormatStd(Distance(i)))
-                lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg020"), BaseLyr.UtilBase.FormatStd(L(i)))
-                lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg021"), BaseLyr.UtilBase.FormatStd(OutDistance(i)))
+                lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg019") & Node(i, 0).ElementName, BaseLyr.UtilBase.FormatStd(Distance(i)), 0)
+                lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg020"), BaseLyr.UtilBase.FormatStd(L(i)), 0)
+                lst.AddShowItem(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg021"), BaseLyr.UtilBase.FormatStd(OutDistance(i)), 0)
             End If
         Next
 
         lst.AddGroup(lang3dm.Language.GetFromDictionary("Spring", "Spring_Msg022"))
         Dim nx, ny, nz As Single
         GetDirection(nx, ny, nz)
-        lst.AddShowItem("nx", nx)
-        lst.AddShowItem("ny", ny)
-        lst.AddShowItem("nz", nz)
+        lst.AddShowItem("nx", nx, 0)
+        lst.AddShowItem("ny", ny, 0)
+        lst.AddShowItem("nz", nz, 0)
         lst.EndUpdate()
     End Sub
     Public Sub GetPointDisplacements(ByVal i As Integer, ByRef ux As Single, ByRef uy As Single, ByRef uz As Single)
@@ -784,24 +784,24 @@ Public Class Spring
     ''' returns 0.
     ''' </summary>
     Public Function CurrentElongation() As Single
-        If (model.CurrentAn Is Nothing) OrElse (model.CurrentAn.AnType = AnalysisResType.NonAnalyzed) Then
+        If (model.CurrentAn Is Nothing) OrElse (model.CurrentAn.AnType = Model.anInitial) Then
             Return 0.0
-        ElseIf model.CurrentAn.AnType = AnalysisResType.NotInPlaneAnalysis Then
+        ElseIf model.CurrentAn.AnType = Model.anGdl Then
             Return 0.0
         ElseIf model.CurrentAn Is Nothing Then
             Return 0.0
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case resPhase.Undeformed
+            Case Analysis.anNotExec
                 Return 0.0
-            Case resPhase.deformed
+            Case Analysis.anIncomplete
                 Dim inte As SpringResponse = GetResponse()
                 If inte Is Nothing Then
                     Return 0.0
                 Else
                     Return inte.Elongation.data(0)
                 End If
-            Case resPhase.both 'Da notarsi la differenza con il PANNELLO per evidenziare la logica del termine
+            Case Analysis.anExec 'Da notarsi la differenza con il PANNELLO per evidenziare la logica del termine
                 Dim inteb As SpringResponse = GetResponse()
                 If inteb Is Nothing Then
                     Return 0.0
@@ -816,24 +816,24 @@ Public Class Spring
     ''' data.
     ''' </summary>
     Public Function CurrentForce() As Single
-        If (model.CurrentAn Is Nothing) OrElse (model.CurrentAn.AnType = AnalysisResType.NonAnalyzed) Then
+        If (model.CurrentAn Is Nothing) OrElse (model.CurrentAn.AnType = Model.anInitial) Then
             Return 0.0
-        ElseIf model.CurrentAn.AnType = AnalysisResType.NotInPlaneAnalysis Then
+        ElseIf model.CurrentAn.AnType = Model.anGdl Then
             Return 0.0
         ElseIf model.CurrentAn Is Nothing Then
             Return 0.0
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case resPhase.Undeformed
+            Case Analysis.anNotExec
                 Return 0.0
-            Case resPhase.deformed
+            Case Analysis.anIncomplete
                 Dim inte As SpringResponse = GetResponse()
                 If inte Is Nothing Then
                     Return 0.0
                 Else
                     Return inte.Strength.data(0)
                 End If
-            Case resPhase.both 'Da notarsi la differenza con il PANNELLO per evidenziare la logica del termine
+            Case Analysis.anExec 'Da notarsi la differenza con il PANNELLO per evidenziare la logica del termine
                 Dim inteb As SpringResponse = GetResponse()
                 If inteb Is Nothing Then
                     Return 0.0
@@ -848,24 +848,24 @@ Public Class Spring
     Public Function CurrentState() As SpringState
         If model.CurrentAn Is Nothing Then
             Return SpringState.Unloaded
-        ElseIf model.CurrentAn.AnType = AnalysisResType.NonAnalyzed Then
+        ElseIf model.CurrentAn.AnType = Model.anInitial Then
             Return SpringState.Unloaded
-        ElseIf model.CurrentAn.AnType = AnalysisResType.NotInPlaneAnalysis Then
+        ElseIf model.CurrentAn.AnType = Model.anGdl Then
             Return SpringState.Unloaded
         ElseIf model.CurrentAn.An Is Nothing Then
             Return SpringState.Unloaded
         End If
         Select Case model.CurrentAn.An.CurrentState
-            Case resPhase.Undeformed
+            Case Analysis.anNotExec
                 Return SpringState.Unloaded
-            Case resPhase.deformed
+            Case Analysis.anIncomplete
                 Dim inte As SpringResponse = GetResponse()
                 If inte Is Nothing Then
                     Return SpringState.Unloaded
                 Else
                     Return inte.State.data(0)
                 End If
-            Case resPhase.both 'Da notarsi la differenza con il PANNELLO per evidenziare la logica del termine
+            Case Analysis.anExec 'Da notarsi la differenza con il PANNELLO per evidenziare la logica del termine
                 Dim inteb As SpringResponse = GetResponse()
                 If inteb Is Nothing Then
                     Return SpringState.Unloaded
@@ -904,15 +904,15 @@ Public Class Spring
         Return inte
     End Function
     ''' <summary>
-    ''' Diagonal interface springs map to the transversal spring at the same position, with the
-    ''' index wrapped by the count of SpringsTransversal0. Example: count 4 and index 6 give 2.
-    ''' Other types return Nothing.
+    ''' Out-of-plane transversal interface springs map to the in-plane transversal spring at the
+    ''' same position, with the index wrapped by the count of SpringsTransversal0. Example: count 4
+    ''' and index 6 give 2. Other types return Nothing.
     ''' </summary>
     Public Function CorrenspondingInPlaneSpring() As Spring
         Select Case SpringType
-            Case FrameInteraction.iDIAGONALE_UP
+            Case Model.SpringType.TransvOut0
                 Return Owner.GetAsInterface().SpringsTransversal0.SpringCollection(SpringIndex Mod Owner.GetAsInterface().SpringsTransversal0.Count)
-            Case FrameInteraction.iDIAGONALE_DOWN
+            Case Model.SpringType.TransvOut1
                 Return Owner.GetAsInterface().SpringsTransversal1.SpringCollection(SpringIndex Mod Owner.GetAsInterface().SpringsTransversal0.Count)
             Case Else
                 Return Nothing

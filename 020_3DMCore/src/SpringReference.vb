@@ -119,10 +119,11 @@ Public Class SpringReference
         '=== Initialization of Graphics
         Select Case VisualizationMode
             Case Is = frmElementResponse.SpringModeEnum.Normal
-                ' Me.Spring.SpringType is the spring's material law, while Me.SpringType is its
-                ' role in the panel. The two enums are unrelated.
-                If Me.Spring.SpringType = Spring.SpringTypeEnum.FrictionLinear Or
-                   Me.Spring.SpringType = Spring.SpringTypeEnum.FrictionNonLinear Then
+                ' Me.Spring.SpringType is the spring's role in its element (the friction springs
+                ' are an interface's sliding springs), while Me.SpringType is its role in the
+                ' panel. The two enums are unrelated.
+                If Me.Spring.SpringType = Model.SpringType.Sliding0 Or
+                   Me.Spring.SpringType = Model.SpringType.Sliding1 Then
 
 
                     ' Friction springs set IsSlipped, which skips the highlight pens below. A

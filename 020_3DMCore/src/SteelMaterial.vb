@@ -291,5 +291,51 @@ Public Class SteelMaterial
         SteelWorks
     End Enum
 
+    ''' <summary>
+    ''' Steel type codes RegulationITA03.ChangeTo converts between. The old types hold the 2003
+    ''' codes the material carries (RegulationITA03.SteelTypeEnum); the B450 types are the codes of
+    ''' the later regulations (B450C = 0, B450A = 1). Structural steels share 100 to 107 in all of
+    ''' them.
+    ''' </summary>
+    Public Enum SteelTypeEnum
+        FeB44k = 0
+        FeB38k = 1
+        FeB32k = 2
+        FeB22k = 3
+        FeB450Ductile = 0
+        FeB450High = 0
+        FeB450_EC02 = 0
+        FeB450Ordinary = 1
+        S235 = 100
+        S275 = 101
+        S355 = 102
+        S450 = 103
+        S420 = 103
+        Fe360 = 104
+        Fe430 = 105
+        Fe510 = 106
+        UserSW = 107
+    End Enum
+
+    ''' <summary>
+    ''' Reinforcing steel type codes RegulationITA18.ChangeTo converts between: the 2018 codes
+    ''' (RegITA18's SteelTypeEnum, custom = UserRC) and the older steels other tables name.
+    ''' </summary>
+    Public Enum SteelTypes
+        FeB450C = 0
+        FeB450A = 1
+        FeB44k = 2
+        FeB38k = 3
+        FeB32k = 4
+        FeB22k = 5
+        custom = 6
+        FeB38k_440 = 7
+        FeB38k_440_690 = 8
+        FeB38k_540_675 = 9
+        DSN_St38_1 = 10
+        DSN_St38_2 = 11
+        DSN_St38_3 = 12
+    End Enum
+
 
 End Class

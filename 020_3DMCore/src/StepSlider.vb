@@ -2,6 +2,7 @@ Imports lang3dm
 Imports ThemeManagementUI
 Imports ThemeManagementUI.ShowMessage
 Imports BaseLyr.UtilBase
+Imports BaseLyr
 
 
 ''' <summary>

@@ -88,7 +88,7 @@ Public Class Strip
         Dim bcode As Byte
         Dim i, n As Integer
 
-        BaseLyr.BinRead.BFileCheckAdd(nfile)
+        BaseLyr.FileUtilities.BFileCheckAdd(nfile)
 
         Do
             bcode = BinRead.GetCode(nfile)

@@ -67,7 +67,7 @@ Public Class StripLink
 
         Dim bcode As Byte
 
-        BinRead.BFileCheckAdd(nfile)
+        FileUtilities.BFileCheckAdd(nfile)
         Do
             bcode = BinRead.GetCode(nfile)
             Select Case bcode

@@ -356,15 +356,15 @@ Public Class SurfaceElementManager
     ' bodies. The first hit wins.
     Dim P As Element = Nothing
     'Se il Filter è attivo considera solo gli elementi selezionati
-    If filter.Test(ElementTypeFilter.ElementType.Frame_) Then P = PickFrame(x, y)
+    If filter.Test(ElementType.Frame) Then P = PickFrame(x, y)
     If P IsNot Nothing Then Return P
-    If filter.Test(ElementTypeFilter.ElementType.Restraint_) Then P = PickRestraint(x, y)
+    If filter.Test(ElementType.Restraint) Then P = PickRestraint(x, y)
     If P IsNot Nothing Then Return P
-    If filter.Test(ElementTypeFilter.ElementType.Interface_) Then P = PickInterface(x, y)
+    If filter.Test(ElementType.Interface) Then P = PickInterface(x, y)
     If P IsNot Nothing Then Return P
-    If filter.Test(ElementTypeFilter.ElementType.Panel_) Then P = PickPanel(x, y) ' prova con i pannelli
+    If filter.Test(ElementType.Panel) Then P = PickPanel(x, y) ' prova con i pannelli
     If P IsNot Nothing Then Return P
-    If filter.Test(ElementTypeFilter.ElementType.Body_) Then P = PickBody(x, y) ' prova con i body
+    If filter.Test(ElementType.Body) Then P = PickBody(x, y) ' prova con i body
     Return P
   End Function
   ''' <summary>
@@ -486,19 +486,19 @@ Public Class SurfaceElementManager
   ''' <summary>
   ''' Ritorna l'elemento di intice 'index' dello specificato tipo
   ''' </summary>
-  ''' <param name="type">tipo di elemento</param>
+  ''' <param name="type">tipo di elemento: the element's Type, as the files store it</param>
   ''' <param name="idx">indice dell'elemento</param>
   Public Function FindElementFromIndex(ByVal type As Integer, ByVal idx As Integer) As Element
     Select Case type
-      Case ElementTypeFilter.ElementType.Panel_
+      Case ElementType.Panel
         If idx < Me.Panels.Count Then Return Me.Panels.PanelCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.Body_
+      Case ElementType.Body
         If idx < Me.Bodies.Count Then Return Me.Bodies.BodyCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.Quad_
+      Case ElementType.Quad
         If idx < Me.Quads.Count Then Return Me.Quads.quadcollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.Vertex_
+      Case ElementType.Vertex
         If idx < Me.Vertexes.Count Then Return Me.Vertexes.vertexCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.CompoundBody_
+      Case ElementType.CompoundBody
         Dim j As Integer = 0
         ' idx counts only compound bodies that BodyToBeSkipped lets through. Example: with element
         ' counts 0, 2, 1 (structural behaviour None) and 3, idx 1 returns the body at position 3.
@@ -509,15 +509,15 @@ Public Class SurfaceElementManager
           j += 1
         Next
         Return Me.CBodies.CompoundBodyCollection(j - 1)
-      Case ElementTypeFilter.ElementType.Frame_
+      Case ElementType.Frame
         If idx < Me.Frames.Count Then Return Me.Frames.FrameCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.Restraint_
+      Case ElementType.Restraint
         If idx < Me.Restraints.Count Then Return Me.Restraints.RestraintCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.NLink_
+      Case ElementType.NLink
         If idx < Me.NLinks.Count Then Return Me.NLinks.NLinkCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.Interface_
+      Case ElementType.Interface
         If idx < Me.Interfaces.Count Then Return Me.Interfaces.InterfaceCollection(idx) Else Return Nothing
-      Case ElementTypeFilter.ElementType.Undefined
+      Case ElementType.Undefined
         Return Nothing
       Case Else
         Return Nothing
@@ -553,7 +553,7 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id del pannello da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il pannello cercato</returns>
   Public Function FindPanel(ByVal id As Integer) As Panel
-    For Each p As Panel In Me.Panels() ' cerca fra i pannelli
+    For Each p As Panel In Me.Panels ' cerca fra i pannelli
       If p.Id = id Then Return p
     Next
     Return Nothing 'Ý Nothing se non lo trova
@@ -564,7 +564,7 @@ Public Class SurfaceElementManager
   ''' <param name="n0">Nodo di riferiemento del pannello da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il pannello cercato</returns>
   Public Function FindPanel(ByVal n0 As Node) As Panel
-    For Each p As Panel In Me.Panels() ' cerca fra i pannelli
+    For Each p As Panel In Me.Panels ' cerca fra i pannelli
       For Each Nd As Node In p.Node
         If Nd Is n0 Then Return p
       Next
@@ -577,7 +577,7 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id del Quad da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Quad cercato</returns>
   Public Function FindQuad(ByVal id As Integer) As Quad
-    For Each p As Quad In Me.Quads() ' cerca fra i quad
+    For Each p As Quad In Me.Quads ' cerca fra i quad
       If p.Id = id Then Return p
     Next
     Return Nothing 'Ý Nothing se non lo trova
@@ -588,7 +588,7 @@ Public Class SurfaceElementManager
   ''' <param name="n0">Nodo di riferiemento del Quad da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Quad cercato</returns>
   Public Function FindQuad(ByVal n0 As Node) As Quad
-    For Each p As Quad In Me.Quads() ' cerca fra i quad
+    For Each p As Quad In Me.Quads ' cerca fra i quad
       For Each Nd As Node In p.Node
         If Nd Is n0 Then Return p
       Next
@@ -601,7 +601,7 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id del Vertex da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Vertex cercato</returns>
   Public Function FindVertex(ByVal id As Integer) As Vertex
-    For Each p As Vertex In Me.Vertexes() ' cerca fra i vertex
+    For Each p As Vertex In Me.Vertexes ' cerca fra i vertex
       If p.Id = id Then Return p
     Next
     Return Nothing 'Ý Nothing se non lo trova
@@ -612,7 +612,7 @@ Public Class SurfaceElementManager
   ''' <param name="n0">Nodo di riferiemento del Vertex da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Vertex cercato</returns>
   Public Function FindVertex(ByVal n0 As Node) As Vertex
-    For Each p As Vertex In Me.Vertexes() ' cerca fra i vertex
+    For Each p As Vertex In Me.Vertexes ' cerca fra i vertex
       For Each Nd As Node In p.Node
         If Nd Is n0 Then Return p
       Next
@@ -625,7 +625,7 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id del Body da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Body cercato</returns>
   Public Function FindBody(ByVal id As Integer) As Body
-    For Each b As Body In Me.Bodies() ' cerca fra i body
+    For Each b As Body In Me.Bodies ' cerca fra i body
       If b.Id = id Then Return b
     Next
     Return Nothing 'Ý Nothing se non lo trova
@@ -636,13 +636,13 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id del CompoundBody da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Body cercato</returns>
   Public Function FindCBody(ByVal id As Integer) As CompoundBody
-    For Each b As CompoundBody In Me.CBodies() ' cerca fra i body
+    For Each b As CompoundBody In Me.CBodies ' cerca fra i body
       If b.Id = id Then Return b
     Next
     Return Nothing 'Ý Nothing se non lo trova
   End Function
   Public Function FindCompoundBody(ByVal id As Integer) As CompoundBody
-    For Each b As CompoundBody In Me.CBodies() ' cerca fra i body
+    For Each b As CompoundBody In Me.CBodies ' cerca fra i body
       If b.Id = id Then Return b
     Next
     Return Nothing 'Ý Nothing se non lo trova
@@ -651,7 +651,7 @@ Public Class SurfaceElementManager
   ''' Only bodies inside compound bodies are searched, not the Bodies collection.
   ''' </summary>
   Public Function FindSimpleBody(ByVal id As Integer) As SimpleBody
-    For Each b As CompoundBody In Me.CBodies() ' cerca fra i body
+    For Each b As CompoundBody In Me.CBodies ' cerca fra i body
       Dim bod As SimpleBody
       For Each bod In b.Elements
         If bod.Id = id Then Return bod
@@ -665,7 +665,7 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id del Frame da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Frame cercato</returns>
   Public Function FindFrame(ByVal id As Integer) As Frame
-    For Each f As Frame In Me.Frames() ' cerca fra i frames
+    For Each f As Frame In Me.Frames ' cerca fra i frames
       If f.Id = id Then Return f
     Next
     Return Nothing 'Ý Nothing se non lo trova
@@ -684,7 +684,7 @@ Public Class SurfaceElementManager
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato il Frame cercato</returns>
   Public Function FindFrame(ByVal n1 As Node, ByVal n2 As Node, Optional ByVal InteractingOnly As Boolean = False, Optional ComputationalNode As Boolean = False) As Frame
     If ComputationalNode Then
-      For Each f As Frame In Me.Frames() ' cerca fra i frames
+      For Each f As Frame In Me.Frames ' cerca fra i frames
         ' In VB And binds tighter than Or, so this matches the frame in either direction. And and
         ' Or evaluate both sides.
         If f.ComputationalNode(0) Is n1 And f.ComputationalNode(1) Is n2 Or f.ComputationalNode(0) Is n2 And f.ComputationalNode(1) Is n1 Then
@@ -695,7 +695,7 @@ Public Class SurfaceElementManager
         End If
       Next
     Else
-      For Each f As Frame In Me.Frames() ' cerca fra i frames
+      For Each f As Frame In Me.Frames ' cerca fra i frames
         If f.Node(0) Is n1 And f.Node(1) Is n2 Or f.node(0) Is n2 And f.node(1) Is n1 Then
           If Not InteractingOnly Then Return f
           If InteractingOnly And f.GetInteraction Then Return f
@@ -706,7 +706,7 @@ Public Class SurfaceElementManager
   End Function
   Public Function FindFrame(ByVal node As Node, Optional ByVal ComputationalNode As Boolean = False) As Frame
     If ComputationalNode Then
-      For Each f As Frame In Me.Frames()
+      For Each f As Frame In Me.Frames
         If f.ComputationalNode(0) Is node Or f.ComputationalNode(1) Is node Then
           Return f
         End If
@@ -793,7 +793,7 @@ Public Class SurfaceElementManager
   ''' <param name="id">Id dell'interface da cercare</param>
   ''' <returns>Ritorna nothing nel caso in cui non sia stato trovato l'interface cercato</returns>
   Public Function FindInterface(ByVal id As Integer) As _Interface
-    For Each i As _Interface In Me.Interfaces()     ' cerca fra gli interface
+    For Each i As _Interface In Me.Interfaces     ' cerca fra gli interface
       If i.Id = id Then
         Return i
       End If
@@ -859,7 +859,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti i pannelli nella wall
   ''' </summary>
   Public Sub UnselectPanels()
-    For Each p As Panel In Panels()
+    For Each p As Panel In Panels
       p.Sel(False)
     Next
   End Sub
@@ -867,7 +867,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti i quad nella wall
   ''' </summary>
   Public Sub UnselectQuads()
-    For Each p As Quad In Quads()
+    For Each p As Quad In Quads
       p.Sel(False)
     Next
   End Sub
@@ -875,7 +875,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti i vertex nella wall
   ''' </summary>
   Public Sub UnselectVertexes()
-    For Each p As Vertex In vertexes()
+    For Each p As Vertex In vertexes
       p.Sel(False)
     Next
   End Sub
@@ -883,17 +883,17 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti i body nella wall
   ''' </summary>
   Public Sub UnselectBodies()
-    For Each b As Body In Bodies()
+    For Each b As Body In Bodies
       b.Sel(False)
     Next
   End Sub
   Public Sub UnselectCompoundBodies()
-    For Each b As CompoundBody In CBodies()
+    For Each b As CompoundBody In CBodies
       b.Sel(False)
     Next
   End Sub
   Public Sub UnselectSimpleBodies()
-    For Each cb As CompoundBody In CBodies()
+    For Each cb As CompoundBody In CBodies
       For Each b As SimpleBody In cb.Elements
         b.Sel(False)
       Next
@@ -903,7 +903,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti i frame nella wall
   ''' </summary>
   Public Sub UnselectFrames()
-    For Each f As Frame In Me.Frames()
+    For Each f As Frame In Me.Frames
       f.Sel(False)
     Next
   End Sub
@@ -911,7 +911,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti i restraint nella wall
   ''' </summary>
   Public Sub UnselectRestraints()
-    For Each r As Restraint In Me.Restraints()
+    For Each r As Restraint In Me.Restraints
       r.Sel(False)
     Next
   End Sub
@@ -919,7 +919,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutte le line foundation nella wall
   ''' </summary>
   Public Sub UnselectGRestraints()
-    For Each r As LineFoundation In Me.LineFoundations()
+    For Each r As LineFoundation In Me.LineFoundations
       r.Sel(False)
     Next
   End Sub
@@ -927,7 +927,7 @@ Public Class SurfaceElementManager
   ''' Toglie selezione da tutti gli NLink nella wall
   ''' </summary>
   Public Sub UnselectNLinks()
-    For Each r As NLink In Me.NLinks()
+    For Each r As NLink In Me.NLinks
       r.Sel(False)
     Next
   End Sub
@@ -936,7 +936,7 @@ Public Class SurfaceElementManager
   ''' </summary>
   Public Sub UnselectInterfaces(ByVal SpringsToo As Boolean)
     Dim i As _Interface
-    For Each i In Me.Interfaces()
+    For Each i In Me.Interfaces
       i.Sel(False)
       Dim s As Spring
       For Each s In i.SpringsTransversal0
@@ -1253,7 +1253,7 @@ Public Class SurfaceElementManager
       g.InitSegments()
       For Each p As Panel In Me.Panels
         If p.ComputationalNode Is Nothing Then
-          ThemeManagementUI.ShowMessage.CustomBoxMsgs(RM.GetString("WallElementManager_computationalmodelerr"), MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
+          ThemeManagementUI.ShowMessage.CustomBoxMsgs("WallElementManager_computationalmodelerr", MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
           ' Returning here abandons the rest of the generation. Foundations handled earlier in the
           ' loop keep what they produced.
           Return
@@ -1295,7 +1295,7 @@ Public Class SurfaceElementManager
       Next
       For Each b As Body In Me.Bodies
         If b.ComputationalNode Is Nothing Then
-          ThemeManagementUI.ShowMessage.CustomBoxMsgs(RM.GetString("WallElementManager_computationalmodelerr"), MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
+          ThemeManagementUI.ShowMessage.CustomBoxMsgs("WallElementManager_computationalmodelerr", MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
           Return
         End If
         ' Bodies use the same rule with a larger vertical cap of 15.
@@ -1531,7 +1531,7 @@ Public Class SurfaceElementManager
   Private Function BodyToBeSkipped(j As Integer) As Boolean
     If Me.CBodies.CompoundBodyCollection(j).Elements.Count = 0 Then
       Return True
-    ElseIf Me.CBodies.CompoundBodyCollection(j).Elements.Count = 1 AndAlso Me.CBodies.CompoundBodyCollection(j).Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = StructureTreatment.None Then
+    ElseIf Me.CBodies.CompoundBodyCollection(j).Elements.Count = 1 AndAlso Me.CBodies.CompoundBodyCollection(j).Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Undefined Then
       Return True
     End If
     Return False

@@ -161,7 +161,7 @@ Partial Public Class TDB
         GuideLineSelectedCutterPenRW = GuideLineSelectedCutterPen.Width
 
         DirectionLinePen = New Pen(Color.Pink)
-        GuideLineTempPenRW = GuideLineTempPen.Width
+        DirectionLinePenRW = DirectionLinePen.Width
         DirectionLineGradient1Pen = New Pen(Color.FromArgb(180, Color.Pink.R, Color.Pink.G, Color.Pink.B))
         ' Same 0.8, 0.6 and 0.4 width steps as the temp guide line gradient.
         DirectionLinePenGradient1RW = DirectionLinePen.Width * 0.8
@@ -745,7 +745,7 @@ Partial Public Class TDB
         ElasticLine.Clear()
         CurrentFormat = f
         If CurrentFormat IsNot Nothing Then
-            FormatCursor = CustomCursors.CreateCursor(My.Resources.Resources.cursors_format, CustomCursors.HotSpotLocation.BottomLeft, CurrentFormat.Format.MyColor, CurrentFormat.Format.Name, 0, 0, Color.Magenta, True, 3, 2, 100, 255, 0, 0, 1)
+            FormatCursor = CustomCursors.CreateCursor(My.Resources.Resources.cursors_format, CustomCursors.HotSpotLocation.LowerLeft, CurrentFormat.Format.MyColor, CurrentFormat.Format.Name, 0, 0, Color.Magenta, True, 3, 2, 100, 255, 0, 0, 1)
         End If
         MouseMode = TDBMouseMode.PasteFormat
         UpdateMouseModeButtons()

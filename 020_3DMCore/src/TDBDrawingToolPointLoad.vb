@@ -12,7 +12,7 @@ Public Class TDBDrawingToolPointLoad
         MyBase.Completed()
         ' This condition reduces to Type = Wall, so only walls are marked modified.
         If Obj.Type <> TDB.TDBType.Plan AndAlso Obj.Type = TDB.TDBType.Wall Then
-            Obj.SetModified()
+            Obj.SetModified(False, False)
         End If
         ' The elastic line is cleared for every object type, not only walls.
         Obj.ElasticLine.Clear()

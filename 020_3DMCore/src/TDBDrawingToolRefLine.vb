@@ -8,7 +8,7 @@ Public Class TDBDrawingToolRefLine
         MyBase.Completed()
         ' Only a plan object turns the finished line into a reference line.
         If Obj.Type = TDB.TDBType.Plan Then
-            DirectCast(Obj, TDBPlan).CreateRefLine()
+            DirectCast(Obj, TDBPlan).CreateRefLine(True, Nothing, Nothing)
         Else
             Select Case Obj.Type
             End Select

@@ -172,7 +172,7 @@ Public Class TDBDrawingToolPlanOpening
     End Function
 
     Public Overrides Function Cursor() As Windows.Forms.Cursor
-        Return CustomCursors.CursorDrawPlanLine()
+        Return CustomCursors.CursorDrawPlanLine
     End Function
 
 
@@ -213,7 +213,7 @@ Public Class TDBDrawingToolVault
     End Function
 
     Public Overrides Function Cursor() As Windows.Forms.Cursor
-        Return CustomCursors.CursorDrawFloorRectangle()
+        Return CustomCursors.CursorDrawFloorRectangle
     End Function
 
 End Class

@@ -106,7 +106,7 @@ Public Class TDBEdge : Inherits TDBObjectLine
     'ritorna il punto di intersezione tra questo spigolo e un'altro
     Public Function CheckIntersection(ByVal e As TDBEdge) As TDBSnapPoint
         Dim Outofrange As Boolean
-        Dim p As Vector2F = Intersection(Me.p0.Point, Me.p1.Point, e.p0.Point, e.p1.Point, Outofrange)
+        Dim p As Vector2F = UtilBase.Intersection(Me.p0.Point, Me.p1.Point, e.p0.Point, e.p1.Point, Outofrange)
         If p Is Nothing Or Outofrange Then
             Return Nothing
         Else
@@ -237,13 +237,13 @@ Public Class TDBEdge : Inherits TDBObjectLine
     ''' </summary>
     Public Function EdgeString() As String
         Dim s As String
-        s = Me.p0.GetAsString & Model_Msg(20) & UtilBase.FormatStd(Me.p0.data) & ", "
+        s = Me.p0.GetAsString & model.Model_Msg(20) & UtilBase.FormatStd(Me.p0.data) & ", "
         For i = 0 To MeshPoints.Count - 1
 
-            s = s & Me.MeshPoints(i).GetAsString & Model_Msg(21) & _
+            s = s & Me.MeshPoints(i).GetAsString & model.Model_Msg(21) & _
                     UtilBase.FormatStd(Me.MeshPoints(i).data) & ", "
         Next
-        s = s & Me.p1.GetAsString & Model_Msg(22) & UtilBase.FormatStd(Me.p1.data) & "."
+        s = s & Me.p1.GetAsString & model.Model_Msg(22) & UtilBase.FormatStd(Me.p1.data) & "."
         Return s
     End Function
 
@@ -304,7 +304,7 @@ Public Class TDBEdge : Inherits TDBObjectLine
                                     Dim pe As TDBPoint = New TDBPoint(Me.p1.x + disp * versor.x, Me.p1.y + disp * versor.y, 0)
                                     ' The zigzag is drawn with Me.Pen, so it comes right after
                                     ' Adopt has picked the restraint pen.
-                                    DrawZigZag(gr, Me.Pen, ps.Point, pe.Point)
+                                    DrawZigZag(gr, Me.Pen, ps.Point, pe.Point, 10)
 
                                 Case TDBFloorOutOfPlaneItem.RestraintEnum.Friction
                                     Adopt(Floor.ParentPlan.FloorAmmorsFriction, Floor.ParentPlan.FloorAmmorsFrictionRW, False)
@@ -320,8 +320,7 @@ Public Class TDBEdge : Inherits TDBObjectLine
 
                                     Dim ps As TDBPoint = New TDBPoint(Me.p0.x + disp * versor.x, Me.p0.y + disp * versor.y, 0)
                                     Dim pe As TDBPoint = New TDBPoint(Me.p1.x + disp * versor.x, Me.p1.y + disp * versor.y, 0)
-                                    ' Same geometry as Rigid, but with its own pen and an
-                                    ' extra argument of 10 to DrawZigZag.
+                                    ' Same geometry as Rigid, but with its own pen.
                                     DrawZigZag(gr, Me.Pen, ps.Point, pe.Point, 10)
 
                             End Select

@@ -877,8 +877,8 @@ Public Class TDBElasticLine
 
 
         ' Item(0) requires at least one object being edited.
-        If Parent.MultipleObjectCurrentlyEditing.Item(0).IsRegion Then
-            Dim rg As TDBObjectRegion = CType(Parent.MultipleObjectCurrentlyEditing.Item(0), TDBObjectRegion)
+        If Parent.MultipleObjectCurrentlyEditing(0).IsRegion Then
+            Dim rg As TDBObjectRegion = CType(Parent.MultipleObjectCurrentlyEditing(0), TDBObjectRegion)
             If rg.AllowNonRectangular Then
                 Parent.CoordinateContainerControl.ToolStripButton16.Enabled = True
             Else
@@ -1217,7 +1217,7 @@ Public Class TDBElasticLine
 
             Case TDB.TDBType.Plan
 
-                If Parent.MultipleObjectCurrentlyEditing.Item(0).Type <> TDBObject.TDBObjectType.PlanLine Then
+                If Parent.MultipleObjectCurrentlyEditing(0).Type <> TDBObject.TDBObjectType.PlanLine Then
 
                 Else
                     Dim pc As New TDBPointCollection
@@ -1244,7 +1244,7 @@ Public Class TDBElasticLine
 
 
             Case TDB.TDBType.Wall
-                If Parent.MultipleObjectCurrentlyEditing.Item(0).Type <> TDBObject.TDBObjectType.FrameGeometry Then
+                If Parent.MultipleObjectCurrentlyEditing(0).Type <> TDBObject.TDBObjectType.FrameGeometry Then
 
                 Else
                     Dim pc As New TDBPointCollection

@@ -262,7 +262,7 @@ Public Class TDBFloorOutOfPlaneItem
 
     Public Function GetAutoRestraint(ByRef resSide As TDBFloorOutOfPlaneItem.RestraintSideEnum) As TDBFloorOutOfPlaneItem.RestraintEnum
         ' An elastic floor is never restrained. The cast throws if Format is not a FloorTemplate.
-        If CType(Floor.Format, FloorTemplate).StructuralBehaviour = structuralBehavioursEnum.Elastico Then
+        If CType(Floor.Format, FloorTemplate).StructuralBehaviour = FloorTemplate.StructuralType.Plate Then
 			Return RestraintEnum.Free
 		Else
 			Dim c As Single

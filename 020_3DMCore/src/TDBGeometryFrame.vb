@@ -179,7 +179,7 @@ Public Class TDBGeometryFrame
     End Sub
 
     Public Sub NewArrow(p0 As TDBPoint, p1 As TDBPoint)
-        Arrow = New TDBArrow(Parent, p0)
+        Arrow = New TDBArrow(Parent, p0, 0, False)
         Arrow.SetDirection(p1, p0)
         Arrow.ScaleTo(50)
     End Sub
@@ -256,7 +256,7 @@ Public Class TDBGeometryFrame
         ' (0.8,-0.6,0).
         If wall Is Nothing OrElse wall.Id = 0 Then
             Dim RefSysGlob As ReferenceSystem = GetReferenceSystem()
-            gr = New ReferenceSystem("", model, , , , Nothing)
+            gr = New ReferenceSystem("", model, Model.RSCollectionType.Global, 0, 0, Nothing)
             gr.Origin.x = V0.x
             gr.Origin.y = V0.y
             gr.Origin.z = 0.0!
@@ -590,7 +590,7 @@ a1:
             End If
         Next
 
-        ShowMessage.CustomBoxMsgs("TDBGeometryFrame_errframe", vbExclamation)
+        ShowMessage.CustomBoxMsgs("TDBGeometryFrame_errframe", vbExclamation, "3DMacro")
         Return False
 
     End Function

@@ -457,7 +457,7 @@ Public Class TDBGeometryRegion
                     SelectedBrush = ParentWall.GeometryRegionFillManagedSelectedBrush
                     HighlightedBrush = ParentWall.GeometryRegionFillManagedHighlightedBrush
                 Else
-                    If Format.FormatType = FormatSources.formatType.MasonryPanel Then
+                    If Format.FormatType = formatType.MasonryPanel Then
                         NormalBrush = ParentWall.GeometryRegionFillManagedNormalBrush
                         SelectedBrush = ParentWall.GeometryRegionFillManagedSelectedBrush
                         HighlightedBrush = ParentWall.GeometryRegionFillManagedHighlightedBrush
@@ -1031,7 +1031,7 @@ Public Class TDBGeometryRegion
         Dim divider0 As TDBPoint = Nothing
         ' Files that have BFILE_FORMAT but no BFILE_FORMATTYPE load the index against the masonry
         ' panel templates.
-        Dim tmpFormatType As FormatSources.formatType = FormatSources.formatType.MasonryPanel
+        Dim tmpFormatType As formatType = formatType.MasonryPanel
 
         BFileCheckAdd(nfile)
 
@@ -1061,14 +1061,14 @@ Public Class TDBGeometryRegion
                     SetManagedMesh(GetBoolean(nfile))
 
                 Case BFILE_FORMATTYPE
-                    tmpFormatType = CType(GetInteger(nfile), FormatSources.formatType)
+                    tmpFormatType = CType(GetInteger(nfile), formatType)
 
                 Case BFILE_FORMAT
 
                     Select Case tmpFormatType
-                        Case FormatSources.formatType.MasonryPanel
+                        Case formatType.MasonryPanel
                             Format = model.Elements.PanelTemplates.PastableFormatCollection(GetInteger(nfile))
-                        Case FormatSources.formatType.RCWall
+                        Case formatType.RCWall
                             Format = model.Elements.RCWallTemplates.PastableFormatCollection(GetInteger(nfile))
                         Case Else
                             ' For an unknown format type a message is shown and the first panel
@@ -1495,7 +1495,7 @@ Public Class TDBGeometryRegion
                 If Format Is Nothing Then
                     Adopt(Format.ObjectBrushAlt)
                 Else
-                    If Format.FormatType = FormatSources.formatType.MasonryPanel Then
+                    If Format.FormatType = formatType.MasonryPanel Then
                         Adopt(Format.ObjectBrushAlt)
                     Else
                         Adopt(Format.ObjectBrushAlt3)
@@ -1661,7 +1661,7 @@ Public Class TDBGeometryRegion
 
 
             If IsFillRegular() Then
-                If Format.FormatType = FormatSources.formatType.MasonryPanel Then
+                If Format.FormatType = formatType.MasonryPanel Then
                     Return CType(Format, MasonryWallTemplate).MasonryMaterial
 
                 Else
@@ -1671,7 +1671,7 @@ Public Class TDBGeometryRegion
 
                 For Each gref As TDBGeometryRegion In ParentWall.Regions
                     If gref.IsFillRegular() AndAlso IsIncludedIn(gref, 0) AndAlso Not gref.Format Is Nothing Then
-                        If gref.Format.FormatType = FormatSources.formatType.MasonryPanel Then
+                        If gref.Format.FormatType = formatType.MasonryPanel Then
                             Return CType(gref.Format, MasonryWallTemplate).MasonryMaterial
                         Else
                             Return Nothing
@@ -1696,7 +1696,7 @@ Public Class TDBGeometryRegion
 
         'Registra la modifica
         ModifiedState.SetModifiedGeometry()
-        Parent.SetModified()
+        Parent.SetModified(False, False)
 
     End Sub
 

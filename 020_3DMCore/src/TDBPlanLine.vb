@@ -614,7 +614,7 @@ Public Class TDBPlanLine
                         Adopt(ParentPlan.IDCircleBackgroundBrush)
                     End If
                 End If
-                gr.FillEllipse(Brush, 0.5 * (p0.x + p1.x) - size, 0.5 * (p0.y + p1.y) - size, 2 * size, 2 * size)
+                gr.FillEllipse(Brush, CSng(0.5 * (p0.x + p1.x) - size), CSng(0.5 * (p0.y + p1.y) - size), 2 * size, 2 * size)
 
                 Dim m As Drawing.Drawing2D.Matrix = gr.Transform.Clone
 
@@ -1108,7 +1108,7 @@ Public Class TDBPlanLine
                         siff = gr.MeasureString(s, f, New Drawing.SizeF(1000, 1000), sfCenter)
                         If Selected Then
                             Dim bbb As New Drawing.SolidBrush(Col)
-                            gr.FillRectangle(bbb, Parent.PictureBox.View.ScaleFactor * 0.5 * (0.5 * (OffsetPoint0a.x + OffsetPoint0b.x) + 0.5 * (OffsetPoint1a.x + OffsetPoint1b.x)) - siff.Width / 2, -Parent.PictureBox.View.ScaleFactor * 0.5 * (0.5 * (OffsetPoint0a.y + OffsetPoint0b.y) + 0.5 * (OffsetPoint1a.y + OffsetPoint1b.y)) - siff.Height / 2, siff.Width, siff.Height)
+                            gr.FillRectangle(bbb, CSng(Parent.PictureBox.View.ScaleFactor * 0.5 * (0.5 * (OffsetPoint0a.x + OffsetPoint0b.x) + 0.5 * (OffsetPoint1a.x + OffsetPoint1b.x)) - siff.Width / 2), CSng(-Parent.PictureBox.View.ScaleFactor * 0.5 * (0.5 * (OffsetPoint0a.y + OffsetPoint0b.y) + 0.5 * (OffsetPoint1a.y + OffsetPoint1b.y)) - siff.Height / 2), siff.Width, siff.Height)
                         End If
 
                     End If
@@ -1715,7 +1715,7 @@ Public Class TDBPlanLine
 
         ' Intersections is not cleared first, so each call appends to the points already there.
         For Each L As TDBPlanLine In CType(Parent, TDBPlan).Lines
-            v = UtilModel.SafeTDBPoint(Intersection(L.p0.Point, L.p1.Point, Me.p0.Point, Me.p1.Point, sto, 0.001))
+            v = UtilModel.SafeTDBPoint(UtilBase.Intersection(L.p0.Point, L.p1.Point, Me.p0.Point, Me.p1.Point, sto, 0.001))
 
             If (Not sto) And v IsNot Nothing Then
                 Intersections.Add(v)
@@ -1789,7 +1789,7 @@ Public Class TDBPlanLine
                             Dim _p0 As TDBPoint = planlinea.p0
                             Dim _p1 As TDBPoint = planlinea.p1
 
-                            bpp = Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
+                            bpp = UtilBase.Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
                             If Not bi And Not bpp Is Nothing Then
                                 MeshPointsForFrameFull.AddIfNotPresent(bpp, 0.1)
                             End If
@@ -1803,7 +1803,7 @@ Public Class TDBPlanLine
                                 Dim _p0 As TDBPoint = frame.p0
                                 Dim _p1 As TDBPoint = frame.p1
 
-                                bpp = Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
+                                bpp = UtilBase.Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
                                 If Not bi And Not bpp Is Nothing Then
                                     MeshPointsForFrameFull.AddIfNotPresent(bpp, 0.1)
                                 End If
@@ -1865,7 +1865,7 @@ Public Class TDBPlanLine
                                 Dim _p0 As TDBPoint = planlinea.p0
                                 Dim _p1 As TDBPoint = planlinea.p1
 
-                                bpp = Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
+                                bpp = UtilBase.Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
                                 If Not bi And Not bpp Is Nothing Then
                                     Baya0.AddIfNotPresent(bpp, 0.1)
                                 End If
@@ -1879,7 +1879,7 @@ Public Class TDBPlanLine
                                     Dim _p0 As TDBPoint = frame.p0
                                     Dim _p1 As TDBPoint = frame.p1
 
-                                    Dim _bp As Vector2F = Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
+                                    Dim _bp As Vector2F = UtilBase.Intersection(_p0.Point, _p1.Point, p0.Point, p1.Point, bi, 0.001)
                                     If _bp Is Nothing Then
                                         bpp = Nothing
                                     Else
@@ -2881,7 +2881,7 @@ nextlevel:
         ' With InACycle, SetModified, FilletLines and RefreshForm are left to the caller, so a
         ' batch of splits refreshes only once.
         If Not InACycle Then
-            CType(parentplan, TDBPlan).SetModified()
+            CType(parentplan, TDBPlan).SetModified(False, False)
         End If
 
         ' The copy constructor sets Foundation to Nothing, so the foundation saved before the
@@ -3233,7 +3233,7 @@ nextlevel:
         Dim booo As Boolean
         ' Intersects the lines through the head midpoints of both walls, and returns Nothing when
         ' Intersection gives no point.
-        Dim v As Vector2F = Intersection(midp0.Point, midp1.Point, midl0.Point, midl1.Point, booo, 0.001)
+        Dim v As Vector2F = UtilBase.Intersection(midp0.Point, midp1.Point, midl0.Point, midl1.Point, booo, 0.001)
 
         If v Is Nothing Then Return Nothing
         Return New TDBPoint(v)
@@ -3434,11 +3434,11 @@ nextlevel:
         For Each l As TDBPlanLine In parentplan.Lines
             If Not (l Is Me) AndAlso l.OutOfPlaneRestraint Then
                 Dim c As Boolean
-                Dim vn As Vector2F = Intersection(p0.Point, p1.Point, l.p0.Point, l.p1.Point, c, 0.001)
+                Dim vn As Vector2F = UtilBase.Intersection(p0.Point, p1.Point, l.p0.Point, l.p1.Point, c, 0.001)
                 If Not vn Is Nothing Then
                     Dim vlp As New Vector2F(l.p1.Point, l.p0.Point)
                     vlp.Normalize()
-                    Dim y As Vector2F = Intersection(p, vcss, l.p0.Point, l.p1.Point, c, 0.001)
+                    Dim y As Vector2F = UtilBase.Intersection(p, vcss, l.p0.Point, l.p1.Point, c, 0.001)
                     If Not y Is Nothing And Not c Then
                         Return True
                     End If

@@ -52,10 +52,13 @@ Public Class TDBPointCollection
         List.Remove(point)
     End Sub
 
-    Default ReadOnly Property TDBPoint(ByVal index As Integer) As TDBPoint
+    Default Property Item(ByVal index As Integer) As TDBPoint
         Get
             Return CType(List(index), TDBPoint)
         End Get
+        Set(ByVal Value As TDBPoint)
+            List(index) = Value
+        End Set
     End Property
 
     Property TDBPointCollection(ByVal index As Integer) As TDBPoint

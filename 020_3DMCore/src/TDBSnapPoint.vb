@@ -265,7 +265,7 @@ Public Class TDBSnapPoint
           ' Wall is left unchanged when the record has no BFILE_WALL field.
           Wall = Me.model.Elements.Walls.WallCollection(BaseLyr.BinRead.GetInteger(nfile))
         Case Else
-          Throw New System.Exception(lang3dm.Language.GetFromDictionary("Msg_ErrReadFile"))
+          Throw New System.Exception(lang3dm.Language.GetString("Msg_ErrReadFile"))
       End Select
     Loop Until exitdo
     ' Reads one more code past the closing bracket so the stream is positioned for the next

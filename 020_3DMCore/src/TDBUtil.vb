@@ -2,6 +2,7 @@ Option Strict On
 Imports System.Math
 
 Imports BaseLyr
+Imports lang3dm
 Imports Res3dm
 Imports ThemeManagementUI
 

@@ -35,12 +35,12 @@ Public Class ThickFrame
         Node(1) = model.Elements.CatchNode(100, CentralNode.x, CentralNode.y, level_up, ModelElementFinder.ToleranceType.TDB, False)
         '
         ReDim Me.ComputationalNode(1)
-        Me.ComputationalNode(0) = model.Elements.CatchComputationalNode(TDBvalues.Computational_nodeType.ThickFrame, _
+        Me.ComputationalNode(0) = model.Elements.CatchComputationalNode(1, _
                                                                         CentralNode.x, CentralNode.y, _
                                                                         level_dn, _
                                                                         ModelElementFinder.ToleranceType.TDB)
 
-        Me.ComputationalNode(1) = model.Elements.CatchComputationalNode(TDBvalues.Computational_nodeType.ThickFrame, _
+        Me.ComputationalNode(1) = model.Elements.CatchComputationalNode(1, _
                                                                         CentralNode.x, CentralNode.y, _
                                                                         level_up, _
                                                                         ModelElementFinder.ToleranceType.TDB)
@@ -62,8 +62,8 @@ Public Class ThickFrame
         Dim N1, N2 As Node
         '
         For Each n As Node In points
-            N1 = model.Elements.CatchComputationalNode(TDBvalues.Computational_nodeType.ThickFrame, n.x, n.y, level_dn, ModelElementFinder.ToleranceType.TDB)
-            N2 = model.Elements.CatchComputationalNode(TDBvalues.Computational_nodeType.ThickFrame, n.x, n.y, level_up, ModelElementFinder.ToleranceType.TDB)
+            N1 = model.Elements.CatchComputationalNode(1, n.x, n.y, level_dn, ModelElementFinder.ToleranceType.TDB)
+            N2 = model.Elements.CatchComputationalNode(1, n.x, n.y, level_up, ModelElementFinder.ToleranceType.TDB)
 
             add_perimetral_line(N1, N2)
         Next
@@ -583,14 +583,14 @@ Public Class ThickFrame
         z2 = UtilBase.Max(Node(0).z, Node(1).z)
         '
         ReDim ComputationalNode(1)
-        Me.ComputationalNode(0) = model.Elements.CatchComputationalNode(TDBvalues.Computational_nodeType.ThickFrame, CentralNode.x, CentralNode.y, z1, ModelElementFinder.ToleranceType.Minimum)
-        Me.ComputationalNode(1) = model.Elements.CatchComputationalNode(TDBvalues.Computational_nodeType.ThickFrame, CentralNode.x, CentralNode.y, z2, ModelElementFinder.ToleranceType.Minimum)
+        Me.ComputationalNode(0) = model.Elements.CatchComputationalNode(1, CentralNode.x, CentralNode.y, z1, ModelElementFinder.ToleranceType.Minimum)
+        Me.ComputationalNode(1) = model.Elements.CatchComputationalNode(1, CentralNode.x, CentralNode.y, z2, ModelElementFinder.ToleranceType.Minimum)
 
     End Function
 
     Public Overrides ReadOnly Property Type As Integer
         Get
-            Return TDBvalues.ModelElementType.ThickFrame
+            Return ElementType.ThickFrame
         End Get
     End Property
 

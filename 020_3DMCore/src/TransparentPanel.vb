@@ -1,5 +1,5 @@
 Public Class TransparentPanel
-  Inherits Panel
+  Inherits System.Windows.Forms.Panel
   Public Sub New()
     MyBase.New()
     Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)

@@ -44,6 +44,77 @@ Public Module UtilModel
 
 #End Region
 
+#Region "UtilBase overloads"
+    ' Inside _3DMCore an unqualified name found in this module hides the imported UtilBase
+    ' overloads of the same name, so those are handed on from here.
+    Public Function DistanceBetween(ByVal x1 As Single, ByVal y1 As Single, ByVal z1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal z2 As Single) As Single
+        Return BaseLyr.UtilBase.DistanceBetween(x1, y1, z1, x2, y2, z2)
+    End Function
+    Public Function DistanceBetween(ByVal p1 As Vector3F, ByVal p2 As Vector3F) As Single
+        Return BaseLyr.UtilBase.DistanceBetween(p1, p2)
+    End Function
+    Public Function DistanceBetween(ByVal p1 As Vector2F, ByVal p2 As Vector2F) As Single
+        Return BaseLyr.UtilBase.DistanceBetween(p1, p2)
+    End Function
+    Public Function DistanceBetween(ByVal p1 As PointF, ByVal p2 As PointF) As Single
+        Return BaseLyr.UtilBase.DistanceBetween(p1, p2)
+    End Function
+    Public Function DistanceBetween2D(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single) As Single
+        Return BaseLyr.UtilBase.DistanceBetween2D(x1, y1, x2, y2)
+    End Function
+    Public Function DistanceBetween2D(ByVal p1 As Vector3F, ByVal p2 As Vector3F) As Single
+        Return BaseLyr.UtilBase.DistanceBetween2D(p1, p2)
+    End Function
+    Public Function Abscissa(ByVal Origin As Vector3F, ByVal Dir As Vector3F, ByVal Point As Vector3F) As Single
+        Return BaseLyr.UtilBase.Abscissa(Origin, Dir, Point)
+    End Function
+    Public Function Abscissa(ByVal Origin As Vector2F, ByVal Dir As Vector2F, ByVal Point As Vector2F) As Single
+        Return BaseLyr.UtilBase.Abscissa(Origin, Dir, Point)
+    End Function
+    Public Function AlignError(ByVal p As Vector3F, ByVal p1 As Vector3F, ByVal p2 As Vector3F) As Integer
+        Return BaseLyr.UtilBase.AlignError(p, p1, p2)
+    End Function
+    Public Function FormatUnits(ByVal value As Single, ByVal figure As DimensionalFigure, ByVal Units As UnitSet) As String
+        Return BaseLyr.UtilBase.FormatUnits(value, figure, Units)
+    End Function
+    Public Function FormatUnits(ByVal value As Single, ByVal figure As DimensionalFigure, ByVal Units As UnitSet, ByVal ns As Integer) As String
+        Return BaseLyr.UtilBase.FormatUnits(value, figure, Units, ns)
+    End Function
+    Public Function FormatUnits(ByVal value As Single, ByVal figure As DimensionalFigure, ByVal Syn As UnitsSynonym) As String
+        Return BaseLyr.UtilBase.FormatUnits(value, figure, Syn)
+    End Function
+    Public Function IntersectionEx(ByVal p1_ As Vector2F, ByVal p2_ As Vector2F, ByVal s1_ As Vector2F, ByVal s2_ As Vector2F) As Vector2F
+        Return BaseLyr.UtilBase.IntersectionEx(p1_, p2_, s1_, s2_)
+    End Function
+    Public Function IsAlignedWith(ByVal p As Vector3F, ByVal p1 As Vector3F, ByVal p2 As Vector3F, Optional ByVal tol As Single = 1) As Integer
+        Return BaseLyr.UtilBase.IsAlignedWith(p, p1, p2, tol)
+    End Function
+    Public Function IsAlignedWith(ByVal p As Vector2F, ByVal p1 As Vector2F, ByVal p2 As Vector2F, Optional ByVal tol As Single = 1) As Integer
+        Return BaseLyr.UtilBase.IsAlignedWith(p, p1, p2, tol)
+    End Function
+    Public Function IsAlignedWithEx(ByVal p As Vector2F, ByVal p1 As Vector2F, ByVal p2 As Vector2F, Optional ByVal tol As Single = 1) As Integer
+        Return BaseLyr.UtilBase.IsAlignedWithEx(p, p1, p2, tol)
+    End Function
+    Public Function IsAlignedWithEx(ByVal p As Vector3F, ByVal p1 As Vector3F, ByVal p2 As Vector3F, Optional ByVal tol As Single = 1) As Integer
+        Return BaseLyr.UtilBase.IsAlignedWithEx(p, p1, p2, tol)
+    End Function
+    Public Function IsRectangle(ByVal Points As Vector2FCollection, Optional ByVal tol As Single = 0) As Boolean
+        Return BaseLyr.UtilBase.IsRectangle(Points, tol)
+    End Function
+    Public Function LinesSuperposition(ByVal lp0 As Vector2F, ByVal lp1 As Vector2F, ByVal p0 As Vector2F, ByVal p1 As Vector2F, Optional ByVal tol As Single = 1) As LinesSuperpositionCode
+        Return BaseLyr.UtilBase.LinesSuperposition(lp0, lp1, p0, p1, tol)
+    End Function
+    Public Function LinesSuperposition(ByVal q0 As Vector3F, ByVal q1 As Vector3F, ByVal p0 As Vector3F, ByVal p1 As Vector3F, Optional ByVal tol As Single = 1) As LinesSuperpositionCode
+        Return BaseLyr.UtilBase.LinesSuperposition(q0, q1, p0, p1, tol)
+    End Function
+    Public Sub Swap(ByRef a As Integer, ByRef b As Integer)
+        BaseLyr.UtilBase.Swap(a, b)
+    End Sub
+    Public Sub Swap(ByRef a As Single, ByRef b As Single)
+        BaseLyr.UtilBase.Swap(a, b)
+    End Sub
+#End Region
+
     Public Function FormatUnits(ByVal value As Single, ByVal figure As BaseLyr.DimensionalFigure, ByVal model As Model) As String
         FormatUnits = BaseLyr.UtilBase.FormatUnits(value, figure, model.CurrentUnits)
     End Function
@@ -230,14 +301,14 @@ Public Module UtilModel
             Case SpringState.SlipCompression, SpringState.PlasticCompression, SpringState.SlipTraction, _
                  SpringState.PlasticTraction, SpringState.CoulombPlastic1, SpringState.PMMPlastic, SpringState.CoulombSlip, _
                  SpringState.CoulombPlastic2, SpringState.CoulombSoft
-                Return dxi.DXiView.MaterialEnum.matSpringYield
+                Return dxi.DXiView.MaterialEnum.SpringStatePlastic
             Case SpringState.Unloaded
-                Return dxi.DXiView.MaterialEnum.matSpring
+                Return dxi.DXiView.MaterialEnum.SpringStateUnloaded
             Case SpringState.ElasticCompression, SpringState.ElasticTraction, _
                  SpringState.PMMElastic, SpringState.CoulombElastic, SpringState.CoulombElasticReturn
-                Return dxi.DXiView.MaterialEnum.matSpringElastic
+                Return dxi.DXiView.MaterialEnum.SpringStateElastic
             Case SpringState.RuptureCompression, SpringState.RuptureTraction, SpringState.PMMRupture, SpringState.PMMOutN, SpringState.CoulombRupture
-                Return dxi.DXiView.MaterialEnum.matSpringRupture
+                Return dxi.DXiView.MaterialEnum.SpringStateRupture
         End Select
     End Function
 

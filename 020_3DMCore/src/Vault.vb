@@ -64,7 +64,7 @@ Public Class Vault
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return ElementsTypeEnum.VAULT
+            Return Model.elemVault
         End Get
     End Property
 

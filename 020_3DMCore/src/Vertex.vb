@@ -941,14 +941,14 @@ Public Class Vertex
 
                 Case AnalysisState.PreCheckOk, AnalysisState.Finished
 
-                    If model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(VertexSpringGroupIndex.Diagonal) Is Nothing Then
+                    If model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(Model.SpringType.Diagonal) Is Nothing Then
                         Return SpringState.Unloaded
-                    ElseIf model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(VertexSpringGroupIndex.Diagonal).SpringResponses(i) Is Nothing Then
+                    ElseIf model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(Model.SpringType.Diagonal).SpringResponses(i) Is Nothing Then
                         Return SpringState.Unloaded
-                    ElseIf model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(VertexSpringGroupIndex.Diagonal).SpringResponses(i).State Is Nothing Then
+                    ElseIf model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(Model.SpringType.Diagonal).SpringResponses(i).State Is Nothing Then
                         Return SpringState.Unloaded
                     Else
-                        Return model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(VertexSpringGroupIndex.Diagonal).SpringResponses(i).State.data(0)
+                        Return model.Response.WallResponses(Wall.ModelIndex).VertexResponses(WallIndex).SpringGroupResponses(Model.SpringType.Diagonal).SpringResponses(i).State.data(0)
                     End If
             End Select
         End If
@@ -1055,6 +1055,9 @@ Public Class Vertex
     ''' view needs is missing: ComputationalNode in the computational view, NodeA otherwise.
     ''' </summary>
     Public Overrides Sub UpdatePolygons(Optional ByVal Undeformed As Boolean = False)
+        ' The CAM stripes drawn on the faces: those of the overriding features, if any (as Panel).
+        Dim CAM As CAMStripesTemplate = Nothing
+        If OverridingFeatures IsNot Nothing Then CAM = OverridingFeatures.CAM
         Dim i As Integer
         Dim d1, d2, d3 As Single
 
@@ -1540,16 +1543,16 @@ Public Class Vertex
         Dim dir As New Vector3F(Normal)
         If Not model.ShowComputationalModel And model.ViewOptions.ShowElementThickness And Not model.ViewOptions.QuickRegen Then
             If OverridingFeatures Is Nothing Then
-                AttachedDrawings.Polygon(0).Update(x0, y0, z0, GetThickness, GetHeight, dir, GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, CAM, True, False, Nothing, False, 100, True, True)
-                AttachedDrawings.Polygon(1).Update(x1, y1, z1, GetThickness, GetHeight, dir.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, CAM, False, False, Nothing, False, 100, True, True)
+                AttachedDrawings.Polygon(0).Update(x0, y0, z0, GetThickness, H, dir, GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, CAM, True, False, Nothing, False, 100, True, True)
+                AttachedDrawings.Polygon(1).Update(x1, y1, z1, GetThickness, H, dir.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, CAM, False, False, Nothing, False, 100, True, True)
             Else
                 If OverridingFeatures.OverrideCAM Then
                     If OverridingFeatures.SomeOverrideButCAM Then
-                        AttachedDrawings.Polygon(0).Update(x0, y0, z0, GetThickness, GetHeight, dir, GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, OverridingFeatures.CAM, True, False, Nothing, False, 100, True, True)
-                        AttachedDrawings.Polygon(1).Update(x1, y1, z1, GetThickness, GetHeight, dir.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, OverridingFeatures.CAM, False, False, Nothing, False, 100, True, True)
+                        AttachedDrawings.Polygon(0).Update(x0, y0, z0, GetThickness, H, dir, GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, OverridingFeatures.CAM, True, False, Nothing, False, 100, True, True)
+                        AttachedDrawings.Polygon(1).Update(x1, y1, z1, GetThickness, H, dir.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GHOSTCOLOR, OverridingFeatures.CAM, False, False, Nothing, False, 100, True, True)
                     Else
-                        AttachedDrawings.Polygon(0).Update(x0, y0, z0, GetThickness, GetHeight, dir, GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, OverridingFeatures.CAM, True, False, Nothing, False, 100, True, True)
-                        AttachedDrawings.Polygon(1).Update(x1, y1, z1, GetThickness, GetHeight, dir.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, OverridingFeatures.CAM, False, False, Nothing, False, 100, True, True)
+                        AttachedDrawings.Polygon(0).Update(x0, y0, z0, GetThickness, H, dir, GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, OverridingFeatures.CAM, True, False, Nothing, False, 100, True, True)
+                        AttachedDrawings.Polygon(1).Update(x1, y1, z1, GetThickness, H, dir.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, OverridingFeatures.CAM, False, False, Nothing, False, 100, True, True)
                     End If
                 End If
             End If
@@ -1558,7 +1561,7 @@ Public Class Vertex
             AttachedDrawings.ConnectPolygons(0, 1, 2, ElementAttachedDrawings.ConnectionSchemeEnum.Vertex, model.UI.DXView.textures(108), 0)
         Else
             ' Computational or quick view: a single flat green triangle built on x, y and z.
-            AttachedDrawings.Polygon(0).Update(x, y, z, GetThickness, GetHeight, Normal, Nothing, dxi.DXiView.MaterialEnum.CL_GREEN, Nothing, False, False, Nothing, False, 100, True, True)
+            AttachedDrawings.Polygon(0).Update(x, y, z, GetThickness, H, Normal, Nothing, dxi.DXiView.MaterialEnum.CL_GREEN, Nothing, False, False, Nothing, False, 100, True, True)
         End If
         '-----------------------------------------------------------------------------------------
         If Not model.ShowComputationalModel And model.ViewOptions.ShowElementThickness And Not model.ViewOptions.QuickRegen Then
@@ -1620,8 +1623,8 @@ Public Class Vertex
 
                 AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, Color.AliceBlue, Color.AliceBlue, False))
                 AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, Color.AliceBlue, Color.AliceBlue, False))
-                AttachedDrawings.AdditionalFaces.PolygonCollection(e).Update(x0, y0, z0, sp0, GetHeight - LinkH0, Normal, GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
-                AttachedDrawings.AdditionalFaces.PolygonCollection(e + 1).Update(x1, y1, z1, sp0, GetHeight - LinkH0, Normal.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
+                AttachedDrawings.AdditionalFaces.PolygonCollection(e).Update(x0, y0, z0, sp0, H - LinkH0, Normal, GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
+                AttachedDrawings.AdditionalFaces.PolygonCollection(e + 1).Update(x1, y1, z1, sp0, H - LinkH0, Normal.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
                 AttachedDrawings.ConnectAdditionalFaces(Me, e, e + 1, ElementAttachedDrawings.ConnectionSchemeEnum.Vertex)
                 ' e becomes the index of the next pair. After the first link Count is 2, so the
                 ' second pair starts at 2.
@@ -1678,8 +1681,8 @@ Public Class Vertex
 
                 AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, Color.AliceBlue, Color.AliceBlue, False))
                 AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, Color.AliceBlue, Color.AliceBlue, False))
-                AttachedDrawings.AdditionalFaces.PolygonCollection(e).Update(x0, y0, z0, sp1, GetHeight - sp1, Normal, GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
-                AttachedDrawings.AdditionalFaces.PolygonCollection(e + 1).Update(x1, y1, z1, sp1, GetHeight - sp1, Normal.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
+                AttachedDrawings.AdditionalFaces.PolygonCollection(e).Update(x0, y0, z0, sp1, H - sp1, Normal, GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
+                AttachedDrawings.AdditionalFaces.PolygonCollection(e + 1).Update(x1, y1, z1, sp1, H - sp1, Normal.MultipliedBy(-1), GetTexture, dxi.DXiView.MaterialEnum.CL_GRAY, CAM, False, False, Nothing, False, 100, True, True)
                 AttachedDrawings.ConnectAdditionalFaces(Me, e, e + 1, ElementAttachedDrawings.ConnectionSchemeEnum.Vertex)
                 e = e + AttachedDrawings.AdditionalFaces.Count
             End If
@@ -2060,7 +2063,7 @@ Public Class Vertex
         End If
     End Function
 
-    Public Overrides Sub DrawSprings(ByVal DXView As dxi.DXModelView, ByVal DrawingMode As MainModelDrawer.DrawingModeType)
+    Public Overrides Sub DrawSprings(ByVal DXView As DXModelView, ByVal DrawingMode As MainModelDrawer.DrawingModeType)
 
     End Sub
 
@@ -2301,12 +2304,12 @@ Public Class Vertex
                         End If
                     Next
                 ' Legacy material tags: the integer is consumed and ignored.
-                Case DF_MATOLD_MATBENDING
+                Case BFILE_MATBENDING
                     tmpint = BinRead.GetInteger(nfile)
-                Case DF_MATOLD_MATSLIDING
+                Case BFILE_MATSLIDING
                     tmpint = BinRead.GetInteger(nfile)
 
-                Case DF_ORIENT190
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
                     tmpint = BinRead.GetInteger(nfile)
                     inSerializeOrient(nfile)
 
@@ -2336,7 +2339,7 @@ Public Class Vertex
                 ' End of this element's block; the code read next is discarded.
                 ' NodeAssigned(False) rebuilds joints and geometry from the loaded nodes without
                 ' touching the reference system. TreeNode must already exist at this point.
-                Case BDataFiles.FSO_fileend
+                Case FileUtilities.BFILE_EOD
                     BinRead.GetCode(nfile) 'and gives back the FSO_bracketinit !
                     'then gives the FSO_bracketclose
                     NodeAssigned(False)

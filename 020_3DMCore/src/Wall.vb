@@ -140,7 +140,7 @@ Public Class Wall
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return ElementsTypeEnum.WALL
+            Return Model.elemWall
         End Get
     End Property
 

@@ -1,4 +1,5 @@
 Imports BaseLyr
+Imports lang3dm
 Public MustInherit Class WallElement
     Inherits StructuralElement
     Public nNodes As Integer

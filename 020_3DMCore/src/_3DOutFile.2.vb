@@ -19,7 +19,7 @@ Partial Public Module _3DOutFile
 
 
     '---------------------------------------------------------------
-    Private Sub GetSLPanF(ByVal An As Analysis, ByVal Wall As Model.Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
+    Private Sub GetSLPanF(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         ' Reads one step of panel forces from the "PanF" segment file into the wall's panel
         ' responses.
@@ -119,7 +119,7 @@ Partial Public Module _3DOutFile
     End Sub
 
     '-----------
-    Private Sub GetSLPanS(ByVal An As Analysis, ByVal Wall As Model.Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
+    Private Sub GetSLPanS(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         ' Reads one step of diagonal spring displacement, force and parameters per panel from the
         ' "Pans" segment file.
@@ -231,7 +231,7 @@ Partial Public Module _3DOutFile
     ''' Reads one step of diagonal spring states, one integer per spring, from the "PanSt" segment
     ''' file.
     ''' </summary>
-    Private Sub GetSLPanSt(ByVal An As Analysis, ByVal Wall As Model.Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
+    Private Sub GetSLPanSt(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         Dim i, j As Integer
         Dim fs As FileStream
@@ -291,7 +291,7 @@ Partial Public Module _3DOutFile
 
     End Sub
     '---------------------------------------------------------------
-    Public Sub GetPanelSpringsResponse(ByVal An As Analysis, ByVal Pan0 As Panel, ByVal SegmentStart As Integer, ByRef SpringResponse0 As SpringResponse, ByRef SpringResponse1 As SpringResponse, ByVal Alloc As Boolean, ByVal TotalStepsForAllocation As Integer, Optional ByVal AllWall As Model.Surface = Nothing)
+    Public Sub GetPanelSpringsResponse(ByVal An As Analysis, ByVal Pan0 As Panel, ByVal SegmentStart As Integer, ByRef SpringResponse0 As SpringResponse, ByRef SpringResponse1 As SpringResponse, ByVal Alloc As Boolean, ByVal TotalStepsForAllocation As Integer, Optional ByVal AllWall As Surface = Nothing)
 
         ' Reads the spring displacement, force and parameter history of one panel, or of every
         ' panel with AllWall. It starts at SegmentStart and follows into later segment files.
@@ -475,7 +475,7 @@ Partial Public Module _3DOutFile
     End Sub
 
     Public Sub GetPanelSpringsStatus(ByVal An As Analysis, ByVal Pan0 As Panel, ByVal SegmentStart As Integer, ByRef SpringResponse0 As SpringResponse, ByRef SpringResponse1 As _
-                                     SpringResponse, ByVal StartStep As Integer, Optional ByVal AllWall As Model.Surface = Nothing)
+                                     SpringResponse, ByVal StartStep As Integer, Optional ByVal AllWall As Surface = Nothing)
 
         ' Fills spring states into responses that are already allocated, starting at StartStep and
         ' following segment files the same way as GetPanelSpringsResponse.
@@ -573,7 +573,7 @@ Partial Public Module _3DOutFile
     End Sub
 
     '---------------------------------------------------------------
-    Public Function GetPanelHistory(ByVal An As Analysis, ByVal Panel0 As Panel, ByVal SegmentStart As Integer, ByVal Interfaces As PanelInterfaceInfoCollection, Optional ByVal PanelHistory As PanelHistory = Nothing, Optional ByVal TotalStepsForAllocation As Integer = 0, Optional ByVal StartingStep As Integer = 0, Optional ByVal AllWall As Model.Surface = Nothing, Optional ByVal frmElementResponse As FrmElementResponse = Nothing, Optional ByVal WhatToRead As Byte = &HFF, Optional ByVal DisplacementPhase As Boolean = False, Optional ByVal SingleSegment As Boolean = False) As PanelHistory
+    Public Function GetPanelHistory(ByVal An As Analysis, ByVal Panel0 As Panel, ByVal SegmentStart As Integer, ByVal Interfaces As PanelInterfaceInfoCollection, Optional ByVal PanelHistory As PanelHistory = Nothing, Optional ByVal TotalStepsForAllocation As Integer = 0, Optional ByVal StartingStep As Integer = 0, Optional ByVal AllWall As Surface = Nothing, Optional ByVal frmElementResponse As FrmElementResponse = Nothing, Optional ByVal WhatToRead As Byte = &HFF, Optional ByVal DisplacementPhase As Boolean = False, Optional ByVal SingleSegment As Boolean = False) As PanelHistory
         ' Builds or completes panel histories from the panel spring file and the interface spring
         ' file. Histories record per segment what was already read, so repeated calls only read
         ' what is still missing.
@@ -850,7 +850,7 @@ Partial Public Module _3DOutFile
     End Function
 
     '---------------------------------------------------------------
-    Private Sub GetSLQuaD(ByVal An As Analysis, ByVal Wall As Model.Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
+    Private Sub GetSLQuaD(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         ' Reads one step of 7 displacement values per quad from the "QuaD" segment file.
         Dim i, j As Integer

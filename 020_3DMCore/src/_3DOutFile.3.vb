@@ -466,7 +466,7 @@ Partial Public Module _3DOutFile
                                         ' in the file, so Record maps the k-th stored spring back
                                         ' to its index in the collection. With 3 springs, k = 0
                                         ' reads Record 2.
-                                        If j = Model.SpringType.Shear_X_SL_FL_FT Or j = Model.SpringType.NonLinearSpringOutONLY Or j = Model.SpringType.BuckShearY Or j = Model.SpringType.NonLinearSpringOutONLY_SL1 Then
+                                        If j = Model.SpringType.Transv1 Or j = Model.SpringType.TransvOut1 Or j = Model.SpringType.Sliding1 Or j = Model.SpringType.SlidingOut1 Then
                                             Record = _Springs.Count - 1 - k
                                         Else
                                             Record = k

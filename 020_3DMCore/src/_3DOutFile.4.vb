@@ -244,7 +244,7 @@ Partial Public Module _3DOutFile
 					TheInterfaceResponse = An.model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(ifc)
 
 					'Check for status and response parameters from all springs
-					For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+					For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 						'Retrieve spring of specified type
 						SpringCol = TheInterface.GetSpringsOfType(SpringType)
 						' Interfaces without springs of this type have no responses to rewind.
@@ -272,7 +272,7 @@ Partial Public Module _3DOutFile
 					' which is 48 bytes per step.
 					Dim NParam As Integer = 0
 					For ifc = 0 To Wall.Elements.Interfaces.Count - 1
-						For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+						For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 							SpringCol = Wall.Elements.Interfaces.InterfaceCollection(ifc).GetSpringsOfType(SpringType)
 							' Empty collections add nothing, so only Nothing needs skipping. The
 							' sum must cover the same springs, in the same order, as the read loop
@@ -296,7 +296,7 @@ Partial Public Module _3DOutFile
 					TheInterfaceResponse = An.model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(ifc)
 
 					'Read force parameters
-					For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+					For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 						'Retrieve spring of specified type
 						SpringCol = TheInterface.GetSpringsOfType(SpringType)
 						If SpringCol Is Nothing Then Continue For
@@ -398,7 +398,7 @@ Partial Public Module _3DOutFile
 											.SpringResponsesTransv1(i).AllocDisplacementParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransv1(i).AllocForceParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransv1(i).AllocStateParameters(SpringCol.SpringCollection(0).model)
-											.SpringResponsesTransv1(i).Rewind()
+											.SpringResponsesTransv1(i).Rewind(0)
 										Next
 									End With
 								Case Model.SpringType.Transv0
@@ -409,7 +409,7 @@ Partial Public Module _3DOutFile
 											.SpringResponsesTransv0(i).AllocDisplacementParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransv0(i).AllocForceParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransv0(i).AllocStateParameters(SpringCol.SpringCollection(0).model)
-											.SpringResponsesTransv0(i).Rewind()
+											.SpringResponsesTransv0(i).Rewind(0)
 										Next
 									End With
 								Case Model.SpringType.TransvOut0
@@ -420,7 +420,7 @@ Partial Public Module _3DOutFile
 											.SpringResponsesTransvOut0(i).AllocDisplacementParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransvOut0(i).AllocForceParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransvOut0(i).AllocStateParameters(SpringCol.SpringCollection(0).model)
-											.SpringResponsesTransvOut0(i).Rewind()
+											.SpringResponsesTransvOut0(i).Rewind(0)
 										Next
 									End With
 								Case Model.SpringType.TransvOut1
@@ -431,7 +431,7 @@ Partial Public Module _3DOutFile
 											.SpringResponsesTransvOut1(i).AllocDisplacementParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransvOut1(i).AllocForceParameters(SpringCol.SpringCollection(0).model)
 											.SpringResponsesTransvOut1(i).AllocStateParameters(SpringCol.SpringCollection(0).model)
-											.SpringResponsesTransvOut1(i).Rewind()
+											.SpringResponsesTransvOut1(i).Rewind(0)
 										Next
 									End With
 								Case Else
@@ -462,7 +462,7 @@ Partial Public Module _3DOutFile
 							SpringResponses(i).AllocDisplacementParameters(SpringCol.SpringCollection(0).model)
 							SpringResponses(i).AllocForceParameters(SpringCol.SpringCollection(0).model)
 							SpringResponses(i).AllocStateParameters(SpringCol.SpringCollection(0).model)
-							SpringResponses(i).Rewind()
+							SpringResponses(i).Rewind(0)
 						Next
 					End If
 				End If
@@ -489,7 +489,7 @@ Partial Public Module _3DOutFile
 						TheInterface = AllWallParam.Elements.Interfaces.InterfaceCollection(ifc)
 						'----------------------------------------------------
 						'Read force parameters
-						For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+						For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 							'Retrieve spring of specified type
 							SpringCol = TheInterface.GetSpringsOfType(SpringType)
 							If SpringCol Is Nothing Then Continue For
@@ -661,7 +661,7 @@ Partial Public Module _3DOutFile
 						'----------------------------------------------------
 
 						'Read status parameters
-						For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+						For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 
 							'Retrieve spring of specified type
 							SpringCol = TheInterface.GetSpringsOfType(SpringType)
@@ -763,7 +763,7 @@ Partial Public Module _3DOutFile
 					TheInterfaceResponse = An.model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(ifc)
 
 					'Check for status and response parameters from all springs
-					For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+					For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 						'Retrieve spring of specified type
 						SpringCol = TheInterface.GetSpringsOfType(SpringType)
 
@@ -798,7 +798,7 @@ Partial Public Module _3DOutFile
 						For ifc = 0 To Wall.Elements.Interfaces.Count - 1
 							TheInterface = Wall.Elements.Interfaces.InterfaceCollection(ifc)
 							'----------------------------------------------------
-							For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+							For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 								SpringCol = TheInterface.GetSpringsOfType(SpringType)
 								If SpringCol Is Nothing Then
 									Continue For
@@ -820,7 +820,7 @@ Partial Public Module _3DOutFile
 						TheInterface = Wall.Elements.Interfaces.InterfaceCollection(ifc)
 						TheInterfaceResponse = An.model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(ifc)
 						'----------------------------------------------------
-						For SpringType = SpringType.Diagonal To SpringType.PermExpansion
+						For SpringType = SpringType.Diagonal To SpringType.NumberOfSpringTypes
 							SpringCol = TheInterface.GetSpringsOfType(SpringType)
 							If SpringCol Is Nothing Then
 								Continue For

@@ -282,7 +282,7 @@ Partial Public Module _3DOutFile
                     ic_temp += 4
                   Next
                   If CurrentFrameHistory IsNot Nothing Then
-                    FRes.SetInternalParameters(FramePlaneEnum.XYPlane, Ut, IInt)
+                    FRes.SetInternalParameters(FramePlaneEnum.XYPlane, Ut, IInt, 0)
                   End If
                 Next IInt
                 If Frame.InternalParameters > 2 Then   ' reads additional parameters when there are more than 2
@@ -292,13 +292,13 @@ Partial Public Module _3DOutFile
                       ic_temp += 4
                     Next
                     If CurrentFrameHistory IsNot Nothing Then
-                      FRes.SetInternalParameters(FramePlaneEnum.XZPlane, Ut, IInt)
+                      FRes.SetInternalParameters(FramePlaneEnum.XZPlane, Ut, IInt, 0)
                     End If
                   Next IInt
                 End If
                 If FrameCheck Or (OnlyGlobalInWall Is Nothing And Frame0 Is Nothing) Then
-                  FRes.SetAxialParameters(Frame.AxialParameters, ULoc)
-                  FRes.SetFlexParameters(Frame.FlexParameters, U)
+                  FRes.SetAxialParameters(Frame.AxialParameters, ULoc, 0)
+                  FRes.SetFlexParameters(Frame.FlexParameters, U, 0)
                   ' The stored step index is the steps of earlier files (ic), plus the steps
                   ' already read in this file (nb), plus StartingStep. For example, with 50 steps
                   ' in the first file, the third step of the second file is stored at 52 +
@@ -307,8 +307,8 @@ Partial Public Module _3DOutFile
                     CurrentFrameHistory.HasBeenRead(WhatToReadEnum.FrameDisplacements, DisplacementPhase, SegIdx)
                   End If
                 ElseIf Frame Is Frame0 Then
-                  FRes.SetAxialParameters(nAxialPar, ULoc)
-                  FRes.SetFlexParameters(nFlexPar, U)
+                  FRes.SetAxialParameters(nAxialPar, ULoc, 0)
+                  FRes.SetFlexParameters(nFlexPar, U, 0)
                   CurrentFrameHistory.HasBeenRead(WhatToReadEnum.FrameDisplacements, DisplacementPhase, SegIdx)
                 End If
               Else
@@ -384,8 +384,8 @@ Partial Public Module _3DOutFile
                 ' skipped to keep the next frame aligned.
                 ic_temp += 4 * Frame.TotalInternalParameters
                 If FrameCheck Or (OnlyGlobalInWall Is Nothing And Frame0 Is Nothing) Then
-                  FRes.SetAxialForceParameters(Frame.AxialParameters, ULoc)
-                  FRes.SetFlexForceParameters(Frame.FlexParameters, U)
+                  FRes.SetAxialForceParameters(Frame.AxialParameters, ULoc, 0)
+                  FRes.SetFlexForceParameters(Frame.FlexParameters, U, 0)
                   If CurrentFrameHistory.SetHistory(FrameHistory.ResultTypeEnum.Force, FRes, ic + nb + StartingStep) Then
                     CurrentFrameHistory.HasBeenRead(WhatToReadEnum.FrameForces, DisplacementPhase, SegIdx)
                   End If
@@ -479,7 +479,7 @@ Partial Public Module _3DOutFile
                   nbDuct += 4
                   ' q values are read before CurrentFrameHistory is tested, so the q offset also
                   ' advances for frames that are not stored.
-                  If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then
+                  If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
                     sShearForce3 = BitConverter.ToSingle(InQDuct, nbDuct)
                     nbDuct += 4
                   End If
@@ -500,7 +500,7 @@ Partial Public Module _3DOutFile
                     End If
                   Next
                   'Only if the behaviour is Buckling -> reading shear in the y direction
-                  If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then
+                  If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
                     For IInt = 0 To Frame.nSegment - 1
                       ShearForce3 = BitConverter.ToSingle(contents, ic_temp)
                       ic_temp += 4
@@ -770,9 +770,9 @@ Partial Public Module _3DOutFile
       N = Frames.Count - 1
       For NN = 0 To N
         Frame = Frames.FrameCollection(NN)
-        If Frame.GetBehaviour <> FrameBehaviourEnum.NoBehaviour And Frame.GetInteraction Then
+        If Frame.GetBehaviour <> 1 And Frame.GetInteraction Then
           tt += Frame.nSegment
-          If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then tt += Frame.nSegment
+          If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then tt += Frame.nSegment
         End If
       Next NN
       xSeek(br, OnlyStep * tt * Len(ForzaAssiale))
@@ -792,7 +792,7 @@ Partial Public Module _3DOutFile
         N = Frames.Count - 1
         For NN = 0 To N
           Frame = Frames.FrameCollection(NN)
-          If Frame.GetBehaviour <> FrameBehaviourEnum.NoBehaviour Then
+          If Frame.GetBehaviour <> 1 Then
             If Debug OrElse Frame.GetInteraction = True Then
               FRes = Frame.FrameResponse
               For ns3 = 0 To Frame.nSegment - 1
@@ -803,7 +803,7 @@ Partial Public Module _3DOutFile
                   FRes.EnvelopeShear2Parameters(Shear, ns3, ic)
                 End If
               Next ns3
-              If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then
+              If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
                 For ns3 = 0 To Frame.nSegment - 1
                   Shear = BinRead.GetSingle(br)
                   If ic = 0 Or SetUntilStep Then
@@ -899,11 +899,11 @@ Partial Public Module _3DOutFile
     tt = 0
     For NN = 0 To Frames.Count - 1
       Frame = Frames.FrameCollection(NN)
-      If Frame.GetBehaviour <> FrameBehaviourEnum.NoBehaviour Then
+      If Frame.GetBehaviour <> 1 Then
         ' Each frame with a behaviour stores one ductility and rotation pair per segment, twice
         ' that on Buckling frames; tt counts the values in one step.
         tt += Frame.nSegment * 2
-        If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then tt += Frame.nSegment * 2
+        If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then tt += Frame.nSegment * 2
       End If
     Next NN
 
@@ -916,9 +916,9 @@ Partial Public Module _3DOutFile
       For NN = 0 To Frames.Count - 1
         Frame = Frames.FrameCollection(NN)
         If Frame.Id = Frame0.Id Then Exit For
-        If Frame.GetBehaviour <> FrameBehaviourEnum.NoBehaviour Then
+        If Frame.GetBehaviour <> 1 Then
           c += Frame.nSegment * 2
-          If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then c += Frame.nSegment * 2
+          If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then c += Frame.nSegment * 2
         End If
       Next NN
     End If
@@ -929,7 +929,7 @@ Partial Public Module _3DOutFile
     ' After the seek, only Frame0's own record is read.
     If Frame0 IsNot Nothing Then
       Frame = Frame0
-      If Frame.GetBehaviour <> FrameBehaviourEnum.NoBehaviour Then
+      If Frame.GetBehaviour <> 1 Then
         FRes = Frame.FrameResponse
         For I = 0 To Frame.nSegment - 1
           Duct2 = BinRead.GetSingle(br)
@@ -937,7 +937,7 @@ Partial Public Module _3DOutFile
           FRes.Duct2(I) = Duct2
           FRes.RotY2(I) = RotY2
         Next I
-        If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then
+        If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
           For I = 0 To Frame.nSegment - 1
             Duct3 = BinRead.GetSingle(br)
             RotY3 = BinRead.GetSingle(br)
@@ -950,7 +950,7 @@ Partial Public Module _3DOutFile
       ' All frames are read in order from the start of step stp.
       For NN = 0 To Frames.Count - 1
         Frame = Frames.FrameCollection(NN)
-        If Frame.GetBehaviour <> FrameBehaviourEnum.NoBehaviour Then
+        If Frame.GetBehaviour <> 1 Then
           FRes = Frame.FrameResponse
           For I = 0 To Frame.nSegment - 1
             Duct2 = BinRead.GetSingle(br)
@@ -958,7 +958,7 @@ Partial Public Module _3DOutFile
             FRes.Duct2(I) = Duct2
             FRes.RotY2(I) = RotY2
           Next I
-          If Frame.GetBehaviour = FrameBehaviourEnum.Buckling Then
+          If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
             For I = 0 To Frame.nSegment - 1
               Duct3 = BinRead.GetSingle(br)
               RotY3 = BinRead.GetSingle(br)

@@ -506,7 +506,7 @@ Partial Public Module _3DOutFile
 
 
         ' Periods are loaded on demand when a freshly run analysis has not yet read them.
-        If An.CurrentState = Analysis.State.NewlyRun AndAlso An.T Is Nothing Then GetModP(An)
+        If An.CurrentState = Analysis.anExec AndAlso An.T Is Nothing Then GetModP(An)
 
         Found = False
 
@@ -575,7 +575,7 @@ Partial Public Module _3DOutFile
         model.CurrentAn = s
 
 
-        If model.Elements.AUModal.CurrentState = Analysis.State.NewlyRun AndAlso model.Elements.AUModal.T Is Nothing Then GetModP(model.Elements.AUModal)
+        If model.Elements.AUModal.CurrentState = Analysis.anExec AndAlso model.Elements.AUModal.T Is Nothing Then GetModP(model.Elements.AUModal)
 
         Dim modaldispl As Single
 
@@ -673,14 +673,14 @@ Partial Public Module _3DOutFile
             ' shows 25.
             anstring = System.Math.Round(100 * conta / i, 0).ToString
 
-            If anStat.CurrentState <> Analysis.State.PreRun Then Call OnStart(
+            If anStat.CurrentState <> Analysis.anNotExec Then Call OnStart(
                 "Lettura risultati dell'analisi " & anStat.Name & ", fase 1 di 7, " & anstring & " %")
 
             ' When not after a run, only analyses still in PreRun are skipped. After a run, only
             ' analyses executed now, directly or through their force analysis, are processed.
             If Not AfterRun OrElse Not (anStat.ExecutedNow Or (anStat.ForceAnalysis IsNot Nothing AndAlso anStat.ForceAnalysis.ExecutedNow)) Then
                 If Not AfterRun Then
-                    If anStat.CurrentState = Analysis.State.PreRun Then
+                    If anStat.CurrentState = Analysis.anNotExec Then
                         Continue For
                     End If
                 Else
@@ -692,7 +692,7 @@ Partial Public Module _3DOutFile
 
                 If anStat.Events Is Nothing Then anStat.Events = New EventRecorder(model)
 
-                If anStat.CurrentState <> Analysis.State.PreRun Then Call OnStart(
+                If anStat.CurrentState <> Analysis.anNotExec Then Call OnStart(
                 "Lettura risultati dell'analisi " & anStat.Name & ", fase 2 di 7, " & anstring & " %")
                 For Each aW As Surface In model.Elements.Walls
                     For Each fr As Frame In aW.Elements.Frames
@@ -762,7 +762,7 @@ Partial Public Module _3DOutFile
 
                     an = anStat.ForceAnalysis
 
-                    If an.CurrentState <> Analysis.State.PreRun Then
+                    If an.CurrentState <> Analysis.anNotExec Then
 
                         Call OnStart(
                         "Lettura risultati dell'analisi " & anStat.Name & ", fase 3 di 7, " & anstring & " %")
@@ -792,7 +792,7 @@ Partial Public Module _3DOutFile
                 If Not anStat.DisplacementAnalysis Is Nothing Then
 
                     an = anStat.DisplacementAnalysis
-                    If an.CurrentState <> Analysis.State.PreRun Then
+                    If an.CurrentState <> Analysis.anNotExec Then
                         Call OnStart(
                         "Lettura risultati dell'analisi " & anStat.Name & ", fase 4 di 7, " & anstring & " %")
 
@@ -815,7 +815,7 @@ Partial Public Module _3DOutFile
 
                 If Not anStat.ForceAnalysis Is Nothing Then
                     an = anStat.ForceAnalysis
-                    If an.CurrentState <> Analysis.State.PreRun Then
+                    If an.CurrentState <> Analysis.anNotExec Then
 
                         Call OnStart(
                             "Lettura risultati dell'analisi " & anStat.Name & ", fase 5 di 7, " & anstring & " %")
@@ -827,7 +827,7 @@ Partial Public Module _3DOutFile
                 If Not anStat.DisplacementAnalysis Is Nothing Then
                     an = anStat.DisplacementAnalysis
 
-                    If an.CurrentState <> Analysis.State.PreRun Then
+                    If an.CurrentState <> Analysis.anNotExec Then
                         Call OnStart(
                             "Lettura risultati dell'analisi " & anStat.Name & ", fase 6 di 7, " & anstring & " %")
                         EventFile = an.Get3DNFilename(model)
@@ -845,7 +845,7 @@ Partial Public Module _3DOutFile
 
 
             Try
-                If anStat.CurrentState <> Analysis.State.PreRun Then Call OnStart(
+                If anStat.CurrentState <> Analysis.anNotExec Then Call OnStart(
                           "Lettura risultati dell'analisi " & anStat.Name & ", fase 7 di 7, " & anstring & " %")
                 ' Event steps are found only after all events of both analyses have been loaded.
                 anStat.FindEventSteps()

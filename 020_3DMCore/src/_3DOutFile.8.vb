@@ -93,7 +93,7 @@ Partial Public Module _3DOutFile
 												Next
 											End If
 										End If
-									ElseIf (mj.Element.Type = ElementType.Wall2Node) Or (mj.Element.Type = ElementType.Elem3NodeCurvedShell) Or (mj.Element.Type = ElementType.Elem4NodeShell) Or (mj.Element.Type = ElementType.Elem6NodeTriangularShell) Or (mj.Element.Type = ElementType.Elem8NodeShell) Then
+									ElseIf (mj.Element.Type = ElementType.Frame) Or (mj.Element.Type = ElementType.Body) Or (mj.Element.Type = ElementType.Panel) Or (mj.Element.Type = ElementType.Vertex) Or (mj.Element.Type = ElementType.Quad) Then
 										'quando ho un mj di un muro centrale gli cerco tutti gli altri mj essendo sempre a z minore sono gia stati gestiti quelli di una parte e sopra
 										If mj.BelongsTo Is Nothing Then
 											mjc = New AnalysisModelJointCollection
@@ -105,7 +105,7 @@ Partial Public Module _3DOutFile
 												' joint, and either its wall has ModelIndex > 0 or
 												' it is a 6- or 8-node shell. The starting joint
 												' itself is not tested on ModelIndex.
-												If ((mj1.Element.Type = ElementType.Wall2Node) Or (mj1.Element.Type = ElementType.Elem3NodeCurvedShell) Or (mj1.Element.Type = ElementType.Elem4NodeShell) Or (mj1.Element.Type = ElementType.Elem6NodeTriangularShell) Or (mj1.Element.Type = ElementType.Elem8NodeShell)) AndAlso (mj1.Element.GetAsWallElement.Wall.ModelIndex > 0 Or (mj1.Element.Type = ElementType.Elem6NodeTriangularShell) Or (mj1.Element.Type = ElementType.Elem8NodeShell)) AndAlso mj1.Element.GetAsWallElement.Wall Is mj.Element.GetAsWallElement.Wall AndAlso Math.Abs(mj.GetZ - mj1.GetZ) < 10 Then
+												If ((mj1.Element.Type = ElementType.Frame) Or (mj1.Element.Type = ElementType.Body) Or (mj1.Element.Type = ElementType.Panel) Or (mj1.Element.Type = ElementType.Vertex) Or (mj1.Element.Type = ElementType.Quad)) AndAlso (mj1.Element.GetAsWallElement.Wall.ModelIndex > 0 Or (mj1.Element.Type = ElementType.Vertex) Or (mj1.Element.Type = ElementType.Quad)) AndAlso mj1.Element.GetAsWallElement.Wall Is mj.Element.GetAsWallElement.Wall AndAlso Math.Abs(mj.GetZ - mj1.GetZ) < 10 Then
 													mjc.Add(mj1)
 												End If
 											Next
@@ -168,14 +168,14 @@ Partial Public Module _3DOutFile
 											Next
 										End If
 									End If
-								ElseIf (mj.Element.Type = ElementType.Wall2Node) Or (mj.Element.Type = ElementType.Elem3NodeCurvedShell) Or (mj.Element.Type = ElementType.Elem4NodeShell) Or (mj.Element.Type = ElementType.Elem6NodeTriangularShell) Or (mj.Element.Type = ElementType.Elem8NodeShell) Then
+								ElseIf (mj.Element.Type = ElementType.Frame) Or (mj.Element.Type = ElementType.Body) Or (mj.Element.Type = ElementType.Panel) Or (mj.Element.Type = ElementType.Vertex) Or (mj.Element.Type = ElementType.Quad) Then
 									'quando ho un mj di un muro centrale gli cerco tutti gli altri mj essendo sempre a z minore sono gia stati gestiti quelli di una parte e sopra
 									If mj.BelongsTo Is Nothing Then
 										mjc = New AnalysisModelJointCollection
 										mjc.Add(mj)
 										For j = i - 1 To 0 Step -1
 											mj1 = au.ModelPoints.FLNamedCollection(j)
-											If ((mj1.Element.Type = ElementType.Wall2Node) Or (mj1.Element.Type = ElementType.Elem3NodeCurvedShell) Or (mj1.Element.Type = ElementType.Elem4NodeShell) Or (mj1.Element.Type = ElementType.Elem6NodeTriangularShell) Or (mj1.Element.Type = ElementType.Elem8NodeShell)) AndAlso (mj1.Element.GetAsWallElement.Wall.ModelIndex > 0 Or (mj1.Element.Type = ElementType.Elem6NodeTriangularShell) Or (mj1.Element.Type = ElementType.Elem8NodeShell)) AndAlso mj1.Element.GetAsWallElement.Wall Is mj.Element.GetAsWallElement.Wall AndAlso Math.Abs(mj.GetZ - mj1.GetZ) < 10 Then
+											If ((mj1.Element.Type = ElementType.Frame) Or (mj1.Element.Type = ElementType.Body) Or (mj1.Element.Type = ElementType.Panel) Or (mj1.Element.Type = ElementType.Vertex) Or (mj1.Element.Type = ElementType.Quad)) AndAlso (mj1.Element.GetAsWallElement.Wall.ModelIndex > 0 Or (mj1.Element.Type = ElementType.Vertex) Or (mj1.Element.Type = ElementType.Quad)) AndAlso mj1.Element.GetAsWallElement.Wall Is mj.Element.GetAsWallElement.Wall AndAlso Math.Abs(mj.GetZ - mj1.GetZ) < 10 Then
 												mjc.Add(mj1)
 											End If
 										Next

@@ -9,17 +9,6 @@ Partial Public Module _3DOutFile
 	Private Sub xSeek(ByVal fs As System.IO.FileStream, ByVal pos As Integer)
 		fs.Position = pos
 	End Sub
-    ''' <summary>
-    ''' Exec
-    ''' </summary>
-	Public Property Exec() As Integer
-		Get
-			Exec = Exec_
-		End Get
-		Set(ByVal value As Integer)
-			Exec_ = value
-		End Set
-	End Property
 
 	Public Delegate Sub ShowLogEventHandler(ByVal sender As Object, ByVal e As String)
 

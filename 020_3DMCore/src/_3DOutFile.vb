@@ -195,7 +195,7 @@ Partial Public Module _3DOutFile
             For Each node In frmLoadAnalysis.ListView3.CheckedItems
                 NStepTot = NStepTot + CType(node.Tag, Analysis).nStepInFile
                 'Aggiungo il numero di step dellanalisi successiva
-                If CType(node.Tag, Analysis).type = EDBObjectType.OBJ_AUSTATIC Then
+                If CType(node.Tag, Analysis).type = AnalysisType.AUStatic Then
                     If CType(node.Tag, AUStatic).ForceAnalysis.CorrespondingDisplacementAnalysis IsNot Nothing Then
                         NStepTot = NStepTot + CType(node.Tag, AUStatic).ForceAnalysis.CorrespondingDisplacementAnalysis.nStep
                     End If
@@ -412,9 +412,9 @@ Partial Public Module _3DOutFile
             NPBar = NPBar + 1
         Next 'MW
 
-        If An.type = EDBObjectType.OBJ_AUMODAL Then GetModP(An)
+        If An.type = AnalysisType.Modal Then GetModP(An)
 
-        If An.type = EDBObjectType.OBJ_STATIC Then
+        If An.type = AnalysisType.StaticAnalysis Then
             ' A multimodal pushover depends on the modal analysis, so the modal data and
             ' GetMultiMod are loaded after the walls.
             If DirectCast(An, StaticAnalysis).ParentPush.IsMultimodal Then
@@ -549,7 +549,7 @@ Partial Public Module _3DOutFile
 
         ' Only analyses in the Clear state are checked. Any other state returns False without
         ' looking at the disk.
-        If An.CurrentState <> Analysis.StateType.Clear Then Return False
+        If An.CurrentState <> Analysis.anNotExec Then Return False
 
         If model.ModelSource.SourcePath Is Nothing Then Return False
 

@@ -178,34 +178,34 @@ Public Class _Interface
         Node(1) = node2
 
         Select Case elem1type
-            Case griElementType.ElementTypePanel
+            Case ElementType.Panel
                 Element(0) = model.Finder.FindPanel(elem1id)
-            Case griElementType.ElementTypeBody
+            Case ElementType.Body
                 Element(0) = model.Finder.FindBody(elem1id)
-            Case griElementType.ElementTypeSimpleBody
+            Case ElementType.SimpleBody
                 Element(0) = model.Finder.FindSimpleBody(elem1id)
-            Case griElementType.ElementTypeRestraint
+            Case ElementType.Restraint
                 Element(0) = model.Finder.FindRestraint(elem1id)
-            Case griElementType.ElementTypeFrame
+            Case ElementType.Frame
                 Element(0) = model.Finder.FindFrame(elem1id)
-            Case griElementType.ElementTypeThickFrame
+            Case ElementType.ThickFrame
                 Element(0) = model.Finder.FindThickFrame(elem1id)
             Case Else
                 Error 200
         End Select
 
         Select Case elem2type
-            Case griElementType.ElementTypePanel
+            Case ElementType.Panel
                 Element(1) = model.Finder.FindPanel(elem2id)
-            Case griElementType.ElementTypeBody
+            Case ElementType.Body
                 Element(1) = model.Finder.FindBody(elem2id)
-            Case griElementType.ElementTypeSimpleBody
+            Case ElementType.SimpleBody
                 Element(1) = model.Finder.FindSimpleBody(elem2id)
-            Case griElementType.ElementTypeRestraint
+            Case ElementType.Restraint
                 Element(1) = model.Finder.FindRestraint(elem2id)
-            Case griElementType.ElementTypeFrame
+            Case ElementType.Frame
                 Element(1) = model.Finder.FindFrame(elem2id)
-            Case griElementType.ElementTypeThickFrame
+            Case ElementType.ThickFrame
                 Element(1) = model.Finder.FindThickFrame(elem2id)
             Case Else
                 Error 200
@@ -422,32 +422,32 @@ Public Class _Interface
         TNSlidingOut0.Tag = New TreeNodeTag(Nothing, "Layer 0", "", Nothing, "")
         TNSlidingOut1.Tag = New TreeNodeTag(Nothing, "Layer 1", "", Nothing, "")
 
-        TNPlaneMolle.ImageIndex = griTreeIconIndex.Spring
-        TNPlaneMolle.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNBalcone.ImageIndex = griTreeIconIndex.Spring
-        TNBalcone.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNPlaneMolleTransv.ImageIndex = griTreeIconIndex.Spring
-        TNPlaneMolleTransv.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNPlaneMolleSliding.ImageIndex = griTreeIconIndex.Spring
-        TNPlaneMolleSliding.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNBalconeSlidingOut.ImageIndex = griTreeIconIndex.Spring
-        TNBalconeSlidingOut.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNSliding0.ImageIndex = griTreeIconIndex.Spring
-        TNSliding0.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNSliding1.ImageIndex = griTreeIconIndex.Spring
-        TNSliding1.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNTransversal0.ImageIndex = griTreeIconIndex.Spring
-        TNTransversal0.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNTransversal1.ImageIndex = griTreeIconIndex.Spring
-        TNTransversal1.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNSlidingOut0.ImageIndex = griTreeIconIndex.Spring
-        TNSlidingOut0.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNSlidingOut1.ImageIndex = griTreeIconIndex.Spring
-        TNSlidingOut1.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNSlidingOut.ImageIndex = griTreeIconIndex.Spring
-        TNSlidingOut.SelectedImageIndex = griTreeIconIndex.SpringActive
-        TNRotational.ImageIndex = griTreeIconIndex.Spring
-        TNRotational.SelectedImageIndex = griTreeIconIndex.SpringActive
+        TNPlaneMolle.ImageIndex = 7
+        TNPlaneMolle.SelectedImageIndex = 8
+        TNBalcone.ImageIndex = 7
+        TNBalcone.SelectedImageIndex = 8
+        TNPlaneMolleTransv.ImageIndex = 7
+        TNPlaneMolleTransv.SelectedImageIndex = 8
+        TNPlaneMolleSliding.ImageIndex = 7
+        TNPlaneMolleSliding.SelectedImageIndex = 8
+        TNBalconeSlidingOut.ImageIndex = 7
+        TNBalconeSlidingOut.SelectedImageIndex = 8
+        TNSliding0.ImageIndex = 7
+        TNSliding0.SelectedImageIndex = 8
+        TNSliding1.ImageIndex = 7
+        TNSliding1.SelectedImageIndex = 8
+        TNTransversal0.ImageIndex = 7
+        TNTransversal0.SelectedImageIndex = 8
+        TNTransversal1.ImageIndex = 7
+        TNTransversal1.SelectedImageIndex = 8
+        TNSlidingOut0.ImageIndex = 7
+        TNSlidingOut0.SelectedImageIndex = 8
+        TNSlidingOut1.ImageIndex = 7
+        TNSlidingOut1.SelectedImageIndex = 8
+        TNSlidingOut.ImageIndex = 7
+        TNSlidingOut.SelectedImageIndex = 8
+        TNRotational.ImageIndex = 7
+        TNRotational.SelectedImageIndex = 8
 
     End Sub
     ''' <summary>
@@ -466,13 +466,13 @@ Public Class _Interface
         If transv_layer0 And Not transv_layer1 Then
             Dist = 0
             Delta = 0
-            AddSpringBed(griSpringType.SpringTypeTransv0, NTransversalSprings, 1, Dist, Delta, 0)
+            AddSpringBed(Model.SpringType.Transv0, NTransversalSprings, 1, Dist, Delta, 0)
         End If
 
         If transv_layer1 And Not transv_layer0 Then
             Dist = 0
             Delta = 0
-            AddSpringBed(griSpringType.SpringTypeTransv1, NTransversalSprings, 1, Dist, Delta, 0)
+            AddSpringBed(Model.SpringType.Transv1, NTransversalSprings, 1, Dist, Delta, 0)
         End If
 
         ' With both layers the vd values are mirrored. Layer 0 gets 0 at element 0 and 0.5 at
@@ -482,7 +482,7 @@ Public Class _Interface
             Delta = 0.5
             Dim Dist1 As Single = 0.5
             Dim Delta1 As Single = 0
-            AddDoubleLayerSpringBed(griSpringType.SpringTypeTransv0, griSpringType.SpringTypeTransv1, NTransversalSprings, 1, Dist, Delta, Dist1, Delta1, 0)
+            AddDoubleLayerSpringBed(Model.SpringType.Transv0, Model.SpringType.Transv1, NTransversalSprings, 1, Dist, Delta, Dist1, Delta1, 0)
         End If
 
         ' Out-of-plane transversal rows repeat the same layer logic, with NTransversalRows rows
@@ -492,13 +492,13 @@ Public Class _Interface
             If transv_layer0 And Not transv_layer1 Then
                 Dist = 0
                 Delta = 0
-                AddSpringBed(griSpringType.SpringTypeTransv0_Out, NTransversalSprings, NTransversalRows, Dist, Delta, OutDist)
+                AddSpringBed(Model.SpringType.TransvOut0, NTransversalSprings, NTransversalRows, Dist, Delta, OutDist)
             End If
 
             If transv_layer1 And Not transv_layer0 Then
                 Dist = 0
                 Delta = 0
-                AddSpringBed(griSpringType.SpringTypeTransv1_Out, NTransversalSprings, NTransversalRows, Dist, Delta, OutDist)
+                AddSpringBed(Model.SpringType.TransvOut1, NTransversalSprings, NTransversalRows, Dist, Delta, OutDist)
             End If
 
             If (transv_layer0 And transv_layer1) Then
@@ -506,37 +506,37 @@ Public Class _Interface
                 Delta = 0.5
                 Dim Dist1 As Single = 0.5
                 Dim Delta1 As Single = 0
-                AddDoubleLayerSpringBed(griSpringType.SpringTypeTransv0_Out, griSpringType.SpringTypeTransv1_Out, NTransversalSprings, NTransversalRows, Dist, Delta, Dist1, Delta1, OutDist)
+                AddDoubleLayerSpringBed(Model.SpringType.TransvOut0, Model.SpringType.TransvOut1, NTransversalSprings, NTransversalRows, Dist, Delta, Dist1, Delta1, OutDist)
             End If
         End If
 
         ' Each in-plane sliding layer gets a single spring at index 0, which is the spring
         ' GetSlidingSpring reads.
         If slid_layer0 Then
-            AddSpring(griSpringType.SpringTypeSlid0, 0, 0, 0, 0, 0, 0, 0, 0)
+            AddSpring(Model.SpringType.Sliding0, 0, 0, 0, 0, 0, 0, 0, 0)
         End If
 
         If slid_layer1 Then
-            AddSpring(griSpringType.SpringTypeSlid1, 0, 0, 0, 0, 0, 0, 0, 0)
+            AddSpring(Model.SpringType.Sliding1, 0, 0, 0, 0, 0, 0, 0, 0)
         End If
 
         ' Each out-of-plane sliding layer gets two springs, index 0 and 1, read back by
         ' GetSlidingOutSpring.
         If slidout_layer0 Then
-            AddSpring(griSpringType.SpringTypeSlid0_Out, 0, 0, 0, 0, 0, 0, 0, 0)
-            AddSpring(griSpringType.SpringTypeSlid0_Out, 1, 0, 0, 0, 0, 0, 0, 0)
+            AddSpring(Model.SpringType.SlidingOut0, 0, 0, 0, 0, 0, 0, 0, 0)
+            AddSpring(Model.SpringType.SlidingOut0, 1, 0, 0, 0, 0, 0, 0, 0)
         End If
 
         If slidout_layer1 Then
-            AddSpring(griSpringType.SpringTypeSlid1_Out, 0, 0, 0, 0, 0, 0, 0, 0)
-            AddSpring(griSpringType.SpringTypeSlid1_Out, 1, 0, 0, 0, 0, 0, 0, 0)
+            AddSpring(Model.SpringType.SlidingOut1, 0, 0, 0, 0, 0, 0, 0, 0)
+            AddSpring(Model.SpringType.SlidingOut1, 1, 0, 0, 0, 0, 0, 0, 0)
         End If
 
     End Sub
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return griElementType.ElementTypeInterface
+            Return ElementType.Interface
         End Get
     End Property
     Public Overrides Sub UpdatePolygons(Optional ByVal Undeformed As Boolean = False)
@@ -551,7 +551,7 @@ Public Class _Interface
         lst.SetElement(Me)
         lst.BeginUpdate()
 
-        Dim ig As Integer
+        Dim ig As cEditableGroup
 
         MyBase.ShowProps(lst)
         ig = lst.AddGroup(Language.GetFromDictionary("Interface", "Interface_Msg010"), 0, Nothing)
@@ -723,7 +723,7 @@ Public Class _Interface
         SC.Add(a)
 
         TN = New TreeNode(a.ElementName(False))
-        TN.ImageIndex = model.InfoProvider.ElementTypeIconIndex(griElementType.ElementTypeSpring)
+        TN.ImageIndex = model.InfoProvider.ElementTypeIconIndex(ElementType.Spring)
         TN.SelectedImageIndex = TN.ImageIndex
 
         TN.Tag = New TreeNodeTag(a, a.ElementName(False))
@@ -768,10 +768,10 @@ Public Class _Interface
 
         ' Only transversal beds set TransversalSpan, which SpringTrasvArea multiplies by
         ' TransversalOutSpan.
-        If type = griSpringType.SpringTypeTransv0 _
-           Or type = griSpringType.SpringTypeTransv1 _
-           Or type = griSpringType.SpringTypeTransv0_Out _
-           Or type = griSpringType.SpringTypeTransv1_Out Then
+        If type = Model.SpringType.Transv0 _
+           Or type = Model.SpringType.Transv1 _
+           Or type = Model.SpringType.TransvOut0 _
+           Or type = Model.SpringType.TransvOut1 Then
             TransversalSpan = delta
         End If
     End Sub
@@ -801,10 +801,10 @@ Public Class _Interface
             Next
         Next
 
-        If type0 = griSpringType.SpringTypeTransv0 _
-           Or type0 = griSpringType.SpringTypeTransv1 _
-           Or type0 = griSpringType.SpringTypeTransv0_Out _
-           Or type0 = griSpringType.SpringTypeTransv1_Out Then
+        If type0 = Model.SpringType.Transv0 _
+           Or type0 = Model.SpringType.Transv1 _
+           Or type0 = Model.SpringType.TransvOut0 _
+           Or type0 = Model.SpringType.TransvOut1 Then
             TransversalSpan = delta
         End If
     End Sub
@@ -1014,20 +1014,20 @@ Public Class _Interface
     Public Function CurrentXDeformation(ByVal i As Integer) As Single
         If model.CurrentAn Is Nothing Then
             Return 0
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisTypeTimeHistory Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             Return 0
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisType3dmacro Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.Pushover Then
             Return model.GdlResponse.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).ux(i).Data(0)
         ElseIf model.CurrentAn.An Is Nothing Then
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case savState.SavedStateNext
+                Case Analysis.anNotExec
                     Return 0
-                Case savState.SavedStateCurrent
+                Case Analysis.anIncomplete
                     If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).ux(i) Is Nothing Then Return 0
                     Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).ux(i).Data(0)
-                Case savState.SavedStateEnd
+                Case Analysis.anExec
                     If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).ux(i) Is Nothing Then Return 0
                     Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).ux(i).Data(0)
                 Case Else
@@ -1038,20 +1038,20 @@ Public Class _Interface
     Public Function CurrentYDeformation(ByVal i As Integer) As Single
         If model.CurrentAn Is Nothing Then
             Return 0
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisTypeTimeHistory Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             Return 0
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisType3dmacro Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.Pushover Then
             Return model.GdlResponse.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uy(i).Data(0)
         ElseIf model.CurrentAn.An Is Nothing Then
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case savState.SavedStateNext
+                Case Analysis.anNotExec
                     Return 0
-                Case savState.SavedStateCurrent
+                Case Analysis.anIncomplete
                     If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uy(i) Is Nothing Then Return 0
                     Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uy(i).Data(0)
-                Case savState.SavedStateEnd
+                Case Analysis.anExec
                     If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uy(i) Is Nothing Then Return 0
                     Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uy(i).Data(0)
                 Case Else
@@ -1062,20 +1062,20 @@ Public Class _Interface
 
         If model.CurrentAn Is Nothing Then
             Return 0
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisTypeTimeHistory Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             Return 0
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisType3dmacro Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.Pushover Then
             Return model.GdlResponse.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uz(i).Data(0)
         ElseIf model.CurrentAn.An Is Nothing Then
             Return 0
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case savState.SavedStateNext
+                Case Analysis.anNotExec
                     Return 0
-                Case savState.SavedStateCurrent
+                Case Analysis.anIncomplete
                     If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uz(i) Is Nothing Then Return 0
                     Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uz(i).Data(0)
-                Case savState.SavedStateEnd
+                Case Analysis.anExec
                     If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uz(i) Is Nothing Then Return 0
                     Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).uz(i).Data(0)
                 Case Else
@@ -1092,17 +1092,17 @@ Public Class _Interface
         If i < 0 Or i > NTransversalSprings Then Error 200
         If model.CurrentAn Is Nothing Then
             Return SpringState.Unloaded
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisTypeTimeHistory Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             Return SpringState.Unloaded
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisType3dmacro Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.Pushover Then
             Return SpringState.Unloaded
         ElseIf model.Elements.Analyses.Count = 0 Then
             Return SpringState.Unloaded
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case savState.SavedStateNext
+                Case Analysis.anNotExec
                     Return SpringState.Unloaded
-                Case savState.SavedStateCurrent
+                Case Analysis.anIncomplete
                     If layer = 0 Then
                         If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2) Is Nothing Then Return SpringState.Unloaded
                         Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2).SpringResponses(i).State.data(0)
@@ -1110,7 +1110,7 @@ Public Class _Interface
                         If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(7) Is Nothing Then Return SpringState.Unloaded
                         Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(7).SpringResponses(i).State.data(0)
                     End If
-                Case savState.SavedStateEnd
+                Case Analysis.anExec
                     If layer = 0 Then
                         If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2) Is Nothing Then Return SpringState.Unloaded
                         Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2).SpringResponses(i).State.data(0)
@@ -1148,17 +1148,17 @@ Public Class _Interface
     Public Function CurrentTransversalSpringAreas(ByVal layer As Integer) As SpringAreaCollection
         If model.CurrentAn Is Nothing Then
             Return Nothing
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisTypeTimeHistory Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.None Then
             Return Nothing
-        ElseIf model.CurrentAn.AnType = griAnalysisType.AnalysisType3dmacro Then
+        ElseIf model.CurrentAn.AnType = AnalysisType.Pushover Then
             Return Nothing
         ElseIf model.Elements.Analyses.Count + model.Elements.AUStatics.Count = 0 Then
             Return Nothing
         Else
             Select Case model.CurrentAn.An.CurrentState
-                Case savState.SavedStateNext
+                Case Analysis.anNotExec
                     Return Nothing
-                Case savState.SavedStateCurrent
+                Case Analysis.anIncomplete
                     If layer = 0 Then
                         If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2) Is Nothing Then Return Nothing
                         Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2).SpringAreaResponses.StatesOfAreas(0)
@@ -1166,7 +1166,7 @@ Public Class _Interface
                         If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(7) Is Nothing Then Return Nothing
                         Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(7).SpringAreaResponses.StatesOfAreas(0)
                     End If
-                Case savState.SavedStateEnd
+                Case Analysis.anExec
                     If layer = 0 Then
                         If model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2) Is Nothing Then Return Nothing
                         Return model.Response.WallResponses(Wall.ModelIndex).InterfaceResponses(WallIndex).SpringGroupResponses(2).SpringAreaResponses.StatesOfAreas(0)
@@ -1336,7 +1336,7 @@ Public Class _Interface
         Next
     End Function
     Public Function IsRestrained() As Boolean
-        If Element(0).Type = griElementType.ElementTypeRestraint Or Element(1).Type = griElementType.ElementTypeRestraint Then
+        If Element(0).Type = ElementType.Restraint Or Element(1).Type = ElementType.Restraint Then
             Return True
         Else
             Return False
@@ -1363,7 +1363,7 @@ Public Class _Interface
             ' from Element(0), or from Element(1) when Element(0) is a restraint. VerseUp picks
             ' that element's layer; otherwise the other layer is used.
             Dim ElZUp As Integer = -1
-            If Element(0).Type = griElementType.ElementTypeRestraint Then
+            If Element(0).Type = ElementType.Restraint Then
                 If Element(1).ZMean > zmean Then
                     ElZUp = 1
                 Else
@@ -1424,7 +1424,7 @@ Public Class _Interface
             Dim zmean As Single = 0.5 * (Node(0).z + Node(1).z)
             ' Same element-above rule as in AddToParamMult_ForcePerp.
             Dim ElZUp As Integer = -1
-            If Element(0).Type = griElementType.ElementTypeRestraint Then
+            If Element(0).Type = ElementType.Restraint Then
                 If Element(1).ZMean > zmean Then
                     ElZUp = 1
                 Else
@@ -1473,7 +1473,7 @@ Public Class _Interface
 
             Dim zmean As Single = 0.5 * (Node(0).z + Node(1).z)
             Dim ElZUp As Integer = -1
-            If Element(0).Type = griElementType.ElementTypeRestraint Then
+            If Element(0).Type = ElementType.Restraint Then
                 If Element(1).ZMean > zmean Then
                     ElZUp = 1
                 Else
@@ -1952,17 +1952,17 @@ Public Class _Interface
         Dim not_pan0 As Boolean = False
         Dim not_pan1 As Boolean = False
         Select Case Element(0).Type
-            Case griElementType.ElementTypePanel
+            Case ElementType.Panel
                 th0 = Element(0).GetAsPanel.GetThickness()
-            Case griElementType.ElementTypeBody
+            Case ElementType.Body
                 th0 = Element(0).GetAsBody.GetThickness()
             Case Else
                 not_pan0 = True
         End Select
         Select Case Element(1).Type
-            Case griElementType.ElementTypePanel
+            Case ElementType.Panel
                 th1 = Element(1).GetAsPanel.GetThickness()
-            Case griElementType.ElementTypeBody
+            Case ElementType.Body
                 th1 = Element(1).GetAsBody.GetThickness
             Case Else
                 not_pan1 = True
@@ -2025,9 +2025,9 @@ Public Class _Interface
             Return FrameInteractionEnum.NoInteraction
         Else
             Select Case FrameInteraction.GetBehaviour()
-                Case BaseLyr.griBehaviourType.BehaviourBeam2D
+                Case FrameTemplate.BehaviourType.BH
                     Return FrameInteractionEnum.Frame2D
-                Case BaseLyr.griBehaviourType.BehaviourBeam3D
+                Case FrameTemplate.BehaviourType.F3D
                     Return FrameInteractionEnum.Frame3D
                 Case Else
                     CustomBoxMsgs("Interface_err", MsgBoxStyle.OkOnly, "3DMacro")

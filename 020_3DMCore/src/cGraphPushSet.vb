@@ -141,7 +141,7 @@ Public Class cGraphPushSet
     ''' Returns w unchanged unless it is exactly zero. In that case it shows a critical message and
     ''' returns 1, so 1/w never divides by zero.
     ''' </summary>
-    Private Function getWeight(w As Single, aus As Analysis.AUStatic) As Single
+    Private Function getWeight(w As Single, aus As AUStatic) As Single
 
         If w = 0 Then
             Dim messaggio As String = "Attenzione rilevato peso sismico nullo per l'analisi " & aus.Name & ". Il peso sismico sarà impostato a 1 per impedire malfunzionamenti nella visualizzazione delle curve pushover. Si consiglia di verificare le scelte di modellazione fatte."

@@ -128,7 +128,7 @@ Partial Public Class frmAUPushoverSet
 
                 Me.DataGridView1.Item(5, c).Value = n.ShapeMenuDetailsText
                 ' Only displacement control gets Msg016; every other control type shows Msg017.
-                If (n.Control = AUStatic.ControlType.displacement) Then
+                If (n.Control = AUStatic.ControlType.ForceAndDisplacement) Then
                     Me.DataGridView1.Item(6, c).Value = lang3dm.Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg016") ' "spost."
                 Else
                     Me.DataGridView1.Item(6, c).Value = lang3dm.Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg017") ' "carico"
@@ -231,7 +231,7 @@ Partial Public Class frmAUPushoverSet
                         Me.DataGridView1.Item(0, i).Style.ForeColor = Color.Chocolate
                     End If
                     'if it is user sets it in black
-                    If (p.IsFromUser()) Then
+                    If (p.IsFromUser) Then
                         Me.DataGridView1.Item(0, i).Style.ForeColor = Color.Black
 
                     End If

@@ -103,7 +103,7 @@ Partial Public Class frmAUPushoverSet
 
             TextBox2.Text = UtilBase.FormatStd(aus.ForceTargetQuota * 100)
 
-            If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Static Then
+            If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                 CheckBox3.Checked = False
                 CheckBox3.Enabled = False
                 PointInput1.Enabled = False
@@ -126,7 +126,7 @@ Partial Public Class frmAUPushoverSet
                 PointInput1.SetPoint(aus.ControlPoint)
                 UnitsControl1.Enabled = True
                 UnitsControl1.Assign(aus.DisplacementTargetDisplacement, True, UnitsNET.UnitsNet.Units.Displacement.cm)
-                ToolStripButton17.Enabled = aus.CurrentState <> Analysis.AnalysisState.MustBeExecute
+                ToolStripButton17.Enabled = aus.CurrentState <> Analysis.anNotExec
             End If
 
             CheckBox4.Checked = aus.UseSLCriterion
@@ -314,7 +314,7 @@ Partial Public Class frmAUPushoverSet
     ''' </summary>
     Private Sub frmAUPushoverSet_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If UserCancel Then
-            If model.BlockLevel = BlockLevel.Free Then
+            If model.BlockLevel = Model.BlockLevels.None Then
                 If CustomBoxMsgs("frmAUPushoverSet_nosave", 36, "3DMacro") = vbNo Then
                     e.Cancel = True
                 End If
@@ -473,7 +473,7 @@ Partial Public Class frmAUPushoverSet
                     Exit Sub
                 End If
             End If
-            If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Static Then
+            If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                 ' The combo index maps straight onto the combination type enum, except index 5,
                 ' which maps to SLUGeo. The first five combo entries must therefore stay in the
                 ' same order as those enum values.
@@ -541,7 +541,7 @@ Partial Public Class frmAUPushoverSet
             If CustomBoxMsgs("frmAUPushoverSet_erasedispresults", 36, "3DMacro", aus.Name) = vbYes Then
                 If Not aus.DisplacementAnalysis Is Nothing Then
                     aus.DisplacementAnalysis.AnalysisResponse = Nothing
-                    aus.DisplacementAnalysis.CurrentState = Analysis.AnalysisState.MustBeExecute
+                    aus.DisplacementAnalysis.CurrentState = Analysis.anNotExec
                 End If
             End If
             EnableControls(aus, i)

@@ -50,7 +50,7 @@ Partial Public Class frmAUPushoverSet
         If rowindex >= 0 Then
 
             Dim aus As AUStatic = CType(DataGridView1.Rows(rowindex).Tag, AUStatic)
-            If aus.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.Static Then
+            If aus.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic Then
                 ' A main load is only set for static analyses on an SLU or SLE (frequent,
                 ' quasi-permanent, rare) combination. For anything else the change only clears the
                 ' label and redraws.

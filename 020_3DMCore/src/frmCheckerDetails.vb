@@ -160,7 +160,7 @@ Public Class frmCheckerDetails
 
         ' The step is stored from 0 and shown from 1, so Stp2 = 0 reads "1".
         LabelStepDir2.Text = (checker.Stp2 + 1).ToString
-        If checker.Frame.GetBehaviour = ConstructionElement.BehaviourType.Beam3D Then
+        If checker.Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
             LabelStepDir3.Visible = True
             UnitsControl5.Visible = True
             UnitsControl6.Visible = True
@@ -215,7 +215,7 @@ Public Class frmCheckerDetails
         ' This must run before CollapseNewControl. It sets these controls visible, and the
         ' collapse step then hides them when the conditions are not met; in the opposite order
         ' they would show again.
-        SetNewUnitsControl(model, checker, checker.Frame.GetBehaviour = ConstructionElement.BehaviourType.Beam3D)
+        SetNewUnitsControl(model, checker, checker.Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D)
 
         'Collapse dei nuovi controlli 
         CollapseNewControl(checker)
@@ -301,7 +301,7 @@ Public Class frmCheckerDetails
         UnitsControl9.Assign(CurrentSection.Shear2PosR)
         UnitsControl10.Assign(CurrentSection.Shear3PosR)
 
-        If CType(ev.Element, Frame).GetBehaviour = ConstructionElement.BehaviourType.Beam3D Then
+        If CType(ev.Element, Frame).GetBehaviour = FrameTemplate.BehaviourType.F3D Then
 
             UnitsControl5.Visible = True
             UnitsControl6.Visible = True

@@ -743,7 +743,7 @@ NxtLSD:
 
                 'aggiungi check slu statiche inviluppo
                 For Each aus As AUStatic In model.Elements.AUStatics
-                    If aus.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.Static AndAlso aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then
+                    If aus.AUAnalysisType = AUStatic.AUAnalysisTypeEnum.NotSeismic AndAlso aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then
                         frame.EnvelopeCheckers.Add(New Checker(frame, aus))
                     End If
                 Next

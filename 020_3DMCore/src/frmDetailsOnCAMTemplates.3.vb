@@ -12,7 +12,7 @@ Partial Public Class frmDetailsOnCAMTemplates
     ''' up the CAM stripe templates, then translates the captions and applies the theme. Call it
     ''' before showing the form.
     ''' </summary>
-    Public Sub Prepare(m As Model, CaseToPrepare As CaseToPrepareType)
+    Public Overloads Sub Prepare(m As Model, CaseToPrepare As CaseToPrepareType)
 
         ' The model is replaced before the case test, so even a non-CAM call swaps the model this
         ' form uses.

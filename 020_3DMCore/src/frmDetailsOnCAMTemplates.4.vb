@@ -83,7 +83,7 @@ Partial Public Class frmDetailsOnCAMTemplates
     ''' Returns Nothing for a null or non-CAM format. CurrentFormat is still replaced when the type
     ''' does not match.
     ''' </summary>
-    Public Function GetDetailsPanelFor(ByVal p As PastableFormat) As Panel
+    Public Function GetDetailsPanelFor(ByVal p As PastableFormat) As System.Windows.Forms.Panel
         If p Is Nothing Then Return Nothing
         CurrentFormat = p
         Select Case p.FormatType
@@ -93,7 +93,7 @@ Partial Public Class frmDetailsOnCAMTemplates
                 Return Nothing
         End Select
     End Function
-    Private Function tGetDetailsPanelFor(ByVal p As CAMStripesTemplate) As Panel
+    Private Function tGetDetailsPanelFor(ByVal p As CAMStripesTemplate) As System.Windows.Forms.Panel
         Return Panel19
     End Function
 

@@ -44,7 +44,7 @@ Partial Public Class frmDetailsOnElementTemplates
         Dim m As Boolean = ParentFormEditTemplates.Modified
         Dim i As Integer
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForPanelTemplate(model)
         End If
         UnitsControlThickness.Assign(p.Thickness)
@@ -55,7 +55,7 @@ Partial Public Class frmDetailsOnElementTemplates
         SplitContainer10.Panel1Collapsed = False
         SplitContainer10.Panel2Collapsed = True
         SetMasonryTypeImage()
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForPanelTemplate(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -64,7 +64,7 @@ Partial Public Class frmDetailsOnElementTemplates
     Public Sub tShowDetails(p As RCWallTemplate)
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForRCWallTemplate(model)
         End If
 
@@ -76,7 +76,7 @@ Partial Public Class frmDetailsOnElementTemplates
         UnitsControl6.Assign(p.VStep)
         UnitsControl59.Assign(p.HStep)
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForRCWallTemplate(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -85,7 +85,7 @@ Partial Public Class frmDetailsOnElementTemplates
     Public Sub tShowDetails(p As FloorTemplate)
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForFloorTemplate(model)
         End If
 
@@ -107,7 +107,7 @@ Partial Public Class frmDetailsOnElementTemplates
             RadioButton9.Checked = True
         End If
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForFloorTemplate(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -116,11 +116,11 @@ Partial Public Class frmDetailsOnElementTemplates
     Public Sub tShowDetails(p As FrameTemplate)
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForFrameTemplate(model)
         End If
 
-        TextBox13.Text = p.Section.GetDescription
+        TextBox13.Text = p.Section.GetDescription(0)
         TextBox14.Text = p.Section.GetDescription(1)
         p.Section.RebarsDescription(RichTextBox1)
         TextBox16.Text = p.Section.GetDescription(2)
@@ -131,11 +131,11 @@ Partial Public Class frmDetailsOnElementTemplates
             SplitContainer2.Panel2Collapsed = True
         Else
             SplitContainer2.Panel1Collapsed = True
-            TextBox10.Text = p.SectionNode.GetDescription
+            TextBox10.Text = p.SectionNode.GetDescription(0)
             TextBox7.Text = p.SectionNode.GetDescription(1)
             p.SectionNode.RebarsDescription(RichTextBox2)
             TextBox8.Text = p.SectionNode.GetDescription(2)
-            If p.NodalLengthCriterion = FrameTemplate.NodalLengthCriteria.FixedRelativeLength Then
+            If p.NodalLengthCriterion = FrameTemplate.NodalLengthCriteria.Relative Then
                 RadioButton12.Checked = True
             Else
                 RadioButton11.Checked = True
@@ -192,7 +192,7 @@ Partial Public Class frmDetailsOnElementTemplates
         CheckBox1.Checked = p.IgnoreInteraction
         SuspendQuestion = False
         '-----------------------e b
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForFrameTemplate(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -202,7 +202,7 @@ Partial Public Class frmDetailsOnElementTemplates
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
         SuspendFoundationEvents = True
-        If p.FoundationShape = FoundationTemplate.FoundationShapeEnum.Strip Then
+        If p.FoundationShape = FoundationTemplate.FoundationShapeEnum.Line Then
             RadioButton15.Checked = True
             SplitContainer4.Panel2Collapsed = True
             RadioButton31.Text = lang3dm.Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg030")
@@ -240,7 +240,7 @@ Partial Public Class frmDetailsOnElementTemplates
         ComboBox8.Items.Add(lang3dm.Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg051"))
         PrepareRigidRestraint()
 
-        If p.FoundationType = FoundationTemplate.FoundationTypeEnum.Rigid Then
+        If p.FoundationType = FoundationTemplate.FoundationTypeEnum.RigidRestraint Then
             SplitContainer3.Panel1Collapsed = True
             RadioButton30.Checked = True
             GroupBox23Enabled(False)
@@ -256,7 +256,7 @@ Partial Public Class frmDetailsOnElementTemplates
             PictureBox2.Invalidate()
         End If
 
-        If p.SoilType = FoundationTemplate.SoilTypeEnum.Winkler Then
+        If p.SoilType = FoundationTemplate.SoilTypeEnum.LinearElastic Then
             RadioButton32.Checked = True
         Else
             RadioButton33.Checked = True
@@ -269,10 +269,10 @@ Partial Public Class frmDetailsOnElementTemplates
         UnitsControl30.Assign(p.SubFoundationWidth)
         UnitsControl31.Assign(p.SubFoundationLength)
 
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForFoundationTemplate(model)
         End If
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForFoundationTemplate(model)
         End If
         SuspendFoundationEvents = False
@@ -282,7 +282,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
     Public Sub tShowDetails(p As NLinkTemplate)
         Dim m As Boolean = ParentFormEditTemplates.Modified
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForNLinkTemplate(model)
         End If
         CurrentFormat = p
@@ -308,7 +308,7 @@ Partial Public Class frmDetailsOnElementTemplates
         TextBox5.Text = BaseLyr.UtilBase.FormatStd(p.DampRY)
         TextBox6.Text = BaseLyr.UtilBase.FormatStd(p.DampRZ)
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForNLinkTemplate(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -317,7 +317,7 @@ Partial Public Class frmDetailsOnElementTemplates
     Public Sub tShowDetails(p As FULinear)
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForFULinear(model)
         End If
 
@@ -327,7 +327,7 @@ Partial Public Class frmDetailsOnElementTemplates
             UnitsControl51.Assign(p.k)
         End If
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForFULinear(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -336,7 +336,7 @@ Partial Public Class frmDetailsOnElementTemplates
     Public Sub tShowDetails(p As FUElastoPlastic)
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForFUElastoPlastic(model)
         End If
 
@@ -350,7 +350,7 @@ Partial Public Class frmDetailsOnElementTemplates
             UnitsControl52.Assign(p.uc)
         End If
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForFUElastoPlastic(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -359,7 +359,7 @@ Partial Public Class frmDetailsOnElementTemplates
     Public Sub tShowDetails(p As FloorSection)
         Dim m As Boolean = ParentFormEditTemplates.Modified
         CurrentFormat = p
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForFloorSections(model)
         End If
 
@@ -370,7 +370,7 @@ Partial Public Class frmDetailsOnElementTemplates
         ShowFloorSectionEquivalentParameters(p)
         SuspendFloorSectionEvents = False
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForFloorSections(model)
         End If
         ParentFormEditTemplates.Modified = m
@@ -378,7 +378,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
     Public Sub tShowDetails(p As GroundMotion)
         Dim m As Boolean = ParentFormEditTemplates.Modified
-        If model.BlockLevel = mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForGroundMotions(model)
         End If
         CurrentFormat = p
@@ -386,13 +386,13 @@ Partial Public Class frmDetailsOnElementTemplates
         ToolStripTextBox1.Text = CStr(p.DT)
         p.ShowDataIn(DataGridView4)
 
-        If model.BlockLevel <> mdlBlocker.blockLevels.unblocked Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             UpdateModelBlockForGroundMotions(model)
         End If
         ParentFormEditTemplates.Modified = m
     End Sub
 
-    Public Function GetDetailsPanelFor(p As PastableFormat) As Panel
+    Public Function GetDetailsPanelFor(p As PastableFormat) As System.Windows.Forms.Panel
         If p Is Nothing Then
             Return Nothing
         End If
@@ -423,35 +423,35 @@ Partial Public Class frmDetailsOnElementTemplates
         Return Nothing
     End Function
 
-    Private Function tGetDetailsPanelFor(p As MasonryWallTemplate) As Panel
+    Private Function tGetDetailsPanelFor(p As MasonryWallTemplate) As System.Windows.Forms.Panel
         Return Panel1
     End Function
 
-    Private Function tGetDetailsPanelFor(p As RCWallTemplate) As Panel
+    Private Function tGetDetailsPanelFor(p As RCWallTemplate) As System.Windows.Forms.Panel
         Return Panel20
     End Function
 
-    Private Function tGetDetailsPanelFor(p As FloorTemplate) As Panel
+    Private Function tGetDetailsPanelFor(p As FloorTemplate) As System.Windows.Forms.Panel
         Return Panel6
     End Function
 
-    Private Function tGetDetailsPanelFor(p As FrameTemplate) As Panel
+    Private Function tGetDetailsPanelFor(p As FrameTemplate) As System.Windows.Forms.Panel
         Return Panel2
     End Function
 
-    Private Function tGetDetailsPanelFor(p As FoundationTemplate) As Panel
+    Private Function tGetDetailsPanelFor(p As FoundationTemplate) As System.Windows.Forms.Panel
         Return Panel3
     End Function
 
-    Private Function tGetDetailsPanelFor(p As FloorSection) As Panel
+    Private Function tGetDetailsPanelFor(p As FloorSection) As System.Windows.Forms.Panel
         Return Panel17
     End Function
 
-    Private Function tGetDetailsPanelFor(p As NLinkTemplate) As Panel
+    Private Function tGetDetailsPanelFor(p As NLinkTemplate) As System.Windows.Forms.Panel
         Return Panel10
     End Function
 
-    Private Function tGetDetailsPanelFor(p As FULinear) As Panel
+    Private Function tGetDetailsPanelFor(p As FULinear) As System.Windows.Forms.Panel
         If p.Rotational Then
             Return Panel13
         Else
@@ -459,7 +459,7 @@ Partial Public Class frmDetailsOnElementTemplates
         End If
     End Function
 
-    Private Function tGetDetailsPanelFor(p As FUElastoPlastic) As Panel
+    Private Function tGetDetailsPanelFor(p As FUElastoPlastic) As System.Windows.Forms.Panel
         If p.Rotational Then
             Return Panel14
         Else
@@ -467,7 +467,7 @@ Partial Public Class frmDetailsOnElementTemplates
         End If
     End Function
 
-    Private Function tGetDetailsPanelFor(p As GroundMotion) As Panel
+    Private Function tGetDetailsPanelFor(p As GroundMotion) As System.Windows.Forms.Panel
         Return Panel15
     End Function
 

@@ -319,7 +319,7 @@ Partial Public Class frmDetailsOnElementTemplates
     ' A section is drawn only for a linear foundation element. Any other type or shape shows a
     ' plain gray box.
     If CType(CurrentFormat, FoundationTemplate).FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement _
-        AndAlso CType(CurrentFormat, FoundationTemplate).FoundationShape = FoundationTemplate.FoundationShapeEnum.Linear Then
+        AndAlso CType(CurrentFormat, FoundationTemplate).FoundationShape = FoundationTemplate.FoundationShapeEnum.Line Then
       If Not CType(CurrentFormat, FoundationTemplate).Section Is Nothing Then
         CType(CurrentFormat, FoundationTemplate).Section.Draw(e.Graphics, PictureBox2, Drawing.Color.DarkGray)
       Else
@@ -584,7 +584,7 @@ Partial Public Class frmDetailsOnElementTemplates
   Public Sub UpdateModelBlockForPanelTemplate(ByRef m As Model)
     ' Fields are editable only at NotBlocked. Every other block level disables them, and the other
     ' UpdateModelBlock methods follow the same rule.
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.CFormatInput11.Enabled = True
       Me.UnitsControlThickness.Enabled = True
     Else
@@ -594,7 +594,7 @@ Partial Public Class frmDetailsOnElementTemplates
   End Sub
 
   Public Sub UpdateModelBlockForRCWallTemplate(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.CFormatInput18.Enabled = True
       Me.CFormatInput19.Enabled = True
       Me.UnitsControl7.Enabled = True
@@ -615,7 +615,7 @@ Partial Public Class frmDetailsOnElementTemplates
   End Sub
 
   Public Sub UpdateModelBlockForFloorTemplate(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.Panel6.Enabled = True
     Else
       Me.Panel6.Enabled = False
@@ -624,7 +624,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
 
   Public Sub UpdateModelBlockForFrameTemplate(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.CFormatInput5.Enabled = True
       Me.CFormatInput1.Enabled = True
       Me.ComboBox2.Enabled = True
@@ -640,7 +640,7 @@ Partial Public Class frmDetailsOnElementTemplates
   End Sub
 
   Public Sub UpdateModelBlockForFoundationTemplate(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.Panel3.Enabled = True
     Else
       Me.Panel3.Enabled = False
@@ -648,7 +648,7 @@ Partial Public Class frmDetailsOnElementTemplates
   End Sub
 
   Public Sub UpdateModelBlockForNLinkTemplate(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.Panel10.Enabled = True
     Else
       Me.Panel10.Enabled = False
@@ -656,7 +656,7 @@ Partial Public Class frmDetailsOnElementTemplates
   End Sub
 
   Public Sub UpdateModelBlockForFULinear(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.Panel11.Enabled = True
       Me.Panel13.Enabled = True
     Else
@@ -666,7 +666,7 @@ Partial Public Class frmDetailsOnElementTemplates
   End Sub
 
   Public Sub UpdateModelBlockForFUElastoPlastic(ByRef m As Model)
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       Me.Panel12.Enabled = True
       Me.Panel14.Enabled = True
     Else
@@ -677,7 +677,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
   Public Sub UpdateModelBlockForFloorSections(ByRef m As Model)
 
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
       ' Floor-section handlers return early while this flag is set, so enabling the panel writes
       ' nothing back to the section.
       SuspendFloorSectionEvents = True
@@ -691,7 +691,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
   Public Sub UpdateModelBlockForGroundMotions(ByRef m As Model)
     'block property
-    If m.BlockLevel = DllMacroBase.Support.eBlockModel.NotBlocked Then
+    If m.BlockLevel = Model.BlockLevels.None Then
 
     End If
 

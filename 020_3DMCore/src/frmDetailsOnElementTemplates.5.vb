@@ -154,7 +154,7 @@ Partial Public Class frmDetailsOnElementTemplates
             CType(Me.CurrentFormat, RCWallTemplate).VRebars.SetRebars(N, D, I)
         End If
         ' The details panel is refreshed whether or not the parse succeeded.
-        tGetDetailsPanelFor(Of RCWallTemplate)(Me.CurrentFormat).Refresh()
+        tGetDetailsPanelFor(CType(Me.CurrentFormat, RCWallTemplate)).Refresh()
     End Sub
 
     Private Sub UnitsControl7_ValueChanged() Handles UnitsControl7.ValueChanged
@@ -164,7 +164,7 @@ Partial Public Class frmDetailsOnElementTemplates
         ' The cast requires the current format to be an RCWallTemplate. Any other template type
         ' throws here.
         CType(Me.CurrentFormat, RCWallTemplate).Thickness = Me.UnitsControl7.GetValue(0)
-        tGetDetailsPanelFor(Of RCWallTemplate)(Me.CurrentFormat).Refresh()
+        tGetDetailsPanelFor(CType(Me.CurrentFormat, RCWallTemplate)).Refresh()
     End Sub
 
 
@@ -190,25 +190,25 @@ Partial Public Class frmDetailsOnElementTemplates
         ' Changing the spacing only alters the template and redraws the panel. Nothing is
         ' validated here, so zero or negative values are stored as given.
         CType(Me.CurrentFormat, RCWallTemplate).VStep = UnitsControl6.GetValue(0)
-        tGetDetailsPanelFor(Of RCWallTemplate)(Me.CurrentFormat).Refresh()
+        tGetDetailsPanelFor(CType(Me.CurrentFormat, RCWallTemplate)).Refresh()
     End Sub
 
     Private Sub UnitsControl59_ValueChanged() Handles UnitsControl59.ValueChanged
         CType(Me.CurrentFormat, RCWallTemplate).HStep = UnitsControl59.GetValue(0)
-        tGetDetailsPanelFor(Of RCWallTemplate)(Me.CurrentFormat).Refresh()
+        tGetDetailsPanelFor(CType(Me.CurrentFormat, RCWallTemplate)).Refresh()
     End Sub
 
     Private Sub ReinforcementInput1_ValueChanged() Handles ReinforcementInput1.ValueChanged
         ' The control writes its rebar layout into the vertical rebars of the current wall
         ' template, and the panel is then redrawn to show it.
         ReinforcementInput1.SetIn(CType(Me.CurrentFormat, RCWallTemplate).VRebars)
-        tGetDetailsPanelFor(Of RCWallTemplate)(Me.CurrentFormat).Refresh()
+        tGetDetailsPanelFor(CType(Me.CurrentFormat, RCWallTemplate)).Refresh()
     End Sub
 
     Private Sub ReinforcementInput2_ValueChanged() Handles ReinforcementInput2.ValueChanged
         ' Same as the vertical case, but for the horizontal rebars.
         ReinforcementInput2.SetIn(CType(Me.CurrentFormat, RCWallTemplate).HRebars)
-        tGetDetailsPanelFor(Of RCWallTemplate)(Me.CurrentFormat).Refresh()
+        tGetDetailsPanelFor(CType(Me.CurrentFormat, RCWallTemplate)).Refresh()
     End Sub
 
     ''' <summary>
@@ -256,7 +256,7 @@ Partial Public Class frmDetailsOnElementTemplates
             ShowMessage.CustomBoxMsgs("frmDetailsOnElementTemplates_onlyrectangol", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
-        For Each S2 As Section In bkSectionTemplate
+        For Each S2 As Section In FormatRepositories.RepSections.bkSectionTemplate
             ' Templates with no stirrup sets are skipped rather than given one. The copy only
             ' overwrites an existing first set.
             If TypeOf (S2.Shape) Is SectionShapeRectangularSolid AndAlso S2.StirrupSets IsNot Nothing AndAlso S2.StirrupSets.Count > 0 AndAlso ((Columns And S2.IsUsedAsColumn) Or (Not Columns And S2.IsUsedAsBeam)) Then

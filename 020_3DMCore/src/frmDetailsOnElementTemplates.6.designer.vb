@@ -9,7 +9,7 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents Label2 As Label
     Friend WithEvents Label4 As Label
     Friend WithEvents TabPage3 As TabPage
-    Friend WithEvents Panel3 As Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
     Friend WithEvents TabPage4 As TabPage
     Friend WithEvents TabPage5 As TabPage
 
@@ -19,7 +19,7 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents Label17 As Label
     Friend WithEvents Label18 As Label
     Friend WithEvents TabPage9 As TabPage
-    Friend WithEvents Panel6 As Panel
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
     Friend WithEvents TabPage10 As TabPage
     Friend WithEvents CFormatInput3 As cFormatInput
     Friend WithEvents CFormatInput5 As cFormatInput

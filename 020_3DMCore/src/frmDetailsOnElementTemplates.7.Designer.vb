@@ -17,7 +17,7 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents Label59 As Label
     Friend WithEvents ToolStripLabel6 As ToolStripLabel
     Friend WithEvents TabPage15 As TabPage
-    Friend WithEvents Panel10 As Panel
+    Friend WithEvents Panel10 As System.Windows.Forms.Panel
     Friend WithEvents ComboBox25 As ComboBox
     Friend WithEvents ComboBox26 As ComboBox
     Friend WithEvents ComboBox27 As ComboBox

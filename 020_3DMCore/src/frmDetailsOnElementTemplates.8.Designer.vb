@@ -6,14 +6,14 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents TextBox5 As TextBox
     Friend WithEvents TextBox6 As TextBox
     Friend WithEvents TabPage16 As TabPage
-    Friend WithEvents Panel11 As Panel
+    Friend WithEvents Panel11 As System.Windows.Forms.Panel
     Friend WithEvents TableLayoutPanel6 As TableLayoutPanel
     Friend WithEvents Label72 As Label
     Friend WithEvents Label73 As Label
     Friend WithEvents Label93 As Label
     Friend WithEvents UnitsControl51 As UnitsControl
     Friend WithEvents TabPage17 As TabPage
-    Friend WithEvents Panel12 As Panel
+    Friend WithEvents Panel12 As System.Windows.Forms.Panel
     Friend WithEvents TableLayoutPanel7 As TableLayoutPanel
     Friend WithEvents Label95 As Label
     Friend WithEvents Label98 As Label
@@ -24,14 +24,14 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents Label107 As Label
     Friend WithEvents UnitsControl52 As UnitsControl
     Friend WithEvents TabPage18 As TabPage
-    Friend WithEvents Panel13 As Panel
+    Friend WithEvents Panel13 As System.Windows.Forms.Panel
     Friend WithEvents TableLayoutPanel9 As TableLayoutPanel
     Friend WithEvents Label111 As Label
     Friend WithEvents Label112 As Label
     Friend WithEvents Label113 As Label
     Friend WithEvents UnitsControl54 As UnitsControl
     Friend WithEvents TabPage19 As TabPage
-    Friend WithEvents Panel14 As Panel
+    Friend WithEvents Panel14 As System.Windows.Forms.Panel
     Friend WithEvents TableLayoutPanel10 As TableLayoutPanel
     Friend WithEvents Label114 As Label
     Friend WithEvents UnitsControl55 As UnitsControl
@@ -52,7 +52,7 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents ToolStripButton4 As ToolStripButton
     Friend WithEvents Tempo As DataGridViewTextBoxColumn
     Friend WithEvents Valore As DataGridViewTextBoxColumn
-    Friend WithEvents Panel15 As Panel
+    Friend WithEvents Panel15 As System.Windows.Forms.Panel
     Friend WithEvents ToolStripLabel11 As ToolStripLabel
     Friend WithEvents ToolStripTextBox1 As ToolStripTextBox
     Friend WithEvents ToolStripSeparator5 As ToolStripSeparator

@@ -27,7 +27,7 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents Label92 As Label
     Friend WithEvents Label124 As Label
     Friend WithEvents TabPage21 As TabPage
-    Friend WithEvents Panel17 As Panel
+    Friend WithEvents Panel17 As System.Windows.Forms.Panel
     Friend WithEvents PictureBox7 As PictureBox
     Friend WithEvents ToolStrip22 As ToolStrip
     Friend WithEvents ToolStripLabel26 As ToolStripLabel
@@ -35,7 +35,7 @@ Partial Class frmDetailsOnElementTemplates
     Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
     Friend WithEvents ToolStripButton10 As ToolStripButton
     Friend WithEvents ToolStripDropDownButton14 As ToolStripDropDownButton
-    Friend WithEvents Panel16 As Panel
+    Friend WithEvents Panel16 As System.Windows.Forms.Panel
     Friend WithEvents SplitContainer6 As SplitContainer
     Friend WithEvents PictureBox6 As PictureBox
     Friend WithEvents TabControl3 As ThemeManagementUI.CustomTabControl

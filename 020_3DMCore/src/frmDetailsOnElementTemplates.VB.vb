@@ -64,11 +64,11 @@ Partial Public Class frmDetailsOnElementTemplates
         ' SectionNode must be set before the descriptions below are read from it.
         CType(CurrentFormat, FrameTemplate).SectionNode = CType(CurrentFormat, FrameTemplate).Section
 
-        TextBox10.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(dispersion:=False)
-        TextBox7.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(1, dispersion:=False)
+        TextBox10.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(0)
+        TextBox7.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(1)
 
         CType(CurrentFormat, FrameTemplate).SectionNode.RebarsDescription(RichTextBox2)
-        TextBox8.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(2, dispersion:=False)
+        TextBox8.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(2)
         CFormatInput1.SetFormat(CType(CurrentFormat, FrameTemplate).SectionNode)
 
         If CType(CurrentFormat, FrameTemplate).NodalLengthCriterion = FrameTemplate.NodalLengthCriteria.Relative Then
@@ -147,10 +147,10 @@ Partial Public Class frmDetailsOnElementTemplates
 
             ' After the dialog closes, the nodal panel is refreshed from the template's
             ' SectionNode.
-            TextBox10.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(dispersion:=False)
-            TextBox7.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(1, dispersion:=False)
+            TextBox10.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(0)
+            TextBox7.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(1)
             CType(CurrentFormat, FrameTemplate).SectionNode.RebarsDescription(RichTextBox2)
-            TextBox8.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(2, dispersion:=False)
+            TextBox8.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(2)
             If CType(CurrentFormat, FrameTemplate).NodalLengthCriterion = FrameTemplate.NodalLengthCriteria.Relative Then
                 RadioButton12.Checked = True
             Else
@@ -220,10 +220,10 @@ Partial Public Class frmDetailsOnElementTemplates
 
         ' Refreshes the main section panel, which uses its own text boxes, CFormatInput5 and
         ' PictureBox4.
-        TextBox13.Text = CType(CurrentFormat, FrameTemplate).Section.GetDescription(0, dispersion:=False)
-        TextBox14.Text = CType(CurrentFormat, FrameTemplate).Section.GetDescription(1, dispersion:=False)
+        TextBox13.Text = CType(CurrentFormat, FrameTemplate).Section.GetDescription(0)
+        TextBox14.Text = CType(CurrentFormat, FrameTemplate).Section.GetDescription(1)
         CType(CurrentFormat, FrameTemplate).Section.RebarsDescription(RichTextBox1)
-        TextBox16.Text = CType(CurrentFormat, FrameTemplate).Section.GetDescription(2, dispersion:=False)
+        TextBox16.Text = CType(CurrentFormat, FrameTemplate).Section.GetDescription(2)
         CFormatInput5.SetFormat(CType(CurrentFormat, FrameTemplate).Section)
 
 
@@ -275,10 +275,10 @@ Partial Public Class frmDetailsOnElementTemplates
         ftm.ShowDialog(Me)
 
 
-        TextBox10.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(dispersion:=False)
-        TextBox7.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(1, dispersion:=False)
+        TextBox10.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(0)
+        TextBox7.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(1)
         CType(CurrentFormat, FrameTemplate).SectionNode.RebarsDescription(RichTextBox2)
-        TextBox8.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(2, dispersion:=False)
+        TextBox8.Text = CType(CurrentFormat, FrameTemplate).SectionNode.GetDescription(2)
         If CType(CurrentFormat, FrameTemplate).NodalLengthCriterion = FrameTemplate.NodalLengthCriteria.Relative Then
             RadioButton12.Checked = True
         Else

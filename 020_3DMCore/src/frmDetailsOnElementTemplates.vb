@@ -220,8 +220,8 @@ Partial Public Class frmDetailsOnElementTemplates : Inherits ThemeManagementUI.F
             Case CaseToPrepareType.FULaws
                 UnitsControl51.PrepareForcePerLen(model, UnitsControl.ValidationType.Positive, 0, 1, lang3dm.Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg017"), Nothing, Nothing)
                 bkFULinearTemplate = New PastableFormatCollection
-                For Each el As Elements.FULinear In model.Elements.FULinears
-                    NewV = New Elements.FULinear("temp", model, False, "", "")
+                For Each el As FULinear In model.Elements.FULinears
+                    NewV = New FULinear("temp", model, False, "", "")
                     NewV.CopyFrom(el)
                     bkFULinearTemplate.Add(NewV)
                 Next
@@ -231,8 +231,8 @@ Partial Public Class frmDetailsOnElementTemplates : Inherits ThemeManagementUI.F
                 UnitsControl52.PrepareLen(model, UnitsControl.ValidationType.Positive, 0, 1, lang3dm.Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg020"), Nothing, Nothing)
 
                 bkFUElastoPlasticTemplate = New PastableFormatCollection
-                For Each el As Elements.FUElastoPlastic In model.Elements.FUElastoPlastics
-                    NewV = New Elements.FUElastoPlastic("temp", model, False, "", "")
+                For Each el As FUElastoPlastic In model.Elements.FUElastoPlastics
+                    NewV = New FUElastoPlastic("temp", model, False, "", "")
                     NewV.CopyFrom(el)
                     bkFUElastoPlasticTemplate.Add(NewV)
                 Next
@@ -241,8 +241,8 @@ Partial Public Class frmDetailsOnElementTemplates : Inherits ThemeManagementUI.F
                 bkMRLinearTemplate = New PastableFormatCollection
                 ' MR linear laws are held as FULinear objects. The third constructor argument is
                 ' True here and False for the FU laws above, which is how the two families differ.
-                For Each el As Elements.FULinear In model.Elements.MRLinears
-                    NewV = New Elements.FULinear("temp", model, True, "", "")
+                For Each el As FULinear In model.Elements.MRLinears
+                    NewV = New FULinear("temp", model, True, "", "")
                     NewV.CopyFrom(el)
                     bkMRLinearTemplate.Add(NewV)
                 Next

@@ -449,7 +449,7 @@ Partial Public Class frmDetailsOnFiberTemplates
     ''' Returns Nothing for a null template or a non-fiber format. CurrentFormat is replaced in
     ''' every case except null.
     ''' </summary>
-    Public Function GetDetailsPanelFor(ByVal p As PastableFormat) As Panel
+    Public Function GetDetailsPanelFor(ByVal p As PastableFormat) As System.Windows.Forms.Panel
 
         If p Is Nothing Then Return Nothing
 
@@ -467,7 +467,7 @@ Partial Public Class frmDetailsOnFiberTemplates
     ''' <summary>
     ''' Every fiber template shares the same panel, whatever its reinforcement kind.
     ''' </summary>
-    Private Function tGetDetailsPanelFor(ByVal p As FibersTemplate) As Panel
+    Private Function tGetDetailsPanelFor(ByVal p As FibersTemplate) As System.Windows.Forms.Panel
 
         Return Panel19
 

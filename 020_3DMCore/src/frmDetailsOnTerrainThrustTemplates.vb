@@ -86,7 +86,7 @@ Public Class frmDetailsOnTerrainThrustTemplates
         Dim oldModified As Boolean = ParentFormEditTemplates.Modified
         Me.CurrentFormat = p
 
-        If model.BlockLevel = Model.blockLevels.FreeObject Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForTerrainThrusts(model)
         End If
 
@@ -97,7 +97,7 @@ Public Class frmDetailsOnTerrainThrustTemplates
         ucPhi.Assign(p.Phi, , 6)
         UnitsControl1.Assign(p.q, , 6)
 
-        If Not model.BlockLevel = Model.blockLevels.FreeObject Then
+        If Not model.BlockLevel = Model.BlockLevels.None Then
             UpdateModelBlockForTerrainThrusts(model)
         End If
     End Sub

@@ -546,7 +546,7 @@ Partial Class frmDynamicAnalysis
     Friend WithEvents GroupBox4 As GroupBox
     Friend WithEvents RadioButton2 As RadioButton
     Friend WithEvents RadioButton1 As RadioButton
-    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label9 As Label
     Friend WithEvents OpenFileDialog1 As OpenFileDialog
     Friend WithEvents DataGridView2 As DataGridView

@@ -443,7 +443,7 @@ Partial Public Class frmEditTemplates
         Modified = False
     End Sub
 
-    Public Sub PrepareThirdParty(ByVal m As Model, thirdpartyModel_ As Object, pan As Panel, frm As Form, ui_settings As ModelUISettings, TitleFrm As String, TitleList As String, TitleElementSelected As String)
+    Public Sub PrepareThirdParty(ByVal m As Model, thirdpartyModel_ As Object, pan As System.Windows.Forms.Panel, frm As Form, ui_settings As ModelUISettings, TitleFrm As String, TitleList As String, TitleElementSelected As String)
 
         ' Third-party editing works without format repositories, so any value left from an earlier
         ' kind is dropped.

@@ -564,7 +564,7 @@ SetGeometry:
         DataGridView2(1, index).Style.SelectionBackColor = CurrentFormat.my_color
     End Sub
 
-    Function ValidatePanel(p As Panel) As Boolean
+    Function ValidatePanel(p As System.Windows.Forms.Panel) As Boolean
         If p Is Nothing Then Return True
         Dim NumErr As Integer = 0, ErrText As String = ""
 

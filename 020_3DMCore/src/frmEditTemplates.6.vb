@@ -8,7 +8,6 @@ Partial Public Class frmEditTemplates
     Inherits ThemeManagementUI.FormBase
 
 
-    Public Property Modified As Boolean
 
     ''' <summary>
     ''' The whole handler is a no-op while SuspendRowsRemovedEvents is set.
@@ -140,7 +139,7 @@ Partial Public Class frmEditTemplates
     ''' <remarks></remarks>
     Private Function GetColor(ByVal index As Integer) As System.Drawing.Color
         ' The same index always maps to the same colour from the model's dispenser.
-        Return model.ColorDispenser.GetColor(index, BaseLyr.ColorDispenser.DispenserOptions.Deafult)
+        Return model.ColorDispenser.GetColor(index, BaseLyr.ColorDispenser.DispenserOptions.Default_)
     End Function
 
     Private Sub AssegnaIColoriAutomaticamenteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssegnaIColoriAutomaticamenteToolStripMenuItem.Click
@@ -188,9 +187,9 @@ Partial Public Class frmEditTemplates
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub UpdateBlockLevelControls()
-        ' Only BlockLevels.Free allows adding, editing, deleting, copying and colouring. Any other
+        ' Only BlockLevels.None allows adding, editing, deleting, copying and colouring. Any other
         ' level makes the grid read-only.
-        If model.BlockLevel = BlockLevels.Free Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             ToolStripButton6.Enabled = True
             ToolStripButton8.Text = Language.GetFromDictionary("frmEditTemplates", "frmEditTemplates_Msg054")
             DataGridView2.AllowUserToAddRows = True
@@ -421,7 +420,7 @@ Partial Public Class frmEditTemplates
 
     Private Sub SettiInCAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettiInCAToolStripMenuItem.Click
         If ValidatePanel(GetDetailsPanelFor(CurrentFormat)) Then
-            UISettings.LastElementTemplate = Item.Base
+            UISettings.LastElementTemplate = EnumGeometriesForUI.RCWallTemplate
             SetElement(Me.SettiInCAToolStripMenuItem)
         End If
     End Sub
@@ -458,7 +457,7 @@ Partial Public Class frmEditTemplates
     ''' Picks the detail panel from the template kind. Unlisted kinds fall back to Repository, so
     ''' the detail form for each kind must exist before this is called.
     ''' </summary>
-    Public Function GetDetailsPanelFor(ByVal CurrentFormat As PastableFormat) As Panel
+    Public Function GetDetailsPanelFor(ByVal CurrentFormat As PastableFormat) As System.Windows.Forms.Panel
         If CurrentFormat Is Nothing Then Return Nothing
 
         Select Case CurrentFormat.FormatType

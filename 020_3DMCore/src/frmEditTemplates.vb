@@ -97,7 +97,7 @@ Partial Public Class frmEditTemplates
     Friend WithEvents SpinteDelleTerreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FRPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SplitContainer2 As SplitContainer
-    Friend WithEvents Panel3 As Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
     Friend WithEvents TitleBox As Label
     Friend WithEvents MinimizeButton As Button
     Friend WithEvents MaximizeButton As Button
@@ -105,7 +105,7 @@ Partial Public Class frmEditTemplates
     Friend WithEvents MessagePictureBox As PictureBox
     Friend WithEvents SplitContainer3 As SplitContainer
     Friend WithEvents Grid As PictureBox
-    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents btnImportCSV As ToolStripButton
     Friend WithEvents btnExportCSV As ToolStripButton
 
@@ -125,7 +125,7 @@ Partial Public Class frmEditTemplates
     Public NewFormat As Boolean
 
     Public Formats As PastableFormatCollection
-    Private DetailsPanel As Panel
+    Private DetailsPanel As System.Windows.Forms.Panel
 
     Private Repository As frmDetailsOnElementTemplates
     Private RepSections As frmDetailsOnFrameSections

@@ -62,7 +62,7 @@ Public Class frmFormatInput
             ApplyThemeToControl(Me, False, False)
             ' Icons are swapped here, before ImageList1 is filled, so the themed images are the
             ' ones that get indexed.
-            With Theme
+            With ThemeManagementUI.ColorManagement.Theme
                 NoFormat_Icon = .Theme_NoFormat_Icon
                 HLE_Material_Icon = .Theme_HLE_Material_Icon
                 Materials_Icon = .Theme_Materials_Icon

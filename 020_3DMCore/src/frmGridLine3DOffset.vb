@@ -71,19 +71,19 @@ Public Class frmGridLine3DOffset
             Exit Sub
         End If
         Select Case gl.Direction
-            Case GridLine3D.DirectionEnum.OrizzontaleT
+            Case GridLine3D.DirectionEnum.Horizontal
                 GroupBox3.Text = GroupBox3.Text & " Orizzontale"
                 Label2.Text = "Z = " & gl.p0.Z.ToString & " cm"
                 Label1.Text = "ang = " & gl.ang.ToString & "°"
                 Label3.Text = "Dz"
                 Label5.Text = "Dxy"
-            Case GridLine3D.DirectionEnum.VerticaleT
+            Case GridLine3D.DirectionEnum.Vertical
                 GroupBox3.Text = GroupBox3.Text & " Verticale"
                 Label2.Text = "X = " & gl.p0.X.ToString & " cm"
                 Label1.Text = "Y = " & gl.p0.Y.ToString & " cm"
                 Label3.Text = "Dx"
                 Label5.Text = "Dy"
-            Case GridLine3D.DirectionEnum.Object
+            Case GridLine3D.DirectionEnum.Obligue
         End Select
         Button1.Text = "Verso Negativo"
         Button2.Text = "Verso Positivo"
@@ -132,7 +132,7 @@ Public Class frmGridLine3DOffset
             For i As Integer = 1 To times
                 Dim ang As Single
                 Select Case GridLine3D.Direction
-                    Case GridLine3D.DirectionEnum.OrizzontaleT
+                    Case GridLine3D.DirectionEnum.Horizontal
                         ang = GridLine3D.ang * System.Math.PI / 180
                         ' Copy i is shifted i steps from the original, so copies are evenly
                         ' spaced. With dist1 = 50 and i = 3, pz = 150. With ang = 90°, px =
@@ -140,11 +140,11 @@ Public Class frmGridLine3DOffset
                         px = dist2 * Math.Sin(ang) * i
                         py = -dist2 * Math.Cos(ang) * i
                         pz = dist1 * i
-                    Case GridLine3D.DirectionEnum.VerticaleT
+                    Case GridLine3D.DirectionEnum.Vertical
                         px = dist1 * i
                         py = dist2 * i
                         pz = 0
-                    Case GridLine3D.DirectionEnum.Object
+                    Case GridLine3D.DirectionEnum.Obligue
                 End Select
                 ' Every copy is built from the original line, not from the previous copy, which is
                 ' why the step is multiplied by i.

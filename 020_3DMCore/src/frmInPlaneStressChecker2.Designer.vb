@@ -1014,7 +1014,7 @@ Partial Class frmInPlaneStressChecker2
     Friend WithEvents ComboBox2 As ComboBox
     Friend WithEvents Label1 As Label
     Friend WithEvents ComboBox1 As ComboBox
-    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents GroupBox1 As GroupBox
     Friend WithEvents CGraphCoulomb As BaseLyr.cGraph2
     Friend WithEvents dgLstCol1 As DataGridViewTextBoxColumn

@@ -497,7 +497,7 @@ Public Class frmMasonryAdvanced
     ''' rule.
     ''' </summary>
     Public Sub UpdateModelBlockForMasonryAdvanced()
-        If model.BlockLevel = Model.BlockLevelEnum.FullAccess Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             Me.ToolStripButton1.Enabled = True
             Me.TabPage1.Enabled = True
             Me.TabPage2.Enabled = True

@@ -5,7 +5,7 @@ Public Class frmMasonryMaterial
     Private TheModel As Model
 
     Private Repository As frmDetailsOnElementTemplates
-    Private DetailsPanel As Panel
+    Private DetailsPanel As System.Windows.Forms.Panel
     Private PanelFormat As MasonryWallTemplate
     Private Material As MasonryMaterial
 
@@ -26,8 +26,8 @@ Public Class frmMasonryMaterial
 
         Me.Text = lang3dm.Language.GetFromDictionary("frmMasonryMaterial", "frmMasonryMaterial_Msg001")
 
-        ' The name can be edited only at the ModPanel and ModLayering block levels.
-        If TheModel.BlockLevel = Model.BlockLevels.ModPanel Or TheModel.BlockLevel = Model.BlockLevels.ModLayering Then
+        ' The name can be edited only at the unblocked level (BlockLevels.None).
+        If TheModel.BlockLevel = Model.BlockLevels.None Then
             Me.ToolStripTextBox1.Enabled = True
         Else : Me.ToolStripTextBox1.Enabled = False
         End If

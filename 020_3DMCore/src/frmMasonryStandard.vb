@@ -368,55 +368,55 @@ Public Class frmMasonryStandard
     ''' converts it for display.
     ''' </summary>
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl11.Assign(t.Emin, True, 6)
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl11.Assign(t.Emax, True, 6)
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl12.Assign(t.Gmin, True, 6)
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl12.Assign(t.Gmax, True, 6)
     End Sub
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl13.Assign(t.fmmin, True, 6)
     End Sub
 
     Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl13.Assign(t.fmmax, True, 6)
     End Sub
 
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl14.Assign(t.tau0min, True, 6)
     End Sub
 
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl14.Assign(t.tau0max, True, 6)
     End Sub
 
     Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl9.Assign(t.w, True, 6)
     End Sub
@@ -472,25 +472,25 @@ Public Class frmMasonryStandard
     End Sub
 
     Private Sub Button14_Click_1(sender As Object, e As EventArgs) Handles Button14.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl11.Assign((t.Emin + t.Emax) * 0.5, True, 6)
     End Sub
 
     Private Sub Button61_Click(sender As Object, e As EventArgs) Handles Button61.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl12.Assign((t.Gmin + t.Gmax) * 0.5, True, 6)
     End Sub
 
     Private Sub Button62_Click(sender As Object, e As EventArgs) Handles Button62.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl13.Assign((t.fmmin + t.fmmax) * 0.5, True, 6)
     End Sub
 
     Private Sub Button63_Click(sender As Object, e As EventArgs) Handles Button63.Click
-        Dim cpo As RegulationCost = model.Regulations(model.CurrentRegulation)
+        Dim cpo As Regulation = model.Regulations(model.CurrentRegulation)
         Dim t As MasonryTypology = CurrentFormat.Typology
         UnitsControl14.Assign((t.tau0min + t.tau0max) * 0.5, True, 6)
     End Sub

@@ -395,16 +395,16 @@ Partial Class frmMaterialCSVEditor
 
     End Sub
 
-    Friend WithEvents pnlTop As Panel
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
     Friend WithEvents btnOpenCSV As Button
     Friend WithEvents txtFilePath As TextBox
     Friend WithEvents btnHelp As Button
-    Friend WithEvents pnlControls As Panel
+    Friend WithEvents pnlControls As System.Windows.Forms.Panel
     Friend WithEvents lblN As Label
     Friend WithEvents btnIncrementN As Button
     Friend WithEvents btnDecrementN As Button
     Friend WithEvents dgvMaterials As DataGridView
-    Friend WithEvents pnlInsert As Panel
+    Friend WithEvents pnlInsert As System.Windows.Forms.Panel
     Friend WithEvents lblCls As Label
     Friend WithEvents ctrlClsInput As cFormatInput
     Friend WithEvents btnAddCls As Button
@@ -414,7 +414,7 @@ Partial Class frmMaterialCSVEditor
     Friend WithEvents lblMur As Label
     Friend WithEvents ctrlMurInput As cFormatInput
     Friend WithEvents btnAddMur As Button
-    Friend WithEvents pnlBottom As Panel
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
     Friend WithEvents btnSave As Button
     Friend WithEvents btnSaveAs As Button
     Friend WithEvents btnSaveAndLoad As Button

@@ -85,8 +85,8 @@ Partial Public Class frmModelSettings
                 Me.RadioButton1.Checked = True
         End Select
 
-        ' Any positioning other than Isolated selects RadioButton8.
-        If Me.model.BuildingPositioning = Model.BuildingPositioningType.Isolated Then
+        ' Any positioning other than StandAlone selects RadioButton8.
+        If Me.model.BuildingPositioning = Model.BuildingPositioningType.StandAlone Then
             Me.RadioButton7.Checked = True
         Else
             Me.RadioButton8.Checked = True
@@ -119,19 +119,19 @@ Partial Public Class frmModelSettings
         For Each reg As Regulation In model.Regulations
             Select Case reg.Type()
                 Case Regulation.RegulationType.ITA03
-                    newRegulation = New RegulationITA03(Me.model)
+                    newRegulation = New RegulationITA03(Me.model, Nothing)
                     newRegulation.CopyFrom(CType(reg, RegulationITA03))
                 Case Regulation.RegulationType.ITA05
-                    newRegulation = New RegulationITA05(Me.model)
+                    newRegulation = New RegulationITA05(Me.model, Nothing)
                     newRegulation.CopyFrom(CType(reg, RegulationITA05))
                 Case Regulation.RegulationType.ITA08
-                    newRegulation = New RegulationITA08(Me.model)
+                    newRegulation = New RegulationITA08(Me.model, Nothing)
                     newRegulation.CopyFrom(CType(reg, RegulationITA08))
                 Case Regulation.RegulationType.EU
-                    newRegulation = New RegulationEU(Me.model)
+                    newRegulation = New RegulationEU(Me.model, Nothing)
                     newRegulation.CopyFrom(CType(reg, RegulationEU))
                 Case Regulation.RegulationType.ITA18
-                    newRegulation = New RegulationITA18(Me.model)
+                    newRegulation = New RegulationITA18(Me.model, Nothing)
                     newRegulation.CopyFrom(CType(reg, RegulationITA18))
             End Select
             Me.bkRegulations.Add(newRegulation)

@@ -228,7 +228,7 @@ Partial Public Class frmModelSettings
 
         ' If the panel does not validate, the graph is cleared rather than drawn from incomplete
         ' data.
-        If ValidatePanel() Then
+        If ValidatePanel(True) Then
             PrepareSpectrumGraph(model, bkExistingBuilding)
             CGraph1.ScaleFit()
         Else

@@ -40,7 +40,7 @@ Partial Public Class frmModelSettings
             Case 4
             Case Else
                 If BaseMain.Demo Then
-                    ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmModelSettings_nonorm", MsgBoxStyle.Information)
+                    ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmModelSettings_nonorm", MsgBoxStyle.Information, "3DMacro")
                     ' CheckReg is cleared around the revert so the re-entered call skips the
                     ' confirmation prompt and the regulation setup.
                     CheckReg = False
@@ -53,7 +53,7 @@ Partial Public Class frmModelSettings
         ' Index 3 also requires the EU add-on in the user's licence info.
         If CB_CodeSelect.SelectedIndex = 3 Then
             If Not model.UserInfo.EUAddOn Then
-                ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmModelSettings_nonorm", MsgBoxStyle.Information)
+                ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmModelSettings_nonorm", MsgBoxStyle.Information, "3DMacro")
                 CheckReg = False
                 CB_CodeSelect.SelectedIndex = bkCurrentRegulation
                 CheckReg = True
@@ -72,7 +72,7 @@ Partial Public Class frmModelSettings
                 ' The wizard changes the code without asking for confirmation.
                 If Not CalledByWizard Then
 
-                    Dim rtn = ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmModelSettings_modnorm", MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
+                    Dim rtn = ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmModelSettings_modnorm", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "3DMacro")
 
                     If rtn = MsgBoxResult.No Then
                         ' CheckReg stays True here. The re-entered call sees the index equal to
@@ -137,7 +137,6 @@ Partial Public Class frmModelSettings
                         ' EU has no UpdateFormFor step here, only the Prepare step.
                         Case Regulation.RegulationType.EU
                             Me.PrepareFormForRegulationEU(model)
-                        Case Regulation.RegulationType.NZS4203
                         Case Regulation.RegulationType.baseclass
                     End Select
                     ' The location visualizer must refer to the newly selected regulation, or it
@@ -145,7 +144,7 @@ Partial Public Class frmModelSettings
                     LocationVisualizer1.REG = bkRegulations(bkCurrentRegulation)
                     ' The reference ag is a fraction of g, so it is formatted as a dimensionless
                     ' number and the " g" unit is added as text.
-                    TextBox13.Text = UtilBase.FormatStd(bkRegulations(bkCurrentRegulation).GetReference_ag, UnitaMisura.Adimensional) & " g"
+                    TextBox13.Text = UtilBase.FormatStd(bkRegulations(bkCurrentRegulation).GetReference_ag) & " g"
 
                     ' The spectrum is drawn only when the panel inputs validate. Otherwise the
                     ' chart is cleared so it doesn't keep the previous code's curve.

@@ -155,7 +155,7 @@ Partial Public Class frmModelSettings
                     UnitsControl1.PreparePure(model, UnitsControl.ValidationType.None, 0, 1, "", GetFromDictionary("frmModelSettings", "frmModelSettings_Msg068"), Nothing, Nothing, Nothing, Nothing, False)
                     UnitsControl1.SetReadOnly(True, False)
 
-                    UnitsControl1.Assign(10, True, UnitNumericFormat.Numeric4)
+                    UnitsControl1.Assign(10, True, 4)
                     TextBox19.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg069")
                     Label48.Hide()
 
@@ -179,7 +179,7 @@ Partial Public Class frmModelSettings
                     UnitsControl1.PreparePure(model, UnitsControl.ValidationType.LargerOrEqual, 10, 1, "", GetFromDictionary("frmModelSettings", "frmModelSettings_Msg070"), Nothing, Nothing, Nothing, Nothing, False)
                     UnitsControl1.SetReadOnly(False, False)
 
-                    UnitsControl1.Assign(10, True, UnitNumericFormat.Numeric4)
+                    UnitsControl1.Assign(10, True, 4)
                     TextBox19.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg071")
                     Label48.Show()
                     Label48.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg072")
@@ -203,7 +203,7 @@ Partial Public Class frmModelSettings
                     UnitsControl1.PreparePure(model, UnitsControl.ValidationType.None, 0, 1, "", GetFromDictionary("frmModelSettings", "frmModelSettings_Msg073"), Nothing, Nothing, Nothing, Nothing, False)
                     UnitsControl1.SetReadOnly(True, False)
 
-                    UnitsControl1.Assign(50, True, UnitNumericFormat.Numeric4)
+                    UnitsControl1.Assign(50, True, 4)
 
                     TextBox19.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg074")
                     Label48.Hide()
@@ -229,7 +229,7 @@ Partial Public Class frmModelSettings
                     UnitsControl1.PreparePure(model, UnitsControl.ValidationType.LargerOrEqual, 100, 1, "", GetFromDictionary("frmModelSettings", "frmModelSettings_Msg075"), Nothing, Nothing, Nothing, Nothing, False)
                     UnitsControl1.SetReadOnly(False, False)
 
-                    UnitsControl1.Assign(100, True, UnitNumericFormat.Numeric4)
+                    UnitsControl1.Assign(100, True, 4)
                     Label48.Show()
                     Label48.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg076")
 
@@ -320,15 +320,15 @@ Partial Public Class frmModelSettings
             ' For ITA03 the control only displays the Importance factor and is never editable.
             UnitsControl1.PreparePure(model, UnitsControl.ValidationType.None, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing, False)
             UnitsControl1.SetReadOnly(True, False)
-            UnitsControl1.Assign(DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA03).Importance, True, UnitNumericFormat.Numeric4)
+            UnitsControl1.Assign(DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA03).Importance, True, 4)
 
         ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.EU Then
             ' The Type check above guarantees this conversion matches the stored object.
             Dim EU1996 As RegulationEU = bkRegulations.RegulationCollection(bkCurrentRegulation)
             Select Case ComboBox10.SelectedIndex
-                ' None changes nothing on the regulation; the NAD call and the graph refresh still
-                ' run.
-                Case RegulationEU.ImportanceFactorType.None
+                ' No class chosen (-1) changes nothing on the regulation; the NAD call and the
+                ' graph refresh still run.
+                Case -1
 
                 Case RegulationEU.ImportanceFactorType.I
                     TextBox19.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg081")

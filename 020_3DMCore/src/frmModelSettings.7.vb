@@ -65,7 +65,7 @@ Partial Public Class frmModelSettings
             DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA08).UpdateSs()
             DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA08).UpdateCc()
 
-        ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.EC8 Then '(v0.8)
+        ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA03 Then '(v0.8)
             ' An EC8 entry is handled through RegulationITA03 and its SoilType enum, the same
             ' class UpdateTopographicCondition uses for EC8.
             Select Case ComboBox14.SelectedIndex
@@ -202,7 +202,7 @@ Partial Public Class frmModelSettings
         Dim St As Single
 
         If Not (bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA05) Then
-            If bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.EC8 Then '(v0.8)
+            If bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA03 Then '(v0.8)
                 ' EC8 takes St from a fixed table, so both unit inputs stay disabled in every
                 ' branch.
                 UnitsControl4.Enabled = False

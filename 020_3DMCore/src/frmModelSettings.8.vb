@@ -357,7 +357,7 @@ Partial Public Class frmModelSettings
             ' Any working regulation not marked Processed above had no counterpart in the model.
             ' The working object itself is added, not a copy of it.
             For Each newreg As Regulation In bkRegulations
-                If Not newreg.Processed() Then
+                If Not newreg.Processed Then
                     model.Regulations.Add(newreg)
                 End If
             Next

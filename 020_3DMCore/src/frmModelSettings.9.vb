@@ -291,7 +291,7 @@ Partial Public Class frmModelSettings
         If l.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.NotToBeConsidered Then
             CustomBoxMsgs("frmPOvr_excludesl", MsgBoxStyle.Exclamation, "3DMacro") : Exit Sub
         End If
-        If l.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.NoIdea Then
+        If l.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.NotValid Then
             CustomBoxMsgs("frmPOvr_invalidslselection", MsgBoxStyle.Exclamation, "3DMacro") : Exit Sub
         End If
         Dim FRM As New frmSpectrum

@@ -106,11 +106,11 @@ Partial Public Class frmModelSettings
     Friend WithEvents Label194 As Label
     Friend WithEvents TextBox20 As TextBox
     Friend WithEvents Button1 As Button
-    Friend WithEvents Panel2 As Panel
-    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label9 As Label
     Friend WithEvents LocationVisualizer1 As LocationVisualizer
-    Friend WithEvents Panel4 As Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
     Friend WithEvents TextBox5 As TextBox
     Friend WithEvents Button5 As Button
     Friend WithEvents Label2 As Label
@@ -126,8 +126,8 @@ Partial Public Class frmModelSettings
     Friend WithEvents ComboBox1 As ComboBox
     Friend WithEvents TextBox7 As TextBox
     Friend WithEvents RadioButton1 As RadioButton
-    Friend WithEvents Panel5 As Panel
-    Friend WithEvents Panel10 As Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel10 As System.Windows.Forms.Panel
     Friend WithEvents Label178 As Label
     Friend WithEvents TextBox28 As TextBox
     Friend WithEvents ToolTip1 As ToolTip
@@ -141,7 +141,7 @@ Partial Public Class frmModelSettings
     Friend WithEvents Label54 As Label
     Friend WithEvents PictureBox2 As PictureBox
     Friend WithEvents ToolStripButton12 As ToolStripButton
-    Friend WithEvents Panel18 As Panel
+    Friend WithEvents Panel18 As System.Windows.Forms.Panel
     Friend WithEvents Label117 As Label
     Friend WithEvents ComboBox4 As ComboBox
     Friend WithEvents ComboBox5 As ComboBox

@@ -20,7 +20,7 @@ Public Class frmOutOfPlaneCheckDetails
 
         ' Aggiungere le eventuali istruzioni aggiuntive di inizializzazione dopo la chiamata a InitializeComponent().
         If (ApplyCustomTheme) Then
-            Dim colors As ColorTheme
+            Dim colors As Theme
             colors = ColorManagement.Theme
             ApplyThemeToControl(Me)
         End If
@@ -194,7 +194,7 @@ Public Class frmOutOfPlaneCheckDetails
 
         ' Only the panel for the chosen SLV strategy stays visible, matching the single SLV graph
         ' that is built further down.
-        If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.SDOF Then
+        If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
             Me.SplitContainer2.Panel2Collapsed = True
         Else
             Me.SplitContainer2.Panel1Collapsed = True
@@ -297,7 +297,7 @@ Public Class frmOutOfPlaneCheckDetails
 
         '----------TAB SLV----
         ' DOMANDA VS CAPACITA'
-        If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.SDOF Then
+        If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
 
             CGraph2.Prepare(Me.Kinematics.model, Color.WhiteSmoke, Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg013"), Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg014"), False, True)
             CGraph2.Area.XAxis.NoExponent = True
@@ -689,7 +689,7 @@ Public Class frmOutOfPlaneCheckDetails
             End If
             capt_graph(CGraph3, CGauge3, FileName)
         Else
-            If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.SDOF Then
+            If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
                 ' For the SDOF and nonlinear strategies the SLV ratio is read directly from
                 ' RSLVlinear and RSLVnonlinear, not through GetRSLV.
                 Dim rsl1 As Single = Me.Kinematics.Kins(KinIndex).RSLVlinear * 100
@@ -752,7 +752,7 @@ Public Class frmOutOfPlaneCheckDetails
         ' the gauge width.
         Dim gauge_w As Integer = graph_w - gauge.Width * 0.8
         gr.ResetTransform()
-        gauge.DrawB(gr, , gauge_w, 20, )
+        gauge.DrawB(gr, False, gauge_w, 20, )
         Try
             bmp.SetResolution(96, 96)
             bmp.Save(FileName, Drawing.Imaging.ImageFormat.Bmp)

@@ -35,7 +35,7 @@ Private _startingPage As Integer
         InitializeComponent()
 
         If ColorManagement.ApplyCustomTheme Then
-            Dim theme As CustomTheme = ColorManagement.Theme
+            Dim theme As Theme = ColorManagement.Theme
             Dim ctrl As Control = Me
             ColorManagement.ApplyThemeToControl(ctrl, True, True)
 
@@ -184,7 +184,7 @@ Private _startingPage As Integer
         UnitsControl17.SetReadOnly(True, False)
 
         ' With the linear SLV strategy the Ts field does not apply, so it is disabled.
-        If Model.OutOfPlaneSLVStrategy = Model.SLVStrategy.Linear Then
+        If Model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
             Label3.Enabled = False
             UnitsControl3.Enabled = False
         End If
@@ -200,7 +200,7 @@ Private _startingPage As Integer
 
         ' Only one SLV graph is shown: CGraph2 for the linear strategy and CGraph1 otherwise.
         ' CaptureImages picks the graph by the same test, so the two must stay in step.
-        If Model.OutOfPlaneSLVStrategy = Model.SLVStrategy.Linear Then
+        If Model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
             SplitContainer2.Panel2Collapsed = True
         Else
             SplitContainer2.Panel1Collapsed = True
@@ -279,7 +279,7 @@ Private _startingPage As Integer
         CGraph3.ScaleFit()
 
         'Carica del Grafico cGraph2
-        If Model.OutOfPlaneSLVStrategy = Model.SLVStrategy.Linear Then
+        If Model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
             CGraph2.Prepare(Me.Kinematics.model, Color.WhiteSmoke, Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg013"), Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg014"), False, True, -1, -1, -1, -1, False, False)
             CGraph2.Area.XAxis.NoExponent = True
             CGraph2.Area.YAxis.NoExponent = True
@@ -619,7 +619,7 @@ Private _startingPage As Integer
             End If
             capt_graph(CGraph3, CGauge3, FileName)
         Else ' SLV
-            If Model.OutOfPlaneSLVStrategy = Model.SLVStrategy.Linear Then
+            If Model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
                 Dim RSLV As Single = Kinematics.Kins(KinIndex).RSLVlinear * 100
                 If Single.IsNaN(RSLV) Or Single.IsInfinity(RSLV) Then
                     CGauge3.Current = 0

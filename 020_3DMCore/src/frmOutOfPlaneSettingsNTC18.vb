@@ -14,9 +14,9 @@ Public Class frmOutOfPlaneSettingsNTC18
         InitDictionary()
 
         ' Add any initialization after the InitializeComponent() call.
-        ApplyThemeToControl(Me)
+        ColorManagement.ApplyThemeToControl(Me)
         For Each ctrl As UnitsControl In UtilBase.GetAll(Me, GetType(UnitsControl))
-            ApplyThemeToControl(ctrl)
+            ColorManagement.ApplyThemeToControl(ctrl)
             Dim UC As UnitsControl
             UC = ctrl
         Next

@@ -122,7 +122,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             Me.PlanLines = New TDBPlanLineCollection
             With pls
                 For SectionsIDX = 0 To .Count - 1
-                    Dim pl As TDBPlanLine = .Item(SectionsIDX)
+                    Dim pl As TDBPlanLine = .TDBPlanLineCollection(SectionsIDX)
                     With pl
                         Me.PlanLines.Add(pl)
                         .Highlighted = False
@@ -252,7 +252,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             ' Only this call resets FrameConfiguration to NoFrames. The Above and Below passes
             ' that follow write the same field whenever their counts match a branch, so the final
             ' value can come from another level.
-            FramesCalculations(Me.PlanLines, PlanLinesLocationEnum.newSection)
+            FramesCalculations(Me.PlanLines, PlanLinesLocationEnum.CurrentLevel)
 
             Dim PlanLinesAtLevel As New TDBPlanLineCollection
             Dim IDX As Integer = 0
@@ -264,7 +264,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 PlanLinesAtLevel.Clear()
                 For i = 0 To Me.PlanLines.Count - 1
                     If IDX < PlanLinesAbove(i).Count Then
-                        PlanLinesAbove(i).Item(IDX).Mark = True
+                        PlanLinesAbove(i)(IDX).Mark = True
                         PlanLinesAtLevel.Add(PlanLinesAbove(i)(IDX))
                     End If
                 Next
@@ -284,7 +284,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 PlanLinesAtLevel.Clear()
                 For i = 0 To Me.PlanLines.Count - 1
                     If IDX < PlanLinesBelow(i).Count Then
-                        PlanLinesBelow(i).Item(IDX).Mark = True
+                        PlanLinesBelow(i)(IDX).Mark = True
                         PlanLinesAtLevel.Add(PlanLinesBelow(i)(IDX))
                     End If
                 Next
@@ -308,7 +308,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
 
             ' Friction restraints are set for the new section at index 0, then for each level
             ' above and below. The counts match the frame arrays sized earlier.
-            AutoSetFrictionRestraints(PlanLinesLocationEnum.newSection, 0)
+            AutoSetFrictionRestraints(PlanLinesLocationEnum.CurrentLevel, 0)
             For i = 0 To Me.nAboveLevels - 1
                 AutoSetFrictionRestraints(PlanLinesLocationEnum.Above, i)
             Next
@@ -369,9 +369,9 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             ' found over all selected lines. If none is found, it keeps its earlier value.
             For i = 0 To Me.PlanLines.Count - 1
                 For a = Me.PlanLinesBelow(i).Count - 1 To 0 Step -1
-                    If Not Me.PlanLinesBelow(i).Item(a).Foundation Is Nothing Then
-                        Me.RestrainedPlanLines.Add(Me.PlanLinesBelow(i).Item(a))
-                        Me.xRestraintLevel = Me.PlanLinesBelow(i).Item(a).ParentPlan.LowerLevel
+                    If Not Me.PlanLinesBelow(i)(a).Foundation Is Nothing Then
+                        Me.RestrainedPlanLines.Add(Me.PlanLinesBelow(i)(a))
+                        Me.xRestraintLevel = Me.PlanLinesBelow(i)(a).ParentPlan.LowerLevel
                         RestraintFound = True
                     End If
                 Next
@@ -381,10 +381,10 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                     RestraintFound = True
                 End If
                 For a = 0 To Me.PlanLinesAbove(i).Count - 1
-                    If Not Me.PlanLinesAbove(i).Item(a).Foundation Is Nothing Then
-                        Me.RestrainedPlanLines.Add(Me.PlanLinesAbove(i).Item(a))
+                    If Not Me.PlanLinesAbove(i)(a).Foundation Is Nothing Then
+                        Me.RestrainedPlanLines.Add(Me.PlanLinesAbove(i)(a))
                         Dim WallId = Me.PlanLines(i).Trace.wall.Id
-                        Me.xRestraintLevel = Me.PlanLinesAbove(i).Item(a).ParentPlan.LowerLevel
+                        Me.xRestraintLevel = Me.PlanLinesAbove(i)(a).ParentPlan.LowerLevel
                         RestraintFound = True
                     End If
                 Next
@@ -416,7 +416,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             ' The first kinematics group is used, so RefreshKinematicsGroups must leave at least
             ' one. With KeepCurrentKinematics the current view and mechanism stay.
             If Not Me.KeepCurrentKinematics Then
-                GenerateKinematics(Me.KinematicsGroups.Item(0), AUStatic, True)
+                GenerateKinematics(Me.KinematicsGroups(0), AUStatic, True)
 
                 Me.ShowKin = KinematicsEnum.Left
                 UpdateKinControls()
@@ -454,7 +454,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             Me.ToolStripLabel15.Text = model.Regulations(model.CurrentRegulation).GetName()
 
             Me.GUI_ToolStripLabel.Text = UIConnection.VerString
-            If DLLCaller.SolverDllNotFound AndAlso model.SolverType = SolverType.BMNonLin Then
+            If DLLCaller.SolverDllNotFound AndAlso model.SolverType = Model.SolverTypeEnum.x86 Then
                 Me.Solver_ToolStripLabel.Text = Language.GetFromDictionary("MainForm", "ToolStripStatusLabel2", "Text", "Controls")
             Else
                 Me.Solver_ToolStripLabel.Text = Language.GetFromDictionary("MainForm", "UpdateStatusBarVersionInfoMsg02") & " " & model.GetSolverVersion(" - " & model.GetSolverType)
@@ -474,7 +474,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
     ''' Determina i telai [fuori e nel piano della linea corrente e riempe le liste di telai
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub FramesCalculations(PlanLines As TDBPlanLineCollection, Optional ByVal PlanLinesLocation As PlanLinesLocationEnum = PlanLinesLocationEnum.newSection,
+    Private Sub FramesCalculations(PlanLines As TDBPlanLineCollection, Optional ByVal PlanLinesLocation As PlanLinesLocationEnum = PlanLinesLocationEnum.CurrentLevel,
                                    Optional ByVal index As Integer = 0)
 
         Dim InPlaneFramesList As TDBOutOfPlaneFrameCollection = Nothing
@@ -483,7 +483,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
         ' The location picks which lists are rebuilt. For Above and Below, index must be below the
         ' level count used to size the arrays. Any other location raises runtime error 200.
         Select Case PlanLinesLocation
-            Case PlanLinesLocationEnum.newSection
+            Case PlanLinesLocationEnum.CurrentLevel
                 InPlaneFrames = New TDBOutOfPlaneFrameCollection
                 OutOfPlaneFrames = New TDBOutOfPlaneFrameCollection
                 InPlaneFramesList = InPlaneFrames

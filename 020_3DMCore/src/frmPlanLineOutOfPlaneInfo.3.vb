@@ -347,7 +347,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 Me.ComboBox1.SelectedIndex = tao.SteelType
                 Me.UnitsControl7.Assign(tao.fy, True)
                 Me.UnitsControl6.Assign(tao.ForceY, True)
-                If tao.TieSpec = TDBTieOutOfPlaneItem.TieSpecification.Plat Then
+                If tao.TieSpec = TDBTieOutOfPlaneItem.TieSpecEnum.SteelAndSection Then
                     Me.RadioButton2.Checked = True
                 Else
                     Me.RadioButton4.Checked = True

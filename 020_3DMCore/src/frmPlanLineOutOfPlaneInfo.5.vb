@@ -329,7 +329,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 Next
             End If
         Catch ex As Exception
-            Log(ex, "", DebugLevel.Error, False)
+            Logger.Log(ex, "", DebugLevel.Error, False)
             ShowMsg(Language.GetFromDictionary("frmPlanLineOutOfPlaneInfo", "frmPlanLineOutOfPlaneInfo_Msg015"), MsgBoxStyle.Information, "3DMacro", False, False, -1)
         End Try
     End Sub

@@ -30,7 +30,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                             ' UnitsControl5 ends up showing the value of the last matching item.
                             If tie.AutoAmmors Then
                                 tie.UpdateAmmorsCoefficient()
-                                UnitsControl5.Assign(tie.AmmorsCoefficient, True, UnitsControl5.Stile.Generico)
+                                UnitsControl5.Assign(tie.AmmorsCoefficient, True)
                             End If
                         End If
                     Else
@@ -395,12 +395,12 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
     ''' so at least one group must exist.
     ''' </summary>
     Public Overloads Sub GenerateKinematicsA(ByVal aus As AUStatic, Optional ByVal XInterval As Boolean = False, Optional ByVal x0 As Single = 0, Optional ByVal x1 As Single = 0, Optional ByVal IncludeTies As Boolean = True, Optional ByVal MergeGroups As Boolean = False)
-        AutoSetFrictionRestraints(PlanLinesLocationEnum.SectionLine)
+        AutoSetFrictionRestraints(PlanLinesLocationEnum.CurrentLevel)
         For lev As Integer = 0 To nAboveLevels - 1
-            AutoSetFrictionRestraints(PlanLinesLocationEnum.UpperLines, lev)
+            AutoSetFrictionRestraints(PlanLinesLocationEnum.Above, lev)
         Next
         For lev As Integer = 0 To nBelowLevels - 1
-            AutoSetFrictionRestraints(PlanLinesLocationEnum.LowerLines, lev)
+            AutoSetFrictionRestraints(PlanLinesLocationEnum.Below, lev)
         Next
         UpdatePlanLines()
         If MergeGroups Then
@@ -413,12 +413,12 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
 
 #Region "Run Kinematics"
     Public Sub RunKinematics()
-        AutoSetFrictionRestraints(PlanLinesLocationEnum.SectionLine)
+        AutoSetFrictionRestraints(PlanLinesLocationEnum.CurrentLevel)
         For lev As Integer = 0 To nAboveLevels - 1
-            AutoSetFrictionRestraints(PlanLinesLocationEnum.UpperLines, lev)
+            AutoSetFrictionRestraints(PlanLinesLocationEnum.Above, lev)
         Next
         For lev As Integer = 0 To nBelowLevels - 1
-            AutoSetFrictionRestraints(PlanLinesLocationEnum.LowerLines, lev)
+            AutoSetFrictionRestraints(PlanLinesLocationEnum.Below, lev)
         Next
         ' The displayed lines are replaced by the founded group before generation, because
         ' GenerateKinematics builds on PlanLines(0).
@@ -447,7 +447,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             If Kinematics.IsValid Then
                 If Kinematics.CreateDataFile(datname) Then
                     Dim res As Boolean
-                    If model.SolverType = SolverEnum.DLL Then
+                    If model.SolverType = Model.SolverTypeEnum.x86 Then
                         res = DLLCaller.RunKinematics(datname, outname)
                     Else
                         Try

@@ -430,7 +430,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             model.Regulations.RegulationCollection(model.CurrentRegulation).Type = Regulation.RegulationType.EU) Then
             If model.OutOfPlaneNTC18 = Model.OutOfPlaneNTC18Enum.A OrElse model.OutOfPlaneNTC18 = Model.OutOfPlaneNTC18Enum.B Then
 
-                If model.Elements.AUModal IsNot Nothing AndAlso model.Elements.AUModal.CurrentState = FENode.ManipolatorState.CalcoloAnalisiModale Then
+                If model.Elements.AUModal IsNot Nothing AndAlso model.Elements.AUModal.CurrentState = Analysis.anExec Then
                     StatoTopografia = model.Elements.AUModal.GetNumModes > 0
                 End If
 

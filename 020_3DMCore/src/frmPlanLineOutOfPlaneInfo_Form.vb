@@ -68,12 +68,12 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
        UpdatePlanLines()
    End Sub
 
-   Private Sub AutoSetFrictionRestraints(Optional ByVal What As PlanLinesLocationEnum = PlanLinesLocationEnum.ThisLevel, Optional ByVal IndexLevel As Integer = 0)
+   Private Sub AutoSetFrictionRestraints(Optional ByVal What As PlanLinesLocationEnum = PlanLinesLocationEnum.CurrentLevel, Optional ByVal IndexLevel As Integer = 0)
        Dim Pl As New TDBPlanLineCollection
        Dim Frames As New TDBOutOfPlaneFrameCollection
        Dim ThisLevel As Boolean
        Select Case What
-           Case PlanLinesLocationEnum.ThisLevel
+           Case PlanLinesLocationEnum.CurrentLevel
                ThisLevel = True
                Pl = PlanLines
                Frames = InPlaneFrames
@@ -130,8 +130,8 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
    End Sub
 
    Private Sub ToolStripButton25_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton25.Click
-       Dim p As TDBPlan = PlanLines(0).ParentPlan()
-       Dim nlevels As TDBPlanCollection
+       Dim p As TDBPlan = PlanLines(0).ParentPlan
+       Dim nlevels As TDBPlanCollection = PlanControl.Plans
        Dim BuiltLevels(nlevels.Count - 1) As Boolean
        For i As Integer = 0 To nlevels.Count - 1
            BuiltLevels(i) = nlevels(i).IsBuilt

@@ -229,7 +229,7 @@ Partial Public Class frmRiskIndex
                 ' An empty cell, a row from 6 on, or a column without a limit state tag leaves the
                 ' row at "--".
                 If CellSelection(0).RowIndex < 6 AndAlso CellSelection(0).Value IsNot Nothing AndAlso CellSelection(0).Value.ToString <> "" AndAlso LSD IsNot Nothing Then
-                    DataGridView1(DIR, CellSelection(0).RowIndex).Value = If(DIR = 3, ShowPGA(LSD.ag), ShowTret(LSD.Tr))
+                    DataGridView1(DIR, CellSelection(0).RowIndex).Value = If(DIR = 3, ShowPGA(LSD.ag, True), ShowTret(LSD.Tr, True))
                 End If
             End If
         Next

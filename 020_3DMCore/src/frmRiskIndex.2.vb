@@ -108,9 +108,9 @@ Partial Public Class frmRiskIndex
                 'ag/g is estimated at the collapse
                 'on the lowest limiting capacity
                 model.RiskFactorPGA(GlobalFirstRow, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_ag() * ld.S, ld.CapacitySpectrumData()(0).Y) / (ld.ag * ld.S)
-                model.RiskFactorPGA(13, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_agX * ld.S, ld.CapacityXSpectrumData()(0).Y) / (ld.ag * ld.S)
-                model.RiskFactorPGA(14, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_agY * ld.S, ld.CapacityYSpectrumData()(0).Y) / (ld.ag * ld.S)
-                model.RiskFactorPGA(15, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_agCustomDir * ld.S, ld.CapacityCustomDirSpectrumData()(0).Y) / (ld.ag * ld.S)
+                model.RiskFactorPGA(13, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_agX * ld.S, ld.CapacityXSpectrumData(0).Y) / (ld.ag * ld.S)
+                model.RiskFactorPGA(14, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_agY * ld.S, ld.CapacityYSpectrumData(0).Y) / (ld.ag * ld.S)
+                model.RiskFactorPGA(15, n) = If(ld.UseSpectrumData(Regulation.RegulationType.baseclass) = True, ld.Capacity_agCustomDir * ld.S, ld.CapacityCustomDirSpectrumData(0).Y) / (ld.ag * ld.S)
             Else
                 model.RiskFactorPGA(GlobalFirstRow, n) = -1
                 model.RiskFactorPGA(13, n) = -1

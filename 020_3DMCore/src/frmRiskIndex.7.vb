@@ -35,8 +35,8 @@ Partial Public Class frmRiskIndex
                     ' role. The lookup result is used without a check, so the regulation must
                     ' define a limit state for both roles whenever ctOutOfPlane > 0, or this
                     ' throws.
-                    .Item(column, 6).Value = ShowPGA(model.agOutOfPlaneSLD_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLD).S)  'agOOP_SLD
-                    .Item(column, 7).Value = ShowPGA(model.agOutOfPlaneSLV_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLV).S)  'agOOP_SLV
+                    .Item(column, 6).Value = ShowPGA(model.agOutOfPlaneSLD_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLD).S, True)  'agOOP_SLD
+                    .Item(column, 7).Value = ShowPGA(model.agOutOfPlaneSLV_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLV).S, True)  'agOOP_SLV
                 Else
                     .Item(column, 6).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg021")
                     .Item(column, 7).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg022")
@@ -107,8 +107,8 @@ Partial Public Class frmRiskIndex
                 .Item(column, 4).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg031")
                 .Item(column, 3).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg032")
                 If model.ctOutOfPlane > 0 Then
-                    .Item(column, 6).Value = ShowPGA(model.agOutOfPlaneSLD_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLD).S)  'agOOP_SLD
-                    .Item(column, 7).Value = ShowPGA(model.agOutOfPlaneSLV_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLV).S)  'agOOP_SLV
+                    .Item(column, 6).Value = ShowPGA(model.agOutOfPlaneSLD_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLD).S, True)  'agOOP_SLD
+                    .Item(column, 7).Value = ShowPGA(model.agOutOfPlaneSLV_demand * reg.LimitStateDefinitions.FindLSByOutOfPlaneRole(LimitStateDefinition.OutOfPlaneRoleEnum.SLV).S, True)  'agOOP_SLV
                 Else
                     .Item(column, 6).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(column, 7).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg034")
@@ -162,7 +162,7 @@ Partial Public Class frmRiskIndex
                         .Item(column, 8).Style = PGAStyle 'Spgalim
                     End If
                 Else
-                    Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                    Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                     If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                         .Item(column, 8).Value = FormatStd(ls.ag * ls.S, 3, False) & " " & GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041") 'Spgalim
                         .Item(column, 8).Style = PGAStyle 'Spgalim
@@ -194,7 +194,7 @@ Partial Public Class frmRiskIndex
                     Else
                         ' Same SLV rule as row 8: it writes nothing unless SLV is present and to
                         ' be considered.
-                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                         If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             .Item(column, 9).Value = FormatStd(ls.ag * ls.S, 3, False) & " " & GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041")
                             .Item(column, 9).Style = PGAStyle
@@ -219,7 +219,7 @@ Partial Public Class frmRiskIndex
                     If reg.Type <> Regulation.RegulationType.ITA18 Then
                         If Not lsMax Is Nothing Then .Item(column, 9).Style = NotVerifiedStyle
                     Else
-                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                         If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             .Item(column, 9).Style = NotVerifiedStyle
                         End If
@@ -242,7 +242,7 @@ Partial Public Class frmRiskIndex
                         If Not lsMax Is Nothing Then .Item(column, 10).Value = FormatStd(lsMax.ag * lsMax.S, 3, False) & " " & GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041")
                         If Not lsMax Is Nothing Then .Item(column, 10).Style = PGAStyle
                     Else
-                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                         If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             .Item(column, 10).Value = FormatStd(ls.ag * ls.S, 3, False) & " " & GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041")
                             .Item(column, 10).Style = PGAStyle
@@ -265,7 +265,7 @@ Partial Public Class frmRiskIndex
                     If reg.Type <> Regulation.RegulationType.ITA18 Then
                         If Not lsMax Is Nothing Then .Item(column, 10).Style = NotVerifiedStyle
                     Else
-                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                         If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             .Item(column, 10).Style = NotVerifiedStyle
                         End If
@@ -286,7 +286,7 @@ Partial Public Class frmRiskIndex
                         If Not lsMax Is Nothing Then .Item(column, 11).Value = FormatStd(lsMax.ag * lsMax.S, 3, False) & " " & GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041")
                         If Not lsMax Is Nothing Then .Item(column, 11).Style = PGAStyle
                     Else
-                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                         If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             .Item(column, 11).Value = FormatStd(ls.ag * ls.S, 3, False) & " " & GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041")
                             .Item(column, 11).Style = PGAStyle
@@ -309,7 +309,7 @@ Partial Public Class frmRiskIndex
                     If reg.Type <> Regulation.RegulationType.ITA18 Then
                         If Not lsMax Is Nothing Then .Item(column, 11).Style = NotVerifiedStyle
                     Else
-                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState(LimitState.LimitStateEnum.SLV)
+                        Dim ls As LimitStateDefinition = reg.LimitStateDefinitions.FindLimitState("SLV")
                         If ls IsNot Nothing AndAlso ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             .Item(column, 11).Style = NotVerifiedStyle
                         End If

@@ -5,13 +5,6 @@ Partial Public Class frmRiskIndex
     Inherits ThemeManagementUI.FormBase
 
     ''' <summary>
-    ''' Rows from here on form the limit-state area. Under ITA18, rows 12 to 15 hold lsMax for the
-    ''' global, X, Y and remaining-direction cases. The per-limit-state blocks start at
-    ''' GlobalFirstRow + Delta.
-    ''' </summary>
-    Const GlobalFirstRow% = 12
-
-    ''' <summary>
     ''' Fills one column of the risk-index table for the current model and regulation. The fixed
     ''' rows are: 0 to 5 for the element checks, 6 and 7 for the out-of-plane SLD and SLV demand,
     ''' and 8 to 11 for the global, X, Y and remaining-direction results. After them, each limit

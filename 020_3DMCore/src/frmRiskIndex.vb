@@ -166,7 +166,7 @@ Partial Public Class frmRiskIndex
                     ls = AU.PushSet.GetLastLimitState
                     ' With no Events, FindEvents is skipped and the occurrence flags stay as
                     ' InitAnalysis left them.
-                    If AU.Events IsNot Nothing Then FindEvents(AU.ForceAnalysis)
+                    If AU.Events IsNot Nothing Then FindEvents(AU.ForceAnalysis, 0)
                     If model.FrameShearCheck.anOccurred Then
                         ' The reduced displacement at the event's step is converted to a PGA
                         ' through the last limit state of this analysis, together with the event's

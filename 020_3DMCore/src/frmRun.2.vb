@@ -63,7 +63,7 @@ Partial Public Class frmRun
             Return False
         Else
             ' se sto iniziando la sessione azzero i nodi da calcolare....
-            If Model.BlockLevel = Model.eBlockLevels.NoBlock Then
+            If Model.BlockLevel = Model.BlockLevels.None Then
                 ' Computational check nodes are reset only when no block level is active, so a
                 ' blocked session keeps the nodes it has already gathered.
                 Model.Elements.SetAllComputationalNodeToCheck(False)
@@ -318,7 +318,7 @@ Partial Public Class frmRun
                                     Dim RecordType As LogRecordTypeEnum = CType(CInt(Val(LogReader.ReadLine)), LogRecordTypeEnum)
                                     Dim RecordSize As Integer = CInt(Val(LogReader.ReadLine))
                                     Select Case RecordType
-                                        Case LogRecordTypeEnum.Analysis
+                                        Case LogRecordTypeEnum.AfterAnalysis
                                             Dim An As String = LogReader.ReadLine()
                                             Dim steps As Integer = CInt(Val(LogReader.ReadLine))
                                             Dim ExecCode As Integer = CInt(Val(LogReader.ReadLine))

@@ -27,7 +27,7 @@ Partial Public Class frmRun
         SplitContainer2.Panel1Collapsed = True
         ' Solver outcomes are shown only in these two states. In any other state the not-run
         ' messages replace them.
-        If AUStatic.CurrentState = Model.State.ModifiedAfterRun Or AUStatic.CurrentState = Model.State.ReadyToRun Then
+        If AUStatic.CurrentState = Analysis.anIncomplete Or AUStatic.CurrentState = Analysis.anExec Then
             Dim strForce As String = Lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg036")
             Dim FASuggestion As Analysis.SolverEndCodeSuggestionEnum
             If AUStatic.ForceAnalysis IsNot Nothing Then
@@ -79,7 +79,7 @@ Partial Public Class frmRun
     Private Sub ShowAUM(AuModal As AUModal)
         Label21.Text = AuModal.Name
         SplitContainer2.Panel1Collapsed = True
-        If AuModal.CurrentState = Model.State.ModifiedAfterRun Or AuModal.CurrentState = Model.State.ReadyToRun Then
+        If AuModal.CurrentState = Analysis.anIncomplete Or AuModal.CurrentState = Analysis.anExec Then
             Dim strModal As String = Lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg040")
             Dim Suggestion As Analysis.SolverEndCodeSuggestionEnum
             Dim DASuggestion As Analysis.SolverEndCodeSuggestionEnum

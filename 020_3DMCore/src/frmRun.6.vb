@@ -10,7 +10,7 @@ Partial Public Class frmRun
   ''' object and its Copy. Every name in the backups is expected to exist in the model, because the
   ''' result of FindByName is used directly.
   ''' </summary>
-  Private Sub RestoreMaterialsInIteration(ByVal ConcreteMaterialsbk As BaseLyr.PastableFormatCollection, ByVal SteelMaterialsbk As BaseLyr.PastableFormatCollection, ByVal MasonryMaterialsbk As BaseLyr.PastableFormatCollection, ByVal FrameSectionsbk As BaseLyr.PastableFormatCollection)
+  Private Sub RestoreMaterialsInIteration(ByVal ConcreteMaterialsbk As PastableFormatCollection, ByVal SteelMaterialsbk As PastableFormatCollection, ByVal MasonryMaterialsbk As PastableFormatCollection, ByVal FrameSectionsbk As PastableFormatCollection)
 
     ' With no work paths (zero or negative), nothing is restored.
     If Me.model.NumOfWorkPath <= 0 Then Return
@@ -18,8 +18,8 @@ Partial Public Class frmRun
     Dim ModifyFrameSections As Boolean = False
     '  copio materiali x Cls
     If Not Me.clsmod Is Nothing AndAlso Me.clsmod(0) = "Cls" Then
-      For Each pastableformat As BaseLyr.ConcreteMaterial In ConcreteMaterialsbk
-        Dim cmat As BaseLyr.ConcreteMaterial = Me.model.Elements.ConcreteMaterials.FindByName(pastableformat.Name)
+      For Each pastableformat As ConcreteMaterial In ConcreteMaterialsbk
+        Dim cmat As ConcreteMaterial = Me.model.Elements.ConcreteMaterials.FindByName(pastableformat.Name)
         cmat.CopyFrom(pastableformat)
         ' The object and its Copy are both restored, so the pair matches the backup again.
         cmat.Copy.CopyFrom(pastableformat.Copy)
@@ -28,8 +28,8 @@ Partial Public Class frmRun
     End If
     '  copio materiali x Acc
     If Not Me.accmod Is Nothing AndAlso Me.accmod(0) = "Acc" Then
-      For Each pastableformat As BaseLyr.SteelMaterial In SteelMaterialsbk
-        Dim smat As BaseLyr.SteelMaterial = Me.model.Elements.SteelMaterials.FindByName(pastableformat.Name)
+      For Each pastableformat As SteelMaterial In SteelMaterialsbk
+        Dim smat As SteelMaterial = Me.model.Elements.SteelMaterials.FindByName(pastableformat.Name)
         smat.CopyFrom(pastableformat)
         smat.Copy.CopyFrom(pastableformat.Copy)
         ModifyFrameSections = True
@@ -39,8 +39,8 @@ Partial Public Class frmRun
     If Not Me.murmod Is Nothing AndAlso Me.murmod(0) = "Mur" Then
       ' Masonry does not set ModifyFrameSections, so restoring masonry alone leaves the sections
       ' untouched.
-      For Each pastableformat As BaseLyr.MasonryMaterial In MasonryMaterialsbk
-        Dim mat As BaseLyr.MasonryMaterial = Me.model.Elements.MasonryMaterials.FindByName(pastableformat.Name)
+      For Each pastableformat As MasonryMaterial In MasonryMaterialsbk
+        Dim mat As MasonryMaterial = Me.model.Elements.MasonryMaterials.FindByName(pastableformat.Name)
         mat.CopyFrom(pastableformat)
         mat.Copy.CopyFrom(pastableformat.Copy)
       Next
@@ -49,8 +49,8 @@ Partial Public Class frmRun
     ' Sections are restored only when concrete or steel materials were restored.
     If Not ModifyFrameSections Then Return
     '     copio sezioni
-    For Each pastableformat As BaseLyr.Section In FrameSectionsbk
-      Dim mat As BaseLyr.Section = Me.model.Elements.FrameSections.FindByName(pastableformat.Name)
+    For Each pastableformat As Section In FrameSectionsbk
+      Dim mat As Section = Me.model.Elements.FrameSections.FindByName(pastableformat.Name)
       mat.CopyFrom(pastableformat)
       mat.Copy.CopyFrom(pastableformat.Copy)
     Next

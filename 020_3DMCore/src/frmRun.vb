@@ -16,7 +16,7 @@ Partial Public Class frmRun
        ''' </summary>
        Public Sub applyTheme()
         If ThemeManagementUI.ColorManagement.ApplyCustomTheme Then
-            Dim theme = ThemeManagementUI.ColorManagement.Theme()
+            Dim theme = ThemeManagementUI.ColorManagement.Theme
             ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, True, True)
             ToolStripButton1.ImageTransparentColor = Color.Azure
             ToolStripButton1.Image = theme.Run_Icon_16
@@ -321,11 +321,11 @@ Partial Public Class frmRun
                     ana = staticwass.ForceAnalysis
                     ana.RunRow = rowAus
                     DataGridView1.Item(4, Index).Value = ana.StatusString(BaseLyr.UtilBase.AnalysisStatusStringType.Short)
-                    ' Light yellow unless the analysis succeeded, with or without saved work,
+                    ' Light yellow unless the analysis has run, to the end or stopped early,
                     ' which gives light green.
                     Color_ = Color.LightYellow
-                    If ana.CurrentState = Analysis.AUExecutionStateType.Succeeded Then Color_ = Color.LightGreen
-                    If ana.CurrentState = Analysis.AUExecutionStateType.SucceededWorkSaved Then Color_ = Color.LightGreen
+                    If ana.CurrentState = Analysis.anExec Then Color_ = Color.LightGreen
+                    If ana.CurrentState = Analysis.anIncomplete Then Color_ = Color.LightGreen
                     DataGridView1.Item(4, Index).Style.BackColor = Color_
 
                 End If
@@ -337,8 +337,8 @@ Partial Public Class frmRun
                     ana.RunRow = rowAus
                     DataGridView1.Item(5, Index).Value = ana.StatusString(BaseLyr.UtilBase.AnalysisStatusStringType.Short)
                     Color_ = Color.LightYellow
-                    If ana.CurrentState = Analysis.AUExecutionStateType.Succeeded Then Color_ = Color.LightGreen
-                    If ana.CurrentState = Analysis.AUExecutionStateType.SucceededWorkSaved Then Color_ = Color.LightGreen
+                    If ana.CurrentState = Analysis.anExec Then Color_ = Color.LightGreen
+                    If ana.CurrentState = Analysis.anIncomplete Then Color_ = Color.LightGreen
                     DataGridView1.Item(5, Index).Style.BackColor = Color_
 
                 Else
@@ -426,8 +426,8 @@ Partial Public Class frmRun
         'Analysis 
         DataGridView1.Item(4, Index_).Value = modal.StatusString(BaseLyr.UtilBase.AnalysisStatusStringType.Short)
         Color__ = Color.LightYellow
-        If modal.CurrentState = Analysis.AUExecutionStateType.Succeeded Then Color__ = Color.LightGreen
-        If modal.CurrentState = Analysis.AUExecutionStateType.SucceededWorkSaved Then Color__ = Color.LightGreen
+        If modal.CurrentState = Analysis.anExec Then Color__ = Color.LightGreen
+        If modal.CurrentState = Analysis.anIncomplete Then Color__ = Color.LightGreen
         DataGridView1.Item(4, Index_).Style.BackColor = Color__
 
         'Displacement Analysis
@@ -478,8 +478,8 @@ Partial Public Class frmRun
             'Analysis 
             DataGridView1.Item(4, IndexOK).Value = dyn.StatusString(BaseLyr.UtilBase.AnalysisStatusStringType.Short)
             Color___ = Color.LightYellow
-            If dyn.CurrentState = Analysis.AUExecutionStateType.Succeeded Then Color___ = Color.LightGreen
-            If dyn.CurrentState = Analysis.AUExecutionStateType.SucceededWorkSaved Then Color___ = Color.LightGreen
+            If dyn.CurrentState = Analysis.anExec Then Color___ = Color.LightGreen
+            If dyn.CurrentState = Analysis.anIncomplete Then Color___ = Color.LightGreen
             DataGridView1.Item(4, IndexOK).Style.BackColor = Color___
             'Displacement Analysis
 
@@ -722,7 +722,7 @@ Partial Public Class frmRun
 
                 ' With NoDetailedControl only the force column (4) is read; a yellow column 5 is
                 ' ignored.
-                If aus.Control = AUStatic.ControlTypeEnum.NoDetailedControl Then
+                If aus.Control = AUStatic.ControlType.Force Then
 
                     Column = 4
 

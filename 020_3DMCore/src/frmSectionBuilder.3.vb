@@ -255,7 +255,7 @@ Partial Public Class frmSectionBuilder
     Private Sub AnalizzaToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalizzaToolStripMenuItem2.Click
         ' The force shown afterwards is computed from the section, not copied from the typed N. It
         ' can be compared with the requested value.
-        Section.FindNeutral((Val(CurvaturaToolStripMenuItem1.Text)), Val(NToolStripMenuItem1.Text))
+        Section.FindNeutral((Val(CurvaturaToolStripMenuItem1.Text)), Val(NToolStripMenuItem1.Text), False)
         Refresh()
         ShowMessage.ShowMsg(Language.GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg003") & UtilBase.FormatStd(Section.NormalForce()), MsgBoxStyle.Information, Language.GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg004"))
     End Sub

@@ -78,16 +78,16 @@ Partial Public Class frmSectionBuilder
             AzioniRegioneToolStripMenuItem.Visible = False
         Else
             AzioniRegioneToolStripMenuItem.Visible = True
-            TeltaZo.Items.Clear()
+            ToolStripComboBox4.Items.Clear()
             Dim b As SBRegion
             For Each b In Section.Regions
-                TeltaZo.Items.Add(b.Name)
+                ToolStripComboBox4.Items.Add(b.Name)
 
             Next
             ' Combo items follow the collection order, so handlers map the index straight back
             ' into the collection. Setting SelectedIndex raises SelectedIndexChanged, which
             ' re-selects the region and redraws.
-            TeltaZo.SelectedIndex = a
+            ToolStripComboBox4.SelectedIndex = a
         End If
     End Sub
 
@@ -221,7 +221,7 @@ Partial Public Class frmSectionBuilder
 #End Region
 #Region "Region"
     Private Sub EliminaToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EliminaToolStripMenuItem3.Click
-        Section.RemoveRegion(TeltaZo.SelectedIndex)
+        Section.RemoveRegion(ToolStripComboBox4.SelectedIndex)
         Refresh()
     End Sub
 #End Region
@@ -260,8 +260,8 @@ Partial Public Class frmSectionBuilder
     ''' Region group changed
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub ToolStripComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TeltaZo.SelectedIndexChanged
-        Section.SelectedRegion = Section.Regions.SBRegionCollection(TeltaZo.SelectedIndex)
+    Private Sub ToolStripComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox4.SelectedIndexChanged
+        Section.SelectedRegion = Section.Regions.SBRegionCollection(ToolStripComboBox4.SelectedIndex)
         Refresh()
     End Sub
 #End Region
@@ -352,7 +352,7 @@ Partial Public Class frmSectionBuilder
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ImpostaTipoDiCalcestruzzoCorrenteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImpostaTipoDiCalcestruzzoCorrenteToolStripMenuItem.Click
-        Section.Regions.SBRegionCollection(TeltaZo.SelectedIndex).Material = Section.SelectedRegionMaterial
+        Section.Regions.SBRegionCollection(ToolStripComboBox4.SelectedIndex).Material = Section.SelectedRegionMaterial
         Refresh()
     End Sub
     ''' <summary>
@@ -424,7 +424,7 @@ Partial Public Class frmSectionBuilder
         '-----------------------aggiunta del materiale concrete--------------------------------------------------------------------------------------
 
 
-        Dim MatS As New SBSteel("id")
+        Dim MatS As New SBSteel("id", 0, 0, 0, Section)
 
         ' Types are compared exactly, so a subclass of one of these materials falls into the error
         ' branch.
@@ -483,7 +483,7 @@ Partial Public Class frmSectionBuilder
 
             ' The region is added before its point count is checked, so a rejected region stays in
             ' the section with no points.
-            Reg = Section.AddRegion()
+            Reg = Section.AddRegion(s.Name)
             If (Point.Points.Count <> 3) And (Point.Points.Count <> 4) Then
                 ShowMsg(GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg017") & " """ & s.Name & """ " & GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg014"), vbCritical, "3DMacro")
 
@@ -503,7 +503,7 @@ Partial Public Class frmSectionBuilder
         '------------------------------aggiunta delle barre di armatura--------------------------------------------------------------------------------------------------------
 
         Dim Reba As SBRebar
-        Dim Fibb As SBFiber
+        Dim Fibb As SBFR
 
         ' AddRebar is given no material here, so the steel or fibre material is selected first for
         ' each set.
@@ -685,9 +685,9 @@ Partial Public Class frmSectionBuilder
 
         Dim gg As Single = Section.Section.DegreePolPMM
 
-        aa = New BaseLyr.NumericList(gg + 1)
-        bbP = New BaseLyr.NumericList(gg + 1)
-        bbN = New BaseLyr.NumericList(gg + 1)
+        aa = New BaseLyr.NumericList(CInt(gg) + 1)
+        bbP = New BaseLyr.NumericList(CInt(gg) + 1)
+        bbN = New BaseLyr.NumericList(CInt(gg) + 1)
 
         ' The sweep runs from NormalNegUlt to NormalPosUlt, so both must be current for this
         ' section before the call.

@@ -22,10 +22,10 @@ Partial Public Class frmSectionNMBehaviour
         ' Falls back to the model's current units when the caller passes none.
         currentUnits = If(_currentUnits IsNot Nothing, _currentUnits, model.CurrentUnits)
 
-        CGraph1.Prepare(model, Color.LightBlue, , , , , , , , , False, False)
-        CGraphNM2.Prepare(model, Color.LightBlue, , , , , , , , , False, False)
-        CGraphNM3.Prepare(model, Color.LightBlue, , , , , , , , , False, False)
-        CGraphM3M2.Prepare(model, Color.LightBlue, , , , , , , , , False, False)
+        CGraph1.Prepare(model, Color.LightBlue, "", "", , , , , , , False, False)
+        CGraphNM2.Prepare(model, Color.LightBlue, "", "", , , , , , , False, False)
+        CGraphNM3.Prepare(model, Color.LightBlue, "", "", , , , , , , False, False)
+        CGraphM3M2.Prepare(model, Color.LightBlue, "", "", , , , , , , False, False)
         ' The 3D domain is bounded at ±100000 on each axis, with M3, M2 and N as the X, Y and Z
         ' labels.
         CGraphNMM.Prepare(model, New Vector3F(-100000, -100000, -100000), New Vector3F(+100000, +100000, +100000), 1, 1, 10, "M3", "M2", "N", dxi.DXiView.MaterialEnum.Yellow, dxi.DXiView.MaterialEnum.Pink, dxi.DXiView.MaterialEnum.Orange, False, "")

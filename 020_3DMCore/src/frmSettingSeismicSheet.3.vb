@@ -111,8 +111,8 @@ Partial Public Class frmSettingSeismicSheet
 
         TextBox144.Text = Str(ss.BuildingEndYear)
         TextBox30.Text = Str(ss.LastIntervYear)
-        ' Any intervention value other than Nessuno or Miglioramento selects RadioButton7.
-        If ss.Intervention = SeismicSheet.InterventionEnum.Nessuno Then
+        ' Any intervention value other than Adeguamento or Miglioramento selects RadioButton7.
+        If ss.Intervention = SeismicSheet.InterventionEnum.Adeguamento Then
             RadioButton5.Checked = True
         ElseIf ss.Intervention = SeismicSheet.InterventionEnum.Miglioramento Then
             RadioButton6.Checked = True

@@ -307,7 +307,7 @@ Partial Class frmSettingSeismicSheet
 
             ' Every structure other than Masonry selects the Muratura_CA option, because
             ' RadioButton14 is the button the saved path uses for Muratura_CA.
-            If Me.model.BuildingStructure = Model.BuildingStructureEnum.Masonry Then
+            If Me.model.BuildingStructure = Model.BuildingStructureType.Masonry Then
                 Me.RadioButton12.Checked = True
             Else
                 Me.RadioButton14.Checked = True

@@ -5,7 +5,7 @@ Partial Public Class frmSettingSeismicSheet
 
     Private ss As SeismicSheet
     Private data1first, data2first, data3first, data4first, data5first As Boolean
-    Private c As String
+    Private a, b, c As String
     Private model As Model
 
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView

@@ -144,6 +144,6 @@ Partial Class frmSimpleGrid
     Friend WithEvents UnitsControl1 As UnitsControl
     Friend WithEvents UnitsControl2 As UnitsControl
     Friend WithEvents CheckBox1 As CheckBox
-    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label4 As Label
 End Class

@@ -187,7 +187,7 @@ Public Class frmStressChecker
         If Not NoUI Then
             ToolStripComboBox1.Items.Clear()
             For Each AUAnalysis As AUStatic In model.Elements.AUStatics
-                If AUAnalysis.AUAnalysisType = saAnalysisType.PlaneStatic And Not AUAnalysis.Generated Then
+                If AUAnalysis.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And Not AUAnalysis.Generated Then
                     ' Only original PlaneStatic analyses are listed: those in state 1 or 2, or
                     ' with generated analyses. Generated analyses are reached through the step
                     ' combo.
@@ -233,7 +233,7 @@ Public Class frmStressChecker
         ' PlaneStatic analysis.
         If aus_ Is Nothing Then
             For Each AUSt As AUStatic In model.Elements.AUStatics
-                If AUSt.AUAnalysisType = saAnalysisType.PlaneStatic And (AUSt.CurrentState = 2 Or AUSt.CurrentState = 1) Then
+                If AUSt.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And (AUSt.CurrentState = 2 Or AUSt.CurrentState = 1) Then
                     aus_ = AUSt
                     GoTo NOAUS
                 End If
@@ -241,7 +241,7 @@ Public Class frmStressChecker
         End If
         If aus_ Is Nothing Then
             For Each AUSt As AUStatic In model.Elements.AUStatics
-                If AUSt.AUAnalysisType = saAnalysisType.PlaneStatic Then
+                If AUSt.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                     aus_ = AUSt
                     GoTo NOAUS
                 End If
@@ -401,16 +401,16 @@ NOAUS:
         Dim Levels As New SingleCollection
         Dim Maximum = model.MaxSectioncutDistance
         For Each P As StressCheckerPanel In StripPanels
-            Levels.AddIfNotPresent(P.WallPoints.Item(0).Y, Maximum)
-            Levels.AddIfNotPresent(P.WallPoints.Item(2).Y, Maximum)
+            Levels.AddIfNotPresent(P.WallPoints(0).Y, Maximum)
+            Levels.AddIfNotPresent(P.WallPoints(2).Y, Maximum)
             ' FloorDownload is reset here because it is accumulated further down and this method
             ' runs again on every analysis switch.
             P.FloorDownload = 0.0
         Next
         For Each b As StressCheckerBody In StripBodies
-            Levels.AddIfNotPresent(b.WallPoints.Item(0).Y, Maximum)
-            Levels.AddIfNotPresent(b.WallPoints.Item(1).Y, Maximum)
-            Levels.AddIfNotPresent(b.WallPoints.Item(2).Y, Maximum)
+            Levels.AddIfNotPresent(b.WallPoints(0).Y, Maximum)
+            Levels.AddIfNotPresent(b.WallPoints(1).Y, Maximum)
+            Levels.AddIfNotPresent(b.WallPoints(2).Y, Maximum)
             b.FloorDownload = 0.0
         Next
 
@@ -468,7 +468,7 @@ SkipSectionCuts:
 
                     For i = 0 To elementBody.nNodes - 1
                         If elementBody.Edge(i).IsOnWall Is Wall Then
-                            For Each dlE As DownloadElement In elementBody.Edge(i).DownloadElements()
+                            For Each dlE As DownloadElement In elementBody.Edge(i).DownloadElements
                                 ' Type 1 download elements are panels and type 7 are bodies, as
                                 ' the casts below show.
                                 If dlE.Element.Type = 1 Then
@@ -1046,33 +1046,33 @@ nohighlight:
                 UmaxX = p.WallPoints(0).X
                 defined = False
             End If
-            If p.WallPoints.Item(0).X < UminX Then
-                UminX = p.WallPoints.Item(0).X
+            If p.WallPoints(0).X < UminX Then
+                UminX = p.WallPoints(0).X
             End If
-            If p.WallPoints.Item(2).X < UminX Then
-                UminX = p.WallPoints.Item(2).X
+            If p.WallPoints(2).X < UminX Then
+                UminX = p.WallPoints(2).X
             End If
-            If p.WallPoints.Item(0).X > UmaxX Then
-                UmaxX = p.WallPoints.Item(0).X
+            If p.WallPoints(0).X > UmaxX Then
+                UmaxX = p.WallPoints(0).X
             End If
-            If p.WallPoints.Item(2).X > UmaxX Then
-                UmaxX = p.WallPoints.Item(2).X
+            If p.WallPoints(2).X > UmaxX Then
+                UmaxX = p.WallPoints(2).X
             End If
 
             ' UminY and UmaxY are not seeded from the first panel, so they start at 0 and the
             ' fitted height always includes Y = 0.
-            If p.WallPoints.Item(0).Y < UminY Then
-                UminY = p.WallPoints.Item(0).Y
+            If p.WallPoints(0).Y < UminY Then
+                UminY = p.WallPoints(0).Y
             End If
-            If p.WallPoints.Item(2).Y < UminY Then
-                UminY = p.WallPoints.Item(2).Y
+            If p.WallPoints(2).Y < UminY Then
+                UminY = p.WallPoints(2).Y
             End If
 
-            If p.WallPoints.Item(0).Y > UmaxY Then
-                UmaxY = p.WallPoints.Item(0).Y
+            If p.WallPoints(0).Y > UmaxY Then
+                UmaxY = p.WallPoints(0).Y
             End If
-            If p.WallPoints.Item(2).Y > UmaxY Then
-                UmaxY = p.WallPoints.Item(2).Y
+            If p.WallPoints(2).Y > UmaxY Then
+                UmaxY = p.WallPoints(2).Y
             End If
 
         Next
@@ -1141,9 +1141,9 @@ nohighlight:
             Dim IsAlone As Boolean
             For i As Integer = 0 To model.Levels.Count - 1
                 If IsAlone Then
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.Gray)), -200.0, y00, 400.0, model.Levels(i).Level)
+                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.Gray)), -200.0F, y00, 400.0F, model.Levels(i).Level)
                 Else
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.LightGray)), -200.0, y00, 400.0, model.Levels(i).Level)
+                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.LightGray)), -200.0F, y00, 400.0F, model.Levels(i).Level)
                 End If
                 y00 = model.Levels(i).Level
                 IsAlone = Not IsAlone

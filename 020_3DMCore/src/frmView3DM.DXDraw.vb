@@ -26,7 +26,7 @@ Public Class DXModelView
 
     Public Overrides Sub DrawScene()
         If deviceLost Then Exit Sub
-        If Purpose = PurposeEnum.mainFormView Then
+        If Purpose = PurposeEnum.MainForm Then
             DrawMainFormScene()
         Else
             DrawGraphScene()
@@ -599,7 +599,7 @@ Public Class DXModelView
 
                 If Not polygon.SourceElement Is Nothing Then
                     ' Ties are always drawn two-sided, overriding the rule above.
-                    If polygon.SourceElement.Type = ctl.Element.Types.Tie Then
+                    If TypeOf polygon.SourceElement Is Frame AndAlso CType(polygon.SourceElement, Frame).Format IsNot Nothing AndAlso CType(polygon.SourceElement, Frame).Format.FrameType = FrameTemplate.FrameTypeEnum.Tie Then
                         device.RenderState.CullMode = Cull.None
                     End If
                 End If
@@ -743,7 +743,7 @@ Public Class DXModelView
 
             ' This reads the back buffer left by the last Present. Only the rect region is
             ' copied into the bitmap stream.
-            Using backSurface As Surface = device.GetBackBuffer(0, 0, BackBufferType.Mono)
+            Using backSurface As Direct3D.Surface = device.GetBackBuffer(0, 0, BackBufferType.Mono)
                 Dim backSurfaceStream = SurfaceLoader.SaveToStream( _
                                                     ImageFileFormat.Bmp, backSurface, rect)
                 bmpSurface = New System.Drawing.Bitmap(backSurfaceStream)
@@ -797,7 +797,7 @@ Public Class DXModelView
         ' below.
         Dim cam As Camera3DM = New Camera3DM(model, model.UI.Camera.Context, Nothing, model.UI.Camera.UISettings, True)
         cam.CopyFrom(model.UI.Camera)
-        model.UI.Camera.SetStandard(dxi.CameraViews.TopView)
+        model.UI.Camera.SetStandard(dxi.Camera.StandardCameraView.Dall_alto)
         model.UI.CompleteCamera()
         model.RidisegnaTutto()
         Application.DoEvents()
@@ -824,7 +824,7 @@ Public Class DXModelView
             End If
 
             Dim b As Byte() = Nothing
-            Using backSurface As Surface = device.GetBackBuffer(0, 0, BackBufferType.Mono)
+            Using backSurface As Direct3D.Surface = device.GetBackBuffer(0, 0, BackBufferType.Mono)
                 Using backSurfaceStream = SurfaceLoader.SaveToStream( _
                                                     ImageFileFormat.Bmp, backSurface, rect)
 
@@ -890,15 +890,15 @@ Public Class DXModelView
         If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings And vd.Polygon Then
             Select Case vd.DXColor
                 Case VectorialDrawing.DXMaterialColor.FillingTraction
-                    device.Material = materials(MaterialEnum.VectorialDrawingFilling_Traction)
+                    device.Material = materials(MaterialEnum.VectorialDrawingsTraction)
                 Case VectorialDrawing.DXMaterialColor.FillingCompression
-                    device.Material = materials(MaterialEnum.VectorialDrawingFilling_Compression)
+                    device.Material = materials(MaterialEnum.VectorialDrawingsCompression)
                 Case VectorialDrawing.DXMaterialColor.FillingRupture
-                    device.Material = materials(MaterialEnum.VectorialDrawingFilling_Rupture)
+                    device.Material = materials(MaterialEnum.VectorialDrawingsRupture)
                 Case VectorialDrawing.DXMaterialColor.FillingGeometricCrack
-                    device.Material = materials(MaterialEnum.VectorialDrawingFilling_GeometricCrack)
+                    device.Material = materials(MaterialEnum.VectorialDrawingsGeometricCrack)
                 Case VectorialDrawing.DXMaterialColor.FillingInactive
-                    device.Material = materials(MaterialEnum.VectorialDrawingFilling_Inactive)
+                    device.Material = materials(MaterialEnum.VectorialDrawingsInactive)
             End Select
 
             ' Fill vertices form a triangle list, so 9 vertices give 3 triangles.
@@ -914,9 +914,9 @@ Public Class DXModelView
     Public Sub DrawPlasticHinge(ByVal hinge As PlasticHinge)
         Select Case hinge.HingeType
             Case _3DMCore.PlasticHinge.HingeTypeEnum.Yield
-                device.Material = materials(MaterialEnum.PlasticHingeYield)
+                device.Material = materials(MaterialEnum.PlasticHingePlastic)
             Case _3DMCore.PlasticHinge.HingeTypeEnum.Rupture75
-                device.Material = materials(MaterialEnum.PlasticHingeRupture75)
+                device.Material = materials(MaterialEnum.PlasticHinge75Rupture)
             Case _3DMCore.PlasticHinge.HingeTypeEnum.Rupture
                 device.Material = materials(MaterialEnum.PlasticHingeRupture)
         End Select

@@ -92,7 +92,7 @@ Public Class frmWindSettings
 
         ' The relabelling runs after InitDictionary so that the dictionary texts do not overwrite
         ' it.
-        If model.CurrentRegulation = BaseLyr.SetupType.NTC2018 Then
+        If model.CurrentRegulation = Regulation.RegulationType.ITA18 Then
             Label11.Text = "ks"
             Me.Text &= " NTC2018"
             RichLabel1.RichText = "c_r"
@@ -316,7 +316,7 @@ Public Class frmWindSettings
         e.Graphics.TranslateTransform(PictureBox1.Width * 0.1, PictureBox1.Height * 0.85)
         e.Graphics.ScaleTransform(PictureBox1.Width / 350, -PictureBox1.Height / (1.2 * Hmax))
 
-        e.Graphics.DrawLine(Pens.Black, -0.5 * L, model.BaseLevel, 1.5 * L, model.BaseLevel)
+        e.Graphics.DrawLine(Pens.Black, -0.5F * L, model.BaseLevel, 1.5F * L, model.BaseLevel)
         e.Graphics.DrawLine(Pens.Black, 0, model.BaseLevel, 0, Hmax)
         e.Graphics.DrawLine(Pens.Black, L, model.BaseLevel, L, Hmax)
 

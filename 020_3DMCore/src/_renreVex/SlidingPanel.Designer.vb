@@ -1,5 +1,5 @@
 Imports _3DMCore
-Namespace Global._renreVex
+Namespace Global._3DMCore
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class SlidingPanel
     Inherits System.Windows.Forms.UserControl

@@ -1,7 +1,7 @@
 Imports _3DMCore
 Imports System.ComponentModel
 
-Namespace Global._renreVex
+Namespace Global._3DMCore
 ''' <summary>
 ''' Shows the pages of TabControl as stacked title bars. Bars for pages 0 to UpperCount - 1 sit in
 ''' SplitContainer1.Panel1 and the rest sit in SplitContainer2.Panel2. The last upper bar is the

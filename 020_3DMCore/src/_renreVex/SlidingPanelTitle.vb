@@ -1,5 +1,5 @@
 Imports _3DMCore
-Namespace Global._renreVex
+Namespace Global._3DMCore
 ''' <summary>
 ''' The Parent and Name fields hide the inherited Control members. Parent is the owning
 ''' SlidingPanel, not the container the bar sits in, and Name is the page title.

@@ -1,5 +1,5 @@
 Imports _3DMCore
-Namespace Global._renreVex
+Namespace Global._3DMCore
 Public Class cFormatInputToolStripRenderer
     Inherits ToolStripRenderer
 

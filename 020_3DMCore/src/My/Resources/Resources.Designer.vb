@@ -4484,5 +4484,606 @@ Namespace My.Resources
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
+        Public ReadOnly Property armox_fig2() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("armox_fig2", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property armox_icon48() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("armox_icon48", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_50x30_full() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_50x30_full", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_50x30_full1() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_50x30_full1", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_50x30_full2() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_50x30_full2", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_50x30_full3() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_50x30_full3", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_50x30_full4() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_50x30_full4", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_50x30_link() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_50x30_link", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_ccctitle_55x55_label() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_ccctitle_55x55_label", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_ccctitle_55x55_link() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_ccctitle_55x55_link", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property bk_ccctitle_55x55_link1() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("bk_ccctitle_55x55_link1", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property cam() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cam", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Concrete() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Concrete", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property cursors_diagram() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_diagram", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property cursors_elements() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_elements", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property cursors_format() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_format", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property cursors_springs() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("cursors_springs", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property dalteren_intonaco_armato_gfrp() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dalteren_intonaco_armato_gfrp", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property dalteren_reticola() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dalteren_reticola", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Distance() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Distance", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property DrawFloor() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("DrawFloor", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Frame() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Frame", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property FU_ElastoPlastic() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("FU_ElastoPlastic", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property FU_Linear() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("FU_Linear", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property HLE_Material() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("HLE_Material", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property LineLoad() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("LineLoad", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Loads() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Loads", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Materials() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Materials", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property MR_ElastoPlastic() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("MR_ElastoPlastic", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property MR_Linear() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("MR_Linear", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property muratura_armata() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("muratura_armata", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property muro_armato48() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("muro_armato48", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property NLink() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("NLink", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property NoFormat() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("NoFormat", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property NoFormat_white() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("NoFormat_white", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property OOPTypology0() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OOPTypology0", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property OOPTypology1() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OOPTypology1", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property OOPTypology2() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OOPTypology2", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property OOPTypology3() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OOPTypology3", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property OOPTypology4() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OOPTypology4", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property OOPTypology5() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OOPTypology5", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Play() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Play", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_connessioni_trasversali() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_connessioni_trasversali", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_connessioni_trasversali_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_connessioni_trasversali_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_connessioni_trasversali_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_connessioni_trasversali_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_connessioni_trasversali_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_connessioni_trasversali_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_giunti_sottili() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_giunti_sottili", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_giunti_sottili_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_giunti_sottili_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_giunti_sottili_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_giunti_sottili_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_giunti_sottili_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_giunti_sottili_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_iniezioni() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_iniezioni", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_iniezioni_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_iniezioni_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_iniezioni_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_iniezioni_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_iniezioni_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_iniezioni_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_intonaco() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_intonaco", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_intonaco_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_intonaco_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_intonaco_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_intonaco_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_intonaco_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_intonaco_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_malta_buona() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_malta_buona", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_malta_buona_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_malta_buona_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_malta_buona_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_malta_buona_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_malta_buona_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_malta_buona_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_nucleo_scadente() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_nucleo_scadente", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_nucleo_scadente_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_nucleo_scadente_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_nucleo_scadente_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_nucleo_scadente_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_nucleo_scadente_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_nucleo_scadente_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ricorsi_listature() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ricorsi_listature", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ricorsi_listature_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ricorsi_listature_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ricorsi_listature_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ricorsi_listature_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ricorsi_listature_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ricorsi_listature_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ristilatura_armata() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ristilatura_armata", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ristilatura_armata_add() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ristilatura_armata_add", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ristilatura_armata_err() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ristilatura_armata_err", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_ristilatura_armata_rem() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_ristilatura_armata_rem", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property reinf_Thickness() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("reinf_Thickness", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property SectionsFloor() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("SectionsFloor", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property shut_down() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("shut_down", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property sm_plan_opening() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_plan_opening", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property sm_units() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_units", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property sm_unitssynonym() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("sm_unitssynonym", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Steel_rc() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Steel_rc", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property Steel_sw() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Steel_sw", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_cam_plate() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_cam_plate", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_concrete() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_concrete", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_steel() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_steel", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property trame() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("trame", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace

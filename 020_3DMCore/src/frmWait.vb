@@ -1,0 +1,91 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+
+''' <summary>
+''' The small progress window FormWait shows on its own thread while long jobs run: a title, a
+''' message and a progress bar. Calls from other threads are passed to the window's thread.
+''' SetString("*", v, -1) keeps the message and the maximum and only moves the bar.
+''' </summary>
+Public Class frmWait
+    Inherits Form
+
+    Public MyParentForm As Form
+    Public Level As Integer
+    Public Title As String = ""
+    Public Message As String = ""
+    Public ProgressValue As Integer
+    Public ProgressMax As Integer = 100
+    Public Animated As Boolean
+
+    Private ReadOnly TitleLabel As New Label
+    Private ReadOnly MessageLabel As New Label
+    Private ReadOnly Bar As New ProgressBar
+
+    Public Sub New()
+        Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
+        Me.ShowInTaskbar = False
+        Me.ControlBox = False
+        Me.StartPosition = FormStartPosition.Manual
+        Me.ClientSize = New Size(360, 80)
+        TitleLabel.Dock = DockStyle.Top
+        TitleLabel.Height = 22
+        TitleLabel.Font = New Font(Me.Font, FontStyle.Bold)
+        MessageLabel.Dock = DockStyle.Top
+        MessageLabel.Height = 22
+        MessageLabel.AutoEllipsis = True
+        Bar.Dock = DockStyle.Bottom
+        Bar.Height = 22
+        Me.Controls.Add(MessageLabel)
+        Me.Controls.Add(TitleLabel)
+        Me.Controls.Add(Bar)
+    End Sub
+
+    Private Sub RunOnFormThread(ByVal action As Action)
+        If Me.IsDisposed Then Return
+        If Me.IsHandleCreated AndAlso Me.InvokeRequired Then
+            Me.Invoke(action)
+        Else
+            action()
+        End If
+    End Sub
+
+    Public Sub SetForm(ByVal ParentForm As Form, ByVal Level As Integer, ByVal Title As String, ByVal ProgressMax As Integer, ByVal CenterInForm As Form, ByVal Animated As Boolean)
+        Me.MyParentForm = ParentForm
+        Me.Level = Level
+        Me.Title = If(Title, "")
+        Me.Message = ""
+        Me.ProgressValue = 0
+        Me.ProgressMax = If(ProgressMax > 0, ProgressMax, 100)
+        Me.Animated = Animated
+        RunOnFormThread(Sub()
+                            Me.Text = Me.Title
+                            TitleLabel.Text = Me.Title
+                            MessageLabel.Text = ""
+                            Bar.Style = If(Animated, ProgressBarStyle.Marquee, ProgressBarStyle.Continuous)
+                            Bar.Maximum = Me.ProgressMax
+                            Bar.Value = 0
+                            If CenterInForm IsNot Nothing Then
+                                Me.Location = New Point(CenterInForm.Left + (CenterInForm.Width - Me.Width) \ 2, CenterInForm.Top + (CenterInForm.Height - Me.Height) \ 2)
+                            End If
+                        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Text "*" keeps the message; Value below 0 keeps the bar; Max 0 or below keeps the maximum.
+    ''' </summary>
+    Public Sub SetString(ByVal Text As String, Optional ByVal Value As Integer = -1, Optional ByVal Max As Integer = -1)
+        If Text <> "*" Then Message = If(Text, "")
+        If Max > 0 Then ProgressMax = Max
+        If Value >= 0 Then ProgressValue = Math.Min(Value, ProgressMax)
+        RunOnFormThread(Sub()
+                            MessageLabel.Text = Message
+                            Bar.Maximum = ProgressMax
+                            Bar.Value = Math.Max(Bar.Minimum, Math.Min(ProgressValue, Bar.Maximum))
+                        End Sub)
+    End Sub
+
+    Public Sub CloseForm()
+        RunOnFormThread(Sub() Me.Close())
+    End Sub
+
+End Class
