@@ -24,7 +24,7 @@ Partial Public Class frmSchedaTerreno
         ' The theme is applied here only when the custom theme is enabled; the RichLabel
         ' recolouring below depends on this branch.
         If ThemeManagementUI.ColorManagement.ApplyCustomTheme Then
-            Dim colorTheme As ColorManagement.ColorTheme = ThemeManagementUI.ColorManagement.Theme
+            Dim colorTheme As ThemeManagementUI.Theme = ThemeManagementUI.ColorManagement.Theme
             ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
 
             ' Collects the form's RichLabel controls so each one can be recoloured individually.

@@ -83,6 +83,21 @@ Public Class Combinazione
         S = S_
     End Sub
 
+    ''' <summary>
+    ''' Only the foundation Id, the name and the forces: the form used by ModelGeo.AddSollecitazioni
+    ''' for the list of combinations acting on the foundations.
+    ''' </summary>
+    Public Sub Assegna2(ByVal Id_ As Integer, ByVal Name_ As String, ByVal N_ As Single, ByVal Vb_ As Single, ByVal Vl_ As Single,
+                        ByVal Mb_ As Single, ByVal Ml_ As Single)
+        Id = Id_
+        Name = Name_
+        N = N_
+        Vb = Vb_
+        Vl = Vl_
+        Mb = Mb_
+        Ml = Ml_
+    End Sub
+
     Public Overrides Sub Serialize(ByVal nfile As System.IO.FileStream)
         MyBase.Serialize(nfile)
         BinaryWrite(nfile, BFILE_Id, Id)

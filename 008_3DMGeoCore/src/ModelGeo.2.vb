@@ -226,7 +226,7 @@ Partial Public Class ModelGeo
                     Dim Df As Single = geodata.D
                     Dim hClampPoint As Single
                     If Not trace.Foundation Is Nothing Then
-                        If trace.Foundation.Format.FoundationType = FoundationTemplate.FoundationTypeEnum.Wall Then
+                        If trace.Foundation.Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationTrace Then
                             hClampPoint = trace.Foundation.Format.GetSection.GetH
                         Else  ' platea
                             hClampPoint = 35
@@ -382,12 +382,12 @@ Partial Public Class ModelGeo
                 If (aus.HasGenerated(False)) Then
                     For Each aus1 As AUStatic In Me.model.Elements.AUStatics
                         If aus1.IsGeneratedFrom(aus) Then
-                            If aus1.CurrentState = Analysis.StateEnum.HasRun Or aus1.CurrentState = Analysis.StateEnum.HasRunBackgroundJob Then
+                            If aus1.CurrentState = Analysis.anExec Or aus1.CurrentState = Analysis.anExec Then
                             End If
                         End If
                     Next
                 Else
-                    If aus.CurrentState = Analysis.StateEnum.HasRun Or aus.CurrentState = Analysis.StateEnum.HasRunBackgroundJob Then
+                    If aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anExec Then
 
                     End If
                 End If
@@ -412,7 +412,7 @@ Partial Public Class ModelGeo
                                        ByRef LimitStateSLU As Integer, ByRef ralsalix As Boolean) As Boolean
         Dim nStep As Integer
         Dim LoadResponseOK As Boolean = False
-        If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Seismic Then
+        If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
             ralsalix = True
             If SL <> SLenum.SLE Then
                 nStep = 0

@@ -284,11 +284,11 @@ Partial Public Class ModelGeo
         ReportSLUgeoA.IdCombinazione = Combinazione.Name
 
         Dim appr As String
-        ' Sets the prefix of the safety-factor label: ACC gives "A1+", EXC gives "A2+", and
+        ' Sets the prefix of the safety-factor label: SLU (A1) gives "A1+", SLUGeo (A2) gives "A2+", and
         ' any other type gives "/".
-        If aus.LoadCombination.CombinationType = CombinationTypeEnum.ACC Then
+        If aus.LoadCombination.CombinationType = CombinationTypeEnum.SLU Then
             appr = "A1+"
-        ElseIf aus.LoadCombination.CombinationType = CombinationTypeEnum.EXC Then
+        ElseIf aus.LoadCombination.CombinationType = CombinationTypeEnum.SLUGeo Then
             appr = "A2+"
         Else
             appr = "/"

@@ -236,8 +236,8 @@ Partial Public Class ModelGeo
         ' 4 give vsd = 5.
         Dim vsd As Single = CSng((Combinazione.Vb ^ 2 + Combinazione.Vl ^ 2) ^ 0.5)
         report.IdCombinazione = Combinazione.Name
-        ' The prefix is A1+ for SLU_STR, A2+ for SLU_GEO, and "/" for any other type.
-        Dim prefisso As String = If(aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_STR, "A1+", If(aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_GEO, "A2+", "/"))
+        ' The prefix is A1+ for SLU (A1), A2+ for SLUGeo (A2), and "/" for any other type.
+        Dim prefisso As String = If(aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU, "A1+", If(aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo, "A2+", "/"))
         If Combinazione.Approccio = 1 Then
             report.CoeffSic = prefisso & "M1+R1"
         ElseIf Combinazione.Approccio = 2 Then

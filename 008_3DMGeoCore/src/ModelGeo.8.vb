@@ -31,6 +31,9 @@ Partial Public Class ModelGeo
 
     Public Enum MyColorCriteria
         Stratigrafie
+        ' The name the layer menu items use: a layer is coloured by the stratigraphy of its
+        ' foundations.
+        Layer = Stratigrafie
     End Enum
 
     Public Enum OpzRalsalixEnum
@@ -64,6 +67,15 @@ Partial Public Class ModelGeo
         EliminaStratigrafiaTutte
         ColoraInBaseAStratigrafia
         VerificheGeotecniche = 10
+        ' Names the data factories (CreateDefaultData/CreateVoidData) and the geotechnics UI use
+        ' for the same menu entries.
+        ModificaStratigrafiaSingola = AssegnaStratigrafia
+        ModificaStratigrafieMultiple = AssegnaStratigrafiaTutte
+        AssegnaGeotecnica = AssegnaStratigrafia
+        ConfigurazioneFondazione = AssegnaStratigrafiaTutte
+        RimuoviDallaFondazione = EliminaStratigrafiaTutte
+        ColoraPerLayer = ColoraInBaseAStratigrafia
+        Condomini = VerificheGeotecniche
     End Enum
 
     Public Function HsignificativaBurlandBurbidge(ByVal N_() As Single, ByVal B As Single, ByVal D As Single, ByVal Stratigrafia As Stratigrafia) As Single 'spessore significativo in corrispondenza del quale a = 0
@@ -179,7 +191,7 @@ Partial Public Class ModelGeo
                     CType(obj, TDBPlan).Legend.Add(s.MyColor, s.Name)
                 Next
                 ' The legend is filled before the plan receives the criterion.
-                CType(obj, TDBPlan).SetColorCriterion(TDB.ColorCriteria.Stratigrafie, Me)
+                CType(obj, TDBPlan).SetColorCriterion(TDB.ColorCriteria.ThirdParty, Me, id)
 
         End Select
     End Sub
@@ -213,9 +225,9 @@ Public Class QuickRunSet_Geo1
     Public Overrides Function BuildAnalysesList() As AnalysisCollection
         Dim aus As New AnalysisCollection
         For Each au As AUStatic In model.Elements.AUStatics
-            If au.AUAnalysisType = Analysis.AUAnalysisTypeEnum.STAT Then
-                ' Includes manual combinations as well as the predefined SLU ones.
-                If au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_A3 Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.COMB_MANUAL Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_A2 Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_A1 Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_B Then
+            If au.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
+                ' Includes the unit combinations as well as the predefined SLU ones.
+                If au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.Unit Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Then
                     aus.Add(au)
                 End If
             End If
@@ -234,8 +246,8 @@ Public Class QuickRunSet_Geo2
     Public Overrides Function BuildAnalysesList() As AnalysisCollection
         Dim aus As New AnalysisCollection
         For Each au As AUStatic In model.Elements.AUStatics
-            If au.AUAnalysisType = Analysis.AUAnalysisTypeEnum.STAT Then
-                If au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_A3 Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_A2 Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_A1 Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_B Then
+            If au.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
+                If au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Or au.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Then
                     aus.Add(au) 'solo quelle predefinite
                 End If
             End If

@@ -68,47 +68,6 @@ Partial Public Class ModelGeo
     Public Const BFILE_CD_SLUgeoA_Seismic As Byte = 51
     Public Const BFILE_CND_SLUgeoA_Seismic As Byte = 52
 
-    ''' <summary>
-    ''' Enum values are written to the file as their Integer value, so existing members must
-    ''' keep their numbers.
-    ''' </summary>
-    Public Enum ApproccioEnum As Integer
-        Uno = 0
-        Due = 1
-    End Enum
-
-    Public Enum CalcoloCapPortRalsalixEnum As Integer
-        CasconeMaugeri = 0
-        VesicStaticaEquivalente = 1
-    End Enum
-
-    Public Enum CalcoloCedCDEnum As Integer
-        Schmertmann = 0
-        MeyerhofBoussinesq = 1
-    End Enum
-
-    Public Enum CalcoloCedCNDEnum As Integer
-        Edometrico = 0
-        TerzaghiBoussinesq = 1
-    End Enum
-
-    ''' <summary>
-    ''' This enum starts at 1, so the field default of 0 is not a member. A new model sets
-    ''' DomandaCapacita.
-    ''' </summary>
-    Public Enum OpzRalsalixEnum As Integer
-        FmPstatico = 1
-        DomandaCapacita = 2
-    End Enum
-
-    ''' <summary>
-    ''' ColoraInBaseAStratigrafia uses 10 so that it stays distinct from the plain IDs 1 to 4
-    ''' given to the other menu entries in InitDictionary.
-    ''' </summary>
-    Public Enum MenuItemID
-        ColoraInBaseAStratigrafia = 10
-    End Enum
-
     Public Approccio As ApproccioEnum
     Public CalcoloCapPortRalsalix As CalcoloCapPortRalsalixEnum
     Public CalcoloCedCD As CalcoloCedCDEnum
@@ -213,10 +172,10 @@ Partial Public Class ModelGeo
 
             ' The two regulation checks are independent. Any other regulation type leaves
             ' Approccio at its default, Uno.
-            If (m.Regulations.RegulationCollection(m.CurrentRegulation).Type = _3DMCore.Regulation.RegulationType.NTCItaly2) Then
+            If (m.Regulations.RegulationCollection(m.CurrentRegulation).Type = _3DMCore.Regulation.RegulationType.ITA08) Then
                 Me.Approccio = ApproccioEnum.Uno
             End If
-            If (m.Regulations.RegulationCollection(m.CurrentRegulation).Type = _3DMCore.Regulation.RegulationType.NTCItaly4) Then
+            If (m.Regulations.RegulationCollection(m.CurrentRegulation).Type = _3DMCore.Regulation.RegulationType.ITA18) Then
                 Me.Approccio = ApproccioEnum.Due
             End If
             Me.CalcoloCapPortRalsalix = CalcoloCapPortRalsalixEnum.CasconeMaugeri
@@ -269,34 +228,34 @@ Partial Public Class ModelGeo
 
         Me.MenuItems.Clear()
         Me.MenuItems.Add(New _3DMCore.ThirdPartyMenuItem( _
-            Me, MenuItemID.ColoraInBaseAStratigrafia, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg003"), _
+            Me, MenuItemID.VerificheGeotecniche, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg003"), _
             My.Resources.Stratigrafia, System.Windows.Forms.ToolStripItemImageScaling.None, Color.Magenta, _
-            ThirdPartyMenuItem.ContextEnum.ByObject, _
-            ThirdPartyMenuItem.ObjectStrategyEnum.OnlySelectedObjects, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg004"), "tpchecks"))
+            ThirdPartyMenuItem.ContextEnum.MainForm, _
+            ThirdPartyMenuItem.ObjectStrategyEnum.ModelSelection, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg004"), "tpchecks"))
 
         Me.MenuItems.Add(New _3DMCore.ThirdPartyMenuItem( _
             Me, 1, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg005"), _
             My.Resources.sm_stratigrafia, System.Windows.Forms.ToolStripItemImageScaling.None, Color.Magenta, _
-            ThirdPartyMenuItem.ContextEnum.ByLayer, _
-            ThirdPartyMenuItem.ObjectStrategyEnum.Auto, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg006"), lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg007")))
+            ThirdPartyMenuItem.ContextEnum.PlanBuilderContext, _
+            ThirdPartyMenuItem.ObjectStrategyEnum.PBPlanLine, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg006"), lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg007")))
 
         Me.MenuItems.Add(New _3DMCore.ThirdPartyMenuItem( _
             Me, 2, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg008"), _
             My.Resources.sm_stratigrafia, System.Windows.Forms.ToolStripItemImageScaling.None, Color.Magenta, _
-            ThirdPartyMenuItem.ContextEnum.ByModel, _
-            ThirdPartyMenuItem.ObjectStrategyEnum.Auto, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg009"), ""))
+            ThirdPartyMenuItem.ContextEnum.MainForm, _
+            ThirdPartyMenuItem.ObjectStrategyEnum.None, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg009"), ""))
 
         Me.MenuItems.Add(New _3DMCore.ThirdPartyMenuItem( _
             Me, 3, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg010"), _
             My.Resources.sm_stratigrafia, System.Windows.Forms.ToolStripItemImageScaling.None, Color.Magenta, _
-            ThirdPartyMenuItem.ContextEnum.ByModel, _
-            ThirdPartyMenuItem.ObjectStrategyEnum.Auto, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg011"), ""))
+            ThirdPartyMenuItem.ContextEnum.MainForm, _
+            ThirdPartyMenuItem.ObjectStrategyEnum.None, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg011"), ""))
 
         Me.MenuItems.Add(New _3DMCore.ThirdPartyMenuItem( _
             Me, 4, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg012"), _
             My.Resources.sm_stratigrafia, System.Windows.Forms.ToolStripItemImageScaling.None, Color.Magenta, _
-            ThirdPartyMenuItem.ContextEnum.ByText, _
-            ThirdPartyMenuItem.ObjectStrategyEnum.SelectedObjectsFromThisLayer, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg013"), "<"))
+            ThirdPartyMenuItem.ContextEnum.PlanBuilderMainMenu, _
+            ThirdPartyMenuItem.ObjectStrategyEnum.PBPlan, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg013"), "<"))
 
     End Sub
 
@@ -342,7 +301,7 @@ Partial Public Class ModelGeo
     End Sub
 
     Public Overrides Function GetID() As _3DMCore.Model.ThirdPartyID
-        Return _3DMCore.Model.ThirdPartyID.Geotecnico
+        Return _3DMCore.Model.ThirdPartyID.Geo
     End Function
 
     Public Overrides Function GetImage() As System.Drawing.Image

@@ -13,6 +13,8 @@ Partial Public Class frmEventLog
     Dim model As _3DMcore.Model
     Dim localui As FormsVulnerability
     Dim SuspendRefreshEvents As Boolean
+    Dim SuspendRefreshEvents2 As Boolean
+    Dim SuspendListViewEvents As Boolean
     Dim alsClick As EventHandler = AddressOf OnAlsClick
     Dim ultimateClick As EventHandler = AddressOf OnUltimateClick
     Dim editcriteriaClick As EventHandler = AddressOf OnEditCriteria

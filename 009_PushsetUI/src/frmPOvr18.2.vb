@@ -272,16 +272,16 @@ Partial Public Class frmPOvr18
 
         Select Case CurrentPushSet.PhiType
 
-            Case cPushset.enPhiType.InheritPushSet
+            Case _3DMCore.Model.PhiTypeEnum.MassUser
                 ComboBox1.SelectedIndex = 0
-            Case cPushset.enPhiType.ModalDistribution
+            Case _3DMCore.Model.PhiTypeEnum.User
                 ComboBox1.SelectedIndex = 1
-            Case cPushset.enPhiType.Rectangular
+            Case _3DMCore.Model.PhiTypeEnum.Elastic
                 ComboBox1.SelectedIndex = 2
                 UnitsControl4.Assign(CurrentPushSet.UserGammaValue, True, 6)
                 UnitsControl2.Assign(CurrentPushSet.UserMassValue, True, 6)
 
-            Case cPushset.enPhiType.Triangular
+            Case _3DMCore.Model.PhiTypeEnum.Modal
                 ComboBox1.SelectedIndex = 3
 
 

@@ -242,8 +242,8 @@ Partial Public Class frmPOvr18
             Case Else
                 CurrentPushSet.Direction = New Vector3F(0.0!, 0.0!, 0.0!)
         End Select
-        ' Index 0 of ComboBox1: shape proportional to masses and heights.
-        CurrentPushSet.PhiType = 0
+        ' Shape proportional to masses and heights (ComboBox1 index 0).
+        CurrentPushSet.PhiType = _3DMCore.Model.PhiTypeEnum.MassUser
         CurrentPushSet.SetControlPoint(1, ncp - 1)
 
         PrepareForPush(CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Count - 1, False)

@@ -19,7 +19,7 @@ namespace mdlr3dm
             // null.
             foreach (FrameTemplate f in m.Elements.FrameTemplates)
             {
-                if (f.FrameType == FrameTemplate.FrameTypeEnum.PILASTRO)
+                if (f.FrameType == FrameTemplate.FrameTypeEnum.Column)
                 {
                     CurrentFormat = f;
                 }
@@ -40,7 +40,7 @@ namespace mdlr3dm
             return Language.GetFromDictionary("mToolCreateFrame", "mToolCreateFrame_Msg001");
         }
 
-        public override Panel GetControls(Modeller m)    // non è più una procedura statica in nessun punto
+        public override System.Windows.Forms.Panel GetControls(Modeller m)    // non è più una procedura statica in nessun punto
         {
             var uiToolCreateFrame = new uiToolCreateFrame();
             uiToolCreateFrame.Prepare((Modeller3DM)m, this);

@@ -4,20 +4,13 @@ using System;
 using ReportBase;
 using BaseLyr;
 using ModelManagement;
-using ModelManagement.PersistanceOperation;
 using System.Diagnostics;
 using Microsoft.VisualBasic;
 
 namespace ReportLibrary
 {
-    internal class Report3DMacro : ReportBase.ReportBase
+    internal partial class Report3DMacro : ReportBase.ReportBase
     {
-        private _3DMCore.Model _model;
-        private UnitSet UnitsNm;
-        private UnitSet UnitsKNm;
-        private UnitSet UnitsKNcm;
-        private Regulation reg;
-
         private ReportBase.Table Table44DettagliAnalisiModale()
         {
 
@@ -51,9 +44,9 @@ namespace ReportLibrary
                         // The twelve headers must stay in the same order as the AddColumn calls
                         // below and the SetRow calls in the loop. Each row fills the twelve cells
                         // in sequence.
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1, 0, VerticalAlignment.CENTER);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "T", 1, 0, VerticalAlignment.CENTER);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "w", 1, 0, VerticalAlignment.CENTER);
+                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1, 0, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "T", 1, 0, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "w", 1, 0, VerticalAlignment.Middle);
                         this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab320"), 1, 0);
                         this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab321"), 1);
                         this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab322"), 1, 0);
@@ -90,10 +83,10 @@ namespace ReportLibrary
                                 this.SetRow(ref Table_1, ref String_Main, ref numMain, ii + 1, 1, 1);
                                 this.SetRow(ref Table_1, ref String_Main, ref numMain, ModalMod.T[ii].ToString(lang3dm.Language.GetFromDictionary("frmTab", "ReportTab327")), 1, 1);
                                 // Circular frequency is 2π / T. A period of 0.5 s gives 12.57.
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd((float)(2 * Math.PI) / ModalMod.T[ii], -2, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -3, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -3, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentZ[ii], -3, normalize: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd((float)(2 * Math.PI) / ModalMod.T[ii], -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentZ[ii], -3, showexp: false), 1, 1);
 
                                 // The totals are reset and rebuilt from mode 0 for every row. Each
                                 // row therefore depends only on the arrays, not on the previous
@@ -108,13 +101,13 @@ namespace ReportLibrary
                                     sumPaMaPercY = sumPaMaPercY + ModalMod.ParticipatingMassPercentY[j];
                                     sumPaMaPercZ = sumPaMaPercZ + ModalMod.ParticipatingMassPercentZ[j];
                                 }
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercX, -2, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercY, -2, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercZ, -2, normalize: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercX, -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercY, -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercZ, -2, showexp: false), 1, 1);
 
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaX[ii], -3, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaY[ii], -3, normalize: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaZ[ii], -3, normalize: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaX[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaY[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaZ[ii], -3, showexp: false), 1, 1);
                             }
                         }
                     }
@@ -228,9 +221,9 @@ namespace ReportLibrary
 
                             // The mode number is shown 1-based.
                             this.SetRow(ref Table_1, ref String_Main, ref numMain, ii + 1, 1, 1);
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.a[ii], -3, normalize: false), 1, 1);
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.d[ii], -3, normalize: false), 1, 1);
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.z[ii], -3, normalize: false), 1, 1);
+                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.a[ii], -3, showexp: false), 1, 1);
+                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.d[ii], -3, showexp: false), 1, 1);
+                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.z[ii], -3, showexp: false), 1, 1);
 
                             // Only the mass share along the analysis direction is reported. X1/X2
                             // use the X shares and Y1/Y2 use the Y shares, each with its own
@@ -238,7 +231,7 @@ namespace ReportLibrary
                             sumPaMaPer = 0;
                             if (staticm.Direction == AUStatic.DirectionType.X1 | staticm.Direction == AUStatic.DirectionType.X2)
                             {
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -2, normalize: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -2, showexp: false), 1, 1);
                                 var ForLoopTo1 = ii;
                                 for (Int32 jj = 0; jj <= ForLoopTo1; jj++)
                                 {
@@ -247,7 +240,7 @@ namespace ReportLibrary
                             }
                             else if (staticm.Direction == AUStatic.DirectionType.Y1 | staticm.Direction == AUStatic.DirectionType.Y2)
                             {
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -2, normalize: false), 1, 1);
+                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -2, showexp: false), 1, 1);
                                 var ForLoopTo2 = ii;
                                 for (Int32 jj = 0; jj <= ForLoopTo2; jj++)
                                 {
@@ -264,7 +257,7 @@ namespace ReportLibrary
 
                             // The running total is written after the direction branch, so it
                             // always follows the per-mode share in the row.
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPer, -2, normalize: false), 1, 1);
+                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPer, -2, showexp: false), 1, 1);
                         }
                     }
                 }

@@ -251,40 +251,40 @@ namespace ReportLibrary
                 AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
 
                     // These SetRow calls fill a fixed block of header text cells before any beam
-                    // data. The arguments 1, 2, 1, 1 are passed the same way to each of them.
+                    // data. Each spans two columns, aligned left and top.
                     SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
+                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
+                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
                     // The counter is set to 591 so that the five labels below come from a fixed
                     // range, whatever the header block used before.
@@ -322,33 +322,33 @@ namespace ReportLibrary
                                             SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.ComputationalNode[i].Id, 1, 1);
 
                                             // Foundation width, height and depth go through the
-                                            // overload that takes mergingColorCol, so they pick up
-                                            // the column formats set by AddColumn.
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationWidth, 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationHeight, 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationDepth, 1, 1, ref mergingColorCol);
+                                            // numeric SetRow, so they pick up the column unit set
+                                            // by AddColumn.
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationWidth, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationHeight, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationDepth, 1, 1);
                                             // Two literal zeros fill these cells so that
                                             // DistYTorsional lands in its own column.
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, 0, 1, 2, 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, 0, 1, 2, 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.DistYTorsional(), 1, 2, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.DistYTorsional(), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
                                             // The indices are read in the order 6, 7, 0, 1, 2, 3,
                                             // 4, 5 to match the column order. The last argument of
-                                            // each SetRow call (1, 2 or 3) is passed through
-                                            // unchanged to SetRow.
+                                            // each SetRow call (1, 2 or 3) is the vertical
+                                            // alignment (Top, Middle, Bottom).
                                             SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 6), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 7), 1, 1, 1, 2);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 7), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
                                             SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 1), 1, 1, 1, 2);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 1), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 2), 1, 1, 1, 2);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 2), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
                                             SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 4), 1, 1, 1, 2);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 4), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 5), 1, 1, 1, 3);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 5), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)3);
                                 }
 
                             }
@@ -389,7 +389,7 @@ namespace ReportLibrary
                     // The next AddMainColumn starts from the same row position as this header.
                     Table t1 = LoadCombinationsTable;
                     int TableRow = currentRow;
-                    SetMainColumn(ref t1, ref TableRow, SetProgressiveMessagges(ref ww), 3, Alignment.Centered);   //3 misuro colonne di cui campo scritto su tre righe.
+                    SetMainColumn(ref t1, ref TableRow, SetProgressiveMessagges(ref ww), 3, Alignment.Center);   //3 misuro colonne di cui campo scritto su tre righe.
                     // The trailing 0 passed to these two calls selects an alignment value, unlike
                     // the three-column header written through t1, which is centered explicitly.
                     AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 3, 0);
@@ -435,18 +435,18 @@ namespace ReportLibrary
                                             SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.Id, 1, 1);
                                             SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.ComputationalNode[i].Id, 1, 1);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentXAxialExternal(i), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentYShearingExternal(i), 1, 1, ref mergingColorCol);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentXAxialExternal(i), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentYShearingExternal(i), 1, 1);
                                             // DistYShearing and YEccentricity take no node index,
                                             // so both rows of a beam show the same values. Only N
                                             // and V change between the two nodes.
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.DistYShearing(), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.YEccentricity(), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 0), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 1), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 2), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 3), 1, 1, ref mergingColorCol);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 4), 1, 1, ref mergingColorCol);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.DistYShearing(), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.YEccentricity(), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 1), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 2), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 4), 1, 1);
                                     }
 
                                 }

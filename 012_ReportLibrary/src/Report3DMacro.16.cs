@@ -10,7 +10,7 @@ namespace ReportLibrary
 	/// Report class that adds the geotechnical input tables (soil types, soil profiles, foundation
 	/// lines) to the report.
 	/// </summary>
-	internal class Report3DMacro : ReportBase.ReportBase
+	internal partial class Report3DMacro : ReportBase.ReportBase
 	{
 
 		/// <summary>
@@ -34,87 +34,87 @@ namespace ReportLibrary
 				// The width 18 must equal both the sum of the header spans and the number of
 				// AddColumn calls. The spans are 8 columns × 1, plus 2 + 1 + 3 + 4, which gives
 				// 18. Adding or removing a column means updating this number too.
-				ReportBase.Table table = Report3DMacro.InitArray(ref array2, ref array, 18);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "Id", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "γ", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "γ" + Report3DMacro.Sub("eff"), 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "γ" + Report3DMacro.Sub("sat"), 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "ρ", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "V" + Report3DMacro.Sub("p"), 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "V" + Report3DMacro.Sub("s"), 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "G", 1, 0, 0);
+				ReportBase.Table table = this.InitArray(ref array2, ref array, 18);
+				this.AddMainColumn(ref table, ref array, ref num, "Id", 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "γ", 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "γ" + this.Sub("eff"), 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "γ" + this.Sub("sat"), 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "ρ", 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "V" + this.Sub("p"), 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "V" + this.Sub("s"), 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "G", 1, 0, 0);
 				// The span of each grouped header must match the sub-columns below it: SLU CD
 				// covers c'k and φK (2), SLU CND covers cu,k (1), SLE CD covers Ed, Nspt and BBc
 				// (3), and SLE CND covers Eed, Eu and the two w ratios (4).
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "SLU CD", 2, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "SLU CND", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "SLE CD", 3, 0, 0);
-				Report3DMacro.AddMainColumn(ref table, ref array, ref num, "SLE CND", 4, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "SLU CD", 2, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "SLU CND", 1, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "SLE CD", 3, 0, 0);
+				this.AddMainColumn(ref table, ref array, ref num, "SLE CND", 4, 0, 0);
 				// Columns with an empty caption sit under a span-1 header and only carry the unit.
 				// The same column uses a different unit set here: G is in N/mm, and c'k and cu,k
 				// are in kg/cm.
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfDensity, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfVelocity, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfVelocity, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "c'" + Report3DMacro.Sub("k"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsKgcm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "φ" + Report3DMacro.Sub("K"), ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "c" + Report3DMacro.Sub("u,k"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsKgcm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "E" + Report3DMacro.Sub("d"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "N" + Report3DMacro.Sub("spt"), ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "BB" + Report3DMacro.Sub("c"), ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "E" + Report3DMacro.Sub("ed"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "E" + Report3DMacro.Sub("u"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "w" + Report3DMacro.Sub("0") + "/w" + Report3DMacro.Sub("ed"), ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table, ref array, ref num, "w" + Report3DMacro.Sub("c") + "/w" + Report3DMacro.Sub("ed"), ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfDensity, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfVelocity, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfVelocity, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "c'" + this.Sub("k"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsKgcm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "φ" + this.Sub("K"), ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "c" + this.Sub("u,k"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsKgcm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "E" + this.Sub("d"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "N" + this.Sub("spt"), ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "BB" + this.Sub("c"), ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "E" + this.Sub("ed"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "E" + this.Sub("u"), ref array2, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "w" + this.Sub("0") + "/w" + this.Sub("ed"), ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table, ref array, ref num, "w" + this.Sub("c") + "/w" + this.Sub("ed"), ref array2, null, null, null, 0, 0);
 				// Each soil must write exactly 18 cells in column order. Every if/else pair below
 				// writes the same number of cells on both branches, using "ND" as filler, so the
 				// columns stay aligned.
 				foreach (_3DMGeoCore.Terreno terreno in this._ModelGeo.Terreni)
 				{
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Name, 1, 1, 0, 0);
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Gamma, 1, 1, 2, "", 0, 0);
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Gammaeff, 1, 1, 2, "", 0, 0);
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Gammasat, 1, 1, 2, "", 0, 0);
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Ro, 1, 1, 2, "", 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.Name, 1, 1, 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.Gamma, 1, 1, 2, "", 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.Gammaeff, 1, 1, 2, "", 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.Gammasat, 1, 1, 2, "", 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.Ro, 1, 1, 2, "", 0, 0);
 					// C# precedence makes this (CalcolaE_by_OCR & CalcolaE) | CalcolaEed. Vp is
 					// shown when the modulus is computed from OCR together with CalcolaE, or when
 					// CalcolaEed is set. The non-short-circuit operators evaluate all three flags.
 					bool flag2 = terreno.CalcolaE_by_OCR & terreno.CalcolaE | terreno.CalcolaEed;
 					if (flag2)
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Vp, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table, ref array, ref num, terreno.Vp, 1, 1, 2, "", 0, 0);
 					}
 					else
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Vs, 1, 1, 2, "", 0, 0);
-					Report3DMacro.SetRow(ref table, ref array, ref num, terreno.G, 1, 1, 2, "", 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.Vs, 1, 1, 2, "", 0, 0);
+					this.SetRow(ref table, ref array, ref num, terreno.G, 1, 1, 2, "", 0, 0);
 					// This branch fills the two SLU CD cells, c'k and φK.
 					bool cd_SLU = terreno.CD_SLU;
 					if (cd_SLU)
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, terreno.C, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Phi, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table, ref array, ref num, terreno.C, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table, ref array, ref num, terreno.Phi, 1, 1, 2, "", 0, 0);
 					}
 					else
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
 					bool cnd_SLU = terreno.CND_SLU;
 					if (cnd_SLU)
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Cu, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table, ref array, ref num, terreno.Cu, 1, 1, 2, "", 0, 0);
 					}
 					else
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
 					// This branch fills the three SLE CD cells: Ed, Nspt and BBc. Which of them
 					// holds a value depends on the model-wide settlement method, not on the soil.
@@ -125,30 +125,30 @@ namespace ReportLibrary
 						switch (this._ModelGeo.CalcoloCedCD)
 						{
 						case _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Edometrico:
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.E, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.E, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							break;
 						case _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.SPT:
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Nspt, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.Nspt, 1, 1, 2, "", 0, 0);
 							// BBc code: 1 when the sand flag is set, 2 for gravel, and 0
 							// otherwise. Sand takes precedence when both flags are set.
 							bool bb_Sabbia = terreno.BB_Sabbia;
 							if (bb_Sabbia)
 							{
-								Report3DMacro.SetRow(ref table, ref array, ref num, "1", 1, 1, 0, 0);
+								this.SetRow(ref table, ref array, ref num, "1", 1, 1, 0, 0);
 							}
 							else
 							{
 								bool bb_Ghiaia = terreno.BB_Ghiaia;
 								if (bb_Ghiaia)
 								{
-									Report3DMacro.SetRow(ref table, ref array, ref num, "2", 1, 1, 0, 0);
+									this.SetRow(ref table, ref array, ref num, "2", 1, 1, 0, 0);
 								}
 								else
 								{
-									Report3DMacro.SetRow(ref table, ref array, ref num, "0", 1, 1, 0, 0);
+									this.SetRow(ref table, ref array, ref num, "0", 1, 1, 0, 0);
 								}
 							}
 							break;
@@ -156,9 +156,9 @@ namespace ReportLibrary
 					}
 					else
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
 					// This branch fills the four SLE CND cells: Eed, Eu, w0/wed and wc/wed.
 					bool cnd_SLE = terreno.CND_SLE;
@@ -169,24 +169,24 @@ namespace ReportLibrary
 						switch (this._ModelGeo.CalcoloCedCND)
 						{
 						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico:
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							// `continue` moves to the next soil. It is safe here only because
 							// these four cells are the last ones in the row.
 							continue;
 						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico_Eu:
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Eu, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.Eu, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							continue;
 						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Skempton:
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.PSCedIniziale, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table, ref array, ref num, terreno.PSCedConsolidamento, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.PSCedIniziale, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table, ref array, ref num, terreno.PSCedConsolidamento, 1, 1, 2, "", 0, 0);
 							continue;
 						default:
 							continue;
@@ -194,10 +194,10 @@ namespace ReportLibrary
 					}
 					else
 					{
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
-						Report3DMacro.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
+						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
 				}
 				bool flag3 = table != null;
@@ -208,71 +208,71 @@ namespace ReportLibrary
 					table.text = lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg178") + " - " + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg115");
 					// rient(n) indents the entry. Level 2 is used for top-level columns and level
 					// 4 for the sub-columns under a grouped header.
-					Report3DMacro.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg117"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + "γ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg118"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + "γ" + Report3DMacro.Sub("eff") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg119"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + "γ" + Report3DMacro.Sub("sat") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg120"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + "ρ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg121"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + "V" + Report3DMacro.Sub("p") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg122"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + "V" + Report3DMacro.Sub("s") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg123"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg124"), null, false);
+					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg117"), null, false);
+					this.SetLegend(ref table, this.rient(2) + "γ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg118"), null, false);
+					this.SetLegend(ref table, this.rient(2) + "γ" + this.Sub("eff") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg119"), null, false);
+					this.SetLegend(ref table, this.rient(2) + "γ" + this.Sub("sat") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg120"), null, false);
+					this.SetLegend(ref table, this.rient(2) + "ρ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg121"), null, false);
+					this.SetLegend(ref table, this.rient(2) + "V" + this.Sub("p") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg122"), null, false);
+					this.SetLegend(ref table, this.rient(2) + "V" + this.Sub("s") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg123"), null, false);
+					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg124"), null, false);
 					// Entries passed true introduce a grouped header (SLU CD, SLU CND, SLE CD, SLE
 					// CND), and the level-4 entries that follow belong to that group.
-					Report3DMacro.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg125"), null, true);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "c'" + Report3DMacro.Sub("k") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg126"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "φ" + Report3DMacro.Sub("K") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg127"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg128"), null, true);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "c" + Report3DMacro.Sub("u,k") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg129"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg130"), null, true);
+					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg125"), null, true);
+					this.SetLegend(ref table, this.rient(4) + "c'" + this.Sub("k") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg126"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "φ" + this.Sub("K") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg127"), null, false);
+					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg128"), null, true);
+					this.SetLegend(ref table, this.rient(4) + "c" + this.Sub("u,k") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg129"), null, false);
+					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg130"), null, true);
 					// Only the legend line for the active CD settlement method is added, matching
 					// the cells filled in the rows.
 					bool flag4 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Edometrico;
 					if (flag4)
 					{
-						Report3DMacro.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg131"), null, false);
+						this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg131"), null, false);
 					}
 					else
 					{
 						bool flag5 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.SPT;
 						if (flag5)
 						{
-							Report3DMacro.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg132"), null, false);
+							this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg132"), null, false);
 						}
 					}
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "E" + Report3DMacro.Sub("d") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg133"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "N" + Report3DMacro.Sub("spt") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg134"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "BB" + Report3DMacro.Sub("c") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg135"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg136"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg137"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg138"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg139"), null, true);
+					this.SetLegend(ref table, this.rient(4) + "E" + this.Sub("d") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg133"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "N" + this.Sub("spt") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg134"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "BB" + this.Sub("c") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg135"), null, false);
+					this.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg136"), null, false);
+					this.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg137"), null, false);
+					this.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg138"), null, false);
+					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg139"), null, true);
 					// The same applies to the CND method: one legend line is added for Edometrico,
 					// Edometrico_Eu or Skempton.
 					bool flag6 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico;
 					if (flag6)
 					{
-						Report3DMacro.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg140"), null, false);
+						this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg140"), null, false);
 					}
 					else
 					{
 						bool flag7 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico_Eu;
 						if (flag7)
 						{
-							Report3DMacro.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg141"), null, false);
+							this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg141"), null, false);
 						}
 						else
 						{
 							bool flag8 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Skempton;
 							if (flag8)
 							{
-								Report3DMacro.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg142"), null, false);
+								this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg142"), null, false);
 							}
 						}
 					}
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "E" + Report3DMacro.Sub("ed") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg143"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "E" + Report3DMacro.Sub("u") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg144"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "w" + Report3DMacro.Sub("0") + "/w" + Report3DMacro.Sub("ed") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg145"), null, false);
-					Report3DMacro.SetLegend(ref table, this.rient(4) + "w" + Report3DMacro.Sub("c") + "/w" + Report3DMacro.Sub("ed") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg146"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "E" + this.Sub("ed") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg143"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "E" + this.Sub("u") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg144"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "w" + this.Sub("0") + "/w" + this.Sub("ed") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg145"), null, false);
+					this.SetLegend(ref table, this.rient(4) + "w" + this.Sub("c") + "/w" + this.Sub("ed") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg146"), null, false);
 				}
 				yield return table;
 			}
@@ -282,27 +282,27 @@ namespace ReportLibrary
 			if (flag9)
 			{
 				// The nine span-1 headers match the nine AddColumn calls below.
-				ReportBase.Table table2 = Report3DMacro.InitArray(ref array2, ref array, 9);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, "Id", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg220"), 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, "Δh", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg221"), 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "Falda") + " CD", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, "Δz CD", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "Falda") + " CND", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, "Δz CND", 1, 0, 0);
+				ReportBase.Table table2 = this.InitArray(ref array2, ref array, 9);
+				this.AddMainColumn(ref table2, ref array, ref num, "Id", 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg220"), 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, "Δh", 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg221"), 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "Falda") + " CD", 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, "Δz CD", 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "Falda") + " CND", 1, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, "Δz CND", 1, 0, 0);
 				// The allowed settlement column uses a centimetre length unit, while the other
 				// lengths in this table use metres.
-				Report3DMacro.AddMainColumn(ref table2, ref array, ref num, "W" + Report3DMacro.Sub("amm"), 1, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNcm, null, 0, 0);
+				this.AddMainColumn(ref table2, ref array, ref num, "W" + this.Sub("amm"), 1, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNm, null, 0, 0);
+				this.AddColumn(ref table2, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsKNcm, null, 0, 0);
 				// One table row is written per layer. Per-profile values are written once, on the
 				// first layer's row.
 				foreach (_3DMGeoCore.Stratigrafia stratigrafia in this._ModelGeo.Stratigrafie)
@@ -319,38 +319,38 @@ namespace ReportLibrary
 						bool flag11 = flag10;
 						if (flag11)
 						{
-							Report3DMacro.SetRow(ref table2, ref array, ref num, stratigrafia.Name, num2, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, stratigrafia.Sondaggio, num2, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, stratigrafia.Name, num2, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, stratigrafia.Sondaggio, num2, 1, 0, 0);
 							// Layer thickness Δh = Hinf − Hsup. For example, Hsup 2.0 and Hinf 5.5
 							// give 3.5.
-							Report3DMacro.SetRow(ref table2, ref array, ref num, strato.Hinf - strato.Hsup, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, strato.Terreno.Name, 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, strato.Hinf - strato.Hsup, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table2, ref array, ref num, strato.Terreno.Name, 1, 1, 0, 0);
 							bool faldaCD = stratigrafia.FaldaCD;
 							if (faldaCD)
 							{
 								// Each water table always takes two cells (a label plus a depth,
 								// or "-"), so the row width stays at 9 whether or not the water
 								// table exists.
-								Report3DMacro.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg225"), num2, 1, 0, 0);
-								Report3DMacro.SetRow(ref table2, ref array, ref num, stratigrafia.ProfonditaFaldaCD, num2, 1, 2, "", 0, 0);
+								this.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg225"), num2, 1, 0, 0);
+								this.SetRow(ref table2, ref array, ref num, stratigrafia.ProfonditaFaldaCD, num2, 1, 2, "", 0, 0);
 							}
 							else
 							{
-								Report3DMacro.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg226"), num2, 1, 0, 0);
-								Report3DMacro.SetRow(ref table2, ref array, ref num, "-", num2, 1, 0, 0);
+								this.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg226"), num2, 1, 0, 0);
+								this.SetRow(ref table2, ref array, ref num, "-", num2, 1, 0, 0);
 							}
 							bool faldaCND = stratigrafia.FaldaCND;
 							if (faldaCND)
 							{
-								Report3DMacro.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg227"), num2, 1, 0, 0);
-								Report3DMacro.SetRow(ref table2, ref array, ref num, stratigrafia.ProfonditaFaldaCND, num2, 1, 2, "", 0, 0);
+								this.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg227"), num2, 1, 0, 0);
+								this.SetRow(ref table2, ref array, ref num, stratigrafia.ProfonditaFaldaCND, num2, 1, 2, "", 0, 0);
 							}
 							else
 							{
-								Report3DMacro.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg228"), num2, 1, 0, 0);
-								Report3DMacro.SetRow(ref table2, ref array, ref num, "-", num2, 1, 0, 0);
+								this.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg228"), num2, 1, 0, 0);
+								this.SetRow(ref table2, ref array, ref num, "-", num2, 1, 0, 0);
 							}
-							Report3DMacro.SetRow(ref table2, ref array, ref num, stratigrafia.CedAmm, num2, 1, 2, "", 0, 0);
+							this.SetRow(ref table2, ref array, ref num, stratigrafia.CedAmm, num2, 1, 2, "", 0, 0);
 							flag10 = false;
 						}
 						else
@@ -358,15 +358,15 @@ namespace ReportLibrary
 							// "@" marks cells covered by the merged cells of the first row. The
 							// positions of the "@" markers must match the merged columns above:
 							// Id, borehole, the four water-table cells and Wamm.
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, strato.Hinf - strato.Hsup, 1, 1, 2, "", 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, strato.Terreno.Name, 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, strato.Hinf - strato.Hsup, 1, 1, 2, "", 0, 0);
+							this.SetRow(ref table2, ref array, ref num, strato.Terreno.Name, 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
+							this.SetRow(ref table2, ref array, ref num, "@", 1, 1, 0, 0);
 						}
 					}
 				}
@@ -374,15 +374,15 @@ namespace ReportLibrary
 				if (flag12)
 				{
 					table2.text = lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg200");
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg202"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg203"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + "Δ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg204"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg205"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg206"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + "Δ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg207"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg208"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + "Δ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg209"), null, false);
-					Report3DMacro.SetLegend(ref table2, this.rient(2) + "W" + Report3DMacro.Sub("amm") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg210"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg202"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg203"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + "Δ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg204"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg205"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg206"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + "Δ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg207"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg208"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + "Δ" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg209"), null, false);
+					this.SetLegend(ref table2, this.rient(2) + "W" + this.Sub("amm") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg210"), null, false);
 				}
 				yield return table2;
 			}
@@ -392,31 +392,31 @@ namespace ReportLibrary
 			{
 				// The width 14 comes from the header spans: Id 1, V1 3, V2 3, and seven further
 				// columns × 1. That equals the fourteen AddColumn calls.
-				ReportBase.Table table3 = Report3DMacro.InitArray(ref array2, ref array, 14);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "Id", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "V" + Report3DMacro.Sub("1"), 3, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "V" + Report3DMacro.Sub("2"), 3, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "L", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "B", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "D", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "Str", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "α", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, "β", 1, 0, 0);
-				Report3DMacro.AddMainColumn(ref table3, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg261"), 1, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "X", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "Y", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "Z", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "X", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "Y", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "Z", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "", ref array2, null, null, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "deg", ref array2, BaseLyr.DimensionalFiguresLibrary.dfPure, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "deg", ref array2, BaseLyr.DimensionalFiguresLibrary.dfPure, this.UnitsNm, null, 0, 0);
-				Report3DMacro.AddColumn(ref table3, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				ReportBase.Table table3 = this.InitArray(ref array2, ref array, 14);
+				this.AddMainColumn(ref table3, ref array, ref num, "Id", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "V" + this.Sub("1"), 3, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "V" + this.Sub("2"), 3, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "L", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "B", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "D", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "Str", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "α", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, "β", 1, 0, 0);
+				this.AddMainColumn(ref table3, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg261"), 1, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "X", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "Y", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "Z", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "X", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "Y", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "Z", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "", ref array2, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "", ref array2, null, null, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "deg", ref array2, BaseLyr.DimensionalFiguresLibrary.dfPure, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "deg", ref array2, BaseLyr.DimensionalFiguresLibrary.dfPure, this.UnitsNm, null, 0, 0);
+				this.AddColumn(ref table3, ref array, ref num, "", ref array2, null, null, null, 0, 0);
 				// Foundations are listed wall by wall, in the order of the walls collection and
 				// then in each wall's own foundation order.
 				foreach (object obj in this._model.Elements.Walls)
@@ -424,17 +424,17 @@ namespace ReportLibrary
 					_3DMCore.Surface surface = (_3DMCore.Wall)obj;
 					foreach (_3DMCore.LineFoundation lineFoundation in surface.Elements.LineFoundations)
 					{
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.Id, 1, 1, 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.Id, 1, 1, 0, 0);
 						// Nodes 0 and 1 are the two end vertices of the line. Their x, y and z
 						// fill the V1 and V2 groups.
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[0].x, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[0].y, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[0].z, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[1].x, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[1].y, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[1].z, 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.GetLen(), 1, 1, 2, "", 0, 0);
-						Report3DMacro.SetRow(ref table3, ref array, ref num, lineFoundation.GetGeoBContactMaster(), 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[0].x, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[0].y, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[0].z, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[1].x, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[1].y, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.ComputationalNode[1].z, 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.GetLen(), 1, 1, 2, "", 0, 0);
+						this.SetRow(ref table3, ref array, ref num, lineFoundation.GetGeoBContactMaster(), 1, 1, 2, "", 0, 0);
 						_3DMCore.ThirdPartyData thirdPartyData = null;
 						// Geotechnical data is looked up by this geo model in the trace's
 						// third-party data. Without a match, the five geo cells are written as
@@ -447,11 +447,11 @@ namespace ReportLibrary
 						bool flag15 = thirdPartyData == null;
 						if (flag15)
 						{
-							Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-							Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
 						}
 						else
 						{
@@ -461,29 +461,29 @@ namespace ReportLibrary
 							bool flag16 = datiFondazione.Stratigrafia != null;
 							if (flag16)
 							{
-								Report3DMacro.SetRow(ref table3, ref array, ref num, datiFondazione.D, 1, 1, 2, "", 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, datiFondazione.Stratigrafia.Name, 1, 1, 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, datiFondazione.alpha, 1, 1, 2, "", 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, datiFondazione.beta, 1, 1, 2, "", 0, 0);
+								this.SetRow(ref table3, ref array, ref num, datiFondazione.D, 1, 1, 2, "", 0, 0);
+								this.SetRow(ref table3, ref array, ref num, datiFondazione.Stratigrafia.Name, 1, 1, 0, 0);
+								this.SetRow(ref table3, ref array, ref num, datiFondazione.alpha, 1, 1, 2, "", 0, 0);
+								this.SetRow(ref table3, ref array, ref num, datiFondazione.beta, 1, 1, 2, "", 0, 0);
 								// Rigid foundations are marked "FR". Every other foundation type
 								// is marked "FD".
 								bool flag17 = datiFondazione.TypeFoundation == _3DMGeoCore.ModelGeo.TypeFoundationEnum.Rigid;
 								if (flag17)
 								{
-									Report3DMacro.SetRow(ref table3, ref array, ref num, "FR", 1, 1, 0, 0);
+									this.SetRow(ref table3, ref array, ref num, "FR", 1, 1, 0, 0);
 								}
 								else
 								{
-									Report3DMacro.SetRow(ref table3, ref array, ref num, "FD", 1, 1, 0, 0);
+									this.SetRow(ref table3, ref array, ref num, "FD", 1, 1, 0, 0);
 								}
 							}
 							else
 							{
-								Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
-								Report3DMacro.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+								this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+								this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+								this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+								this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
+								this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
 							}
 						}
 					}
@@ -492,19 +492,19 @@ namespace ReportLibrary
 				if (flag18)
 				{
 					table3.text = lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg230");
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg232"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + "V" + Report3DMacro.Sub("1") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg233"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + "V" + Report3DMacro.Sub("2") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg234"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg235"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg236"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg237"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg238"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + "α" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg239"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + "β" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg240"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg241"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg242"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg243"), null, false);
-					Report3DMacro.SetLegend(ref table3, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg256"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg232"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + "V" + this.Sub("1") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg233"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + "V" + this.Sub("2") + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg234"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg235"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg236"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg237"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg238"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + "α" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg239"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + "β" + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg240"), null, false);
+					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg241"), null, false);
+					this.SetLegend(ref table3, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg242"), null, false);
+					this.SetLegend(ref table3, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg243"), null, false);
+					this.SetLegend(ref table3, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg256"), null, false);
 				}
 				yield return table3;
 			}

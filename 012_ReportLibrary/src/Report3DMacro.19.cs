@@ -41,19 +41,19 @@ namespace ReportLibrary
                 // header calls read consecutive message ids starting here. Reordering these lines
                 // reorders the header texts against the data columns.
                 ww = 1407;
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //0
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //1
-                AddMainColumn(ref t, ref adws, ref j, "N", 1, Alignment.CENTER, VerticalAlignment.MIDDLE); // 2
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //3
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //4
-                AddMainColumn(ref t, ref adws, ref j, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //5
-                AddMainColumn(ref t, ref adws, ref j, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //6
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //7
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE);//8
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.CENTER, VerticalAlignment.MIDDLE);//9
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //0
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //1
+                AddMainColumn(ref t, ref adws, ref j, "N", 1, Alignment.Center, VerticalAlignment.Middle); // 2
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //3
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //4
+                AddMainColumn(ref t, ref adws, ref j, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.Center, VerticalAlignment.Middle); //5
+                AddMainColumn(ref t, ref adws, ref j, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.Center, VerticalAlignment.Middle); //6
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //7
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle);//8
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle);//9
                 // This call uses a fixed id and does not advance ww.
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(1419), 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //10
-                AddMainColumn(ref t, ref adws, ref j, "CS", 1, Alignment.CENTER, VerticalAlignment.MIDDLE); //11
+                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(1419), 1, Alignment.Center, VerticalAlignment.Middle); //10
+                AddMainColumn(ref t, ref adws, ref j, "CS", 1, Alignment.Center, VerticalAlignment.Middle); //11
 
                 //row header
                 AddColumn(ref t, ref adws, ref j, "", ref adhf);
@@ -167,17 +167,17 @@ namespace ReportLibrary
                                                     // 'b'. A BlockID of 0 gives the character just
                                                     // before 'a'.
                                                     SetRow(ref t, ref adws, ref j, UtilBase.FormatStd(OOPStressChecker.Level, -1) + " (" + ((char)(96 + OOPStressChecker.BlockID)) + ")");
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.N, alignment: Alignment.CENTER);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.N, Halign: Alignment.Center);
 
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.eLong, alignment: Alignment.CENTER);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.eTransv, alignment: Alignment.CENTER);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.PhiLong, alignment: Alignment.CENTER);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.PhiTransv, alignment: Alignment.CENTER);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.fd, alignment: Alignment.CENTER);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.eLong, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.eTransv, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.PhiLong, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.PhiTransv, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.fd, Halign: Alignment.Center);
                                                     // This is the reduced strength fd'. For example, fd
                                                     // 2.0 with PhiLong 0.8 and PhiTransv 0.6 gives 0.96.
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.fd * OOPStressChecker.PhiLong * OOPStressChecker.PhiTransv, alignment: Alignment.CENTER);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.p, alignment: Alignment.CENTER);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.fd * OOPStressChecker.PhiLong * OOPStressChecker.PhiTransv, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.p, Halign: Alignment.Center);
 
                                                     // When this condition holds, the row is marked "EX"
                                                     // and the result enum is ignored. Any enum value not
@@ -206,7 +206,7 @@ namespace ReportLibrary
 
                                                     // The safety factor is written last and always fills
                                                     // column 11, whatever result label came before.
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.Result.SafetyFactor, alignment: Alignment.CENTER);
+                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.Result.SafetyFactor, Halign: Alignment.Center);
                                                 }
 
                                     }
@@ -805,7 +805,7 @@ namespace ReportLibrary
                 // "<" is escaped because the text goes into markup. The sentence is closed with a
                 // period, a tab and a line break.
                 string longDescr = trr.DescrizioneEstesa.Replace("<", "&lt;") + "." + "\t" + "<br/>";
-                yield return new Paragraph() { title = "<b>" + trr.Name + " - " + trr.DescrizioneBreve + "</b>", body = longDescr, alignment = Alignment.JUSTIFY_INTER_WORD };
+                yield return new Paragraph() { title = "<b>" + trr.Name + " - " + trr.DescrizioneBreve + "</b>", body = longDescr, alignment = Alignment.Both };
             }
         }
 
@@ -846,7 +846,7 @@ namespace ReportLibrary
                 body = body.Replace("  ", " ");
                 body = body.Replace("..", ".");
 
-                yield return new Paragraph() { title = "<b>" + titolo + "</b>", body = body, alignment = Alignment.LEFT };
+                yield return new Paragraph() { title = "<b>" + titolo + "</b>", body = body, alignment = Alignment.Left };
             }
         }
 

@@ -110,7 +110,7 @@ namespace ReportLibrary
 						float wallMz = 0f;
 						if (wall.ModelIndex == 0)
 						{
-							this.WriteFill(ref _t, base.SetProgressiveMessagges(1806));
+							this.WriteFill(ref _t, this.SetProgressiveMessagges(1806));
 						}
 						else
 						{
@@ -204,14 +204,14 @@ namespace ReportLibrary
 									// silence repeats.
 									if (contributions > 1)
 									{
-										ShowMessage.ShowMsg(base.SetProgressiveMessagges(1809), MsgBoxStyle.OkOnly, "3DMacro", ref suppressMessage, false, -1);
+										ShowMessage.ShowMsg(this.SetProgressiveMessagges(1809), MsgBoxStyle.OkOnly, "3DMacro", ref suppressMessage, false, -1);
 									}
 								}
 								else
 								{
 									// Only surface restraints are resolved here. Any other type
 									// raises a warning that names the wall id.
-									ShowMessage.ShowMsg(base.SetProgressiveMessagges(1810) + Strings.Trim(Conversion.Str(((StructuralElement)wall).Id)) + ".", MsgBoxStyle.Exclamation, "3DMacro", ref suppressMessage, false, -1);
+									ShowMessage.ShowMsg(this.SetProgressiveMessagges(1810) + Strings.Trim(Conversion.Str(((StructuralElement)wall).Id)) + ".", MsgBoxStyle.Exclamation, "3DMacro", ref suppressMessage, false, -1);
 								}
 								if (!hasOutTable)
 								{
@@ -223,48 +223,48 @@ namespace ReportLibrary
 										WallElement wallElement = restraint.FindElement(true);
 										if (wallElement == null)
 										{
-											base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1811), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1811), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else if (((Element)wallElement).Type == Element.eType.VerticalElement)
 										{
-											base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1812) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1812) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else
 										{
-											base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1813) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1813) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
-										base.SetRow(ref _t, ref row, ref col, normalForce, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, tangentialForce, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, bendingMoment, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+										this.SetRow(ref _t, ref row, ref col, normalForce, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, tangentialForce, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, bendingMoment, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 									}
 									else
 									{
 										Frame restrainedFrame = this._model.Finder.FindFrame((Node)restraint.Node[0], true);
 										if (restrainedFrame == null)
 										{
-											base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1814), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1814), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else
 										{
-											base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1815) + ((StructuralElement)restrainedFrame).Id.ToString(), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1815) + ((StructuralElement)restrainedFrame).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										// A non-surface restraint has no N, T or M, so those three
 										// cells show a dash.
-										base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-										base.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+										this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 									}
 								}
 								else
@@ -379,16 +379,16 @@ namespace ReportLibrary
 									{
 										if (!hasOutTable)
 										{
-											base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1816) + column.Id.ToString(), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-											base.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1816) + column.Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else
 										{
@@ -468,16 +468,16 @@ namespace ReportLibrary
 										{
 											if (!hasOutTable)
 											{
-												base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1817) + freeColumn.Id.ToString(), 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-												base.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+												this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1817) + freeColumn.Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 											}
 											else
 											{
@@ -500,23 +500,23 @@ namespace ReportLibrary
 							{
 								// The subtotal label shows the wall id and its force centre (Gw)
 								// used for the moment transport.
-								base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1818) + wall.Id.ToString().Trim() + ", Gw = " + wall.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+								this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1818) + wall.Id.ToString().Trim() + ", Gw = " + wall.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 							}
 							else
 							{
-								base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1819), 1, 4, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+								this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1819), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 							}
 							// "@" fills the N, T and M cells of subtotal and total rows. The label
 							// before them spans four cells.
-							base.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, wallFx, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, wallFy, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, wallFz, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, wallMx, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, wallMy, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-							base.SetRow(ref _t, ref row, ref col, wallMz, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+							this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, wallFx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, wallFy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, wallFz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, wallMx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, wallMy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref row, ref col, wallMz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 						}
 						else
 						{
@@ -546,18 +546,18 @@ namespace ReportLibrary
 			}
 			if (!hasOutTable)
 			{
-				this.WriteFill(ref _t, base.SetProgressiveMessagges(1820));
+				this.WriteFill(ref _t, this.SetProgressiveMessagges(1820));
 				// The total row shows the building force centre the total moments refer to.
-				base.SetRow(ref _t, ref row, ref col, base.SetProgressiveMessagges(1821) + this._model.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, totalFx, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, totalFy, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, totalFz, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, totalMx, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, totalMy, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
-				base.SetRow(ref _t, ref row, ref col, totalMz, 1, 1, 2, "", ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1821) + this._model.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, totalFx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, totalFy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, totalFz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, totalMx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, totalMy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref row, ref col, totalMz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			else
 			{
@@ -608,15 +608,15 @@ namespace ReportLibrary
 			ReportBase.Table table = this.InitArray(ref headers, ref row, 14);
 			for (int i = 0; i < 14; i++)
 			{
-				this.AddMainColumn(ref table, ref row, ref col, "1", 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.AddMainColumn(ref table, ref row, ref col, "1", 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i < 14; i++)
 			{
-				this.AddColumn(ref table, ref row, ref col, "", ref headers, null, null, null, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.AddColumn(ref table, ref row, ref col, "", ref headers, null, null, null, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i < 14; i++)
 			{
-				this.SetRow(ref table, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.SetRow(ref table, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			if (table != null)
 			{
@@ -628,15 +628,15 @@ namespace ReportLibrary
 			table = this.InitArray(ref headers, ref row, 15);
 			for (int i = 0; i <= 14; i++)
 			{
-				this.AddMainColumn(ref table, ref row, ref col, "1", 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.AddMainColumn(ref table, ref row, ref col, "1", 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i <= 14; i++)
 			{
-				this.AddColumn(ref table, ref row, ref col, "", ref headers, null, null, null, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.AddColumn(ref table, ref row, ref col, "", ref headers, null, null, null, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i <= 14; i++)
 			{
-				this.SetRow(ref table, ref row, ref col, "-", 1, 1, ReportBase.Alignment.left, ReportBase.VerticalAlignment.center);
+				this.SetRow(ref table, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			if (table != null)
 			{

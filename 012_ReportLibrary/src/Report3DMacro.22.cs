@@ -17,7 +17,7 @@ namespace ReportLibrary
         /// totalColumns and legenda are reused by every table, so two enumerations must not
         /// overlap.
         /// </summary>
-        public override IEnumerable<Table> GetComputedTableSet
+        public IEnumerable<Table> GetComputedTableSet
         {
             get
             {
@@ -56,7 +56,7 @@ namespace ReportLibrary
                         // The image file name is built from the material name, so two templates
                         // with the same material write to and point at the same file.
                         String nameF = "img_" + panelTemplate.MasonryMaterial.Name + ".jpg";
-                        Image imm = panelTemplate.MasonryMaterial.GetImage();
+                        System.Drawing.Image imm = panelTemplate.MasonryMaterial.GetImage();
                         if (imm != null)
                         {
 	                        // A failed save still emits "n/d" for the fourth cell before continue,

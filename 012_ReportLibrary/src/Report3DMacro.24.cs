@@ -18,7 +18,7 @@ namespace ReportLibrary
         /// analyses and seismic analyses. Each one appears only if it is selected and its count is
         /// above zero. Because this is an iterator, nothing runs until the caller enumerates it.
         /// </summary>
-        public override IEnumerable<ReportBase.Table> GetTables()
+        public IEnumerable<ReportBase.Table> GetTables()
         {
             // num, text and header are shared by all four tables and passed by ref to every
             // helper. InitArray receives them again at the start of each table with that table's
@@ -26,24 +26,24 @@ namespace ReportLibrary
             int num = 0;
             string[] text = null;
             string[] header = null;
-            if (base.tableselected.Contains(ReportTableEnum.ModelJoint) && this.ModeljointCount > 0)
+            if (this.tableselected.Contains(ReportTableEnum.ModelJoint) && this.ModeljointCount > 0)
             {
                 // Five leaf columns: the main-column spans 1 + 1 + 3 add up to 5, matching the
                 // five AddColumn calls and the five cells written per joint.
-                Table table = base.InitArray(ref header, ref text, 5);
+                Table table = this.InitArray(ref header, ref text, 5);
                 // Header captions come from consecutive message numbers starting here. Adding,
                 // removing or reordering a ref call below shifts every caption after it.
                 this.ww = 845;
-                base.AddMainColumn(ref table, ref text, ref num, "Id", 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 3, Alignment.Center, VerticalAlignment.Center);
+                this.AddMainColumn(ref table, ref text, ref num, "Id", 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 3, Alignment.Center, VerticalAlignment.Middle);
                 // The first two leaf columns sit under the single-span main columns, so their own
                 // caption is left empty.
-                base.AddColumn(ref table, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table, ref text, ref num, "X", ref header, DimensionalFiguresLibrary.dfLen, base.UnitsNm, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table, ref text, ref num, "Y", ref header, DimensionalFiguresLibrary.dfLen, base.UnitsNm, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table, ref text, ref num, "Z", ref header, DimensionalFiguresLibrary.dfLen, base.UnitsNm, null, Alignment.Center, VerticalAlignment.Center);
+                this.AddColumn(ref table, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table, ref text, ref num, "X", ref header, DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table, ref text, ref num, "Y", ref header, DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table, ref text, ref num, "Z", ref header, DimensionalFiguresLibrary.dfLen, this.UnitsNm, null, Alignment.Center, VerticalAlignment.Middle);
                 // Joints are grouped by analysis. Only analyses with at least one model point get
                 // a fill row carrying their name.
                 foreach (object obj in this._model.Elements.AUStatics)
@@ -51,34 +51,34 @@ namespace ReportLibrary
                     AUStatic austatic = (AUStatic)obj;
                     if (austatic.ModelPoints.Count > 0)
                     {
-                        base.WriteFill(ref table, ((Analysis)austatic).Name);
+                        this.WriteFill(ref table, ((Analysis)austatic).Name);
                         foreach (object obj2 in austatic.ModelPoints)
                         {
                             AnalysisModelJoint analysisModelJoint = (AnalysisModelJoint)obj2;
-                            base.SetRow(ref table, ref text, ref num, analysisModelJoint.ID, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table, ref text, ref num, analysisModelJoint.ID, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                             // A joint without an element still fills all five cells, with a
                             // message and three dashes, so the row keeps its width.
                             if (analysisModelJoint.Element == null)
                             {
-                                base.SetRow(ref table, ref text, ref num, this.SetProgressiveMessagges(847), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table, ref text, ref num, this.SetProgressiveMessagges(847), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                             }
                             else
                             {
-                                base.SetRow(ref table, ref text, ref num, analysisModelJoint.Element.ElementName(false), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table, ref text, ref num, analysisModelJoint.Element.ElementName(false), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                             }
                             if (analysisModelJoint.Element == null)
                             {
-                                base.SetRow(ref table, ref text, ref num, "--", 1, 1, Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table, ref text, ref num, "--", 1, 1, Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table, ref text, ref num, "--", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table, ref text, ref num, "--", 1, 1, Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table, ref text, ref num, "--", 1, 1, Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table, ref text, ref num, "--", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                             }
                             else
                             {
                                 // The coordinates are written with 2 decimals, under the length
                                 // unit declared in the X/Y/Z headers.
-                                base.SetRow(ref table, ref text, ref num, analysisModelJoint.GetX(), 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table, ref text, ref num, analysisModelJoint.GetY(), 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table, ref text, ref num, analysisModelJoint.GetZ(), 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table, ref text, ref num, analysisModelJoint.GetX(), 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table, ref text, ref num, analysisModelJoint.GetY(), 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table, ref text, ref num, analysisModelJoint.GetZ(), 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                             }
                         }
                     }
@@ -89,30 +89,30 @@ namespace ReportLibrary
                     this.ww = 841;
                     // Each ref call takes the next legend message, so these three lines use
                     // consecutive numbers starting at 841.
-                    base.SetLegend(ref table, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
                 }
                 // Lays the joint table out in three side-by-side column groups.
                 table.multiColumns = 3;
                 yield return table;
             }
-            if (base.tableselected.Contains(ReportTableEnum.LoadCombinations) && this.NonSeismicCount > 0)
+            if (this.tableselected.Contains(ReportTableEnum.LoadCombinations) && this.NonSeismicCount > 0)
             {
                 // Five leaf columns again: the spans 1 + 1 + 3 cover type, main condition and the
                 // three coefficient columns.
-                Table table2 = base.InitArray(ref header, ref text, 5);
+                Table table2 = this.InitArray(ref header, ref text, 5);
                 this.ww = 854;
-                base.AddMainColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 3, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table2, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table2, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
+                this.AddMainColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 3, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table2, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table2, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
                 // The three coefficient columns come from the first, second and third combination
                 // items, in that order.
-                base.AddColumn(ref table2, ref text, ref num, "Gravity", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
+                this.AddColumn(ref table2, ref text, ref num, "Gravity", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table2, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
                 foreach (object obj3 in this._model.Elements.AUStatics)
                 {
                     AUStatic austatic2 = (AUStatic)obj3;
@@ -121,7 +121,7 @@ namespace ReportLibrary
                     // and leaves out the two with these exact names.
                     if (austatic2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Static && !((Analysis)austatic2).Name.Equals("Statica SLU") && !((Analysis)austatic2).Name.Equals("Statica SLU.GEO"))
                     {
-                        base.WriteFill(ref table2, ((Analysis)austatic2).Name);
+                        this.WriteFill(ref table2, ((Analysis)austatic2).Name);
                         // Each listed case writes one cell. Any other combination type writes no
                         // cell here, so the rest of that row moves one column left.
                         switch (austatic2.LoadCombination.CombinationType)
@@ -129,36 +129,36 @@ namespace ReportLibrary
                             case LoadCombination.CombinationTypeEnum.SLE:
                                 // SLE, SLF, SLEq and GEO are labelled from the dictionary, while
                                 // SLU and STR use fixed text.
-                                base.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLF:
-                                base.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLEq:
-                                base.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab107"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab107"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLU:
-                                base.SetRow(ref table2, ref text, ref num, "SLU", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, "SLU", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.STR:
-                                base.SetRow(ref table2, ref text, ref num, "SLU.GEO", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, "SLU.GEO", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.GEO:
-                                base.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab109"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab109"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.Ralsalix:
-                                base.SetRow(ref table2, ref text, ref num, this.SetProgressiveMessagges(861), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, this.SetProgressiveMessagges(861), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
                         // A missing main condition is shown as "-" so the row still has five
                         // cells.
                         if (austatic2.LoadCombination.MainCondition != null)
                         {
-                            base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.MainCondition.Name, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.MainCondition.Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else
                         {
-                            base.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         // Always writes exactly three coefficient cells. With one or two items the
                         // rest are padded with "-". The default branch reads items 0 to 2, so it
@@ -166,19 +166,19 @@ namespace ReportLibrary
                         switch (austatic2.LoadCombination.Items.Count)
                         {
                             case 1:
-                                base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case 2:
-                                base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[1].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[1].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             default:
-                                base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[1].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
-                                base.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[2].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[1].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[2].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
                     }
@@ -188,95 +188,95 @@ namespace ReportLibrary
                     table2.text = this.SetProgressiveMessagges(853);
                     // Legend lines for this table come from messages 850, 851 and 852 in sequence.
                     this.ww = 850;
-                    base.SetLegend(ref table2, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table2, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table2, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table2, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table2, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table2, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
                 }
                 yield return table2;
             }
-            if (base.tableselected.Contains(ReportTableEnum.NonSeismicAnalysis) && this.NonSeismicCount > 0)
+            if (this.tableselected.Contains(ReportTableEnum.NonSeismicAnalysis) && this.NonSeismicCount > 0)
             {
                 // Five leaf columns, one span each. A row writes name, initial analysis,
                 // combination type, force quota and state.
-                Table table3 = base.InitArray(ref header, ref text, 5);
+                Table table3 = this.InitArray(ref header, ref text, 5);
                 this.ww = 877;
-                base.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table3, ref text, ref num, "Base", 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
+                this.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table3, ref text, ref num, "Base", 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
                 // Skips one message number before the fifth caption, so that caption comes from
                 // the number after the one that would otherwise follow.
                 int num2 = this.ww;
                 this.ww = num2 + 1;
-                base.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
+                this.AddMainColumn(ref table3, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table3, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
                 foreach (object obj4 in this._model.Elements.AUStatics)
                 {
                     AUStatic austatic3 = (AUStatic)obj4;
                     if (austatic3.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Static && !((Analysis)austatic3).Name.Equals("Statica SLU") && !((Analysis)austatic3).Name.Equals("Statica SLU.GEO"))
                     {
-                        base.SetRow(ref table3, ref text, ref num, ((Analysis)austatic3).Name, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                        this.SetRow(ref table3, ref text, ref num, ((Analysis)austatic3).Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         // With no initial analysis, a message is shown in the base column instead
                         // of a name.
                         if (austatic3.Initial != null)
                         {
-                            base.SetRow(ref table3, ref text, ref num, ((Analysis)austatic3.Initial).Name, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table3, ref text, ref num, ((Analysis)austatic3.Initial).Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else
                         {
-                            base.SetRow(ref table3, ref text, ref num, this.SetProgressiveMessagges(885), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table3, ref text, ref num, this.SetProgressiveMessagges(885), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         // Unlike the load-combination table, this switch has a default branch, so
                         // every combination type fills its cell.
                         switch (austatic3.LoadCombination.CombinationType)
                         {
                             case LoadCombination.CombinationTypeEnum.SLE:
-                                base.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLF:
-                                base.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLEq:
-                                base.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab107"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab107"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLU:
-                                base.SetRow(ref table3, ref text, ref num, "SLU", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "SLU", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.STR:
-                                base.SetRow(ref table3, ref text, ref num, "SLU.GEO", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "SLU.GEO", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.GEO:
-                                base.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab109"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab109"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.Ralsalix:
-                                base.SetRow(ref table3, ref text, ref num, this.SetProgressiveMessagges(888), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, this.SetProgressiveMessagges(888), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             default:
-                                base.SetRow(ref table3, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
                         // The stored quota is scaled by 100 here, for example 0.75 prints as
                         // 75.00. The seismic table prints the same field unscaled.
-                        base.SetRow(ref table3, ref text, ref num, austatic3.ForceTargetQuota * 100f, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                        this.SetRow(ref table3, ref text, ref num, austatic3.ForceTargetQuota * 100f, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                         // Undefined is printed as "I", the same as BaseI. Any state not listed
                         // writes no cell.
                         switch (((Analysis)austatic3).CurrentState)
                         {
                             case Analysis.CurrentStateEnum.BaseE:
-                                base.SetRow(ref table3, ref text, ref num, "E", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "E", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case Analysis.CurrentStateEnum.BaseN:
-                                base.SetRow(ref table3, ref text, ref num, "N", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "N", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case Analysis.CurrentStateEnum.BaseI:
-                                base.SetRow(ref table3, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case Analysis.CurrentStateEnum.Undefined:
-                                base.SetRow(ref table3, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table3, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
                     }
@@ -288,117 +288,117 @@ namespace ReportLibrary
                     // jumps to 872 for a heading (last argument true) followed by three indented
                     // lines.
                     this.ww = 864;
-                    base.SetLegend(ref table3, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table3, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table3, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table3, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
                     this.ww = 872;
                     // rient(4) indents the sub-entries one level deeper than the rient(2) heading
                     // above them.
-                    base.SetLegend(ref table3, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
-                    base.SetLegend(ref table3, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table3, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table3, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
+                    this.SetLegend(ref table3, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table3, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
                 }
                 yield return table3;
             }
-            if (base.tableselected.Contains(ReportTableEnum.SeismicAnalysis) && this.SeismicCount > 0)
+            if (this.tableselected.Contains(ReportTableEnum.SeismicAnalysis) && this.SeismicCount > 0)
             {
                 // Nine leaf columns: the main spans are 1 + 1 + 1 + 1 + 1 + 1 + 2 + 1. A row
                 // writes nine cells: name, initial, direction, shape, control, quota, master
                 // joint, displacement and state.
-                Table table4 = base.InitArray(ref header, ref text, 9);
+                Table table4 = this.InitArray(ref header, ref text, 9);
                 this.ww = 913;
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table4, ref text, ref num, "Base", 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table4, ref text, ref num, "Base", 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
                 // This caption uses a fixed message number and does not advance ww, so the next
                 // ref call continues the sequence from 913.
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(1861), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 2, Alignment.Center, VerticalAlignment.Center);
-                base.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(1861), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 2, Alignment.Center, VerticalAlignment.Middle);
+                this.AddMainColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), 1, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
                 // This is the quota column, tagged as a percentage. The value written below is not
                 // multiplied by 100.
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, DimensionalFiguresLibrary.dfPercent, base.UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, DimensionalFiguresLibrary.dfLen, base.UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
-                base.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Center);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, this.SetProgressiveMessagges(ref this.ww), ref header, DimensionalFiguresLibrary.dfLen, this.UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
+                this.AddColumn(ref table4, ref text, ref num, "", ref header, null, null, null, Alignment.Center, VerticalAlignment.Middle);
                 foreach (object obj5 in this._model.Elements.AUStatics)
                 {
                     AUStatic austatic4 = (AUStatic)obj5;
                     // Only dynamic analyses go into the seismic table.
                     if (austatic4.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Dynamic)
                     {
-                        base.SetRow(ref table4, ref text, ref num, ((Analysis)austatic4).Name, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                        this.SetRow(ref table4, ref text, ref num, ((Analysis)austatic4).Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         if (austatic4.Initial != null)
                         {
-                            base.SetRow(ref table4, ref text, ref num, ((Analysis)austatic4.Initial).Name, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, ((Analysis)austatic4.Initial).Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else
                         {
-                            base.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(922), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(922), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
-                        base.SetRow(ref table4, ref text, ref num, austatic4.DirectionName, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                        this.SetRow(ref table4, ref text, ref num, austatic4.DirectionName, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         // Only the Not_Reinf shape has its own dictionary label. Every other shape
                         // shares message 923.
                         if (austatic4.Shape == AUStatic.ShapeType.Not_Reinf)
                         {
-                            base.SetRow(ref table4, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab127"), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab127"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else
                         {
-                            base.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(923), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(923), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         // Any control other than F is printed as "FS".
                         if (austatic4.Control == AUStatic.ControlType.F)
                         {
-                            base.SetRow(ref table4, ref text, ref num, "F", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, "F", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else
                         {
-                            base.SetRow(ref table4, ref text, ref num, "FS", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, "FS", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
-                        base.SetRow(ref table4, ref text, ref num, austatic4.ForceTargetQuota, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                        this.SetRow(ref table4, ref text, ref num, austatic4.ForceTargetQuota, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                         // The master-joint cell falls back to a message when there is no force
                         // analysis, and to another when the analysis has no model points.
                         // Otherwise MasterJoint is used as an index into ModelPoints.
                         if (austatic4.ForceAnalysis == null)
                         {
-                            base.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(924), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(924), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else if (austatic4.ModelPoints.Count == 0)
                         {
-                            base.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(925), 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(925), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         else
                         {
-                            base.SetRow(ref table4, ref text, ref num, austatic4.ModelPoints[austatic4.ForceAnalysis.MasterJoint].ID, 1, 1, Alignment.Center, VerticalAlignment.Center);
+                            this.SetRow(ref table4, ref text, ref num, austatic4.ModelPoints[austatic4.ForceAnalysis.MasterJoint].ID, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         // The displacement target is printed with 2 decimals, under the length
                         // unit declared in its header.
-                        base.SetRow(ref table4, ref text, ref num, austatic4.DisplacementTargetDisplacement, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                        this.SetRow(ref table4, ref text, ref num, austatic4.DisplacementTargetDisplacement, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                         switch (((Analysis)austatic4).CurrentState)
                         {
                             case Analysis.CurrentStateEnum.BaseE:
-                                base.SetRow(ref table4, ref text, ref num, "E", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table4, ref text, ref num, "E", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case Analysis.CurrentStateEnum.BaseN:
-                                base.SetRow(ref table4, ref text, ref num, "N", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table4, ref text, ref num, "N", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case Analysis.CurrentStateEnum.BaseI:
-                                base.SetRow(ref table4, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table4, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             // Here Undefined prints "-", while the non-seismic table prints "I"
                             // for the same state.
                             case Analysis.CurrentStateEnum.Undefined:
-                                base.SetRow(ref table4, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Center);
+                                this.SetRow(ref table4, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
                     }
@@ -409,28 +409,28 @@ namespace ReportLibrary
                     // Legend messages run consecutively from 893. Lines passing true start a new
                     // heading group, and the rient argument sets the indent depth (2, 4 or 6).
                     this.ww = 893;
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(6) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(6) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
                     // Skips one message number before the last heading, so the final four legend
                     // lines continue from the number after that.
                     int num2 = this.ww;
                     this.ww = num2 + 1;
-                    base.SetLegend(ref table4, base.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
-                    base.SetLegend(ref table4, base.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(2) + this.SetProgressiveMessagges(ref this.ww), null, true);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
+                    this.SetLegend(ref table4, this.rient(4) + this.SetProgressiveMessagges(ref this.ww), null, false);
                 }
                 yield return table4;
             }

@@ -30,8 +30,8 @@ namespace ReportLibrary
             // resets iniCorner and indRow for each new table, while AddMainColumn, AddColumn and
             // SetRow move them forward as cells are written.
             int indColumn = 0;
-            int[] indRow = null;
-            int[] iniCorner = null;
+            string[] indRow = null;
+            string[] iniCorner = null;
 
             Table table = null;
 
@@ -47,52 +47,52 @@ namespace ReportLibrary
                 // caption lands in which column.
                 ww = 1038;
                 AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 1,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
 
                 // Sub-headers are written in column order under the main headers. The first cell
                 // is blank because the panel Id column has no sub-caption.
                 AddColumn(ref table, ref indRow, ref indColumn, "", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
-                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
 
                 // Output buffers filled by NodeWallDisplacements for each node. They are reused
                 // across nodes and panels.
@@ -118,7 +118,7 @@ namespace ReportLibrary
                                 // exactly 1 + 4 × 4 columns. A different node count would leave
                                 // the row short or spill into the next one.
                                 SetRow(ref table, ref indRow, ref indColumn, panel.Id, 1, 1, Alignment.Center,
-                                    VerticalAlignment.Center);
+                                    VerticalAlignment.Middle);
 
 
                                 for (int i = 0, loopTo = panel.nNodes - 1; i <= loopTo; i++)
@@ -126,13 +126,13 @@ namespace ReportLibrary
                                     panel.NodeWallDisplacements(panel.ComputationalNode[i], ref ufloat, ref vfloat, ref wfloat);
 
                                     SetRow(ref table, ref indRow, ref indColumn, panel.ComputationalNode[i].Id,
-                                        1, 1, Alignment.Center, VerticalAlignment.Center);
+                                        1, 1, Alignment.Center, VerticalAlignment.Middle);
                                     SetRow(ref table, ref indRow, ref indColumn, ufloat, 1, 1,
-                                        2, "", Alignment.Center, VerticalAlignment.Center);
+                                        2, "", Alignment.Center, VerticalAlignment.Middle);
                                     SetRow(ref table, ref indRow, ref indColumn, vfloat, 1, 1,
-                                        2, "", Alignment.Center, VerticalAlignment.Center);
+                                        2, "", Alignment.Center, VerticalAlignment.Middle);
                                     SetRow(ref table, ref indRow, ref indColumn, wfloat, 1, 1,
-                                        2, "", Alignment.Center, VerticalAlignment.Center);
+                                        2, "", Alignment.Center, VerticalAlignment.Middle);
                                 }
                             }
                         }
@@ -168,39 +168,39 @@ namespace ReportLibrary
                 Table table1 = InitArray(ref iniCorner, ref indRow, 10);
                 ww = 1067;
                 AddMainColumn(ref table1, ref indRow, ref indColumn, "Id", 1,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 1,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 2,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
 
                 AddColumn(ref table1, ref indRow, ref indColumn, "", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "N", ref iniCorner, DimensionalFiguresLibrary.dfForce,
-                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "V", ref iniCorner, DimensionalFiguresLibrary.dfForce,
-                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "M", ref iniCorner, DimensionalFiguresLibrary.dfMoment,
-                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "ξt", ref iniCorner, null, null, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "ξc", ref iniCorner, null, null, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 // These two captions add a suffix from the running ww to a fixed symbol, so they
                 // also consume message indices. Moving them would shift every caption that comes
                 // after them.
                 AddColumn(ref table1, ref indRow, ref indColumn, "A" + SetProgressiveMessagges(ref ww), ref iniCorner,
-                    DimensionalFiguresLibrary.dfArea, UnitsNcm, null, Alignment.Center, VerticalAlignment.Center);
+                    DimensionalFiguresLibrary.dfArea, UnitsNcm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "V" + SetProgressiveMessagges(ref ww), ref iniCorner,
-                    DimensionalFiguresLibrary.dfForce, UnitsKNm, null, Alignment.Center, VerticalAlignment.Center);
+                    DimensionalFiguresLibrary.dfForce, UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table1, ref indRow, ref indColumn, "εpl", ref iniCorner, null, null, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
 
 
                 int iedge = 0;
@@ -330,7 +330,7 @@ namespace ReportLibrary
                                             // left keep the raw sign, the other two negate it. The
                                             // non-short-circuit | is harmless here because both
                                             // operands are plain comparisons.
-                                            if (panel.EdgePosition(i) == Panel.EdgePositionEnum.Bottom |
+                                            if (panel.EdgePosition(i) == Panel.EdgePositionEnum.Lower |
                                                 panel.EdgePosition(i) == Panel.EdgePositionEnum.Left)
                                             {
                                                 EccordWall = szliftedge;
@@ -378,20 +378,20 @@ namespace ReportLibrary
                                             if (scissoring)
                                             {
                                                 SetRow(ref table1, ref indRow, ref indColumn, panel.Id, 1, 1,
-                                                    Alignment.Center, VerticalAlignment.Center);
+                                                    Alignment.Center, VerticalAlignment.Middle);
                                                 SetRow(ref table1, ref indRow, ref indColumn, "*" + UtilBase.Format(4, ((WallElement)edge.Interf).Node[0].Id) + " -" + UtilBase.Format(4, ((WallElement)edge.Interf).Node[1].Id), 1, 1,
-                                                   Alignment.Center, VerticalAlignment.Center);
+                                                   Alignment.Center, VerticalAlignment.Middle);
                                                 SetRow(ref table1, ref indRow, ref indColumn, nwliftedge,
-                                                    1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                                    1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                                 SetRow(ref table1, ref indRow, ref indColumn, vwliftedge,
-                                                    1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                                    1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                                 SetRow(ref table1, ref indRow, ref indColumn, EccordWall,
-                                                    1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                                    1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                                 SetRow(ref table1, ref indRow, ref indColumn, UtilBase.FormatTab(PverCyl, 2, false),
-                                                    1, 1, Alignment.Center, VerticalAlignment.Center);
+                                                    1, 1, Alignment.Center, VerticalAlignment.Middle);
                                                 SetRow(ref table1, ref indRow, ref indColumn,
                                                     UtilBase.FormatTab(PhordCyl, 2, false), 1, 1,
-                                                    Alignment.Center, VerticalAlignment.Center);
+                                                    Alignment.Center, VerticalAlignment.Middle);
 
                                                 // This branch needs FormatType Wall, but this loop
                                                 // only reaches RCWall panels, so the "N.A." branch
@@ -401,11 +401,11 @@ namespace ReportLibrary
                                                     .sliding_enabled)
                                                 {
                                                     SetRow(ref table1, ref indRow, ref indColumn, Lliftedge,
-                                                        1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                                        1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
 
 
                                                     SetRow(ref table1, ref indRow, ref indColumn, thMort, 1,
-                                                        1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                                        1, 2, "", Alignment.Center, VerticalAlignment.Middle);
 
                                                     float rr = 0.0f;
 
@@ -427,18 +427,18 @@ namespace ReportLibrary
                                                     }
 
                                                     SetRow(ref table1, ref indRow, ref indColumn, rr, 1, 1,
-                                                        2, "", Alignment.Center, VerticalAlignment.Center);
+                                                        2, "", Alignment.Center, VerticalAlignment.Middle);
                                                 }
                                                 else
                                                 {
                                                     SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
-                                                        1, Alignment.Center, VerticalAlignment.Center);
+                                                        1, Alignment.Center, VerticalAlignment.Middle);
 
                                                     SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
-                                                        1, Alignment.Center, VerticalAlignment.Center);
+                                                        1, Alignment.Center, VerticalAlignment.Middle);
 
                                                     SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
-                                                        1, Alignment.Center, VerticalAlignment.Center);
+                                                        1, Alignment.Center, VerticalAlignment.Middle);
                                                 }
                                             }
 
@@ -455,55 +455,55 @@ namespace ReportLibrary
                                     if (scissoring)
                                     {
                                         SetRow(ref table1, ref indRow, ref indColumn, panel.Id, 1, 1,
-                                            Alignment.Center, VerticalAlignment.Center);
+                                            Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow,
                                      ref indColumn,
                                      " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[j].Id), 1, 1,
-                                     Alignment.Center, VerticalAlignment.Center);
+                                     Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, ntot, 1,
-                                            1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                            1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, vtot,
-                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, mtot,
-                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
 
                                         SetRow(ref table1, ref indRow, ref indColumn, "",
-                                            1, 1, Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                     }
                                     else
                                     {
                                         SetRow(ref table1, ref indRow, ref indColumn, panel.Id, 1, 1,
-                                            Alignment.Center, VerticalAlignment.Center);
+                                            Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow,
                                      ref indColumn,
                                      " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[j].Id), 1, 1,
-                                     Alignment.Center, VerticalAlignment.Center);
+                                     Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, ntot, 1,
-                                            1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                            1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, vtot,
-                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, mtot,
-                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn,
                                             UtilBase.FormatTab(PverCyl, 2, false), 1, 1,
-                                            Alignment.Center, VerticalAlignment.Center);
+                                            Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn,
                                     UtilBase.FormatTab(PhordCyl, 2, false),
-                                    1, 1, Alignment.Center, VerticalAlignment.Center);
+                                    1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                         SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
-                                            1, Alignment.Center, VerticalAlignment.Center);
+                                            1, Alignment.Center, VerticalAlignment.Middle);
                                     }
                                 }
                             }
@@ -551,28 +551,28 @@ namespace ReportLibrary
                 Table table2 = InitArray(ref iniCorner, ref indRow, 7);
                 ww = 1092;
                 AddMainColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 1,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddMainColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
 
                 AddColumn(ref table2, ref indRow, ref indColumn, "", ref iniCorner, null, null,
-                    null, Alignment.Center, VerticalAlignment.Center);
+                    null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table2, ref indRow, ref indColumn, "V", ref iniCorner, DimensionalFiguresLibrary.dfForce,
-                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Center);
+                    UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table2, ref indRow, ref indColumn, "N" + SetProgressiveMessagges(ref ww), ref iniCorner, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table2, ref indRow, ref indColumn, "N" + SetProgressiveMessagges(ref ww), ref iniCorner, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table2, ref indRow, ref indColumn, "V" + SetProgressiveMessagges(ref ww), ref iniCorner, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 AddColumn(ref table2, ref indRow, ref indColumn, "γ", ref iniCorner, DimensionalFiguresLibrary.dfPercent, UnitsKNm, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
                 // The last header takes a fixed message number rather than the running ww, so ww
                 // is not advanced here.
                 AddColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(1098), ref iniCorner, null, null, null,
-                    Alignment.Center, VerticalAlignment.Center);
+                    Alignment.Center, VerticalAlignment.Middle);
 
 
                 float dx = 0.0f;
@@ -643,20 +643,20 @@ namespace ReportLibrary
 
 
                                 SetRow(ref table2, ref indRow, ref indColumn, panel.Id, 1, 1, Alignment.Center,
-                                    VerticalAlignment.Center);
+                                    VerticalAlignment.Middle);
                                 SetRow(ref table2, ref indRow, ref indColumn, VshearMAx, 1, 1, 2, "",
-                                    Alignment.Center, VerticalAlignment.Center);
+                                    Alignment.Center, VerticalAlignment.Middle);
                                 SetRow(ref table2, ref indRow, ref indColumn, VshearMin, 1, 1, 2, "",
-                                    Alignment.Center, VerticalAlignment.Center);
+                                    Alignment.Center, VerticalAlignment.Middle);
                                 SetRow(ref table2, ref indRow, ref indColumn, NcompMAx, 1, 1, 2, "",
-                                    Alignment.Center, VerticalAlignment.Center);
+                                    Alignment.Center, VerticalAlignment.Middle);
                                 // The V column from the second group is left blank. The row cell
                                 // count must still reach seven so that the state cell lands in the
                                 // last column.
                                 SetRow(ref table2, ref indRow, ref indColumn, "", 1, 1, Alignment.Center,
-                                    VerticalAlignment.Center);
+                                    VerticalAlignment.Middle);
                                 SetRow(ref table2, ref indRow, ref indColumn, OnPlaneBehaviour, 1, 1, 2, "",
-                                    Alignment.Center, VerticalAlignment.Center);
+                                    Alignment.Center, VerticalAlignment.Middle);
 
                                 // The first diagonal spring's state is grouped into three labels:
                                 // elastic-range states give "EL", the listed states give "SN", and
@@ -671,7 +671,7 @@ namespace ReportLibrary
                                     {
                                         SetRow(ref table2, ref indRow,
                                             ref indColumn, "EL",
-                                            1, 1, Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         break;
                                     }
                                     case -2:
@@ -683,7 +683,7 @@ namespace ReportLibrary
                                     {
                                         SetRow(ref table2, ref indRow,
                                             ref indColumn, "SN",
-                                            1, 1, Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         break;
                                     }
 
@@ -697,7 +697,7 @@ namespace ReportLibrary
                                     default:
                                         SetRow(ref table2, ref indRow,
                                             ref indColumn, "RT",
-                                            1, 1, Alignment.Center, VerticalAlignment.Center);
+                                            1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         break;
                                 }
                             }

@@ -36,20 +36,20 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
 			// The last main header spans five sub-columns: node, u, v, Fx and Fy.
 			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 5, Alignment.Left);
-			AddColumn(ref info, ref array, ref idCol, result: string.Empty, type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNm);
+			AddColumn(ref info, ref array, ref idCol, title: string.Empty, UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNm);
 			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
 			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
 			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
 			AddColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), ref formatType);
-			AddColumn(ref info, ref array, ref idCol, result: "u", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "v", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "Fx", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "Fy", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "u", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "v", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "Fx", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "Fy", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
 			int num = 0;
 			int num2 = 0;
 			// The size starts at 1, so array2 always has at least two slots even when no body
@@ -155,11 +155,11 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 						// Each call passes j, so row -1 reads the barycentre values and other rows
 						// read node or segment values.
 						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).x,
-							column: 2);
+							nd: 2);
 						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).y,
-							column: 2);
-						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).x, column: 2);
-						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).y, column: 2);
+							nd: 2);
+						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).x, nd: 2);
+						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).y, nd: 2);
 					}
 				}
 			}
@@ -198,23 +198,23 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
 			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
 			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
-			AddColumn(ref info, ref array, ref idCol, result: string.Empty, type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNm);
+			AddColumn(ref info, ref array, ref idCol, title: string.Empty, UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNm);
 			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
 			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
 			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, result: "u", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "v", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "w", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfLen, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "Fx", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "Fy", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, result: "Fz", type: ref formatType,
-				format: DimensionalFiguresLibrary.dfForce, um: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "u", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "v", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "w", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "Fx", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "Fy", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
+			AddColumn(ref info, ref array, ref idCol, title: "Fz", UnitsArray: ref formatType,
+				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
 			foreach (CompoundBody cBody in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
 			{
 				bool flag2 = true;
@@ -229,22 +229,22 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 							// taken from its first element at index -1. These values are merged
 							// over all Count element rows.
 							SetRow(ref info, ref array, ref idCol, cBody.FloorLevel.Level,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							SetRow(ref info, ref array, ref idCol, cBody.Id, ((CollectionBase)cBody.Elements).Count);
 							SetRow(ref info, ref array, ref idCol, simpleBody.Id);
 							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name);
 							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).x,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).y,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).z,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).x,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).y,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).z,
-								((CollectionBase)cBody.Elements).Count, column: 2);
+								((CollectionBase)cBody.Elements).Count, nd: 2);
 							flag2 = false;
 						}
 						else

@@ -23,7 +23,7 @@ namespace ReportLibrary
         public IEnumerable<Table> Execute()
         {
             Table res;
-            DoubleD_Array matrix = null;
+            string[] matrix = null;
             string[] colstyle = null;
             int sizejl = 0;
 

@@ -4,13 +4,10 @@ using System.IO;
 using BelleLio;
 using TeltaZo;
 using _3DMCore;
-using RModel;
 using _3DMGeoCore;
-using _3DMGeoCore.RGeo;
 using ReportBase;
 using BaseLyr;
 using System.Linq;
-using ReportGeneratorInstance;
 using lang3dm;
 
 namespace ReportLibrary
@@ -20,57 +17,8 @@ namespace ReportLibrary
     /// variables and its section conditions from the model counts, the selected tables and the
     /// regulation.
     /// </summary>
-    internal class Report3DMacro : ReportBase.ReportBase
+    internal partial class Report3DMacro : ReportBase.ReportBase
     {
-        private _3DMCore.Model  _model;
-        private Dictionary<string, object> dict;
-        private UnitSet UnitsNm;
-        private List<ReportTableEnum> tableselected;
-        private _3DMCore.Regulation reg;
-        #region counters
-        int FiberCount = 0;
-        int DalterenCount = 0;
-        int ReinforcedmasonryCount = 0;
-        int ArmoxCount = 0;
-        int ReinforcementNodeCount = 0;
-        int PanelCount = 0;
-        int BodyCount = 0;
-        int MansoryPanelCount = 0;
-        int RCWallCount = 0;
-        int RestraintCount = 0;
-        int KinematicsCount = 0;
-        int FoundationCount = 0;
-        int FrameCount = 0;
-        int LineFoundationCount = 0;
-        int PointForceDispOnPanelCount = 0;
-        bool FirstOutputTab = false;
-        int CBPlateCount = 0;
-        int CBRigidCount = 0;
-        int OOPStressCheckersCount = 0;
-        int OldMaterial = 0;
-        int NewMaterial = 0;
-        int ReinforcedConcreteCount = 0;
-        int SteelWorksCount = 0;
-        int FrameSectionReinforcementCount = 0;
-        int FrameSectionFRPCount = 0;
-        int FrameSectionCAMCount = 0;
-        int ModeljointCount = 0;
-        int NonSeismicCount = 0;
-        int SeismicCount = 0;
-        bool MasonryReinforceUsed = false;
-
-        #endregion
-        #region Geo
-
-        private ModelGeo _ModelGeo;
-        #endregion
-
-        private List<object[]> EnvelopeList;
-        private bool HasNodeToCheck = false;
-        private bool HasFrameShearCheck = false;
-
-        private bool HasMultimodalAnalysis = false;
-        private bool HasSRSL = false;
         #region Counters
         /// <summary>
         /// Walks the model once and fills the counters and flags that OnCondition reads. It must
@@ -259,7 +207,6 @@ namespace ReportLibrary
 
         #endregion
 
-        private _3DMCore.StressCheckerOperations op;
         /// <summary>
         /// Casts to StaticAnalysis, so any other Analysis subtype throws InvalidCastException.
         /// Returns true on the first frame checker whose Analysis equals the push analysis this one
@@ -636,14 +583,14 @@ namespace ReportLibrary
             // The third argument sets the number of header columns, and it must match the
             // AddMainColumn calls that follow.
             Table tb = InitArray(ref text, ref name, 3);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab01"), 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab02"), 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab03"), 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab01"), 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab02"), 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab03"), 1, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
-            SetRow(ref tb, ref name, ref index, regTa.Comune, 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            SetRow(ref tb, ref name, ref index, regTa.Zone.ToString(), 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            SetRow(ref tb, ref name, ref index, regTa.Comune, 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            SetRow(ref tb, ref name, ref index, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref name, ref index, regTa.Zone.ToString(), 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref name, ref index, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab04"); ;
 
             return tb;
@@ -658,14 +605,14 @@ namespace ReportLibrary
             string[] name = null;
             string[] text = null;
             Table tb = InitArray(ref text, ref name, 2);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab05"), 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab06"), 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab05"), 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab06"), 1, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
-            SetRow(ref tb, ref name, ref index, regTa.BuildingTypeForDamage, 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            SetRow(ref tb, ref name, ref index, regTa.BuildingTypeForDamage, 1, 1, Alignment.Left, VerticalAlignment.Top);
             // Casting to int drops any fractional part of the importance factor, so 1.2 is printed
             // as 1.
-            SetRow(ref tb, ref name, ref index, (int)regTa.ImportanceFactor, 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            SetRow(ref tb, ref name, ref index, (int)regTa.ImportanceFactor, 1, 1, Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab07");
 
             return tb;
@@ -680,21 +627,21 @@ namespace ReportLibrary
             string[] name = null;
             string[] text = null;
             Table tb = InitArray(ref text, ref name, 3);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab08"), 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab08"), 1, Alignment.Left, VerticalAlignment.Top);
             // This main column spans two sub-columns, which are filled by the second and third
             // AddColumn calls. The first AddColumn with an empty title sits under the first main
             // column.
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab09"), 2, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddColumn(ref tb, ref name, ref index, "", ref text, null, null, null, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab10"), ref text, null, null, null, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab11"), ref text, null, null, null, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab09"), 2, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref name, ref index, "", ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab10"), ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab11"), ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
-            SetRow(ref tb, ref name, ref index, (int)regTa.Soil, 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            SetRow(ref tb, ref name, ref index, (int)regTa.TopographicCondition, 1, 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            SetRow(ref tb, ref name, ref index, (int)regTa.Soil, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref name, ref index, (int)regTa.TopographicCondition, 1, 1, Alignment.Left, VerticalAlignment.Top);
             // The 2 passed here spans two cells, matching the two sub-columns under the second
             // main header.
-            SetRow(ref tb, ref name, ref index, regTa.St, 1, 1, 2, "", Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            SetRow(ref tb, ref name, ref index, regTa.St, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab12"); ;
 
             return tb;
@@ -710,16 +657,16 @@ namespace ReportLibrary
             string[] name = null;
             string[] text = null;
             Table tb = InitArray(ref text, ref name, 2);
-            AddMainColumn(ref tb, ref name, ref index, "ξ", 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddMainColumn(ref tb, ref name, ref index, "μ", 1, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddColumn(ref tb, ref name, ref index, "", ref text, DimensionalFiguresLibrary.dfPercent, UnitsNm, null, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            AddColumn(ref tb, ref name, ref index, "", ref text, null, null, null, Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            AddMainColumn(ref tb, ref name, ref index, "ξ", 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref name, ref index, "μ", 1, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref name, ref index, "", ref text, DimensionalFiguresLibrary.dfPercent, UnitsNm, null, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref name, ref index, "", ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
             // csi is divided by 100 so that the percent column receives a fraction. For example, a
             // stored value of 5 becomes 0.05.
-            SetRow(ref tb, ref name, ref index, regTa.csi / 100f, 1, 1, 2, "", Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
-            SetRow(ref tb, ref name, ref index, regTa.eta, 1, 1, 2, "", Alignment.LeftAlignment, VerticalAlignment.TopAlignment);
+            SetRow(ref tb, ref name, ref index, regTa.csi / 100f, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref name, ref index, regTa.eta, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab13");
 
             return tb;

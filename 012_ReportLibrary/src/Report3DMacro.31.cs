@@ -4,9 +4,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Runtime.CompilerServices;
 
-using _f = _3DMCore.Global;
 using _l = BaseLyr;
-using _i = BaseLyr.Diagnostic.Error;
 
 using ReportBase;
 using _3DMCore;
@@ -27,7 +25,7 @@ namespace ReportLibrary
 		/// until the caller enumerates the result, and each table is built only when the
 		/// enumeration reaches it.
 		/// </summary>
-		public override IEnumerable<Table> AePreparaTabelle()
+		public IEnumerable<Table> AePreparaTabelle()
 		{
 			Table ts;
 			// The counter r is shared through AddMainColumn, AddColumn and SetRow by reference.
@@ -153,11 +151,11 @@ namespace ReportLibrary
 									// separator + "0.4000" with four decimals.
 									if (gr == gbo)
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0), 1, 1);
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
 									}
 									else
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0) + SetProgressiveMessagges(1525) + _l.UtilBase.Format(gbo, 4, 0), 1, 1); //"-"
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1525) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
 									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).aDemandSLD[1], 1, 1, 2);
 									// R is the check ratio for the SLD limit state, read from the
@@ -196,11 +194,11 @@ namespace ReportLibrary
 									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).hg, 1, 1, 2);
 									if (gr == gbo)
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0), 1, 1);
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
 									}
 									else
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0) + SetProgressiveMessagges(1527) + _l.UtilBase.Format(gbo, 4, 0), 1, 1); //"-"
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1527) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
 									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).aDemandSLD[1], 1, 1, 2);
 									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).RSLD, 1, 1, 2);
@@ -337,11 +335,11 @@ namespace ReportLibrary
 									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).hg, 1, 1, 2);
 									if (gr == gbo)
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0), 1, 1);
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
 									}
 									else
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0) + SetProgressiveMessagges(1586) + _l.UtilBase.Format(gbo, 4, 0), 1, 1); //"-"
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1586) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
 									// The same model-wide q factor is repeated on every row,
 									// placed between the period and the reduced displacement to
@@ -391,11 +389,11 @@ namespace ReportLibrary
 									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).hg, 1, 1, 2);
 									if (gr == gbo)
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0), 1, 1);
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
 									}
 									else
 									{
-										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0) + SetProgressiveMessagges(1588) + _l.UtilBase.Format(gbo, 4, 0), 1, 1); //"-"
+										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1588) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
 									SetRow(ref ts, ref c, ref r, _model.OutOfPlaneQFactor, 1, 1, 2);
 									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).aDemandSLU[1], 1, 1, 2);

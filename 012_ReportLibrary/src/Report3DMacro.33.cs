@@ -1,6 +1,4 @@
 using BaseLyr;
-using _3DC;
-using DdsLinkManager;
 using lang3dm;
 using ModelManagement;
 using System.Collections;

@@ -219,7 +219,7 @@ namespace ReportLibrary
             }
             catch (Exception ex)
             {
-                MessageBox.Show(ex.Message);
+                System.Windows.Forms.MessageBox.Show(ex.Message);
             }
 
             // Every location branch writes exactly four cells so the ag cell always lands in the

@@ -40,11 +40,11 @@ namespace ReportLibrary
             // row must write exactly 12 cells in this order.
             ReportBase.Table tb = (ReportBase.Table)this.InitArray(ref hei, ref wid, 12);
                      
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg035"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg036"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg037"), 6, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg038"), 3, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "α", 1, 0, ReportBase.VerticalAlignment.Center);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg035"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg036"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg037"), 6, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg038"), 3, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "α", 1, 0, ReportBase.VerticalAlignment.Middle);
 
             AddColumn(ref tb, ref wid, ref k, "", ref hei);
             AddColumn(ref tb, ref wid, ref k, "", ref hei);
@@ -67,15 +67,15 @@ namespace ReportLibrary
                             float dis = 0;
                             SetRow(ref tb, ref wid, ref k, ps.Name);
                             SetRow(ref tb, ref wid, ref k, lsi.Name);
-                            SetRow(ref tb, ref wid, ref k, lsi.ag, 3, "");
-                            SetRow(ref tb, ref wid, ref k, lsi.LSD.S, 3, "");
-                            SetRow(ref tb, ref wid, ref k, lsi.qr, 3, "");
-                            SetRow(ref tb, ref wid, ref k, lsi.deMax, 3, "");
-                            SetRow(ref tb, ref wid, ref k, lsi.dMax, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.ag, 1, 1, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.LSD.S, 1, 1, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.qr, 1, 1, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.deMax, 1, 1, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.dMax, 1, 1, 3, "");
                             // The Gamma-scaled values are the dMax and limit displacement
                             // multiplied by the push set's Gamma. For example, 0.050 with Gamma
                             // 1.300 gives 0.065.
-                            SetRow(ref tb, ref wid, ref k, lsi.dMax * ps.Gamma, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.dMax * ps.Gamma, 1, 1, 3, "");
                             bool fnd = false;
                             // Directions 0, 1 and 2 map to the X, Y and custom-direction capacity
                             // spectra. Only the first point's Y value of the matching spectrum is
@@ -91,15 +91,15 @@ namespace ReportLibrary
                                     {
                                         if (Dir == 0)
                                         {
-                                            if (lsi.LSD.CapacityXSpectrumData != null) { SetRow(ref tb, ref wid, ref k, lsi.LSD.CapacityXSpectrumData[0].Y, 3, ""); fnd = true; }
+                                            if (lsi.LSD.CapacityXSpectrumData != null) { SetRow(ref tb, ref wid, ref k, lsi.LSD.CapacityXSpectrumData[0].Y, 1, 1, 3, ""); fnd = true; }
                                         }
                                         else if (Dir == 1)
                                         {
-                                            if (lsi.LSD.CapacityYSpectrumData != null) { SetRow(ref tb, ref wid, ref k, lsi.LSD.CapacityYSpectrumData[0].Y, 3, ""); fnd = true; }
+                                            if (lsi.LSD.CapacityYSpectrumData != null) { SetRow(ref tb, ref wid, ref k, lsi.LSD.CapacityYSpectrumData[0].Y, 1, 1, 3, ""); fnd = true; }
                                         }
                                         else
                                         {
-                                            if (lsi.LSD.CapacityCustomDirSpectrumData != null) { SetRow(ref tb, ref wid, ref k, lsi.LSD.CapacityCustomDirSpectrumData[0].Y, 3, ""); fnd = true; }
+                                            if (lsi.LSD.CapacityCustomDirSpectrumData != null) { SetRow(ref tb, ref wid, ref k, lsi.LSD.CapacityCustomDirSpectrumData[0].Y, 1, 1, 3, ""); fnd = true; }
                                         }
                                         // The search stops at the first direction whose analysis
                                         // name matches, even if that direction's spectrum data is
@@ -112,12 +112,12 @@ namespace ReportLibrary
                             // Exactly one cell must be written for this column, either from a
                             // spectrum above or from this fallback. Otherwise the row shifts by
                             // one cell. The dis value filled by reference is not used.
-                            if (!fnd) { SetRow(ref tb, ref wid, ref k, lsi.Displacement_ag(Convert.ToSingle(lsi.LimitDisplacement), ref dis) * lsi.LSD.S, 3, ""); }
-                            SetRow(ref tb, ref wid, ref k, lsi.LimitDisplacement, 3, "");
-                            SetRow(ref tb, ref wid, ref k, lsi.LimitDisplacement * ps.Gamma, 3, "");
+                            if (!fnd) { SetRow(ref tb, ref wid, ref k, lsi.Displacement_ag(Convert.ToSingle(lsi.LimitDisplacement), ref dis) * lsi.LSD.S, 1, 1, 3, ""); }
+                            SetRow(ref tb, ref wid, ref k, lsi.LimitDisplacement, 1, 1, 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.LimitDisplacement * ps.Gamma, 1, 1, 3, "");
                             // This is float division, so a zero dMax gives infinity or NaN instead
                             // of throwing.
-                            SetRow(ref tb, ref wid, ref k, lsi.LimitDisplacement / Convert.ToSingle(lsi.dMax), 3, "");
+                            SetRow(ref tb, ref wid, ref k, lsi.LimitDisplacement / Convert.ToSingle(lsi.dMax), 1, 1, 3, "");
                         }
                     }
                     
@@ -152,10 +152,10 @@ namespace ReportLibrary
             // are grouped under one header.
             ReportBase.Table tb = (ReportBase.Table)this.InitArray(ref hei, ref wid, 6);
 
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg045"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg046"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg047"), 3, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab162"), 1, 0, ReportBase.VerticalAlignment.Center);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg045"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg046"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg047"), 3, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab162"), 1, 0, ReportBase.VerticalAlignment.Middle);
 
             AddColumn(ref tb, ref wid, ref k, "", ref hei);
             AddColumn(ref tb, ref wid, ref k, "", ref hei);
@@ -178,9 +178,9 @@ namespace ReportLibrary
                         // still holds 6 cells and the mass lands in its own column.
                         if (!(mod.MJ == null))
                         {
-                            SetRow(ref tb, ref wid, ref k, mod.MJ.GetX(), 2, "");
-                            SetRow(ref tb, ref wid, ref k, mod.MJ.GetY(), 2, "");
-                            SetRow(ref tb, ref wid, ref k, mod.MJ.GetZ(), 2, "");
+                            SetRow(ref tb, ref wid, ref k, mod.MJ.GetX(), 1, 1, 2, "");
+                            SetRow(ref tb, ref wid, ref k, mod.MJ.GetY(), 1, 1, 2, "");
+                            SetRow(ref tb, ref wid, ref k, mod.MJ.GetZ(), 1, 1, 2, "");
                         }
                         else
                         {
@@ -188,7 +188,7 @@ namespace ReportLibrary
                             SetRow(ref tb, ref wid, ref k, "-");
                             SetRow(ref tb, ref wid, ref k, "-");
                         }
-                        SetRow(ref tb, ref wid, ref k, mod.Mass, 2, "");
+                        SetRow(ref tb, ref wid, ref k, mod.Mass, 1, 1, 2, "");
                     }
                 }
             }
@@ -212,14 +212,14 @@ namespace ReportLibrary
             // ag, F0, T_c, eta, S, TB, TC and TD.
             ReportBase.Table tb = (ReportBase.Table)this.InitArray(ref hei, ref wid, 10);
 
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab164"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("r"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab165"), 3, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "η", 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "S", 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("B"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("C"), 1, 0, ReportBase.VerticalAlignment.Center);
-            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("D"), 1, 0, ReportBase.VerticalAlignment.Center);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab164"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("r"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab165"), 3, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "η", 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "S", 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("B"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("C"), 1, 0, ReportBase.VerticalAlignment.Middle);
+            AddMainColumn(ref tb, ref wid, ref k, "T" + Sub("D"), 1, 0, ReportBase.VerticalAlignment.Middle);
 
             AddColumn(ref tb, ref wid, ref k, "", ref hei);
             AddColumn(ref tb, ref wid, ref k, "", ref hei);
@@ -237,24 +237,24 @@ namespace ReportLibrary
             foreach (LimitStateDefinition ls in reg.LimitStateDefinitions)
             {
                 SetRow(ref tb, ref wid, ref k, ls.Name);
-                SetRow(ref tb, ref wid, ref k, ls.Tr, 2, "");
-                SetRow(ref tb, ref wid, ref k, ls.ag, 2, "");
-                SetRow(ref tb, ref wid, ref k, ls.F0, 2, "");
-                SetRow(ref tb, ref wid, ref k, ls.T_c, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.Tr, 1, 1, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.ag, 1, 1, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.F0, 1, 1, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.T_c, 1, 1, 2, "");
                 // The eta cell is written only for ITA08 or ITA18, and reg is cast to the matching
                 // regulation type to read it. For any other regulation the row holds 9 cells.
-                if (_model.CurrentRegulation == (int)myVector.myRegulation.ITA08)
+                if (_model.CurrentRegulation == (int)Regulation.RegulationType.ITA08)
                 {
-                    SetRow(ref tb, ref wid, ref k, ((RegulationITA08)reg).eta, 2, "");
+                    SetRow(ref tb, ref wid, ref k, ((RegulationITA08)reg).eta, 1, 1, 2, "");
                 }
-                if (_model.CurrentRegulation == (int)myVector.myRegulation.ITA18)
+                if (_model.CurrentRegulation == (int)Regulation.RegulationType.ITA18)
                 {
-                    SetRow(ref tb, ref wid, ref k, ((RegulationITA18)reg).eta, 2, "");
+                    SetRow(ref tb, ref wid, ref k, ((RegulationITA18)reg).eta, 1, 1, 2, "");
                 }
-                SetRow(ref tb, ref wid, ref k, ls.S, 2, "");
-                SetRow(ref tb, ref wid, ref k, ls.TB, 2, "");
-                SetRow(ref tb, ref wid, ref k, ls.TC, 2, "");
-                SetRow(ref tb, ref wid, ref k, ls.TD, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.S, 1, 1, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.TB, 1, 1, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.TC, 1, 1, 2, "");
+                SetRow(ref tb, ref wid, ref k, ls.TD, 1, 1, 2, "");
             }
             if (tb != null) { tb.text = lang3dm.Language.GetFromDictionary("frmTab", "ReportTab167"); }
             return tb;

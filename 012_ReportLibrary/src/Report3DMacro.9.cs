@@ -10,6 +10,7 @@ using iTextSharp.text.pdf.draw;
 using BelleLio;
 using System.Windows;
 using Rectangle = iTextSharp.text.Rectangle;
+using Table = ReportBase.Table;
 using Font = iTextSharp.text.Font;
 using lang3dm;
 

@@ -74,7 +74,7 @@ namespace ReportLibrary
         bool HasSRSL;
         int ww = -1;
         StressCheckerOperations op = new StressCheckerOperations();
-        public OutputType _OutputType = OutputType.pdf;
+        public OutputType _OutputType = OutputType.Word2013;
         SortedList<int, string> frmTab_Msg = new SortedList<int, string>();
 
         #region Costruttori

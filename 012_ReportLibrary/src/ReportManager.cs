@@ -457,8 +457,8 @@ namespace ReportLibrary
                                         report = new Report3DMacro(model, n, _dict, tabsSelected, i == 0, envelopList, iGlobal, _GeoAddOn);
                                         // The output type must be set before Parse so the template
                                         // is filled for that format.
-                                        if (FilterIndex == 2) report._OutputType = ReportBase.ReportBase.OutputType.RTF;
-                                        if (FilterIndex == 3) report._OutputType = ReportBase.ReportBase.OutputType.DOC;
+                                        if (FilterIndex == 2) report._OutputType = ReportBase.ReportBase.OutputType.Word2007;
+                                        if (FilterIndex == 3) report._OutputType = ReportBase.ReportBase.OutputType.Pdf;
                                         report.Parse();
                                         merger.AppendReport(report);
                                     }
@@ -470,7 +470,7 @@ namespace ReportLibrary
                             }
                         }
                     }
-                    // Filter 1 and 2 (RTF) are saved through SaveWord, and filter 3 is PDF.
+                    // Filter 1 and 2 (Word2007) are saved through SaveWord, and filter 3 is PDF.
                     if (FilterIndex <= 2)
                     {
                         merger.SaveWord(FileName);
@@ -582,8 +582,8 @@ namespace ReportLibrary
                                     {
                                         //Instanzia un oggetto comune per tutte le chiamate
                                         report = new Report3DMacro(model, n, _dict, tabsSelected, FirtsReport, null, -1, _GeoAddOn);
-                                        if (FilterIndex == 2) report._OutputType = ReportBase.ReportBase.OutputType.RTF;
-                                        if (FilterIndex == 3) report._OutputType = ReportBase.ReportBase.OutputType.DOC;
+                                        if (FilterIndex == 2) report._OutputType = ReportBase.ReportBase.OutputType.Word2007;
+                                        if (FilterIndex == 3) report._OutputType = ReportBase.ReportBase.OutputType.Pdf;
                                         report.Parse();
                                         // In one-file-per-step mode nothing is merged and
                                         // FirtsReport stays true, so every template is parsed as a

@@ -1,7 +1,7 @@
 namespace ReportLibrary {
     /// <summary>
-    /// Values are explicit and run without gaps from 0 to 129. A stored or cast number keeps its
-    /// meaning only while existing values stay unchanged, so new members go after 129.
+    /// Values are explicit and run without gaps from 0 to 130. A stored or cast number keeps its
+    /// meaning only while existing values stay unchanged, so new members go after 130.
     /// </summary>
     public enum ReportTableEnum {
         
@@ -280,5 +280,7 @@ namespace ReportLibrary {
         BucklingChecksOutOfPlaneEnv = 128,
         
         CapcityDominium = 129,
+        
+        ReactionCalculations = 130,
     }
 }

@@ -4,8 +4,6 @@ using System;
 using System.IO;
 using System.Reflection;
 using BelleLio;
-using _3DM;
-using _3DM.Advanced;
 using lang3dm;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;

@@ -377,8 +377,8 @@ namespace ReportLibrary
                             bool chapter14 = tabsSelected.Contains(ReportTableEnum.Ch14);
                             bool chapter13 = tabsSelected.Contains(ReportTableEnum.Ch13);
                             // Images are captured only when at least one chapter that contains
-                            // figures is selected, and only for Macro3DMAU models.
-                            if ((chapter5 || chapter9 || chapter10 || chapter11 || chapter12 || chapter14 || chapter13) & _model.Software == (BaseLyr.BaseMain.SoftwareEnum)SoftwareEnum.Macro3DMAU)
+                            // figures is selected, and only for 3DMacro models.
+                            if ((chapter5 || chapter9 || chapter10 || chapter11 || chapter12 || chapter14 || chapter13) & _model.Software == BaseLyr.BaseMain.SoftwareEnum.Macro3D)
                             {
                                 FormWait.ShowFrmWait(_parentForm, false, Language.GetFromDictionary("frmTab", "frmTab_Msg2455"), 100, _parentForm);
                                 ImageCapturer _ImageCapturer = new ImageCapturer(_model, _formatRepositories, _mainform);

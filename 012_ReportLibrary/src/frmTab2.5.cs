@@ -2,13 +2,9 @@ using System;
 using System.Windows.Forms;
 using _3DMCore;
 using System.Collections.Generic;
-using _3DMGeoCore.ThreeDMGeometry;
 using _3DMGeoCore;
-using BelleLio.Geometry;
 using ThemeManagementUI;
-using _3DMCore.Resources;
 using Microsoft.VisualBasic;
-using _3DMGeoCore.Interface;
 using iTextSharp.text;
 using System.Drawing.Drawing2D;
 using lang3dm;
@@ -191,7 +187,7 @@ namespace ReportLibrary
             {
                 Language.SetLanguage(reportLang);
                 bool fYES = false;
-                ShowMessage.ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg169") + Language.GetLanguageString(false) + Language.GetFromDictionary("MainForm", "MainForm_Msg170"), MsgBoxStyle.Exclamation, "3DMacro", ref fYES, false, null);
+                ShowMessage.ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg169") + Language.GetLanguageString(false) + Language.GetFromDictionary("MainForm", "MainForm_Msg170"), MsgBoxStyle.Exclamation, "3DMacro", ref fYES, false, -1);
             }
         }
     }

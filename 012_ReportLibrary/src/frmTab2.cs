@@ -13,7 +13,6 @@ using Point = System.Drawing.Point;
 using iTS = iTextSharp.text;
 using iTSPdf = iTextSharp.text.pdf;
 using iTextSharp.text.pdf;
-using _3DMGeoCore.Relation.Geo;
 using ThemeManagementUI;
 
 namespace ReportLibrary
@@ -208,7 +207,6 @@ namespace ReportLibrary
         #endregion
 
         #region Controlli
-        private System.ComponentModel.IContainer components;
         private System.Windows.Forms.ToolStrip toolStrip1;
         internal System.Windows.Forms.ToolStripButton toolStripButton3;
         private frmTab2.MyTreeView treeViewAnalysis;

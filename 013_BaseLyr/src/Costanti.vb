@@ -276,6 +276,15 @@ Public Enum PlanLineClassificationEnum
     IsUndefined = Undefined
     IsNotUsed = 20
     IsIn = 21
+    ' Classes of a trace by the restraining walls that meet it (Trace.Classify, combined over the
+    ' traces above and below): on its internal face, its external face, both, or a peak. A wall
+    ' with internal and external traces is interasse.
+    internalface = Internal
+    externalface = 22
+    external = externalface
+    both = 23
+    interasse = both
+    peak = 24
 End Enum
 
 Public Enum KinematicsEnum

@@ -22,39 +22,24 @@ Public Module UtilBase
         NoBrackett
         WithoutCompletion
         [Short]
+        ' The three wordings UtilModel.StatusString gives for a state.
+        Validity
+        Execution
+        Result
     End Enum
 
-    ''' <summary>
-    ''' Edge of an element an interface lies on, for drawing its spring states: the bottom edge
-    ''' is drawn as is (Straight), the others rotated (SpringStateSimpleIndexCode). The other names
-    ''' are the ones the element drawers use for the same four edges.
-    ''' </summary>
     Public Enum EdgeMappingOrientation
         NegativeY
         PositiveY
         NegativeX
         PositiveX
-        Straight = NegativeY
-        Reversed = PositiveY
-        Left = NegativeX
-        Right = PositiveX
-        TD = NegativeY
-        BU = PositiveY
-        LR = NegativeX
-        RL = PositiveX
-        FaceDown = NegativeY
-        FaceUp = PositiveY
-        FaceLeft = NegativeX
-        FaceRight = PositiveX
-        HorizontalBottomEdge = NegativeY
-        HorizontalTopEdge = PositiveY
-        VerticalLeftEdge = NegativeX
-        VerticalRightEdge = PositiveX
     End Enum
 
     Public Enum GenderEnum
         Male
         Female
+        Masculine = Male
+        Feminine = Female
     End Enum
 
     ''' <summary>
@@ -93,6 +78,24 @@ Public Module UtilBase
         ToBeReplaced01
         ToBeReplaced10
         ToBeReplaced11
+        ' Names TDBObjectLine and TDBPlan use: no overlap, line 1 or line 2 to drop, and the four
+        ' partial overlaps TDBPlan merges into line 1.
+        NF = NoSuperposition
+        SameLineNode0 = ToBeRemovedLine1
+        SameLineNode1 = ToBeRemovedLine2
+        SameSlope0n1p = ToBeReplaced00
+        SameSlope0n1n = ToBeReplaced10
+        SameSlope0p1p = ToBeReplaced01
+        SameSlope0p1n = ToBeReplaced11
+    End Enum
+
+    ''' <summary>
+    ''' The results of IsAlignedWith.
+    ''' </summary>
+    Public Enum PointAlignment
+        NotAligned = 0
+        Inside = 1
+        Outside = 2
     End Enum
 
     Public Enum MappingRotation

@@ -38,7 +38,7 @@ Public Class CompoundBodyOperations
             If cb.IsToUpdate = True Then
                 Dim sbnew As New SimpleBodyCollection
                 For Each sb As SimpleBody In cb.Elements
-                    If sb.Format.StructuralBehaviour = FloorTemplate.StructuralType.FloorPlate Then
+                    If sb.Format.StructuralBehaviour = FloorTemplate.StructuralType.Plate Then
                         ' A merge starts only from a floor plate still owned by cb.
                         If sb.CBody Is cb Then
                             Dim cbcontiguos As List(Of CompoundBody) = _
@@ -69,7 +69,7 @@ Public Class CompoundBodyOperations
         Next
     End Sub
 
-    Public Shared Sub SetAllCbodiesIsToUpdate(ByVal model As _3DMCore.Model, ByVal update As Boolean)
+    Public Shared Sub SetAllCbodiesIsToUpdate(ByVal model As _3DMCore.Model, Optional ByVal update As Boolean = True)
 
         For Each cbody As CompoundBody In CType(model.Elements.Walls(0), Surface).Elements.CBodies
             cbody.IsToUpdate = update

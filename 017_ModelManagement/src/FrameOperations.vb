@@ -35,9 +35,9 @@ Public Class FrameOperations
 
             If UseTransformation Then
                 Select Case fr.SectionOrientation
-                    Case Frame.SectionOrientationEnum.horizontal
+                    Case Frame.SectionOrientationEnum.Axis2
                         gr.RotateTransform(90)
-                    Case Frame.SectionOrientationEnum.vertical
+                    Case Frame.SectionOrientationEnum.Axis3
                         ' A NaN or infinite bias angle is drawn as 0 and also written back to the
                         ' frame, so later draws read 0.
                         If Single.IsNaN(fr.SectionBiasAngle) Or Single.IsInfinity(fr.SectionBiasAngle) Then
@@ -54,7 +54,7 @@ Public Class FrameOperations
             Dim deltaPlumbing As TDBPoint = sec.GetDeltaPlumbing(fr.Plumbing)
             sec.DrawSimple(gr, PointPenLF, PointBrushLF,
                            fr.Node(0).x - deltaPlumbing.x,
-                           fr.Node(0).y - deltaPlumbing.y, , showAxes, 1)
+                           fr.Node(0).y - deltaPlumbing.y, 0, showAxes, 1)
             If UseTransformation Then gr.Transform = oldTransform
         Catch ex As Exception
             ' Any failure is shown to the user and not rethrown.
@@ -73,8 +73,8 @@ Public Class FrameOperations
         End If
     End Sub
     Public Shared Sub DrawFrame(ByVal gr As Graphics, ByVal fr As Frame,
-                                Optional ByVal AttachTypeNode0 As Frame.AttachType = Frame.AttachType.NotAttached,
-                                Optional ByVal AttachTypeNode1 As Frame.AttachType = Frame.AttachType.NotAttached,
+                                Optional ByVal AttachTypeNode0 As Frame.AttachType = Frame.AttachType.None,
+                                Optional ByVal AttachTypeNode1 As Frame.AttachType = Frame.AttachType.None,
                                 Optional ByVal OnlyAttaches As Boolean = False)
     End Sub
 #End Region
@@ -139,13 +139,13 @@ Public Class FrameOperations
         Else
             If f.Format IsNot Nothing Then
                 Select Case f.Format.FrameType
-                    Case FrameTemplate.FrameTypeEnum.mesh
+                    Case FrameTemplate.FrameTypeEnum.Beam3D
                         brush = New SolidBrush(model.ColorFrame3D)
-                    Case FrameTemplate.FrameTypeEnum.bidim
+                    Case FrameTemplate.FrameTypeEnum.Beam2D
                         brush = New SolidBrush(model.ColorFrame2D)
                     Case FrameTemplate.FrameTypeEnum.column
                         brush = New SolidBrush(model.ColorFrameColumn)
-                    Case FrameTemplate.FrameTypeEnum.monodim
+                    Case FrameTemplate.FrameTypeEnum.Tie
                         brush = New SolidBrush(model.ColorFrame1D)
                     ' Unknown frame types fall back to the 1D colour.
                     Case Else
@@ -331,9 +331,9 @@ Public Class FrameOperations
         ' Plumbing shifts the band across the axis. With B = 30, top gives -30..0, bottom gives
         ' 0..30, and anything else gives -15..15.
         Select Case fr.Plumbing
-            Case TDBDrawingTool.PlumbingType.top
+            Case TDBDrawingTool.PlumbingType.UpMid
                 h0 = -(B - ht) / 2
-            Case TDBDrawingTool.PlumbingType.bottom
+            Case TDBDrawingTool.PlumbingType.DownMid
                 h0 = (B - ht) / 2
         End Select
         hmax += h0
@@ -422,7 +422,7 @@ Public Class FrameOperations
                             ' The near snap replaces snap with a new object and leaves p
                             ' unchanged.
                             snap = New SnapPoint
-                            snap.SetSnap(SnapTypeEnum.NearOrIntersect, New TDBPoint(inter), New TDBPoint(n0), New TDBPoint(n1))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(inter), New TDBPoint(n0), New TDBPoint(n1))
                             Return True
 
                         End If

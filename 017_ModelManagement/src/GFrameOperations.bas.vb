@@ -67,8 +67,8 @@ Public Class GFrameOperations
         End If
 
         'cerco se nel modello esiste già un nodo corrispondente ai vertici del trave: se esiste un criticità dovuta alla vicinanza dei nodi
-        Dim CorrespondentNodeStart As Node = model.Elements.CatchComputationalNode(1, Gframe.V0.x, Gframe.V0.y, Gframe.V0.z, ModelElementFinder.ToleranceType.ThreeDim)
-        Dim CorrespondentNodeEnd As Node = model.Elements.CatchComputationalNode(1, Gframe.V1.x, Gframe.V1.y, Gframe.V1.z, ModelElementFinder.ToleranceType.ThreeDim)
+        Dim CorrespondentNodeStart As Node = model.Elements.CatchComputationalNode(1, Gframe.V0.x, Gframe.V0.y, Gframe.V0.z, ModelElementFinder.ToleranceType.Minimum)
+        Dim CorrespondentNodeEnd As Node = model.Elements.CatchComputationalNode(1, Gframe.V1.x, Gframe.V1.y, Gframe.V1.z, ModelElementFinder.ToleranceType.Minimum)
 
         'se il nodo fisico non esiste, verifico sul modello solutore
         Dim fnodes1 As Node = model.Finder.FindNode(CorrespondentNodeStart)
@@ -77,10 +77,10 @@ Public Class GFrameOperations
         Dim fnodes2 As Node = model.Finder.FindNode(CorrespondentNodeEnd)
 
         If fnodes1 Is Nothing Then
-            fnodes1 = model.Elements.CatchNode(1, Gframe.V0.x, Gframe.V0.y, Gframe.V0.z, ModelElementFinder.ToleranceType.ThreeDim, False)
+            fnodes1 = model.Elements.CatchNode(1, Gframe.V0.x, Gframe.V0.y, Gframe.V0.z, ModelElementFinder.ToleranceType.Minimum, False)
         End If
         If fnodes2 Is Nothing Then
-            fnodes2 = model.Elements.CatchNode(1, Gframe.V1.x, Gframe.V1.y, Gframe.V1.z, ModelElementFinder.ToleranceType.ThreeDim, False)
+            fnodes2 = model.Elements.CatchNode(1, Gframe.V1.x, Gframe.V1.y, Gframe.V1.z, ModelElementFinder.ToleranceType.Minimum, False)
         End If
 
         GFrameIsNotInPlaneButOnlyOneNode = False
@@ -105,10 +105,10 @@ Public Class GFrameOperations
         Dim res As New List(Of Node)
         wallsId = New List(Of Integer)
         For Each Gframe As TDBGeometryFrame In model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
-            If (Gframe.FrameFunction = Frame.FrameFunctionEnum.BeamFrame) Then
+            If (Gframe.FrameFunction = Frame.FrameFunctionEnum.Standard) Then
                 'For multistorey mehtodology
-                Dim CorrespondentNodeStart As Node = model.Finder.InspectComputationalNode(Gframe.V0.x, Gframe.V0.y, Gframe.V0.z, ModelElementFinder.ToleranceType.ThreeDim)
-                Dim CorrespondentNodeEnd As Node = model.Finder.InspectComputationalNode(Gframe.V1.x, Gframe.V1.y, Gframe.V1.z, ModelElementFinder.ToleranceType.ThreeDim)
+                Dim CorrespondentNodeStart As Node = model.Finder.InspectComputationalNode(Gframe.V0.x, Gframe.V0.y, Gframe.V0.z, ModelElementFinder.ToleranceType.Minimum)
+                Dim CorrespondentNodeEnd As Node = model.Finder.InspectComputationalNode(Gframe.V1.x, Gframe.V1.y, Gframe.V1.z, ModelElementFinder.ToleranceType.Minimum)
 
 
                 Dim fnode1 As Node = Nothing
@@ -116,11 +116,11 @@ Public Class GFrameOperations
                     fnode1 = model.Finder.FindNode(CorrespondentNodeStart)
                 End If
                 If fnode1 Is Nothing Then
-                    fnode1 = model.Elements.CatchNode(ModelElement.MyTopology.Local,
+                    fnode1 = model.Elements.CatchNode(1,
                                                        Gframe.V0.x,
                                                        Gframe.V0.y,
                                                        Gframe.V0.z,
-                                                       ModelElementFinder.ToleranceType.ThreeDim,
+                                                       ModelElementFinder.ToleranceType.Minimum,
                                                        False)
                 End If
 
@@ -129,11 +129,11 @@ Public Class GFrameOperations
                     fnode2 = model.Finder.FindNode(CorrespondentNodeEnd)
                 End If
                 If fnode2 Is Nothing Then
-                    fnode2 = model.Elements.CatchNode(ModelElement.MyTopology.Local,
+                    fnode2 = model.Elements.CatchNode(1,
                                                        Gframe.V1.x,
                                                        Gframe.V1.y,
                                                        Gframe.V1.z,
-                                                       ModelElementFinder.ToleranceType.ThreeDim,
+                                                       ModelElementFinder.ToleranceType.Minimum,
                                                        False)
                 End If
                 Dim IdAfferenceWall As Integer = -1
@@ -242,9 +242,9 @@ Public Class GFrameOperations
                                 ' GetPointsInWB appends, so Pts is cleared at the end of each
                                 ' frame.
                                 GetPointsInWB(gframe, Pts, ShowedWall, p1Loc, p2Loc)
-                                If (colorCritera = TDB.ColorCriteria.ByFormat) Then
+                                If (colorCritera = TDB.ColorCriteria.Format) Then
                                     objbrush = gframe.Format.ObjectBrush
-                                ElseIf (colorCritera = TDB.ColorCriteria.ByLoad) Then
+                                ElseIf (colorCritera = TDB.ColorCriteria.Load) Then
                                     If Not gframe.Load Is Nothing Then
                                         objbrush = New SolidBrush(gframe.Load.my_color)
                                     Else
@@ -252,7 +252,7 @@ Public Class GFrameOperations
                                     End If
                                 Else
                                     objbrush = Brushes.LightBlue
-                                    If Not gframe.FrameFunction = Frame.FrameFunctionEnum.BeamFrame Then
+                                    If Not gframe.FrameFunction = Frame.FrameFunctionEnum.Standard Then
                                         objbrush = Brushes.Black
                                     End If
                                 End If
@@ -380,14 +380,14 @@ Public Class GFrameOperations
         Dim gfbase As Single = gf.GetSection.GetH
         If gf.Column Then
             gfbase = (gf.GetSection.GetH + gf.GetSection.GetB) / 2
-            If gf.Orientation = Frame.SectionOrientationEnum.parallel_WallSurface Then
+            If gf.Orientation = Frame.SectionOrientationEnum.Axis2 Then
                 If S.DirX.IsParallel(New Vector3F(0, 1, 0)) Then
                     gfbase = gf.GetSection.GetB
                 End If
                 If S.DirX.IsParallel(New Vector3F(1, 0, 0)) Then
                     gfbase = gf.GetSection.GetH
                 End If
-            ElseIf gf.Orientation = Frame.SectionOrientationEnum.perpendicular_WallSurface Then
+            ElseIf gf.Orientation = Frame.SectionOrientationEnum.Axis3 Then
                 If S.DirX.IsParallel(New Vector3F(0, 1, 0)) Then
                     gfbase = gf.GetSection.GetH
                 End If
@@ -416,30 +416,30 @@ Public Class GFrameOperations
         ' all of it on +vy, and right ones on -vy. A plumbing not listed leaves every offset at 0.
         If gf.Column Then
             Select Case gf.Plumbing
-                Case TDBDrawingTool.PlumbingType.p2DBaseline, _
-                     TDBDrawingTool.PlumbingType.pIzAxis, _
-                     TDBDrawingTool.PlumbingType.pDxAxis, _
-                     TDBDrawingTool.PlumbingType.pstrong_axisCenter2D, _
-                     TDBDrawingTool.PlumbingType.pweak_AxisCenter2D, _
-                     TDBDrawingTool.PlumbingType.pCenterColumn
+                Case TDBDrawingTool.PlumbingType.ColCentre, _
+                     TDBDrawingTool.PlumbingType.LeftOrInternal, _
+                     TDBDrawingTool.PlumbingType.RightOrExternal, _
+                     TDBDrawingTool.PlumbingType.ColCentre, _
+                     TDBDrawingTool.PlumbingType.ColCentre, _
+                     TDBDrawingTool.PlumbingType.ColCentre
                     vy.Multiply(gfbase / 2)
                     xdplus = vy.x
                     ydplus = vy.y
                     xdminus = -vy.x
                     ydminus = -vy.y
 
-                Case TDBDrawingTool.PlumbingType.p2DBaselineLeft, _
-                     TDBDrawingTool.PlumbingType.pstrong_axisLeft2D, _
-                     TDBDrawingTool.PlumbingType.pweak_AxisLeft2D
+                Case TDBDrawingTool.PlumbingType.MidLeft, _
+                     TDBDrawingTool.PlumbingType.MidLeft, _
+                     TDBDrawingTool.PlumbingType.MidLeft
                     vy.Multiply(gfbase)
                     xdplus = vy.x
                     ydplus = vy.y
                     xdminus = 0
                     ydminus = 0
 
-                Case TDBDrawingTool.PlumbingType.p2DBaselineRight, _
-                    TDBDrawingTool.PlumbingType.pstrong_axisRight2D, _
-                TDBDrawingTool.PlumbingType.pweak_AxisRight2D
+                Case TDBDrawingTool.PlumbingType.MidRight, _
+                    TDBDrawingTool.PlumbingType.MidRight, _
+                TDBDrawingTool.PlumbingType.MidRight
                     vy.Multiply(-gfbase)
                     xdplus = vy.x
                     ydplus = vy.y
@@ -464,7 +464,7 @@ Public Class GFrameOperations
                 ydplus = 0
                 xdminus = vy.x
                 ydminus = vy.y
-                If gf.FrameFunction = Frame.FrameFunctionEnum.Roof Then
+                If gf.FrameFunction = Frame.FrameFunctionEnum.Standard Then
                     ydminus *= -1
                 End If
             End If
@@ -493,20 +493,20 @@ Public Class GFrameOperations
         ' For b 30: centred gives 15 and 15, left gives 30 and 0, right gives −30 and 0. Other
         ' plumbing leaves b1 and b2 as passed.
         Select Case gf
-            Case TDBDrawingTool.PlumbingType.p2DBaseline, _
-                 TDBDrawingTool.PlumbingType.pCenterColumn, _
-                 TDBDrawingTool.PlumbingType.pstrong_axisCenter2D, _
-                 TDBDrawingTool.PlumbingType.pweak_AxisCenter2D
+            Case TDBDrawingTool.PlumbingType.ColCentre, _
+                 TDBDrawingTool.PlumbingType.ColCentre, _
+                 TDBDrawingTool.PlumbingType.ColCentre, _
+                 TDBDrawingTool.PlumbingType.ColCentre
                 b1 = b / 2
                 b2 = b / 2
-            Case TDBDrawingTool.PlumbingType.p2DBaselineLeft, _
-                 TDBDrawingTool.PlumbingType.pstrong_axisLeft2D, _
-                 TDBDrawingTool.PlumbingType.pweak_AxisLeft2D
+            Case TDBDrawingTool.PlumbingType.MidLeft, _
+                 TDBDrawingTool.PlumbingType.MidLeft, _
+                 TDBDrawingTool.PlumbingType.MidLeft
                 b1 = b
                 b2 = 0
-            Case TDBDrawingTool.PlumbingType.p2DBaselineRight, _
-                 TDBDrawingTool.PlumbingType.pstrong_axisRight2D, _
-                 TDBDrawingTool.PlumbingType.pweak_AxisRight2D
+            Case TDBDrawingTool.PlumbingType.MidRight, _
+                 TDBDrawingTool.PlumbingType.MidRight, _
+                 TDBDrawingTool.PlumbingType.MidRight
                 b1 = -b
                 b2 = 0
         End Select
@@ -515,7 +515,7 @@ Public Class GFrameOperations
     Friend Shared Function GetOffset(gf As TDBGeometryFrame, t As Trace, isLeft As Boolean) As Single
         Dim res As Single
         Dim pl As TDBDrawingTool.PlumbingType = t.Plumbing
-        Dim sectionWidth As Single = gf.Format.Section.GetB
+        Dim sectionWidth As Single = CType(gf.Format, FrameTemplate).Section.GetB
         ' The width is capped at 80% of trace thickness, so B 40 on a 30 wall gives 24. For
         ' pIzAxis, pCenterLeftAxis and pDxAxis the right offset minus the left one equals that
         ' width, and other plumbing gives 0 on both sides.
@@ -524,22 +524,22 @@ Public Class GFrameOperations
         End If
         If isLeft Then
             Select Case pl
-                Case TDBDrawingTool.PlumbingType.pIzAxis
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
                     res = 0
-                Case TDBDrawingTool.PlumbingType.pCenterLeftAxis
+                Case TDBDrawingTool.PlumbingType.Middle
                     res = -(sectionWidth / 2)
-                Case TDBDrawingTool.PlumbingType.pDxAxis
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     res = -sectionWidth
                 Case Else
                     res = 0
             End Select
         Else
             Select Case pl
-                Case TDBDrawingTool.PlumbingType.pIzAxis
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
                     res = sectionWidth
-                Case TDBDrawingTool.PlumbingType.pCenterLeftAxis
+                Case TDBDrawingTool.PlumbingType.Middle
                     res = sectionWidth / 2
-                Case TDBDrawingTool.PlumbingType.pDxAxis
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     res = 0
                 Case Else
                     res = 0
@@ -561,7 +561,7 @@ Public Class GFrameOperations
             objpen = Pens.Black
             If Not Active Then
                 Select Case colorCriteria
-                    Case TDB.ColorCriteria.ByFormat
+                    Case TDB.ColorCriteria.Format
                         objbrush = gf.Format.ObjectBrush
                     Case Else
                         If Not gf.PointFoundation Is Nothing Then
@@ -589,7 +589,7 @@ Public Class GFrameOperations
         Try
 
             If gf.Format Is Nothing Then Return
-            Dim section As Section = gf.Format.GetSection
+            Dim section As Section = CType(gf.Format, FrameTemplate).GetSection
 
             If section Is Nothing Then Return
 
@@ -605,9 +605,9 @@ Public Class GFrameOperations
             gr.TranslateTransform(V0.x, V0.y)
 
             Select Case gf.Orientation
-                Case Frame.SectionOrientationEnum.WallSurface
+                Case Frame.SectionOrientationEnum.Axis2
                     gr.RotateTransform(90)
-                Case Frame.SectionOrientationEnum.byAngle
+                Case Frame.SectionOrientationEnum.Biased
                     ' A NaN or infinite Bias is drawn unrotated and written back as 0 on the
                     ' frame.
                     If Single.IsNaN(gf.Bias) = True Or Single.IsInfinity(gf.Bias) Then
@@ -705,7 +705,7 @@ Public Class GFrameOperations
             For Each gframe As TDBGeometryFrame In trace.GFrames
                 If gframe.IsInview AndAlso Not gframe.Column AndAlso
                     CheckLevel(gframe, downlevel, currentlevel) AndAlso
-                    (((downlevel = drawunderLevel And DrawLevel = DrawLevelEnum.AllFloors)) Or (Not downlevel)) Then
+                    (((downlevel = drawunderLevel And DrawLevel = DrawLevelEnum.down)) Or (Not downlevel)) Then
                     DrawFrame(gr, gframe, colorCritera, downlevel)
                 End If
             Next
@@ -713,7 +713,7 @@ Public Class GFrameOperations
             For Each gframe As TDBGeometryFrame In trace.GFrames
                 If gframe.IsInview AndAlso Not gframe.Column AndAlso
                     CheckLevel(gframe, downlevel, currentlevel) AndAlso
-                    (((downlevel = drawunderLevel And DrawLevel = DrawLevelEnum.AllFloors)) Or (Not downlevel)) Then
+                    (((downlevel = drawunderLevel And DrawLevel = DrawLevelEnum.down)) Or (Not downlevel)) Then
                     DrawPBFrameLine(gr, gframe, colorCritera, ScaleFactor, downlevel)
                 End If
             Next
@@ -723,8 +723,8 @@ Public Class GFrameOperations
             For Each gframe As TDBGeometryFrame In trace.GFrames
                 If gframe.IsInview AndAlso gframe.Column AndAlso
                     CheckLevel(gframe, downlevel, currentlevel) AndAlso
-                    (((downlevel = drawunderLevel And DrawLevel = DrawLevelEnum.AllFloors)) Or (Not downlevel)) Then
-                    DrawColumn(gr, gframe, colorCritera, False, gframe.Selected Or gframe.Highlighted Or gframe.ColorCriterion = TDB.ColorCriteria.ByFormat, downlevel, ScaleFactor)
+                    (((downlevel = drawunderLevel And DrawLevel = DrawLevelEnum.down)) Or (Not downlevel)) Then
+                    DrawColumn(gr, gframe, colorCritera, False, gframe.Selected Or gframe.Highlighted Or gframe.ColorCriterion = TDB.ColorCriteria.Format, downlevel, ScaleFactor)
                 End If
             Next
         End If
@@ -749,11 +749,11 @@ Public Class GFrameOperations
                 If gf.Highlighted Then
                     objbrush = Brushes.Yellow
                 Else
-                    If colorCritera = TDB.ColorCriteria.ByFormat Then
+                    If colorCritera = TDB.ColorCriteria.Format Then
                         objbrush = gf.Format.ObjectBrush
                     Else
 
-                        If colorCritera = TDB.ColorCriteria.ByLoad Then
+                        If colorCritera = TDB.ColorCriteria.Load Then
                             If Not gf.Load Is Nothing Then
                                 objbrush = New SolidBrush(Color.FromArgb(transpval, gf.Load.my_color))
                             Else
@@ -900,7 +900,7 @@ Public Class GFrameOperations
         ' are replaced by the section's bounding box shifted to V0, without rotation or plumbing
         ' offset.
         If _PreFilterContext = BaseMain.PreFilterContextEnum.ActivePlan AndAlso pts.Count > 4 Then 'faccio solo la bbox
-            Dim section As Section = gf.Format.GetSection
+            Dim section As Section = CType(gf.Format, FrameTemplate).GetSection
             pts.Clear()
             Dim vx As Single = section.GetMinX + gf.V0.x
             Dim vy As Single = section.GetMinY + gf.V0.y
@@ -939,7 +939,7 @@ Public Class GFrameOperations
         ' width B, or 20 without a format or section.
         If gf.IsVertical(0.1) Then
 
-            Dim section As Section = gf.Format.GetSection
+            Dim section As Section = CType(gf.Format, FrameTemplate).GetSection
 
             If section Is Nothing Then Return
 
@@ -948,11 +948,11 @@ Public Class GFrameOperations
             Dim orient = gf.Orientation
             ' The angle is measured from plan Y, and orientations not listed keep 0.
             Select Case orient
-                Case Frame.SectionOrientationEnum.WallSurface
+                Case Frame.SectionOrientationEnum.Axis2
                     angle = Math.PI / 2
-                Case Frame.SectionOrientationEnum.GlobalSystem
+                Case Frame.SectionOrientationEnum.Axis2
                     angle = 0.0
-                Case Frame.SectionOrientationEnum.byAngle
+                Case Frame.SectionOrientationEnum.Biased
                     angle = gf.Bias / 180 * Math.PI
             End Select
 
@@ -1010,10 +1010,10 @@ Public Class GFrameOperations
                 vc.Normalize()
 
                 Dim b As Single
-                If gf.Format Is Nothing OrElse gf.Format.Section Is Nothing Then
+                If gf.Format Is Nothing OrElse CType(gf.Format, FrameTemplate).Section Is Nothing Then
                     b = 20
                 Else
-                    b = gf.Format.Section.GetB
+                    b = CType(gf.Format, FrameTemplate).Section.GetB
                 End If
 
                 Dim bu As Single = b / 2
@@ -1022,9 +1022,9 @@ Public Class GFrameOperations
                 ' pIzAxis shifts the band by −b/2 and pDxAxis by +b/2. b 30 with pIzAxis gives
                 ' offsets 0 and −30, so the band lies on one side of the axis.
                 Select Case gf.Plumbing
-                    Case TDBDrawingTool.PlumbingType.pIzAxis
+                    Case TDBDrawingTool.PlumbingType.LeftOrInternal
                         dpunto = -b / 2
-                    Case TDBDrawingTool.PlumbingType.pDxAxis
+                    Case TDBDrawingTool.PlumbingType.RightOrExternal
                         dpunto = b / 2
                 End Select
                 bu += dpunto : bd += dpunto
@@ -1273,9 +1273,9 @@ Public Class GFrameOperations
                 GFrameOperations.SetAfferenceWallToUpdate(gf, gf.model)
                 '--------------------------------------------------
 
-                If temp.FrameType = FrameTemplate.FrameTypeEnum.Column Then
-                    gf.AttachTypeNode0 = Frame.AttachType.NoAttach
-                    gf.AttachTypeNode1 = Frame.AttachType.NoAttach
+                If CType(temp, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Column Then
+                    gf.AttachTypeNode0 = Frame.AttachType.None
+                    gf.AttachTypeNode1 = Frame.AttachType.None
                 End If
 
                 gf.IsToUpdate = True
@@ -1295,9 +1295,9 @@ Public Class GFrameOperations
 
         '--------------------------------------------------
 
-        If temp.FrameType = FrameTemplate.FrameTypeEnum.Column Then
-            gf.AttachTypeNode0 = Frame.AttachType.NoAttach
-            gf.AttachTypeNode1 = Frame.AttachType.NoAttach
+        If CType(temp, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Column Then
+            gf.AttachTypeNode0 = Frame.AttachType.None
+            gf.AttachTypeNode1 = Frame.AttachType.None
         End If
 
         gf.IsToUpdate = True
@@ -1340,7 +1340,7 @@ Public Class GFrameOperations
                 For Each gframe As TDBGeometryFrame In model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
                     ' The Column flag is recomputed from the format's FrameType, so every pass
                     ' below uses the current template.
-                    gframe.Column = (gframe.Format.FrameType = FrameTemplate.FrameTypeEnum.Pillar)
+                    gframe.Column = (CType(gframe.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Column)
                     If showfrmwait Then _frmwait.SetString(Language.GetFromDictionary("frmWait", "Aggiornamentopilastri"), ndone, model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames.Count)
 
                     If gframe.Column Then
@@ -1503,7 +1503,7 @@ Public Class GFrameOperations
 
             ' Columns collect no intermediate stations. Their mesh is the single segment from 0 to
             ' dist.
-            If Not gframe.Format.FrameType = FrameTemplate.FrameTypeEnum.Column Then
+            If Not CType(gframe.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Column Then
                 'per i pilastri non determino i bordi di piano ma solo le caratteristiche della trave
                 For Each w As Wall In gframe.AfferenceWalls
                     ' Stations are distances from n1 along the axis. Only panel and body nodes,
@@ -1606,8 +1606,8 @@ Public Class GFrameOperations
                 p0.Assign(n1.x + gf.p0.y * dr.x, n1.y + gf.p0.y * dr.y, n1.z + gf.p0.y * dr.z)
                 p1.Assign(n1.x + gf.p1.y * dr.x, n1.y + gf.p1.y * dr.y, n1.z + gf.p1.y * dr.z)
 
-                meshNodes(0) = model.Elements.CatchNode(ModelElement.MyTopology.Local, p0, ModelElementFinder.ToleranceType.SixDim)
-                meshNodes(1) = model.Elements.CatchNode(ModelElement.MyTopology.Local, p1, ModelElementFinder.ToleranceType.SixDim)
+                meshNodes(0) = model.Elements.CatchNode(1, p0, ModelElementFinder.ToleranceType.Minimum)
+                meshNodes(1) = model.Elements.CatchNode(1, p1, ModelElementFinder.ToleranceType.Minimum)
 
 
                 ' Two stations closer than the SixDim tolerance can catch the same node at both
@@ -1721,8 +1721,8 @@ Public Class GFrameOperations
 
         ' End nodes are caught with TwoDim_X_XZ tolerance and returned ByRef for the caller's
         ' mesh.
-        n1 = gf.model.Elements.CatchNode(ModelElement.MyTopology.Local, p1Loc, ModelElementFinder.ToleranceType.TwoDim_X_XZ)
-        n2 = gf.model.Elements.CatchNode(ModelElement.MyTopology.Local, p2Loc, ModelElementFinder.ToleranceType.TwoDim_X_XZ)
+        n1 = gf.model.Elements.CatchNode(1, p1Loc, ModelElementFinder.ToleranceType.Minimum)
+        n2 = gf.model.Elements.CatchNode(1, p2Loc, ModelElementFinder.ToleranceType.Minimum)
         Return FindAfferenceWalls(n1, n2, gf)
     End Function
 
@@ -2049,7 +2049,7 @@ skip:
     Public Shared Function CheckSuperpositionCornerColumn(ByVal model As Model, ByVal column As Boolean, ByVal pt As Vector3F) As Boolean
         ' Only in PianoLavoro behaviour and only for columns. A point within 0.01 of a plan
         ' intersection is refused with a message.
-        If model.Behaviour = Model.BehaviourType.PianoLavoro Then
+        If model.Behaviour = Model.BehaviourType.InPlane Then
             If column Then
                 For Each inf As TDBIntersectionInfo In model.PlanIntersections
                     If inf.Point.IsCoincidentWith(pt.GetAsPointF, 0.01) Then
@@ -2401,10 +2401,10 @@ skip:
         ' with frame (100,0)→(0,0) gives a dot product of −1, so pIzAxis becomes pDxAxis.
         If v1.ScalarProduct(v2) < 0.0 Then
             Select Case tr.Plumbing
-                Case TDBDrawingTool.PlumbingType.pIzAxis
-                    plumb = TDBDrawingTool.PlumbingType.pDxAxis
-                Case TDBDrawingTool.PlumbingType.pDxAxis
-                    plumb = TDBDrawingTool.PlumbingType.pIzAxis
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
+                    plumb = TDBDrawingTool.PlumbingType.RightOrExternal
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
+                    plumb = TDBDrawingTool.PlumbingType.LeftOrInternal
             End Select
         End If
 
@@ -2469,7 +2469,7 @@ skip:
         If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(vstart, vend, p0, PointInSegment, toll) Then
             ' A near snap replaces the caller's SnapPoint with a new one.
             snap = New SnapPoint
-            snap.SetSnap(SnapTypeEnum.Near, New TDBPoint(PointInSegment), New TDBPoint(vstart), New TDBPoint(vend))
+            snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(PointInSegment), New TDBPoint(vstart), New TDBPoint(vend))
             Return True
         End If
 
@@ -2479,8 +2479,8 @@ skip:
 
     Public Shared Function SetAfferenceWallToUpdate(gf As TDBGeometryFrame, model As Model) As Boolean
         'le pareti afferenti i pilastri sono sempre sovrapposte a loro stesse
-        Dim nn As Node = model.Elements.CatchNode(ModelElement.MyTopology.Local, gf.V0, ModelElementFinder.ToleranceType.NoOffsetLeft)
-        Dim n As Node = model.Elements.CatchNode(ModelElement.MyTopology.Local, gf.V1, ModelElementFinder.ToleranceType.NoOffsetLeft)
+        Dim nn As Node = model.Elements.CatchNode(1, gf.V0, ModelElementFinder.ToleranceType.Minimum)
+        Dim n As Node = model.Elements.CatchNode(1, gf.V1, ModelElementFinder.ToleranceType.Minimum)
         Dim walls As WallCollection = GFrameOperations.FindAfferenceWalls(nn, n, gf)
         If Not walls Is Nothing Then
             For Each w As Wall In walls
@@ -2496,14 +2496,14 @@ skip:
             Dim p1 As Vector3F = New Vector3F()
             gf.GetGlobalPoint(p0, p1)
 
-            Dim nn As Node = gf.model.Elements.CatchNode(ModelElement.MyTopology.Local, p0, ModelElementFinder.ToleranceType.NoOffsetLeft)
-            Dim n As Node = gf.model.Elements.CatchNode(ModelElement.MyTopology.Local, p1, ModelElementFinder.ToleranceType.NoOffsetLeft)
+            Dim nn As Node = gf.model.Elements.CatchNode(1, p0, ModelElementFinder.ToleranceType.Minimum)
+            Dim n As Node = gf.model.Elements.CatchNode(1, p1, ModelElementFinder.ToleranceType.Minimum)
 
             gf.AfferenceWalls = GFrameOperations.FindAfferenceWalls(nn, n, gf)
         Next
     End Sub
 
-    Public Shared Sub SetAllGFrameIsToUpdate(model As Model, update As Boolean)
+    Public Shared Sub SetAllGFrameIsToUpdate(model As Model, Optional update As Boolean = True)
         For Each gf As TDBGeometryFrame In model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
             gf.IsToUpdate = update
         Next
@@ -2522,24 +2522,24 @@ skip:
         Dim BrushCircleAttach As SolidBrush = New SolidBrush(Color.DarkBlue) 'brush degli attach
         Dim BrushRectAttach As SolidBrush = New SolidBrush(Color.SkyBlue)
         Dim ReleasePen As Pen = New Pen(Color.Gray, 4)
-        If gf.AttachTypeNode0 = Frame.AttachType.GivenJoint Or gf.AttachTypeNode0 = Frame.AttachType.RotationalNearJoint Then
+        If gf.AttachTypeNode0 = Frame.AttachType.InPlane Or gf.AttachTypeNode0 = Frame.AttachType.Both Then
 
 
             gr.FillEllipse(BrushCircleAttach, p0.x - R + dx, p0.y - R + dy, (2 * R), (2 * R))
         End If
 
-        If gf.AttachTypeNode1 = Frame.AttachType.GivenJoint Or gf.AttachTypeNode1 = Frame.AttachType.RotationalNearJoint Then
+        If gf.AttachTypeNode1 = Frame.AttachType.InPlane Or gf.AttachTypeNode1 = Frame.AttachType.Both Then
 
 
             gr.FillEllipse(BrushCircleAttach, p1.x - R - dx, p1.y - R - dy, (2 * R), (2 * R))
         End If
 
-        If gf.AttachTypeNode0 = Frame.AttachType.Body Or gf.AttachTypeNode0 = Frame.AttachType.RotationalNearJoint Then
+        If gf.AttachTypeNode0 = Frame.AttachType.OutOfPlane Or gf.AttachTypeNode0 = Frame.AttachType.Both Then
 
             gr.FillRectangle(BrushRectAttach, p0.x - demiR + dx, p0.y - R + dy, 2 * demiR, 2 * R)
         End If
 
-        If gf.AttachTypeNode1 = Frame.AttachType.Body Or gf.AttachTypeNode1 = Frame.AttachType.RotationalNearJoint Then
+        If gf.AttachTypeNode1 = Frame.AttachType.OutOfPlane Or gf.AttachTypeNode1 = Frame.AttachType.Both Then
 
 
             gr.FillRectangle(BrushRectAttach, p1.x - demiR - dx, p1.y - R - dy, 2 * demiR, 2 * R)
@@ -2623,7 +2623,7 @@ skip:
 
     Public Shared Sub SetAutoAttach(ByVal gf As TDBGeometryFrame,
                                     ByRef dsa As Boolean,
-                                    Optional AttachType As Frame.AttachType = Frame.AttachType.RotationalNearJoint)
+                                    Optional AttachType As Frame.AttachType = Frame.AttachType.Both)
         ' The question is asked only while dsa is False. dsa is passed ByRef into ShowMsg.
         If dsa = False Then
             Dim msgres As MsgBoxResult = ShowMessage.ShowMsg("Vuoi inserire gli attach all'estremità dell'asta appena inserita?", MsgBoxStyle.YesNo, "3DMacro", dsa, True, -1)

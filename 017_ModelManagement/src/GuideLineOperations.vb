@@ -9,7 +9,7 @@ Imports BaseLyr
 ''' hit-test, snap, add, offset and delete guide lines. Changing a shared pen here changes it
 ''' for every line drawn afterwards.
 ''' </summary>
-Public Class GuideLineOperations
+Partial Public Class GuideLineOperations
     Public Shared GuideLineTempPen As New Pen(Brushes.Black)
     Public Shared GuideLineTempGradient1Pen As New Pen(Brushes.Black)
     Public Shared GuideLineTempGradient2Pen As New Pen(Brushes.Black)
@@ -251,12 +251,12 @@ Public Class GuideLineOperations
                 If gl.Horizontal Then
                     SnappedY = True
                     snap = New SnapPoint()
-                    snap.SetSnap(SnapTypeEnum.SnapOnGuideLine, New TDBPoint(p.x, gl.Position, 0, False))
+                    snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(p.x, gl.Position, 0, False))
                     snap.Horizontal = True
                 Else
                     SnappedX = True
                     snap = New SnapPoint()
-                    snap.SetSnap(SnapTypeEnum.SnapOnGuideLine, New TDBPoint(gl.Position, p.y, 0, False))
+                    snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(gl.Position, p.y, 0, False))
                     snap.Horizontal = False
                 End If
             End If
@@ -281,7 +281,7 @@ Public Class GuideLineOperations
     ''' The value passed as x becomes the Position of a horizontal line. level must not be
     ''' Nothing because it is dereferenced.
     ''' </summary>
-    Public Shared Sub TryAddPlanGuideLineX(ByVal Model As Model, ByVal x As Single, ByRef level As TDBFloorLevel, ByVal isGlobal As Boolean)
+    Public Shared Sub TryAddPlanGuideLineX(ByVal Model As Model, ByVal x As Single, ByRef level As TDBFloorLevel, Optional ByVal isGlobal As Boolean = False)
         Dim gl As New TDBGuideLine(Model, True, x, "", False, False)
         gl.GlobalLine = isGlobal
         gl.Horizontal = True
@@ -294,7 +294,7 @@ Public Class GuideLineOperations
     ''' <summary>
     ''' The value passed as y becomes the Position of a vertical line.
     ''' </summary>
-    Public Shared Sub TryAddPlanGuideLineY(ByVal Model As Model, ByVal y As Single, ByRef level As TDBFloorLevel, ByVal isGlobal As Boolean)
+    Public Shared Sub TryAddPlanGuideLineY(ByVal Model As Model, ByVal y As Single, ByRef level As TDBFloorLevel, Optional ByVal isGlobal As Boolean = False)
         Dim gl As New TDBGuideLine(Model, False, y, "", False, False)
         gl.GlobalLine = isGlobal
         gl.Horizontal = False
@@ -308,7 +308,7 @@ Public Class GuideLineOperations
     ''' Wall guide lines have no plan level, so PlanLevel is set to NaN and the line is tied to
     ''' w instead.
     ''' </summary>
-    Public Shared Sub TryAddWallGuideLineX(ByVal Model As Model, ByRef w As Wall, ByVal x As Single, ByVal isGlobal As Boolean)
+    Public Shared Sub TryAddWallGuideLineX(ByVal Model As Model, ByRef w As Wall, ByVal x As Single, Optional ByVal isGlobal As Boolean = False)
         Dim gl As New TDBGuideLine(Model, True, x, "", False, False)
         gl.GlobalLine = isGlobal
         gl.PlanLevel = Single.NaN
@@ -318,7 +318,7 @@ Public Class GuideLineOperations
         Model.Elements.WBGuidelines.TryAdd(gl, False)
     End Sub
 
-    Public Shared Sub TryAddWallGuideLineY(ByVal Model As Model, ByRef w As Wall, ByVal y As Single, ByVal isGlobal As Boolean, Optional _IntersectingWall As Boolean = False, Optional _WallIntersected As Wall = Nothing)
+    Public Shared Sub TryAddWallGuideLineY(ByVal Model As Model, ByRef w As Wall, ByVal y As Single, Optional ByVal isGlobal As Boolean = False, Optional _IntersectingWall As Boolean = False, Optional _WallIntersected As Wall = Nothing)
         Dim gl As New TDBGuideLine(Model, False, y, "", False, False)
         gl.GlobalLine = isGlobal
         gl.Horizontal = False

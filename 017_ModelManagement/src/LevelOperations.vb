@@ -103,7 +103,7 @@ Public Class LevelOperations
 
         Dim Comm As String = " | " & gl.Comment
         Dim xTextDlg As Single = ViewingXMin
-        gr.DrawString("y = " & FormatUnits(gl.Level, dfLen, gl.model.CurrentUnits) & Comm, _
+        gr.DrawString("y = " & UtilBase.FormatUnits(gl.Level, dfLen, gl.model.CurrentUnits) & Comm, _
                     IDFont, GuideLineNormalPen.Brush, _
                     ScaleFactor * xTextDlg, -ScaleFactor * gl.Level, sfLeftDown)
         ' Restores the saved transform so that later drawing on the same Graphics is not left
@@ -133,7 +133,7 @@ Public Class LevelOperations
 
         Dim Comm As String = " | Livello Base"
         Dim xTextDlg As Single = ViewingXMin
-        gr.DrawString("y = " & FormatUnits(level, dfLen, model.CurrentUnits) & Comm, _
+        gr.DrawString("y = " & UtilBase.FormatUnits(level, dfLen, model.CurrentUnits) & Comm, _
                     IDFont, GuideLineNormalPen.Brush, _
                     ScaleFactor * xTextDlg, -ScaleFactor * level, sfLeftDown)
         gr.Transform = oldMatrix

@@ -22,7 +22,7 @@ Public Class LineFoundationOperations
                    ByVal ViewingXMax As Single,
                    ByVal ViewingYMin As Single,
                    ByVal ViewingYMax As Single)
-        For Each w As Wall In model.Elements().Walls
+        For Each w As Wall In model.Elements.Walls
             ' Walls with Id 0 or below are not drawn.
             If w.Id > 0 Then
                 For Each t As Trace In w.Traces
@@ -78,7 +78,7 @@ Public Class LineFoundationOperations
                 Dim foundBrush As Brush = New SolidBrush(Color.FromArgb(255, 153, 0, 0))
                 ' In the section view the fill is always light gray, and selection or highlight is
                 ' not shown.
-                If DrawLevelEnum = DrawLevelEnum.SEZIONE_IMPALCATI Then
+                If DrawLevelEnum = DrawLevelEnum.down Then
                     foundBrush = Brushes.LightGray
                 Else
                     If Not trace.Foundation.LineFondationMaster Is Nothing Then
@@ -431,22 +431,22 @@ Public Class LineFoundationOperations
 
         If isLeft Then
             Select Case plumbing
-                Case TDBDrawingTool.PlumbingType.LEFT
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
                     GetOffset = -foundOverhang
-                Case TDBDrawingTool.PlumbingType.CENTERLINE
+                Case TDBDrawingTool.PlumbingType.Middle
                     GetOffset = -foundThick / 2 'spessore fondazione/2
-                Case TDBDrawingTool.PlumbingType.RIGHT
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     GetOffset = -reinfThk 'spessore fondazione (compreso eventuale sbalzo)
                 Case Else
                     GetOffset = 0
             End Select
         Else 'non è la retta esterna -> nella label delle fondazioni è più comodo avere sempre una direzione positiva
             Select Case plumbing
-                Case TDBDrawingTool.PlumbingType.LEFT
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
                     GetOffset = reinfThk
-                Case TDBDrawingTool.PlumbingType.CENTERLINE
+                Case TDBDrawingTool.PlumbingType.Middle
                     GetOffset = foundThick / 2
-                Case TDBDrawingTool.PlumbingType.RIGHT
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     GetOffset = foundOverhang
                 Case Else
                     GetOffset = 0
@@ -458,7 +458,7 @@ Public Class LineFoundationOperations
         If template Is Nothing Then Exit Sub
         ' When the level below is not the base level and is seismic, nothing is created or
         ' changed.
-        If Not Model.BaseLevel Is level.GetLevelDown Then
+        If Model.BaseLevel <> level.GetLevelDown Then
             If Model.Levels.TDBFloorLevelCollection(Model.Levels.FindLevel(level.GetLevelDown, False)).Seismic Then
                 Call ThemeManagementUI.ShowMessage.ShowMsg("Impossibile creare la fondazione alla base perchè la quota inferiore è ralsalix.",
                                    MsgBoxStyle.Critical, "3DMacro", False, False, -1)
@@ -528,7 +528,7 @@ Public Class LineFoundationOperations
     ''' zero-width check.
     ''' </summary>
     Public Shared Sub AddToAll(Model As Model, level As TDBFloorLevel, template As FoundationTemplate)
-        If Not Model.BaseLevel Is level.GetLevelDown Then
+        If Model.BaseLevel <> level.GetLevelDown Then
             If Model.Levels.TDBFloorLevelCollection(Model.Levels.FindLevel(level.GetLevelDown, False)).Seismic Then
                 Call ThemeManagementUI.ShowMessage.ShowMsg("Impossibile creare la fondazione alla base perchè la quota inferiore è ralsalix.",
                                    MsgBoxStyle.Critical, "3DMacro", False, False, -1)
@@ -540,7 +540,7 @@ Public Class LineFoundationOperations
         Dim FoundationsMasterDELETED As New List(Of LineFoundation)
         Dim FoundationsMasterNOTDELETED As New List(Of LineFoundation)
 
-        For Each w As Wall In Model.Elements().Walls
+        For Each w As Wall In Model.Elements.Walls
             ' Id converts to Boolean here, so only Id 0 is skipped and negative Ids are processed.
             If w.Id Then
                 For Each t As Trace In w.Traces
@@ -802,7 +802,7 @@ Public Class LineFoundationOperations
                             ' With several corresponding computational nodes, the node caught at
                             ' their centre is returned.
                             Dim v As Vector3F = UtilBase.GCentre(p.Node(k).CorrespondingComputationalNodes.Count, p.Node(k).CorrespondingComputationalNodes.ToArray)
-                            c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, v, ModelElementFinder.ToleranceType.PRECISION_HIGH)
+                            c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, v, ModelElementFinder.ToleranceType.DXF)
                         ElseIf p.Node(k).CorrespondingComputationalNodes.Count > 0 Then
                             c = p.Node(k).CorrespondingComputationalNodes.NodeCollection(0)
                         End If
@@ -821,7 +821,7 @@ Public Class LineFoundationOperations
                     If body.Node(k) Is n Then
                         If body.Node(k).CorrespondingComputationalNodes.Count > 1 Then
                             Dim v As Vector3F = UtilBase.GCentre(body.Node(k).CorrespondingComputationalNodes.Count, body.Node(k).CorrespondingComputationalNodes.ToArray)
-                            c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, v, ModelElementFinder.ToleranceType.PRECISION_HIGH)
+                            c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, v, ModelElementFinder.ToleranceType.DXF)
                         Else
                             c = body.Node(k).CorrespondingComputationalNodes.NodeCollection(0)
                         End If
@@ -838,7 +838,7 @@ Public Class LineFoundationOperations
                     If frame.Node(k) Is n Then
                         If frame.Node(k).CorrespondingComputationalNodes.Count > 1 Then
                             Dim v As Vector3F = UtilBase.GCentre(frame.Node(k).CorrespondingComputationalNodes.Count, frame.Node(k).CorrespondingComputationalNodes.ToArray)
-                            c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, v, ModelElementFinder.ToleranceType.PRECISION_HIGH)
+                            c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, v, ModelElementFinder.ToleranceType.DXF)
                         Else
                             c = frame.Node(k).CorrespondingComputationalNodes.NodeCollection(0)
                         End If
@@ -852,7 +852,7 @@ Public Class LineFoundationOperations
             Next
         Next
 
-        c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, n.GetAsVector3F(), ModelElementFinder.ToleranceType.PRECISION_HIGH)
+        c = DirectCast(n, Element).model.Elements.CatchComputationalNode(1, n.GetAsVector3F(), ModelElementFinder.ToleranceType.DXF)
 
         Return c
     End Function
@@ -969,9 +969,9 @@ Public Class LineFoundationOperations
         End If
         v1.Sum(n.GetAsVector3F)
 
-        c = DirectCast(lf, Element).model.Elements.CatchComputationalNode(1, v1, ModelElementFinder.ToleranceType.PRECISION_HIGH)
+        c = DirectCast(lf, Element).model.Elements.CatchComputationalNode(1, v1, ModelElementFinder.ToleranceType.DXF)
         If c Is Nothing Then
-            c = DirectCast(lf, Element).model.Elements.CatchComputationalNode(1, n.GetAsVector3F(), ModelElementFinder.ToleranceType.PRECISION_HIGH)
+            c = DirectCast(lf, Element).model.Elements.CatchComputationalNode(1, n.GetAsVector3F(), ModelElementFinder.ToleranceType.DXF)
         End If
 
         Return c

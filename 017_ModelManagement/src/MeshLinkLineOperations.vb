@@ -161,11 +161,11 @@ Public Class MeshLinkLineOperations
     ''' both lack a mesh conditioner or have equal overriding features. Each failure after the count
     ''' check shows a message and returns False.
     ''' </summary>
-    Public Shared Function CheckPanelToMerge(wall As Wall, points As TDBPointCollection, ByRef _elementSelectable As List(Of Panel)) As Boolean
+    Public Shared Function CheckPanelToMerge(wall As Wall, points As TDBPointCollection, ByRef _elementSelectable As List(Of _3DMCore.Panel)) As Boolean
 
 
         Dim elementSelectable As Object = New Object()
-        Dim panelSelectables As New List(Of Panel) ' (3DMCore.Element) oggetto di generazione
+        Dim panelSelectables As New List(Of _3DMCore.Panel) ' (3DMCore.Element) oggetto di generazione
 
         'controlliamo se nel punto c'è già un elemento, tutto ciò è identico al caso della from Node To Node.
 
@@ -192,8 +192,8 @@ Public Class MeshLinkLineOperations
         ' Any count other than two returns False without a message, for example when one point
         ' hits more than one panel.
         If panelSelectables.Count = 2 Then
-            Dim aFace As Panel = panelSelectables.Item(0)
-            Dim toBeMerged As Panel = panelSelectables.Item(1)
+            Dim aFace As _3DMCore.Panel = panelSelectables.Item(0)
+            Dim toBeMerged As _3DMCore.Panel = panelSelectables.Item(1)
 
             'if the two faces have a common side
             Dim nodes_to_be_removed As New List(Of Node)

@@ -31,7 +31,7 @@ Public Class ModelCopy
 
                             ' Only frames with FrameFunction Frame_Solaio are copied, for columns
                             ' and beams alike.
-                            If gframe.FrameFunction = Frame.FrameFunctionEnum.Frame_Solaio Then
+                            If gframe.FrameFunction = Frame.FrameFunctionEnum.Standard Then
 
                                 CopyColumnTo(model, gframe, currentLevel, newLevel, scale)
 
@@ -39,7 +39,7 @@ Public Class ModelCopy
 
                         ElseIf Not gframe.Column Then
 
-                            If copyBeams AndAlso gframe.FrameFunction = Frame.FrameFunctionEnum.Frame_Solaio Then
+                            If copyBeams AndAlso gframe.FrameFunction = Frame.FrameFunctionEnum.Standard Then
 
                                 CopyBeamTo(model, gframe, currentLevel, newLevel, addbeams, scale)
 
@@ -161,7 +161,7 @@ Public Class ModelCopy
         Dim pts As New List(Of SnapPoint)
         For j As Integer = 0 To oldSolaio.Node.Count() - 1
             Dim sp As New SnapPoint
-            sp.SetSnap(SnapTypeEnum.Punto, oldSolaio.Node(j).GetAsTDBPoint)
+            sp.SetSnap(SnapTypeEnum.NearPoint, oldSolaio.Node(j).GetAsTDBPoint)
             pts.Add(sp)
         Next
         Dim newCorpo2 As SimpleBody = Nothing
@@ -287,9 +287,9 @@ Public Class ModelCopy
             ' through Hbot and Htop.
             Dim p1 As New TDBPoint(op.GlobalPoints(0).x, op.GlobalPoints(0).y, 0, False)
             Dim p2 As New TDBPoint(op.GlobalPoints(2).x, op.GlobalPoints(2).y, 0, False)
-            sp1.SetSnap(BaseLyr.SnapTypeEnum.Punto, p1)
+            sp1.SetSnap(BaseLyr.SnapTypeEnum.NearPoint, p1)
             pts.Add(sp1)
-            sp2.SetSnap(BaseLyr.SnapTypeEnum.Punto, p2)
+            sp2.SetSnap(BaseLyr.SnapTypeEnum.NearPoint, p2)
             pts.Add(sp2)
             'rimango all'interno del livello di piano
             Dim currentLevelDown As Single
@@ -320,23 +320,23 @@ Public Class ModelCopy
                 ModelDesigner.Htop = ModelDesigner.Hbot + height - dimz
             End If
             Dim newOp As TDBGeometryRegion = New TDBGeometryRegion(model)
-            ModelDesigner.TryAddOpening(model, newLevel, wall, , pts, True, newOp, False, trace, Nothing, True)
+            ModelDesigner.TryAddOpening(model, newLevel, wall, BaseMain.PreFilterContextEnum.WallContext, pts, True, newOp, False, trace, Nothing, True)
             If op.Finishment IsNot Nothing Then
                 Select Case op.Finishment.Finishment
                     Case OpeningFinishment.FinishmentEnum.Architrave
                         OpeningOperations.CreateArchitraveOnOpening(newOp, op.Finishment.ArchitraveAmmorsLeft, op.Finishment.ArchitraveAmmorsRight, op.Finishment.FrameFormat, False)
-                    Case OpeningFinishment.FinishmentEnum.FrameSurrounding
+                    Case OpeningFinishment.FinishmentEnum.Surrounding
                         OpeningOperations.CreateFrameSurroundingOpening(newOp, op.Finishment.FrameFormat, op.Finishment.SurroundingDoor, False, False)
                 End Select
             End If
 
-            ' Only ArchThickness is carried over. The new arch is always created as
-            ' BurattoliniArch, whatever the source arch was.
+            ' Only ArchThickness is carried over. The new arch always gets the default nine
+            ' voussoirs, whatever the source arch had.
             If op.Finishment2 IsNot Nothing Then
                 Dim procArch As New ArchData
                 procArch.Thickness = op.Finishment2.ArchThickness
                 procArch.ForceOnRegionTop = False
-                OpeningOperations.CreateArchOnTop(newOp, procArch, OpeningFinishment.FinishmentEnum2.BurattoliniArch, Nothing)
+                OpeningOperations.CreateArchOnTop(newOp, procArch, 9, Nothing)
 
             End If
         End If
@@ -363,13 +363,13 @@ Public Class ModelCopy
         ' The second coordinate carries the scaled height, not the plan y, and z is 0.
         Dim p1 As New TDBPoint(r.GlobalPoints(0).x, newLevelDown + (r.GlobalPoints(0).z - currentLevelDown) * scale, 0, False)
         Dim p2 As New TDBPoint(r.GlobalPoints(2).x, newLevelDown + (r.GlobalPoints(2).z - currentLevelDown) * scale, 0, False)
-        sp1.SetSnap(BaseLyr.SnapTypeEnum.Punto, p1)
+        sp1.SetSnap(BaseLyr.SnapTypeEnum.NearPoint, p1)
         pts.Add(sp1)
-        sp2.SetSnap(BaseLyr.SnapTypeEnum.Punto, p2)
+        sp2.SetSnap(BaseLyr.SnapTypeEnum.NearPoint, p2)
         pts.Add(sp2)
 
 
-        ModelDesigner.TryAddReinforceDamage(model, newLevel, newtr.wall, , New PanelOverridingFeatures(r.OverridingFeatures), pts, True, trace, False, False, , False, Nothing, Nothing)
+        ModelDesigner.TryAddReinforceDamage(model, newLevel, newtr.wall, BaseMain.PreFilterContextEnum.WallContext, New PanelOverridingFeatures(r.OverridingFeatures), pts, True, trace, False, False, , False, Nothing, Nothing)
     End Sub
 
     Public Shared Sub CopiaAllaQuotaInferiore(ByRef model As Model, ByRef currentLevel As TDBFloorLevel, ByVal SelectionOnly As Boolean, ByVal CopyOpenings As Boolean, ByVal CopyMeshModifier As Boolean, ByVal CopyTraces As Boolean, ByVal CopySimpleBody As Boolean, ByVal CopyBeams As Boolean, ByVal CopyColumns As Boolean)
@@ -458,7 +458,7 @@ Public Class ModelCopy
                 Dim oldList As List(Of TDBGeometryFrame) = Nothing
                 Dim gfrs As TDBGeometryFrameCollection = ModelSelector.GetSelectedBeams(oldList)
                 For Each gframe As TDBGeometryFrame In gfrs
-                    If gframe.FrameFunction = Frame.FrameFunctionEnum.Frame_Solaio Then
+                    If gframe.FrameFunction = Frame.FrameFunctionEnum.Standard Then
                         CopyBeamTo(model, gframe, currentLevel, newLevel, True, scale)
                     End If
 
@@ -468,7 +468,7 @@ Public Class ModelCopy
                 Dim oldList As List(Of TDBGeometryFrame) = Nothing
                 Dim gfrs As TDBGeometryFrameCollection = ModelSelector.GetSelectedColumns(oldList)
                 For Each gframe As TDBGeometryFrame In gfrs
-                    If gframe.FrameFunction = Frame.FrameFunctionEnum.Frame_Solaio Then
+                    If gframe.FrameFunction = Frame.FrameFunctionEnum.Standard Then
                         CopyColumnTo(model, gframe, currentLevel, newLevel, scale)
                     End If
                 Next

@@ -38,8 +38,8 @@ Partial Public Class ModelDesigner
         'trover le tracce su cui cadono i vertici
         If trace Is Nothing Then
             If _PreFilterContext = PreFilterContextEnum.LevelContext Then
-                tcltop = FindTraceAtPoint(model, nodes(0).Point, uplev, _PreFilterContext, ModeOfUseEnum.Opening)
-                tclbot = FindTraceAtPoint(model, nodes(1).Point, uplev, _PreFilterContext, ModeOfUseEnum.Opening)
+                tcltop = FindTraceAtPoint(model, nodes(0).Point, uplev, _PreFilterContext, ModeOfUseEnum.DesignOpening)
+                tclbot = FindTraceAtPoint(model, nodes(1).Point, uplev, _PreFilterContext, ModeOfUseEnum.DesignOpening)
             Else
                 tcltop = New List(Of Trace)
                 tclbot = New List(Of Trace)
@@ -118,7 +118,7 @@ Partial Public Class ModelDesigner
             initialPoint.z = 0
             finalPoint.z = 0
 
-            region = New TDBGeometryRegion(model, up, "Opening")
+            region = New TDBGeometryRegion(model, up, "Opening", Nothing, False, False)
             region.Points.Clear()
             ' Corners go in the order (x1,y1), (x2,y1), (x2,y2), (x1,y2).
             ' AddGuideLineFromRegion reads corners 0 and 2 as opposite corners, so this order
@@ -142,7 +142,7 @@ Partial Public Class ModelDesigner
         ElseIf _PreFilterContext = PreFilterContextEnum.WallContext Then
             initialPoint = nodes(0).Point.GetAsVector3F
             finalPoint = nodes(1).Point.GetAsVector3F
-            region = New TDBGeometryRegion(model, up, "Opening")
+            region = New TDBGeometryRegion(model, up, "Opening", Nothing, False, False)
             region.Points.Clear()
             region.Points.Add(New TDBPoint(initialPoint.x, initialPoint.y))
             region.Points.Add(New TDBPoint(finalPoint.x, initialPoint.y))
@@ -199,7 +199,7 @@ Partial Public Class ModelDesigner
     ''' <summary>
     ''' Uses the shared _nodes as the two points.
     ''' </summary>
-    Private Shared Function TryAddOpening(ByRef model As Model, ByRef uplev As TDBFloorLevel, ByRef wall As Wall, ByVal _PreFilterContext As PreFilterContextEnum) As Boolean
+    Private Overloads Shared Function TryAddOpening(ByRef model As Model, ByRef uplev As TDBFloorLevel, ByRef wall As Wall, ByVal _PreFilterContext As PreFilterContextEnum) As Boolean
         Return TryAddOpening(model, uplev, wall, _PreFilterContext, _nodes)
     End Function
 
@@ -230,7 +230,7 @@ Partial Public Class ModelDesigner
     ''' </summary>
     Public Overloads Shared Function TryAddReinforceDamage(ByRef model As Model, ByRef uplev As TDBFloorLevel, ByRef wall As Wall, ByVal _PreFilterContext As PreFilterContextEnum,
                                                            ByVal OverridingFeatures As PanelOverridingFeatures, ByVal nodes As List(Of SnapPoint), Optional ByVal ExcludeUndo As Boolean = False,
-                                                           Optional ByVal trace As Trace = Nothing, Optional ByVal fromCopy As Boolean = False, Optional ByVal silent As Boolean = False, Optional ByVal typegroup As ElementGroup.TypeGroupEnum = ElementGroup.TypeGroupEnum.SingleBlock,
+                                                           Optional ByVal trace As Trace = Nothing, Optional ByVal fromCopy As Boolean = False, Optional ByVal silent As Boolean = False, Optional ByVal typegroup As ElementGroup.TypeGroupEnum = ElementGroup.TypeGroupEnum.NotSpecified,
                                                            Optional ByRef dsa As Boolean = False,
                                                            Optional ByRef addedReinfDamage As TDBGeometryRegion = Nothing,
                                                            Optional ByVal regToEdit As TDBGeometryRegion = Nothing) As Boolean
@@ -250,8 +250,8 @@ Partial Public Class ModelDesigner
         'trover le tracce su cui cadono i vertici
         If trace Is Nothing Then
             ' The lookup is restricted to the given wall.
-            tcltop = FindTraceAtPoint(model, nodes(0).Point, uplev, _PreFilterContext, ModeOfUseEnum.AreaRF_A, False, False, wall)
-            tclbot = FindTraceAtPoint(model, nodes(1).Point, uplev, _PreFilterContext, ModeOfUseEnum.AreaRF_A, False, False, wall)
+            tcltop = FindTraceAtPoint(model, nodes(0).Point, uplev, _PreFilterContext, ModeOfUseEnum.DesignReinforcementDamage, False, False, wall)
+            tclbot = FindTraceAtPoint(model, nodes(1).Point, uplev, _PreFilterContext, ModeOfUseEnum.DesignReinforcementDamage, False, False, wall)
 
             Dim sel = From x In tcltop Where tclbot.Contains(x)
             Dim temp = From x In sel Select x
@@ -400,7 +400,7 @@ Partial Public Class ModelDesigner
     ''' <summary>
     ''' Uses the shared _nodes as the two points.
     ''' </summary>
-    Private Shared Function TryAddReinforceDamage(ByRef model As Model, uplev As TDBFloorLevel, wall As Wall, _PreFilterContext As PreFilterContextEnum,
+    Private Overloads Shared Function TryAddReinforceDamage(ByRef model As Model, uplev As TDBFloorLevel, wall As Wall, _PreFilterContext As PreFilterContextEnum,
                                                   OverridingFeatures As PanelOverridingFeatures) As Boolean
         Return TryAddReinforceDamage(model, uplev, wall, _PreFilterContext, OverridingFeatures, _nodes)
     End Function

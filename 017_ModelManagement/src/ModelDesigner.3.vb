@@ -106,10 +106,10 @@ Partial Public Class ModelDesigner
             ' values pass through unchanged.
             If swap Then
                 Select Case plumbing
-                    Case TDBDrawingTool.PlumbingType.RIGHT
-                        plumbing = TDBDrawingTool.PlumbingType.LEFT
-                    Case TDBDrawingTool.PlumbingType.LEFT
-                        plumbing = TDBDrawingTool.PlumbingType.RIGHT
+                    Case TDBDrawingTool.PlumbingType.RightOrExternal
+                        plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
+                    Case TDBDrawingTool.PlumbingType.LeftOrInternal
+                        plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
                 End Select
             End If
             tr.Plumbing = plumbing
@@ -126,7 +126,7 @@ Partial Public Class ModelDesigner
 
                 Dim reg As TDBGeometryRegion = Nothing
                 If _regions Is Nothing Then
-                    reg = New TDBGeometryRegion(model, tr, w.ElementName(False))
+                    reg = New TDBGeometryRegion(model, tr, w.ElementName(False), Nothing, True, False)
                     reg.SetFrom(tr)
 
                     ' The default region is a quadrilateral. Corners 0 and 1 sit under node 0
@@ -148,7 +148,7 @@ Partial Public Class ModelDesigner
                     reg.DoMeshOne()
                 Else
                     ' The supplied regions are moved to the new trace and meshed again.
-                    For Each regi As TDBWallRegion In _regions
+                    For Each regi As TDBGeometryRegion In _regions
                         regi.Trace = tr
                         tr.Regions.Add(regi)
                         regi.DoMeshOne()
@@ -238,10 +238,10 @@ Partial Public Class ModelDesigner
 
             If _swapped Then
                 Select Case plumbing
-                    Case TDBDrawingTool.PlumbingType.RIGHT
-                        plumbing = TDBDrawingTool.PlumbingType.LEFT
-                    Case TDBDrawingTool.PlumbingType.LEFT
-                        plumbing = TDBDrawingTool.PlumbingType.RIGHT
+                    Case TDBDrawingTool.PlumbingType.RightOrExternal
+                        plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
+                    Case TDBDrawingTool.PlumbingType.LeftOrInternal
+                        plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
                 End Select
             End If
             tr.Plumbing = plumbing
@@ -263,7 +263,7 @@ Partial Public Class ModelDesigner
             Else
                 If tr.Format IsNot Nothing Then
                     Dim reg As TDBGeometryRegion = Nothing
-                    reg = New TDBGeometryRegion(model, tr, w.ElementName(False))
+                    reg = New TDBGeometryRegion(model, tr, w.ElementName(False), Nothing, True, False)
                     reg.SetFrom(tr)
                     reg.GlobalPoints(0) = tr.cs1.Point.GetAsVector3F
                     reg.GlobalPoints(1) = tr.cs2.Point.GetAsVector3F
@@ -306,7 +306,7 @@ Partial Public Class ModelDesigner
                 Call GuideLineOperations.TryAddPlanGuideLineY(model, tr.cs2.Point.x, uplev)
             End If
 
-            TraceOperations.UpdateTympanumLine(tr, l_layer:=0.1)
+            TraceOperations.UpdateTympanumLine(tr, tol:=0.1)
 
         Next
 
@@ -328,7 +328,7 @@ Partial Public Class ModelDesigner
         If SourceTrace IsNot Nothing Then
             For Each reg As TDBGeometryRegion In SourceTrace.Regions
                 If reg.FillRegular Then
-                    Dim newreg As New TDBGeometryRegion(tr.model, tr, tr.wall.ElementName(False), reg.Format)
+                    Dim newreg As New TDBGeometryRegion(tr.model, tr, tr.wall.ElementName(False), reg.Format, True, False)
                     newreg.OverridingFeatures = reg.OverridingFeatures
                     Dim valie(3) As Boolean
                     For i = 0 To 3
@@ -473,7 +473,7 @@ Partial Public Class ModelDesigner
                         ' values are written back there.
                         region.Points.TDBPointCollection(2).y = pI.z
                         region.Points.TDBPointCollection(3).y = pF.z
-                        Call TraceOperations.UpdateTympanumLine(region.Trace, l_layer:=0.1)
+                        Call TraceOperations.UpdateTympanumLine(region.Trace, tol:=0.1)
 
                     End If
 
@@ -514,7 +514,7 @@ Partial Public Class ModelDesigner
                                 region.Points.TDBPointCollection(3).y = pF.z
 
                                 If region.IsTympanum Then
-                                    Call TraceOperations.UpdateTympanumLine(region.Trace, l_layer:=0.1)
+                                    Call TraceOperations.UpdateTympanumLine(region.Trace, tol:=0.1)
                                 End If
 
                             End If
@@ -539,10 +539,10 @@ Partial Public Class ModelDesigner
         Dim re As Boolean
         Dim p1 As SnapPoint = New SnapPoint
         p1.Point = point1
-        p1.SnapType = BaseLyr.SnapTypeEnum.CSNode
+        p1.SnapType = BaseLyr.SnapTypeEnum.EndPoint
         Dim p2 As SnapPoint = New SnapPoint
         p2.Point = point2
-        p2.SnapType = BaseLyr.SnapTypeEnum.CSNode
+        p2.SnapType = BaseLyr.SnapTypeEnum.EndPoint
         _nodes.Add(p1)
         _nodes.Add(p2)
 

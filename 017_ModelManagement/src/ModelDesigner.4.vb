@@ -67,7 +67,7 @@ Partial Public Class ModelDesigner
             ' wall.
             If w.Id < 0 OrElse Not model.Elements.Walls.Contains(w) Then
                 Dim refSys = w.GetReferenceSystem()
-                w = model.Elements.AddWall(WallTemplate.WallTypeEnum.NOT_STRUCTURED, False)
+                w = model.Elements.AddWall(1, False)
                 w.SetMainReferenceSystem(refSys)
             End If
 
@@ -75,8 +75,8 @@ Partial Public Class ModelDesigner
             Dim tr As Trace = Nothing
 
             'trovo qual è il livello superiore e inferiore per calcolo area
-            Dim uplevel = model.Levels.get_TDBFloorLevelCollection(model.Levels.FindLevel(Math.Max(Nodes(0).Point.y, Nodes(1).Point.y), False))
-            Dim fllow = model.Levels.get_TDBFloorLevelCollection(model.Levels.FindLevel(Math.Min(Nodes(0).Point.y, Nodes(1).Point.y), False))
+            Dim uplevel = model.Levels.TDBFloorLevelCollection(model.Levels.FindLevel(Math.Max(Nodes(0).Point.y, Nodes(1).Point.y), False))
+            Dim fllow = model.Levels.TDBFloorLevelCollection(model.Levels.FindLevel(Math.Min(Nodes(0).Point.y, Nodes(1).Point.y), False))
             ' FindLevel can return a level above the lower click. If that level is more than 0.01
             ' above it, step down one level. For example, level 3.0 found for y = 2.5 gives the
             ' level below. If there is no level below, lquota falls back to BaseLevel.
@@ -91,8 +91,8 @@ Partial Public Class ModelDesigner
             End If
 
             'preservo i muri sovrapposti
-            Dim SameTrs = FindTraceAtPoint(model, Nodes(0).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.InheritanceValue, False, False, w) 'cerco le traccie a quel punto
-            Dim Trs = FindTraceAtPoint(model, Nodes(1).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.InheritanceValue, False, False, w) 'cerco le traccie a quel punto
+            Dim SameTrs = FindTraceAtPoint(model, Nodes(0).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.DesignTraceWB, False, False, w) 'cerco le traccie a quel punto
+            Dim Trs = FindTraceAtPoint(model, Nodes(1).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.DesignTraceWB, False, False, w) 'cerco le traccie a quel punto
             ' This query is lazy and is evaluated again at Count and at First. It holds traces
             ' found at both clicked points, which are reused instead of creating a new one.
             Dim SameTrsWithoutHosting = (From x In SameTrs Where Trs.Contains(x) Select x) 'cerco le traccie sovrapposte al punto
@@ -151,10 +151,10 @@ Partial Public Class ModelDesigner
                 ' exchanged; other plumbing types pass through unchanged.
                 If isReversed Then
                     Select Case plumbing
-                        Case TDBDrawingTool.PlumbingType.Settic_pit
-                            plumbing = TDBDrawingTool.PlumbingType.Plughole
-                        Case TDBDrawingTool.PlumbingType.Plughole
-                            plumbing = TDBDrawingTool.PlumbingType.Settic_pit
+                        Case TDBDrawingTool.PlumbingType.LeftOrInternal
+                            plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
+                        Case TDBDrawingTool.PlumbingType.RightOrExternal
+                            plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
                     End Select
                 End If
                 tr.Plumbing = plumbing
@@ -259,13 +259,13 @@ Partial Public Class ModelDesigner
             Next
             Dim lastIndex As Integer = w.Traces.GetLastIndex() + 1
 
-            Dim uplevel = model.Levels.get_TDBFloorLevelCollection(model.Levels.FindLevel(ymax, False))
+            Dim uplevel = model.Levels.TDBFloorLevelCollection(model.Levels.FindLevel(ymax, False))
             ' fllow is the level below the one holding ymax and can be Nothing.
             Dim fllow = uplevel.LevelDown
 
             'preservo i muri sovrapposti
-            Dim SameTrs = FindTraceAtPoint(model, Nodes(0).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.InheritanceValue, False, False, w) 'cerco le traccie a quel punto
-            Dim Trs = FindTraceAtPoint(model, Nodes(1).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.InheritanceValue, False, False, w) 'cerco le traccie a quel punto
+            Dim SameTrs = FindTraceAtPoint(model, Nodes(0).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.DesignTraceWB, False, False, w) 'cerco le traccie a quel punto
+            Dim Trs = FindTraceAtPoint(model, Nodes(1).Point, uplevel, BaseLyr.BaseMain.PreFilterContextEnum.Other, ModeOfUseEnum.DesignTraceWB, False, False, w) 'cerco le traccie a quel punto
             Dim SameTrsWithoutHosting = (From x In SameTrs Where Trs.Contains(x) Select x) 'cerco le traccie sovrapposte al punto
 
             Dim PointGlobal0 = New TDBPoint(w.ConvertFromWBToGlobal(Nodes(0).Point))
@@ -312,10 +312,10 @@ Partial Public Class ModelDesigner
                 tr.Format = format
                 If isReversed Then
                     Select Case plumbing
-                        Case TDBDrawingTool.PlumbingType.Settic_pit
-                            plumbing = TDBDrawingTool.PlumbingType.Plughole
-                        Case TDBDrawingTool.PlumbingType.Plughole
-                            plumbing = TDBDrawingTool.PlumbingType.Settic_pit
+                        Case TDBDrawingTool.PlumbingType.LeftOrInternal
+                            plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
+                        Case TDBDrawingTool.PlumbingType.RightOrExternal
+                            plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
                     End Select
                 End If
 
@@ -372,7 +372,7 @@ Partial Public Class ModelDesigner
         ret = False
 
 
-        If CType(format, FoundationTemplate).FoundationType = FoundationTemplate.FoundationTypeEnum.Rigid Then
+        If CType(format, FoundationTemplate).FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationTrace Then
             ' A rigid foundation with zero width is refused.
             If CType(format, FoundationTemplate).RigidFoundationWidth = 0 Then
                 ShowMessage.ShowMsg("Impossibile creare la fondazione alla base perchè il formato " + format.ToString + " ha una larghezza nulla. Scegliere un formato differente o definire una larghezza non nulla per il formato " + format.ToString + ".", MsgBoxStyle.Critical, "3DMacro", False, False, -1)
@@ -382,7 +382,7 @@ Partial Public Class ModelDesigner
         End If
 
         ' The level below uplev must not be seismic, unless it is the base level itself.
-        If model.BaseLevel <> uplev.GetLevelDown AndAlso model.Levels.get_TDBFloorLevelCollection(model.Levels.FindLevel(uplev.GetLevelDown, False)).Seismic Then
+        If model.BaseLevel <> uplev.GetLevelDown AndAlso model.Levels.TDBFloorLevelCollection(model.Levels.FindLevel(uplev.GetLevelDown, False)).Seismic Then
             ShowMessage.ShowMsg("Impossibile creare la fondazione alla base perchè la quota inferiore è ralsalix.", MsgBoxStyle.Critical, "3DMacro", False, False, -1)
             ClearTempNodes()
             Return False
@@ -442,10 +442,10 @@ Partial Public Class ModelDesigner
             tr.ModifiedState.SetModifiedGeometry(0.0F)
             If isReversed Then
                 Select Case plumbing
-                    Case TDBDrawingTool.PlumbingType.Settic_pit
-                        plumbing = TDBDrawingTool.PlumbingType.Plughole
-                    Case TDBDrawingTool.PlumbingType.Plughole
-                        plumbing = TDBDrawingTool.PlumbingType.Settic_pit
+                    Case TDBDrawingTool.PlumbingType.LeftOrInternal
+                        plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
+                    Case TDBDrawingTool.PlumbingType.RightOrExternal
+                        plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
                 End Select
             End If
             tr.Plumbing = plumbing

@@ -27,7 +27,7 @@ Partial Public Class ModelDesigner
         If byCoordinate Then
             Dim i As Integer
             For i = 0 To _nodes.Count - 1
-                If _nodes(i).Point.IsCoincidentWith(Point) Then
+                If _nodes(i).Point.IsCoincidentWith(Point, ModelElementFinder.MinTolerance) Then
                     nonPresente = False
                 End If
             Next
@@ -35,7 +35,7 @@ Partial Public Class ModelDesigner
             ' Without coordinates, the duplicate test compares only against firstnode. A snap
             ' on the first node is therefore skipped for every j.
             If firstnode IsNot Nothing Then
-                If firstnode.IsCoincidentWith(_snapFounded.Point) Then
+                If firstnode.IsCoincidentWith(_snapFounded.Point, ModelElementFinder.MinTolerance) Then
                     nonPresente = False
                 End If
             End If
@@ -45,7 +45,7 @@ Partial Public Class ModelDesigner
         If nonPresente Then
             If byCoordinate Then
                 Dim snap As New SnapPoint()
-                snap.SetSnap(SnapTypeEnum.NOSNAP, Point)
+                snap.SetSnap(SnapTypeEnum.None, Point)
                 _nodes.Add(snap)
             Else
                 Dim snp1 As New SnapPoint()
@@ -138,7 +138,7 @@ Partial Public Class ModelDesigner
 
             'check of coincidence with columns
             If model.PlanIntersections.FindPoint(_nodes(0).Point, 10) Is Nothing Then
-                If model.Behaviour = Model.BehaviourType.LightBehaviour Then
+                If model.Behaviour = Model.BehaviourType.InPlane Then
                     For Each gfr As TDBGeometryFrame In CType(model.Elements.Walls.WallCollection(0), Surface).Traces.TraceCollection(0).GFrames
                         If gfr.Column Then
                             ' Columns are looked for only in the first trace of the first
@@ -194,7 +194,7 @@ Partial Public Class ModelDesigner
                                                         ByVal uplev As TDBFloorLevel,
                                                         ByVal format As FrameTemplate,
                                                         ByVal plumbing As TDBDrawingTool.PlumbingType,
-                                                        Optional ByVal modeofuse As ModeOfUseEnum = ModeOfUseEnum.Column,
+                                                        Optional ByVal modeofuse As ModeOfUseEnum = ModeOfUseEnum.DesignColumn,
                                                         Optional ByVal firstColumn As Integer = -1,
                                                         Optional ByVal _PreFilterContext As BaseMain.PreFilterContextEnum = BaseMain.PreFilterContextEnum.PlanPreFilterContext,
                                                         Optional ByRef Wall As Wall = Nothing) As Boolean
@@ -225,7 +225,7 @@ Partial Public Class ModelDesigner
                                       ByVal plumbing As TDBDrawingTool.PlumbingType,
                                       ByVal _PreFilterContext As BaseMain.PreFilterContextEnum,
                                       Optional ByVal firstColumn As Integer = -1,
-                                      Optional ByVal modeofuse As ModeOfUseEnum = ModeOfUseEnum.Beam) As Boolean
+                                      Optional ByVal modeofuse As ModeOfUseEnum = ModeOfUseEnum.DesignBeam) As Boolean
 
         ' A beam always needs two picked ends in either context.
         If _nodes.Count < 2 Then Return False
@@ -254,7 +254,7 @@ Partial Public Class ModelDesigner
     ''' <param name="zeta">z assunte dal telaio</param>
     ''' <returns></returns>
     Public Shared Function TryAddGFrame(ByVal model As Model, ByVal uplev As TDBFloorLevel, ByVal format As FrameTemplate, ByVal plumbing As TDBDrawingTool.PlumbingType,
-   Optional ByVal modeofuse As ModeOfUseEnum = ModeOfUseEnum.Column, Optional firstColumn As Integer = -1, Optional ExcludeUndo As Boolean = False, Optional zeta() As Single = Nothing) As Boolean
+   Optional ByVal modeofuse As ModeOfUseEnum = ModeOfUseEnum.DesignColumn, Optional firstColumn As Integer = -1, Optional ExcludeUndo As Boolean = False, Optional zeta() As Single = Nothing) As Boolean
         ret = False
         Dim col As Boolean
         Dim pts(1) As Vector3F
@@ -280,7 +280,7 @@ Partial Public Class ModelDesigner
             pts(0).z = level
             pts(1).z = uplev.Level
             col = True
-            If modeofuse = ModeOfUseEnum.PlanPost Then snap = _nodes(0)
+            If modeofuse = ModeOfUseEnum.DesignColumn Then snap = _nodes(0)
 
         ElseIf _nodes.Count = 2 Then
             pts(0) = _nodes(0).Point.GetAsVector3F
@@ -372,8 +372,8 @@ Partial Public Class ModelDesigner
         ' Both ends snap to existing nodes within the large tolerance, so the frame's ends and
         ' length come from the caught nodes, not from pts. Keeper nodes are cleared first so
         ' the catch starts from an empty keeper.
-        Dim n As Node = model.Elements.CatchNode(100, pts(0).x, pts(0).y, pts(0).z, ModelElementFinder.ToleranceType.Large, True)
-        Dim n1 As Node = model.Elements.CatchNode(100, pts(1).x, pts(1).y, pts(1).z, ModelElementFinder.ToleranceType.Large, True)
+        Dim n As Node = model.Elements.CatchNode(100, pts(0).x, pts(0).y, pts(0).z, ModelElementFinder.ToleranceType.Pick, True)
+        Dim n1 As Node = model.Elements.CatchNode(100, pts(1).x, pts(1).y, pts(1).z, ModelElementFinder.ToleranceType.Pick, True)
 
         Dim t As Trace = CType(model.Elements.Walls.WallCollection(0), Surface).Traces.TraceCollection(0)
 
@@ -430,8 +430,8 @@ Partial Public Class ModelDesigner
 
         t.GFrames.Add(gfr)
         gfr.AutoPositioning = True
-        gfr.Orientation = Frame.SectionOrientationEnum.AlongY
-        If gfr.Column Then gfr.Orientation = Frame.SectionOrientationEnum.AlongZ
+        gfr.Orientation = Frame.SectionOrientationEnum.Axis2
+        If gfr.Column Then gfr.Orientation = Frame.SectionOrientationEnum.Axis3
 
         Dim p As New TDBPoint(CType(gfr, TDBObjectLine).v0)
         Dim p1 As New TDBPoint(CType(gfr, TDBObjectLine).v1)
@@ -442,7 +442,7 @@ Partial Public Class ModelDesigner
             p1.y = CType(gfr, TDBObjectLine).v1.z
         End If
         gfr.NewArrow(p, p1)
-        gfr.SetAutoAttach(True, Frame.AttachType.SurfaceAttachment)
+        GFrameOperations.SetAutoAttach(gfr, True, Frame.AttachType.Both)
         SetAfferenceWallToUpdate(gfr, model)
 
         If model.AutoGuideLines Then
@@ -478,7 +478,7 @@ Partial Public Class ModelDesigner
     ''' <param name="format">formato telaio</param>
     ''' <param name="plumbing">sviluppo verticale del frame</param>
     ''' <returns></returns>
-    Public Shared Function TryAddGFrameWB(ByVal model As Model, ByRef wall As Wall, ByVal format As FrameTemplate, ByVal plumbing As TDBDrawingTool.PlumbingType, Optional modeofuse As ModeOfUseEnum = ModeOfUseEnum.Column, Optional firstColumn As Integer = -1, Optional ExcludeUndo As Boolean = False) As Boolean
+    Public Shared Function TryAddGFrameWB(ByVal model As Model, ByRef wall As Wall, ByVal format As FrameTemplate, ByVal plumbing As TDBDrawingTool.PlumbingType, Optional modeofuse As ModeOfUseEnum = ModeOfUseEnum.DesignColumn, Optional firstColumn As Integer = -1, Optional ExcludeUndo As Boolean = False) As Boolean
         ret = False
         If _nodes.Count <> 2 Then Return ret
         Dim col As Boolean
@@ -509,9 +509,9 @@ Partial Public Class ModelDesigner
         ' Any mode of use other than Column or Beam leaves col False, so the frame is built as
         ' a beam.
         Select Case modeofuse
-            Case ModeOfUseEnum.Column
+            Case ModeOfUseEnum.DesignColumn
                 col = True
-            Case ModeOfUseEnum.Beam
+            Case ModeOfUseEnum.DesignBeam
                 col = False
         End Select
 
@@ -520,16 +520,16 @@ Partial Public Class ModelDesigner
             Return False
         End If
 
-        Dim n As Node = model.Elements.CatchComputationalNode(1, pointglob(0).x, pointglob(0).y, pointglob(0).z, ModelElementFinder.ToleranceType.Large)
-        Dim n1 As Node = model.Elements.CatchComputationalNode(1, pointglob(1).x, pointglob(1).y, pointglob(1).z, ModelElementFinder.ToleranceType.Large)
+        Dim n As Node = model.Elements.CatchComputationalNode(1, pointglob(0).x, pointglob(0).y, pointglob(0).z, ModelElementFinder.ToleranceType.Pick)
+        Dim n1 As Node = model.Elements.CatchComputationalNode(1, pointglob(1).x, pointglob(1).y, pointglob(1).z, ModelElementFinder.ToleranceType.Pick)
 
         Dim f As Node = model.Finder.FindNode(n)
         Dim f1 As Node = model.Finder.FindNode(n1)
 
         ' The end node comes from the computational nodes when the finder knows the caught
         ' node. Otherwise it falls back to catching a regular node at the same global point.
-        If f Is Nothing Then f = model.Elements.CatchNode(1, pointglob(0).x, pointglob(0).y, pointglob(0).z, ModelElementFinder.ToleranceType.Large, False)
-        If f1 Is Nothing Then f1 = model.Elements.CatchNode(1, pointglob(1).x, pointglob(1).y, pointglob(1).z, ModelElementFinder.ToleranceType.Large, False)
+        If f Is Nothing Then f = model.Elements.CatchNode(1, pointglob(0).x, pointglob(0).y, pointglob(0).z, ModelElementFinder.ToleranceType.Pick, False)
+        If f1 Is Nothing Then f1 = model.Elements.CatchNode(1, pointglob(1).x, pointglob(1).y, pointglob(1).z, ModelElementFinder.ToleranceType.Pick, False)
 
         Dim params As New Vector3F
         Dim dist As Single = UtilBase.DistanceBetween(f.GetAsVector3F, f1.GetAsVector3F)
@@ -557,8 +557,8 @@ Partial Public Class ModelDesigner
 
         ' Tile frames are left without surface auto-attach. Other formats follow the model's
         ' auto-attach setting.
-        If format.FrameType <> FrameTemplate.FrameTypeEnum.TILE Then
-            gfr.SetAutoAttach(model.DSA_autoattach, Frame.AttachType.SurfaceAttachment)
+        If format.FrameType <> FrameTemplate.FrameTypeEnum.Tie Then
+            GFrameOperations.SetAutoAttach(gfr, model.DSA_autoattach, Frame.AttachType.Both)
 
         End If
 
@@ -573,8 +573,8 @@ Partial Public Class ModelDesigner
         gfr.Trace = t
         t.GFrames.Add(gfr)
         gfr.AutoPositioning = True
-        gfr.Orientation = Frame.SectionOrientationEnum.AlongY
-        If gfr.Column Then gfr.Orientation = Frame.SectionOrientationEnum.AlongZ
+        gfr.Orientation = Frame.SectionOrientationEnum.Axis2
+        If gfr.Column Then gfr.Orientation = Frame.SectionOrientationEnum.Axis3
 
 
         Dim lev As TDBFloorLevel = model.Levels.TDBFloorLevelCollection(model.Levels.FindLevel(Math.Max(pointglob(0).z, pointglob(1).z)))

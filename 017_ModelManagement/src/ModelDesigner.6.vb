@@ -163,8 +163,8 @@ Partial Public Class ModelDesigner
         If nodes.Count = 2 Then
             Dim trstart As _3DMCore.Trace = Nothing
             Dim trstop As _3DMCore.Trace = Nothing
-            Dim tr1 As List(Of _3DMCore.Trace) = TraceOperations.FindTraceAtPoint(model, nodes(0).Point, uplev, _PreFilterContext, ModeOfUseEnum.Wall, False, False, wall)
-            Dim tr2 As List(Of _3DMCore.Trace) = TraceOperations.FindTraceAtPoint(model, nodes(1).Point, uplev, _PreFilterContext, ModeOfUseEnum.Wall, False, False, wall)
+            Dim tr1 As List(Of _3DMCore.Trace) = TraceOperations.FindTraceAtPoint(model, nodes(0).Point, uplev, _PreFilterContext, ModeOfUseEnum.DesignLineaDiPianta, False, False, wall)
+            Dim tr2 As List(Of _3DMCore.Trace) = TraceOperations.FindTraceAtPoint(model, nodes(1).Point, uplev, _PreFilterContext, ModeOfUseEnum.DesignLineaDiPianta, False, False, wall)
             Dim trCommon = From t In tr1 Where tr2.Contains(t) Select t
 
             ' The start trace is the single trace shared by both points, else the first trace at
@@ -207,7 +207,7 @@ Partial Public Class ModelDesigner
                 ck = (wall.model.Elements.ElementGroups.Count + 1).ToString
             End If
             Dim eg As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & uplev.ToString & " - Maschio " & ck)
-            eg.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Pier
+            eg.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.MaschioMurario
             ' The two points are opposite corners of an axis-aligned rectangle with z = 0, e.g.
             ' (0,0) and (2,3) give (0,0), (2,0), (2,3), (0,3).
             eg.Points.Add(New _3DMCore.TDBPoint(nodes(0).Point.x, nodes(0).Point.y, 0))

@@ -118,7 +118,7 @@ Partial Public Class ModelDesigner
         ret = False
         ret = TryStrechElement(model, level, wall, ModeOfUse, False, Nothing, _PreFilterContext, p)
         If ret Then
-            ModeOfUse = ModeOfUseEnum.lastPoint
+            ModeOfUse = ModeOfUseEnum.SelectByClick
         End If
         Return ret
     End Function
@@ -127,7 +127,7 @@ Partial Public Class ModelDesigner
         ret = False
         ret = TryStrechRectElement(model, level, wall, ModeOfUse, False, _PreFilterContext, p)
         If ret Then
-            ModeOfUse = ModeOfUseEnum.lastPoint
+            ModeOfUse = ModeOfUseEnum.SelectByClick
         End If
         Return ret
     End Function
@@ -136,7 +136,7 @@ Partial Public Class ModelDesigner
         ret = False
         ret = TryStrechPolyElement(model, level, wall, ModeOfUse, False, Nothing, _PreFilterContext, p)
         If ret Then
-            ModeOfUse = ModeOfUseEnum.lastPoint
+            ModeOfUse = ModeOfUseEnum.SelectByClick
         End If
         Return ret
     End Function
@@ -246,7 +246,7 @@ Partial Public Class ModelDesigner
                         ' A slab that is no longer rectangular after the stretch gets the concrete
                         ' texture.
                         If ret AndAlso body.IsRectangle() = False Then
-                            SimpleBodyOperations.ApplyTexture(FloorTexture.TextureTypes.ConglomeratoCementizio)
+                            SimpleBodyOperations.ApplyTexture(FloorTexture.TextureTypes.Uniform02)
                         End If
                     End If
                 End If
@@ -262,7 +262,7 @@ Partial Public Class ModelDesigner
         ret = False
         ret = TryMoveElement(model, level, wall, ModeOfUse, False, Nothing, _PreFilterContext, p)
         If ret Then
-            ModeOfUse = ModeOfUseEnum.lastPoint
+            ModeOfUse = ModeOfUseEnum.SelectByClick
         End If
         Return ret
     End Function
@@ -271,7 +271,7 @@ Partial Public Class ModelDesigner
         ret = False
         ret = TryCopyElement(_PreFilterContext, wall)
         If ret Then
-            ModeOfUse = ModeOfUseEnum.lastPoint
+            ModeOfUse = ModeOfUseEnum.SelectByClick
         End If
         Return ret
     End Function
@@ -280,7 +280,7 @@ Partial Public Class ModelDesigner
         ret = False
         ret = TryBreakElement(model, _PreFilterContext, wallselected)
         If ret Then
-            ModeOfUse = ModeOfUseEnum.lastPoint
+            ModeOfUse = ModeOfUseEnum.SelectByClick
         End If
         Return ret
     End Function

@@ -106,10 +106,10 @@ Public NotInheritable Class ModelDrawer
 
             ' In these modes the handles of ModelSelector.ElementInEdit are shown instead of the
             ' selected slabs' handles.
-            If ModeOfUse = ModeOfUseEnum.MODIFY_WALL_PB Or
-               ModeOfUse = ModeOfUseEnum.MODIFY_REGION_PB Or
-               ModeOfUse = ModeOfUseEnum.MODIFY_REGION_POLY_PB Or
-               ModeOfUse = ModeOfUseEnum.CREATE_TRACE_CIRCLE_PB Or ModeOfUse = ModeOfUseEnum.CREATE_SPLIT Then
+            If ModeOfUse = ModeOfUseEnum.StrechObject Or
+               ModeOfUse = ModeOfUseEnum.StrechObjectRect Or
+               ModeOfUse = ModeOfUseEnum.StrechPolyObject Or
+               ModeOfUse = ModeOfUseEnum.DesignTraceWB Or ModeOfUse = ModeOfUseEnum.BreakObject Then
                 DrawEditPoints(gr, ScaleFactor, wall, ModelSelector.ElementInEdit, PreFilterContext)
             Else
                 DrawSimpleBody_Selected(gr, model, ScaleFactor, PreFilterContext, level.Level, wall)
@@ -124,13 +124,13 @@ Public NotInheritable Class ModelDrawer
 
         ' In SYSTEM_ONLY_POINT the NEARPOINT and ORTHO markers are hidden and all other snap
         ' markers are shown. In every other mode every marker is shown.
-        If ModeOfUse = ModeOfUseEnum.SYSTEM_ONLY_POINT _
+        If ModeOfUse = ModeOfUseEnum.SelectByClick _
             AndAlso ModelDesigner.SnapFounded.SnapType <> SnapTypeEnum.NEARPOINT _
             AndAlso ModelDesigner.SnapFounded.SnapType <> SnapTypeEnum.ORTHO Then
 
             DrawSnap(gr, ScaleFactor, PreFilterContext)
         Else
-            If Not ModeOfUse = ModeOfUseEnum.SYSTEM_ONLY_POINT Then
+            If Not ModeOfUse = ModeOfUseEnum.SelectByClick Then
 
                 DrawSnap(gr, ScaleFactor, PreFilterContext)
             End If
@@ -162,7 +162,7 @@ Public NotInheritable Class ModelDrawer
                 Try
                     Select Case ModeOfUse
 
-                        Case ModeOfUseEnum.CREATE_WALL_PB
+                        Case ModeOfUseEnum.DesignLineaDiPianta
 
                             If p IsNot Nothing Then
 
@@ -170,20 +170,20 @@ Public NotInheritable Class ModelDrawer
                                                       CType(p(0), PastableFormat), CType(p(1), TDBDrawingTool.PlumbingType))
                             End If
 
-                        Case ModeOfUseEnum.CREATE_CORNER_PB
+                        Case ModeOfUseEnum.DesignCorner
 
                             DrawPolylineInDrawing(gr, ScaleFactor)
 
-                        Case ModeOfUseEnum.CREATE_BUILD
+                        Case ModeOfUseEnum.DesignPiers
 
                             DrawPolylineInDrawing(gr, ScaleFactor)
 
-                        Case ModeOfUseEnum.CREATE_REGION,
-                             ModeOfUseEnum.CREATE_BODY_PASTE
+                        Case ModeOfUseEnum.DesignRectangle,
+                             ModeOfUseEnum.DesignSolaioRect
 
                             DrawPlanLineRectangle(gr, ScaleFactor, ModeOfUse, p)
 
-                        Case ModeOfUseEnum.CREATE_COLUMN_PB
+                        Case ModeOfUseEnum.DesignColumn
 
                             If p IsNot Nothing Then
                                 ' Any other payload type draws no sprite instead of failing the
@@ -193,7 +193,7 @@ Public NotInheritable Class ModelDrawer
                                 End If
                             End If
 
-                        Case ModeOfUseEnum.SYSTEM_ANGLE_PB
+                        Case ModeOfUseEnum.RotateObject
 
                             Try
                                 DrawCornerSprite(gr, Nothing, ScaleFactor)
@@ -203,7 +203,7 @@ Public NotInheritable Class ModelDrawer
                                 Logger.Log(ex)
                             End Try
 
-                        Case ModeOfUseEnum.CREATE_BUILD_PASTE
+                        Case ModeOfUseEnum.PasteFormat
 
                             If p IsNot Nothing Then
 
@@ -211,7 +211,7 @@ Public NotInheritable Class ModelDrawer
                                                       CType(p(0), PastableFormat), CType(p(1), TDBDrawingTool.PlumbingType))
                             End If
                             '------------------------------
-                        Case ModeOfUseEnum.CREATE_WALL_IN_FRAME_PB
+                        Case ModeOfUseEnum.DesignFrame
 
                             If p IsNot Nothing Then
 
@@ -223,28 +223,28 @@ Public NotInheritable Class ModelDrawer
                                                       CType(p(0), PastableFormat), CType(p(2), TDBDrawingTool.PlumbingType))
                             End If
                             '-------------------------------
-                        Case ModeOfUseEnum.MODIFY_WALL_PB
+                        Case ModeOfUseEnum.StrechObject
 
                             DrawEditLineInDrawing(gr, ScaleFactor, PreFilterContext)
 
-                        Case ModeOfUseEnum.MODIFY_REGION_PB
+                        Case ModeOfUseEnum.StrechObjectRect
 
                             DrawEditRectInDrawing(gr, ScaleFactor, PreFilterContext)
 
-                        Case ModeOfUseEnum.MODIFY_REGION_POLY_PB
+                        Case ModeOfUseEnum.StrechPolyObject
 
                             DrawEditPolyInDrawing(gr, ScaleFactor, PreFilterContext)
 
-                        Case ModeOfUseEnum.CREATE_TRACE_CIRCLE_PB, ModeOfUseEnum.CREATE_SPLIT
+                        Case ModeOfUseEnum.DesignTraceWB, ModeOfUseEnum.BreakObject
 
                             DrawLine(gr, ScaleFactor, PreFilterContext, Nothing)
-                        Case ModeOfUseEnum.SYSTEM_MEASURE
+                        Case ModeOfUseEnum.MisureDistance
                             DrawMisureInDrawing(gr, ScaleFactor)
-                        Case ModeOfUseEnum.CREATE_SYMBOLS_PB
+                        Case ModeOfUseEnum.DesignReferenceLine
                             DrawPolylineInDrawing(gr, ScaleFactor)
-                        Case ModeOfUseEnum.CREATE_BODY_PB
+                        Case ModeOfUseEnum.DesignSolaioPoligonale
                             DrawPolylineInDrawing(gr, ScaleFactor)
-                        Case ModeOfUseEnum.CREATE_LOADS_PB, ModeOfUseEnum.SYSTEM_LINK_NODE_PB, ModeOfUseEnum.SYSTEM_ONLY_POINT, ModeOfUseEnum.SYSTEM_ROTATE_SPINNER_PB, ModeOfUseEnum.SYSTEM_MEASURE, ModeOfUseEnum.SET_FLOOR_LEVEL
+                        Case ModeOfUseEnum.DesignLineLoad, ModeOfUseEnum.DesignMeshLink, ModeOfUseEnum.SelectByClick, ModeOfUseEnum.RotateObject, ModeOfUseEnum.MisureDistance, ModeOfUseEnum.Wallnavigator
                             Exit Sub
 
                     End Select
@@ -259,45 +259,45 @@ Public NotInheritable Class ModelDrawer
                 ' here leaves this method.
                 Select Case ModeOfUse
 
-                    Case ModeOfUseEnum.CREATE_POINT_LOAD_WB, ModeOfUseEnum.CREATE_REGION_WB, ModeOfUseEnum.CREATE_REINFORCEMENT_DAMAGE_WB, ModeOfUseEnum.CREATE_TRACE_CIRCLE_WB
+                    Case ModeOfUseEnum.DesignPointLoad, ModeOfUseEnum.DesignOpening, ModeOfUseEnum.DesignReinforcementDamage, ModeOfUseEnum.DesignTraceWB
 
                         DrawRegionOrTraceWB(gr, ScaleFactor)
 
-                    Case ModeOfUseEnum.CREATE_SYMBOLS_WB
+                    Case ModeOfUseEnum.DesignReferenceLine
 
                         DrawPolylineInDrawing(gr, ScaleFactor)
 
-                    Case ModeOfUseEnum.CREATE_BODY_WB
+                    Case ModeOfUseEnum.DesignSolaioPoligonale
 
                         DrawPolylineInDrawing(gr, ScaleFactor)
 
-                    Case ModeOfUseEnum.CREATE_BODY_SIMPLE
+                    Case ModeOfUseEnum.DesignSolaioPoligonale
 
                         DrawPolylineInDrawing(gr, ScaleFactor)
 
-                    Case ModeOfUseEnum.CREATE_BUILD_PASTE
+                    Case ModeOfUseEnum.PasteFormat
 
                         DrawPolylineInDrawing(gr, ScaleFactor, PreFilterContext, ModeOfUse)
 
-                    Case ModeOfUseEnum.MODIFY_WALL_WB
+                    Case ModeOfUseEnum.StrechObject
 
                         DrawEditLineInDrawing(gr, ScaleFactor, PreFilterContext, wall)
 
-                    Case ModeOfUseEnum.MODIFY_REGION_WB
+                    Case ModeOfUseEnum.StrechObjectRect
 
                         DrawEditRectInDrawing(gr, ScaleFactor, PreFilterContext)
-                    Case ModeOfUseEnum.SYSTEM_CHANGE_SLOPE_PB, ModeOfUseEnum.SYSTEM_CHANGE_SLOPE_WB
+                    Case ModeOfUseEnum.EditObject, ModeOfUseEnum.EditObject
 
                         DrawPolylineInDrawing(gr, ScaleFactor)
-                    Case ModeOfUseEnum.MODIFY_REGION_POLY_WB
+                    Case ModeOfUseEnum.StrechPolyObject
 
                         DrawEditPolyInDrawing(gr, ScaleFactor, PreFilterContext)
 
-                    Case ModeOfUseEnum.CREATE_TRACE_CIRCLE_PB, ModeOfUseEnum.CREATE_SPLIT
+                    Case ModeOfUseEnum.DesignTraceWB, ModeOfUseEnum.BreakObject
 
                         DrawLine(gr, ScaleFactor, PreFilterContext, wall)
 
-                    Case ModeOfUseEnum.CREATE_COLUMN_PB
+                    Case ModeOfUseEnum.DesignColumn
 
                         Try
                             If p IsNot Nothing Then
@@ -307,19 +307,19 @@ Public NotInheritable Class ModelDrawer
 
                             Logger.Log(ex)
                         End Try
-                    Case ModeOfUseEnum.SYSTEM_MEASURE
+                    Case ModeOfUseEnum.MisureDistance
                         DrawMisureInDrawing(gr, ScaleFactor)
-                    Case ModeOfUseEnum.CREATE_BUILD_WB
+                    Case ModeOfUseEnum.DesignPiers
 
                         DrawPolylineInDrawing(gr, ScaleFactor)
 
                     ' These modes show no preview in the wall view.
-                    Case ModeOfUseEnum.CREATE_WALL_IN_FRAME_WB, ModeOfUseEnum.CREATE_WALL_PB, ModeOfUseEnum.CREATE_CORNER_PB, ModeOfUseEnum.CREATE_BUILD, ModeOfUseEnum.CREATE_REGION,
-                         ModeOfUseEnum.SYSTEM_SELECT_NODES, ModeOfUseEnum.CREATE_REINFORCEMENT_DAMAGE_PB, ModeOfUseEnum.SYSTEM_CHANGE_SLOPE_PB, ModeOfUseEnum.MODIFY_WALL_PB, ModeOfUseEnum.MODIFY_REGION_PB, ModeOfUseEnum.MODIFY_REGION_POLY_PB,
-                         ModeOfUseEnum.CREATE_LOADS_PB, ModeOfUseEnum.SYSTEM_ANGLE_PB, ModeOfUseEnum.CREATE_COLUMN_WB, ModeOfUseEnum.CREATE_WALL_PB, ModeOfUseEnum.CREATE_CORNER_PB,
-                         ModeOfUseEnum.CREATE_BUILD, ModeOfUseEnum.CREATE_REGION, ModeOfUseEnum.CREATE_BODY_PB,
-                         ModeOfUseEnum.SYSTEM_ANGLE_WB,
-                         ModeOfUseEnum.SYSTEM_ROTATE_SPINNER_PB
+                    Case ModeOfUseEnum.DesignFrame, ModeOfUseEnum.DesignLineaDiPianta, ModeOfUseEnum.DesignCorner, ModeOfUseEnum.DesignPiers, ModeOfUseEnum.DesignRectangle,
+                         ModeOfUseEnum.SelectByRect, ModeOfUseEnum.DesignReinforcementDamage, ModeOfUseEnum.EditObject, ModeOfUseEnum.StrechObject, ModeOfUseEnum.StrechObjectRect, ModeOfUseEnum.StrechPolyObject,
+                         ModeOfUseEnum.DesignLineLoad, ModeOfUseEnum.RotateObject, ModeOfUseEnum.DesignColumn, ModeOfUseEnum.DesignLineaDiPianta, ModeOfUseEnum.DesignCorner,
+                         ModeOfUseEnum.DesignPiers, ModeOfUseEnum.DesignRectangle, ModeOfUseEnum.DesignSolaioPoligonale,
+                         ModeOfUseEnum.RotateObject,
+                         ModeOfUseEnum.RotateObject
                         Exit Sub
                 End Select
         End Select
@@ -332,7 +332,7 @@ Public NotInheritable Class ModelDrawer
     ''' </summary>
     Private Shared Sub DrawPolylineInDrawing(gr As Graphics, ScaleFactor As Single,
                                              Optional pfc As BaseMain.PreFilterContextEnum = CType(-1, BaseMain.PreFilterContextEnum),
-                                             Optional mode As ModeOfUseEnum = ModeOfUseEnum.SYSTEM_ONLY_POINT,
+                                             Optional mode As ModeOfUseEnum = ModeOfUseEnum.SelectByClick,
                                              Optional format As PastableFormat = Nothing,
                                              Optional plumbing As TDBDrawingTool.PlumbingType = CType(-2, TDBDrawingTool.PlumbingType))
         Dim node As SnapPoint
@@ -364,12 +364,12 @@ Public NotInheritable Class ModelDrawer
 
         If pfc = BaseMain.PreFilterContextEnum.PlanBuild Then
             Select Case mode
-                Case ModeOfUseEnum.CREATE_WALL_PB, ModeOfUseEnum.CREATE_WALL_IN_FRAME_PB, ModeOfUseEnum.CREATE_BUILD_PASTE
+                Case ModeOfUseEnum.DesignLineaDiPianta, ModeOfUseEnum.DesignFrame, ModeOfUseEnum.PasteFormat
                     Dim sb As New SolidBrush(Color.FromArgb(60, Color.Gray))
                     Dim planThickness As Single
                     Dim penZ As New Pen(Brushes.Gray, 1 / ScaleFactor)
                     Dim penAssi As New Pen(Brushes.Gray, lineWall)
-                    If mode = ModeOfUseEnum.CREATE_WALL_PB Then
+                    If mode = ModeOfUseEnum.DesignLineaDiPianta Then
                         ' CREATE_WALL_PB needs a WallTemplate. The other two modes need a
                         ' FrameTemplate and take the section width B as the thickness. Any other
                         ' type fails the cast and is logged by the caller.
@@ -391,10 +391,10 @@ Public NotInheritable Class ModelDrawer
                     ' the drawn line. Middle puts half on each side. Example: thickness 0.30 in
                     ' Middle gives edges 0.15 on either side of the line.
                     Select Case plumbing
-                        Case TDBDrawingTool.PlumbingType.Right
+                        Case TDBDrawingTool.PlumbingType.RightOrExternal
                             snap1 = ModelDesigner.Nodes(0).Point.GetAsVector2F().Summed(perp.MultipliedBy(planThickness))
                             snap2 = node.Point.GetAsVector2F().Summed(perp.MultipliedBy(planThickness))
-                        Case TDBDrawingTool.PlumbingType.Left
+                        Case TDBDrawingTool.PlumbingType.LeftOrInternal
                             snap1 = ModelDesigner.Nodes(0).Point.GetAsVector2F().Summed(perp.MultipliedBy(-(planThickness)))
                             snap2 = node.Point.GetAsVector2F().Summed(perp.MultipliedBy(-(planThickness)))
                         Case TDBDrawingTool.PlumbingType.Middle
@@ -661,7 +661,7 @@ Public NotInheritable Class ModelDrawer
         planRect(3).Y = pts(0).Y
         ' Region creation also previews the wall thickness around the rectangle. p(0) must be a
         ' WallTemplate and p(1) a plumbing value.
-        If modeofuse = ModeOfUseEnum.CREATE_REGION Then
+        If modeofuse = ModeOfUseEnum.DesignRectangle Then
             Dim penZ As New Pen(Brushes.Gray, 1 / ScaleFactor)
             Dim penAssi As New Pen(Brushes.Gray, lineWall)
             Dim sbZ As New Pen(Color.FromArgb(60, Color.Gray), 1)
@@ -683,7 +683,7 @@ Public NotInheritable Class ModelDrawer
             ' other way. Example with thickness 0.30: the band path is 0.15 and the edge 0.30 from
             ' the rectangle.
             Select Case piano
-                Case TDBDrawingTool.PlumbingType.Right
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     spessore *= -1
                     gr.DrawPolygon(penAssi, planRect)
                     Pl(0) = New PointF(bpoints.GetMinMin().x - spessore / 2, bpoints.GetMinMin().y - spessore / 2)
@@ -692,7 +692,7 @@ Public NotInheritable Class ModelDrawer
                     Pl(3) = New PointF(bpoints.GetMaxMin().x + spessore / 2, bpoints.GetMaxMin().y - spessore / 2)
                     gr.DrawPolygon(sbZ, Pl)
 
-                Case TDBDrawingTool.PlumbingType.Left
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
 
                     gr.DrawPolygon(penAssi, planRect)
                     Pl(0) = New PointF(bpoints.GetMinMin().x - spessore / 2, bpoints.GetMinMin().y - spessore / 2)
@@ -860,7 +860,7 @@ Public NotInheritable Class ModelDrawer
             Dim nodo0 As New TDBPoint(editHotPoint(0).X, editHotPoint(0).Y, 0, False)
             Dim nodo1 As New TDBPoint(editHotPoint(1).X, editHotPoint(1).Y, 0, False)
 
-            If nodo0.IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodo0.IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 pointEditRegion(0) = snapVector
                 pointEditRegion(1).X = nodo1.x
                 pointEditRegion(1).Y = nodo1.y
@@ -868,7 +868,7 @@ Public NotInheritable Class ModelDrawer
 
             ' If both ends coincide with Nodes(0), this test runs last, so the second end is the
             ' one that follows the snap.
-            If nodo1.IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodo1.IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 pointEditRegion(0).X = nodo0.x
                 pointEditRegion(0).Y = nodo0.y
                 pointEditRegion(1) = snapVector
@@ -921,7 +921,7 @@ Public NotInheritable Class ModelDrawer
             Dim nodo3 As New TDBPoint(editHotPoint(3).X, editHotPoint(3).Y, 0, False)
             Dim snapVector As PointF = ModelDesigner.SnapFounded.Point.GetAsPointF
 
-            If nodo0.IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodo0.IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 pointEditRegion(0) = snapVector
                 pointEditRegion(1).X = nodo1.x
                 pointEditRegion(1).Y = snapVector.Y
@@ -931,7 +931,7 @@ Public NotInheritable Class ModelDrawer
                 pointEditRegion(3).Y = nodo3.y
             End If
 
-            If nodo1.IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodo1.IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 pointEditRegion(0).X = nodo0.x
                 pointEditRegion(0).Y = snapVector.Y
                 pointEditRegion(1) = snapVector
@@ -941,7 +941,7 @@ Public NotInheritable Class ModelDrawer
                 pointEditRegion(3).Y = nodo3.y
             End If
 
-            If nodo2.IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodo2.IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 pointEditRegion(0).X = nodo0.x
                 pointEditRegion(0).Y = nodo0.y
                 pointEditRegion(1).X = snapVector.X
@@ -951,7 +951,7 @@ Public NotInheritable Class ModelDrawer
                 pointEditRegion(3).Y = snapVector.Y
             End If
 
-            If nodo3.IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodo3.IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 pointEditRegion(0).X = snapVector.X
                 pointEditRegion(0).Y = nodo0.y
                 pointEditRegion(1).X = nodo1.x
@@ -1022,7 +1022,7 @@ Public NotInheritable Class ModelDrawer
 
             edit.Add(New PointF(nodes(i).x, nodes(i).y))
 
-            If nodes(i).IsCoincidentWith(ModelDesigner.Nodes(0).Point) Then
+            If nodes(i).IsCoincidentWith(ModelDesigner.Nodes(0).Point, ModelElementFinder.MinTolerance) Then
                 edit(i) = snapVector
             End If
         Next
@@ -1172,7 +1172,7 @@ Public NotInheritable Class ModelDrawer
 
                     Case BaseMain.PreFilterContextEnum.PlanBuild
 
-                        OpeningOperations.DrawPB(gr, model, CType(ModelSelector.ElementsSelectable(i), _3DMCore.TDBGeometryRegion), True, ScaleFactor)
+                        OpeningOperations.DrawPB(gr, model, CType(ModelSelector.ElementsSelectable(i), _3DMCore.TDBGeometryRegion), True, ScaleFactor, DrawLevelEnum.middle)
 
                     Case BaseMain.PreFilterContextEnum.WallBuild
 
@@ -1208,15 +1208,15 @@ Public NotInheritable Class ModelDrawer
             Case BaseLyr.SnapTypeEnum.ENDPOINT
                 DrawEndPointSnap(gr, ModelDesigner.SnapFounded.Point, ScaleFactor)
 
-            Case BaseLyr.SnapTypeEnum.MIDPOINT
+            Case BaseLyr.SnapTypeEnum.MidlePoint
                 DrawMidlePointSnap(gr, ModelDesigner.SnapFounded.Point, ScaleFactor)
-            Case BaseLyr.SnapTypeEnum.INTERSECTION
+            Case BaseLyr.SnapTypeEnum.IntersectionPoint
                 DrawIntersectionPointSnap(gr, ModelDesigner.SnapFounded.Point, ScaleFactor)
 
             Case BaseLyr.SnapTypeEnum.NEARPOINT
                 DrawNearPointSnap(gr, ModelDesigner.SnapFounded.Point, ScaleFactor)
 
-            Case BaseLyr.SnapTypeEnum.PERPENDICULAR
+            Case BaseLyr.SnapTypeEnum.PerpendicularPoint
 
             Case BaseLyr.SnapTypeEnum.ORTHO
                 DrawOrthoPointSnap(gr, ModelDesigner.SnapFounded.Point, ScaleFactor)
@@ -1670,16 +1670,16 @@ Public NotInheritable Class ModelDrawer
                 'aggiorna la lista degli elementi selezionabili, lineeFondazione,lineeTratto (lineeSx,Dx e assi),lineedestinazione (assi e fori), bodyposati,traccia e apertura della parete corrente
                 'draw foundationlines
                 If model.ShowFondazioni Then
-                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, CType(TDBDrawingTool.DrawLevelEnum.CurrStory, DrawLevelEnum), colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, CType(DrawLevelEnum.middle, DrawLevelEnum), colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
                 End If
 
                 If model.ShowLineeDiPianta Then
                     'draw traces
-                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, CType(TDBDrawingTool.DrawLevelEnum.CurrStory, DrawLevelEnum), colorCriteria:=colorCriteria)
+                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, CType(DrawLevelEnum.middle, DrawLevelEnum), ShowLevels, colorCriteria:=colorCriteria)
                 End If
 
                 'draw frame
-                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(TDBDrawingTool.DrawLevelEnum.CurrStory, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(DrawLevelEnum.middle, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
 
                 If model.ShowSolai Then
                     'draw simplebody
@@ -1688,13 +1688,13 @@ Public NotInheritable Class ModelDrawer
 
                 'draw Traccia della fondazioni al tratto subposto
                 If model.ShowFondazioni Then
-                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, CType(TDBDrawingTool.DrawLevelEnum.NextStory, DrawLevelEnum), colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, CType(DrawLevelEnum.down, DrawLevelEnum), colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
                 End If
 
                 '30/07/2012
                 If model.ShowLineeDiPianta Then
                     'draw traces
-                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, CType(TDBDrawingTool.DrawLevelEnum.NextStory, DrawLevelEnum), ShowLevels, colorCriteria)
+                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, CType(DrawLevelEnum.down, DrawLevelEnum), ShowLevels, colorCriteria)
                 End If
 
                 If model.ShowLineeDiPianta Then
@@ -1713,9 +1713,9 @@ Public NotInheritable Class ModelDrawer
                                     Dim cl As Boolean = False
                                     Dim objlevel As DrawLevelEnum = TraceOperations.obtainLevel(t, dy, cl)
 
-                                    If objlevel = DrawLevelEnum.NextStory Then
-                                        If drawunderLevel Or objlevel = DrawLevelEnum.NextStory Then
-                                            OpeningOperations.Draw(gr, model, t, ScaleFactor, PreFilterContext, TDBDrawingTool.DrawLevelEnum.NextStory)
+                                    If objlevel = DrawLevelEnum.down Then
+                                        If drawunderLevel Or objlevel = DrawLevelEnum.down Then
+                                            OpeningOperations.Draw(gr, model, t, ScaleFactor, PreFilterContext, DrawLevelEnum.down)
                                         End If
                                     End If
                                 End If
@@ -1725,7 +1725,7 @@ Public NotInheritable Class ModelDrawer
                 End If
 
                 'draw frame
-                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(TDBDrawingTool.DrawLevelEnum.NextStory, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(DrawLevelEnum.down, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
 
                 If model.ShowAmmorsamenti Then
                     'draw corners
@@ -1744,7 +1744,7 @@ Public NotInheritable Class ModelDrawer
 
                     If model.ShowLineeDiPianta Then
                         'draw traces
-                        TraceOperations.Draw(gr, model, o, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, colorCriteria:=colorCriteria)
+                        TraceOperations.Draw(gr, model, o, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, DrawLevelEnum.middle, colorCriteria:=colorCriteria)
                         'draw region
                         RegionOperations.Draw(gr, model, o, ScaleFactor, PreFilterContext, colorCriteria:=colorCriteria)
 
@@ -1779,7 +1779,7 @@ Public NotInheritable Class ModelDrawer
                 End If
 
                 'draw frame
-                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(TDBDrawingTool.DrawLevelEnum.NextStory, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(DrawLevelEnum.down, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
 
                 'draw Traccia della fondazione al tratto corrente
                 If model.ShowFondazioni Then
@@ -2061,7 +2061,7 @@ Public NotInheritable Class ModelDrawer
                 'disegna i maschi
                 For Each g As ElementGroup In model.Elements.ElementGroups
 
-                    If wall Is g.GetWallParent() AndAlso g.TypeGroup = ElementGroup.TypeGroupEnum.PIER Then
+                    If wall Is g.GetWallParent() AndAlso g.TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario Then
 
                         ElementGroup.Draw(gr, g, model.ShowPiersID, scalefactor)
                     End If
@@ -2072,7 +2072,7 @@ Public NotInheritable Class ModelDrawer
                 'disegna le fasce
                 For Each g As ElementGroup In model.Elements.ElementGroups
 
-                    If wall Is g.GetWallParent() AndAlso g.TypeGroup = ElementGroup.TypeGroupEnum.SPANDREL Then
+                    If wall Is g.GetWallParent() AndAlso g.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria Then
 
                         ElementGroup.Draw(gr, g, model.ShowPiersID, scalefactor)
                     End If
@@ -2126,7 +2126,7 @@ Public NotInheritable Class ModelDrawer
                           Optional ByVal allign As System.Drawing.StringFormat = Nothing,
                           Optional ByVal ScaleFactor As Single = 1, Optional ByVal B As Single = 1)
 
-        Dim m As Matrix = gr.Transform.Clone
+        Dim m As Drawing2D.Matrix = gr.Transform.Clone
         gr.ScaleTransform(1 / ScaleFactor, -1 / ScaleFactor, MatrixOrder.Prepend)
         Dim h As Integer = 14
 

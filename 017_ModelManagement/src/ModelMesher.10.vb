@@ -24,7 +24,7 @@ Partial Public Class ModelMesher
 
         For Each w As Wall In model.Elements.Walls
             If w.Id <> 0 Then
-                For Each p As Panel In w.Elements.Panels
+                For Each p As _3DMCore.Panel In w.Elements.Panels
                     ' ReDim without Preserve drops any earlier computational nodes, so slot j
                     ' always pairs with geometric node j.
                     Dim countNC As Integer = p.Node.Count - 1
@@ -36,7 +36,7 @@ Partial Public Class ModelMesher
                             If p.Node(j).CorrespondingComputationalNodes.Count = 1 Then
                                 p.ComputationalNode(j) = p.Node(j).CorrespondingComputationalNodes.NodeCollection(0)
                             Else
-                                Dim nodeTmp = getComputationalNode(model, p.Region, p.Node(j), ModelElementFinder.ToleranceType.T3)
+                                Dim nodeTmp = getComputationalNode(model, p.Region, p.Node(j), ModelElementFinder.ToleranceType.Minimum)
                                 ' When the lookup returns a node outside the candidates, the first
                                 ' candidate within 0.1 of it wins and GoTo skips the fallback
                                 ' below.
@@ -57,7 +57,7 @@ Partial Public Class ModelMesher
                                 End If
                             End If
                         Else
-                            p.ComputationalNode(j) = getComputationalNode(model, p.Region, p.Node(j), ModelElementFinder.ToleranceType.T3)
+                            p.ComputationalNode(j) = getComputationalNode(model, p.Region, p.Node(j), ModelElementFinder.ToleranceType.Minimum)
                             p.Node(j).CorrespondingComputationalNodes = New NodeCollection
                             p.Node(j).CorrespondingComputationalNodes.AddIfNotPresent(p.ComputationalNode(j))
                         End If
@@ -84,7 +84,7 @@ STOP_CYCLE:
                             If b.Node(j).CorrespondingComputationalNodes.Count = 1 Then
                                 b.ComputationalNode(j) = b.Node(j).CorrespondingComputationalNodes.NodeCollection(0)
                             Else
-                                Dim nodeTmp = getComputationalNode(model, b.Region, b.Node(j), ModelElementFinder.ToleranceType.T3)
+                                Dim nodeTmp = getComputationalNode(model, b.Region, b.Node(j), ModelElementFinder.ToleranceType.Minimum)
                                 If Not b.Node(j).CorrespondingComputationalNodes.Contains(nodeTmp) Then
                                     For Each nTMP As Node In b.Node(j).CorrespondingComputationalNodes
                                         If nTMP.Coincide(nodeTmp, 0.1) Then
@@ -97,12 +97,12 @@ STOP_CYCLE:
                                 End If
                             End If
                         Else
-                            b.ComputationalNode(j) = getComputationalNode(model, b.Region, b.Node(j), ModelElementFinder.ToleranceType.T3)
+                            b.ComputationalNode(j) = getComputationalNode(model, b.Region, b.Node(j), ModelElementFinder.ToleranceType.Minimum)
                             b.Node(j).CorrespondingComputationalNodes = New NodeCollection()
                             b.Node(j).CorrespondingComputationalNodes.AddIfNotPresent(b.ComputationalNode(j))
                         End If
                     Next
-                    b.SetElementary()
+                    b.SetElementary(0, Nothing, Nothing, Nothing, Nothing, Nothing)
                     b.AddElementToNode(True)
                 Next
                 For Each t As Trace In w.Traces
@@ -173,7 +173,7 @@ STOP_CYCLE:
     Private Shared Function IndexOf(ByVal nodi As List(Of Vector3F), ByVal checkNode As Vector3F) As Integer
         Dim nCN As Integer = nodi.Count - 1
         For i = 0 To nCN
-            If nodi(i).IsCoincidentWith(checkNode) Then
+            If nodi(i).IsCoincidentWith(checkNode, ModelElementFinder.MinTolerance) Then
                 Return i
             End If
         Next
@@ -229,18 +229,18 @@ STOP_CYCLE:
         For Each modelNode As Node In model.Elements.Nodes
             If modelNode.CorrespondingComputationalNodes IsNot Nothing AndAlso
                 modelNode.CorrespondingComputationalNodes.Count >= 3 Then
-                Dim frames As New List(Of TDBGeometryFrame), wallElements As New List(Of Panel)
+                Dim frames As New List(Of TDBGeometryFrame), wallElements As New List(Of _3DMCore.Panel)
                 For Each el In modelNode.Elements
                     If TypeOf el Is TDBGeometryFrame Then
                         frames.Add(CType(el, TDBGeometryFrame))
                     End If
-                    If TypeOf el Is Panel Then
-                        wallElements.Add(CType(el, Panel))
+                    If TypeOf el Is _3DMCore.Panel Then
+                        wallElements.Add(CType(el, _3DMCore.Panel))
                     End If
                 Next
                 If Not frames.Count = 0 AndAlso Not wallElements.Count = 0 Then
                     For Each gFrame In frames
-                        Dim infrontWallEls As New List(Of Panel)
+                        Dim infrontWallEls As New List(Of _3DMCore.Panel)
                         ' A panel counts only if its wall is an afference wall of the frame and
                         ' its trace is one of that wall's afference traces.
                         If gFrame.AfferenceWalls IsNot Nothing AndAlso gFrame.AfferenceWalls.Count > 0 Then
@@ -276,7 +276,7 @@ STOP_CYCLE:
     ''' Moves a frame end onto the computational node that panel p uses at geometric node n. It
     ''' returns True only when that end already lists p; after a move it returns False.
     ''' </summary>
-    Private Shared Function ArretraNodiCFrame(ByVal n As Node, ByVal p As Panel, ByVal gf As TDBGeometryFrame, ByVal ctMesh As Integer, ByVal frameNodeC As Integer) As Boolean
+    Private Shared Function ArretraNodiCFrame(ByVal n As Node, ByVal p As _3DMCore.Panel, ByVal gf As TDBGeometryFrame, ByVal ctMesh As Integer, ByVal frameNodeC As Integer) As Boolean
         If gf.Mesh.TDBMeshFrameCollection(ctMesh).Frame.ComputationalNode(frameNodeC).Elements.Contains(p) Then
             Return True
         End If
@@ -343,7 +343,7 @@ STOP_CYCLE:
                         n.listaFramesInDir = New List(Of Frame)(n.listaDir.Count) {}
                         n.InternalNode = New Boolean(n.listaDir.Count - 1) {}
                         n.InteractingNode = New Boolean(n.listaDir.Count - 1) {}
-                        n.listaPanelsInDir = New List(Of Panel)(n.listaDir.Count - 1) {}
+                        n.listaPanelsInDir = New List(Of _3DMCore.Panel)(n.listaDir.Count - 1) {}
                         n.StatusNode = New Node.StatusNodeEnum(n.listaDir.Count - 1) {}
                         n.NodeInDirSelected = New Boolean(n.listaDir.Count - 1) {}
                         n.ReinforcementNodeLista = New List(Of ReinforcementNodeTemplate)
@@ -369,11 +369,11 @@ STOP_CYCLE:
                                 End If
                             Next
                             n.SetInternalNode(i)
-                            n.SetConfinedNode()
+                            n.SetConfinedNode(True)
                             ' One template is added per direction, so index i matches listaDir(i).
                             n.ReinforcementNodeLista.Add(New ReinforcementNodeTemplate(model))
                             n.IsNodeInteracting(i)
-                            n.StatusNode(i) = Node.StatusNodeEnum.UNDEFINED
+                            n.StatusNode(i) = Node.StatusNodeEnum.None
                             n.NodeInDirSelected(i) = False
                         Next
                     Else

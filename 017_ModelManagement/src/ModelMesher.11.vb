@@ -96,7 +96,7 @@ Partial Public Class ModelMesher
                     Next
                 End If
                 ' Every direction starts Free after each rebuild.
-                currentNode.StatusNode(i) = Node.StatusNodeEnum.Free
+                currentNode.StatusNode(i) = Node.StatusNodeEnum.None
                 If currentNode.ReinforcementNodeLista.Count > i Then
                     ' Resolves the template again by name from the model's current templates.
                     ' Names that are Nothing or "None" are left unchanged.

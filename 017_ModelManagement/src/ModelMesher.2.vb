@@ -39,12 +39,12 @@ Partial Public Class ModelMesher
             End If
 
             'verifico se ci sono nodi usati
-            node = model.Finder.InspectNode(TDBIntersectionInfo.point.x, TDBIntersectionInfo.point.y, model.BaseLevel, ModelElementFinder.ToleranceType.DefaultTolerance)
+            node = model.Finder.InspectNode(TDBIntersectionInfo.point.x, TDBIntersectionInfo.point.y, model.BaseLevel, ModelElementFinder.ToleranceType.Minimum)
             ' Floor levels are searched only when no node exists at the base level. An unused
             ' base-level node leads to removal without looking at the floors.
             If node Is Nothing Then
                 For Each pi As TDBFloorLevel In model.Levels
-                    node = model.Finder.InspectNode(TDBIntersectionInfo.point.x, TDBIntersectionInfo.point.y, pi.Level, ModelElementFinder.ToleranceType.DefaultTolerance)
+                    node = model.Finder.InspectNode(TDBIntersectionInfo.point.x, TDBIntersectionInfo.point.y, pi.Level, ModelElementFinder.ToleranceType.Minimum)
                     If Not node Is Nothing Then
                         If model.InfoProvider.IsNodeUsed(node, Nothing, True, 0) Then Exit For
                     End If
@@ -119,7 +119,7 @@ Partial Public Class ModelMesher
                 SaveUserControlNode(panel)
             End If
 
-            Wall.RemovePanel(panel)
+            Wall.RemovePanel(panel, True)
         Next
 
         For u = (Wall.Elements.Bodies.Count - 1) To 0 Step -1
@@ -130,7 +130,7 @@ Partial Public Class ModelMesher
                 SaveUserControlNode(body)
             End If
 
-            Wall.RemoveBody(body)
+            Wall.RemoveBody(body, True)
         Next
 
         For Each Trace As Trace In Wall.Traces
@@ -181,7 +181,7 @@ Partial Public Class ModelMesher
             ProLinesV.Clear()
             ProLinesH.Clear()
             For nlines = 0 To Wall.MeshDividerLines.Count - 1
-                Dim meshline As TDBMeshDividerLine = Wall.MeshDividerLines.Item(nlines)
+                Dim meshline As TDBMeshDividerLine = Wall.MeshDividerLines(nlines)
                 SetNodiTemp(meshline)
                 ' Only vertical (within 0.01) or horizontal divider lines are used. Any other line
                 ' is flagged with ErrorState and ignored. The flag is recomputed for each regular
@@ -342,7 +342,7 @@ Partial Public Class ModelMesher
             If FreeReg Is Nothing OrElse FreeReg.LocalMesh Is Nothing Then
                 Continue For
             End If
-            If FreeReg.LocalMesh.Purpose = LocalMesh.PurposeEnum.Mesher Then
+            If FreeReg.LocalMesh.Purpose = LocalMesh.PurposeEnum.General Then
                 For Each el As LocalMeshElement In FreeReg.LocalMesh.Elements
                     AddBody(FreeReg.Trace.wall, el.RelativePoints, Wall.MainReferenceSystem, FreeReg)
                 Next

@@ -140,7 +140,7 @@ Partial Public Class ModelMesher
             ' indMaschio is incremented before naming, so numbering continues from the caller's
             ' value across rectangles and levels.
             Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
             '-----------------------------------
             els.Points.Add(New _3DMCore.TDBPoint(Xmin, Ymin, 0, False))
             els.Points.Add(New _3DMCore.TDBPoint(Xmax, Ymin, 0, False))
@@ -261,7 +261,7 @@ Partial Public Class ModelMesher
                     If RegMinXf < RegMaxXf Then
                         indMaschio = indMaschio + 1
                         Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-                        els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+                        els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
 
                         els.Points.Add(New _3DMCore.TDBPoint(RegMinXf, Ymin, 0, False))
                         els.Points.Add(New _3DMCore.TDBPoint(RegMaxXf, Ymin, 0, False))
@@ -290,7 +290,7 @@ Partial Public Class ModelMesher
         If Openings.Count = 0 Then
             indMaschio = indMaschio + 1
             Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
             '-----------------------------------
             els.Points.Add(New _3DMCore.TDBPoint(Xmin, Ymin, 0, False))
             els.Points.Add(New _3DMCore.TDBPoint(Xmax, Ymin, 0, False))
@@ -489,7 +489,7 @@ Partial Public Class ModelMesher
                                 '-----------------create ela as region------------------------
                                 indMaschio = indMaschio + 1
                                 Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-                                els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+                                els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
                                 '-----------------------------------
                                 els.Points.Add(New _3DMCore.TDBPoint(mXmin, RegMinYf, 0, False))
                                 els.Points.Add(New _3DMCore.TDBPoint(mXmax, RegMinYf, 0, False))
@@ -513,7 +513,7 @@ Partial Public Class ModelMesher
                             '-----------------create ela as region------------------------
                             indMaschio = indMaschio + 1
                             Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-                            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+                            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
                             '-----------------------------------
                             els.Points.Add(New _3DMCore.TDBPoint(mXmin, RegMinYf, 0, False))
                             els.Points.Add(New _3DMCore.TDBPoint(mXmax, RegMinYf, 0, False))
@@ -544,7 +544,7 @@ Partial Public Class ModelMesher
         If Openings.Count = 0 Then
             indMaschio = indMaschio + 1
             Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+            els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
             '-----------------------------------
             els.Points.Add(New _3DMCore.TDBPoint(Xmin, Ymin, 0, False))
             els.Points.Add(New _3DMCore.TDBPoint(Xmax, Ymin, 0, False))
@@ -786,7 +786,7 @@ Partial Public Class ModelMesher
                                 '-----------------create ela as region------------------------
                                 indMaschio = indMaschio + 1
                                 Dim els As _3DMCore.ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString & " - " & UpLevel.ToString & " - Maschio " & indMaschio.ToString)
-                                els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Masonry
+                                els.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.NotSpecified
                                 '-----------------------------------
                                 els.Points.Add(New _3DMCore.TDBPoint(RegMinXf, RegMinYf1, 0, False))
                                 els.Points.Add(New _3DMCore.TDBPoint(RegMaxXf, RegMinYf1, 0, False))

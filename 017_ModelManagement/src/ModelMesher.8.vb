@@ -110,7 +110,7 @@ Partial Public Class ModelMesher
                             ' A Base local mesh releases its positions 0 and 1 in the horizontal
                             ' pass. As with openings, the search stops at the first conditioner
                             ' that holds the node.
-                            If Not IsVert AndAlso cond.LocalMesh IsNot Nothing AndAlso cond.LocalMesh.Purpose = LocalMesh.PurposeEnum.Base AndAlso Pos < 2 Then
+                            If Not IsVert AndAlso cond.LocalMesh IsNot Nothing AndAlso cond.LocalMesh.Purpose = LocalMesh.PurposeEnum.General AndAlso Pos < 2 Then
                                 Pos = -1
                             End If
                             Exit For

@@ -43,8 +43,8 @@ Partial Public Class ModelMesher
                     Dim B As Vector3F = P1
                     Dim AA As Vector3F = New Vector3F
                     If IsVert Then
-                        Dim k = ModelOperations.AlignNodes(P, _fill.NodiSorted.Item(0), _fill.NodiSorted.Item(1), 1, Nothing)
-                        Dim k5 = ModelOperations.AlignNodes(P, _fill.NodiSorted.Item(2), _fill.NodiSorted.Item(3), 1, Nothing)
+                        Dim k = ModelOperations.AlignNodes(P, _fill.NodiSorted(0), _fill.NodiSorted(1), 1, Nothing)
+                        Dim k5 = ModelOperations.AlignNodes(P, _fill.NodiSorted(2), _fill.NodiSorted(3), 1, Nothing)
                         ' P must lie on neither of the fill's two side edges (AlignNodes
                         ' returns 0), and a segment with equal y at both ends is skipped so
                         ' the slope never divides by zero.
@@ -65,8 +65,8 @@ Partial Public Class ModelMesher
                             End If
                         End If
                     Else
-                        Dim k = ModelOperations.AlignNodes(P, _fill.NodiSorted.Item(1), _fill.NodiSorted.Item(2), 1, Nothing)
-                        Dim k5 = ModelOperations.AlignNodes(P, _fill.NodiSorted.Item(0), _fill.NodiSorted.Item(3), 1, Nothing)
+                        Dim k = ModelOperations.AlignNodes(P, _fill.NodiSorted(1), _fill.NodiSorted(2), 1, Nothing)
+                        Dim k5 = ModelOperations.AlignNodes(P, _fill.NodiSorted(0), _fill.NodiSorted(3), 1, Nothing)
                         If k = 0 AndAlso k5 = 0 AndAlso B.x - A.x <> 0 Then
                             Dim x = A.y
                             Dim m = (B.y - A.y) / (B.x - A.x)
@@ -214,9 +214,9 @@ Partial Public Class ModelMesher
             If Dist01 > Tollerance Then
                 newtrattoparallelo = New tratto(idxNodeNewTratto,
                                                             SecondNodeKey, 0, False, False, Nothing, False, Nothing)
-                ' Adds only if no parallel segment with LengthV 0 already joins the same two
+                ' Adds only if no parallel segment with Gamma 0 already joins the same two
                 ' nodes in the same order.
-                AddLastLine = (TrattiParalleli.Where(Function(x) x.LengthV = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
+                AddLastLine = (TrattiParalleli.Where(Function(x) x.Gamma = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
             Else
                 SecondNode = FirstNode
             End If
@@ -228,7 +228,7 @@ Partial Public Class ModelMesher
                                         SecondNode)
                 newtrattoparallelo = New tratto(idxNodeNewTratto,
                                                             SecondNodeKey, 0, False, False, Nothing, False, Nothing)
-                AddLastLine = (TrattiParalleli.Where(Function(x) x.LengthV = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
+                AddLastLine = (TrattiParalleli.Where(Function(x) x.Gamma = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
             Else
                 SecondNode = FirstNode
                 SecondNodeKey = idxNodeNewTratto
@@ -312,7 +312,7 @@ Partial Public Class ModelMesher
             Dist01 = FirstNode.Subtracted(SecndNode).Abs
             If Dist01 > Tollerance Then
                 newtrattoparallelo = New tratto(idxNodeNewTratto, SecndNodeKey, 0, False, False, Nothing, False, Nothing)
-                AddLastLine = (TrattiParalleli.Where(Function(x) x.LengthV = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
+                AddLastLine = (TrattiParalleli.Where(Function(x) x.Gamma = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
             Else
                 SecndNode = FirstNode
             End If
@@ -321,7 +321,7 @@ Partial Public Class ModelMesher
             Dist01 = FirstNode.Subtracted(SecndNode).Abs
             If Dist01 > Tollerance Then
                 newtrattoparallelo = New tratto(idxNodeNewTratto, nodi.IndexOf(SecndNode), 0, False, False, Nothing, False, Nothing)
-                AddLastLine = (TrattiParalleli.Where(Function(x) x.LengthV = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
+                AddLastLine = (TrattiParalleli.Where(Function(x) x.Gamma = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
             Else
                 SecndNode = FirstNode
             End If
@@ -339,7 +339,7 @@ Partial Public Class ModelMesher
                     SecndNode = nodi.Item(SecndNodeKey)
 
                     newtrattoparallelo = New tratto(idxNodeNewTratto, SecndNodeKey, 0, False, False, Nothing, False, Nothing)
-                    AddLastLine = (TrattiParalleli.Where(Function(x) x.LengthV = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
+                    AddLastLine = (TrattiParalleli.Where(Function(x) x.Gamma = 0 AndAlso x.NodeI = newtrattoparallelo.NodeI AndAlso x.NodeJ = newtrattoparallelo.NodeJ).Select(Function(x) x).Count = 0)
                 Else
                     continua = False
                 End If
@@ -396,12 +396,12 @@ Partial Public Class ModelMesher
         If Openings IsNot Nothing Then
             For Each [Opening] As TDBGeometryRegion In Openings
                 For i As Integer = 0 To 2
-                    If ModelOperations.AlignNodes(p, CType([Opening].NodiSorted.Item(i), Vector3F), CType([Opening].NodiSorted.Item(i + 1), Vector3F), 1, Nothing) > 0 Then
+                    If ModelOperations.AlignNodes(p, CType([Opening].NodiSorted(i), Vector3F), CType([Opening].NodiSorted(i + 1), Vector3F), 1, Nothing) > 0 Then
                         res = True
                         Exit For
                     End If
                 Next
-                If ModelOperations.AlignNodes(p, CType([Opening].NodiSorted.Item(0), Vector3F), CType([Opening].NodiSorted.Item(3), Vector3F), 1, Nothing) > 0 Then
+                If ModelOperations.AlignNodes(p, CType([Opening].NodiSorted(0), Vector3F), CType([Opening].NodiSorted(3), Vector3F), 1, Nothing) > 0 Then
                     res = True
                     Exit For
                 End If
@@ -412,12 +412,12 @@ Partial Public Class ModelMesher
             For Each [MC] As TDBGeometryRegion In MeshConditioners
                 If Not res Then Exit For
                 For i As Integer = 0 To 2
-                    If ModelOperations.AlignNodes(p, CType([MC].NodiSorted.Item(i), Vector3F), CType([MC].NodiSorted.Item(i + 1), Vector3F), 1, Nothing) > 0 Then
+                    If ModelOperations.AlignNodes(p, CType([MC].NodiSorted(i), Vector3F), CType([MC].NodiSorted(i + 1), Vector3F), 1, Nothing) > 0 Then
                         res = False
                         Exit For
                     End If
                 Next
-                If ModelOperations.AlignNodes(p, CType([MC].NodiSorted.Item(0), Vector3F), CType([MC].NodiSorted.Item(3), Vector3F), 1, Nothing) > 0 Then
+                If ModelOperations.AlignNodes(p, CType([MC].NodiSorted(0), Vector3F), CType([MC].NodiSorted(3), Vector3F), 1, Nothing) > 0 Then
                     res = False
                     Exit For
                 End If

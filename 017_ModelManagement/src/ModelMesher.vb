@@ -46,7 +46,7 @@ Partial Public Class ModelMesher
         If Not UpdateAll AndAlso Not SomeToUpdate(model) Then Exit Sub
 
         ' A blocked model is left untouched, except while it is being opened.
-        If model.BlockLevel <> Model.BlockLevels.NoBlock AndAlso Not FromOpenModel Then
+        If model.BlockLevel <> Model.BlockLevels.None AndAlso Not FromOpenModel Then
             Exit Sub
         End If
 
@@ -186,7 +186,7 @@ Partial Public Class ModelMesher
         ' Does nothing unless the wall is flagged and the model is not blocked.
         If wall.IsToUpdate Then
             Dim model As Model = wall.model
-            If model.BlockLevel = Model.BlockLevels.NoBlock Then
+            If model.BlockLevel = Model.BlockLevels.None Then
                 ClearUnusedNodes(model, False)
                 ModelNumberer.UpdateIdLists(model, False)
 
@@ -282,7 +282,7 @@ Partial Public Class ModelMesher
         ' Iterating backwards keeps Remove(i) from shifting groups not yet visited.
         For i = model.Elements.ElementGroups.Count - 1 To 0 Step -1
             Dim gruppo As ElementGroup = model.Elements.ElementGroups.ElementGroupCollection(i)
-            If gruppo.TypeGroup = ElementGroup.TypeGroupEnum.walls OrElse gruppo.TypeGroup = ElementGroup.TypeGroupEnum.CFrames Then
+            If gruppo.TypeGroup = ElementGroup.TypeGroupEnum.NotSpecified OrElse gruppo.TypeGroup = ElementGroup.TypeGroupEnum.Colonna Then
                 ' A wall or CFrames group is dropped when it is empty, or when its count equals
                 ' its wall count.
                 If gruppo.Count = 0 OrElse (gruppo.Walls IsNot Nothing AndAlso gruppo.Count - gruppo.Walls.Count = 0) Then
@@ -589,13 +589,13 @@ NextNodeFound:
 
                             ' Any other Ammors value leaves the CornerQuality with its defaults.
                             Select Case P.Ammors
-                                Case CornerQuality.AmmorsTypeEnum.Ineffective
+                                Case TDBIntersectionInfo.AmmorsEnum.Ineffective
                                     corn.SetIneffective()
 
-                                Case CornerQuality.AmmorsTypeEnum.Perfect
+                                Case TDBIntersectionInfo.AmmorsEnum.Perfect
                                     corn.SetPerfect()
 
-                                Case CornerQuality.AmmorsTypeEnum.custom
+                                Case TDBIntersectionInfo.AmmorsEnum.custom
                                     corn.SetCustom(P.QualityTraction, P.QualityCompression, P.QualitySliding, P.MasonryMaterial)
                             End Select
 

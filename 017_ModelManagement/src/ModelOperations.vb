@@ -366,7 +366,7 @@ Public Class ModelOperations
         Dim np As New SnapPoint
         ' Every call starts from a free snap at the raw point, so a snap from an earlier call
         ' never survives when nothing is found now.
-        ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.SnapFree, p)
+        ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.None, p)
         If _PreFilterContext = BaseMain.PreFilterContextEnum.FilterInPB Then
 
 
@@ -501,7 +501,7 @@ Public Class ModelOperations
                                         nearCP = sp_intersect.GetAsVector3F
                                         If ModelDesigner.SnapSetting.EndPoint AndAlso (nearCP.Subtracted(p.GetAsVector3F)).Abs < toll Then
                                             p.Assign(nearCP.x, nearCP.y)
-                                            np.SetSnap(SnapTypeEnum.SnapEnd, p)
+                                            np.SetSnap(SnapTypeEnum.EndPoint, p)
                                             If CheckSnap(_nearest, np, SnappedX, SnappedY) Then Return True
                                         End If
                                     End If
@@ -554,7 +554,7 @@ Public Class ModelOperations
                     If nearest.Intersection(cand, p, toll) Then
                         SnappedX = True
                         SnappedY = True
-                        ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.SnapIntersect, p)
+                        ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.IntersectionPoint, p)
                         Return True
                     End If
                 Next
@@ -566,7 +566,7 @@ Public Class ModelOperations
                 ModelDesigner.SnapFounded = nearest
                 p = ModelDesigner.SnapFounded.Point
                 If model.DirectionLinesOrtho Then
-                    ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.NoSnap, p)
+                    ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.None, p)
                 Else
                     Return True
                 End If
@@ -597,7 +597,7 @@ Public Class ModelOperations
                     Dim hp_to_check As New Vector3F(hpoint.X, hpoint.Y, 0)
                     Dim np_to_check As New Vector3F(p.x, p.y, 0)
                     If hp_to_check.Subtracted(np_to_check).Abs < toll Then
-                        ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.SnapEnd, New TDBPoint(hp_to_check.x, hp_to_check.y))
+                        ModelDesigner.SnapFounded.SetSnap(SnapTypeEnum.EndPoint, New TDBPoint(hp_to_check.x, hp_to_check.y))
                     End If
                 Next
             End If
@@ -895,12 +895,12 @@ Public Class ModelOperations
     ''' otherwise it is dropped.
     ''' </summary>
     Private Shared Function CheckSnap(ByRef _nearest As List(Of SnapPoint), ByVal snap As SnapPoint, ByRef SnappedX As Boolean, ByRef SnappedY As Boolean) As Boolean
-        If ModelDesigner.SnapSetting.EndPoint AndAlso snap.SnapType = SnapTypeEnum.SnapEnd Then
+        If ModelDesigner.SnapSetting.EndPoint AndAlso snap.SnapType = SnapTypeEnum.EndPoint Then
             SnappedX = True : SnappedY = True
             ModelDesigner.SnapFounded = snap
             _nearest = Nothing
             Return True
-        ElseIf ModelDesigner.SnapSetting.MidlePoint AndAlso snap.SnapType = SnapTypeEnum.SnapMidle Then
+        ElseIf ModelDesigner.SnapSetting.MidlePoint AndAlso snap.SnapType = SnapTypeEnum.MidlePoint Then
             SnappedX = True : SnappedY = True
             ModelDesigner.SnapFounded = snap
             _nearest = Nothing
@@ -1129,7 +1129,7 @@ Public Class ModelOperations
         ' keep whatever the caller passed in.
         If model.Selector.Selection Is Nothing Then Exit Sub
         Select Case model.Selector.Selection.Type
-            Case Element.ElementType.Frame
+            Case _3DMCore.ElementType.Frame
                 Dim f As Frame = model.Selector.Selection.GetAsFrame
                 EnvelopeFrameForces(model, f, F0, F1, M0, M1, limitState)
         End Select
@@ -1212,7 +1212,7 @@ Public Class ModelOperations
             Dim c0 = t.model.Elements.AddCornerStone(New TDBPoint(0, 0))
             Dim c1 = t.model.Elements.AddCornerStone(New TDBPoint(1, 0))
 
-            t.SetCornerStones(c0, c1)
+            t.SetCornerStones(c0, c1, False)
 
         End If
 
@@ -1242,7 +1242,7 @@ Public Class ModelOperations
                         Dim tosplit = False
 
                         Select Case gf.FrameFunction
-                            Case Frame.FrameFunctionEnum.generic
+                            Case Frame.FrameFunctionEnum.Standard
                                 Dim v(1) As Vector3F
                                 v(0) = gf.V0
                                 v(1) = gf.V1
@@ -1277,9 +1277,9 @@ Public Class ModelOperations
                                         End If
                                     End If
                                 Next
-                            Case Frame.FrameFunctionEnum.surroundingdoor, _
-                            Frame.FrameFunctionEnum.surroundingwindow, _
-                            Frame.FrameFunctionEnum.surround
+                            Case Frame.FrameFunctionEnum.SurroundSide, _
+                            Frame.FrameFunctionEnum.SurroundSide, _
+                            Frame.FrameFunctionEnum.SurroundSide
 
                                 For Each reg As TDBGeometryRegion In tr.Regions
                                     If reg.IsOpening Then
@@ -1314,7 +1314,7 @@ Public Class ModelOperations
                         If newObject.Count > 0 Then
                             For Each ngf In newObject
                                 ngf.Orientation = gf.Orientation
-                                If ngf.Orientation = Frame.SectionOrientationEnum.ByBiasAngle Then
+                                If ngf.Orientation = Frame.SectionOrientationEnum.Biased Then
                                     ngf.Bias = gf.Bias
                                 End If
                                 If gf.Column Then
@@ -1393,7 +1393,7 @@ Public Class ModelOperations
                         Dim g As TDBGeometryFrame = ModelDesigner.TryAddGFrame(model, v, fr.Format, fr.Plumbing, fr.Column)
                         If g IsNot Nothing Then
                             g.Orientation = fr.SectionOrientation
-                            If g.Orientation = Frame.SectionOrientationEnum.ByBiasAngle Then
+                            If g.Orientation = Frame.SectionOrientationEnum.Biased Then
                                 g.Bias = fr.SectionBiasAngle
                             End If
                             If fr.Column Then
@@ -1559,15 +1559,15 @@ Public Class ModelOperations
                     ' are swapped. On 0, an OrizzontalParallel texture becomes Generic. Any other
                     ' result leaves the type alone.
                     If ortho = 1 Then
-                        If sb.Texture.Type = FloorTexture.TextureTypes.Generic Then sb.Texture.Type = FloorTexture.TextureTypes.OrizzontalParallel
-                        If sb.Texture.Type = FloorTexture.TextureTypes.OrizzontalCentred Then
-                            sb.Texture.Type = FloorTexture.TextureTypes.OrizzontalCentredSwitched
-                        ElseIf sb.Texture.Type = FloorTexture.TextureTypes.OrizzontalCentredSwitched Then
-                            sb.Texture.Type = FloorTexture.TextureTypes.OrizzontalCentred
+                        If sb.Texture.Type = FloorTexture.TextureTypes.Custom Then sb.Texture.Type = FloorTexture.TextureTypes.Single02
+                        If sb.Texture.Type = FloorTexture.TextureTypes.Single02 Then
+                            sb.Texture.Type = FloorTexture.TextureTypes.Single13
+                        ElseIf sb.Texture.Type = FloorTexture.TextureTypes.Single13 Then
+                            sb.Texture.Type = FloorTexture.TextureTypes.Single02
 
                         End If
                     ElseIf ortho = 0 Then
-                        If sb.Texture.Type = FloorTexture.TextureTypes.OrizzontalParallel Then sb.Texture.Type = FloorTexture.TextureTypes.Generic
+                        If sb.Texture.Type = FloorTexture.TextureTypes.Single02 Then sb.Texture.Type = FloorTexture.TextureTypes.Custom
 
                     End If
 
@@ -1575,7 +1575,7 @@ Public Class ModelOperations
                     ' rotated by one place, so the old edge 1 becomes edge 0. This expects exactly
                     ' four nodes and four edges and at least four quotas; quotas past index 3 are
                     ' reset to 0.
-                    If sb.Texture.Type <> FloorTexture.TextureTypes.SlopeAcute AndAlso sb.Edge(0).IsOrizzontal(0.0001F) = 0 Then
+                    If sb.Texture.Type <> FloorTexture.TextureTypes.Direction AndAlso sb.Edge(0).IsOrizzontal(0.0001F) = 0 Then
                         Dim edge(3) As SimpleBodyEdge
                         edge(0) = sb.Edge(1)
                         edge(1) = sb.Edge(2)
@@ -1662,7 +1662,7 @@ Public Class ModelOperations
                     'cancella frame senza mesh
                     If g.Mesh.Count = 0 Then
                         GFrameOperations.Delete(g, g.Column)
-                    ElseIf g.FrameFunction = Frame.FrameFunctionEnum.surroundingdoor AndAlso g.Plumbing > TDBDrawingTool.PlumbingType.Right Then
+                    ElseIf g.FrameFunction = Frame.FrameFunctionEnum.SurroundSide AndAlso g.Plumbing > TDBDrawingTool.PlumbingType.RightOrExternal Then
                         OpeningOperations.SetPlumbingForSurroundSide(GFrameOperations.GetOpening(g), g)
                     End If
 
@@ -1724,7 +1724,7 @@ Public Class ModelOperations
                     For z As Integer = w.Elements.LineFoundations.Count - 1 To 0 Step -1
                         Dim LF As LineFoundation = w.Elements.LineFoundations.LineFoundationCollection(z)
                         If LF.Trace Is Nothing OrElse LF.Trace.Foundation Is Nothing OrElse LF.Trace.Foundation IsNot LF OrElse w.Traces.Contains(LF.Trace) = False Then
-                            w.RemoveLineFoundation(LF)
+                            w.RemoveLineFoundation(LF, True)
                             Logger.Log("Eliminata una fondazione appartenente ad una traccia priva di fondazione nella parete " + w.Id.ToString + ".", DebugLevel.Warning)
                         End If
                     Next
@@ -1874,7 +1874,7 @@ Public Class ModelOperations
             ' Walked from the end because superposed frames are deleted during the loop.
             For z = model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames.Count - 1 To 0 Step -1
                 Dim g As TDBGeometryFrame = model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames.TDBGeometryFrameCollection(z)
-                If GFrameOperations.CheckGFrameSuperposition(g, model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0)) Then
+                If GFrameOperations.CheckGFrameSuperposition(g, model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0), BaseMain.PreFilterContextEnum.ActivePlan) Then
                     GFrameOperations.Delete(g, False)
                 End If
 
@@ -1902,7 +1902,7 @@ Public Class ModelOperations
             End If
         Next
         If changes Then
-            If model.BlockLevel = Model.BlockLevels.Unlocked Then
+            If model.BlockLevel = Model.BlockLevels.None Then
                 Dim m As String = "Attenzione è stato riscontrato un errore in fase di salvataggio del modello. Si consiglia di aggiornare il modello prima di proseguire (menu Modello->Aggiorna modello computazionale). Se si prosegue senza procedere con l'aggiornamento il modello potrebbe corrompersi."
                 Dim style As MsgBoxStyle = MsgBoxStyle.Critical
                 Dim title As String = "3DMacro"

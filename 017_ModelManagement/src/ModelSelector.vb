@@ -52,9 +52,9 @@ Public Class ModelSelector
                     For Each gframe As TDBGeometryFrame In trc.GFrames
 
 
-                        ' Levels are compared by the object FindLevel returns, so two level values
+                        ' Levels are compared by the index FindLevel returns, so two level values
                         ' that resolve to the same level match.
-                        If gframe.Column AndAlso model.Levels.FindLevel(gframe.Level) Is model.Levels.FindLevel(level.Level) Then
+                        If gframe.Column AndAlso model.Levels.FindLevel(gframe.Level) = model.Levels.FindLevel(level.Level) Then
 
                             If GFrameOperations.FindElementsSelectable(model, gframe, p, element, _PreFilterContext, level, WallSelected) Then
                                 _elementsSelectable.Add(element)
@@ -71,7 +71,7 @@ Public Class ModelSelector
 
                     For Each gframe As TDBGeometryFrame In trc.GFrames
 
-                        If Not gframe.Column AndAlso model.Levels.FindLevel(gframe.Level) Is model.Levels.FindLevel(level.Level) Then
+                        If Not gframe.Column AndAlso model.Levels.FindLevel(gframe.Level) = model.Levels.FindLevel(level.Level) Then
 
                             If GFrameOperations.FindElementsSelectable(model, gframe, p, element, _PreFilterContext, level, WallSelected) Then
                                 _elementsSelectable.Add(element)
@@ -118,7 +118,7 @@ Public Class ModelSelector
             ' Compound bodies are read only from the first wall in WallCollection.
             For Each el As _3DMCore.CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
 
-                If model.Levels.FindLevel(el.FloorLevel.Level) Is model.Levels.FindLevel(level.Level) Then
+                If model.Levels.FindLevel(el.FloorLevel.Level) = model.Levels.FindLevel(level.Level) Then
                     For Each c As _3DMCore.SimpleBody In el.Elements
 
                         If SimpleBodyOperations.FindElementsSelectable(model, c, p, element, _PreFilterContext) Then
@@ -223,7 +223,7 @@ Public Class ModelSelector
                             End If
 
                             ' In these three modes the trace itself is added, not element.
-                            If (_modeOfUseCurrent = BaseLyr.ModeOfUseEnum.Finishings Or _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.WallHypothesisLoad Or _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.WallLoad) AndAlso TraceOperations.FindElementsSelectable(model, trc, p, element, _PreFilterContext) Then
+                            If (_modeOfUseCurrent = BaseLyr.ModeOfUseEnum.DesignOpening Or _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.DesignLineLoad Or _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.DesignLineLoad) AndAlso TraceOperations.FindElementsSelectable(model, trc, p, element, _PreFilterContext) Then
                                 _elementsSelectable.Add(trc)
                                 Return True
                             End If

@@ -88,7 +88,7 @@ Public Class OpeningOperations
 
         Dim b As Brush
         ' Level2 drawing always uses light gray, even for a selected or highlighted opening.
-        If drawLevelEnum = DrawLevelEnum.Level2 Then
+        If drawLevelEnum = DrawLevelEnum.down Then
             b = New SolidBrush(Color.LightGray)
         ElseIf rg.Selected Or highlighted Then
             b = Brushes.Yellow
@@ -240,26 +240,26 @@ Public Class OpeningOperations
                         ' it.
                         If ModelDesigner.SnapSetting.EndPoint AndAlso (p1.Subtracted(pc).Abs < toll) Then
                             p.Assign(p1.x, p1.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoFine, p)
+                            snap.SetSnap(SnapTypeEnum.EndPoint, p)
                             Return True
                         End If
                         Dim p2 = GetGlobalPoints(CType(wr, TDBGeometryRegion))(1)
                         If ModelDesigner.SnapSetting.EndPoint AndAlso (p2.Subtracted(pc).Abs < toll) Then
                             p.Assign(p2.x, p2.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoFine, p)
+                            snap.SetSnap(SnapTypeEnum.EndPoint, p)
                             Return True
                         End If
                         Dim p3 As Vector3F = (p1.SummedWith(p2)).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso (p3.Subtracted(pc).Abs < toll) Then
                             p.Assign(p3.x, p3.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoMedio, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
                         Dim pint As New Vector3F
                         If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(p1, p2, pc, pint, toll) Then
                             snap = New SnapPoint()
-                            snap.SetSnap(SnapTypeEnum.NearOrIntersect, New TDBPoint(pint), New TDBPoint(p1), New TDBPoint(p2))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(pint), New TDBPoint(p1), New TDBPoint(p2))
                             Return True
                         End If
                     End With
@@ -277,72 +277,72 @@ Public Class OpeningOperations
                         Dim p1 = .Points.TDBPointCollection(0).GetAsVector3F
                         If ModelDesigner.SnapSetting.EndPoint AndAlso (p1.Subtracted(pc).Abs < toll) Then
                             p.Assign(p1.x, p1.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoFine, p)
+                            snap.SetSnap(SnapTypeEnum.EndPoint, p)
                             Return True
                         End If
                         Dim p2 = .Points.TDBPointCollection(1).GetAsVector3F
                         If ModelDesigner.SnapSetting.EndPoint AndAlso (p2.Subtracted(pc).Abs < toll) Then
                             p.Assign(p2.x, p2.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoFine, p)
+                            snap.SetSnap(SnapTypeEnum.EndPoint, p)
                             Return True
                         End If
                         Dim p3 = .Points.TDBPointCollection(2).GetAsVector3F
                         If ModelDesigner.SnapSetting.EndPoint AndAlso (p3.Subtracted(pc).Abs < toll) Then
                             p.Assign(p3.x, p3.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoFine, p)
+                            snap.SetSnap(SnapTypeEnum.EndPoint, p)
                             Return True
                         End If
                         Dim p4 = .Points.TDBPointCollection(3).GetAsVector3F
                         If ModelDesigner.SnapSetting.EndPoint AndAlso (p4.Subtracted(pc).Abs < toll) Then
                             p.Assign(p4.x, p4.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoFine, p)
+                            snap.SetSnap(SnapTypeEnum.EndPoint, p)
                             Return True
                         End If
 
                         Dim p12 As Vector3F = (p1.SummedWith(p2)).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso (p12.Subtracted(pc).Abs < toll) Then
                             p.Assign(p12.x, p12.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoMedio, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
                         Dim p23 As Vector3F = (p2.SummedWith(p3)).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso (p23.Subtracted(pc).Abs < toll) Then
                             p.Assign(p23.x, p23.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoMedio, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
                         Dim p34 As Vector3F = (p3.SummedWith(p4)).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso (p34.Subtracted(pc).Abs < toll) Then
                             p.Assign(p34.x, p34.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoMedio, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
                         Dim p41 As Vector3F = (p4.SummedWith(p1)).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso (p41.Subtracted(pc).Abs < toll) Then
                             p.Assign(p41.x, p41.y)
-                            snap.SetSnap(SnapTypeEnum.PuntoMedio, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
                         Dim pint As New Vector3F
                         If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(p1, p2, pc, pint, toll) Then
                             snap = New SnapPoint()
-                            snap.SetSnap(SnapTypeEnum.NearOrIntersect, New TDBPoint(pint), New TDBPoint(p1), New TDBPoint(p2))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(pint), New TDBPoint(p1), New TDBPoint(p2))
                             Return True
                         End If
                         If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(p2, p3, pc, pint, toll) Then
                             snap = New SnapPoint()
-                            snap.SetSnap(SnapTypeEnum.NearOrIntersect, New TDBPoint(pint), New TDBPoint(p2), New TDBPoint(p3))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(pint), New TDBPoint(p2), New TDBPoint(p3))
                             Return True
                         End If
                         If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(p3, p4, pc, pint, toll) Then
                             snap = New SnapPoint()
-                            snap.SetSnap(SnapTypeEnum.NearOrIntersect, New TDBPoint(pint), New TDBPoint(p3), New TDBPoint(p4))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(pint), New TDBPoint(p3), New TDBPoint(p4))
                             Return True
                         End If
                         If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(p4, p1, pc, pint, toll) Then
                             snap = New SnapPoint()
-                            snap.SetSnap(SnapTypeEnum.NearOrIntersect, New TDBPoint(pint), New TDBPoint(p4), New TDBPoint(p1))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(pint), New TDBPoint(p4), New TDBPoint(p1))
                             Return True
                         End If
                     End With
@@ -783,10 +783,10 @@ Avanti:
         ' A zero anchorage length on a side leaves that end of the architrave free instead of
         ' attached.
         If AmmLeft = 0 Then
-            gf.AttachTypeNode0 = Frame.AttachType.AttachFree
+            gf.AttachTypeNode0 = Frame.AttachType.None
         End If
         If AmmRight = 0 Then
-            gf.AttachTypeNode1 = Frame.AttachType.AttachFree
+            gf.AttachTypeNode1 = Frame.AttachType.None
         End If
 #End Region
     End Sub
@@ -903,9 +903,9 @@ Avanti:
                 If gf IsNot Nothing Then
                     SetPlumbingForSurrounding(ptsS, r, gf)
                     If other = 0 Then
-                        gf.AttachTypeNode0 = Frame.AttachType.AttachFree
+                        gf.AttachTypeNode0 = Frame.AttachType.None
                     ElseIf other = 1 Then
-                        gf.AttachTypeNode1 = Frame.AttachType.AttachFree
+                        gf.AttachTypeNode1 = Frame.AttachType.None
                     End If
                     If r.Finishment.gframes Is Nothing Then r.Finishment.gframes = New List(Of TDBGeometryFrame)
                     r.Finishment.gframes.Add(gf)
@@ -933,29 +933,29 @@ Avanti:
         ' The edge is classified by exact equality of y with the bottom or top corners. Anything
         ' that is not a horizontal sill or head edge is treated as a side.
         If points.TDBPointCollection(0).y = points.TDBPointCollection(1).y And points.TDBPointCollection(0).y = r.DownLeft.y Then
-            gf.FrameFunction = Frame.FrameFunctionEnum.SurroundingDownSide
+            gf.FrameFunction = Frame.FrameFunctionEnum.SurroundDown
         ElseIf points.TDBPointCollection(0).y = points.TDBPointCollection(1).y And points.TDBPointCollection(0).y = r.UpLeft.y Then
-            gf.FrameFunction = Frame.FrameFunctionEnum.SurroundingUpSide
+            gf.FrameFunction = Frame.FrameFunctionEnum.SurroundUp
         Else
-            gf.FrameFunction = Frame.FrameFunctionEnum.SurroundingSide
+            gf.FrameFunction = Frame.FrameFunctionEnum.SurroundSide
             SetPlumbingForSurroundSide(r, gf)
         End If
     End Sub
 
     Public Shared Sub SetPlumbingForSurroundSide(r As TDBGeometryRegion, gf As TDBGeometryFrame)
         Dim dir As Vector2F = r.Trace.cs2.Point.GetAsVector2F.Subtracted(r.Trace.cs1.Point.GetAsVector2F).Normalized
-        If r.Trace.Plumbing = TDBDrawingTool.PlumbingType.Eliminated Then
-            gf.Plumbing = TDBDrawingTool.PlumbingType.Eliminated
+        If r.Trace.Plumbing = TDBDrawingTool.PlumbingType.NotSet Then
+            gf.Plumbing = TDBDrawingTool.PlumbingType.NotSet
         ElseIf dir.x > 0 And dir.y > 0 Then
             ' In this branch and the third, the side frame gets the opposite side of an
             ' InternoSinistra trace. Every other non-eliminated trace maps to InternoSinistra.
-            gf.Plumbing = If(r.Trace.Plumbing = TDBDrawingTool.PlumbingType.InternoSinistra, TDBDrawingTool.PlumbingType.ExternoSinistra, TDBDrawingTool.PlumbingType.InternoSinistra)
+            gf.Plumbing = If(r.Trace.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal, TDBDrawingTool.PlumbingType.RightOrExternal, TDBDrawingTool.PlumbingType.LeftOrInternal)
         ElseIf dir.x < 0 And dir.y < 0 Then
-            gf.Plumbing = If(r.Trace.Plumbing = TDBDrawingTool.PlumbingType.InternoSinistra, TDBDrawingTool.PlumbingType.InternoSinistra, TDBDrawingTool.PlumbingType.ExternoSinistra)
+            gf.Plumbing = If(r.Trace.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal, TDBDrawingTool.PlumbingType.LeftOrInternal, TDBDrawingTool.PlumbingType.RightOrExternal)
         ElseIf dir.x > 0 Or dir.y < 0 Then
-            gf.Plumbing = If(r.Trace.Plumbing = TDBDrawingTool.PlumbingType.InternoSinistra, TDBDrawingTool.PlumbingType.ExternoSinistra, TDBDrawingTool.PlumbingType.InternoSinistra)
+            gf.Plumbing = If(r.Trace.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal, TDBDrawingTool.PlumbingType.RightOrExternal, TDBDrawingTool.PlumbingType.LeftOrInternal)
         ElseIf dir.x < 0 Or dir.y > 0 Then
-            gf.Plumbing = TDBDrawingTool.PlumbingType.Eliminated
+            gf.Plumbing = TDBDrawingTool.PlumbingType.NotSet
         End If
     End Sub
 
@@ -1008,8 +1008,8 @@ Avanti:
             Dim np1 As New SnapPoint, np2 As New SnapPoint
             ' Only the diagonal corners 0 and 2, shifted by the drag vector, are passed.
             ' TryAddOpening rebuilds the rectangle using r as the template.
-            np1.SetSnap(SnapTypeEnum.NoSnap, New TDBPoint(r.Points.TDBPointCollection(0).x + deltax, r.Points.TDBPointCollection(0).y + deltay, 0.0F, False))
-            np2.SetSnap(SnapTypeEnum.NoSnap, New TDBPoint(r.Points.TDBPointCollection(2).x + deltax, r.Points.TDBPointCollection(2).y + deltay, 0.0F, False))
+            np1.SetSnap(SnapTypeEnum.None, New TDBPoint(r.Points.TDBPointCollection(0).x + deltax, r.Points.TDBPointCollection(0).y + deltay, 0.0F, False))
+            np2.SetSnap(SnapTypeEnum.None, New TDBPoint(r.Points.TDBPointCollection(2).x + deltax, r.Points.TDBPointCollection(2).y + deltay, 0.0F, False))
             lnpts.Add(np1)
             lnpts.Add(np2)
             isCopied = ModelDesigner.TryAddOpening(r.model, r.Trace.UpLevel, r.Trace.wall, BaseMain.PreFilterContextEnum.WallBase, lnpts, False, op, True, Nothing, r, False)

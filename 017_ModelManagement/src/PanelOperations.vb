@@ -139,7 +139,7 @@ Public Class PanelOperations
         If panel.Selected = True OrElse panel.Highlighted = True Then
             mybrush = Brushes.Yellow
             myPen = Pens.Yellow
-        ElseIf BelowToGroup(myGroup, panel) = True AndAlso model.ShowMaschi = True AndAlso myGroup.TypeGroup = ElementGroup.TypeGroupEnum.Maschi Then
+        ElseIf BelowToGroup(myGroup, panel) = True AndAlso model.ShowMaschi = True AndAlso myGroup.TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario Then
             Dim _colorMask As Color = myGroup.my_color
             If myGroup.Selected = True Then
                 _colorMask = Color.Yellow
@@ -154,7 +154,7 @@ Public Class PanelOperations
             End If
             mybrush = New HatchBrush(HatchStyle.DiagonalCross, _colorMask, _colorPanel)
             myPen = Pens.Black
-        ElseIf BelowToGroup(myGroup, panel) = True AndAlso model.ShowFasce = True AndAlso myGroup.TypeGroup = ElementGroup.TypeGroupEnum.Fasce Then
+        ElseIf BelowToGroup(myGroup, panel) = True AndAlso model.ShowFasce = True AndAlso myGroup.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria Then
             Dim _colorMask As Color = myGroup.my_color
             If myGroup.Selected = True Then
                 _colorMask = Color.Yellow
@@ -465,7 +465,7 @@ Public Class PanelOperations
         Else
             If p.GetMasonryMaterial Is Nothing = False Then
                 For Each c As OverridingReinforce In p.GetMasonryMaterial.CC
-                    If c.ReinforceState = OverridingReinforce.ReinforceStateEnum.NoReinforce Then
+                    If c.ReinforceState = OverridingReinforce.ReinforceStateEnum.NotApplied Then
                         If ListProperiesAreDifference = False Then myreturn &= " - "
                         myreturn &= c.Reinforce.Name & "(da materiale)"
                         ListProperiesAreDifference = False

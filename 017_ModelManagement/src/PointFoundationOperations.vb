@@ -18,7 +18,7 @@ Public Class PointFoundationOperations
                     ' The found level objects are compared by reference, so a foundation is
                     ' drawn whenever both elevations resolve to the same level, even when they
                     ' are not equal.
-                    If model.Levels.FindLevel(pointFoundation.ZLevel, False) Is model.Levels.FindLevel(level, False) Then
+                    If model.Levels.FindLevel(pointFoundation.ZLevel, False) = model.Levels.FindLevel(level, False) Then
                         DrawPB(gr, model, pointFoundation, pointFoundation.Highlighted, ScaleFactor)
                     End If
 
@@ -160,7 +160,7 @@ Public Class PointFoundationOperations
                         ' The base node is found within an absolute tolerance of 100 from the
                         ' column's lowest point; its Id is compared against both ends of each
                         ' mesh frame.
-                        Dim n As Node = Model.Elements.CatchNode(100, GFrame.GetPointAtMinimumLevel, _3DMCore.ModelElementFinder.ToleranceType.Absolute)
+                        Dim n As Node = Model.Elements.CatchNode(100, GFrame.GetPointAtMinimumLevel, _3DMCore.ModelElementFinder.ToleranceType.DXF)
                         Dim f As Frame = Nothing
                         For Each mf As _3DMCore.TDBMeshFrame In GFrame.Mesh
                             For j As Integer = 0 To 1
@@ -218,7 +218,7 @@ Public Class PointFoundationOperations
                         p = GFrame.V1
                     End If
 
-                    Dim n As Node = Model.Elements.CatchNode(100, p, _3DMCore.ModelElementFinder.ToleranceType.Absolute)
+                    Dim n As Node = Model.Elements.CatchNode(100, p, _3DMCore.ModelElementFinder.ToleranceType.DXF)
                     Dim f As Frame = Nothing
                     For Each mf As _3DMCore.TDBMeshFrame In GFrame.Mesh
                         For j As Integer = 0 To 1
@@ -283,7 +283,7 @@ Public Class PointFoundationOperations
                     ' Only columns that carry a foundation template are processed.
                     If Not GFrame.PointFoundation Is Nothing Then
                         GFrame.PointFoundation = Nothing
-                        Dim n As Node = GFrame.model.Elements.CatchNode(100, GFrame.GetPointAtMinimumLevel, _3DMCore.ModelElementFinder.ToleranceType.Absolute)
+                        Dim n As Node = GFrame.model.Elements.CatchNode(100, GFrame.GetPointAtMinimumLevel, _3DMCore.ModelElementFinder.ToleranceType.DXF)
                         Dim f As Frame = Nothing
                         For Each mf As _3DMCore.TDBMeshFrame In GFrame.Mesh
                             For j As Integer = 0 To 1

@@ -28,13 +28,13 @@ Public Class ReferenceLineOperations
             ' On a match, p is moved onto the snapped position, so the caller sees the corrected
             ' point.
             p.Assign(pp0.x, pp0.y)
-            snap.SetSnap(BaseLyr.SnapTypeEnum.SNAP_ENDPOINT, p)
+            snap.SetSnap(BaseLyr.SnapTypeEnum.EndPoint, p)
             Return True
         End If
         If ModelDesigner.SnapSetting.EndPoint AndAlso _
             pp1.Subtracted(ptestPoint).Abs < toll Then
             p.Assign(pp1.x, pp1.y)
-            snap.SetSnap(BaseLyr.SnapTypeEnum.SNAP_ENDPOINT, p)
+            snap.SetSnap(BaseLyr.SnapTypeEnum.EndPoint, p)
             Return True
         End If
 
@@ -43,7 +43,7 @@ Public Class ReferenceLineOperations
         If ModelDesigner.SnapSetting.MidlePoint AndAlso _
             ptmid.Subtracted(ptestPoint).Abs < toll Then
             p.Assign(ptmid.x, ptmid.y)
-            snap.SetSnap(BaseLyr.SnapTypeEnum.SNAP_MIDPOINT, p)
+            snap.SetSnap(BaseLyr.SnapTypeEnum.MidlePoint, p)
             Return True
         End If
 
@@ -54,7 +54,7 @@ Public Class ReferenceLineOperations
             ' Unlike the other snaps, this one replaces the caller's SnapPoint and leaves p
             ' unchanged.
             snap = New SnapPoint
-            snap.SetSnap(BaseLyr.SnapTypeEnum.SNAP_NEAREST, _
+            snap.SetSnap(BaseLyr.SnapTypeEnum.NearPoint, _
                                 New _3DMCore.TDBPoint(pint), _
                                 New _3DMCore.TDBPoint(pp0), _
                                 New _3DMCore.TDBPoint(pp1))

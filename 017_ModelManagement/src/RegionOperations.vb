@@ -393,7 +393,7 @@ Public Class RegionOperations
 
             ' Group colouring replaces the selection and highlight brush, so in this mode the
             ' selection shows only through the pen colour.
-            If colorCriteria = TDB.ColorCriteria.byGroups Then
+            If colorCriteria = TDB.ColorCriteria.Wall Then
                 br = CType(rg.Trace.Format, PastableFormat).ObjectBrushAlt
             End If
 
@@ -488,7 +488,7 @@ Public Class RegionOperations
 
             ' The region's own format is preferred, and the trace format is the fallback when
             ' the region has none.
-            If colorCriterion = TDB.ColorCriteria.byGroups Then
+            If colorCriterion = TDB.ColorCriteria.Wall Then
                 If rg.Format IsNot Nothing Then
                     br = rg.Format.ObjectBrushAlt
                 Else
@@ -752,25 +752,25 @@ Public Class RegionOperations
                     Dim mid12 As Vector3F = pt1.SummedWith(pt2).MultipliedBy(0.5F)
                     If ModelDesigner.SnapSetting.MidlePoint AndAlso mid12.Subtracted(pt).Abs < toll Then
                         p.Assign(mid12.x, mid12.y)
-                        snap.SetSnap(SnapTypeEnum.MiddlePoint, p)
+                        snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                         Return True
                     End If
                     Dim mid23 As Vector3F = pt2.SummedWith(pt3).MultipliedBy(0.5F)
                     If ModelDesigner.SnapSetting.MidlePoint AndAlso mid23.Subtracted(pt).Abs < toll Then
                         p.Assign(mid23.x, mid23.y)
-                        snap.SetSnap(SnapTypeEnum.MiddlePoint, p)
+                        snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                         Return True
                     End If
                     Dim mid34 As Vector3F = pt3.SummedWith(pt4).MultipliedBy(0.5F)
                     If ModelDesigner.SnapSetting.MidlePoint AndAlso mid34.Subtracted(pt).Abs < toll Then
                         p.Assign(mid34.x, mid34.y)
-                        snap.SetSnap(SnapTypeEnum.MiddlePoint, p)
+                        snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                         Return True
                     End If
                     Dim mid41 As Vector3F = pt4.SummedWith(pt1).MultipliedBy(0.5F)
                     If ModelDesigner.SnapSetting.MidlePoint AndAlso mid41.Subtracted(pt).Abs < toll Then
                         p.Assign(mid41.x, mid41.y)
-                        snap.SetSnap(SnapTypeEnum.MiddlePoint, p)
+                        snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                         Return True
                     End If
 
@@ -779,22 +779,22 @@ Public Class RegionOperations
                         ' For the near snap, p is left unchanged and snap is replaced by a new
                         ' object that also carries the edge end points.
                         snap = New SnapPoint
-                        snap.SetSnap(SnapTypeEnum.Near, New TDBPoint(ptNear), New TDBPoint(pt1), New TDBPoint(pt2))
+                        snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(ptNear), New TDBPoint(pt1), New TDBPoint(pt2))
                         Return True
                     End If
                     If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(pt2, pt3, pt, ptNear, toll) Then
                         snap = New SnapPoint
-                        snap.SetSnap(SnapTypeEnum.Near, New TDBPoint(ptNear), New TDBPoint(pt2), New TDBPoint(pt3))
+                        snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(ptNear), New TDBPoint(pt2), New TDBPoint(pt3))
                         Return True
                     End If
                     If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(pt3, pt4, pt, ptNear, toll) Then
                         snap = New SnapPoint
-                        snap.SetSnap(SnapTypeEnum.Near, New TDBPoint(ptNear), New TDBPoint(pt3), New TDBPoint(pt4))
+                        snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(ptNear), New TDBPoint(pt3), New TDBPoint(pt4))
                         Return True
                     End If
                     If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(pt4, pt1, pt, ptNear, toll) Then
                         snap = New SnapPoint
-                        snap.SetSnap(SnapTypeEnum.Near, New TDBPoint(ptNear), New TDBPoint(pt4), New TDBPoint(pt1))
+                        snap.SetSnap(SnapTypeEnum.NearPoint, New TDBPoint(ptNear), New TDBPoint(pt4), New TDBPoint(pt1))
                         Return True
                     End If
                 End If
@@ -929,7 +929,7 @@ Public Class RegionOperations
 
         If reg.IsOpening() Then ' è un arco
             If reg.Finishment IsNot Nothing Then
-                If reg.Finishment.Finishment <> OpeningFinishment.FinishmentEnum.Apertura AndAlso
+                If reg.Finishment.Finishment <> OpeningFinishment.FinishmentEnum.None AndAlso
                                         reg.Finishment.gframes IsNot Nothing Then
                     ' cancello la serramento associato all'arco
                     For i As Integer = reg.Finishment.gframes.Count - 1 To 0 Step -1
@@ -1136,7 +1136,7 @@ Public Class RegionOperations
     Public Shared Function HasOtherTrace(ByVal reg As TDBGeometryRegion) As Boolean
         For Each p As TDBPoint In CType(reg, TDBObjectRegion).Points
             Dim lst As List(Of Trace) = TraceOperations.FindTraceAtPoint(reg.model, p, reg.Trace.UpLevel, BaseMain.PreFilterContextEnum.WallBox,
-                                                                     ModeOfUseEnum.MoveType, True, False, reg.Trace.wall)
+                                                                     ModeOfUseEnum.MoveObject, True, False, reg.Trace.wall)
             If lst IsNot Nothing AndAlso lst.Count = 1 AndAlso lst(0) IsNot reg.Trace Then
                 Return True
             End If
@@ -1149,7 +1149,7 @@ Public Class RegionOperations
     ''' side. Example: x 0..4, y 0..3, offset 0.5 gives (0.5,0.5),(3.5,0.5),(3.5,2.5),(0.5,2.5).
     ''' An offset above half the width makes the inset edges cross.
     ''' </summary>
-    Public Shared Sub SetOffsetPoints(ByVal op As TDBGeometryRegion, ByVal offset As Single)
+    Public Shared Sub SetOffsetPoints(ByVal op As TDBGeometryRegion, Optional ByVal offset As Single = 0)
         CType(op, TDBObjectRegion).OffsetPts = New TDBPointCollection
         CType(op, TDBObjectRegion).OffsetPts.Add(New TDBPoint(CType(op, TDBObjectRegion).MinX + offset, CType(op, TDBObjectRegion).MinY + offset, 0, False))
         CType(op, TDBObjectRegion).OffsetPts.Add(New TDBPoint(CType(op, TDBObjectRegion).MaxX - offset, CType(op, TDBObjectRegion).MinY + offset, 0, False))
@@ -1165,7 +1165,7 @@ Public Class RegionOperations
     Public Shared Function CheckMasonryMaterialDalteRen(ByVal r As TDBGeometryRegion,
                             Optional ByVal TraceOrRegionChange As Boolean = False, Optional ByRef dsa As Boolean = False) As Boolean
         If r.OverridingFeatures.OverrideFibers AndAlso
-                            r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.DalteRen Then
+                            r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato Then
             Dim D1, D2 As Single
             Dim mat As MasonryMaterial = Nothing
             mat = r.model.Elements.preview_MasonryMaterial(Nothing, mat, D1, D2, r)

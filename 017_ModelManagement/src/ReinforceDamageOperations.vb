@@ -214,7 +214,7 @@ Public Class ReinforceDamageOperations
             If Not rg Is Nothing AndAlso Not rg.LocalMesh Is Nothing Then
                 ' Regions meant for reconstruction replace the hatch with a solid fill. Their own
                 ' mesh is drawn later, after the fill, so it is not covered.
-                If (rg.LocalMesh.Purpose = LocalMesh.PurposeEnum.Ricostruzione) Then
+                If (rg.LocalMesh.Purpose = LocalMesh.PurposeEnum.General) Then
                     If (rg.Selected Or rg.Highlighted) Then
                         b = Brushes.Yellow
                     ElseIf rg.ErrorState Then
@@ -237,7 +237,7 @@ Public Class ReinforceDamageOperations
             pts = Nothing
             'disegna grigliato DI STATO
             If Not rg Is Nothing AndAlso Not rg.LocalMesh Is Nothing Then
-                If (rg.LocalMesh.Purpose = LocalMesh.PurposeEnum.Ricostruzione) Then
+                If (rg.LocalMesh.Purpose = LocalMesh.PurposeEnum.General) Then
                     rg.LocalMesh.Draw(gr)
 
                 End If
@@ -442,7 +442,7 @@ Public Class ReinforceDamageOperations
                         Dim pmiddle As Vector3F = p1.SummedWith(p2).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso pmiddle.Subtracted(pWorld).Abs < toll Then
                             p.Assign(pmiddle.x, pmiddle.y)
-                            snap.SetSnap(SnapTypeEnum.Centerpoint, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
@@ -453,7 +453,7 @@ Public Class ReinforceDamageOperations
                             ' moved. The projected point exists only inside snap, unlike the end
                             ' and mid point cases above, which move p.
                             snap = New SnapPoint
-                            snap.SetSnap(SnapTypeEnum.Intersection, New TDBPoint(ptNear), New TDBPoint(p1), New TDBPoint(p2))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ptNear), New TDBPoint(p1), New TDBPoint(p2))
                             Return True
                         End If
 
@@ -514,28 +514,28 @@ Public Class ReinforceDamageOperations
                         Dim pmiddleP1P2 As Vector3F = p1.SummedWith(p2).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso pmiddleP1P2.Subtracted(pWorld).Abs < toll Then
                             p.Assign(pmiddleP1P2.x, pmiddleP1P2.y)
-                            snap.SetSnap(SnapTypeEnum.Centerpoint, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
                         Dim pmiddleP2P3 As Vector3F = p2.SummedWith(p3).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso pmiddleP2P3.Subtracted(pWorld).Abs < toll Then
                             p.Assign(pmiddleP2P3.x, pmiddleP2P3.y)
-                            snap.SetSnap(SnapTypeEnum.Centerpoint, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
                         Dim pmiddleP3P4 As Vector3F = p3.SummedWith(p4).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso pmiddleP3P4.Subtracted(pWorld).Abs < toll Then
                             p.Assign(pmiddleP3P4.x, pmiddleP3P4.y)
-                            snap.SetSnap(SnapTypeEnum.Centerpoint, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
                         Dim pmiddleP4P1 As Vector3F = p4.SummedWith(p1).MultipliedBy(0.5)
                         If ModelDesigner.SnapSetting.MidlePoint AndAlso pmiddleP4P1.Subtracted(pWorld).Abs < toll Then
                             p.Assign(pmiddleP4P1.x, pmiddleP4P1.y)
-                            snap.SetSnap(SnapTypeEnum.Centerpoint, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             Return True
                         End If
 
@@ -544,25 +544,25 @@ Public Class ReinforceDamageOperations
 
                         If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(p1, p2, pWorld, ptNear, toll) Then
                             snap = New SnapPoint
-                            snap.SetSnap(SnapTypeEnum.Intersection, New TDBPoint(ptNear), New TDBPoint(p1), New TDBPoint(p2))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ptNear), New TDBPoint(p1), New TDBPoint(p2))
                             Return True
                         End If
 
                         If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(p2, p3, pWorld, ptNear, toll) Then
                             snap = New SnapPoint
-                            snap.SetSnap(SnapTypeEnum.Intersection, New TDBPoint(ptNear), New TDBPoint(p2), New TDBPoint(p3))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ptNear), New TDBPoint(p2), New TDBPoint(p3))
                             Return True
                         End If
 
                         If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(p3, p4, pWorld, ptNear, toll) Then
                             snap = New SnapPoint
-                            snap.SetSnap(SnapTypeEnum.Intersection, New TDBPoint(ptNear), New TDBPoint(p3), New TDBPoint(p4))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ptNear), New TDBPoint(p3), New TDBPoint(p4))
                             Return True
                         End If
 
                         If ModelDesigner.SnapSetting.NearOrIntersect() AndAlso ModelOperations.IsNear(p4, p1, pWorld, ptNear, toll) Then
                             snap = New SnapPoint
-                            snap.SetSnap(SnapTypeEnum.Intersection, New TDBPoint(ptNear), New TDBPoint(p4), New TDBPoint(p1))
+                            snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ptNear), New TDBPoint(p4), New TDBPoint(p1))
                             Return True
                         End If
                     End If
@@ -721,9 +721,9 @@ Public Class ReinforceDamageOperations
                     gr.Transform = transf
                     gr.DrawRectangle(PENCONTOUR, rg.UpLeft().x + intersp, position, height2, height)
                     Select Case rg.OverridingFeatures.Fibers.ReinforceType
-                        Case FibersTemplate.ReinforceTypeEnum.DalteRen
+                        Case FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato
                             gr.DrawImage(My.Resources.Resources.sm_dalteren, rg.UpLeft().x + intersp, position, height2, height)
-                        Case FibersTemplate.ReinforceTypeEnum.MurAr
+                        Case FibersTemplate.ReinforceTypeEnum.MuraturaArmata
                             gr.DrawImage(My.Resources.Resources.sm_muratura_armata, rg.UpLeft().x + intersp, position, height2, height)
                         Case FibersTemplate.ReinforceTypeEnum.ArmoX
                             gr.DrawImage(My.Resources.Resources.sm_armox, rg.UpLeft().x + intersp, position, height2, height)
@@ -768,8 +768,8 @@ Public Class ReinforceDamageOperations
             ' Only the diagonal corners 0 and 2 are shifted, because TryAddReinforceDamage
             ' rebuilds the rectangle from two points. With corners (0,0) and (4,3) and a drag from
             ' (1,1) to (3,2), dx=2 and dy=1, so the copy spans (2,1) to (6,4).
-            pProv1.SetSnap(SnapTypeEnum.Free, New TDBPoint(r.Points(0).x + dx, r.Points(0).y + dy))
-            pProv2.SetSnap(SnapTypeEnum.Free, New TDBPoint(r.Points(2).x + dx, r.Points(2).y + dy))
+            pProv1.SetSnap(SnapTypeEnum.None, New TDBPoint(r.Points(0).x + dx, r.Points(0).y + dy))
+            pProv2.SetSnap(SnapTypeEnum.None, New TDBPoint(r.Points(2).x + dx, r.Points(2).y + dy))
             p.Add(pProv1)
             p.Add(pProv2)
 

@@ -62,7 +62,7 @@ Public Class SimpleBodyOperations
                     If ModelDesigner.SnapSetting.MidlePoint Then
                         If midlePoint.Subtracted(p1).Abs < toll Then
                             p.Assign(CSng(midlePoint.x), CSng(midlePoint.y))
-                            snap.SetSnap(SnapTypeEnum.MIDPOINT, p)
+                            snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             FindSnap = True
                             Exit Function
                         End If
@@ -75,7 +75,7 @@ Public Class SimpleBodyOperations
                     If ModelOperations.IsNear(nodeA2, nodeA1, p1, nearPoint, toll) Then
 
                         snap = New SnapPoint
-                        snap.SetSnap(SnapTypeEnum.INTERSECTION, New TDBPoint(nearPoint), New TDBPoint(nodeA2), New TDBPoint(nodeA1))
+                        snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(nearPoint), New TDBPoint(nodeA2), New TDBPoint(nodeA1))
                         FindSnap = True
                         Exit Function
                     End If
@@ -252,7 +252,7 @@ Public Class SimpleBodyOperations
         ' level before the old one is deleted.
         If CType(sb.CBody.Elements, CollectionBase).Count > 0 Then
             For Each otherBody As SimpleBody In sb.CBody.Elements
-                If otherBody.Format.StructuralBehaviour = FloorTemplate.StructuralType.CHROMATIC Then
+                If otherBody.Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
                     Dim cb As CompoundBody = CType(sb.model.Elements.Walls.WallCollection(0), Surface).AddCompoundBody(sb.CBody.FloorLevel.Level)
                     otherBody.CBody = cb
                     cb.Add(otherBody, False)
@@ -294,7 +294,7 @@ Public Class SimpleBodyOperations
                         If showfrmwait Then _frmwait.SetString(stringFW & (CType(sbody, Element).ElementName(False)), item, count)
                         UpdateEdgeElementOnMe(sbody)
                         If Not FromPostLoaded Then sbody.SetFloorAmmors()
-                        sbody.SetComputationalNodes(ModelElementFinder.ToleranceType.NORMAL_NODE, False)
+                        sbody.SetComputationalNodes(ModelElementFinder.ToleranceType.Minimum, False)
                         CheckSimpleBodyState(sbody)
                         CType(sbody, WallElement).AddElementToNode(True, True)
 
@@ -399,9 +399,9 @@ Public Class SimpleBodyOperations
                 brushFill = Brushes.Yellow
             Else
                 Select Case colorCriteria
-                    Case TDB.ColorCriteria.FROM_FORMAT
+                    Case TDB.ColorCriteria.Format
                         brushFill = CType(sb.Format, PastableFormat).ObjectBrush
-                    Case TDB.ColorCriteria.FROM_LOAD
+                    Case TDB.ColorCriteria.Load
                         If sb.Load Is Nothing Then
                             brushFill = New SolidBrush(Color.Gray)
                         Else
@@ -430,21 +430,21 @@ Public Class SimpleBodyOperations
 
             ' Parquet draws the texture direction and its perpendicular. Diagonal parquet rotates
             ' the same vector by 45° three times, giving 0°, 45°, 90° and 135°.
-            If sb.Texture.Type = FloorTexture.TextureTypes.PARQUET OrElse sb.Texture.Type = FloorTexture.TextureTypes.PARQUET_ROTATED Then
+            If sb.Texture.Type = FloorTexture.TextureTypes.Uniform02 OrElse sb.Texture.Type = FloorTexture.TextureTypes.Uniform13 Then
                 DrawArrow(gr, sb, penInfoSbodyBorder, sb.Texture.Direction)
                 Dim DirectionRot As New Vector3F(sb.Texture.Direction)
-                DirectionRot.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, UtilBase.ToRad(90))
+                DirectionRot.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(90))
                 DrawArrow(gr, sb, penInfoSbodyBorder, DirectionRot)
-            ElseIf sb.Texture.Type = FloorTexture.TextureTypes.BRICK_WORKED Or sb.Texture.Type = FloorTexture.TextureTypes.BRICK_WORKED_ROTATED Or sb.Texture.Type = FloorTexture.TextureTypes.MONODIRECTIONAL Then
+            ElseIf sb.Texture.Type = FloorTexture.TextureTypes.Uniform02 Or sb.Texture.Type = FloorTexture.TextureTypes.Uniform13 Or sb.Texture.Type = FloorTexture.TextureTypes.Single02 Then
                 DrawArrow(gr, sb, penInfoSbodyBorder, sb.Texture.Direction)
-            ElseIf sb.Texture.Type = FloorTexture.TextureTypes.DIAGONAL_PARQUET Then
+            ElseIf sb.Texture.Type = FloorTexture.TextureTypes.Direction Then
                 DrawArrow(gr, sb, penInfoSbodyBorder, sb.Texture.Direction)
                 Dim vrot As New Vector3F(sb.Texture.Direction)
-                vrot.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, UtilBase.ToRad(45))
+                vrot.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(45))
                 DrawArrow(gr, sb, penInfoSbodyBorder, vrot)
-                vrot.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, UtilBase.ToRad(45))
+                vrot.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(45))
                 DrawArrow(gr, sb, penInfoSbodyBorder, vrot)
-                vrot.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, UtilBase.ToRad(45))
+                vrot.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(45))
                 DrawArrow(gr, sb, penInfoSbodyBorder, vrot)
             End If
 
@@ -538,7 +538,7 @@ Public Class SimpleBodyOperations
             currBrush = Brushes.Yellow
         Else
             Select Case colorCriteria
-                Case TDB.ColorCriteria.FROM_FORMAT
+                Case TDB.ColorCriteria.Format
                     currBrush = CType(sb.Format, PastableFormat).ObjectBrush
                 Case Else
                     currBrush = New SolidBrush(Color.LightGreen)
@@ -583,13 +583,13 @@ Public Class SimpleBodyOperations
         v.Multiply(0.7)
         Dim shift As New Vector3F(v)
 
-        If sb.Texture.Type = FloorTexture.TextureTypes.DIAGONAL_PARQUET Then
+        If sb.Texture.Type = FloorTexture.TextureTypes.Direction Then
             ' Diagonal parquet draws four directions. Zeroing the shift leaves plain lines without
             ' barbs.
             shift.Multiply(0)
         Else
             shift.Multiply(0.2 / 1)
-            shift.RotateAbout(Vector3F.AxisSpecification.Z_AXIS, UtilBase.ToRad(150))
+            shift.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(150))
         End If
 
         pts(0) = New PointF(CSng(sb.G.x), CSng(sb.G.y))
@@ -666,7 +666,7 @@ Public Class SimpleBodyOperations
     ''' <summary>
     ''' Only the compound bodies of the first wall are visited.
     ''' </summary>
-    Public Shared Sub SetAllSBodiesIsToUpdate(ByVal model As Model, ByVal update As Boolean)
+    Public Shared Sub SetAllSBodiesIsToUpdate(ByVal model As Model, Optional ByVal update As Boolean = True)
         For Each cbodyWall As CompoundBody In CType(model.Elements.Walls.WallCollection(0), Surface).Elements.CBodies
             For Each sbody As SimpleBody In cbodyWall.Elements
                 sbody.IsToUpdate = update
@@ -711,7 +711,7 @@ Public Class SimpleBodyOperations
     ''' la quota del compound body cambia --> il solaio esce e va inserito nel compound body giusto (roba da ridere se stessimo nella stessa funzione!)</remarks>
     Public Shared Function CompleteZ(ByRef FailCase As TDBFloor.CompleteZFailCaseEnum) As Boolean
         Dim initialZ As Single
-        FailCase = TDBFloor.CompleteZFailCaseEnum.NONE
+        FailCase = TDBFloor.CompleteZFailCaseEnum.Success
         Dim cont As Integer
         Dim Maxpoints = 10
         'Get the 3 points which have the z specified
@@ -773,7 +773,7 @@ Public Class SimpleBodyOperations
                 End If
             Next
             If Den = 0 Then
-                FailCase = TDBFloor.CompleteZFailCaseEnum.NO_ADDITIONAL_POINT_NOT_OF_LEVEL
+                FailCase = TDBFloor.CompleteZFailCaseEnum.NoPlaneDefined
                 Return False
             End If
             Num1 = UtilBase.Det2(y(1) - y(0), z(1) - z(0), y(NumPtnoZ) - y(0), z(NumPtnoZ) - z(0))
@@ -792,11 +792,11 @@ Public Class SimpleBodyOperations
                 ' over the floor level still passes. The valid range is LowerLevel to
                 ' FloorLevel.Level, both ends included.
                 If Math.Round(zz, 3) > sb.CBody.FloorLevel.Level Then
-                    FailCase = TDBFloor.CompleteZFailCaseEnum.ABOVE_FLOOR_LEVEL
+                    FailCase = TDBFloor.CompleteZFailCaseEnum.TooHigh
                     Return False
                 End If
                 If Math.Round(zz, 3) < sb.CBody.LowerLevel Then
-                    FailCase = TDBFloor.CompleteZFailCaseEnum.BELOW_OR_EQUAL_ZERO_LEVEL
+                    FailCase = TDBFloor.CompleteZFailCaseEnum.TooLow
                     Return False
                 End If
                 sb.Node(i).z = zz
@@ -819,7 +819,7 @@ Public Class SimpleBodyOperations
         ' Dichiarazioni
         Dim subz, Num1, Num2, Den As Single
         Dim nColl As New NodeCollection
-        FailCase = TDBFloor.CompleteZFailCaseEnum.NONE
+        FailCase = TDBFloor.CompleteZFailCaseEnum.Success
 
         '' Setup dati
         Dim Maxpoints = 10
@@ -855,10 +855,10 @@ Public Class SimpleBodyOperations
                 subz = CSng(z(0) - subx * sb.Node(i).x + suby * sb.Node(i).y + subx * x(0) - suby * y(0))
 
                 If Math.Round(subz, 3) > sb.CBody.FloorLevel.Level Then
-                    FailCase = TDBFloor.CompleteZFailCaseEnum.ABOVE_FLOOR_LEVEL
+                    FailCase = TDBFloor.CompleteZFailCaseEnum.TooHigh
                     Return Nothing
                 ElseIf Math.Round(subz, 3) < sb.CBody.LowerLevel Then
-                    FailCase = TDBFloor.CompleteZFailCaseEnum.BELOW_OR_EQUAL_ZERO_LEVEL
+                    FailCase = TDBFloor.CompleteZFailCaseEnum.TooLow
                     Return Nothing
                 End If
                 Dim n As New Node(sb.Node(i))
@@ -1003,7 +1003,7 @@ Public Class SimpleBodyOperations
         Dim TraceList As New List(Of Trace)
 
         For Each p As TDBPoint In pointsReturned
-            TraceList = TraceOperations.FindTraceAtPoint(model, p, level, BaseMain.PreFilterContextEnum.LAYER_SIMPLEBODY, ModeOfUseEnum.VISUAL, False, False, Nothing)
+            TraceList = TraceOperations.FindTraceAtPoint(model, p, level, BaseMain.PreFilterContextEnum.LAYER_SIMPLEBODY, ModeOfUseEnum.SelectByClick, False, False, Nothing)
 
             If TraceList.Count > 0 Then
                 For Each currentTrace As Trace In TraceList
@@ -1232,7 +1232,7 @@ Public Class SimpleBodyOperations
         For Each cbodyWall As CompoundBody In CType(wal, Surface).Elements.CBodies
             If cbodyWall.FloorLevel Is level Then
                 For Each simpleb As SimpleBody In cbodyWall.Elements
-                    If simpleb.Format.StructuralBehaviour = FloorTemplate.StructuralType.CHROMATIC Then 'considero i crom
+                    If simpleb.Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then 'considero i crom
                         If sb IsNot simpleb AndAlso sb.Normal IsNot Nothing AndAlso sb.Normal.IsParallel(simpleb.Normal, 0.01F) Then
                             'sb è affacciato sul piano orizzontale o verticale.
 
@@ -1285,11 +1285,11 @@ Public Class SimpleBodyOperations
             If sbEdge.IsOnWall IsNot Nothing AndAlso sbEdge.IsOnWall.IsToUpdate Then Return True
             For Each elementOnme As DownloadElement In sbEdge.DownloadElements
                 Select Case elementOnme.Element.Type
-                    Case StructuralElement.ElementType.PANEL
+                    Case _3DMCore.ElementType.Panel
                         If CType(elementOnme.Element, Panel).Wall.IsToUpdate Then Return True
-                    Case StructuralElement.ElementType.TUBE
+                    Case _3DMCore.ElementType.Body
                         If CType(elementOnme.Element, Body).Wall.IsToUpdate Then Return True
-                    Case StructuralElement.ElementType.FRAME 'code for load on frame-elements
+                    Case _3DMCore.ElementType.Frame 'code for load on frame-elements
                         If CType(elementOnme.Element, Frame).GeometryFrame IsNot Nothing Then
                             If CType(elementOnme.Element, Frame).GeometryFrame.IsToUpdate Then Return True
                             If CType(elementOnme.Element, Frame).GeometryFrame.AfferenceWalls IsNot Nothing AndAlso CType(elementOnme.Element, Frame).GeometryFrame.AfferenceWalls.Count > 0 Then
@@ -1489,8 +1489,8 @@ Public Class SimpleBodyOperations
         For j As Integer = 0 To sb.InputPoints.Count - 1
             ' The z of each new node comes from the data field of the input point, which carries
             ' the height.
-            newNodes(j) = sb.model.Elements.CatchNode(100, sb.InputPoints(j).x, sb.InputPoints(j).y, sb.InputPoints(j).data, ModelElementFinder.ToleranceType.NODE, False)
-            newNodes(j).EvoNodeWallType = Node.EvoNodeWallTypeEnum.NONE
+            newNodes(j) = sb.model.Elements.CatchNode(100, sb.InputPoints(j).x, sb.InputPoints(j).y, sb.InputPoints(j).data, ModelElementFinder.ToleranceType.Minimum, False)
+            newNodes(j).EvoNodeWallType = Node.EvoNodeWallTypeEnum.Undefined
         Next
 
         'Cerco i 4 punti del poligono modificato
@@ -1505,7 +1505,7 @@ Public Class SimpleBodyOperations
         ' the SMALL_NODE tolerance, not NORMAL_NODE.
         sb.SetGeometricNodes(z)
         sb.SetFloorAmmors()
-        sb.SetComputationalNodes(ModelElementFinder.ToleranceType.SMALL_NODE, False)
+        sb.SetComputationalNodes(ModelElementFinder.ToleranceType.DXF, False)
         CType(sb, WallElement).AddElementToNode(True, True)
 
         'un nodo viene eliminato dallo slato del modello se non è condiviso con altri elementi.

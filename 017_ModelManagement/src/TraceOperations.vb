@@ -47,7 +47,7 @@ Public NotInheritable Class TraceOperations
                         ' it either spans the draw level (DUAL) or sits exactly one floor below
                         ' with drawunderLevel set. downlevel must start False for each trace,
                         ' because obtainLevel only ever sets it to True.
-                        If traceLevel = drawLevelEnum AndAlso ((drawunderLevel And downlevel) Or traceLevel = BaseLyr.DrawLevelEnum.DUAL) Then
+                        If traceLevel = drawLevelEnum AndAlso ((drawunderLevel And downlevel) Or traceLevel = BaseLyr.DrawLevelEnum.middle) Then
                             'devo prevedere che venga disegnato qualcosa solo se la linea di pianta dovrebbe essere visibile al piano corrente
                             Draw(gr, model, tr, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawLevelEnum, colorCriteria)
                             If ShowLevels Then
@@ -66,7 +66,7 @@ Public NotInheritable Class TraceOperations
                 For Each tr As Trace In wall.Traces
                     Dim downlevel As Boolean = False
                     Dim traceLevel As BaseLyr.DrawLevelEnum = obtainLevel(tr, model.DrawLevel, downlevel)
-                    If traceLevel = drawLevelEnum AndAlso ((drawunderLevel And downlevel) Or traceLevel = BaseLyr.DrawLevelEnum.DUAL) Then
+                    If traceLevel = drawLevelEnum AndAlso ((drawunderLevel And downlevel) Or traceLevel = BaseLyr.DrawLevelEnum.middle) Then
                         'devo prevedere che venga disegnato qualcosa solo se la linea di pianta dovrebbe essere visibile al piano corrente
                         DrawPBTraceLine(gr, tr, ScaleFactor, drawLevelEnum)
                     End If
@@ -113,7 +113,7 @@ Public NotInheritable Class TraceOperations
                         ' The arrow is doubled only for traces that span the draw level. Its
                         ' length is restored afterwards because DrawPBTraceLine draws the same
                         ' Arrow object at normal size.
-                        If traceLevel = BaseLyr.DrawLevelEnum.DUAL Then
+                        If traceLevel = BaseLyr.DrawLevelEnum.middle Then
                             Dim len As Single = tw.Arrow.Len
                             tw.Arrow.ScaleTo(len * 2)
                             tw.Arrow.SetOrigin(tw.MidPlanePoint0)
@@ -295,11 +295,11 @@ Public NotInheritable Class TraceOperations
         'verifico in quale posizione si trova quella traccia: media, ad estradosso o ad intradosso
         If tr.Format Is Nothing Then Return deltaModel
         Select Case tr.Plumbing
-            Case TDBDrawingTool.PlumbingType.MEDIA
+            Case TDBDrawingTool.PlumbingType.Middle
                 deltaModel = tr.Format.Thickness / 2
-            Case TDBDrawingTool.PlumbingType.EXTRADOSS
+            Case TDBDrawingTool.PlumbingType.RightOrExternal
                 deltaModel = 0
-            Case TDBDrawingTool.PlumbingType.INTRADOSS
+            Case TDBDrawingTool.PlumbingType.LeftOrInternal
                 deltaModel = -tr.Format.Thickness / 2
         End Select
 
@@ -326,11 +326,11 @@ Public NotInheritable Class TraceOperations
         deltaModel = deltaModel / regioncount
         'verifico in quale posizione si trova quella traccia: media, ad estradosso o ad intradosso
         Select Case tr.Plumbing
-            Case TDBDrawingTool.PlumbingType.MEDIA
+            Case TDBDrawingTool.PlumbingType.Middle
                 Return deltaModel
-            Case TDBDrawingTool.PlumbingType.EXTRADOSS
+            Case TDBDrawingTool.PlumbingType.RightOrExternal
                 Return 0
-            Case TDBDrawingTool.PlumbingType.INTRADOSS
+            Case TDBDrawingTool.PlumbingType.LeftOrInternal
                 Return -deltaModel
         End Select
 
@@ -424,7 +424,7 @@ Public NotInheritable Class TraceOperations
 
         ' Colour priority: lower floor (SLAVE) grey, then selection pink, then highlight yellow,
         ' then the colour criterion; Beige when nothing else applies.
-        If drawLevelEnum = BaseLyr.DrawLevelEnum.SLAVE Then
+        If drawLevelEnum = BaseLyr.DrawLevelEnum.down Then
             pen0 = New Pen(Brushes.Gray, 1 / ScaleFactor)
             brushes0 = Brushes.LightGray
         Else
@@ -436,7 +436,7 @@ Public NotInheritable Class TraceOperations
                     brushes0 = Brushes.Yellow
                 Else
                     Select Case colorCriteria
-                        Case TDB.ColorCriteria.GEOMETRY
+                        Case TDB.ColorCriteria.None
                             If Not trace.Format Is Nothing Then brushes0 = trace.Format.ObjectBrushAlt
                         Case Else
                             If Not trace.Format Is Nothing Then
@@ -471,7 +471,7 @@ Public NotInheritable Class TraceOperations
         Dim DashDot As Pen
         Dim brushesF As Brush
         'linea centrale
-        If drawLevelEnum = BaseLyr.DrawLevelEnum.SLAVE Then
+        If drawLevelEnum = BaseLyr.DrawLevelEnum.down Then
             red4 = New Pen(Brushes.Gray, 4 / ScaleFactor)
             ' GDI+ draws a zero-width pen as one device pixel, whatever the transform.
             DashDot = New Pen(Brushes.Gray, 0 / ScaleFactor)
@@ -627,12 +627,12 @@ Public NotInheritable Class TraceOperations
         ' downlevel becomes True only when the trace's top level is exactly one index below the
         ' viewed level. It is never set back to False, so callers must initialise it.
         If indexL < indexLQ AndAlso indexL = indexLQ - 1 Then downlevel = True  'è un piano sotto
-        If trace.NoUpperLimit Then Return DrawLevelEnum.DUAL
-        If trace.GetMaximumLevel < quota Then Return DrawLevelEnum.SLAVE 'il piano è più basso della quota di visualizzazione
-        If trace.GetMinimumLevel < quota And trace.GetMaximumLevel >= quota Then Return DrawLevelEnum.DUAL 'il piano è interessato dalla traccia
+        If trace.NoUpperLimit Then Return DrawLevelEnum.middle
+        If trace.GetMaximumLevel < quota Then Return DrawLevelEnum.down 'il piano è più basso della quota di visualizzazione
+        If trace.GetMinimumLevel < quota And trace.GetMaximumLevel >= quota Then Return DrawLevelEnum.middle 'il piano è interessato dalla traccia
         'il piano è più alto della quota di visualizzazione
-        If trace.GetMinimumLevel >= quota Then Return DrawLevelEnum.MASTER
-        Return DrawLevelEnum.NOTASSIGNED
+        If trace.GetMinimumLevel >= quota Then Return DrawLevelEnum.up
+        Return DrawLevelEnum.none
 
     End Function
     ''' <summary>
@@ -692,22 +692,22 @@ Public NotInheritable Class TraceOperations
         If Not t.Format Is Nothing Then spessore = t.Format.Thickness
         If isLeft Then
             Select Case myplumbing
-                Case TDBDrawingTool.PlumbingType.MEDIA
+                Case TDBDrawingTool.PlumbingType.Middle
                     Return 0
-                Case TDBDrawingTool.PlumbingType.EXTRADOSS
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     Return -spessore / 2
-                Case TDBDrawingTool.PlumbingType.INTRADOSS
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
                     Return -spessore
                 Case Else
                     Return 0
             End Select
         Else
             Select Case myplumbing
-                Case TDBDrawingTool.PlumbingType.MEDIA
+                Case TDBDrawingTool.PlumbingType.Middle
                     Return spessore
-                Case TDBDrawingTool.PlumbingType.EXTRADOSS
+                Case TDBDrawingTool.PlumbingType.RightOrExternal
                     Return spessore / 2
-                Case TDBDrawingTool.PlumbingType.INTRADOSS
+                Case TDBDrawingTool.PlumbingType.LeftOrInternal
                     Return 0
                 Case Else
                     Return 0
@@ -1380,7 +1380,7 @@ Public NotInheritable Class TraceOperations
     ''' tolerance 1. Other contexts return an empty list.
     ''' </summary>
     Public Shared Function FindTraceAtPoint(model As Model, point As TDBPoint, uplev As TDBFloorLevel, _PreFilterContext As BaseMain.PreFilterContextEnum,
-                                            Optional _modeOfUseCurrent As ModeOfUseEnum = ModeOfUseEnum._2D,
+                                            Optional _modeOfUseCurrent As ModeOfUseEnum = ModeOfUseEnum.SelectByClick,
                                             Optional excludeBorder As Boolean = False,
                                             Optional onlyLineadiPianta As Boolean = False,
                                             Optional w As Wall = Nothing) As List(Of Trace)
@@ -1467,7 +1467,7 @@ Public NotInheritable Class TraceOperations
                     ' passes, unlike the "= 1" tests elsewhere in this class.
                     If tr.UpLevel.Level = level And Not _EsclusaTraceElem _
                         AndAlso Not UtilBase.LinesSuperposition(p1.GetAsVector2F, p2.GetAsVector2F,
-                    tr.cs1.Point.GetAsVector2F, tr.cs2.Point.GetAsVector2F, 1) = UtilBase.LinesSuperpositionCode.NONE _
+                    tr.cs1.Point.GetAsVector2F, tr.cs2.Point.GetAsVector2F, 1) = UtilBase.LinesSuperpositionCode.NoSuperposition _
                         AndAlso UtilBase.IsAlignedWith(p1.GetAsVector2F, tr.cs1.Point.GetAsVector2F,
                                                tr.cs2.Point.GetAsVector2F, 1) _
                         AndAlso UtilBase.IsAlignedWith(p2.GetAsVector2F, tr.cs1.Point.GetAsVector2F,
@@ -1493,7 +1493,7 @@ Public NotInheritable Class TraceOperations
     Public Shared Function CheckTraceSuperposition(tr1 As Trace, tr2 As Trace) As Boolean
         ' True for any overlap code other than NONE, with tolerance 1.
         If Not UtilBase.LinesSuperposition(tr1.cs1.Point.GetAsVector2F, tr1.cs2.Point.GetAsVector2F,
-                tr2.cs1.Point.GetAsVector2F, tr2.cs2.Point.GetAsVector2F, 1) = UtilBase.LinesSuperpositionCode.NONE Then
+                tr2.cs1.Point.GetAsVector2F, tr2.cs2.Point.GetAsVector2F, 1) = UtilBase.LinesSuperpositionCode.NoSuperposition Then
             Return True
         Else
             Return False
@@ -1516,7 +1516,7 @@ Public NotInheritable Class TraceOperations
             If wall.Id = 0 Then
                 'Conctrolla che non ci siano attraversamenti dovuto a fili fissi situati sotto il solaio dell'appartamento
                 For Each _gFr As TDBGeometryFrame In wall.Traces.TraceCollection(0).GFrames
-                    If _gFr.FrameFunction = Frame.FrameFunctionEnum.FILO_FISSO AndAlso Not _gFr.Column _
+                    If _gFr.FrameFunction = Frame.FrameFunctionEnum.Standard AndAlso Not _gFr.Column _
                         AndAlso _gFr.Level = level Then
                         If Not (p1.IsCoincidentSpeedy(_gFr.V0.GetAsVector2F, _toll_) _
                       Or p1.IsCoincidentSpeedy(_gFr.V1.GetAsVector2F, _toll_) _
@@ -1642,20 +1642,20 @@ Public NotInheritable Class TraceOperations
                 temptraces.Clear()
                 'la creiamo nuova
                 temptraces.Add(_wall.AddTrace(p(0).x, p(1).x, level, UpdLev.Level, DwnLev, UpdLev, False))
-                CarryGuideLinesToSlave(_wall.Traces.Last, _wall.ParentLevel.LevelMaster, New TDBPoint(p(0).x, p(0).y))
-                CarryGuideLinesToSlave(_wall.Traces.Last, _wall.ParentLevel.LevelMaster, New TDBPoint(p(1).x, p(0).y))
-                SetPointToAllGuideLinesOfWall(_wall.ParentLevel, _wall, New TDBPoint(p(0).x, p(0).y))
-                SetPointToAllGuideLinesOfWall(_wall.ParentLevel, _wall, New TDBPoint(p(1).x, p(0).y))
+                CarryGuideLinesToSlave(temptraces.Last, UpdLev, New TDBPoint(p(0).x, p(0).y))
+                CarryGuideLinesToSlave(temptraces.Last, UpdLev, New TDBPoint(p(1).x, p(0).y))
+                SetPointToAllGuideLinesOfWall(UpdLev, _wall, New TDBPoint(p(0).x, p(0).y))
+                SetPointToAllGuideLinesOfWall(UpdLev, _wall, New TDBPoint(p(1).x, p(0).y))
 
                 Dim s1 As CornerStone = model.Elements.AddCornerStone(OutTraces(i).cs1.Point)
                 Dim s2 As CornerStone = model.Elements.AddCornerStone(OutPoints(i))
                 temptraces.Last.SetCornerStones(s1, s2, False)
                 'la creiamo nuova
                 temptraces.Add(_wall.AddTrace(p(1).x, p(2).x, level, UpdLev.Level, DwnLev, UpdLev, False))
-                CarryGuideLinesToSlave(_wall.Traces.Last, _wall.ParentLevel.LevelMaster, New TDBPoint(p(1).x, p(1).y))
-                CarryGuideLinesToSlave(_wall.Traces.Last, _wall.ParentLevel.LevelMaster, New TDBPoint(p(2).x, p(2).y))
-                SetPointToAllGuideLinesOfWall(_wall.ParentLevel, _wall, New TDBPoint(p(1).x, p(1).y))
-                SetPointToAllGuideLinesOfWall(_wall.ParentLevel, _wall, New TDBPoint(p(2).x, p(2).y))
+                CarryGuideLinesToSlave(temptraces.Last, UpdLev, New TDBPoint(p(1).x, p(1).y))
+                CarryGuideLinesToSlave(temptraces.Last, UpdLev, New TDBPoint(p(2).x, p(2).y))
+                SetPointToAllGuideLinesOfWall(UpdLev, _wall, New TDBPoint(p(1).x, p(1).y))
+                SetPointToAllGuideLinesOfWall(UpdLev, _wall, New TDBPoint(p(2).x, p(2).y))
 
                 s1 = model.Elements.AddCornerStone(OutPoints(i))
                 s2 = model.Elements.AddCornerStone(OutTraces(i).cs2.Point)
@@ -1934,7 +1934,7 @@ Public NotInheritable Class TraceOperations
             Dim ip As New Vector3F
             If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(pntPa1, pntPa2, pnt0, ip, toll) Then
                 snap = New SnapPoint
-                snap.SetSnap(SnapTypeEnum.NEAROrIntersect, New TDBPoint(ip), New TDBPoint(pntPa1), New TDBPoint(pntPa2))
+                snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ip), New TDBPoint(pntPa1), New TDBPoint(pntPa2))
                 Return True
             End If
         ElseIf _PreFilteringContext = BaseMain.PreFilterContextEnum.SECTIONwb Then
@@ -2010,19 +2010,19 @@ Public NotInheritable Class TraceOperations
             Dim ip As New Vector2F
             If ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(PntWin0, PntWin1, pnt0, ip, toll) Then
                 snap = New SnapPoint
-                snap.SetSnap(SnapTypeEnum.NEAROrIntersect, New TDBPoint(ip), New TDBPoint(PntWin0), New TDBPoint(PntWin1))
+                snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ip), New TDBPoint(PntWin0), New TDBPoint(PntWin1))
                 Return True
             ElseIf ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(PntWin1, PntWin2, pnt0, ip, toll) Then
                 snap = New SnapPoint
-                snap.SetSnap(SnapTypeEnum.NEAROrIntersect, New TDBPoint(ip), New TDBPoint(PntWin1), New TDBPoint(PntWin2))
+                snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ip), New TDBPoint(PntWin1), New TDBPoint(PntWin2))
                 Return True
             ElseIf ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(PntWin2, PntWin3, pnt0, ip, toll) Then
                 snap = New SnapPoint
-                snap.SetSnap(SnapTypeEnum.NEAROrIntersect, New TDBPoint(ip), New TDBPoint(PntWin2), New TDBPoint(PntWin3))
+                snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ip), New TDBPoint(PntWin2), New TDBPoint(PntWin3))
                 Return True
             ElseIf ModelDesigner.SnapSetting.NearOrIntersect AndAlso ModelOperations.IsNear(PntWin3, PntWin0, pnt0, ip, toll) Then
                 snap = New SnapPoint
-                snap.SetSnap(SnapTypeEnum.NEAROrIntersect, New TDBPoint(ip), New TDBPoint(PntWin3), New TDBPoint(PntWin0))
+                snap.SetSnap(SnapTypeEnum.IntersectionPoint, New TDBPoint(ip), New TDBPoint(PntWin3), New TDBPoint(PntWin0))
                 Return True
             End If
         End If
@@ -2477,11 +2477,11 @@ Public NotInheritable Class TraceOperations
                     ' Only regular, opening and non-arch mesh-conditioner regions are rebuilt; any
                     ' other region is dropped.
                     If r.FillRegular Then
-                        R2 = New TDBGeometryRegion(tr.model, newtr, newtr.wall.ElementName(False))
+                        R2 = New TDBGeometryRegion(tr.model, newtr, newtr.wall.ElementName(False), Nothing, True, False)
                     ElseIf r.IsOpening Then
-                        R2 = New TDBGeometryRegion(tr.model, newtr, "Opening", Nothing, False)
+                        R2 = New TDBGeometryRegion(tr.model, newtr, "Opening", Nothing, False, False)
                     ElseIf r.IsMeshConditioner AndAlso Not r.IsArch Then
-                        R2 = New TDBGeometryRegion(tr.model, newtr, "ReinforceDamage")
+                        R2 = New TDBGeometryRegion(tr.model, newtr, "ReinforceDamage", Nothing, False, True)
                     End If
                     'assegna la regione alla nuova traccia
                     If Not R2 Is Nothing Then
@@ -2512,14 +2512,14 @@ Public NotInheritable Class TraceOperations
                                 If Not r.Finishment Is Nothing Then
                                     Dim finishml As New OpeningFinishment(r.Finishment)
                                     Select Case r.Finishment.Finishment
-                                        Case OpeningFinishment.FinishmentEnum.CONTORNOPORTA
+                                        Case OpeningFinishment.FinishmentEnum.Surrounding
                                             ' Old door frames are deleted before a new lintel or
                                             ' surround is built on the new region.
                                             If Not r.Finishment.gframes Is Nothing AndAlso Not r.Finishment.gframes(0) Is Nothing Then
                                                 GFrameOperations.Delete(r.Finishment.gframes(0), False, r, Nothing, prefilterContext)
                                             End If
                                             OpeningOperations.CreateArchitraveOnOpening(R2, finishml.ArchitraveAmmorsLeft, finishml.ArchitraveAmmorsRight, finishml.FrameFormat, False)
-                                        Case OpeningFinishment.FinishmentEnum.CONTORNOPORTAEFINESTRA
+                                        Case OpeningFinishment.FinishmentEnum.Surrounding
                                             If r.Finishment.gframes.Count > 1 Then
                                                 For i = r.Finishment.gframes.Count - 1 To 0 Step -1
                                                     GFrameOperations.Delete(r.Finishment.gframes(i), False, r, Nothing, prefilterContext)
@@ -2646,8 +2646,8 @@ Public NotInheritable Class TraceOperations
             Dim Nodes As New List(Of SnapPoint)
             Dim snap0 As New SnapPoint
             Dim snap1 As New SnapPoint
-            snap0.SetSnap(SnapTypeEnum.CenterPoint, New TDBPoint(pt0))
-            snap1.SetSnap(SnapTypeEnum.CenterPoint, New TDBPoint(pt1))
+            snap0.SetSnap(SnapTypeEnum.MidlePoint, New TDBPoint(pt0))
+            snap1.SetSnap(SnapTypeEnum.MidlePoint, New TDBPoint(pt1))
             Nodes.Add(snap0)
             Nodes.Add(snap1)
             If r.FillRegular Then
@@ -2665,9 +2665,9 @@ Public NotInheritable Class TraceOperations
                     If Not r.Finishment Is Nothing Then
                         Dim _tipoFinitura As OpeningFinishment.FinishmentEnum = r.Finishment.Finishment
                         Select Case _tipoFinitura
-                            Case OpeningFinishment.FinishmentEnum.CONTORNOPORTA
+                            Case OpeningFinishment.FinishmentEnum.Surrounding
                                 OpeningOperations.CreateArchitraveOnOpening(CType(tr.Regions(tr.Regions.Count - 1), TDBGeometryRegion), r.Finishment.ArchitraveAmmorsLeft, r.Finishment.ArchitraveAmmorsRight, r.Finishment.FrameFormat, False)
-                            Case OpeningFinishment.FinishmentEnum.CONTORNOPORTAEFINESTRA
+                            Case OpeningFinishment.FinishmentEnum.Surrounding
                                 OpeningOperations.CreateFrameSurroundingOpening(CType(tr.Regions(tr.Regions.Count - 1), TDBGeometryRegion), r.Finishment.FrameFormat, r.Finishment.SurroundingDoor, False, False)
                         End Select
                     End If
@@ -2681,7 +2681,7 @@ Public NotInheritable Class TraceOperations
             ElseIf r.IsMeshConditioner AndAlso Not r.IsArch Then
                 ModelDesigner.TryAddReinforceDamage(tr.model, tr.UpLevel, CType(tr.wall, Wall),
                     BaseMain.PreFilterContextEnum.MODEL, r.OverridingFeatures, Nodes, False, Nothing,
-                    False, False, ElementGroup.TypeGroupEnum.REGIONS_IN_GROUP_MESHREGIONS_IN_GROUP, False)
+                    False, False, ElementGroup.TypeGroupEnum.NotSpecified, False)
             End If
 
         Next
@@ -2694,7 +2694,7 @@ Public NotInheritable Class TraceOperations
         For Each w As Wall In model.Elements.Walls
             If w.Id = 0 Then Continue For
             For Each t As Trace In w.Traces
-                If obtainLevel(t, model.DrawLevel) = BaseLyr.DrawLevelEnum.DUAL Then Return True
+                If obtainLevel(t, model.DrawLevel) = BaseLyr.DrawLevelEnum.middle Then Return True
             Next
         Next
         Return False
@@ -2775,9 +2775,9 @@ Public NotInheritable Class TraceOperations
     ''' copy of the region; always returns True.
     ''' </summary>
     Public Shared Function FBNetReinfPanelAfterChangeRegion(t As Trace) As Boolean
-        For Each r As Panel In From x As Panel In t.wall.Elements.Panels Where x.Region.Trace Is t
+        For Each r As _3DMCore.Panel In From x As _3DMCore.Panel In t.wall.Elements.Panels Where x.Region.Trace Is t
             If Not r.OverridingFeatures Is Nothing AndAlso r.OverridingFeatures.OverrideFibers AndAlso
-                r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.FIBER_NET Then
+                r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Then
 
                 Dim rTemp As New TDBGeometryRegion(Nothing, r.Region)
                 rTemp.OverridingFeatures = New PanelOverridingFeatures(r.Region.OverridingFeatures)
@@ -2809,7 +2809,7 @@ Public NotInheritable Class TraceOperations
                                 For ii As Integer = 0 To floorinfo.SimpleBody.Edge.Count - 1
                                     If floorinfo.SimpleBody.Edge(ii).ec.Count > 0 Then
                                         For Each f As ElementOnCE In floorinfo.SimpleBody.Edge(ii).ec
-                                            If f.Element.Trace Is tr AndAlso Not f.Position = ElementOnCE.CEPositionType.MIDDLE Then
+                                            If f.Element.Trace Is tr AndAlso Not f.Position = ElementOnCE.CEPositionType.Same Then
                                                 _found = True
                                                 Exit For
                                             End If

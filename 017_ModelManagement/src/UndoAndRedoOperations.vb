@@ -168,9 +168,9 @@ Public Class UndoAndRedoOperations
         If TypeOf (obj) Is TDBGeometryFrame Then
             Dim f As TDBGeometryFrame = CType(obj, TDBGeometryFrame)
             Dim goatrace(7) As Object
-            Dim modeUsed As ModeOfUseEnum = ModeOfUseEnum.GFrameWall
+            Dim modeUsed As ModeOfUseEnum = ModeOfUseEnum.DesignBeam
             Dim f1 = f.model.Levels.TDBFloorLevelCollection(f.model.Levels.FindLevel(f.Level, False))
-            If f.Column Then modeUsed = ModeOfUseEnum.ColumnGFrame
+            If f.Column Then modeUsed = ModeOfUseEnum.DesignColumn
             goatrace(0) = GetType(_3DMCore.TDBGeometryFrame)
             goatrace(1) = "Eliminazione " & f.GetUndoInfo(prefilterContext)
             If prefilterContext = BaseMain.PreFilterContextEnum.CanaliSuParete Then
@@ -267,8 +267,8 @@ Public Class UndoAndRedoOperations
         Dim t1 As Trace
         If o(0) Is GetType(Trace) Then
             ' Both end nodes must be in place before the trace is built from them.
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(2), TDBPoint), 0, Nothing)
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(3), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(2), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(3), TDBPoint), 0, Nothing)
             ModelDesigner.TryAddLineaDiPianta(model, CType(o(4), TDBFloorLevel), CType(o(5), PastableFormat), CType(o(6), TDBDrawingTool.PlumbingType), t1, True, False, o(8), CType(o(9), TDBWallRegionCollection), False, False)
             ' When nothing comes back in t1, the tympanum line is not restored.
             If t1 IsNot Nothing Then
@@ -279,8 +279,8 @@ Public Class UndoAndRedoOperations
             ModelDesigner.ClearTempNodes()
         ElseIf o(0) Is GetType(TDBGeometryRegion) Then
             If o(2) Is Nothing Then
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(3), TDBPoint), 0, Nothing)
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(4), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(3), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(4), TDBPoint), 0, Nothing)
 
                 ' These heights must be set before TryAddOpening, which builds from the nodes just
                 ' added.
@@ -290,19 +290,19 @@ Public Class UndoAndRedoOperations
                 ModelDesigner.TryAddOpening(model, o(5), o(6), prefilterContext, ModelDesigner.Nodes, True, Nothing, False, Nothing, Nothing, True)
 
             ElseIf TypeOf (o(2)) Is Boolean AndAlso CType(o(2), Boolean) Then
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(3), TDBPoint), 0, Nothing)
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(4), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(3), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(4), TDBPoint), 0, Nothing)
                 ModelDesigner.TryAddTraceWB(model, currentWall, CType(o(5), PastableFormat), CType(o(6), TDBDrawingTool.PlumbingType), True)
             Else
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(3), TDBPoint), 0, Nothing)
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(4), TDBPoint), 0, Nothing)
-                ModelDesigner.TryAddReinforceDamage(model, o(5), o(6), BaseMain.PreFilterContextEnum.Pareti, CType(o(2), PanelOverridingFeatures), ModelDesigner.Nodes, True, Nothing, False, False, ElementGroup.TypeGroupEnum.None, False, Nothing, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(3), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(4), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddReinforceDamage(model, o(5), o(6), BaseMain.PreFilterContextEnum.Pareti, CType(o(2), PanelOverridingFeatures), ModelDesigner.Nodes, True, Nothing, False, False, ElementGroup.TypeGroupEnum.NotSpecified, False, Nothing, Nothing)
             End If
 
             ModelDesigner.ClearTempNodes()
         ElseIf o(0) Is GetType(TDBGeometryFrame) Then
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(2), TDBPoint), 0, Nothing)
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(3), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(2), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(3), TDBPoint), 0, Nothing)
             If prefilterContext = BaseMain.PreFilterContextEnum.CanaliSuParete Then
                 If TypeOf o(4) Is TDBFloorLevel Then
                     ModelDesigner.TryAddGFrame(model, CType(o(4), TDBFloorLevel), CType(o(5), PastableFormat), CType(o(6), TDBDrawingTool.PlumbingType), CType(o(7), ModeOfUseEnum), -1, True, Nothing)
@@ -321,7 +321,7 @@ Public Class UndoAndRedoOperations
             Dim i As Integer = o(2).count - 1
             Dim s As SimpleBody
             For j As Integer = 0 To i Step 1
-                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(2)(j), TDBPoint), 0, Nothing)
+                ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(2)(j), TDBPoint), 0, Nothing)
             Next
             ModelDesigner.TryAddCBodyAndSimpleBody(model, ModelDesigner.Nodes, CType(o(3), TDBFloorLevel), CType(o(4), FloorTemplate), CType(o(5).type, FloorTexture.TextureTypes), s, True, False)
             ' Creation only receives the texture type, so the full texture and the load are set
@@ -334,8 +334,8 @@ Public Class UndoAndRedoOperations
             ' nodes.
             ModelDesigner.TryAddMeshDivider(model, currentWall, CType(o(2), TDBPoint), CType(o(3), TDBPoint), True)
         ElseIf o(0) Is GetType(TDBMeshLink) Then
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(2), TDBPoint), 0, Nothing)
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(3), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(2), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(3), TDBPoint), 0, Nothing)
             ModelDesigner.TryAddMeshLink(model, currentWall, True)
             ModelDesigner.ClearTempNodes()
         ElseIf o(0) Is GetType(LineFoundation) Then
@@ -348,7 +348,7 @@ Public Class UndoAndRedoOperations
             ModelSelector.Unselect()
 
         ElseIf o(0) Is GetType(TDBIntersectionInfo) Then
-            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.NodeTrace, True, CType(o(2), TDBPoint), 0, Nothing)
+            ModelDesigner.TryAddNode(Nothing, Nothing, ModeOfUseEnum.DesignLineaDiPianta, True, CType(o(2), TDBPoint), 0, Nothing)
             ModelDesigner.TryAddCorner(model, prefilterContext, True, True, True)
             ModelDesigner.ClearTempNodes()
         End If

@@ -160,7 +160,7 @@ Public Class WallOperations
         End If
         gr.Transform = Mat
     End Sub
-    Public Shared Sub SetAllWallIsToUpdate(model As Model, update As Boolean)
+    Public Shared Sub SetAllWallIsToUpdate(model As Model, Optional update As Boolean = True)
         For Each w As Wall In model.Elements.Walls
             ' Walls with Id of zero or less keep their current flag.
             If w.Id > 0 Then

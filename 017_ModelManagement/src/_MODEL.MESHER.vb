@@ -111,7 +111,7 @@ Partial Public Class ModelMesher
 
                         If eg.BelongsToWall(wall) Then
 
-                            If eg.TypeGroup = ElementGroup.TypeGroupEnum.EnterGroup Then
+                            If eg.TypeGroup = ElementGroup.TypeGroupEnum.NotSpecified Then
 
                                 Dim xmin As Single
                                 Dim xmax As Single
@@ -188,7 +188,7 @@ Partial Public Class ModelMesher
 
                         indFascia += 1
                         Dim fascia As New ElementGroup(wall.model, wall.ToString() & " - " & levelAttacco.ToString & " - Fascia " & indFascia.ToString, wall.model.Elements.ElementGroups.Count, wall.model.Tree.Groups)
-                        fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaGroup
+                        fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria
                         fascia.Points.Add(New TDBPoint(minXApertura, maxYApertura, 0, False))
                         fascia.Points.Add(New TDBPoint(maxXApertura, maxYApertura, 0, False))
                         fascia.Points.Add(New TDBPoint(maxXApertura, MaxYup, 0, False))
@@ -217,7 +217,7 @@ Partial Public Class ModelMesher
 
                         indFascia += 1
                         Dim fascia As New ElementGroup(wall.model, wall.ToString() & " - " & levelDownFascia.ToString & " - Fascia " & indFascia.ToString, wall.model.Elements.ElementGroups.Count, wall.model.Tree.Groups)
-                        fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaGroup
+                        fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria
                         ' The band runs from MinYDown up to the opening's top edge.
                         fascia.Points.Add(New TDBPoint(minXApertura, MinYDown, 0, False))
                         fascia.Points.Add(New TDBPoint(maxXApertura, MinYDown, 0, False))
@@ -540,7 +540,7 @@ Partial Public Class ModelMesher
                         ' Unlike the bands added by AddFasceToWall, these are added without a
                         ' superposition check.
                         Dim fascia As ElementGroup = wall.model.Elements.AddElementGroup(wall.ToString() & " - " & sUpLevel & " - Fascia " & indFascia.ToString)
-                        fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaGroup
+                        fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria
                         fascia.Points.Add(New TDBPoint(Xmin, ySo, 0, False))
                         fascia.Points.Add(New TDBPoint(Xmax, ySo, 0, False))
                         fascia.Points.Add(New TDBPoint(Xmax, yie, 0, False))

@@ -17,6 +17,10 @@ Public Module ShowMessage
         FirstButton = 1
         SecondButton = 2
         ThirdButton = 4
+        ' CustomShowMsg's OK and Cancel buttons under the names callers use.
+        Ok = FirstButton
+        Yes = FirstButton
+        Cancel = SecondButton
     End Enum
 
 

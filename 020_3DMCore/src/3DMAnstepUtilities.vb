@@ -155,17 +155,17 @@ Public Class AnStepRef
                 Case BFILE_ENDBRACKET
                     Exit Do
                 Case BFILE_ANNAME
-                    AnName = BinRead.GetString(nfile, False)
+                    AnName = BaseLyr.BinRead.GetString(nfile, False)
                     ' A record carrying a step name is always treated as a single step.
                     Envelope = False
                 Case BFILE_STEP
                     AnStep = GetInteger(nfile)
                 Case BFILE_LSNAME
-                    lsName = BinRead.GetString(nfile, False)
+                    lsName = BaseLyr.BinRead.GetString(nfile, False)
                 Case BFILE_ENVELOPE
                     Envelope = GetBoolean(nfile)
                 Case BFILE_ENVELOPENAME
-                    EnvelopeName = BinRead.GetString(nfile, False)
+                    EnvelopeName = BaseLyr.BinRead.GetString(nfile, False)
                 Case BFILE_ENVELOPEREF
                     nEnvelope = GetInteger(nfile)
                     ' A count of 0 gives an empty array and no child records are read.

@@ -133,6 +133,16 @@ Public Class Analysis
 
     Public ListViewItem As ListViewItem
 
+    ''' <summary>
+    ''' Kinds of modal analysis offered by Frm_Analysis: modes and spectrum, modal buckling, modal
+    ''' response spectrum; the value is the kind's position in the form's list.
+    ''' </summary>
+    Public Enum AnalysisTypes
+        MODSPEC
+        MODALBUCK
+        MODRESPSPEC
+    End Enum
+
     Public Enum ICTypeEnum
         None
         Vert

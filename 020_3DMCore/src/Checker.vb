@@ -399,10 +399,10 @@ Public Class Checker
         End If
     End Function
     ''' <summary>
-    ''' 5 marks passed and 6 failed; beams need both directions, other behaviours only direction 2.
+    ''' 5 marks passed and 6 failed; 3D frames need both directions, other behaviours only direction 2.
     ''' </summary>
     Public Function GetImageIndex()
-        If Frame.GetBehaviour = TDBGeometryFrame.ElementBehaviour.Beam Then
+        If Frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
             If check2 And check3 Then
                 Return 5
             Else
@@ -424,7 +424,7 @@ Public Class Checker
         Dim li_ As ListViewItem
         Dim lv As ListView
         Dim Index As Integer
-        If Frame.GetBehaviour <> TDBGeometryFrame.ElementBehaviour.Beam Then
+        If Frame.GetBehaviour <> FrameTemplate.BehaviourType.F3D Then
             ' Only col 2 / beam 1 / wall 3
             If check2 = False Then
                 lv = lvUnsatisfied
@@ -587,7 +587,7 @@ Public Class Checker
     ''' limit state name without the step, and no rupture events are written.
     ''' </summary>
     Public Sub AddToListView(lv As ListView, Checker_Msg00() As String, imageindex As Integer)
-        If Frame.GetBehaviour <> TDBGeometryFrame.ElementBehaviour.Beam Then
+        If Frame.GetBehaviour <> FrameTemplate.BehaviourType.F3D Then
             ' Only col 2 / beam 1 / wall 3
             Dim li_ As ListViewItem
             Dim lg As ListViewGroup

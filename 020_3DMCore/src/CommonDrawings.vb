@@ -376,7 +376,7 @@ Public Class CommonDrawings
                     Else
                         Return PenFrame
                     End If
-                Case ElementType.Vertex
+                Case ElementType.Corner
                     If element.IsSelectedWall = True Then
                         Return PenSelCorner
                     Else
@@ -455,7 +455,7 @@ Public Class CommonDrawings
                     Else
                         Return BrushFrame
                     End If
-                Case ElementType.Vertex
+                Case ElementType.Corner
                     If element.IsSelectedWall = True Then
                         Return BrushSelCorner
                     Else

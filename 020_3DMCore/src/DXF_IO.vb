@@ -538,7 +538,7 @@ Public Class DXF_IO
                         If tdb.Type = TDB.TDBType.Plan Then
                             CType(tdb, TDBPlan).AddRefLine("dxf", RefLine, True, True)
                         Else
-                            tdb.AddRefLine("dxf", RefLine, True, True)
+                            CObj(tdb).AddRefLine("dxf", RefLine, True, True)
                         End If
                     End If
 

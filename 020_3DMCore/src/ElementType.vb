@@ -1,47 +1,61 @@
 ''' <summary>
-''' Codes of the element kinds, the values Element.Type returns. The codes the element classes
-''' return and the finders read (Node 99, Quad 102, Vertex 103, CompoundBody 152, Wall 204, Joint
-''' 210, FloorLoad 211, LoadCombo 251, foundations 252, Pilaster 253; in a wall: Panel 1,
-''' Restraint 4, Interface 5, Frame 6, Body 7, NLink 8) are stored by position in the model file
-''' and in element references, so they can't change. Filters (ElementTypeFilter) and the icon
-''' lists use the other kinds.
+''' Codes of the element kinds, the values Element.Type returns: the Model.elem* constants under
+''' enum names. They are stored by value in the model file and in element references (the finders
+''' read Panel 1, Restraint 4, Interface 5, Frame 6, Body 7 in a wall and Node 99 outside), so
+''' they can't change. The kinds with no Model constant are used only by the filters
+''' (ElementTypeFilter), the icon and name lists and the selector; Undefined (0) is what
+''' Element.Type gives for an element of no kind.
 ''' </summary>
 Public Enum ElementType
-    Panel = 1
-    Restraint = 4
-    [Interface] = 5
-    Frame = 6
-    Body = 7
-    NLink = 8
+    Undefined = 0
+    Panel = Model.elemPanel
+    Beam = Model.elemBeam
+    Restraint = Model.elemRestraint
+    [Interface] = Model.elemInterface
+    Frame = Model.elemFrame
+    Body = Model.elemBody
+    NLink = Model.elemNLink
+    Node = Model.elemNode
+    Spring = Model.elemSpring
+    SpringCluster = Model.elemSpring
+    Corner = Model.elemCorner
+    Quad = Model.elemQuad
+    Vertex = Model.elemVertex
+    SimpleBody = Model.elemSimpleBody
+    CompoundBody = Model.elemCompoundBody
+    WallNode = Model.elemWallNode
+    LoadCombo = Model.elemLoadCombo
+    Material = Model.elemMaterial
+    GroundMotion = Model.elemGroundMotion
+    Wall = Model.elemWall
+    Section = Model.elemFrameSection
+    ElementGroup = Model.elemGroup
+    Group = Model.elemGroup
+    LoadElement = Model.elemLoadElement
+    FaceElement = Model.elemFaceElement
+    Joint = Model.elemJoint
+    FloorLoad = Model.elemFloorLoad
+    Plane = Model.elemPlane
+    TempPoint = Model.elemTempPoint
+    MacroMaterial = Model.elemMacroMaterial
+    View = Model.elemView
+    LineLoad = Model.elemLineLoad
+    FoundationSimBeam = Model.elemLineFoundation
+    Pilaster = Model.elemPilaster
+    Surface = Model.elemSurface
+    Vault = Model.elemVault
+    DrawingFace = Model.elemDrawFace
     GRestraint = 9
-    SpringCluster = 10
-    ElementGroup = 11
-    LoadElement = 12
-    LineLoad = 13
-    SimpleBody = 14
-    Mesh = 15
-    TempPoint = 16
-    DrawingFace = 17
-    Rigid = 18
-    Beam = 19
-    Fictitious = 20
-    Spring = 21
-    Load = 22
-    Seismic_Response_Spectrum = 23
-    SlopeLoad = 24
-    Axis = 25
-    ThickFrame = 26
-    Group = ElementGroup
-    Node = 99
-    Quad = 102
-    Vertex = 103
-    CompoundBody = 152
-    Material = 202
-    Section = 203
-    Wall = 204
-    Joint = 210
-    FloorLoad = 211
-    LoadCombo = 251
-    FoundationSimBeam = 252
-    Pilaster = 253
+    Mesh = 10
+    Rigid = 11
+    Fictitious = 12
+    Load = 13
+    Seismic_Response_Spectrum = 14
+    SlopeLoad = 15
+    Axis = 16
+    ThickFrame = 17
+    BiWall = 18
+    Face3D = 19
+    Column = 20
+    CustomMacro = 21
 End Enum

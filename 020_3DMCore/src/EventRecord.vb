@@ -415,7 +415,7 @@ Public Class EventRecord
     Public Function FreeFrame() As Boolean
         FreeFrame = False
         If Element Is Nothing Then Exit Function
-        If Element.Type <> TipiElemento.Frame Then Exit Function
+        If Element.Type <> ElementType.Frame Then Exit Function
         If DirectCast(Element, Frame).GetInteraction Then Exit Function
         Return True
     End Function
@@ -426,20 +426,20 @@ Public Class EventRecord
     Public Function Column() As Boolean
         Column = False
         If Element Is Nothing Then Exit Function
-        If Element.Type <> TipiElemento.Frame Then Exit Function
+        If Element.Type <> ElementType.Frame Then Exit Function
         If DirectCast(Element, Frame).Format Is Nothing Then Exit Function
         If DirectCast(Element, Frame).Format.FrameType = FrameTemplate.FrameTypeEnum.Column Then Return True
     End Function
     Public Function Beam() As Boolean
         Beam = False
         If Element Is Nothing Then Exit Function
-        If Element.Type <> TipiElemento.Frame Then Exit Function
+        If Element.Type <> ElementType.Frame Then Exit Function
         ' Checked before Format, so a foundation beam counts as a beam even when Format is
         ' Nothing.
         If DirectCast(Element, Frame).FoundationBeam = True Then Return True
         If DirectCast(Element, Frame).Format Is Nothing Then Exit Function
-        ' Both Beam and Beam3D templates count as beams.
-        If DirectCast(Element, Frame).Format.FrameType = FrameTemplate.FrameTypeEnum.Beam Then Return True
+        ' Both Beam2D and Beam3D templates count as beams.
+        If DirectCast(Element, Frame).Format.FrameType = FrameTemplate.FrameTypeEnum.Beam2D Then Return True
         If DirectCast(Element, Frame).Format.FrameType = FrameTemplate.FrameTypeEnum.Beam3D Then Return True
     End Function
 

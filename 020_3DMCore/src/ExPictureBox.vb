@@ -523,14 +523,14 @@ ClickOnButtonMangiaPunto:
                 If Obj.MouseMode = TDB.TDBMouseMode.Selection And My.Computer.Keyboard.CtrlKeyDown Then
                     Obj.UnhighlightAll()
                 Else
-                    If Obj IsNot Nothing AndAlso (Obj.MouseMode = TDB.TDBMouseMode.Selection Or Obj.SnapMode <> TDB.TDBSnapMode.None) Then
+                    If Obj IsNot Nothing AndAlso (Obj.MouseMode = TDB.TDBMouseMode.Selection Or Obj.SnapMode <> TDB.TDBSnapMode.Disabled) Then
                         ' In Normal mode a drawing tool can turn off snap point and guideline
                         ' highlighting through DisableSnaps. Other modes always check.
                         If Obj.MouseMode <> TDB.TDBMouseMode.Normal Or (Obj.DrawingTool Is Nothing OrElse Not Obj.DrawingTool.DisableSnaps()) Then
                             Obj.CheckSnapPoints(e.X, e.Y)
                         End If
                     End If
-                    If Obj IsNot Nothing AndAlso Obj.ShowGuidelines() AndAlso (Obj.MouseMode = TDB.TDBMouseMode.Selection Or Obj.SnapMode <> TDB.TDBSnapMode.None) Then
+                    If Obj IsNot Nothing AndAlso Obj.ShowGuidelines() AndAlso (Obj.MouseMode = TDB.TDBMouseMode.Selection Or Obj.SnapMode <> TDB.TDBSnapMode.Disabled) Then
                         If Obj.MouseMode <> TDB.TDBMouseMode.Normal Or (Obj.DrawingTool Is Nothing OrElse Not Obj.DrawingTool.DisableSnaps()) Then
                             Obj.CheckGuidelines(e.X, e.Y)
                         End If
@@ -543,13 +543,13 @@ ClickOnButtonMangiaPunto:
                         If Obj.HighlightedSnapPoint IsNot Nothing Then
                             TTcounter += 1
                         End If
-                        Dim HG As TDBGuideLine
+                        Dim HG As Boolean
                         If Obj.HighlightedHGuideLine IsNot Nothing Then
                             HG = Obj.HighlightedHGuideLine.GlobalLine
                         End If
                         TTcounter += 1
                     End If
-                    Dim VG As TDBGuideLine
+                    Dim VG As Boolean
                     If Obj.HighlightedVGuideLine IsNot Nothing Then
                         VG = Obj.HighlightedVGuideLine.GlobalLine
                         TTcounter += 1

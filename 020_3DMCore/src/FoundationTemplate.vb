@@ -15,6 +15,8 @@ Public Class FoundationTemplate
     Public Enum FoundationTypeEnum
         RigidRestraint
         FoundationElement
+        ' The name LineFoundation uses for the rigid block that follows the wall trace.
+        FoundationTrace = RigidRestraint
     End Enum
     Public Enum SoilTypeEnum
         LinearElastic

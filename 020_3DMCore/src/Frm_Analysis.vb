@@ -45,7 +45,7 @@ Partial Public Class Frm_Analysis
         LBox_AnalysisType.SetSelected(0, True)
 
         'Initial State
-        BaseLyr.FillComboBox(LBox_initialState, TheseRes.GetInitialState)
+        LBox_initialState.Items.AddRange(TheseRes.GetInitialState)
         ' Needs at least two entries from GetInitialState; with fewer, setting this index throws.
         LBox_initialState.SelectedIndex = 1
     End Sub
@@ -55,21 +55,21 @@ Partial Public Class Frm_Analysis
     End Function
 
     ''' <summary>
-    ''' Offers a free "MODE_" id and then opens the dialog modally. When the first name is rejected,
-    ''' it counts up from Nsc + 1: with Nsc = 3 and MODE_4 taken, it proposes MODE_5. The loop only
-    ''' ends once the finder accepts a name.
+    ''' Offers a free "MODE_" id and then opens the dialog modally. When the first name is taken,
+    ''' it counts up from the number of analyses + 1: with 3 analyses and MODE_4 taken, it proposes
+    ''' MODE_5. The loop only ends once no analysis has the name.
     ''' </summary>
     Public Sub NewAnalysis()
         Dim valido1 As Boolean
         Dim n As Integer
-        valido1 = Model.Finder.ValidAnalysisName("MODE_")
+        valido1 = Model.Finder.FindAnalysis("MODE_") Is Nothing
         If valido1 Then
-            Me.TxtBx_ID.Text = "MODE_" & Model.Nsc.ToString
+            Me.TxtBx_ID.Text = "MODE_" & Model.Elements.Analyses.Count.ToString
         Else
-            n = Model.Nsc
+            n = Model.Elements.Analyses.Count
             Do
                 n = n + 1
-                valido1 = Model.Finder.ValidAnalysisName("MODE_" & n.ToString)
+                valido1 = Model.Finder.FindAnalysis("MODE_" & n.ToString) Is Nothing
             Loop Until valido1
             TxtBx_ID.Text = "MODE_" & n.ToString
         End If
@@ -94,14 +94,15 @@ Partial Public Class Frm_Analysis
         Dim s, fromId As String
         Dim from As Integer
         Dim mx As Integer, t As Integer
-        s = Model.Finder.FindValidId("MODESPEC")
+        s = TxtBx_ID.Text
 
         If PreviousAnalysis Then     'analysis from another model
-            from = Model.Finder.FindAnalysis(TxtBx_ID.Text).from
-            fromId = Model.Nsc
+            from = Model.Finder.FindAnalysis(TxtBx_ID.Text).ICType
+            fromId = Model.Elements.Analyses.Count
         Else
+            ' The initial state is the one picked in the list; no analysis of this model gives it.
             from = LBox_initialState.SelectedIndex
-            fromId = Model.Cmd.ToString
+            fromId = ""
         End If
         t = GetCurrentType()
         ' Implicit conversion from text; empty or non-numeric input throws here.
@@ -110,8 +111,9 @@ Partial Public Class Frm_Analysis
             ' For MODRESPSPEC only, a zero subcycle count becomes 2.
             If mx = 0 Then mx = 2
         End If
-        Model.ModSpec(s, fromId, t, from, mx)
-        Model.UI.ActiveView.RefreshData()
+        ' A modal analysis of mx modes (subcycles), not yet run, named as entered.
+        Model.Elements.AddModesAn(s, fromId, 0, mx, Analysis.anNotExec, Nothing).ICType = from
+        Model.RigeneraTutto()
     End Sub
 
     Private Sub Frm_Model_Analysis_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -96,7 +96,7 @@ out:
     Dim an As DynamicAnalysis
 
     For Each analysis As Analysis In Me.Model.Elements.Analyses
-      If analysis.type() = Analysis.AnalysisType.Dynamic Then
+      If analysis.type() = AnalysisType.Dynamic Then
         an = analysis
         For i As Integer = 0 To an.NAcc - 1
           If Not (an.Acc(i) Is Nothing) AndAlso an.Acc(i).Acceleration Is Me Then Return True

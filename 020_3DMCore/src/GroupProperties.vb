@@ -46,8 +46,8 @@ Public Class GroupProperties
     End If
 
     FrameInteract = False
-    ' The default behaviour is Beam.
-    FrameBehaviour = Section.BehaviourType.Beam
+    ' The default behaviour is the plane beam (2D).
+    FrameBehaviour = FrameTemplate.BehaviourType.BH
   End Sub
 
 

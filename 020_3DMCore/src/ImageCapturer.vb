@@ -216,7 +216,7 @@ Public Class ImageCapturer
             Next
             For Each AUS In model.Elements.AUStatics
                 If AUS.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
-                    If Not AUS.CurrentState = Analysis.AUStaticState.None Then
+                    If Not AUS.CurrentState = Analysis.anNotExec Then
                         Path = BaseLyr.BaseMain.ReportTempFolder
                         If AUS.LimitStates Is Nothing = False Then
                             If AUS.PushSet.SomeLimiteStateIncludeInReport Then

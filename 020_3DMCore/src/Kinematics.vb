@@ -403,12 +403,12 @@ Public Class Kinematics
     End Sub
 
     ''' <summary>
-    ''' Vertex mechanisms use only kNode1; all other types use all three hinges.
+    ''' Single-node mechanisms use only kNode1; all other types use all three hinges.
     ''' </summary>
     Public Sub SetKin(ByVal kin As Kin)
 
         CurrentKin = kin
-        If kin.KinType = Kin.KinTypeEnum.Vertex Then
+        If kin.KinType = Kin.KinTypeEnum.SingleNode Then
             SetSingle(kin.kNode1)
         Else
             SetTriplet(kin.kNode1, kin.kNode2, kin.kNode3)
@@ -1249,7 +1249,7 @@ Public Class Kinematics
                         ' Base mechanisms are checked against ground demand only. Floor mechanisms
                         ' are checked against the larger of ground demand and demand at height hg.
                         ' Any other collocation leaves the ratio unchanged.
-                        If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                        If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                             Kin.RSLD = Kin.aCapacitySLD / Kin.aDemandSLD(0)
                         ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                             Kin.RSLD = Kin.aCapacitySLD / UtilBase.Max(Kin.aDemandSLD(0), Kin.aDemandSLD(1))
@@ -1270,7 +1270,7 @@ Public Class Kinematics
                             Kin.aSecant = Kin.dCapacitySLU * (2 * Math.PI / Kin.T1) ^ 2
                             Kin.aDemandSLU(0) = CalculateFloorResponseSpectrumNTC18(Kin, 0, lsd, Kin.Ts, False)
                             Kin.aDemandSLU(1) = CalculateFloorResponseSpectrumNTC18(Kin, z, lsd, Kin.Ts, False)
-                            If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                            If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                                 Kin.RSLVlinear = Kin.aCapacitySLU / Kin.aDemandSLU(0)
                             ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                                 Kin.RSLVlinear = Kin.aCapacitySLU / UtilBase.Max(Kin.aDemandSLU(0), Kin.aDemandSLU(1))
@@ -1287,7 +1287,7 @@ Public Class Kinematics
                             Kin.dDemandSLU(0) = CalculateDisplFloorResponseSpectrumNTC18(Kin, 0, lsd, Kin.Ts, False, Kin.aDemandSLU(0))
                             Kin.dDemandSLU(1) = CalculateDisplFloorResponseSpectrumNTC18(Kin, z, lsd, Kin.Ts, False, Kin.aDemandSLU(1))
 
-                            If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                            If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                                 Kin.RSLVnonlinear = Kin.dCapacitySLU / Kin.dDemandSLU(0)
                             ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                                 Kin.RSLVnonlinear = Kin.dCapacitySLU / UtilBase.Max(Kin.dDemandSLU(0), Kin.dDemandSLU(1))
@@ -1308,7 +1308,7 @@ Public Class Kinematics
                         Kin.dDemandSLU(0) = CalculateDisplFloorResponseSpectrumNTC18(Kin, 0, lsd, Kin.Ts, False, Kin.aDemandSLU(0))
                         Kin.dDemandSLU(1) = CalculateDisplFloorResponseSpectrumNTC18(Kin, z, lsd, Kin.Ts, False, Kin.aDemandSLU(1))
 
-                        If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                        If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                             Kin.RSLVnonlinear = Kin.dCapacitySLU / Kin.dDemandSLU(0)
                         ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                             Kin.RSLVnonlinear = Kin.dCapacitySLU / UtilBase.Max(Kin.dDemandSLU(0), Kin.dDemandSLU(1))
@@ -1401,7 +1401,7 @@ Public Class Kinematics
                     f1 = Reg.SpectralValue(t1a, lsd, False) * 980.7F * gamma * z / H
                     f2 = Reg.SpectralValue(t1b, lsd, False) * 980.7F * gamma * z / H
                     Kin.aDemandSLD(1) = UtilBase.Max(f1, f2)
-                    If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                    If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                         Kin.RSLD = Kin.aCapacitySLD / Kin.aDemandSLD(0)
                     ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                         Kin.RSLD = Kin.aCapacitySLD / UtilBase.Max(Kin.aDemandSLD(0), Kin.aDemandSLD(1))
@@ -1414,7 +1414,7 @@ Public Class Kinematics
                     fa1 = Reg.SpectralValue(t1a, lsd, False) * 980.7F * gamma * z / H / model.OutOfPlaneQFactor
                     fa2 = Reg.SpectralValue(t1b, lsd, False) * 980.7F * gamma * z / H / model.OutOfPlaneQFactor
                     Kin.aDemandSLU(1) = UtilBase.Max(fa1, fa2)
-                    If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                    If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                         Kin.RSLVlinear = Kin.aCapacitySLU / Kin.aDemandSLU(0)
                     ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                         Kin.RSLVlinear = Kin.aCapacitySLU / UtilBase.Max(Kin.aDemandSLU(0), Kin.aDemandSLU(1))
@@ -1427,7 +1427,7 @@ Public Class Kinematics
                     fd1 = Reg.SpectralValue(t1a, lsd, False) * 980.7F * (t1a / (2 * Math.PI)) ^ 2 * gamma * z / H * (Kin.Ts / t1a) ^ 2 / Math.Sqrt((1 - (Kin.Ts / t1a)) ^ 2 + 0.02 * (Kin.Ts / t1a))
                     fd2 = Reg.SpectralValue(t1b, lsd, False) * 980.7F * (t1b / (2 * Math.PI)) ^ 2 * gamma * z / H * (Kin.Ts / t1b) ^ 2 / Math.Sqrt((1 - (Kin.Ts / t1b)) ^ 2 + 0.02 * (Kin.Ts / t1b))
                     Kin.dDemandSLU(1) = UtilBase.Max(fd1, fd2)
-                    If Kin.Collocation = kBlock.BlockCollocationEnum.Base Then
+                    If Kin.Collocation = kBlock.BlockCollocationEnum.Ground Then
                         Kin.RSLVnonlinear = Kin.dCapacitySLU / Kin.dDemandSLU(0)
                     ElseIf Kin.Collocation = kBlock.BlockCollocationEnum.Floor Then
                         Kin.RSLVnonlinear = Kin.dCapacitySLU / UtilBase.Max(Kin.dDemandSLU(0), Kin.dDemandSLU(1))

@@ -109,7 +109,7 @@ Public Class KinematicsManager
         ' Splits any gap taller than MaxOutOfPlaneBlock into equal parts. For example, d = 7 and a
         ' maximum of 3 give nDiv = 2 and s = 7/3, so nodes go in at +2.33 and +4.67. A gap that is
         ' an exact multiple, such as d = 6, still gets nDiv = 2 and three parts of 2.
-        If KinematicsStrategy = KinematicsStrategyEnum.PanBeam Then
+        If KinematicsStrategy = KinematicsStrategyEnum.DeltaZ Then
             Dim d, z, s As Single
             Dim nDiv As Integer
             For i As Integer = 1 To Kinematics.kNodes.Count - 1

@@ -402,7 +402,7 @@ Public Class Kin
     ''' chooses between the linear and non-linear ratio.
     ''' </summary>
     Public Function GetRSLV(ByVal m As Model) As Single
-        If m.OutOfPlaneSLVStrategy = SLVStrategy.Linear Then
+        If m.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
             If RSLVlinear < 0.0 Then
                 GetRSLV = 0.0
             Else
@@ -486,7 +486,7 @@ Public Class KinCollection
 
         'eventuale sostituizione del criterio per il rapporto prestazionale sismico
         If SortingCriterion = SortingCriteria.RSLV Then
-            If model.OutOfPlaneSLVStrategy = SLVStrategy.Linear Then
+            If model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear Then
                 SortingCriterion = SortingCriteria.RSLVlinear
             Else
                 SortingCriterion = SortingCriteria.RSLVnonlinear

@@ -222,9 +222,9 @@ Public Class LabelID
 
 
             If My.Computer.Keyboard.ShiftKeyDown Then
-                ' A selected node goes through DeltaSelection and an unselected one is added, so
+                ' A selected node is taken out of the selection and an unselected one is added, so
                 ' Shift+click toggles the node.
-                el.model.Selector.SelectElement(el, If(el.Selected, ModelSelector.SelectionModeType.DeltaSelection, ModelSelector.SelectionModeType.AddToSelection))
+                el.model.Selector.SelectElement(el, If(el.Selected, ModelSelector.SelectionModeType.SubtractFromSeleciton, ModelSelector.SelectionModeType.AddToSelection))
                 Me.Refresh()
 
             Else
@@ -234,20 +234,20 @@ Public Class LabelID
                 contextmenu.Items.Clear()
                 For Each f In el.Elements
                     Dim it As ToolStripMenuItem
-                    If TypeOf f Is BaseLyr.WallElement Then
-                        it = DirectCast(contextmenu.Items.Add(DirectCast(f, BaseLyr.WallElement).ElementName(False)), ToolStripMenuItem)
-                        If TypeOf f Is BaseLyr.Frame Then
+                    If TypeOf f Is WallElement Then
+                        it = DirectCast(contextmenu.Items.Add(DirectCast(f, WallElement).ElementName(False)), ToolStripMenuItem)
+                        If TypeOf f Is Frame Then
                             ' Analysis frames are listed only in the computational model, and
                             ' geometry frames only outside it.
                             it.Visible = el.model.ShowComputationalModel
                         End If
                         it.Checked = f.selected
                     Else
-                        it = DirectCast(contextmenu.Items.Add(DirectCast(f, BaseLyr.TDBGeometryFrame).GetDescription), ToolStripMenuItem)
+                        it = DirectCast(contextmenu.Items.Add(DirectCast(f, TDBGeometryFrame).GetDescription), ToolStripMenuItem)
                         it.Visible = Not (el.model.ShowComputationalModel)
 
                         ' A geometry frame shows as checked if any of its mesh frames is selected.
-                        For Each mesh As TDBMeshFrame In DirectCast(f, BaseLyr.TDBGeometryFrame).Mesh
+                        For Each mesh As TDBMeshFrame In DirectCast(f, TDBGeometryFrame).Mesh
                             If mesh.Frame.Selected Then it.Checked = True
                         Next
                     End If
@@ -290,11 +290,11 @@ Public Class LabelID
         If selectedIndex > -1 Then
             ' The menu is only ever filled for nodes, so this cast holds.
             Dim ee As Node = DirectCast(Me.Element, Node)
-            If TypeOf ee.Elements(selectedIndex) Is BaseLyr.WallElement Then
-                DirectCast(ee.Elements(selectedIndex), BaseLyr.WallElement).Selected = Not DirectCast(ee.Elements(selectedIndex), BaseLyr.WallElement).Selected
+            If TypeOf ee.Elements(selectedIndex) Is WallElement Then
+                DirectCast(ee.Elements(selectedIndex), WallElement).Selected = Not DirectCast(ee.Elements(selectedIndex), WallElement).Selected
             Else
                 ' All mesh frames of a geometry frame follow the item's new check state together.
-                For Each mesh As TDBMeshFrame In DirectCast(ee.Elements(selectedIndex), BaseLyr.TDBGeometryFrame).Mesh
+                For Each mesh As TDBMeshFrame In DirectCast(ee.Elements(selectedIndex), TDBGeometryFrame).Mesh
                     mesh.Frame.Selected = DirectCast(contextmenu.Items(selectedIndex), ToolStripMenuItem).Checked
                 Next
             End If

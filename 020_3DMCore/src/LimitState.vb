@@ -221,11 +221,11 @@ Public Class LimitState
         ' outside 0..2 returns Nothing.
         Select Case OutputType
             Case 0
-                Return LSD.LimitDisplacementString(Me, "Nessuno") & " (" & LSD.LimitDisplacementString(Nothing) & ")"
+                Return LSD.LimitDisplacementString(Me, "Nessuno") & " (" & LSD.LimitDisplacementString(CType(Nothing, Regulation)) & ")"
             Case 1
                 Return LSD.LimitDisplacementString(Me, "Nessuno")
             Case 2
-                Return LSD.LimitDisplacementString(Nothing)
+                Return LSD.LimitDisplacementString(CType(Nothing, Regulation))
         End Select
 
     End Function

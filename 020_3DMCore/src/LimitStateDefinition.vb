@@ -84,6 +84,7 @@ Public Class LimitStateDefinition
     End Enum
 
     Enum LSDTypeEnum
+        none = -1
         SLO = 0
         SLD = 1
         SLV = 2
@@ -200,13 +201,13 @@ Public Class LimitStateDefinition
             Case LimitStateDefinition.LDType.MaxCb
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg002")
             Case LimitStateDefinition.LDType.MaxRelativeDispl
-                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg003") + " " + arg.FormatStd + "%"
+                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg003") + " " + UtilBase.FormatStd(arg) + "%"
             Case LimitStateDefinition.LDType.EndOfAnalysis
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg004")
             Case LimitStateDefinition.LDType.BilinearSystemYielding
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg005")
             Case LimitStateDefinition.LDType.Fixed
-                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg006") + " " + arg.FormatStd
+                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg006") + " " + UtilBase.FormatStd(arg)
             Case LimitStateDefinition.LDType.YieldingRotation
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg007")
             Case LimitStateDefinition.LDType.UltimateRotation
@@ -216,9 +217,9 @@ Public Class LimitStateDefinition
             Case LimitStateDefinition.LDType.PanelRotation
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg010")
             Case LimitStateDefinition.LDType.VbReduction
-                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg011") + " " + arg.FormatStd + "%"
+                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg011") + " " + UtilBase.FormatStd(arg) + "%"
             Case LimitStateDefinition.LDType.VStoreyReduction
-                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg012") + " " + arg.FormatStd + "%"
+                Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg012") + " " + UtilBase.FormatStd(arg) + "%"
             Case LimitStateDefinition.LDType.OtherLimitState
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg013")
             Case LimitStateDefinition.LDType.TrimmedCurve
@@ -226,15 +227,15 @@ Public Class LimitStateDefinition
             Case LimitStateDefinition.LDType.LimitStatePercentage0
                 ' The percentage criteria name the Nth definition of the current regulation, so it
                 ' must hold at least N + 1 definitions.
-                Return arg.FormatStd + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg015") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(0).Name
+                Return UtilBase.FormatStd(arg) + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg015") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(0).Name
             Case LimitStateDefinition.LDType.LimitStatePercentage1
-                Return arg.FormatStd + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg016") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(1).Name
+                Return UtilBase.FormatStd(arg) + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg016") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(1).Name
             Case LimitStateDefinition.LDType.LimitStatePercentage2
-                Return arg.FormatStd + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg017") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(2).Name
+                Return UtilBase.FormatStd(arg) + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg017") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(2).Name
             Case LimitStateDefinition.LDType.LimitStatePercentage3
-                Return arg.FormatStd + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg018") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(3).Name
+                Return UtilBase.FormatStd(arg) + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg018") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(3).Name
             Case LimitStateDefinition.LDType.LimitStatePercentage4
-                Return arg.FormatStd + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg019") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(4).Name
+                Return UtilBase.FormatStd(arg) + " " + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg019") + " " + model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(4).Name
             Case LimitStateDefinition.LDType.PanelShearYielding
                 Return Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg054")
             Case LimitStateDefinition.LDType.PanelShearRupture
@@ -287,7 +288,7 @@ Public Class LimitStateDefinition
                     Case LimitStateDefinition.LDType.Fixed
                         mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg023")
                     Case LimitStateDefinition.LDType.MaxRelativeDispl
-                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg024") + " " + LimitDisplacementArguments(a).FormatStd(2) + "%"
+                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg024") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + "%"
                     Case LimitStateDefinition.LDType.PanelRotation
                         mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg025")
                     Case LimitStateDefinition.LDType.EndOfAnalysis
@@ -322,20 +323,20 @@ Public Class LimitStateDefinition
                         End Select
 
                     Case LimitStateDefinition.LDType.VbReduction
-                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg042") + " " + LimitDisplacementArguments(a).FormatStd(2) + "%"
+                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg042") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + "%"
                     Case LimitStateDefinition.LDType.VStoreyReduction
-                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg043") + " " + LimitDisplacementArguments(a).FormatStd(2) + "%"
+                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg043") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + "%"
 
                     Case LimitStateDefinition.LDType.LimitStatePercentage0
-                        mystring += (LimitDisplacementArguments(a)).FormatStd(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg044") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(0).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg044") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(0).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage1
-                        mystring += (LimitDisplacementArguments(a)).FormatStd(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg045") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(1).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg045") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(1).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage2
-                        mystring += (LimitDisplacementArguments(a)).FormatStd(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg046") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(2).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg046") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(2).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage3
-                        mystring += (LimitDisplacementArguments(a)).FormatStd(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg047") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(3).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg047") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(3).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage4
-                        mystring += (LimitDisplacementArguments(a)).FormatStd(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg048") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(4).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg048") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(4).Name
                     Case LimitStateDefinition.LDType.OtherLimitState
                         mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg049")
                     Case LimitStateDefinition.LDType.PanelShearYielding

@@ -164,7 +164,7 @@ Public Class LineFoundation
         lst.AddItem(Language.GetFromDictionary("LineFoundation", "LineFoundation_Msg002"), Trim(Str(Wall.Id)), False)
         If Format IsNot Nothing Then
             lst.AddItem(Language.GetFromDictionary("BaseMain", "BaseMain_Formato"), Format.Name, False)
-            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationTrace Then
+            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.RigidRestraint Then
                 lst.AddItem(Language.GetFromDictionary("LineFoundation", "LineFoundation_Msg003"), "", True)
             Else
                 lst.AddItem(Language.GetFromDictionary("LineFoundation", "LineFoundation_Msg004"), "", True)
@@ -287,9 +287,9 @@ Public Class LineFoundation
             Dim stem As TextureWithScale
 
             If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement Then
-                stem = Model.UI.DXView.textures.item(7)
+                stem = Model.UI.DXView.textures(7)
             Else
-                stem = Model.UI.DXView.textures.item(12)
+                stem = Model.UI.DXView.textures(12)
             End If
 
             Dim sectionTexture As TextureWithScale
@@ -303,11 +303,11 @@ Public Class LineFoundation
                 If Not Model.ShowComputationalModel Then
                     Select Case GetSectionMaterialType()
                         Case SectionMaterial.SectionMaterialType.Concrete
-                            sectionTexture = Model.UI.DXView.textures.item(0)
+                            sectionTexture = Model.UI.DXView.textures(0)
                         Case SectionMaterial.SectionMaterialType.Steel
-                            sectionTexture = Model.UI.DXView.textures.item(1)
+                            sectionTexture = Model.UI.DXView.textures(1)
                         Case SectionMaterial.SectionMaterialType.HLE
-                            sectionTexture = Model.UI.DXView.textures.item(2)
+                            sectionTexture = Model.UI.DXView.textures(2)
                     End Select
                 End If
 
@@ -466,7 +466,7 @@ Public Class LineFoundation
 
             ' A trace foundation gets a fixed 50 by 50 block. Otherwise the stem is 15 deep
             ' and extends by SubFoundationExtraWidth past the section's transverse extent.
-            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationTrace Then
+            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.RigidRestraint Then
 
                 YExternalDimension = 50.0#
                 ZExternalDimension = 50.0#
@@ -1031,7 +1031,7 @@ L1:     'Error handler
 
             ' A trace foundation uses the trace offset on both sides instead of section
             ' extents.
-            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationTrace Then
+            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.RigidRestraint Then
                 XS1 = -Trace.DeltaModel
                 XS2 = -Trace.DeltaModel
             End If

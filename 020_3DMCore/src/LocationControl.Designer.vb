@@ -520,7 +520,7 @@ Partial Class LocationControl
   Friend WithEvents PictureBox1 As PictureBox
   Friend WithEvents SplitContainer1 As SplitContainer
   Friend WithEvents SplitContainer2 As SplitContainer
-  Friend WithEvents Panel1 As Panel
+  Friend WithEvents Panel1 As System.Windows.Forms.Panel
   Friend WithEvents SplitContainer3 As SplitContainer
   Friend WithEvents cbTown As ComboBox
   Friend WithEvents cbRegion As ComboBox

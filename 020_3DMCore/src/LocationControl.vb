@@ -21,7 +21,7 @@ Public Class LocationControl
     Me.UnitsControl2.PrepareAngle(model, UnitsControl.ValidationType.None, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing)
 
     Select Case reg.Type
-      Case Regulation.RegulationType.Officials, Regulation.RegulationType.Calculus
+      Case Regulation.RegulationType.ITA03, Regulation.RegulationType.ITA05
         Me.tdbAddress.Enabled = False
         Me.tdbCoordinates.Enabled = False
         Me.tdbTown.Enabled = False

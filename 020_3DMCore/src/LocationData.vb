@@ -343,7 +343,7 @@ Public Class LocationData
             ' Fields whose code is absent from the file keep their current values. An unknown code
             ' raises error 200.
             Select Case BinRead.GetCode(nfile)
-                Case BDATA_EXITSUB
+                Case BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_TYPE
                     Type = BinRead.GetInteger(nfile)

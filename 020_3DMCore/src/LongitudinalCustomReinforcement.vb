@@ -88,13 +88,13 @@ Public Class LongitudinalCustomReinforcement
             Diameter(0) = 20
         End If
         ' Anchors are only assigned for a composite section whose set at pos exists and is
-        ' Defined. Otherwise any anchors from an earlier Sett are kept.
+        ' a line. Otherwise any anchors from an earlier Sett are kept.
         If Section Is Nothing Then
         Else
             If Section.Composite Then
                 If Section.RebarSets.Count > pos Then
                     Select Case Section.RebarSets.SectionShapeRebarSetCollection(pos).GetSetType
-                        Case SectionShapeRebarSet.SetTypeEnum.Defined
+                        Case SectionShapeRebarSet.SetTypeEnum.Line
                             AnchorStart = New Anchor(CType(Section.RebarSets.SectionShapeRebarSetCollection(pos), SectionShapeRebarLine).Anchor)
                             AnchorEnd = New Anchor(CType(Section.RebarSets.SectionShapeRebarSetCollection(pos), SectionShapeRebarLine).Anchor)
                     End Select

@@ -158,7 +158,7 @@ Public Class MainModelDrawer
                 If (k = 0) And ((DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings) Or (DrawingMode = MainModelDrawer.DrawingModeType.RenderContours)) Then ' Solo nella render dei solidi
 
                     For Each PF As PointFoundation In Elements.PointFoundations
-                        If Me.model.ViewOptions.DrawRestraints AndAlso model.Levels.ToBeShowed(DirectCast(PF, StructuralElement)) AndAlso PF.Node(0).Show Then
+                        If Me.model.ViewOptions.DrawRestraints AndAlso model.Levels.ToBeShowed(DirectCast(PF, StructuralElement)) AndAlso PF.Node(0).Show(False) Then
                             PF.AttachedDrawings.Draw(DXView, DrawingMode)
                         End If
                     Next PF
@@ -217,13 +217,13 @@ Public Class MainModelDrawer
                                             ' Stage 3 draws it through the second test. Without an
                                             ' analysis, or for any other analysis type, every
                                             ' panel passes.
-                                            If model.CurrentAn.An IsNot Nothing AndAlso model.CurrentAn.An.Type = TAnalysisType.STATIC Then
+                                            If model.CurrentAn.An IsNot Nothing AndAlso model.CurrentAn.An.Type = AnalysisType.StaticAnalysis Then
                                                 If DirectCast(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial IsNot Nothing AndAlso DirectCast(model.CurrentAn.An, StaticAnalysis).ParentPush.Initial.Stage >= p.Format.Stage Then
                                                     p.AttachedDrawings.Draw(DXView, DrawingMode)
                                                 ElseIf DirectCast(model.CurrentAn.An, StaticAnalysis).ParentPush.Stage >= p.Format.Stage Then
                                                     p.AttachedDrawings.Draw(DXView, DrawingMode)
                                                 End If
-                                            ElseIf model.CurrentAn.An IsNot Nothing AndAlso model.CurrentAn.An.Type = TAnalysisType.AUTOVIBRATIONS_MODAL Then
+                                            ElseIf model.CurrentAn.An IsNot Nothing AndAlso model.CurrentAn.An.Type = AnalysisType.Modal Then
                                                 If DirectCast(model.CurrentAn.An, AUModal).Initial IsNot Nothing AndAlso DirectCast(model.CurrentAn.An, AUModal).Initial.Stage >= p.Format.Stage Then
                                                     p.AttachedDrawings.Draw(DXView, DrawingMode)
                                                 ElseIf DirectCast(model.CurrentAn.An, AUModal).Stage >= p.Format.Stage Then
@@ -576,7 +576,7 @@ Public Class MainModelDrawer
                     If Not model.BlockLevel = Model.BlockLevels.Results Or (Not (model.CurrentAn Is Nothing) AndAlso model.CurrentAn.An Is Nothing) Then
                         If Me.model.Elements.Walls.WallCollection(0) IsNot Nothing AndAlso Me.model.ShowComputationalModel And Me.model.Elements.Walls.WallCollection(0).Show Then
                             For Each tf As ThickFrame In Me.model.Elements.ThickFrames
-                                If tf.CornerQuality.Ammors <> File3DM.TCornerAmmors.None AndAlso Me.model.Levels.ToBeShowed(DirectCast(tf, StructuralElement)) Then tf.AttachedDrawings.Draw(DXView, DrawingMode)
+                                If tf.CornerQuality.Ammors <> TDBIntersectionInfo.AmmorsEnum.Ineffective AndAlso Me.model.Levels.ToBeShowed(DirectCast(tf, StructuralElement)) Then tf.AttachedDrawings.Draw(DXView, DrawingMode)
                             Next tf
                         End If
                     End If
@@ -1286,43 +1286,43 @@ Public Class MainModelDrawer
             Exit Sub
         ElseIf model.Selector.MultipleSelection.Count = 1 Then
             Select Case model.Selector.Selection.Type
-                ' WATERMARK_LARGE leaves the tree selection as it is.
-                Case TPO.WATERMARK_LARGE
-                Case TPO.THICK_WALL
+                ' A node leaves the tree selection as it is.
+                Case ElementType.Node
+                Case ElementType.Wall
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsWall().TreeNode
-                Case TPO.WALLPANEL
+                Case ElementType.Panel
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsPanel().TreeNode
-                Case TPO.QUADMESH
+                Case ElementType.Quad
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsQuad().TreeNode
-                Case TPO.WALLPANELNODE
+                Case ElementType.Vertex
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsVertex().TreeNode
-                Case TPO.WALLBODY
+                Case ElementType.Body
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsBody().TreeNode
-                Case TPO.WALLBODIES
+                Case ElementType.CompoundBody
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsCompoundBody().TreeNode
-                Case TPO.SIMPLEBODY
+                Case ElementType.SimpleBody
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsSimpleBody().TreeNode
-                Case TPO.WALLFRAME
+                Case ElementType.Frame
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsFrame.TreeNode
-                Case TPO.WALLRESTRAINT
+                Case ElementType.Restraint
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsRestraint.TreeNode
-                Case TPO.GENERATEDRESTRAINT
+                Case ElementType.GRestraint
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsGRestraint.TreeNode
-                Case TPO.NONDEFORMABLELINK
+                Case ElementType.NLink
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsNLink.TreeNode
-                Case TPO.WALLINTERFACE
+                Case ElementType.[Interface]
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsInterface.TreeNode
-                Case TPO.DATABASEELEMENT
+                Case ElementType.Material
                     ' Material tree nodes are addressed by ModelIndex, so their order must match
                     ' the model's material indices.
                     TreeView1.SelectedNode = Me.model.Tree.Materials.Nodes(model.Selector.Selection.GetAsModelElement.ModelIndex)
-                Case TPO.WALLSPRING
+                Case ElementType.Spring
                     TreeView1.SelectedNode = model.Selector.Selection.GetAsSpring.TreeNode
-                Case TPO.AREALOAD
+                Case ElementType.FloorLoad
                     TreeView1.SelectedNode = DirectCast(model.Selector.Selection, FloorLoad).TreeNode
-                Case TPO.LINELOAD
+                Case ElementType.LineLoad
                     TreeView1.SelectedNode = DirectCast(model.Selector.Selection, LineLoad).TreeNode
-                Case TPO.LOADS
+                Case ElementType.LoadElement
                     TreeView1.SelectedNode = DirectCast(model.Selector.Selection, LoadElement).TreeNode
                 Case Else
                     TreeView1.SelectedNode = Me.model.Tree.Topmost
@@ -1341,7 +1341,7 @@ Public Class MainModelDrawer
             If model.Selector.Selection.BelongsTo = Element.BelongsToType.TheWall Then
                 Me.ShowElementNodes(DirectCast(model.Selector.Selection, WallElement))
             End If
-            If model.Selector.Selection.Type = TPO.SIMPLEBODY And Me.model.ViewOptions.DrawAreaLoads Then
+            If model.Selector.Selection.Type = ElementType.SimpleBody And Me.model.ViewOptions.DrawAreaLoads Then
                 Dim flr As FLArea = DirectCast(model.Selector.Selection, SimpleBody).Load
                 If Not flr Is Nothing Then
                     If Me.model.ViewOptions.LoadAnalysis Is Nothing Then
@@ -1352,7 +1352,7 @@ Public Class MainModelDrawer
                         Me.model.AddLabelID(model.Selector.Selection, My.Resources.sm_load, Me.model.ViewOptions.LoadAnalysis.GetCombinedAreaLoadString(DirectCast(model.Selector.Selection, SimpleBody)) & " (" & Me.model.ViewOptions.LoadAnalysis.Name & ")", 0)
                     End If
                 End If
-            ElseIf model.Selector.Selection.Type = TPO.WALLBODY Then
+            ElseIf model.Selector.Selection.Type = ElementType.Body Then
                 Dim b As Body = DirectCast(model.Selector.Selection, Body)
                 With b
                     For i As Integer = 0 To .nNodes - 1
@@ -1369,15 +1369,15 @@ Public Class MainModelDrawer
             End If
         End If
 
-        ' A node gets a label for each direction whose status is not NODO_3DOFO1, so AddLabelID
+        ' A node gets a label for each direction whose status is not None, so AddLabelID
         ' can be called more than once for the same node. The geometric model labels the node's
         ' GetGNode, and only with ShowNodesID All.
-        If model.ViewOptions.ShowNodesID <> ViewOptions.ShowNodesIDEnum.None Then
+        If model.ViewOptions.ShowNodesID <> ViewOptions.ShowNodesIDEnum.Never Then
             For Each n As Node In Me.model.Elements.ComputationalNodes
                 If n.IsNodeToCheck Then
                     If n.Show(False) Then
                         For i As Integer = 0 To n.listaDir.Count - 1
-                            If n.StatusNode(i) <> TStatusNode.NODO_3DOFO1 Then
+                            If n.StatusNode(i) <> Node.StatusNodeEnum.None Then
                                 If model.ShowComputationalModel Then
                                     Me.model.AddLabelID(n, My.Resources.sm_node_id, "default", 0)
                                 ElseIf model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.All Then
@@ -1775,13 +1775,13 @@ Public Class MainModelDrawer
         If Me.model.ShowComputationalModel Then
             If model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.All Or model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.OnlyComputational Then
                 For i As Integer = 0 To Element.nNodes - 1
-                    If Element.Type <> TPO.WALLRESTRAINT Then
+                    If Element.Type <> ElementType.Restraint Then
                         If Not Element.ComputationalNode Is Nothing Then Me.model.AddLabelID(Element.ComputationalNode(i), My.Resources.sm_node_id, "default", 0)
                     Else
                         If Not Element.Node Is Nothing Then Me.model.AddLabelID(Element.Node(i), My.Resources.sm_node_id, "default", 0)
                     End If
                 Next i
-                If Element.Type = TPO.SIMPLEBODY Then
+                If Element.Type = ElementType.SimpleBody Then
                     For Each edg As SimpleBodyEdge In DirectCast(Element, SimpleBody).Edge
                         If Not edg.ComputationalMeshNodes Is Nothing Then
                             For Each an As Node In edg.ComputationalMeshNodes
@@ -1796,7 +1796,7 @@ Public Class MainModelDrawer
                 For i As Integer = 0 To Element.nNodes - 1
                     Me.model.AddLabelID(Element.Node(i), My.Resources.sm_node_id, "default", 0)
                 Next i
-                If Element.Type = TPO.SIMPLEBODY Then
+                If Element.Type = ElementType.SimpleBody Then
                     For Each edg As SimpleBodyEdge In DirectCast(Element, SimpleBody).Edge
                         For Each an As Node In edg.MeshNodes
                             Me.model.AddLabelID(an, My.Resources.sm_node_id, "default", 0)

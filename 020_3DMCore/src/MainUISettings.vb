@@ -895,7 +895,7 @@ Public Class MainUISettings
             ' holds; 1 is the textured ground plane and 2 every other ground type.
             If Not model.ViewOptions.ShowGround Then
                 My.Settings.GroundPlaneType = 0
-            ElseIf model.ViewOptions.GroundType = Base3DDrawing.Base3DView.dvsGroundPlaneTypes.dvTexturedGroundPlane Then
+            ElseIf model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Picture Then
                 My.Settings.GroundPlaneType = 1
             Else
                 My.Settings.GroundPlaneType = 2

@@ -304,7 +304,7 @@ Public Class MasonryMaterial
     Public fxk1 As Single = 0.005
     Public Customized_fxk1 As Boolean = False
 
-    Public Description As String = MasonryMaterial_Msg001.Getstring
+    Public Description As String = lang3dm.Language.GetFromDictionary("MasonryMaterial", "MasonryMaterial_Msg001")
     Public rho As Single = 0.000006
 
     Public Reduct80_K As Single = 1.0
@@ -341,7 +341,7 @@ Public Class MasonryMaterial
         Name = name_
         Text1 = "" ' non mostro i Reinforces
         Text2 = ""
-        If Text1 = "" Then Text1 = MasonryMaterial_Msg002.Getstring()
+        If Text1 = "" Then Text1 = lang3dm.Language.GetFromDictionary("MasonryMaterial", "MasonryMaterial_Msg002")
 
         FormatType = formatType.MasonryMaterial
         ErrorState = MasonryErrorState.None
@@ -349,7 +349,7 @@ Public Class MasonryMaterial
         Dim reg As Regulation = Model.Regulations.RegulationCollection(Model.CurrentRegulation)
         ' If the default typology name is not found, the first typology of the current regulation
         ' is used.
-        Dim mt As MasonryTypology = reg.MasonryTypologies.Find(MasonryMaterial_Msg003.Getstring())
+        Dim mt As MasonryTypology = reg.MasonryTypologies.Find(lang3dm.Language.GetFromDictionary("MasonryMaterial", "MasonryMaterial_Msg003"))
         If mt Is Nothing Then
             mt = reg.MasonryTypologies.MasonryTypologyCollection(0)
         End If
@@ -517,12 +517,12 @@ Public Class MasonryMaterial
     Public Sub GenerateMaterials()
 
         If flex_linear Then
-            Bending = New SimpleMaterial(Model, 0, "_" & Name & "_b_", Model.MatTypeLinearElastic)
+            Bending = New SimpleMaterial(Model, 0, "_" & Name & "_b_", Model.MatTypeLinearElastic, Nothing)
             Bending.SetProp(_Eor, "Mod", 0)
             Bending.SetProp(_Ever, "Mod", 1)
             Bending.SetProp(w, "w")
         Else
-            Bending = New SimpleMaterial(Model, 0, "_" & Name & "_b_", Model.MatTypeElastoPlastic)
+            Bending = New SimpleMaterial(Model, 0, "_" & Name & "_b_", Model.MatTypeElastoPlastic, Nothing)
             Bending.SetProp(_Eor, "Mod", 0)
             Bending.SetProp(_Ever, "Mod", 1)
             ' Compressive strengths are stored as negative values and tensile strengths as
@@ -568,12 +568,12 @@ Public Class MasonryMaterial
         End If
 
         If diag_linear Then
-            Shearing = New SimpleMaterial(Model, 0, "_" & Name & "_sh_", Model.MatTypeLinearElastic)
+            Shearing = New SimpleMaterial(Model, 0, "_" & Name & "_sh_", Model.MatTypeLinearElastic, Nothing)
             Shearing.SetProp(G, "Mod", 0)
             Shearing.SetProp(G, "Mod", 1)
             Shearing.SetProp(0, "w")
         ElseIf (Model.Behaviour = _3DMCore.Model.BehaviourType.Quad3D) Then
-            Shearing = New SimpleMaterial(Model, 0, "_" & Name & "_sh_", Model.MatTypeElastoPlastic)
+            Shearing = New SimpleMaterial(Model, 0, "_" & Name & "_sh_", Model.MatTypeElastoPlastic, Nothing)
             Shearing.SetProp(G, "Mod", 0)
             Shearing.SetProp(G, "Mod", 1)
             ' The compressive limit is 30 times tau0, so tau0 = 0.02 gives −0.6. gamma_u bounds
@@ -590,7 +590,7 @@ Public Class MasonryMaterial
             Shearing.SetProp(1.0F, "unloadc")
             Shearing.SetProp(1.0F, "unloadt")
         Else
-            Shearing = New SimpleMaterial(Model, 0, "_" & Name & "_sh_", Model.MatTypeCoulomb)
+            Shearing = New SimpleMaterial(Model, 0, "_" & Name & "_sh_", Model.MatTypeCoulomb, Nothing)
             Shearing.SetProp(G, "Mod", 0)
             Shearing.SetProp(G, "Mod", 1)
             Shearing.SetProp(tau0, "c", 0)
@@ -618,14 +618,14 @@ Public Class MasonryMaterial
             Shearing.SetProp(If(incrV_limit, 1, 0), "Damage", 3)
             Shearing.SetProp(0, "w")
             If YieldingCriterion = YieldingCriteria.MohrCoulomb Then
-                Shearing.SetProp(1.0, "b")
+                Shearing.SetProp(1.0F, "b")
             Else
                 Shearing.SetProp(b, "b")
             End If
         End If
 
         If sliding_enabled Or sliding_enabled_y Then
-            Sliding = New SimpleMaterial(Model, 0, "_" & Name & "_sl_", Model.MatTypeCoulomb)
+            Sliding = New SimpleMaterial(Model, 0, "_" & Name & "_sl_", Model.MatTypeCoulomb, Nothing)
             Sliding.SetProp(G, "Mod", 0)
             Sliding.SetProp(G, "Mod", 1)
             If sliding_enabled = True Then
@@ -646,10 +646,10 @@ Public Class MasonryMaterial
             End If
             Sliding.SetProp(1000, "gr", 0)
             Sliding.SetProp(1000, "gr", 1)
-            Sliding.SetProp(1.0, "unload")
+            Sliding.SetProp(1.0F, "unload")
             Sliding.SetProp(0, "w")
         Else
-            Sliding = New SimpleMaterial(Model, 0, "_" & Name & "_sl_", Model.MatTypeLinearElastic)
+            Sliding = New SimpleMaterial(Model, 0, "_" & Name & "_sl_", Model.MatTypeLinearElastic, Nothing)
             Sliding.SetProp(G, "Mod", 0)
             Sliding.SetProp(G, "Mod", 1)
             Sliding.SetProp(0, "w")
@@ -835,7 +835,7 @@ Public Class MasonryMaterial
 
         code = MyBase.inSerialize(nfile)
 
-        Do While (code <> BFILE_BRACKETCLOSE)
+        Do While (code <> BDATAFILE_BRACKET_CLOSE)
             Select Case code
                 Case BFILE_REGULATION
                     ' The stored name is read and discarded. The material is always bound to the
@@ -865,7 +865,7 @@ Public Class MasonryMaterial
                                 ' below 5, store typology indices from the old table. Indices
                                 ' above 3 move up by one, so an old 4 reads entry 5. tmp2 marks
                                 ' the material for the warning and recomputation after the read.
-                                If Model.Release < 2 Then
+                                If Model.GetModelRelease() < 2 Then
                                     If itemp > 3 Then itemp2 = 1
                                     tmp2 = True   'cambio tabelle.
                                 Else
@@ -978,7 +978,7 @@ Public Class MasonryMaterial
                             ' flag of 1 is read as 0. tmp records this so the warning is raised,
                             ' and the coefficients recomputed, once the whole record has been
                             ' read.
-                            If Model.Release < 2 Then
+                            If Model.GetModelRelease() < 2 Then
 
                                 If itemp4 = 1 Then 'disabilito rapidamente la Legge 1024/62.
                                     tmp = True
@@ -1468,7 +1468,7 @@ Public Class MasonryMaterial
 
                             'Nel caso Codice NTC18 si tiene conto che viene presa in conto solo l'NTH
                             'Tutti gli altri coefficienti sono considerati come riduzione della duttilità.
-                            If (ColCC.Reinforce.ID = Regulation.CCIDEnum.NtH OrElse
+                            If (ColCC.Reinforce.ID = Regulation.CCIDEnum.MaltaBuona OrElse
                                 ColCC.Reinforce.ID = Regulation.CCIDEnum.RicorsiListature OrElse
                                 ColCC.Reinforce.ID = Regulation.CCIDEnum.ConnessioniTrasversali) Then
 

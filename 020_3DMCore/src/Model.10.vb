@@ -170,7 +170,7 @@ Partial Public Class Model
         End If
         For Each A As AUStatic In Elements.AUStatics
             If A.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
-                If A.CurrentState = AUStatic.CurrentStateEnum.Generated Or A.CurrentState = AUStatic.CurrentStateEnum.Locked Then
+                If A.CurrentState = Analysis.anExec Or A.CurrentState = Analysis.anIncomplete Then
                     If Not A.PushSet Is Nothing Then
                         If pushdir(A.PushSet, Dir) Then Return True 'controllo sul pushset per evitare il cras che si verifica col nuovo caricamento dinamico
                     End If
@@ -187,7 +187,7 @@ Partial Public Class Model
         End If
         For Each A As AUStatic In Elements.AUStatics
             If A.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
-                If A.CurrentState = AUStatic.CurrentStateEnum.Generated Or A.CurrentState = AUStatic.CurrentStateEnum.Locked Then
+                If A.CurrentState = Analysis.anExec Or A.CurrentState = Analysis.anIncomplete Then
                     If Not A.PushSet Is Nothing Then
                         ' True when a generated or locked seismic analysis pushes in neither X nor
                         ' Y.
@@ -258,7 +258,7 @@ Partial Public Class Model
         ' generated state after its results are removed.
         If (p.DisplacementAnalysis Is Nothing OrElse p.DisplacementAnalysis.CurrentState = Analysis.anNotExec) AndAlso
            (p.ForceAnalysis Is Nothing OrElse p.ForceAnalysis.CurrentState = Analysis.anNotExec) Then
-            p.CurrentState = AUStatic.CurrentStateEnum.NotGenerated
+            p.CurrentState = Analysis.anNotExec
         End If
 
         ' Combinations are rebuilt on every call, so removing several analyses rebuilds them

@@ -173,6 +173,17 @@ Partial Public Class Model
         Joint = 0
         Uniform
     End Enum
+    ''' <summary>
+    ''' How a pushover set builds its shape (PushSet.PhiType): from user masses, from user values,
+    ''' elastic, or from the modal results. Values below Elastic, and -1 (PhiTypeDefault, the
+    ''' standard shape), take Gamma and mass from the point shape.
+    ''' </summary>
+    Public Enum PhiTypeEnum
+        MassUser = 0
+        User = 1
+        Elastic = 2
+        Modal = 3
+    End Enum
     Public Enum DirEnum
         ''' <summary>
         ''' Any is -1, outside the 0-based X and Y values.

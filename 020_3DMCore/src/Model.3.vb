@@ -94,22 +94,22 @@ Partial Public Class Model
         If UserInfo.MixedStructuresAddOn Then
             Elements.FrameTemplates.Add(New FrameTemplate(lang3dm.Language.GetFromDictionary("Model", "Model_Msg214"), Me, lang3dm.Language.GetFromDictionary("Model", "Model_Msg011")))
             ' Count - 1 is the template added on the line above.
-            Elements.FrameTemplates(Elements.FrameTemplates.Count - 1).SetFrameType(FrameTemplate.FrameTypeEnum.Beam2D)
+            CType(Elements.FrameTemplates(Elements.FrameTemplates.Count - 1), FrameTemplate).SetFrameType(FrameTemplate.FrameTypeEnum.Beam2D)
             Elements.FrameTemplates.Add(New FrameTemplate(lang3dm.Language.GetFromDictionary("Model", "Model_Msg215"), Me, lang3dm.Language.GetFromDictionary("Model", "Model_Msg012")))
-            Elements.FrameTemplates(Elements.FrameTemplates.Count - 1).SetFrameType(FrameTemplate.FrameTypeEnum.Beam3D)
+            CType(Elements.FrameTemplates(Elements.FrameTemplates.Count - 1), FrameTemplate).SetFrameType(FrameTemplate.FrameTypeEnum.Beam3D)
             Elements.FrameTemplates.Add(New FrameTemplate(lang3dm.Language.GetFromDictionary("Model", "Model_Msg216"), Me, lang3dm.Language.GetFromDictionary("Model", "Model_Msg013")))
-            Elements.FrameTemplates(Elements.FrameTemplates.Count - 1).SetFrameType(FrameTemplate.FrameTypeEnum.Column)
+            CType(Elements.FrameTemplates(Elements.FrameTemplates.Count - 1), FrameTemplate).SetFrameType(FrameTemplate.FrameTypeEnum.Column)
             Elements.FrameTemplates.Add(New FrameTemplate(lang3dm.Language.GetFromDictionary("Model", "Model_Msg217"), Me, lang3dm.Language.GetFromDictionary("Model", "Model_Msg014")))
-            Elements.FrameTemplates(Elements.FrameTemplates.Count - 1).SetFrameType(FrameTemplate.FrameTypeEnum.Tie)
+            CType(Elements.FrameTemplates(Elements.FrameTemplates.Count - 1), FrameTemplate).SetFrameType(FrameTemplate.FrameTypeEnum.Tie)
             Elements.FrameTemplates.RearrangeColors(ColorDispenser, formatType.Frame)
             Elements.DefaultFrameTemplate = Elements.FrameTemplates(0)
 
         Else
             Elements.FrameTemplates.Add(New FrameTemplate(lang3dm.Language.GetFromDictionary("Model", "Model_Msg214"), Me, lang3dm.Language.GetFromDictionary("Model", "Model_Msg011")))
-            Elements.FrameTemplates(Elements.FrameTemplates.Count - 1).SetFrameType(FrameTemplate.FrameTypeEnum.Beam2D)
+            CType(Elements.FrameTemplates(Elements.FrameTemplates.Count - 1), FrameTemplate).SetFrameType(FrameTemplate.FrameTypeEnum.Beam2D)
 
             Elements.FrameTemplates.Add(New FrameTemplate(lang3dm.Language.GetFromDictionary("Model", "Model_Msg217"), Me, lang3dm.Language.GetFromDictionary("Model", "Model_Msg014")))
-            Elements.FrameTemplates(Elements.FrameTemplates.Count - 1).SetFrameType(FrameTemplate.FrameTypeEnum.Tie)
+            CType(Elements.FrameTemplates(Elements.FrameTemplates.Count - 1), FrameTemplate).SetFrameType(FrameTemplate.FrameTypeEnum.Tie)
             Elements.FrameTemplates.RearrangeColors(ColorDispenser, formatType.Frame)
             Elements.DefaultFrameTemplate = Elements.FrameTemplates(0)
         End If

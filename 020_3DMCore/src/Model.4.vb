@@ -296,9 +296,9 @@ Partial Public Class Model
     Public Function CurrentAnTime() As Single
         If CurrentAn Is Nothing OrElse CurrentAn.An Is Nothing Then Return 0
         Select Case CurrentAn.AnType
-            Case BaseModels.Step.StepType.Unknown, BaseModels.Step.StepType.LinearStatic
+            Case anInitial, anStatic
                 Return 0
-            Case BaseModels.Step.StepType.LinearDynamic, BaseModels.Step.StepType.NonLinearDynamic
+            Case anDynamic, anUserDynamic
                 ' The CType casts assume An.Time is a DataList and, in the modal branch, that An
                 ' is an AUModal. Any other type throws InvalidCastException.
                 If CurrentAn.AnRelativeStep < CType(CurrentAn.An.Time, DataList).NumOfData Then
@@ -307,7 +307,7 @@ Partial Public Class Model
                     ' After the message, control leaves the Select and reaches the final Return 0.
                     CustomBoxMsgs("Model_err3", MsgBoxStyle.OkOnly, "3DMacro")
                 End If
-            Case BaseModels.Step.StepType.Modal
+            Case AnalysisType.Modal
                 If CurrentAn.AnRelativeStep < CType(CurrentAn.An, AUModal).NumModes Then
                     ' Converts the 0-based step to a 1-based mode number. For example,
                     ' AnRelativeStep 0 returns 1.0.

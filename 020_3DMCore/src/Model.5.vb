@@ -291,7 +291,7 @@ Partial Public Class Model
         ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing Then
             ' A frame with no afference wall gets a wall object with index -1, carrying only the
             ' frame's reference system.
-            Dim newelemwall = New Wall(-1, Me, -1)
+            Dim newelemwall = New Wall(-1, Me, -1, Nothing, Nothing)
             newelemwall.MainReferenceSystem = CType(Selector.Selection, Frame).GeometryFrame.GetReferenceSystemInWb(Nothing, ShiftPressed)
             Return newelemwall
         End If

@@ -185,8 +185,8 @@ Partial Public Class Model
     Private Function get_seismic_weight_from_loads() As Single
         Dim g As Single = 0
         For Each cB As CompoundBody In Elements.Walls.WallCollection(0).Elements.CBodies
-            For Each b As SimpleBody In cB.Elements()
-                g += b.ConditionAreaLoad(0, LoadCombination.CombinationTypeEnum.ProRalsalix, Nothing) * b.UserArea
+            For Each b As SimpleBody In cB.Elements
+                g += b.ConditionAreaLoad(0, LoadCombination.CombinationTypeEnum.ProRalsalix, Nothing, False) * b.UserArea
             Next
         Next
         Return g
@@ -250,7 +250,7 @@ Partial Public Class Model
     Public Sub AddGlobalGuideLine(ByVal gl As TDBGuideLine)
         ' The list receives a new TDBGuideLine built from gl, not gl. Horizontal lines go to
         ' XGuideLines and the others to YGuideLines.
-        Dim gl2 As TDBGuideLine = New TDBGuideLine(gl)
+        Dim gl2 As TDBGuideLine = New TDBGuideLine(gl, Nothing)
         gl2.GlobalLine = True
         If gl.Horizontal Then
             XGuideLines.Add(gl2, False)
@@ -311,15 +311,15 @@ Partial Public Class Model
             'Analyses now are Static only
             'Por primo gruppo Inviluppo e poi Critici
             For Each sa As AUStatic In Elements.AUStatics
-                If sa.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Envelope Then sa.UpdateAnalyses()
+                If sa.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then sa.UpdateAnalyses(True, True)
             Next
             For Each sa As AUStatic In Elements.AUStatics
-                If sa.AUAnalysisType <> Analysis.AUAnalysisTypeEnum.Envelope Then sa.UpdateAnalyses()
+                If sa.AUAnalysisType <> Analysis.AUAnalysisTypeEnum.NotSeismic Then sa.UpdateAnalyses(True, True)
             Next
         Else
             'Se siamo in vista risultati....
             For Each sa As AUStatic In Elements.AUStatics
-                If sa.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Envelope Then sa.UpdateAnalyses(Not sa.LockedForce, Not sa.LockedDisplacement())
+                If sa.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then sa.UpdateAnalyses(Not sa.LockedForce, Not sa.LockedDisplacement())
             Next
             For Each sa As AUStatic In Elements.AUStatics
                 If sa.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then sa.UpdateAnalyses(Not sa.LockedForce, Not sa.LockedDisplacement())
@@ -459,9 +459,9 @@ Partial Public Class Model
         t.DropDownItems.Clear()
         For Each uS As UnitSet In Me.UnitSets
             Dim ts = CType(t.DropDownItems.Add(uS.Name, Nothing, onClick), ToolStripDropDownItem)
-            If (ColorManagement.ApplyCustomTheme()) Then
-                Dim theme = ColorManagement.Theme()
-                ts.Image = theme.UnitadiMis_Icon_16()
+            If (ColorManagement.ApplyCustomTheme) Then
+                Dim theme = ColorManagement.Theme
+                ts.Image = theme.UnitadiMis_Icon_16
             Else : ts.Image = My.Resources.sm_units
             End If
             ts.ImageScaling = ToolStripItemImageScaling.None

@@ -410,11 +410,11 @@ Partial Public Class Model
   Public Sub RegulationChanged(ByVal ChangeTo As Integer)
     ' For Plan, ChangeTo is never called. Otherwise, a False result clears every floor load of the
     ' first wall collection and all floor load areas.
-    If Software <> SoftwareEnum.Plan AndAlso Not Regulations.get_RegulationCollection(CurrentRegulation).ChangeTo(ChangeTo) Then
+    If Software <> SoftwareEnum.Plan AndAlso Not Regulations.RegulationCollection(CurrentRegulation).ChangeTo(ChangeTo) Then
       ShowMessage.CustomBoxMsgs("Model_settingnormerase", MsgBoxStyle.Information, "3DMacro")
 
       If Elements.Walls.Count > 0 Then
-        For Each cp As CompoundBody In Elements.Walls.get_WallCollection(0).Elements.CBodies
+        For Each cp As CompoundBody In Elements.Walls.WallCollection(0).Elements.CBodies
           For Each s As SimpleBody In cp.Elements
             s.Load = Nothing
           Next
@@ -492,7 +492,7 @@ Partial Public Class Model
     'CHECK GROUND LOAD
     Dim LoadNotAssigned As Integer = 0
     Dim LoadNotAssignedLevels As String = ""
-    For Each cp As CompoundBody In Elements.Walls.get_WallCollection(0).Elements.CBodies
+    For Each cp As CompoundBody In Elements.Walls.WallCollection(0).Elements.CBodies
       For Each s As SimpleBody In cp.Elements
         If s.Load Is Nothing Then
           LoadNotAssigned += 1
@@ -515,7 +515,7 @@ Partial Public Class Model
     'CHECK FLOOR TEXTURE COORDINATES
     LoadNotAssigned = 0
     LoadNotAssignedLevels = ""
-    For Each cp As CompoundBody In Elements.Walls.get_WallCollection(0).Elements.CBodies
+    For Each cp As CompoundBody In Elements.Walls.WallCollection(0).Elements.CBodies
       For Each s As SimpleBody In cp.Elements
         If s.Texture Is Nothing Then
           LoadNotAssigned += 1
@@ -555,13 +555,13 @@ Partial Public Class Model
 
     ' Two different rigid floors that share a node are rejected if either is a roof. Rigidity is
     ' taken from each floor's first body. Both bodies are selected before the message.
-    For Each cp0 As CompoundBody In Elements.Walls.get_WallCollection(0).Elements.CBodies
+    For Each cp0 As CompoundBody In Elements.Walls.WallCollection(0).Elements.CBodies
 
-      If cp0.Elements.Count > 0 AndAlso cp0.Elements.get_SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
+      If cp0.Elements.Count > 0 AndAlso cp0.Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
 
-        For Each cp As CompoundBody In Elements.Walls.get_WallCollection(0).Elements.CBodies
+        For Each cp As CompoundBody In Elements.Walls.WallCollection(0).Elements.CBodies
           If Not cp Is cp0 Then
-            If cp.Elements.Count > 0 AndAlso cp.Elements.get_SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
+            If cp.Elements.Count > 0 AndAlso cp.Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
               For Each s0 As SimpleBody In cp0.Elements
                 For Each s As SimpleBody In cp.Elements
                   If s0.CommonNodeWith(s) AndAlso (s0.IsRoof() Or s.IsRoof()) Then
@@ -605,8 +605,7 @@ Partial Public Class Model
       Case BuildingStructureType.Masonry
         Return "Masonry"
 
-      ' Steel shares the "RC" code.
-      Case BuildingStructureType.RC, BuildingStructureType.Steel
+      Case BuildingStructureType.ReinforcedConcrete
         Return "RC"
 
       Case Else

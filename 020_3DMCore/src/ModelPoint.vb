@@ -85,7 +85,7 @@ Public Class ModelPoint
       If Node Is Nothing Then
          Name = CType(lang3dm.Language.GetFromDictionary("ModelPoint", "ModelPoint_Msg001"), String) & Element.ElementName(False)
          ' A compound body gives its floor level. Any other element gives the z of its first node.
-         If el.Type = _3DMCore.Element.TypeEn.CBody Then
+         If el.Type = ElementType.CompoundBody Then
             H = el.GetAsCompoundBody.FloorLevel.Level
          Else
             H = el.GetAsWallElement.Node(0).z
@@ -150,7 +150,7 @@ Public Class ModelPoint
          Else
             Dim pel As AnalysisModelJoint = MJ.VirtualList.FLNamedCollection(0)
             Select Case pel.Element.Type
-               Case _3DMCore.Element.TypeEn.CBody ' We have found a floor level element
+               Case ElementType.CompoundBody ' We have found a floor level element
                   Element = pel.Element
                   H = Element.GetAsCompoundBody.FloorLevel.Level
                Case Else
@@ -163,7 +163,7 @@ Public Class ModelPoint
       Else
          Virtual = False
          Select Case MJ.Element.Type
-            Case _3DMCore.Element.TypeEn.CBody ' We have found a floor level element
+            Case ElementType.CompoundBody ' We have found a floor level element
                Node = Nothing : Element = MJ.Element : Name = MJ.ToString
                H = Element.GetAsCompoundBody.FloorLevel.Level
                Mass = MJ.Mass

@@ -181,7 +181,7 @@ Public Class ModelResponse
 
         ' Only linear restraints are handled. For any other type the ByRef outputs are left as
         ' they came in.
-        If (r.RestraintType = Restraint.TRestraint.Liniar) Then
+        If (r.RestraintType = Restraint.ResType.Line) Then
             Dim i As Integer
             Dim w As Wall = CType(r.Wall, Wall)
             Dim T As Single
@@ -253,7 +253,7 @@ Public Class ModelResponse
                         Else
                             Error 200
                         End If
-                        Dim hr As Element3d = ifc_.Interf.Element(sis)
+                        Dim hr As WallElement = ifc_.Interf.Element(sis)
 
 
                         Dim ifce As Integer = ifc_.Interf.ElementEdge(sis)

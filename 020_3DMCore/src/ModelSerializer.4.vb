@@ -731,7 +731,7 @@ Partial Public Class ModelSerializer
                         ' A point foundation whose first node is more than 0.001 away from p0 in x
                         ' or y is re-attached to the node caught at p0 and ZLevel. z is not
                         ' compared.
-                        If Abs(clf.Node(0).x - clf.p0.x) > 0.001 OrElse Abs(clf.Node(0).y - clf.p0.y) > 0.001 Then
+                        If Math.Abs(clf.Node(0).x - clf.p0.x) > 0.001 OrElse Math.Abs(clf.Node(0).y - clf.p0.y) > 0.001 Then
                             clf.Node(0) = model.Elements.CatchNode(100, clf.p0.x, clf.p0.y, clf.ZLevel, ModelElementFinder.ToleranceType.Pick, False)
                         End If
                     Next i
@@ -1321,13 +1321,13 @@ Partial Public Class ModelSerializer
                         ' of 3 with one checker lacking aus reads all 3 from the stream but leaves
                         ' 2 in the slot.
                         i = GetInteger(nfile)
-                        h.StressCheckers.Item(i) = New OOPStressCheckerCollection
+                        h.StressCheckers(i) = New OOPStressCheckerCollection
                         For j = 1 To cInteger
 
                             Dim ch As New OOPStressChecker(model)
                             ch.inSerialize(nfile)
                             If ch.aus IsNot Nothing Then
-                                h.StressCheckers.Item(i).Add(ch)
+                                h.StressCheckers(i).Add(ch)
                             End If
                         Next j
                     End If
@@ -1405,10 +1405,9 @@ Partial Public Class ModelSerializer
                                     If gfr.GetReferenceSystem.DirZ.ScalarProduct(w.GetReferenceSystem.DirZ) < 0 Then
                                         ' Only frames on an opening are checked. When a frame's Z
                                         ' points against the wall's Z (negative scalar product),
-                                        ' NotApplicable becomes RightOrExternal and
-                                        ' RightOrExternal becomes LeftOrInternal. LeftOrInternal
-                                        ' is left as is.
-                                        If gfr.Plumbing = TDBDrawingTool.PlumbingType.NotApplicable Then
+                                        ' LeftOrInternal and RightOrExternal swap; Middle is left
+                                        ' as is.
+                                        If gfr.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal Then
                                             gfr.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
                                         ElseIf gfr.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal Then
                                             gfr.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
@@ -1551,7 +1550,7 @@ Partial Public Class ModelSerializer
 
                         If t.Foundation Is Nothing Then
                             ShowMsg(Language.GetFromDictionary("ModelSerializer", "ModelSerializer_Msg013"), vbInformation, "3DMacro", False, False, -1)
-                        ElseIf Abs(t.Foundation.Node(0).z - t.pt1.y) > 10 Then
+                        ElseIf Math.Abs(t.Foundation.Node(0).z - t.pt1.y) > 10 Then
                             model.AddWarning(Language.GetFromDictionary("ModelSerializer", "ModelSerializer_Msg014") & Trim(Str(w.Id)) & ".")
                         End If
                     Else
@@ -1575,12 +1574,12 @@ Partial Public Class ModelSerializer
                         ' moves to the trace over the same x span at level 0. Once moved it
                         ' matches its new trace, so it is not moved again. If no such trace exists
                         ' it stays put and a warning is added.
-                        If Abs(traceIdx - t.pt1.y) > 0.1 Then
+                        If Math.Abs(traceIdx - t.pt1.y) > 0.1 Then
                             'il foundation corrisponde ad un altro piano, sposto il foundation
 
 
                             For Each tPiano As Trace In w.Traces
-                                If Abs(t.pt1.x - tPiano.pt1.x) <= 0.1 AndAlso Abs(t.pt2.x - tPiano.pt2.x) <= 0.1 AndAlso Abs(traceIdx - tPiano.pt1.y) <= 0.1 Then
+                                If Math.Abs(t.pt1.x - tPiano.pt1.x) <= 0.1 AndAlso Math.Abs(t.pt2.x - tPiano.pt2.x) <= 0.1 AndAlso Math.Abs(traceIdx - tPiano.pt1.y) <= 0.1 Then
 
                                     tPiano.Foundation = t.Foundation
                                     tPiano.Foundation.Trace = tPiano
@@ -1675,7 +1674,7 @@ lbl_tPianoOK:
             Next
             Dim bAddDispLoad As Boolean = False
             If model.UserInfo.DispAddOn Then
-                If model.BlockLevel = BlockingTypeEnum.NoBlock Then
+                If model.BlockLevel = Model.BlockLevels.None Then
 
                     ' The prompts are offered only with the add-on and no blocking. The
                     ' displacement load condition is added at most once, even when both prompts
@@ -1712,7 +1711,7 @@ lbl_tPianoOK:
 
             model.CreateThirdPartyModels(True)
             ' Generated restraints are removed only when the model is not blocked.
-            If model.BlockLevel = BlockingTypeEnum.NoBlock Then
+            If model.BlockLevel = Model.BlockLevels.None Then
                 model.Elements.RemoveAllGeneratedRestraints()
             End If
 

@@ -342,7 +342,7 @@ Partial Public Class ModelSerializer
                 Case 103 'CurrentVersList
                     Dim countCurrVersList As Integer = BinRead.GetInteger(nfile)
                     For pos As Integer = 1 To countCurrVersList
-                        Dim cv As New CurrentVersion()
+                        Dim cv As New CurrentVersion("", "", "")
                         cv.inSerialize(nfile)
                         ' A version is compared only with the entry at position Count. An
                         ' identical value further back in the list is not detected.

@@ -111,7 +111,7 @@ Public Class MouseModeManager3DM
 
 
                 Select Case MouseElementSelect
-                    Case Is = dxi.MouseModeManager.MouseElementSelectType.NotSet
+                    Case Is = dxi.MouseModeManager.MouseElementSelectType.Standard
                         ' Shift adds to the selection; otherwise a pick replaces it.
                         If My.Computer.Keyboard.ShiftKeyDown Then
                             model.Selector.SelectionMode = ModelSelector.SelectionModeType.AddToSelection
@@ -126,7 +126,7 @@ Public Class MouseModeManager3DM
                             model.Selector.SelectElement(ed, model.Selector.SelectionMode)
                         End If
                         flag = False
-                    Case Is = dxi.MouseModeManager.MouseElementSelectType.Element0D
+                    Case Is = dxi.MouseModeManager.MouseElementSelectType.InFormEditNodes
                     Case Else
                 End Select
             End If

@@ -188,7 +188,7 @@ Public Class NationalAnnex
 		' country uses 0.5, 1 and 2 times ag·r and leaves the boxes editable.
 		Select Case bkreg.Country
 			Case RegulationEU.CountryEnum.PT
-				If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+				If bkreg.SpectrumType = 1 Then
 					bkreg.ag_NC = Compute_ag_r() * 1.62  '0.13 s
 					bkreg.ag_SD = Compute_ag_r() * 0.75  '0.07 s
 					bkreg.ag_DL = Compute_ag_r() * 0.29  '0.04 s
@@ -240,7 +240,7 @@ Public Class NationalAnnex
 				Select Case bkreg.ImportanceFactor
 					Case RegulationEU.ImportanceFactorType.I
 						'Class 1
-						If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+						If bkreg.SpectrumType = 1 Then
 							bkreg.Importance = 0.65
 						Else
 							If bkreg.NAD.PortugalArea = PortugalAreaEnum.Continent Then
@@ -254,7 +254,7 @@ Public Class NationalAnnex
 						bkreg.Importance = 1
 					Case RegulationEU.ImportanceFactorType.III
 						'Class 3
-						If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+						If bkreg.SpectrumType = 1 Then
 							bkreg.Importance = 1.45
 						Else
 							If bkreg.NAD.PortugalArea = PortugalAreaEnum.Continent Then
@@ -265,7 +265,7 @@ Public Class NationalAnnex
 						End If
 					Case RegulationEU.ImportanceFactorType.IV
 						'Class 4
-						If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+						If bkreg.SpectrumType = 1 Then
 							bkreg.Importance = 1.95
 						Else
 							If bkreg.NAD.PortugalArea = PortugalAreaEnum.Continent Then
@@ -364,7 +364,7 @@ Public Class NationalAnnex
 		Select Case bkreg.Country
 			Case RegulationEU.CountryEnum.PT
 				'Fig.I.2.1.b - Reference peak ground acceleration ag·r for Portugal area Continental
-				If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+				If bkreg.SpectrumType = 1 Then
 					cb.Items.AddRange(New Object() {"Zone 1.1", "Zone 1.2", "Zone 1.3", "Zone 1.4", "Zone 1.5", "Zone 1.6", "Custom"}) 'Zone 1.1-1.6
 				Else
 					cb.Items.AddRange(New Object() {"Zone 2.1", "Zone 2.2", "Zone 2.3", "Zone 2.4", "Zone 2.5", "Custom"}) 'Zone 2.1-2.5
@@ -394,7 +394,7 @@ Public Class NationalAnnex
 
 		Select Case bkreg.Country
 			Case RegulationEU.CountryEnum.PT
-				If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+				If bkreg.SpectrumType = 1 Then
 					' For Portugal, the ZonesEnum names are only used as list positions. Z0 is
 					' Zone 1.1 (or 2.1), and the last position is Custom.
 					Select Case cb.SelectedIndex
@@ -492,7 +492,7 @@ Public Class NationalAnnex
 	''' </summary>
 	Public Sub SetGammaM(ByRef mt As MasonryMaterial, ByRef bkreg As RegulationEU)
 
-		If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.Unreinforced Then
+		If mt.ElementCategory = MasonryMaterial.ElementCategoryEnum.I Then
 			If mt.MortarCompositionSpec = True Then
 				Select Case mt.ExecutionClass
 					Case MasonryMaterial.ExecutionClassEnum.First
@@ -952,7 +952,7 @@ Public Class NationalAnnex
 				' Soil does not change inside the loop, so every limit state gets the same Smax,
 				' TB, TC and TD. A soil outside A–E keeps Smax at 1.
 				Dim Smax As Single = 1
-				If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+				If bkreg.SpectrumType = 1 Then
 					For idx As Integer = 0 To bkreg.LimitStateDefinitions.Count - 1
 						Select Case bkreg.Soil
 							Case RegulationEU.SoilType.A
@@ -986,7 +986,7 @@ Public Class NationalAnnex
 						UpdateSs(RegulationEU.CountryEnum.PT, bkreg.LimitStateDefinitions(idx), Smax)
 						bkreg.LimitStateDefinitions(idx).UpdateS(bkreg)
 					Next
-				ElseIf bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType2 Then
+				ElseIf bkreg.SpectrumType = 2 Then
 					For idx As Integer = 0 To bkreg.LimitStateDefinitions.Count - 1
 						Select Case bkreg.Soil
 							Case RegulationEU.SoilType.A
@@ -1021,7 +1021,7 @@ Public Class NationalAnnex
 				End If
 			' For other countries, Ss is fixed per soil class and does not depend on ag.
 			Case Else
-				If bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType1 Then
+				If bkreg.SpectrumType = 1 Then
 					For idx As Integer = 0 To bkreg.LimitStateDefinitions.Count - 1
 						Select Case bkreg.Soil
 							Case RegulationEU.SoilType.A
@@ -1052,7 +1052,7 @@ Public Class NationalAnnex
 						End Select
 						bkreg.LimitStateDefinitions(idx).UpdateS(bkreg)
 					Next
-				ElseIf bkreg.SpectrumType = RegulationEU.MasonrySpectrumType.SpectrumType2 Then
+				ElseIf bkreg.SpectrumType = 2 Then
 					For idx As Integer = 0 To bkreg.LimitStateDefinitions.Count - 1
 						Select Case bkreg.Soil
 							Case RegulationEU.SoilType.A

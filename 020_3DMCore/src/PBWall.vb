@@ -169,13 +169,13 @@ Public Class PBWall
     Private Function admittance_test_core(ByVal l As TDBPlanLine, ByVal tolAngle As Single, ByVal tolPos As Single) As Boolean
         Const Pi As Single = Math.PI
         Dim a As Single
-        a = UtilBase.AngleRad(CosA, SinA, l.p1.x - l.p0.x, l.p1.y - l.p0.y)
+        a = BaseLyr.UtilBase.AngleRad(CosA, SinA, l.p1.x - l.p0.x, l.p1.y - l.p0.y)
         Dim b As Single
-        b = UtilBase.AngleRad(CosA, SinA, -(l.p1.x - l.p0.x), -(l.p1.y - l.p0.y))
+        b = BaseLyr.UtilBase.AngleRad(CosA, SinA, -(l.p1.x - l.p0.x), -(l.p1.y - l.p0.y))
         ' a is the angle of the line against the wall direction and b that of the reversed line,
         ' so a line drawn either way can pass. The ±2π terms let an angle near a full turn count
         ' as near zero.
-        If UtilBase.Min(Math.Abs(b), Math.Abs(b + 2 * Pi), Math.Abs(b - 2 * Pi), _
+        If BaseLyr.UtilBase.Min(Math.Abs(b), Math.Abs(b + 2 * Pi), Math.Abs(b - 2 * Pi), _
                         Math.Abs(a), Math.Abs(a + 2 * Pi), Math.Abs(a - 2 * Pi)) > tolAngle Then
             Return False
         End If

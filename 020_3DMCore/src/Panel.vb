@@ -808,7 +808,7 @@ Public Class Panel
     End Sub
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return BaseMain.ElementType.ePanel
+            Return ElementType.Panel
         End Get
     End Property
     ''' <summary>
@@ -1646,7 +1646,7 @@ Public Class Panel
                 If model.ViewOptions.DrawFrames AndAlso CenterTranslationDirection = 0 Then
                     Dim wll As Surface
                     Dim wall0 As Surface = model.Elements.Walls.WallCollection(0)
-                    For Each frm As Frame In model.Elements.Walls.WallCollection(0).Elements.Frames()
+                    For Each frm As Frame In model.Elements.Walls.WallCollection(0).Elements.Frames
 
                         If frm.Format.FrameType <> FrameTemplate.FrameTypeEnum.Tie AndAlso Not frm.GeometryFrame Is Nothing AndAlso Not frm.GeometryFrame.AfferenceWalls Is Nothing AndAlso frm.GeometryFrame.AfferenceWalls.Contains(Me.Wall) AndAlso Math.Abs(frm.Node(0).z - frm.Node(1).z) < 1 AndAlso frm.FrameFunction <> Frame.FrameFunctionEnum.SurroundDown Then
                             '' secondo frame che giace sullo stesso piano
@@ -2110,8 +2110,8 @@ Public Class Panel
                     End If
                     ' ORIZZONTALE -> FAT != WALL
                     'FRAME A and B
-                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4))
-                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4))
+                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.AliceBlue, System.Drawing.Color.AliceBlue, False))
+                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.AliceBlue, System.Drawing.Color.AliceBlue, False))
                     AttachedDrawings.AdditionalFaces.PolygonCollection(J1).Update(xa, ya, za, TranslationCorrectionOnDepth2, Depth - TranslationOfTheSecondFrameOnThePanel, Trace.Normal, GetTexture, DXiView.MaterialEnum.MaterialDifColor, camTemplate, False, False, fiberTemplate, False, 100, OverrideCAM, OverrideFibers)
                     AttachedDrawings.AdditionalFaces.PolygonCollection(J1 + 1).Update(xb, yb, zb, TranslationCorrectionOnDepth2, Depth - TranslationOfTheSecondFrameOnThePanel, CType(Trace.Normal.MultipliedBy(-1), Vector3F), GetTexture, DXiView.MaterialEnum.MaterialDifColor, camTemplate, False, False, fiberTemplate, False, 100, OverrideCAM, OverrideFibers)
                     AttachedDrawings.ConnectAdditionalFaces(Me, J1, J1 + 1, ElementAttachedDrawings.ConnectionSchemeEnum.Panel)
@@ -2178,8 +2178,8 @@ Public Class Panel
 
                     ' ORIZZONTALE -> FAT != WALL
                     'FRAME A and B
-                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4))
-                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4))
+                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.AliceBlue, System.Drawing.Color.AliceBlue, False))
+                    AttachedDrawings.AdditionalFaces.Add(New Polygon(Polygon.PolygonType.Face, model, Me, Polygon.WhatsInSourceElementType.ElementDrawing, 4, "", False, System.Drawing.Color.AliceBlue, System.Drawing.Color.AliceBlue, False))
                     AttachedDrawings.AdditionalFaces.PolygonCollection(J1).Update(xa, ya, za, TranslationCorrectionOnDepth6, Depth - TranslationOfTheSecondFrameOnThePanel, Trace.Normal, GetTexture, DXiView.MaterialEnum.MaterialDifColor, camTemplate, False, False, fiberTemplate, False, 100, OverrideCAM, OverrideFibers)
                     AttachedDrawings.AdditionalFaces.PolygonCollection(J1 + 1).Update(xb, yb, zb, TranslationCorrectionOnDepth6, Depth - TranslationOfTheSecondFrameOnThePanel, CType(Trace.Normal.MultipliedBy(-1), Vector3F), GetTexture, DXiView.MaterialEnum.MaterialDifColor, camTemplate, False, False, fiberTemplate, False, 100, OverrideCAM, OverrideFibers)
                     AttachedDrawings.ConnectAdditionalFaces(Me, J1, J1 + 1, ElementAttachedDrawings.ConnectionSchemeEnum.Panel)
@@ -2510,18 +2510,18 @@ esci:
         ' the sign of the dot product.
         If ie.Interf.IsHorizontal() Then
             If (ie.Interf.Node(0).z > G.z) Then
-                target = UtilBase.EdgeMappingOrientation.HorizontalTopEdge
+                target = UtilBase.EdgeMappingOrientation.PositiveY
             Else
-                target = UtilBase.EdgeMappingOrientation.HorizontalBottomEdge
+                target = UtilBase.EdgeMappingOrientation.NegativeY
             End If
         Else
             Dim CrossingVectors As New Vector3F(ComputationalNode(1).GetAsVector3F(), ComputationalNode(0).GetAsVector3F())
             Dim secvect As New Vector3F(ie.Interf.Node(0).GetAsVector3F, G)
             Dim cridot As Single = CrossingVectors.ScalarProduct(secvect)
             If cridot > 0 Then
-                target = UtilBase.EdgeMappingOrientation.VerticalRightEdge
+                target = UtilBase.EdgeMappingOrientation.PositiveX
             Else
-                target = UtilBase.EdgeMappingOrientation.VerticalLeftEdge
+                target = UtilBase.EdgeMappingOrientation.NegativeX
 
             End If
 
@@ -2530,7 +2530,7 @@ esci:
         ' disegna questi diagrammi scalati nella direzione (stretta) del pannello. 
         spring_lenght = ie.Interf.TransversalSpan
         Select Case target
-            Case UtilBase.EdgeMappingOrientation.HorizontalBottomEdge, UtilBase.EdgeMappingOrientation.HorizontalTopEdge
+            Case UtilBase.EdgeMappingOrientation.NegativeY, UtilBase.EdgeMappingOrientation.PositiveY
                 ' Width scale of the symbol is the run length plus the interface span, divided
                 ' by the panel dimension along that edge. The height scale is always 1.
                 ' Example: run ends 100 apart, span 20 and B 300 give sx = 0.4.
@@ -2652,7 +2652,7 @@ esci:
     ''' every offset is zero and no interface vertex is updated.
     ''' </summary>
     Public Overrides Sub ComputeNodeOffset()
-        If model.BlockLevel = UtilModel.RCFailuremode.Panel Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             NodeOffset(0).Sett(0, 0, 0)
             NodeOffset(1).Sett(0, 0, 0)
             NodeOffset(2).Sett(0, 0, 0)
@@ -2954,7 +2954,7 @@ esci:
 
 
     ''' <summary>
-    ''' Reads code/value pairs until BFILE_MARK, then consumes the closing code. Legacy codes
+    ''' Reads code/value pairs until the end code (253), then consumes the closing code. Legacy codes
     ''' are read and their values dropped so the stream stays aligned. Returns False when a
     ''' trace or region index cannot be resolved; the panel is still built and NodeAssigned
     ''' still runs.
@@ -2973,7 +2973,7 @@ esci:
             B = BinRead.GetCode(nfile)
             Select Case B
 
-                Case BFILE_MARK												  'Apertura marcatore
+                Case FileUtilities.BFILE_ENDBRACKET
                     Exit Do
                 Case BFILE_ID													  'Id
                     Me.Id = BinRead.GetInteger(nfile)
@@ -3079,7 +3079,7 @@ esci:
                 Case BFILE_FORMATOVERRIDING
                     BinRead.GetInteger(nfile)
 
-                Case BFILE_ANGLETYPE
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
                     BinRead.GetInteger(nfile)
                     '******impostazione dell'angolo di inclinazione
                     inSerializeOrient(nfile)

@@ -256,7 +256,7 @@ Public Class PanelHistory
                         ' The abscissa is the spring's position divided by the edge length between
                         ' the interface vertices. For example, a spring at 1.5 on a 3.0 edge gives
                         ' 0.5.
-                        aux.Add(Me.Panel.GetInterfaceTransversalSprings(.Vertex(0), .Vertex(1))(i).Distance(0) / dist)
+                        aux.Add(Me.Panel.GetInterfaceTransversalSprings(Interfaces.PanelInterfaceInfoCollection(InterfaceIndex)._Interface)(i).Distance(0) / dist)
                     Next
                 Else
                     For i As Integer = 0 To nSprings(InterfaceIndex) - 1
@@ -290,7 +290,7 @@ Public Class PanelHistory
                         ' If the interface now reports fewer springs than when this history was
                         ' built, the extra positions are padded with zero.
                         If i < .NTransversalSprings Then
-                            aux.Add(Me.Panel.GetInterfaceTransversalSprings(.Vertex(0), .Vertex(1))(i).Distance(0) / dist)
+                            aux.Add(Me.Panel.GetInterfaceTransversalSprings(Interfaces.PanelInterfaceInfoCollection(InterfaceIndex)._Interface)(i).Distance(0) / dist)
                         Else
                             aux.Add(0)
                         End If

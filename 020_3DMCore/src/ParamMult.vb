@@ -31,7 +31,7 @@ Public Class ParamMult
             itm.ImageIndex = Element.IconIndex
             itm.SubItems.Add(Element.ElementName(False))
             If Not An Is Nothing Then
-                If Element.Type = ElementType.tBeam Then
+                If Element.Type = ElementType.Frame Then
                     ' A beam shows its end nodes as "i-j". Str and Trim drop the leading space of
                     ' each id.
                     itm.SubItems.Add(Trim(Str(DirectCast(Element, WallElement).Node(0).Id)) & "-" & _
@@ -42,12 +42,12 @@ Public Class ParamMult
             End If
             ' A wall element has no spring or joint, so "-" fills that column.
             itm.SubItems.Add("-")
-        ElseIf Element.Type = ElementType.tSpring Then
+        ElseIf Element.Type = ElementType.Spring Then
             itm = lw.Items.Add(DirectCast(Element, Spring).Owner.WallName)
             itm.ImageIndex = DirectCast(Element, Spring).Owner.IconIndex
             itm.SubItems.Add(DirectCast(Element, Spring).Owner.ElementName(False))
             If Not An Is Nothing Then
-                If DirectCast(Element, Spring).Owner.Type = ElementType.tBeam Then
+                If DirectCast(Element, Spring).Owner.Type = ElementType.Frame Then
                     itm.SubItems.Add(Trim(Str(DirectCast(Element, Spring).Owner.Node(0).Id)) & "-" & _
                         Trim(Str(DirectCast(Element, Spring).Owner.Node(1).Id)))
                 Else
@@ -55,7 +55,7 @@ Public Class ParamMult
                 End If
             End If
             itm.SubItems.Add(Element.ElementName(False))
-        ElseIf Element.Type = ElementType.tJoint Then
+        ElseIf Element.Type = ElementType.Joint Then
             itm = lw.Items.Add(DirectCast(Element, Joint).Owner.WallName)
             itm.ImageIndex = DirectCast(Element, Joint).Owner.IconIndex
             itm.SubItems.Add(DirectCast(Element, Joint).Owner.ElementName(False))
@@ -81,21 +81,21 @@ Public Class ParamMult
     ''' </summary>
     Public Function GetValue(ByVal Analysis As Analysis) As NumericList
         Select Case Element.Type
-            Case ElementType.tSpring
+            Case ElementType.Spring
                 Try
                     Return Analysis.ElementResponse(DirectCast(Element, Spring)).GetDataListFromID(ElementParameter, ElementSubParameter)
                 Catch ex As Exception
                     Logger.Log(ex, "", DebugLevel.Error, False)
                     Return Nothing
                 End Try
-            Case ElementType.tJoint
+            Case ElementType.Joint
                 Try
                     Return Analysis.ElementResponse(DirectCast(Element, Joint)).GetDataListFromID(ElementParameter, ElementSubParameter)
                 Catch ex As Exception
                     Logger.Log(ex, "", DebugLevel.Error, False)
                     Return Nothing
                 End Try
-            Case ElementType.tFrame
+            Case ElementType.Frame
                 Try
                     Return Analysis.ElementResponse(DirectCast(Element, Frame)).GetDataListFromID(ElementParameter, ElementSubParameter)
                 Catch ex As Exception

@@ -76,10 +76,10 @@ Public Class PastableFormatCollection
     Public Sub RearrangeColors(ByVal d As ColorDispenser, ByVal formattype As formatType)
         Dim xcd As ColorDispenser.DispenserOptions
         Select Case formattype
-            Case formatType.Frame : xcd = ColorDispenser.DispenserOptions.Frames
-            Case formatType.RCWall : xcd = ColorDispenser.DispenserOptions.RCPanels
-            Case formatType.MasonryPanel : xcd = ColorDispenser.DispenserOptions.MasonryWall
-            Case Else : xcd = ColorDispenser.DispenserOptions.Default
+            Case formatType.Frame : xcd = ColorDispenser.DispenserOptions.Frame
+            Case formatType.RCWall : xcd = ColorDispenser.DispenserOptions.RCWall
+            Case formatType.MasonryPanel : xcd = ColorDispenser.DispenserOptions.Panel
+            Case Else : xcd = ColorDispenser.DispenserOptions.Default_
         End Select
         Dim j As Integer
         ' Colours follow positions, so a removal shifts colours on the next rearrange.
@@ -125,7 +125,7 @@ Public Class PastableFormatCollection
     ''' </summary>
     Public Function NotUsedColor(ByVal d As ColorDispenser) As Color
         For j As Integer = 0 To d.ColorCount() - 1
-            Dim c As Color = d.GetColor(j, ColorDispenser.DispenserOptions.Default)
+            Dim c As Color = d.GetColor(j, ColorDispenser.DispenserOptions.Default_)
             Dim i As Integer
             For i = 0 To Count - 1
                 If Item(i).MyColor = c Then GoTo NextC
@@ -133,7 +133,7 @@ Public Class PastableFormatCollection
             NotUsedColor = c
             Exit Function
 NextC: Next
-        NotUsedColor = d.GetColor(0, ColorDispenser.DispenserOptions.Default)
+        NotUsedColor = d.GetColor(0, ColorDispenser.DispenserOptions.Default_)
     End Function
 
     Public Function FindByName(ByVal name As String) As PastableFormat

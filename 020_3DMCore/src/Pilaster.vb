@@ -160,14 +160,14 @@ Fine:	nCode = BinRead.GetCode(nfile)
         lst.BeginUpdate()
         MyBase.ShowProps(lst)
         lst.AddGroup(lang3dm.Language.GetFromDictionary("Pilaster", "Pilaster_Msg005"), PropertyBoxGroup.Props, PropertyBoxPreferences)
-        lst.AddShowItem("ID", "1")
-        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Pilaster", "Pilaster_Msg006"), Me.Frames.Count)
+        lst.AddShowItem("ID", "1", cEditableItem.DataItemIntegerNumberType.Unspecified)
+        lst.AddShowItem(lang3dm.Language.GetFromDictionary("Pilaster", "Pilaster_Msg006"), Me.Frames.Count, cEditableItem.DataItemIntegerNumberType.Unspecified)
         Dim num As String
         For i As Integer = 0 To Me.Frames.Count - 1
             ' Str puts a leading space before non-negative numbers, and Trim removes it. Labels
             ' are numbered from 1.
             num = Trim(Str(i + 1))
-            lst.AddShowItem(lang3dm.Language.GetFromDictionary("Pilaster", "Pilaster_Msg007") & num, Me.Frames(i).ElementName())
+            lst.AddShowItem(lang3dm.Language.GetFromDictionary("Pilaster", "Pilaster_Msg007") & num, Me.Frames(i).ElementName(), cEditableItem.DataItemIntegerNumberType.Unspecified)
         Next
         lst.EndUpdate()
     End Sub

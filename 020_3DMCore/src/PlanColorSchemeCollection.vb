@@ -31,7 +31,7 @@ Public Class PlanColorSchemeCollection
         ' An index out of range shows a message instead of throwing, and the list is left
         ' unchanged.
         If (index > Count - 1 Or index < 0) Then
-            MessageBox(lang3dm.Language.GetFromDictionary("PlanColorSchemeCollection", "PlanColorSchemeCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
+            ThemeManagementUI.ShowMessage.MessageBox(lang3dm.Language.GetFromDictionary("PlanColorSchemeCollection", "PlanColorSchemeCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
         Else
             List.RemoveAt(index)
         End If

@@ -39,7 +39,7 @@ Public Class PlanControlKC
             If Not OldTrace Is Nothing AndAlso Not OldTrace.Strip Is Nothing AndAlso OldTrace.Strip.Traces.Count > 0 Then
                 For Each t As Trace In OldTrace.Strip.Traces
                     NewTrace = OldTrace.Strip.Traces(0)
-                    If t(LimitStateIndex) <> Trace.OutOfPlaneCheckEnum.NA Then
+                    If t(LimitStateIndex) <> Trace.OutOfPlaneCheckEnum.NotChecked Then
                         NewTrace = t
                         found = True
                         Exit For
@@ -139,17 +139,16 @@ Public Class PlanControlKC
 
             Else
                 Select Case NewTrace(LimitStateIndex)
-                    Case Trace.OutOfPlaneCheckEnum.NA
+                    Case Trace.OutOfPlaneCheckEnum.NotChecked
                         TextBkColor = System.Drawing.Color.FromArgb(100, Color.White)
                         pl.Adopt(Brushes.LightGray)
-                    ' IgnoringReliable and the ignored failures are drawn as failures, the same as
-                    ' FALSE.
-                    Case Trace.OutOfPlaneCheckEnum.FALSE, Trace.OutOfPlaneCheckEnum.FalseForcedByUser, _
-                        Trace.OutOfPlaneCheckEnum.FALSEIgnored, Trace.OutOfPlaneCheckEnum.FALSEIgnoredForcedByUser, _
-                        Trace.OutOfPlaneCheckEnum.IgnoringReliable
+                    ' Any side not satisfied is drawn as a failure.
+                    Case Trace.OutOfPlaneCheckEnum.CheckBothNotSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftNotSatisfiedLeft, _
+                        Trace.OutOfPlaneCheckEnum.CheckedRightNotSatisfiedRight, Trace.OutOfPlaneCheckEnum.CheckedBothNotSatisdiedLeft, _
+                        Trace.OutOfPlaneCheckEnum.CheckedBothNotSatisfiedRight
                         TextBkColor = System.Drawing.Color.FromArgb(100, Color.Pink)
                         pl.Adopt(Brushes.Pink)
-                    Case Trace.OutOfPlaneCheckEnum.TRUE, Trace.OutOfPlaneCheckEnum.TrueForcedByUser
+                    Case Trace.OutOfPlaneCheckEnum.CheckedBothSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft
                         TextBkColor = System.Drawing.Color.FromArgb(100, Color.LightGreen)
                         pl.Adopt(Brushes.LightGreen)
                     ' Any other state leaves the brush and the caller's TextBkColor unchanged.
@@ -229,15 +228,15 @@ Public Class PlanControlKC
                 End If
             Else
                 Select Case NewTrace(LimitStateIndex)
-                    Case Trace.OutOfPlaneCheckEnum.NA
+                    Case Trace.OutOfPlaneCheckEnum.NotChecked
                         TextBkColor = System.Drawing.Color.Gray
                         pl.Adopt(Brushes.Gray)
-                    Case Trace.OutOfPlaneCheckEnum.FALSE, Trace.OutOfPlaneCheckEnum.FalseForcedByUser, _
-                        Trace.OutOfPlaneCheckEnum.FALSEIgnored, Trace.OutOfPlaneCheckEnum.FALSEIgnoredForcedByUser, _
-                        Trace.OutOfPlaneCheckEnum.IgnoringReliable
+                    Case Trace.OutOfPlaneCheckEnum.CheckBothNotSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftNotSatisfiedLeft, _
+                        Trace.OutOfPlaneCheckEnum.CheckedRightNotSatisfiedRight, Trace.OutOfPlaneCheckEnum.CheckedBothNotSatisdiedLeft, _
+                        Trace.OutOfPlaneCheckEnum.CheckedBothNotSatisfiedRight
                         TextBkColor = System.Drawing.Color.Red
                         pl.Adopt(Brushes.Red)
-                    Case Trace.OutOfPlaneCheckEnum.TRUE, Trace.OutOfPlaneCheckEnum.TrueForcedByUser
+                    Case Trace.OutOfPlaneCheckEnum.CheckedBothSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft
                         TextBkColor = System.Drawing.Color.Green
                         pl.Adopt(Brushes.Green)
                     Case Else

@@ -1062,7 +1062,7 @@ Public Class PlanControlUtility
         Dim n As Integer = PC.Plans.FindLevelIndex(l.ParentPlan)
         If n = 0 Then Return Nothing
 
-        Return DirectCast(PC.Plans.TDBPlanCollection(n - 1).Lines.FindFromPoints(l.p0, l.p1), TDBPlanLine)
+        Return DirectCast(PC.Plans.TDBPlanCollection(n - 1).Lines.FindFromPoints(l.p0, l.p1, 0.1), TDBPlanLine)
 
     End Function
 
@@ -1088,7 +1088,7 @@ Public Class PlanControlUtility
         Dim n As Integer = PC.Plans.FindLevelIndex(l.ParentPlan)
         If n = Model.Levels.Count - 1 Then Return Nothing
 
-        Return DirectCast(PC.Plans.TDBPlanCollection(n + 1).Lines.FindFromPoints(l.p0, l.p1), TDBPlanLine)
+        Return DirectCast(PC.Plans.TDBPlanCollection(n + 1).Lines.FindFromPoints(l.p0, l.p1, 0.1), TDBPlanLine)
 
     End Function
 

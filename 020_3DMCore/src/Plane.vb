@@ -677,7 +677,7 @@ Public Class PlanInModel
 			y(1) = Lines.TDBPlanLineCollection(i).p1.y
 			z(1) = Level
 
-			Call AttachedDrawings.Polygon(i).Update(x, y, z, 1, 1)
+			Call AttachedDrawings.Polygon(i).Update(x, y, z, 1, 1, Nothing, Nothing, AttachedDrawings.Polygon(i).Material)
 		Next
 	End Sub
 

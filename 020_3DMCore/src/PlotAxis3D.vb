@@ -21,13 +21,13 @@ Public Class PlotAxis3D
         ' A Y axis is marked by both XAxis and ZAxis being False; a type outside these three
         ' leaves both flags untouched.
         Select Case Me.AxisType
-            Case AxisTypeEnum.X_Axes_scale
+            Case AxisTypeEnum.X
                 XAxis = True
                 ZAxis = False
-            Case AxisTypeEnum.Y_Axes_scale
+            Case AxisTypeEnum.Y
                 XAxis = False
                 ZAxis = False
-            Case AxisTypeEnum.Z_Axes_scale
+            Case AxisTypeEnum.Z
                 XAxis = False
                 ZAxis = True
         End Select
@@ -42,11 +42,11 @@ Public Class PlotAxis3D
         Select Case Me.AxisType
             ' Only the pair of bounds along this axis goes to the base scale; the other four
             ' values keep the axis position in space.
-            Case PlotAxis.AxisTypeEnum.X_Axes_scale
+            Case PlotAxis.AxisTypeEnum.X
                 MyBase.SetScale(x0, x1)
-            Case PlotAxis.AxisTypeEnum.Y_Axes_scale
+            Case PlotAxis.AxisTypeEnum.Y
                 MyBase.SetScale(y0, y1)
-            Case PlotAxis.AxisTypeEnum.Z_Axes_scale
+            Case PlotAxis.AxisTypeEnum.Z
                 MyBase.SetScale(z0, z1)
         End Select
     End Sub

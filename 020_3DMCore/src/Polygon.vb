@@ -388,7 +388,7 @@ Public Class Polygon
                 model.Drawer.IncludeInModelExtension(xi, yi, zi, xi.GetUpperBound(0))
             ElseIf SourceElement IsNot Nothing AndAlso SourceElement.BelongsTo = Element.BelongsToType.TheWall Then
                 Dim included As Boolean = False
-                If SourceElement.Type = eElementType.PointFrame AndAlso CType(SourceElement, Frame).Wall.ModelIndex = 0 Then
+                If SourceElement.Type = ElementType.Frame AndAlso CType(SourceElement, Frame).Wall.ModelIndex = 0 Then
                     Dim pf As Frame = SourceElement
                     If pf.IsInAWallToShow OrElse (pf.GeometryFrame IsNot Nothing AndAlso pf.GeometryFrame.Show) Then
                         model.Drawer.IncludeInModelExtension(xi, yi, zi, xi.GetUpperBound(0))
@@ -401,7 +401,7 @@ Public Class Polygon
                             'The if condition is: The wall to which the SEG belongs is shownm, or there are no visible walls at this level
                             model.Drawer.IncludeInModelExtension(xi, yi, zi, xi.GetUpperBound(0))
                         End If
-                    ElseIf SourceElement.Type = eElementType.PointFoundation AndAlso CType(SourceElement, PointFoundation).Node(0).Show(True) Then
+                    ElseIf SourceElement.Type = ElementType.FoundationSimBeam AndAlso CType(SourceElement, PointFoundation).Node(0).Show(True) Then
                         model.Drawer.IncludeInModelExtension(xi, yi, zi, xi.GetUpperBound(0))
                     End If
                 End If
@@ -498,7 +498,7 @@ Public Class Polygon
                     xa = New Single() {1, 0, 0, 1}
                     ya = New Single() {1, 1, 0, 0}
                 Else
-                    If SourceElement IsNot Nothing AndAlso SourceElement.Type = eElementType.Quad Then
+                    If SourceElement IsNot Nothing AndAlso SourceElement.Type = ElementType.Quad Then
                         'Texture on a quad mounted by segments
 
                         Dim v1v2 As New Vector3F(CType(SourceElement, Quad).Node(0).GetAsVector3F, CType(SourceElement, Quad).Node(1).GetAsVector3F)
@@ -1462,7 +1462,7 @@ Public Class Polygon
             End If
         End If
 
-        If SourceElement.Type = eElementType.BayFrame Or SourceElement.Type = eElementType.PierFrame Then
+        If SourceElement.Type = ElementType.Body Or SourceElement.Type = ElementType.Panel Then
             If model.ViewOptions.ApplyMasonryAlpha Then
                 Return model.ViewOptions.MasonryAlpha
             Else

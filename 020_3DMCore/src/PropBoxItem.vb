@@ -185,7 +185,7 @@ Public Class PropBoxItem
 
             If LinkToElement Is Nothing Then
                 s = lang3dm.Language.GetFromDictionary("PropBoxItem", "PropBoxItem_Msg011")
-            ElseIf LinkToElement.Type = Element.ElementType.Node Then
+            ElseIf LinkToElement.Type = ElementType.Node Then
                 s = Trim(Str(CType(LinkToElement, Node).Id)) & " " & CType(LinkToElement, Node).GetAsVector3F.GetString(False, False)
             Else
                 s = LinkToElement.ElementName(False)

@@ -130,11 +130,11 @@ Public Class PushSet
             PhiType = model.PhiTypeDefault
 
         Else
-            If Not model.Elements.AUModal Is Nothing AndAlso model.Elements.AUModal.CurrentState = AUModal.ResultsState.NLinkModel Then
+            If Not model.Elements.AUModal Is Nothing AndAlso model.Elements.AUModal.CurrentState = Analysis.anExec Then
                 PhiType = model.PhiTypeDefault
             Else
                 'default modale
-                PhiType = AUModal.ShapeStrategy.AlwaysModal
+                PhiType = Model.PhiTypeEnum.Modal
             End If
         End If
 
@@ -604,7 +604,7 @@ eseguo:
 
                         ' Compares the point with every point of the level below and keeps the
                         ' largest drift ratio of the step with its pair.
-                        For m = m1 To m2
+                        For m As Integer = m1 To m2
                             If Abs((Displ(k).Data(j) - Displ(m).Data(j)) / v_diff) > DispMaxDriftJoint Then
                                 DispMaxDriftJoint = Abs((Displ(k).Data(j) - Displ(m).Data(j)) / v_diff)
 
@@ -2166,7 +2166,7 @@ ciclofinito:
                 Return Vb.Data(st - 1) / GetWeight
 
 
-            Case PushSetBase.CbContextEnum.ReducedCurve, PushSetBase.CbContextEnum.UnreducedBilinear
+            Case PushSetBase.CbContextEnum.ReducedBilinear, PushSetBase.CbContextEnum.UnreducedBilinear
                 Dim gammaR As Single
                 ' Below zero reduced displacement the result is 0. Up to Bilinear.uy it rises
                 ' linearly, and beyond it stays at Fy. UnreducedBilinear multiplies by Gamma. Fy

@@ -1856,17 +1856,17 @@ fine_tFrame:
             ' of the computational corners.
             If ie.Interf.IsHorizontal Then
                 If ie.Interf.Node(0).z > G.z Then
-                    orientation = UtilBase.EdgeMappingOrientation.BU
+                    orientation = UtilBase.EdgeMappingOrientation.PositiveY
                 Else
-                    orientation = UtilBase.EdgeMappingOrientation.TD
+                    orientation = UtilBase.EdgeMappingOrientation.NegativeY
                 End If
             Else
                 Dim AC As New Vector3F(ComputationalNode(1).GetAsVector3F, ComputationalNode(0).GetAsVector3F)
                 Dim PA As New Vector3F(ie.Interf.Node(0).GetAsVector3F, G)
                 If AC.ScalarProduct(PA) > 0 Then
-                    orientation = UtilBase.EdgeMappingOrientation.RL
+                    orientation = UtilBase.EdgeMappingOrientation.PositiveX
                 Else
-                    orientation = UtilBase.EdgeMappingOrientation.LR
+                    orientation = UtilBase.EdgeMappingOrientation.NegativeX
                 End If
             End If
             Dim lenStartEnd As Single
@@ -1874,7 +1874,7 @@ fine_tFrame:
             Dim span As Single = ie.Interf.TransversalSpan
             ' The length is a fraction of the panel dimension along the interface, with the spring
             ' span added. Example: ends 200 apart, a span of 50 and GetXDimension 1000 give 0.25.
-            If orientation = UtilBase.EdgeMappingOrientation.TD Or orientation = UtilBase.EdgeMappingOrientation.BU Then
+            If orientation = UtilBase.EdgeMappingOrientation.NegativeY Or orientation = UtilBase.EdgeMappingOrientation.PositiveY Then
                 lenStartEnd = ((UtilBase.DistanceBetween(pStartC, pEndC) + span) / GetXDimension)
                 lenMean = 1.0
             Else

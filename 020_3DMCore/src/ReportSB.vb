@@ -19,7 +19,9 @@ Friend Class ReportSB
     ''' size.
     ''' </summary>
     Dim w As Single = 0.35
-    Public _OutputType As ReportBase.ReportBase.OutputType = ReportBase.ReportBase.OutputType.getFilename
+    ' The class ReportBase holds both the OutputType enum and the outputType property, a name VB
+    ' can't tell apart in an expression, so the base's default (Word2013 = 2) is set by value.
+    Public _OutputType As ReportBase.ReportBase.OutputType = CType(2, ReportBase.ReportBase.OutputType)
     Public ReadOnly Property outputType() As ReportBase.ReportBase.OutputType
         Get
             Return Me._OutputType

@@ -3219,6 +3219,13 @@ Trovato:
         Axis3
         Both
     End Enum
+    ''' <summary>
+    ''' The direction argument of SectionShape.ShearDimension: shear along Y is 2, along Z is 3.
+    ''' </summary>
+    Public Enum ShearDirectionEnum As Integer
+        Y = 2
+        Z = 3
+    End Enum
     Public Property NeedUpdate As Boolean
         Get
             Return NeedUpdate__

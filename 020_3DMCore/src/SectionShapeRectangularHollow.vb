@@ -57,10 +57,10 @@ Public Class SectionShapeRectangularHollow
         s.Regions.Clear()
         ' The side walls take the full height, including the corners. The top and bottom walls
         ' span only between them, so the four regions never overlap.
-        s.Regions.Add(New SectionRegion(s, -bw / 2, -h / 2, -bw / 2 + tw, h / 2))
-        s.Regions.Add(New SectionRegion(s, bw / 2, -h / 2, bw / 2 - tw, h / 2))
-        s.Regions.Add(New SectionRegion(s, -bw / 2 + tw, h / 2, bw / 2 - tw, h / 2 - th))
-        s.Regions.Add(New SectionRegion(s, -bw / 2 + tw, -h / 2, bw / 2 - tw, -h / 2 + th))
+        s.Regions.Add(New SectionRegion(s, -bw / 2, -h / 2, -bw / 2 + tw, h / 2, Nothing))
+        s.Regions.Add(New SectionRegion(s, bw / 2, -h / 2, bw / 2 - tw, h / 2, Nothing))
+        s.Regions.Add(New SectionRegion(s, -bw / 2 + tw, h / 2, bw / 2 - tw, h / 2 - th, Nothing))
+        s.Regions.Add(New SectionRegion(s, -bw / 2 + tw, -h / 2, bw / 2 - tw, -h / 2 + th, Nothing))
         ' The region bounds extend 50% beyond the outline on each side, e.g. x from -22.5 to 22.5
         ' for bw = 30.
         s.RegionXMin = -bw / 2 * 1.5

@@ -49,7 +49,7 @@ Public Class SimpleUnitsControl
             If Figure Is Nothing Then
                 .Text = CurrentUnits.GetSymbol
             Else
-                .Text = Figure.UnitText(CurrentUnits, False, False, False, BaseLyr.DimensionalFigure.UnitTextOptionEnum.OnlyUnitName)
+                .Text = Figure.UnitText(CurrentUnits, False, False, False, 1)
             End If
 
             .DropDownItems.Clear()
@@ -65,7 +65,7 @@ Public Class SimpleUnitsControl
                 ' With a figure, unit sets that render to the same text share one item, and the
                 ' first set keeps it.
                 If Not Figure Is Nothing Then
-                    t = Figure.UnitText(u, False, False, False, BaseLyr.DimensionalFigure.UnitTextOptionEnum.OnlyUnitName)
+                    t = Figure.UnitText(u, False, False, False, 1)
                     Dim gi As ToolStripMenuItem
                     For Each gi In ToolStripDropDownButton1.DropDownItems
                         If gi.Text = t Then GoTo NextUnit
@@ -135,7 +135,7 @@ NextUnit:
             If Figure Is Nothing Then
                 ToolStripDropDownButton1.Text = CurrentUnits.GetSymbol
             Else
-                ToolStripDropDownButton1.Text = Figure.UnitText(CurrentUnits, False, False, False, BaseLyr.DimensionalFigure.UnitTextOptionEnum.OnlyUnitName)
+                ToolStripDropDownButton1.Text = Figure.UnitText(CurrentUnits, False, False, False, 1)
             End If
         End If
 

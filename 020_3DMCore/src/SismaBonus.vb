@@ -230,9 +230,9 @@ Public Class SismaBonus
         ' Trapezoid areas between consecutive rates. The last term adds the rectangle below
         ' lambda(1). Example: all rates capped at 0.1 gives 0 + 0.1 × 100 = 10, so G.
         For i = 6 To 3 Step -1
-            PAM += (lambda(i) - lambda(i - 1)) * (CR(i) + CR(i - 1)) / 2.0F
+            PAM += (lambda.Data(i) - lambda.Data(i - 1)) * (CR.Data(i) + CR.Data(i - 1)) / 2.0F
         Next
-        PAM += lambda(1) * CR(1)
+        PAM += lambda.Data(1) * CR.Data(1)
         PAM_class = PAMToString()
     End Sub
     Public Function PAMToString() As String

@@ -315,6 +315,8 @@ Public Class SteelMaterial
         Fe430 = 105
         Fe510 = 106
         UserSW = 107
+        ' Aluminium alloy, a type FrameCheckNodo tests for; no regulation's table lists it.
+        Allumino_Lega = 200
     End Enum
 
     ''' <summary>

@@ -134,7 +134,7 @@ Public Class StressCheckerOperations
                         ' iP0 must be 0 or 1 to keep indices within 0..3.
                         Ny = -0.5 * (Nlati(iP0) + Nlati(iP0 + 2))
                         Nx = -0.5 * (Nlati(1 - iP0) + Nlati(3 - iP0))
-                        Dim Phi As Vector3F
+                        Dim Phi As Single
                         Phi = Rs.GetPhi
                         Dim Vm As Single
                         Vm = Rs.SpringGroupResponses(1).SpringResponses(0).Strength.Data(0)

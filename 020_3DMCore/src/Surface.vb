@@ -1514,7 +1514,7 @@ qui:
         Dim orig As Vector3F = cs.Origin
         Dim pt As Vector3F = orig.SummedWith(cs.DirX)
         Dim pt2 As Vector3F = orig.SummedWith(cs.DirY)
-        Dim pl As Plane = UtilBase.GetPlane(orig, pt, pt2)
+        Dim pl As Vector4F = UtilBase.GetPlane(orig, pt, pt2)
 
 
         If UtilBase.IsPointInPlane(pl, n, 2) Then

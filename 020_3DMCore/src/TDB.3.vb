@@ -23,6 +23,15 @@ Partial Public Class TDB
     Public YRulerPosition As Single
     Public RulerDimension As Single
     Public PictureBox As ExPictureBox
+    ''' <summary>
+    ''' The cursor's pick radius in model units: ten screen pixels at the current scale, the
+    ''' default tolerance of TDBObjectLine.IsOn.
+    ''' </summary>
+    Public ReadOnly Property CursorRadius As Single
+        Get
+            Return 10 / PictureBox.View.ScaleFactor
+        End Get
+    End Property
     Public GuideLines As TDBGuideLineCollection ' make always sure that NO GuideLine is both an X- and an Y- one
     Public DirectionLines As TDBDirectionLineCollection
     Public SnapPoints As TDBSnapPointCollection

@@ -604,7 +604,7 @@ a1:
     Public Function Is3D() As Boolean
         ' With no Format the frame is never 3D. Format must otherwise be a FrameTemplate.
         If Format Is Nothing Then Return False
-        If DirectCast(Format, FrameTemplate).Behaviour = Frame.FrameBehaviour.Type3D Then Return True
+        If DirectCast(Format, FrameTemplate).Behaviour = FrameTemplate.BehaviourType.F3D Then Return True
         Return False
     End Function
 
@@ -1052,7 +1052,7 @@ a1:
                 If Not tr.UserControlNode Is Nothing Then
                     SaveUserControlNode(tr, UserControlNodeTemp)
                 End If
-                model.Elements.Walls(0).RemoveFrame(tr)
+                model.Elements.Walls(0).RemoveFrame(tr, False)
             End If
         Next
         Mesh.Clear()

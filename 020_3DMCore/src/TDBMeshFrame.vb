@@ -24,7 +24,7 @@ Public Class TDBMeshFrame
     ''' Nothing when none does.
     ''' </summary>
     Public Function FindGeometry() As TDBGeometryFrame
-        For Each GeometryF As TDBGeometryFrame In Parent.Frames
+        For Each GeometryF As TDBGeometryFrame In CObj(Parent).Frames
             If IsIncludedIn(GeometryF, 0.0001F) Then
                 Return GeometryF
             End If

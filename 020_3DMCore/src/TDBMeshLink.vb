@@ -65,8 +65,8 @@ Public Class TDBMeshLink
                 Adopt(Parent.MeshLinkHighlightedPen, Parent.MeshLinkHighlightedPenRW, False, -1.0F)
                 Adopt(Parent.MeshLinkHighlightedBrush)
                 gr.DrawLine(Pen, p0.x, p0.y, p1.x, p1.y)
-                gr.FillEllipse(Brush, p0.x - oo / 2 * 1.5, p0.y - oo / 2 * 1.5, oo * 1.5, oo * 1.5)
-                gr.FillEllipse(Brush, p1.x - oo / 2 * 1.5, p1.y - oo / 2 * 1.5, oo * 1.5, oo * 1.5)
+                gr.FillEllipse(Brush, CSng(p0.x - oo / 2 * 1.5), CSng(p0.y - oo / 2 * 1.5), CSng(oo * 1.5), CSng(oo * 1.5))
+                gr.FillEllipse(Brush, CSng(p1.x - oo / 2 * 1.5), CSng(p1.y - oo / 2 * 1.5), CSng(oo * 1.5), CSng(oo * 1.5))
             End If
 
             ' Selection wins over ErrorState, so a selected link never shows its error colour.
@@ -165,7 +165,7 @@ Public Class TDBMeshLink
     Function FindLinkedPanels(ByRef mesh1 As TDBMeshRegion, ByRef mesh2 As TDBMeshRegion) As Boolean
 
         Dim f0, f1 As Boolean
-        With Parent
+        With CObj(Parent)
             f0 = False
             f1 = False
             'Cerca i panel cui la mesh appartiene, trovando quali panel .ot. uguali a mesh
@@ -209,7 +209,7 @@ Public Class TDBMeshLink
     ''' </summary>
     Function FindGeometryRegion() As TDBGeometryRegion
 
-        With Parent
+        With CObj(Parent)
 
             For Each r As TDBGeometryRegion In .Regions
                 If r.IsInterior(p0) Then

@@ -318,13 +318,13 @@ Public Class TDBMeshRegion
     ''' </summary>
     Public Function FindGeometry() As TDBGeometryRegion
         Dim g As TDBWallRegion
-        For Each g In Parent.Regions
+        For Each g In CObj(Parent).Regions
             If Me.IsIncludedIn(g, 0) Then
                 FindGeometry = CType(g, TDBGeometryRegion)
                 Exit Function
             End If
         Next
-        For Each g In Parent.Regions
+        For Each g In CObj(Parent).Regions
             For Each p As TDBPoint In g.Points
                 If p.IsInRectangle(g, 0) Then
                     FindGeometry = CType(g, TDBGeometryRegion)
@@ -349,7 +349,7 @@ Public Class TDBMeshRegion
         If Panel Is Nothing Then Return False
         If Geometry Is Nothing Then Return False
         If Panel.model.Elements.ElementGroups.Count = 0 Then Return False
-        Dim Differ As ElementGroup = Geometry.Parent.DifferGroup
+        Dim Differ As ElementGroup = CObj(Geometry.Parent).DifferGroup
         If Differ Is Nothing Then Return False
         If Differ.FindPanel(Panel) >= 0 Then Return True
         Return False

@@ -578,7 +578,7 @@ Public Class TDBModelingChecker
     Dim plan As TDBPlan = DirectCast(pl.Parent, TDBPlan)
 
     If plan.Level > model.Levels(0).Level + tolerance Then Return True
-    Dim w As PlanBasedWall = pl.PBWall
+    Dim w As PBWall = pl.PBWall
     Return True
   End Function
 

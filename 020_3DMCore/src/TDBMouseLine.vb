@@ -105,7 +105,7 @@ Public Class TDBMouseLine
                                     gr.DrawRectangle(Pen, BaseLyr.UtilBase.Min(pt1.x, pt2.x) + DX1, BaseLyr.UtilBase.Min(pt1.y, pt2.y) + DY1, Math.Abs(pt2.x - pt1.x) - 2 * DX1, Math.Abs(pt2.y - pt1.y) - 2 * DY1)
                                     DX1 = -Offset2
                                     DY1 = -Offset2
-                                    gr.DrawRectangle(Pen, BaseLyr.UtilBase.Min(pt1.x, pt2.x) + DX1, BaseLyr.UtilBase.Min(pt1.y, pt2.y) + DY1, Math.Abs(pt2.x - pt1.x) - 2.0 * DX1, Math.Abs(pt2.y - pt1.y) - 2.0 * DY1)
+                                    gr.DrawRectangle(Pen, CSng(BaseLyr.UtilBase.Min(pt1.x, pt2.x) + DX1), CSng(BaseLyr.UtilBase.Min(pt1.y, pt2.y) + DY1), CSng(Math.Abs(pt2.x - pt1.x) - 2.0 * DX1), CSng(Math.Abs(pt2.y - pt1.y) - 2.0 * DY1))
                                 End If
                             End If
                             ' Uses the lower corner and absolute sizes so the box has non-negative
@@ -204,7 +204,7 @@ Public Class TDBMouseLine
                                 Dim sz As System.Drawing.SizeF = gr.MeasureString(text_, Font, New System.Drawing.PointF(0, 0), sf)
                                 ' The white box behind the label keeps the dimension lines from
                                 ' crossing the text.
-                                gr.FillRectangle(Parent.WhiteBrush, 0.5 * xscale * pb.View.ScaleFactor * (pt1.x + pt2.x) - 0.5 * sz.Width, -pb.View.ScaleFactor * pt2.y + delta * ysgn - hs * sz.Height, sz.Width, sz.Height)
+                                gr.FillRectangle(Parent.WhiteBrush, CSng(0.5 * xscale * pb.View.ScaleFactor * (pt1.x + pt2.x) - 0.5 * sz.Width), CSng(-pb.View.ScaleFactor * pt2.y + delta * ysgn - hs * sz.Height), CSng(sz.Width), CSng(sz.Height))
                                 gr.DrawString(text_, Font, Brush, 0.5 * xscale * pb.View.ScaleFactor * (pt1.x + pt2.x), -pb.View.ScaleFactor * pt2.y + delta * ysgn, sf)
                                 'dimension line x
                                 If xsgn > 0 Then
@@ -214,7 +214,7 @@ Public Class TDBMouseLine
                                 End If
                                 text_ = CStr(Math.Abs(pt2.y - pt1.y)) & " cm"
                                 sz = gr.MeasureString(text_, Font, New System.Drawing.PointF(0, 0), sf)
-                                gr.FillRectangle(Parent.WhiteBrush, xscale * pb.View.ScaleFactor * pt2.x + delta * 1.5 * xsgn - ws * sz.Width, -0.5 * pb.View.ScaleFactor * (pt1.y + pt2.y) - sz.Height * 0.5, sz.Width, sz.Height)
+                                gr.FillRectangle(Parent.WhiteBrush, CSng(xscale * pb.View.ScaleFactor * pt2.x + delta * 1.5 * xsgn - ws * sz.Width), CSng(-0.5 * pb.View.ScaleFactor * (pt1.y + pt2.y) - sz.Height * 0.5), CSng(sz.Width), CSng(sz.Height))
                                 gr.DrawString(CStr(Math.Abs(pt2.y - pt1.y)) & " cm", Font, Brush, xscale * pb.View.ScaleFactor * pt2.x + delta * 1.5 * xsgn, -0.5 * pb.View.ScaleFactor * (pt1.y + pt2.y), sf)
                                 gr.DrawString(CStr(Math.Abs(pt2.y - pt1.y)) & " cm", Font, Brush, xscale * pb.View.ScaleFactor * pt2.x + delta * 1.5 * xsgn, -0.5 * pb.View.ScaleFactor * (pt1.y + pt2.y), sf)
                                 ' Restores the transform saved before the text scaling.

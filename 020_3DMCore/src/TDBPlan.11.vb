@@ -55,6 +55,8 @@ Partial Public Class TDBPlan
     Public Enum PlanPurpose
         PlanBuilder
         WallNavigator
+        FromLines
+        CommonElements
     End Enum
 
     '*** PROPRIETA PUBBLICHE ***

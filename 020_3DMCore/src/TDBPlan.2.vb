@@ -287,7 +287,7 @@ NextPt:
     Public Function AddOpening(ByVal eline As TDBElasticLine) As TDBPlanOpening
         Dim p0 As TDBPoint = eline.Points.TDBPointCollection(0)
         Dim p1 As TDBPoint = eline.Points.TDBPointCollection(1)
-        Dim foundLines As TDBPlanLineCollection = Lines.FindContainsPoints(p0.Point, p1.Point)
+        Dim foundLines As TDBPlanLine = Lines.FindContainsPoints(p0.Point, p1.Point)
         Return Nothing
     End Function
     Public Function AddLine(ByVal Name As String, ByVal eline As TDBElasticLine, ByVal IsNew As Boolean, ByVal Wall As Surface,
@@ -628,9 +628,9 @@ nextline:
 nextpnt:
         Next
         If rectangle Then
-            ' Keeps the rectangle axis-aligned. For example, with 0 = (0,0) and 2 = (5,3), xy_yx
+            ' Keeps the rectangle axis-aligned. For example, with 0 = (0,0) and 2 = (5,3), Order01
             ' gives 1 = (0,3) and 3 = (5,0), and the other order gives 1 = (5,0) and 3 = (0,3).
-            If razao = TDBUtil.RectangleOrder.xy_yx Then
+            If razao = TDBUtil.RectangleOrder.Order01 Then
                 newPoints(1).x = newPoints(0).x
                 newPoints(1).y = newPoints(2).y
                 newPoints(3).x = newPoints(2).x

@@ -167,7 +167,7 @@ Partial Public Class TDBPlan
 
             ' Selection changes only when the model is unblocked; otherwise the click changes no
             ' selection here beyond the base class.
-            If model.BlockLevel = BlockType.Unblocked Then
+            If model.BlockLevel = Model.BlockLevels.None Then
 
                 ' Priority: column, then corner, then the remaining kinds. Outside move mode, a
                 ' line, opening, reference line and floor or vault can all toggle on the same

@@ -160,7 +160,7 @@ Partial Public Class TDBPlan
 		Dim b As Boolean
 		' If the segments already cross within 0.001, a message is shown and neither line is
 		' changed.
-		If SafeTDBPoint(UtilBase.Intersection(L1.p0.point, L1.p1.point, L2.p0.point, L2.p1.point, b, 0.001)) IsNot Nothing Then
+		If SafeTDBPoint(BaseLyr.UtilBase.Intersection(L1.p0.point, L1.p1.point, L2.p0.point, L2.p1.point, b, 0.001)) IsNot Nothing Then
 			ShowMessage.CustomBoxMsgs("TDBPlan_lineinters", MsgBoxStyle.Exclamation, "3DMacro")
 			Exit Sub
 		End If

@@ -471,7 +471,7 @@ skip:
     Private Sub RetireModelPlanes(ByVal p As TDBPoint, ByVal CornerRadius As Single)
         Dim l1 As TDBPlanLine
         ' Empty nodes are skipped; for couples both lines are shortened.
-        If p.IntersectionType = UtilModel.IntersectionType.Empty Then Exit Sub
+        If p.IntersectionType = TDBPlan.IntersectionTypeEnum.NoIntersection Then Exit Sub
 
 
         For Each l1 In p.singles

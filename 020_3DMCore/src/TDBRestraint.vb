@@ -84,7 +84,7 @@ Public Class TDBRestraint
 		' Rigid foundations get only a hatched block 50 px deep. Other types draw the section,
 		' then a 15 px block beyond it. Example: section Y from 0 to 40 gives FoundationHeight 40,
 		' section rows p0.y-40 to p0.y, block rows p0.y-55 to p0.y-40.
-		If CType(Format, FoundationTemplate).FoundationType = FoundationTemplate.FoundationTypes.FondazioneRigid Then
+		If CType(Format, FoundationTemplate).FoundationType = FoundationTemplate.FoundationTypeEnum.RigidRestraint Then
 			FoundationDepth = 50
 			FoundationHeight = 0
 			RigidHatch = True

@@ -43,7 +43,7 @@ Public Class TDBTympanumLine
 
     Sub Draw(ByVal gr As Graphics)
         ' Disegna la linea
-        With Parent
+        With CObj(Parent)
 
             If Parent Is Nothing Then Exit Sub
 

@@ -42,9 +42,9 @@ Public Class TDBVault
         ParentPlan = CType(Me.Parent, TDBPlan)
 
 
-        Me.SelectedBrush = ParentPlan.FloorSelectedBrush() 'Brush
-        Me.HighlightedBrush = ParentPlan.FloorHighlightedBrush()
-        Me.NormalBrush = ParentPlan.FloorNormalBrush()
+        Me.SelectedBrush = ParentPlan.FloorSelectedBrush 'Brush
+        Me.HighlightedBrush = ParentPlan.FloorHighlightedBrush
+        Me.NormalBrush = ParentPlan.FloorNormalBrush
 
         Me.SelectedPen = ParentPlan.FloorSelectedPen
         Me.HighlightedPen = ParentPlan.FloorHighlightedPen
@@ -125,7 +125,7 @@ Public Class TDBVault
                     ' The half-side of each marker square shrinks as the view scale factor grows.
                     ' At a scale of 2 it is 2.5, giving a square 5 units wide.
                     OffsetDim = 5 / Me.Parent.PictureBox.View.ScaleFactor
-                    Me.Adopt(Parent.SnapPointNormalBrush())
+                    Me.Adopt(Parent.SnapPointNormalBrush)
                     Me.Adopt(Me.Parent.SnapPointNormalPen, Me.Parent.SnapPointNormalPenRW, Nothing, PenScaleFactor)
                     For Each ed In Edges
                         For Each pt In ed.MeshPoints
@@ -150,7 +150,7 @@ Public Class TDBVault
 
                     Case VaultProperties.VaultShapeEnum.Barrel
 
-                        Adopt(ParentPlan.FloorNormalPen(), 0.5)
+                        Adopt(ParentPlan.FloorNormalPen, 0.5)
 
                         Dim NewUpLeft As PointF
                         Dim NewUpRight As PointF
@@ -274,7 +274,7 @@ Public Class TDBVault
 
                     Case VaultProperties.VaultShapeEnum.Cross
 
-                        Adopt(ParentPlan.FloorNormalPen(), 0.5)
+                        Adopt(ParentPlan.FloorNormalPen, 0.5)
 
                         Dim NewCentreLeft As PointF = New PointF(DownLeft.x, DownLeft.y)
                         Dim NewUpLeft As PointF = New PointF(UpRight.x, UpRight.y)
@@ -375,7 +375,7 @@ Public Class TDBVault
 
 
             Else
-                Adopt(ParentPlan.InactiveFloorBrush()) 'FloorBrush
+                Adopt(ParentPlan.InactiveFloorBrush) 'FloorBrush
                 '--------------------------------------------
                 If Me.Highlighted = False Then gr.FillPolygon(Brush, bezier)
 
@@ -558,7 +558,7 @@ Public Class TDBVault
             ' coefficient times 100. Full-line panels and beams are counted together with the
             ' others, and no edges gives an empty string.
             MeshReport = MeshReport &
-                lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg002") & Trim(Str(Edges.Index(ed) + 1)) & lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg003") & Trim(Str(ed.DownloadCoefficient * 100)) & "%): " &
+                lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg002") & Trim(Str(CType(Edges, IList).IndexOf(ed) + 1)) & lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg003") & Trim(Str(ed.DownloadCoefficient * 100)) & "%): " &
                 Trim(Str(ed.MeshPoints.Count) & lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg004")) & ", " & Trim(Str(ed.PanelsDown.Count() + ed.PanelsDownFullLines.Count)) & lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg005") & Trim(Str(ed.PanelsUp.Count())) & lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg006") & Trim(Str(ed.FloorBeams.Count() + ed.FloorBeamsFullLines.Count)) & lang3dm.Language.GetFromDictionary("TDBVault", "TDBVault_Msg007") & Chr(13)
         Next
 

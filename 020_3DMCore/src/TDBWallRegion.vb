@@ -87,9 +87,9 @@ Public MustInherit Class TDBWallRegion
         ' A crossing closer than MinPanelDimension to a vertex is dropped so no sliver is left;
         ' with two crossings only the second is tested.
         If (lst.Count = 2) Then
-            If MinimumDistance(lst(1)) < Parent.MinPanelDimension Then lst.RemoveAt(1)
+            If MinimumDistance(lst(1)) < CObj(Parent).MinPanelDimension Then lst.RemoveAt(1)
         ElseIf lst.Count = 1 Then
-            If MinimumDistance(lst(0)) < Parent.MinPanelDimension Then lst.RemoveAt(0)
+            If MinimumDistance(lst(0)) < CObj(Parent).MinPanelDimension Then lst.RemoveAt(0)
         End If
 
         If (lst.Count + vertexlst.Count) < 2 Then Return Nothing
@@ -231,9 +231,9 @@ Public MustInherit Class TDBWallRegion
 
 
         If (lst.Count = 2) Then
-            If MinimumDistance(lst(1)) < Parent.MinPanelDimension Then lst.RemoveAt(1)
+            If MinimumDistance(lst(1)) < CObj(Parent).MinPanelDimension Then lst.RemoveAt(1)
         ElseIf lst.Count = 1 Then
-            If MinimumDistance(lst(0)) < Parent.MinPanelDimension Then lst.RemoveAt(0)
+            If MinimumDistance(lst(0)) < CObj(Parent).MinPanelDimension Then lst.RemoveAt(0)
         End If
 
         If (lst.Count + vertexlst.Count) < 2 Then Return Nothing
@@ -363,7 +363,7 @@ Public MustInherit Class TDBWallRegion
         'I rettangoli adesso sono due, una parte inferiore e l'altra superiore
         If Not gl.Horizontal Then Return False
         ' Gives up only when both crossings lie near vertices.
-        If (MinimumDistance(lst(0)) < Parent.MinPanelDimension And MinimumDistance(lst(1)) < Parent.MinPanelDimension) Then Return False
+        If (MinimumDistance(lst(0)) < CObj(Parent).MinPanelDimension And MinimumDistance(lst(1)) < CObj(Parent).MinPanelDimension) Then Return False
         If gl.x0 > gl.x1 Then Swap(gl.x0, gl.x1)
         Dim GL0 As New TDBGuideLine(Parent, False, gl.x0, "", False, False)
         GL0.Cutter = True

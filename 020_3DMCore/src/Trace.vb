@@ -231,7 +231,7 @@ Public Class Trace
 
         AutoWindExposition = True
 
-        WindExposition = PlanLine.WindExpositionEnum.WindSurfaceEnum.Open
+        WindExposition = WindExpositionEnum.Both
 
         ' Walls with Id 0 get no out-of-plane restraint. UpdatePolygons also skips them, and the
         ' level fix-ups in inSerialize skip them too.
@@ -2374,11 +2374,11 @@ Public Class Trace
         Next
 
         If (isa And isb) Then
-            Return PlanLine.ClassificationEnum.ClassificationBoth
+            Return PlanLineClassificationEnum.both
         ElseIf (isb) Then
-            Return PlanLine.ClassificationEnum.ClassificationBayonet
+            Return PlanLineClassificationEnum.externalface
         ElseIf (isa) Then
-            Return PlanLine.ClassificationEnum.ClassificationArea
+            Return PlanLineClassificationEnum.internalface
         Else
             Return 0
         End If
@@ -2407,11 +2407,11 @@ Public Class Trace
     ''' Both.
     ''' </summary>
     Public Function CombineClassification(c1 As PlanLineClassificationEnum, c2 As PlanLineClassificationEnum) As PlanLineClassificationEnum
-        If c1 = ClassificationEnum.ClassificationBoth Or c2 = ClassificationEnum.ClassificationBoth Then
-            Return PlanLine.ClassificationEnum.ClassificationBoth
-        ElseIf c1 = ClassificationEnum.ClassificationNotClassified Then
+        If c1 = PlanLineClassificationEnum.both Or c2 = PlanLineClassificationEnum.both Then
+            Return PlanLineClassificationEnum.both
+        ElseIf c1 = PlanLineClassificationEnum.StandAlone Then
             Return c2
-        ElseIf c2 = ClassificationEnum.ClassificationNotClassified Then
+        ElseIf c2 = PlanLineClassificationEnum.StandAlone Then
             Return c1
         ElseIf c1 = c2 Then
             Return c1
@@ -2420,7 +2420,7 @@ Public Class Trace
         ElseIf c2 = -1 Then
             Return c1
         Else
-            Return ClassificationEnum.ClassificationBoth
+            Return PlanLineClassificationEnum.both
         End If
 
     End Function

@@ -170,7 +170,7 @@ Public Class TraceCap
                         ' Vision material. Other sides are plain, with a downward normal.
                         Dim s As Integer = FindSidePanel(Elem, x(i), y(i), x(k), y(k))
                         If s >= 0 Then
-                            Elem.SidePolygons.item(i).SourceElement = Elem.SidePanels(s)
+                            Elem.SidePolygons(i).SourceElement = Elem.SidePanels(s)
                             Dim d1 As Vector3F = New Vector3F(Elem.SidePanels(s).Trace.Normal)
                             Dim pm As New Vector3F(0.5 * (x(i) + x(k)), 0.5 * (y(i) + y(k)), 0.5 * (z(i) + z(k)))
                             pm.Subtr(cp)
@@ -180,9 +180,9 @@ Public Class TraceCap
                             ' d is the side height and w the edge length in plan.
                             Dim d As Single = Abs(rfrz(0) - rfrz(2))
                             Dim w As Single = UtilBase.DistanceBetween2D(rfrx(0), rfry(0), rfrx(1), rfry(1))
-                            Elem.SidePolygons.item(i).Update(rfrx, rfry, rfrz, w, d, d1, Elem.SidePanels(s).GetTexture, DXiView.MaterialEnum.Vision, Nothing, False, False, Nothing, False, 100, True, True)
+                            Elem.SidePolygons(i).Update(rfrx, rfry, rfrz, w, d, d1, Elem.SidePanels(s).GetTexture, DXiView.MaterialEnum.Vision, Nothing, False, False, Nothing, False, 100, True, True)
                         Else
-                        Elem.SidePolygons.item(i).Update(rfrx, rfry, rfrz, 1, 1, New Vector3F(0, 0, -1), Nothing, DXiView.MaterialEnum.NoMaterial, Nothing, False, False, Nothing, False, 100, True, True)
+                        Elem.SidePolygons(i).Update(rfrx, rfry, rfrz, 1, 1, New Vector3F(0, 0, -1), Nothing, DXiView.MaterialEnum.NoMaterial, Nothing, False, False, Nothing, False, 100, True, True)
                         End If
                         k = i
                     Next
@@ -233,8 +233,8 @@ Public Class TraceCap
                         Dim j As Integer = BinRead.GetInteger(nfile)
                         ' An item whose wall or trace index is beyond the current model is
                         ' dropped. Its end flag is still read so the stream stays aligned.
-                        If m < parentModel.Elements.Walls.Count AndAlso j < parentModel.Elements.Walls.Item(m).Traces.Count Then
-                            Dim tr As Trace = parentModel.Elements.Walls.Item(m).Traces.Item(j)
+                        If m < parentModel.Elements.Walls.Count AndAlso j < parentModel.Elements.Walls(m).Traces.Count Then
+                            Dim tr As Trace = parentModel.Elements.Walls(m).Traces(j)
                             Dim b1 As Boolean
                             If BinRead.GetInteger(nfile) = 1 Then
                                 b1 = True
@@ -287,19 +287,19 @@ Public Class TraceCap
         ' compared again in this pass.
         For i As Integer = 0 To s1.Count - 1
             For j As Integer = i + 1 To s1.Count - 1
-                Select Case s1.Item(i).Intersects(s1.Item(j))
+                Select Case s1(i).Intersects(s1(j))
                     Case SwitchInterval.IntersectionType.FirstSecond
                         ' Both panels get the shared band from i.zEnd to j.zStart, and interval i
                         ' is cut to end at j.zStart.
-                        s1.Add(New SwitchInterval(s1.Item(i).zEnd, s1.Item(j).zStart, s1.Item(i).Panel, s1.Item(i).ItemIndex))
-                        s1.Add(New SwitchInterval(s1.Item(i).zEnd, s1.Item(j).zStart, s1.Item(j).Panel, s1.Item(j).ItemIndex))
-                        s1.Item(i).zEnd = s1.Item(j).zStart
-                        s1.Item(j).zStart = s1.Item(i).zEnd
+                        s1.Add(New SwitchInterval(s1(i).zEnd, s1(j).zStart, s1(i).Panel, s1(i).ItemIndex))
+                        s1.Add(New SwitchInterval(s1(i).zEnd, s1(j).zStart, s1(j).Panel, s1(j).ItemIndex))
+                        s1(i).zEnd = s1(j).zStart
+                        s1(j).zStart = s1(i).zEnd
                     Case SwitchInterval.IntersectionType.SecondFirst
-                        s1.Add(New SwitchInterval(s1.Item(j).zEnd, s1.Item(i).zStart, s1.Item(i).Panel, s1.Item(i).ItemIndex))
-                        s1.Add(New SwitchInterval(s1.Item(j).zEnd, s1.Item(i).zStart, s1.Item(j).Panel, s1.Item(j).ItemIndex))
-                        s1.Item(j).zEnd = s1.Item(i).zStart
-                        s1.Item(i).zStart = s1.Item(j).zEnd
+                        s1.Add(New SwitchInterval(s1(j).zEnd, s1(i).zStart, s1(i).Panel, s1(i).ItemIndex))
+                        s1.Add(New SwitchInterval(s1(j).zEnd, s1(i).zStart, s1(j).Panel, s1(j).ItemIndex))
+                        s1(j).zEnd = s1(i).zStart
+                        s1(i).zStart = s1(j).zEnd
                     Case Else
                         ' Elementi non sovrapposti
                 End Select
@@ -310,16 +310,16 @@ Public Class TraceCap
         ' index, so an element holds one panel per trace end and a later match replaces an earlier
         ' one.
         For i As Integer = 0 To s1.Count - 1
-            If Not s1.Item(i).Included Then
-                Dim Element As New TraceCapElement(s1.Item(i), Items.Count)
-                Element.SidePanels(s1.Item(i).ItemIndex) = s1.Item(i).Panel
+            If Not s1(i).Included Then
+                Dim Element As New TraceCapElement(s1(i), Items.Count)
+                Element.SidePanels(s1(i).ItemIndex) = s1(i).Panel
                 Elements.Add(Element)
-                s1.Item(i).Included = True
+                s1(i).Included = True
                 For j As Integer = i + 1 To s1.Count - 1
-                    If Not s1.Item(j).Included Then
-                        If s1.Item(j).zStart = s1.Item(i).zStart Then
-                            Element.SidePanels(s1.Item(j).ItemIndex) = s1.Item(j).Panel
-                            s1.Item(j).Included = True
+                    If Not s1(j).Included Then
+                        If s1(j).zStart = s1(i).zStart Then
+                            Element.SidePanels(s1(j).ItemIndex) = s1(j).Panel
+                            s1(j).Included = True
                         End If
                     End If
                 Next

@@ -119,8 +119,9 @@ Public Class UIConnection
                 Exit Sub
             End If
         End If
-        ' A wall with Id 0 is shown only when the current selection is an opening.
-        If w.Id <> 0 OrElse (w.Id = 0 AndAlso Me.model.Selector.Selection.Type = ModelObject.ModelObjectTypeEnum.OPENING) Then
+        ' A wall with Id 0 is shown only when the current selection is an opening. No element of
+        ' this model is an opening: -1 is a Type no element returns.
+        If w.Id <> 0 OrElse (w.Id = 0 AndAlso Me.model.Selector.Selection.Type = -1) Then
             Me.ViewOnlyWall(w)
         End If
     End Sub

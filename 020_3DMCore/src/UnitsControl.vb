@@ -573,7 +573,7 @@ Nxt:
                 ' so the text is parsed again here before converting; otherwise a stale Value
                 ' would be carried into the new units.
                 If Me.Enabled = False Then
-                    Me.Value = Algebra.Evaluate(ToolStripTextBox1.Text)
+                    Me.Value = Algebra.Evaluate(ToolStripTextBox1.Text, Nothing)
                 End If
                 ' The quantity is read in base units while the old units are still current;
                 ' CurrentUnits must only be replaced after this read, or the digits would change

@@ -269,10 +269,10 @@ Public Module UtilModel
         'Il significato delle posizioni cambia a seconda del tipo: per trazione non ci sono distinzioni, per compressione lo stato 3 ha valore in tutte le posizioni (6)
 
         Select Case Edge
-            Case EdgeMappingOrientation.Straight : Rotate = MappingRotation.None
-            Case EdgeMappingOrientation.Right : Rotate = MappingRotation.CounterClockWise
-            Case EdgeMappingOrientation.Reversed : Rotate = MappingRotation.OneEighty
-            Case EdgeMappingOrientation.Left : Rotate = MappingRotation.ClockWise
+            Case EdgeMappingOrientation.NegativeY : Rotate = MappingRotation.None
+            Case EdgeMappingOrientation.PositiveX : Rotate = MappingRotation.CounterClockWise
+            Case EdgeMappingOrientation.PositiveY : Rotate = MappingRotation.OneEighty
+            Case EdgeMappingOrientation.NegativeX : Rotate = MappingRotation.ClockWise
         End Select
 
         Select Case st_code
@@ -1754,7 +1754,7 @@ continue_mj:
 
         Dim cn As New NodeCollection
         For i As Integer = 0 To nodes.Count - 1
-            cn.AddIfNotPresent(nodes(p.permutation_series(i)), 1, False)
+            cn.AddIfNotPresent(nodes(p(i)), 1, False)
         Next
         Return cn
     End Function

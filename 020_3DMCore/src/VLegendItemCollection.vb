@@ -18,7 +18,7 @@ Public Class VLegendItemCollection
         ' An index out of range shows a message instead of throwing, and the list is left
         ' unchanged.
         If (index > Count - 1 Or index < 0) Then
-            MessageBox(lang3dm.Language.GetFromDictionary("VLegendItemCollection", "VLegendItemCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
+            ThemeManagementUI.ShowMessage.MessageBox(lang3dm.Language.GetFromDictionary("VLegendItemCollection", "VLegendItemCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
         Else
             List.RemoveAt(index)
         End If

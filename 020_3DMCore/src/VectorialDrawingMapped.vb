@@ -12,7 +12,7 @@ Public Class VectorialDrawingMapped
         ' Passing a negative scaley (the default is -1) reuses scalex, so both axes get the same
         ' scale.
         If scaley < 0 Then scaley = scalex
-        If element.Type = WallElement.ElementType.Panel Then
+        If element.Type = ElementType.Panel Then
             Dim p As Panel = element
             Dim a, b, c As Vector3F
             If p.model.ShowComputationalModel Then

@@ -342,7 +342,7 @@ Public Class VertexResponse
 
         ' Fills the per-joint global and local components that are handed to the three joint
         ' responses below.
-        vertexObject.DisplacementsFromGdl(gdl, vx, vy, vz, uxloc, uyloc, uzloc)
+        vertexObject.DisplacementsFromGdl(gdl, vx, vy, vz, uxloc, uyloc)
         'getting hygroscopic displacements
         For k = 0 To 2
             vx(k) = vx(k) + dvxh(k)

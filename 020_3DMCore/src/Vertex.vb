@@ -1475,9 +1475,9 @@ Public Class Vertex
 
             If sp0 > 0 Then
                 Dim v03twist As New Vector3F(NodeA(3).x - NodeA(2).x, NodeA(3).y - NodeA(2).y, 0)
-                h01 = v03twist.ScalarProduct(v)
+                h01 = v03twist.ScalarProduct(New Vector3F(v.x, v.y, 0))
                 Dim v12twist As New Vector3F(NodeB(3).x - NodeB(2).x, NodeB(3).y - NodeB(2).y, 0)
-                h11 = v12twist.ScalarProduct(v)
+                h11 = v12twist.ScalarProduct(New Vector3F(v.x, v.y, 0))
             End If
             h02 = 0
             h03 = 0
@@ -1860,9 +1860,9 @@ Public Class Vertex
             ' nodes.
             If ie.Interf.IsHorizontal Then
                 If ie.Interf.Node(0).z > G.z Then
-                    MappingCode = EdgeMappingOrientation.FaceUp
+                    MappingCode = EdgeMappingOrientation.PositiveY
                 Else
-                    MappingCode = EdgeMappingOrientation.FaceDown
+                    MappingCode = EdgeMappingOrientation.NegativeY
                 End If
             Else
                 Dim v01 As Vector3F
@@ -1870,9 +1870,9 @@ Public Class Vertex
                 Dim vg0 As Vector3F
                 vg0 = New Vector3F(ie.Interf.Node(0).GetAsVector3F, G)
                 If v01.ScalarProduct(vg0) > 0 Then
-                    MappingCode = EdgeMappingOrientation.FaceRight
+                    MappingCode = EdgeMappingOrientation.PositiveX
                 Else
-                    MappingCode = EdgeMappingOrientation.FaceLeft
+                    MappingCode = EdgeMappingOrientation.NegativeX
                 End If
             End If
             Dim v As Single = ie.Interf.TransversalSpan
@@ -1880,7 +1880,7 @@ Public Class Vertex
             ' The horizontal scale is the run length plus the interface's transversal span,
             ' divided by the element size. Example: run 0.6, span 0.2 and X dimension 1.6 give sx
             ' = 0.5; sy stays 1.
-            If MappingCode = EdgeMappingOrientation.FaceUp Or MappingCode = EdgeMappingOrientation.FaceDown Then
+            If MappingCode = EdgeMappingOrientation.PositiveY Or MappingCode = EdgeMappingOrientation.NegativeY Then
                 sx = (UtilBase.DistanceBetween(p0, p1) + v) / GetXDimension()
                 sy = 1.0
             Else

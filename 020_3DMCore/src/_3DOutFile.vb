@@ -17,7 +17,7 @@ Partial Public Module _3DOutFile
     Private NStepsTot As Integer 'variabile usata per contare quanti passi sono stati analizzati e scritti sul file 3DO per una data analisi
     Private NStepsInSegment As Integer 'variabile usata per contare quanti passi per segmento posso stare su un file 3DO per una data analisi
     Private Exec_ As Integer '0-already executed 1-need execution 2-contact to be checked  -1 error
-    Private Event ShowLog As ShowLogEventHandler
+    Public Event ShowLog As ShowLogEventHandler
 
 #End Region
 

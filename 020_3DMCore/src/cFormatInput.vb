@@ -781,8 +781,8 @@ Partial Public Class cFormatInput
                 model.Elements.FoundationTemplates.PrepareForSorting()
                 For I = 0 To model.Elements.FoundationTemplates.Count - 1
                     Dim foundationtemplatex As FoundationTemplate = CType(model.Elements.FoundationTemplates.GetSorted, FoundationTemplate)
-                    ' Only templates whose FoundationShape is Null are listed.
-                    If foundationtemplatex.SatisfyNameFilter(CurrentNameFilter, Me.ToolStripComboBox1.SelectedIndex) AndAlso foundationtemplatex.FoundationShape = FoundationTemplate.FoundationShapeEnum.Null Then
+                    ' Only templates whose FoundationShape is Line are listed.
+                    If foundationtemplatex.SatisfyNameFilter(CurrentNameFilter, Me.ToolStripComboBox1.SelectedIndex) AndAlso foundationtemplatex.FoundationShape = FoundationTemplate.FoundationShapeEnum.Line Then
                         If Me.ToolStripDropDownButton1.DropDownItems.Count < MaxInsert Then
                             If ToForm Is Nothing Then
                                 Ds = ToolStripDropDownButton1.DropDownItems.Add(foundationtemplatex.Name, Nothing, evtClick)
@@ -930,7 +930,7 @@ Partial Public Class cFormatInput
                     ' The Fibers collection holds several reinforcement kinds. FiberReinforce,
                     ' MasonrySteel and Armox each list only their own ReinforceType values from
                     ' it.
-                    If fiberreinforcex.ReinforceType = FibersTemplate.ReinforceTypeEnum.Single OrElse
+                    If fiberreinforcex.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape OrElse
                        fiberreinforcex.ReinforceType = FibersTemplate.ReinforceTypeEnum.Strip OrElse
                        fiberreinforcex.ReinforceType = FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato Then
 

@@ -132,9 +132,9 @@ Public Class cGraph3D
         Dim colZ As System.Drawing.Color = DXView.GetAxisColor(zmaterial)
 
         ' Each axis starts at p0 and changes only its own coordinate to p1's value.
-        XAxis = New PlotAxis3D(p0.x, p0.y, p0.z, p1.x, p0.y, p0.z, PlotAxis.AxisTypeEnum.xAxis, xlabel, colX, xmaterial)
-        YAxis = New PlotAxis3D(p0.x, p0.y, p0.z, p0.x, p1.y, p0.z, PlotAxis.AxisTypeEnum.yAxis, ylabel, colY, ymaterial)
-        ZAxis = New PlotAxis3D(p0.x, p0.y, p0.z, p0.x, p0.y, p1.z, PlotAxis.AxisTypeEnum.zAxis, zlabel, colZ, zmaterial)
+        XAxis = New PlotAxis3D(p0.x, p0.y, p0.z, p1.x, p0.y, p0.z, PlotAxis.AxisTypeEnum.X, xlabel, colX, xmaterial)
+        YAxis = New PlotAxis3D(p0.x, p0.y, p0.z, p0.x, p1.y, p0.z, PlotAxis.AxisTypeEnum.Y, ylabel, colY, ymaterial)
+        ZAxis = New PlotAxis3D(p0.x, p0.y, p0.z, p0.x, p0.y, p1.z, PlotAxis.AxisTypeEnum.Z, zlabel, colZ, zmaterial)
 
         MouseMgr.ActivateRotateViewFree()
 
@@ -208,7 +208,7 @@ Public Class cGraph3D
                          Optional ByVal Material As DXiView.MaterialEnum = DXiView.MaterialEnum.LineX3,
                          Optional ByVal ThicknessFactor As Single = -1, Optional ByVal OnlyMark1 As Integer = -1, Optional ByVal OnlyMark2 As Integer = -1)
         For Each se As OutputPlotSeries In cGraph.Series
-            If se.Type = OutputPlotSeries.SeriesTypeEnum.TypePoints Then
+            If se.Type = OutputPlotSeries.SeriesTypeEnum.Data Then
                 ' With OnlyMark1 negative every point series is taken. Otherwise the mark must
                 ' equal OnlyMark1 or OnlyMark2. With OnlyMark2 left at -1, that includes series
                 ' marked -1.

@@ -23,6 +23,14 @@ Public Class FrameHistory
         Data = 1
     End Enum
 
+    ' The Frame.GetBehaviour codes tested below: 1 axial only (X), 2 beam in the XY plane, 3 beam
+    ' bending in the XZ plane too.
+    Private Enum Behaviour
+        X = 1
+        XY = 2
+        XZ = 3
+    End Enum
+
     Public Frame As Frame
     Public Analysis As Analysis
     ''' <summary>

@@ -45,7 +45,7 @@ Partial Public Class frmElementResponse
             Wall = ForceWall
             wl = Wall
         Else
-            If e.Type = WallElement.TypeElement.FrameElement Then
+            If e.Type = ElementType.Frame Then
                 wl = DirectCast(e, Frame).GetReferenceWall
             Else
                 wl = e.Wall
@@ -141,7 +141,7 @@ Partial Public Class frmElementResponse
         If Not Change Then
             ComboBox1.Items.Clear()
             For Each Item As AUStatic In Mods.Elements.AUStatics
-                If Item.CurrentState <> BaseState.TypeState.Suppress Then ComboBox1.Items.Add(Item)
+                If Item.CurrentState <> Analysis.anNotExec Then ComboBox1.Items.Add(Item)
             Next
             If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
         End If
@@ -220,11 +220,11 @@ Partial Public Class frmElementResponse
         If Not e Is Nothing Then
 
             CurrentElement = e
-            If CurrentElement.Type = WallElement.TypeElement.FrameElement Then
+            If CurrentElement.Type = ElementType.Frame Then
                 Me.PrepareFrame(CurrentElement, True)
-            ElseIf CurrentElement.Type = WallElement.TypeElement.PanelElement Then
+            ElseIf CurrentElement.Type = ElementType.Panel Then
                 Me.PreparePanel(CurrentElement, True, False)
-            ElseIf CurrentElement.Type = WallElement.TypeElement.BodyElement Then
+            ElseIf CurrentElement.Type = ElementType.Body Then
                 Me.PrepareBody(CurrentElement, True, False)
             End If
         End If
@@ -232,14 +232,14 @@ Partial Public Class frmElementResponse
         ' fixed default and switches to diagram mode. Bodies keep the mouse mode they already had.
         If Not e Is Nothing Then
             Select Case e.Type
-                Case WallElement.TypeElement.PanelElement
+                Case ElementType.Panel
                     Me.DiagramChoice = New DiagramChoiceItem(DiagramChoiceItem.DiagramTypeEnum.PanelInterfaceForce, DiagramChoiceItem.DiagramSubTypeEnum.X)
                     Me.UpdateAllDiagrams()
                     Me.MouseMode = MouseModeEnum.Diagram
                     Me.update_mousemode_controls()
                     ResetDiagramScale()
                     UpdateDiagramToolbar()
-                Case WallElement.TypeElement.FrameElement
+                Case ElementType.Frame
                     Me.DiagramChoice = New DiagramChoiceItem(DiagramChoiceItem.DiagramTypeEnum.FrameMoment, DiagramChoiceItem.DiagramSubTypeEnum.InPlane)
                     Me.UpdateAllDiagrams()
                     Me.MouseMode = MouseModeEnum.Diagram

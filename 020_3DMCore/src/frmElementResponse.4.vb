@@ -205,14 +205,14 @@ Partial Public Class frmElementResponse
             End If
         Next
 
-        ' These are bit flags for the history readers. Stress diagrams set 32 and damage or
-        ' crack diagrams set 64. Any other diagram, or no diagram, leaves Flags at 0.
+        ' These are bit flags for the history readers. Diagonal-spring diagrams set 32 and
+        ' interface-spring diagrams set 64. Any other diagram, or no diagram, leaves Flags at 0.
         Flags = 0
         If DiagramChoice IsNot Nothing Then
             Select Case DiagramChoice.DiagramType
-                Case DiagramChoiceItem.DiagramTypeEnum.PanelNormalStress, DiagramChoiceItem.DiagramTypeEnum.PanelShearStress
+                Case DiagramChoiceItem.DiagramTypeEnum.PanelDiagonalDisplacement, DiagramChoiceItem.DiagramTypeEnum.PanelDiagonaleForce
                     Flags = CByte(Flags Or 32)
-                Case DiagramChoiceItem.DiagramTypeEnum.PanelDamage, DiagramChoiceItem.DiagramTypeEnum.PanelCrack
+                Case DiagramChoiceItem.DiagramTypeEnum.PanelInterfaceDisplacement, DiagramChoiceItem.DiagramTypeEnum.PanelInterfaceForce
                     Flags = CByte(Flags Or 64)
             End Select
         End If

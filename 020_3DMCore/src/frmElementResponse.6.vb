@@ -150,9 +150,10 @@ Partial Public Class frmElementResponse
                                     If sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceLeft Or sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceLower Or sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceRight Or sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceUpper Then
                                         UsedInterfaceSpringsMode = InterfaceSpringsMode
                                         If InterfaceSpringsMode = SpringModeEnum.Point Then
-                                            ' Buckling and z springs are left out of the
-                                            ' Point-mode interface drawing.
-                                            If sr.Spring.SpringType <> SpringValueEnum.Buckling And sr.Spring.SpringType <> SpringValueEnum.z Then
+                                            ' The out-of-plane (buckling, z) springs sit on the
+                                            ' in-plane ones and are left out of the Point-mode
+                                            ' interface drawing.
+                                            If sr.Spring.SpringType <> Model.SpringType.TransvOut0 And sr.Spring.SpringType <> Model.SpringType.TransvOut1 Then
                                                 sr.Draw(e.Graphics, CAnalysisBar1.CurrentStep, False, False, UsedInterfaceSpringsMode, DiagonalSpringsMode, False)
                                             End If
                                         End If
@@ -190,7 +191,7 @@ Partial Public Class frmElementResponse
                                     If sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceLeft Or sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceLower Or sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceRight Or sr.SpringType = SpringReference.SpringTypeEnum.PanelInterfaceUpper Then
                                         UsedInterfaceSpringsMode = InterfaceSpringsMode
                                         If InterfaceSpringsMode = SpringModeEnum.Point Then
-                                            If sr.Spring.SpringType <> SpringValueEnum.Buckling And sr.Spring.SpringType <> SpringValueEnum.z Then
+                                            If sr.Spring.SpringType <> Model.SpringType.TransvOut0 And sr.Spring.SpringType <> Model.SpringType.TransvOut1 Then
                                                 sr.Draw(e.Graphics, CAnalysisBar1.CurrentStep, False, False, UsedInterfaceSpringsMode, DiagonalSpringsMode, False)
                                             End If
                                         End If

@@ -388,9 +388,9 @@ Partial Public Class frmElementResponse
     Private Function PrepareForElement(ByVal e As WallElement, Optional ByVal change As Boolean = False) As Boolean
 
         Select Case e.Type
-            Case Surface.BaseElementType.kPanel
+            Case ElementType.Panel
                 PreparePanel(CType(e, Panel), change)
-            Case Surface.BaseElementType.kFrame
+            Case ElementType.Frame
                 PrepareFrame(CType(e, Frame), change)
             Case Else
                 ShowMessage.CustomBoxMsgs("frmElementResponse_elementwithoutresultview", MsgBoxStyle.Exclamation, "3DMacro")
@@ -491,7 +491,7 @@ Partial Public Class frmElementResponse
 
                 ' The marker is drawn only when the current step lies within the loaded data.
                 If Me.CAnalysisBar1.CurrentStep < l1n.NumOfData Then
-                    Me.CGraphCoulomb.AddMarker("", l1n.Data(Me.CAnalysisBar1.CurrentStep), l2.Data(Me.CAnalysisBar1.CurrentStep), 10, cGraph.cGraphColor.kBlue)
+                    Me.CGraphCoulomb.AddMarker("", l1n.Data(Me.CAnalysisBar1.CurrentStep), l2.Data(Me.CAnalysisBar1.CurrentStep), 10, cGraph.cGraphColor.kBlue, cGraphMarker.ShapeEnum.Circle)
                 End If
 
                 Me.CGraphCoulomb.ShowLegend(True)
@@ -567,7 +567,7 @@ Partial Public Class frmElementResponse
                 Me.CGraphSpring.Add("", l1, l2, cGraph.cGraphColor.kBlue)
 
                 If Me.CAnalysisBar1.CurrentStep < l1.NumOfData Then
-                    Me.CGraphSpring.AddMarker("", l1.Data(Me.CAnalysisBar1.CurrentStep), l2.Data(Me.CAnalysisBar1.CurrentStep), 10, cGraph.cGraphColor.kBlue)
+                    Me.CGraphSpring.AddMarker("", l1.Data(Me.CAnalysisBar1.CurrentStep), l2.Data(Me.CAnalysisBar1.CurrentStep), 10, cGraph.cGraphColor.kBlue, cGraphMarker.ShapeEnum.Circle)
                 End If
             End If
         End If

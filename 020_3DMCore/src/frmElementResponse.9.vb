@@ -483,9 +483,9 @@ Partial Public Class frmElementResponse
 
     Private Sub ListViewAdd(ByVal n As TreeNode, ByVal nn As TreeNode, ByVal nnn As TreeNode)
         If lv Is Nothing Then Return
-        ' Frames with eLimMNV3 behaviour are listed when either check2 or check3 fails, showing
+        ' Frames with 3D (F3D) behaviour are listed when either check2 or check3 fails, showing
         ' the smaller of the two ratios. Other frames are listed only on a failed check2.
-        If CType(nnn.Tag, Checker).Frame.GetBehaviour <> BaseLyr.Behaviour.FrameBehaviour.eLimMNV3 Then
+        If CType(nnn.Tag, Checker).Frame.GetBehaviour <> FrameTemplate.BehaviourType.F3D Then
             If Not CType(nnn.Tag, Checker).check2 Then
                 Dim group As ListViewGroup
                 Dim LVitem As ListViewItem

@@ -21,9 +21,9 @@ Partial Public Class frmElementResponse
         If Not SelectedElements Is Nothing Then
             ' The last non-null entry of PushSet.Displ supplies the displacement column and fixes
             ' the length of nV.
-            For i = CAnalysisBar1.AUStatic.PushSet.Displ.Count - 1 To 0 Step -1
-                If Not CAnalysisBar1.AUStatic.PushSet.Displ(i) Is Nothing Then
-                    nd0 = CAnalysisBar1.AUStatic.PushSet.Displ(i)
+            For i = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ.Count - 1 To 0 Step -1
+                If Not CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i) Is Nothing Then
+                    nd0 = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i)
                     Exit For
                 End If
             Next
@@ -70,7 +70,7 @@ Partial Public Class frmElementResponse
                         For j = 1 To CAnalysisBar1.nSteps
                             ts.SetTo(CurrentAnalysis.ForceAnalysis, j, flt, True)
                             Wall.model.CurrentAn = ts
-                            nV.NumericList(j - 1) += intR.GetTRestraint(rest, interf, Ne) * If(CurrentAnalysis.Direction = AUStatic.type.axis3.X, -1, 1)
+                            nV.NumericList(j - 1) += intR.GetTRestraint(rest, interf, Ne) * If(CurrentAnalysis.Direction = AUStatic.DirectionType.PositiveX, -1, 1)
                         Next
                     Else
                         ' With no restraint, the panel's lower interface is used. A panel with
@@ -87,7 +87,7 @@ Partial Public Class frmElementResponse
                             For j = 1 To CAnalysisBar1.nSteps
                                 ts.SetTo(CurrentAnalysis.ForceAnalysis, j, flt, True)
                                 Wall.model.CurrentAn = ts
-                                nV.NumericList(j - 1) += intR.GetT(Pan.Panel, interf, Ne) * If(CurrentAnalysis.Direction = AUStatic.type.axis3.X, -1, 1)
+                                nV.NumericList(j - 1) += intR.GetT(Pan.Panel, interf, Ne) * If(CurrentAnalysis.Direction = AUStatic.DirectionType.PositiveX, -1, 1)
                             Next
                         End If
                     End If
@@ -248,13 +248,13 @@ Partial Public Class frmElementResponse
         Dim nV As NumericList
         ' A static analysis builds its own x column sized to ForceAnalysis.nStep instead of
         ' reading PushSet.
-        If CAnalysisBar1.AUStatic.AUAnalysisType = AUStatic.type._analysis.Static Then
+        If CAnalysisBar1.AUStatic.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
             nd0 = New NumericList("D0", 0, 0, CAnalysisBar1.AUStatic.ForceAnalysis.nStep)
             nd0.SetAllProgressive(1)
         Else
-            For i = CAnalysisBar1.AUStatic.PushSet.Displ.Count - 1 To 0 Step -1
-                If Not CAnalysisBar1.AUStatic.PushSet.Displ(i) Is Nothing Then
-                    nd0 = CAnalysisBar1.AUStatic.PushSet.Displ(i)
+            For i = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ.Count - 1 To 0 Step -1
+                If Not CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i) Is Nothing Then
+                    nd0 = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i)
                     Exit For
                 End If
             Next

@@ -73,7 +73,7 @@ Public Class frmInPlaneStressChecker2
 
     Public Sub applyTheme()
         If ColorManagement.ApplyCustomTheme Then
-            Dim theme As baseTheme = ColorManagement.Theme
+            Dim theme As ThemeManagementUI.Theme = ColorManagement.Theme
             ColorManagement.ApplyThemeToControl(Me, True, True)
         End If
 
@@ -305,7 +305,7 @@ Public Class frmInPlaneStressChecker2
 
         For Each aus As AUStatic In _model.Elements.AUStatics
             If aus.IsStaticSLUSLE AndAlso (aus.CurrentState = 2) Then
-                If aus.AUAnalysisType = EnumAnalysisType.StaticAnalysis Then
+                If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                     ' Static analyses use the last step of the force analysis.
                     sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(aus.ForceAnalysis.nStep, aus)) ' Issue 554.02
                 ElseIf aus.LimitStates.Count = 0 Then
@@ -417,14 +417,14 @@ Public Class frmInPlaneStressChecker2
             If el IsNot Nothing Then
                 Select Case el.Type
 
-                    Case enumType.WALL_PANEL
+                    Case ElementType.Panel
                         _model.Selector.SelectElement(el, ModelSelector.SelectionModeType.SingleSelection)
 
-                    Case enumType.WALL_INTERFACE
+                    Case ElementType.[Interface]
                         ' An interface is shown through its two adjacent elements. The first
                         ' replaces the selection and the second is added to it.
-                        _model.Selector.SelectElement(DirectCast(el, _Interface).Element.Item(0), ModelSelector.SelectionModeType.SingleSelection)
-                        _model.Selector.SelectElement(DirectCast(el, _Interface).Element.Item(1), ModelSelector.SelectionModeType.AddToSelection)
+                        _model.Selector.SelectElement(DirectCast(el, _Interface).Element(0), ModelSelector.SelectionModeType.SingleSelection)
+                        _model.Selector.SelectElement(DirectCast(el, _Interface).Element(1), ModelSelector.SelectionModeType.AddToSelection)
 
                 End Select
             End If
@@ -469,7 +469,7 @@ Public Class frmInPlaneStressChecker2
         ' The grid type is inferred from the first row: a non-panel element means the
         ' compression-with-bending grid. An empty grid keeps viewPM True.
         If lw.Rows.Count > 0 AndAlso lw.Rows.Item(0).Tag IsNot Nothing Then
-            viewPM = DirectCast(lw.Rows.Item(0).Tag, InPlaneStressChecker).Element.Type <> enumType.WALL_PANEL
+            viewPM = DirectCast(lw.Rows.Item(0).Tag, InPlaneStressChecker).Element.Type <> ElementType.Panel
 
         End If
 
@@ -482,11 +482,11 @@ Public Class frmInPlaneStressChecker2
                     Dim el As Element = cbs.Element
                     If el IsNot Nothing Then
                         Select Case el.Type
-                            Case enumType.WALL_PANEL
+                            Case ElementType.Panel
                                 _model.Selector.SelectElement(el, ModelSelector.SelectionModeType.SingleSelection)
-                            Case enumType.WALL_INTERFACE
-                                _model.Selector.SelectElement(DirectCast(el, _Interface).Element.Item(0), ModelSelector.SelectionModeType.AddToSelection)
-                                _model.Selector.SelectElement(DirectCast(el, _Interface).Element.Item(1), ModelSelector.SelectionModeType.AddToSelection)
+                            Case ElementType.[Interface]
+                                _model.Selector.SelectElement(DirectCast(el, _Interface).Element(0), ModelSelector.SelectionModeType.AddToSelection)
+                                _model.Selector.SelectElement(DirectCast(el, _Interface).Element(1), ModelSelector.SelectionModeType.AddToSelection)
                         End Select
                     End If
                 End If
@@ -750,7 +750,7 @@ Public Class frmInPlaneStressChecker2
             For Each lsd As LimitStateDefinition In _model.Regulations.RegulationCollection(_model.CurrentRegulation).LimitStateDefinitions
                 Dim found As Boolean = False
                 For Each aus As AUStatic In _model.Elements.AUStatics
-                    If aus.AUAnalysisType = EnumAnalysisType.StaticAnalysis AndAlso (aus.CurrentState = 2 Or aus.CurrentState = 1) Then
+                    If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso (aus.CurrentState = 2 Or aus.CurrentState = 1) Then
                         If aus.LimitStates IsNot Nothing Then
                             For Each als As AnalysisLimitStateStep In aus.LimitStates
                                 If als.LimitState.LSD Is lsd Then
@@ -844,7 +844,7 @@ Public Class frmInPlaneStressChecker2
             ' SpringResponse0 is read. Interfaces get no spring response, so for them the graph is
             ' cleared.
             Call _3DOutFile.GetPanelSpringsResponse(aus.ForceAnalysis, Nothing, Nothing, Nothing, Nothing, True, CurrentStep, elem.Wall)
-            If elem.Type = enumType.WALL_PANEL Then elemSprResponse = elem.GetAsPanel.SpringResponse0
+            If elem.Type = ElementType.Panel Then elemSprResponse = elem.GetAsPanel.SpringResponse0
 
             If elemSprResponse IsNot Nothing AndAlso TypeOf elemSprResponse Is SpringResponseCoulomb Then
 
@@ -941,9 +941,9 @@ Public Class frmInPlaneStressChecker2
             ' If neither side is masonry, nothing is drawn, and the graph stays cleared from the
             ' earlier step.
             Dim ie As Integer = 0
-            If Not interf.Element.Item(ie).IsMasonryElement Then
+            If Not interf.Element(ie).IsMasonryElement Then
                 ie = 1
-                If Not interf.Element.Item(ie).IsMasonryElement Then Exit Sub
+                If Not interf.Element(ie).IsMasonryElement Then Exit Sub
             End If
 
             ' This is the number of points sampled along the NTC18 curve.
@@ -952,7 +952,7 @@ Public Class frmInPlaneStressChecker2
             Dim n1 As NumericList = Nothing
             Dim m1 As NumericList = Nothing
             Dim m2 As NumericList = Nothing
-            interf.getPMdominium(DirectCast(interf.Element.Item(ie), FaceElement), n1, m1, m2)
+            interf.getPMdominium(DirectCast(interf.Element(ie), FaceElement), n1, m1, m2)
 
 
             Dim n, mtc, ntc As NumericList
@@ -960,7 +960,7 @@ Public Class frmInPlaneStressChecker2
             ntc = New NumericList(nr)
             ' ComputeNTC18Mu fills n by reference with the axial forces that match each moment in
             ' mtc.
-            mtc = ComputeNTC18Mu(interf, interf.Element.Item(ie), nr, n)
+            mtc = ComputeNTC18Mu(interf, interf.Element(ie), nr, n)
             ' ntc is the mirror of mtc, so the NTC18 curve is drawn symmetric about the N axis. It
             ' is filled in base units and scaled together with mtc below.
             For i As Integer = 0 To nr - 1
@@ -1002,9 +1002,9 @@ Public Class frmInPlaneStressChecker2
         Dim fm As Single
         ' fm is read from the masonry material of a panel or a mass. For any other element type it
         ' stays 0.
-        If p.Type = enumType.WALL_PANEL Then
+        If p.Type = ElementType.Panel Then
             fm = DirectCast(p.GetAsPanel.Format, MasonryWallTemplate).MasonryMaterial.fm
-        ElseIf p.Type = enumType.WALL_MASS Then
+        ElseIf p.Type = ElementType.Body Then
             fm = DirectCast(p.GetAsBody.Format, MasonryWallTemplate).MasonryMaterial.fm
         End If
 

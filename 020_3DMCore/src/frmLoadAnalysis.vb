@@ -57,10 +57,10 @@ Public Class frmLoadAnalysis
         Dim ptype As String = type
         Dim iImage As Integer = 0
 
-        If An.type = BaseEnumerations.EDD.St_Analysis Then
+        If An.type = AnalysisType.StaticAnalysis Then
             ' Analisi statica associata
             If CType(An, StaticAnalysis).ParentPush IsNot Nothing Then
-                If CType(An, StaticAnalysis).ParentPush.AUAnalysisType = BaseEnumerations.AnalysisType.Initial Then
+                If CType(An, StaticAnalysis).ParentPush.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                     puid = CType(An, StaticAnalysis).ParentPush.Name
                     ptype = lang3dm.Language.GetFromDictionary("frmLoadAnalysis", "frmLoadAnalysis_Msg001")
                     iImage = 1

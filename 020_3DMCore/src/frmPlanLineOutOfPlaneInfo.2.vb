@@ -175,7 +175,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 Me.UnitsControl8.PreparePure(Me.model, UnitsControl.ValidationType.Interval, 0, 1)
                 Me.UnitsControl8.Assign(Me.model.DefaultFrameFrictionCoefficient, True, 6)
 
-                Me.BarInput1.Prepare(Res3dm.BarSection.BarSectionTypeEnum.Phi)
+                Me.BarInput1.Prepare(BarSection.BarSectionTypeEnum.Phi)
 
                 Me.UnitsControl7.PrepareForcePerSurface(Me.model, UnitsControl.ValidationType.Positive, 0, 1)
                 Me.UnitsControl6.PrepareForce(Me.model, UnitsControl.ValidationType.Positive, 0, 1)

@@ -2,11 +2,11 @@ Partial Class frmRun
     Inherits ThemeManagementUI.FormBase
 
     Private playImage As Image = My.Resources.Resources.Play
-    Private delegateAfterRun As New SubFrm1(AddressOf AfterRun)
-    Private delegateAfterAnalysis As New SubFrm2(AddressOf AfterAnalysis)
-    Private delegateBeforeAnalysis As New SubFrm3(AddressOf BeforeAnalysis)
-    Private delegateAfterAnalysisDefinition As New SubFrm4(AddressOf AddAnalysisLine)
-    Private delegateSpecializeSection As New SubFrm5(AddressOf DLLCaller.SpecializeSection)
+    Friend delegateAfterRun As New SubFrm1(AddressOf AfterRun)
+    Friend delegateAfterAnalysis As New SubFrm2(AddressOf AfterAnalysis)
+    Friend delegateBeforeAnalysis As New SubFrm3(AddressOf BeforeAnalysis)
+    Friend delegateAfterAnalysisDefinition As New SubFrm4(AddressOf AddAnalysisLine)
+    Friend delegateSpecializeSection As New SubFrm5(AddressOf DLLCaller.SpecializeSection)
     Private SuspendCheckEvent2 As Boolean = False
     Private loadImage As Image = My.Resources.Resources.Loads
     Private closeImage As Image = My.Resources.Resources.shut_down

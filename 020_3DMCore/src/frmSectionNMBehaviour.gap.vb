@@ -32,12 +32,38 @@ Partial Public Class frmSectionNMBehaviour
     ''' Loads the section, the hinge history and the response step and analysis to show, then
     ''' builds the interaction domains and their charts.
     ''' </summary>
-    Private Sub CurrentSectionChanged(ByVal sec As Section, ByVal hinge_history As HingeHistory, ByVal CurrentResponseStep_ As Integer, ByVal CurrentAnalysis_ As AUStatic)
+    Public Sub CurrentSectionChanged(ByVal sec As Section, ByVal hinge_history As HingeHistory, ByVal CurrentResponseStep_ As Integer, ByVal CurrentAnalysis_ As AUStatic)
         Me.Section = sec
         Me.HingeHistory = hinge_history
         Me.CurrentResponseStep = CurrentResponseStep_
         Me.CurrentAnalysis = CurrentAnalysis_
         UpdateMN()
+    End Sub
+
+    ''' <summary>
+    ''' Moves the hinge-history marker of every chart to the given response step.
+    ''' </summary>
+    Public Sub CurrentStepChanged(ByVal CurrentResponseStep_ As Integer)
+        Me.CurrentResponseStep = CurrentResponseStep_
+        RedrawHingeHistory()
+    End Sub
+
+    ''' <summary>
+    ''' Shows another hinge history (and step) on the same section's charts.
+    ''' </summary>
+    Public Sub CurrentHingeHistoryChanged(ByVal hinge_history As HingeHistory, ByVal CurrentResponseStep_ As Integer)
+        Me.HingeHistory = hinge_history
+        Me.CurrentResponseStep = CurrentResponseStep_
+        RedrawHingeHistory()
+    End Sub
+
+    Private Sub RedrawHingeHistory()
+        AddHingeHistoryToGraph(PMMPlane.PlaneNM3)
+        AddHingeHistoryToGraph(PMMPlane.PlaneNM2)
+        AddHingeHistoryToGraph(PMMPlane.PlaneM3M2)
+        AddHingeHistoryToGraph(PMMPlane.ThreeDimensional)
+        ApplyTimeHistoryVisible()
+        Me.Refresh()
     End Sub
 
 End Class

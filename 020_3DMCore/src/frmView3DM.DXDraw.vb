@@ -905,7 +905,7 @@ Public Class DXModelView
             device.DrawUserPrimitives(PrimitiveType.TriangleList, vd.VerticesCount \ 3, vd.Vertices)
         End If
         If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours And Not vd.Polygon Then
-            device.Material = materials(MaterialEnum.VectorialDrawingContour)
+            device.Material = materials(MaterialEnum.VectorialDrawings)
             ' Non-polygon drawings are a line strip of VerticesCount-1 segments.
             device.DrawUserPrimitives(PrimitiveType.LineStrip, vd.VerticesCount - 1, vd.Vertices)
         End If

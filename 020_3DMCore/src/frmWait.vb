@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The small progress window FormWait shows on its own thread while long jobs run: a title, a
-''' message and a progress bar. Calls from other threads are passed to the window's thread.
+''' message and a progress bar. Calls from other threads are posted to the window's thread.
 ''' SetString("*", v, -1) keeps the message and the maximum and only moves the bar.
 ''' </summary>
 Public Class frmWait
@@ -43,7 +43,8 @@ Public Class frmWait
     Private Sub RunOnFormThread(ByVal action As Action)
         If Me.IsDisposed Then Return
         If Me.IsHandleCreated AndAlso Me.InvokeRequired Then
-            Me.Invoke(action)
+            ' Posted, not waited for, so a caller never blocks on a window whose thread is gone.
+            Me.BeginInvoke(action)
         Else
             action()
         End If
@@ -71,11 +72,12 @@ Public Class frmWait
     End Sub
 
     ''' <summary>
-    ''' Text "*" keeps the message; Value below 0 keeps the bar; Max 0 or below keeps the maximum.
+    ''' Text "*" keeps the message; Value below 0 keeps the bar; msgmax 0 or below keeps the
+    ''' maximum.
     ''' </summary>
-    Public Sub SetString(ByVal Text As String, Optional ByVal Value As Integer = -1, Optional ByVal Max As Integer = -1)
+    Public Sub SetString(ByVal Text As String, Optional ByVal Value As Integer = -1, Optional ByVal msgmax As Integer = -1)
         If Text <> "*" Then Message = If(Text, "")
-        If Max > 0 Then ProgressMax = Max
+        If msgmax > 0 Then ProgressMax = msgmax
         If Value >= 0 Then ProgressValue = Math.Min(Value, ProgressMax)
         RunOnFormThread(Sub()
                             MessageLabel.Text = Message
@@ -84,8 +86,17 @@ Public Class frmWait
                         End Sub)
     End Sub
 
+    ''' <summary>
+    ''' From another thread the close is posted, not waited for: the window's thread may already
+    ''' be leaving its message loop.
+    ''' </summary>
     Public Sub CloseForm()
-        RunOnFormThread(Sub() Me.Close())
+        If Me.IsDisposed Then Return
+        If Me.IsHandleCreated AndAlso Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(Sub() Me.Close()))
+        Else
+            Me.Close()
+        End If
     End Sub
 
 End Class

@@ -23,8 +23,8 @@ namespace ReportBase {
                 var psize = pdfReader.GetPageSizeWithRotation(1);
                 // Font size scales with page width; with size 0.07 on a 595-point-wide page this
                 // gives about 41.7 points, and the smaller copies 25 points.
-                Font textFont = new Font(Font.FontFamily.HELVETICA, (float)(psize.Width * size));
-                Font textFont2 = new Font(Font.FontFamily.HELVETICA, (float)(psize.Width * size *0.6));
+                Font textFont = new Font(Font.HELVETICA, (float)(psize.Width * size));
+                Font textFont2 = new Font(Font.HELVETICA, (float)(psize.Width * size *0.6));
                 textFont.Color = new BaseColor(color);
                 textFont2.Color = new BaseColor(color);
 

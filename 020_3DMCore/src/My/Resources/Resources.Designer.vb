@@ -5065,6 +5065,41 @@ Namespace My.Resources
             End Get
         End Property
         
+        Public ReadOnly Property tex_wood() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_wood", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_Legno_r() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_Legno_r", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_Legno2_r() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_Legno2_r", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_Legno3_r() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_Legno3_r", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Public ReadOnly Property tex_cam() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("tex_cam", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
         Public ReadOnly Property tex_concrete() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("tex_concrete", resourceCulture)

@@ -1,0 +1,13 @@
+// The tree control the designer of frmTab2 places for its chapter, table, analysis and envelope
+// lists, which no file held: a plain TreeView.
+using System.Windows.Forms;
+
+namespace ReportLibrary
+{
+    public partial class frmTab2 : UserControl
+    {
+        public class MyTreeView : TreeView
+        {
+        }
+    }
+}
