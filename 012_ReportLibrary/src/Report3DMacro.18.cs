@@ -67,7 +67,7 @@ namespace ReportLibrary
                 // This only sets freeFrames when some frame of wall collection 0 has no afference
                 // walls; the "outside walls" block below depends on it.
                 bool freeFrames = false;
-                foreach (Frame oFrame in _model.Elements.Walls.get_WallCollection(0).Elements.Frames)
+                foreach (Frame oFrame in _model.Elements.Walls[0].Elements.Frames)
                 {
                     if (oFrame.GeometryFrame.AfferenceWalls == null || oFrame.GeometryFrame.AfferenceWalls.Count == 0)
                     {
@@ -102,7 +102,7 @@ namespace ReportLibrary
 
                                     // Line restraints print all 9 values, N, V and M included.
                                     for (int col = 0; col < 9; col++)
-                                        SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                                        SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
                                 }
                                 else
                                 {
@@ -113,12 +113,12 @@ namespace ReportLibrary
                                     SetRow(ref t, ref tableTitle, ref row, "-");
                                     SetRow(ref t, ref tableTitle, ref row, "-");
                                     for (int col = 3; col < 9; col++)
-                                        SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                                        SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
                                 }
                                 index++;
                             }
 
-                            foreach (Frame oFrame in _model.Elements.Walls.get_WallCollection(0).Elements.Frames)
+                            foreach (Frame oFrame in _model.Elements.Walls[0].Elements.Frames)
                             {
                                 // Only vertical frames within 0.01 that belong to this wall are
                                 // listed, and only when at least one end node is restrained; each
@@ -132,7 +132,7 @@ namespace ReportLibrary
                                         SetRow(ref t, ref tableTitle, ref row, "-");
                                         SetRow(ref t, ref tableTitle, ref row, "-");
                                         for (int col = 3; col < 9; col++)
-                                            SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                                            SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
                                         index++;
                                     }
                                 }
@@ -145,14 +145,14 @@ namespace ReportLibrary
                             SetRow(ref t, ref tableTitle, ref row, "@");
                             SetRow(ref t, ref tableTitle, ref row, "@");
                             for (int col = 3; col < 9; col++)
-                                SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                                SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
                             index++;
                         }
                     }
                     else if (oWall.Elements.Restraints.Count > 0 && freeFrames)
                     {
                         WriteFill(ref t, SetProgressiveMessagges(1806));
-                        foreach (Frame oFrame in _model.Elements.Walls.get_WallCollection(0).Elements.Frames)
+                        foreach (Frame oFrame in _model.Elements.Walls[0].Elements.Frames)
                         {
                             // && binds tighter than ||, so this reads as (Column && AfferenceWalls
                             // == null) || AfferenceWalls.Count == 0.
@@ -165,7 +165,7 @@ namespace ReportLibrary
                                     SetRow(ref t, ref tableTitle, ref row, "-");
                                     SetRow(ref t, ref tableTitle, ref row, "-");
                                     for (int col = 3; col < 9; col++)
-                                        SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                                        SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
                                     index++;
                                 }
                             }
@@ -177,7 +177,7 @@ namespace ReportLibrary
                         SetRow(ref t, ref tableTitle, ref row, "@");
                         SetRow(ref t, ref tableTitle, ref row, "@");
                         for (int col = 3; col < 9; col++)
-                            SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                            SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
                         index++;
                     }
                 }
@@ -189,7 +189,7 @@ namespace ReportLibrary
                 SetRow(ref t, ref tableTitle, ref row, "@");
                 SetRow(ref t, ref tableTitle, ref row, "@");
                 for (int col = 3; col < 9; col++)
-                    SetRow(ref t, ref tableTitle, ref row, dTab.get_Value(index, col), 1, 1, 2, "");
+                    SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
 
                 if (t != null)
                 {

@@ -155,11 +155,11 @@ namespace ReportLibrary
                                             foreach (OOPStressChecker OOPStressChecker in sch.StressCheckers[j1])
                                                 if (OOPStressChecker.aus == CriticalAUS)
                                                 {
-                                                    if (oldStripCheckKeyAus == OOPStressChecker.Strips.get_StripCollection(0).UserID)
+                                                    if (oldStripCheckKeyAus == OOPStressChecker.Strips[0].UserID)
                                                         SetRow(ref t, ref adws, ref j, "@");
                                                     else
                                                     {
-                                                        oldStripCheckKeyAus = OOPStressChecker.Strips.get_StripCollection(0).UserID;
+                                                        oldStripCheckKeyAus = OOPStressChecker.Strips[0].UserID;
                                                         SetRow(ref t, ref adws, ref j, oldStripCheckKeyAus, CheckCount(sch, j1, CriticalAUS));
                                                     }
 

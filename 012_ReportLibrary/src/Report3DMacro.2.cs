@@ -57,14 +57,14 @@ namespace ReportLibrary
 			bool suppressMessage = false;
 			// tabChecked is cleared on every frame first, so the shared-column bookkeeping below
 			// starts fresh on each call.
-			foreach (object frameItem in ((Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.Frames)
+			foreach (object frameItem in ((Surface)this._model.Elements.Walls[0]).Elements.Frames)
 			{
 				((Frame)frameItem).tabChecked = false;
 			}
 			// Free columns have no afference walls. The collection at index 0 is only reported
 			// when at least one free column exists.
 			bool hasFreeColumns = false;
-			foreach (object frameItem in ((Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.Frames)
+			foreach (object frameItem in ((Surface)this._model.Elements.Walls[0]).Elements.Frames)
 			{
 				Frame frame = (Frame)frameItem;
 				if (frame.GeometryFrame.AfferenceWalls == null || frame.GeometryFrame.AfferenceWalls.Count == 0)
@@ -298,7 +298,7 @@ namespace ReportLibrary
 							}
 							// Columns live in collection 0 and are tied to a wall through
 							// AfferenceWalls. They must be vertical within a 0.01 tolerance.
-							foreach (object frameItem in ((Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.Frames)
+							foreach (object frameItem in ((Surface)this._model.Elements.Walls[0]).Elements.Frames)
 							{
 								Frame column = (Frame)frameItem;
 								if (column.GeometryFrame != null && column.GeometryFrame.IsVertical(0.01f) && column.GeometryFrame.AfferenceWalls != null && column.GeometryFrame.AfferenceWalls.Contains(wall))
@@ -409,14 +409,14 @@ namespace ReportLibrary
 							// For the index-0 collection, every ground restraint is paired with
 							// the free columns whose restrained end is that same node object,
 							// compared by reference.
-							foreach (object restraintItem in ((Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.Restraints)
+							foreach (object restraintItem in ((Surface)this._model.Elements.Walls[0]).Elements.Restraints)
 							{
 								Restraint groundRestraint = (Restraint)restraintItem;
 								forceX = 0f;
 								forceY = 0f;
 								forceZ = 0f;
 								contributions = 0;
-								foreach (object frameItem in ((Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.Frames)
+								foreach (object frameItem in ((Surface)this._model.Elements.Walls[0]).Elements.Frames)
 								{
 									Frame freeColumn = (Frame)frameItem;
 									bool restrained = false;

@@ -724,7 +724,7 @@ namespace ReportLibrary
 				this.AddColumn(ref tframe, ref cells, ref cellIndex, "n" + SetProgressiveMessagges(ref ww), ref columnFormats, BaseLyr.DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
 				// Frames are taken only from the first entry of the wall collection, not from
 				// every wall.
-				IEnumerator enumerator17 = ((_3DMCore.Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.Frames.GetEnumerator();
+				IEnumerator enumerator17 = ((_3DMCore.Surface)this._model.Elements.Walls[0]).Elements.Frames.GetEnumerator();
 
 				while (enumerator17.MoveNext())
 				{
@@ -1124,7 +1124,7 @@ namespace ReportLibrary
 										// used to pick the value from the section's Dimensions.
 										for (l = 0; l <= lastDimension; l++)
 										{
-											if (found.Format.Section.Shape.Dimensions.get_SectionShapeDimensionCollection(l).Description == SetProgressiveMessagges(726))
+											if (found.Format.Section.Shape.Dimensions[l].Description == SetProgressiveMessagges(726))
 											{
 												break;
 											}
@@ -1195,7 +1195,7 @@ namespace ReportLibrary
 
 							for (kPrs = 0; kPrs <= lastDim; kPrs++)
 							{
-								if (found.Format.Section.Shape.Dimensions.get_SectionShapeDimensionCollection(kPrs).Description == SetProgressiveMessagges(728))
+								if (found.Format.Section.Shape.Dimensions[kPrs].Description == SetProgressiveMessagges(728))
 								{
 									break;
 								}
@@ -1233,7 +1233,7 @@ namespace ReportLibrary
 
 			// Floors are read from the compound bodies of the first entry of the wall collection
 			// only.
-			if (this.tableselected.Contains(ReportTableEnum.Floors) && ((_3DMCore.Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.CBodies.Count() > 0)
+			if (this.tableselected.Contains(ReportTableEnum.Floors) && ((_3DMCore.Surface)this._model.Elements.Walls[0]).Elements.CBodies.Count() > 0)
 			{
 				// Each row has 9 cells: the compound body Id, level, simple body Id, format name,
 				// texture, angle, load, nodes and edge nodes.
@@ -1256,7 +1256,7 @@ namespace ReportLibrary
 				this.AddColumn(ref tfloor, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tfloor, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tfloor, ref cells, ref cellIndex, "", ref columnFormats);
-				IEnumerator enumerator21 = ((_3DMCore.Surface)this._model.Elements.Walls.get_WallCollection(0)).Elements.CBodies.GetEnumerator();
+				IEnumerator enumerator21 = ((_3DMCore.Surface)this._model.Elements.Walls[0]).Elements.CBodies.GetEnumerator();
 
 				while (enumerator21.MoveNext())
 				{
@@ -1706,7 +1706,7 @@ namespace ReportLibrary
 								{
 									// The level shown is the upper level of the first panel's
 									// trace.
-									this.SetRow(ref tElementGroup, ref cells, ref cellIndex, egroup2.Panels.get_PanelCollection(0).Trace.UpLevel.ShortName);
+									this.SetRow(ref tElementGroup, ref cells, ref cellIndex, egroup2.Panels[0].Trace.UpLevel.ShortName);
 									this.SetRow(ref tElementGroup, ref cells, ref cellIndex, Math.Abs(limit[1].X - limit[0].X), 1, 1, 2);
 									this.SetRow(ref tElementGroup, ref cells, ref cellIndex, Math.Abs(limit[2].Y - limit[1].Y), 1, 1, 2);
 									string idpncf = "";
@@ -1715,7 +1715,7 @@ namespace ReportLibrary
 
 									for (iPrs = 0; iPrs <= lastPanel; iPrs++)
 									{
-										idpncf = idpncf + egroup2.Panels.get_PanelCollection(iPrs).Id.ToString() + " - ";
+										idpncf = idpncf + egroup2.Panels[iPrs].Id.ToString() + " - ";
 									}
 
 									// Each panel Id is followed by " - ", and the last three

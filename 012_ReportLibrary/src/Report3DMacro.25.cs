@@ -250,11 +250,11 @@ namespace ReportLibrary
                                             // get_KinCollection(0) is read again for the label's
                                             // block count. Both reads must refer to the same
                                             // collection for the count to match the rows written.
-                                            foreach (_3DMCore.kBlock kinblk in KChecker.KinematicsLeft.get_KinCollection(0).Kinematics.kBlocks)
+                                            foreach (_3DMCore.kBlock kinblk in KChecker.KinematicsLeft[0].Kinematics.kBlocks)
                                             {
                                                 if (flag)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("L"), KChecker.KinematicsLeft.get_KinCollection(0).Kinematics.kBlocks.Count);
+                                                    SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("L"), KChecker.KinematicsLeft[0].Kinematics.kBlocks.Count);
                                                     flag = false;
                                                 }
                                                 else
@@ -310,11 +310,11 @@ namespace ReportLibrary
                                         flag = true;
                                         if (KChecker.KinematicsRight != null && KChecker.KinematicsRight.Count > 0)
                                         {
-                                            foreach (_3DMCore.kBlock kinblk in KChecker.KinematicsRight.get_KinCollection(0).Kinematics.kBlocks)
+                                            foreach (_3DMCore.kBlock kinblk in KChecker.KinematicsRight[0].Kinematics.kBlocks)
                                             {
                                                 if (flag)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("R"), KChecker.KinematicsRight.get_KinCollection(0).Kinematics.kBlocks.Count);
+                                                    SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("R"), KChecker.KinematicsRight[0].Kinematics.kBlocks.Count);
                                                     flag = false;
                                                 }
                                                 else

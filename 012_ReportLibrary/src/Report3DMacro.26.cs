@@ -297,11 +297,11 @@ namespace ReportLibrary
                                             // it is not empty.
                                             if (interf.Interf.SpringSliding0.Count > 0)
                                             {
-                                                elongation += interf.Interf.SpringSliding0.get_SpringCollection(0).CurrentElongation();
+                                                elongation += interf.Interf.SpringSliding0[0].CurrentElongation();
                                             }
                                             if (interf.Interf.SpringSliding1.Count > 0)
                                             {
-                                                elongation += interf.Interf.SpringSliding1.get_SpringCollection(0).CurrentElongation();
+                                                elongation += interf.Interf.SpringSliding1[0].CurrentElongation();
                                             }
                                             this.SetRow(ref result2, ref array, ref num, elongation, 1, 1, 2);
                                         }
@@ -347,13 +347,13 @@ namespace ReportLibrary
                                     // Elongation is read from the panel's first interface, not
                                     // from the interface matched to this edge. Rows on different
                                     // edges of one panel therefore show the same value.
-                                    if (panel.Interfaces.get_InterfaceEdgeCollection(0).Interf.SpringSliding0.Count > 0)
+                                    if (panel.Interfaces[0].Interf.SpringSliding0.Count > 0)
                                     {
-                                        totalElongation += panel.Interfaces.get_InterfaceEdgeCollection(0).Interf.SpringSliding0.get_SpringCollection(0).CurrentElongation();
+                                        totalElongation += panel.Interfaces[0].Interf.SpringSliding0[0].CurrentElongation();
                                     }
-                                    if (panel.Interfaces.get_InterfaceEdgeCollection(0).Interf.SpringSliding1.Count > 0)
+                                    if (panel.Interfaces[0].Interf.SpringSliding1.Count > 0)
                                     {
-                                        totalElongation += panel.Interfaces.get_InterfaceEdgeCollection(0).Interf.SpringSliding1.get_SpringCollection(0).CurrentElongation();
+                                        totalElongation += panel.Interfaces[0].Interf.SpringSliding1[0].CurrentElongation();
                                     }
                                     this.SetRow(ref result2, ref array, ref num, totalElongation, 1, 1, 2);
                                 }

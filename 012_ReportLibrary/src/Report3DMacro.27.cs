@@ -415,14 +415,14 @@ namespace ReportLibrary
                                                     if (edge.Interf.SpringSliding0.Count > 0)
                                                     {
                                                         rr = rr +
-                                                             edge.Interf.SpringSliding0.get_SpringCollection(0)
+                                                             edge.Interf.SpringSliding0[0]
                                                                 .CurrentElongation();
                                                     }
 
                                                     if (edge.Interf.SpringSliding1.Count > 0)
                                                     {
                                                         rr = rr +
-                                                             edge.Interf.SpringSliding1.get_SpringCollection(0)
+                                                             edge.Interf.SpringSliding1[0]
                                                                 .CurrentElongation();
                                                     }
 

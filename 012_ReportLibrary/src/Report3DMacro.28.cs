@@ -55,7 +55,7 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 			// The size starts at 1, so array2 always has at least two slots even when no body
 			// reports plate nodes.
 			int num3 = 1;
-			foreach (var cBody in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
+			foreach (var cBody in _model.Elements.Walls[0].Elements.CBodies)
 			{
 				int num4 = ((CompoundBody)cBody).CountPlateNodes();
 				if (num4 > num3)
@@ -67,7 +67,7 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 			// Slots are doubled so one array can hold a body's computational nodes followed by its
 			// edge mesh nodes.
 			num3 *= 2;
-			foreach (CompoundBody cBody2 in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
+			foreach (CompoundBody cBody2 in _model.Elements.Walls[0].Elements.CBodies)
 			{
 				// Skips bodies with no format and bodies that are not suspended deformable slabs.
 				if (TeltaZo.ReflectUti.IsNull(cBody2.GetFormat()) ||
@@ -215,7 +215,7 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
 			AddColumn(ref info, ref array, ref idCol, title: "Fz", UnitsArray: ref formatType,
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
-			foreach (CompoundBody cBody in _model.Elements.Walls.get_WallCollection(0).Elements.CBodies)
+			foreach (CompoundBody cBody in _model.Elements.Walls[0].Elements.CBodies)
 			{
 				bool flag2 = true;
 				if (!TeltaZo.ReflectUti.IsNull(cBody.GetFormat()) &&

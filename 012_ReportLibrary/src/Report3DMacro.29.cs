@@ -259,7 +259,7 @@ namespace ReportLibrary
                                 Checker cmin = null;
                                 for (int jj = 0; jj < item3.Checkers.Count; jj++)
                                 {
-                                    Checker ch = item3.Checkers.get_CheckerCollection(jj);
+                                    Checker ch = item3.Checkers[jj];
                                     if (ch.LimitState != null)
                                     {
                                         // A checker tied to a limit state counts as the collapse
@@ -318,7 +318,7 @@ namespace ReportLibrary
                             {
                                 for (int jj = 0; jj < item3.Checkers.Count; jj++)
                                 {
-                                    Checker ch = item3.Checkers.get_CheckerCollection(jj);
+                                    Checker ch = item3.Checkers[jj];
                                     if (ch.LimitState != null)
                                     {
                                         AnalysisLimitStateStep.AnalysisLimitStateStepType d = AnalysisLimitStateStep.AnalysisLimitStateStepType.NonLinearStep;

@@ -118,7 +118,7 @@ namespace ReportLibrary
             // Floors are read only from the compound bodies of wall collection entry 0. The model
             // must therefore have at least one wall entry, and floors stored under any other wall
             // are not counted.
-            foreach (CompoundBody iFloor in ((Surface)_model.Elements.Walls.get_WallCollection(0)).Elements.CBodies)
+            foreach (CompoundBody iFloor in ((Surface)_model.Elements.Walls[0]).Elements.CBodies)
             {
                 if (iFloor.GetCBType() == FloorTemplate.StructuralType.Plate)
                     CBPlateCount++;
@@ -220,7 +220,7 @@ namespace ReportLibrary
                 foreach (Frame iFrame in iWall.Elements.Frames)
                     if (iFrame.Checkers != null)
                         for (int i = 0; i <= iFrame.Checkers.Count - 1; i++)
-                            if (St.ParentPush == iFrame.Checkers.get_CheckerCollection(i).Analysis)
+                            if (St.ParentPush == iFrame.Checkers[i].Analysis)
                                 return true;
             }
             return false;
@@ -335,7 +335,7 @@ namespace ReportLibrary
                             (tableselected.Contains(ReportTableEnum.LoadPanels) && (PointForceDispOnPanelCount > 0)) ||                                                        
                             (tableselected.Contains(ReportTableEnum.Frames) && (FrameCount > 0)) ||
                             (tableselected.Contains(ReportTableEnum.Foundations) && (LineFoundationCount > 0)) ||
-                            (tableselected.Contains(ReportTableEnum.Floors) && (((Surface)_model.Elements.Walls.get_WallCollection(0)).Elements.CBodies.Count() > 0)) ||
+                            (tableselected.Contains(ReportTableEnum.Floors) && (((Surface)_model.Elements.Walls[0]).Elements.CBodies.Count() > 0)) ||
                             (tableselected.Contains(ReportTableEnum.ElementGroups) && (_model.Elements.ElementGroups.Count > 0)) ||
                             tableselected.Contains(ReportTableEnum.NodeToCheck) && HasNodeToCheck);
                 #endregion

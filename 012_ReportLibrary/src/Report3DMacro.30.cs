@@ -320,11 +320,11 @@ namespace ReportLibrary
                                             foreach (OOPStressChecker u in sg.StressCheckers[k])
                                                 if (u.aus == TabInputOut)
                                                 {
-                                                    if (LastUser == u.Strips.get_StripCollection(0).UserID)
+                                                    if (LastUser == u.Strips[0].UserID)
                                                         SetRow(ref tabOOP2A, ref arr, ref c, "@");
                                                     else
                                                     {
-                                                        LastUser = u.Strips.get_StripCollection(0).UserID;
+                                                        LastUser = u.Strips[0].UserID;
                                                         // The first row of a strip carries its UserID, with
                                                         // CheckCount(sg, k, TabInputOut) passed as the
                                                         // second argument.

@@ -113,7 +113,7 @@ namespace ReportLibrary
 									// Every value in this row is read from the collection entry
 									// selected by MinRSLD. GetHinges returns the number of bodies
 									// in that mechanism and fills the three heights.
-									int NoKin = checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).Kinematics.
+									int NoKin = checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].Kinematics.
 										GetHinges(checker.KinematicsLeft.MinRSLD, ref hFound, ref hCritical, ref hg);
 									SetRow(ref ts, ref c, ref r, checker.Trace.Strip.UserID, 1, 1);
 									SetRow(ref ts, ref c, ref r, SetProgressiveMessagges(1524), 1, 1); //"a monte"
@@ -131,20 +131,20 @@ namespace ReportLibrary
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 									}
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).Alpha, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).Displacement, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).Mass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).EffectiveMass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).aCapacitySLD, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).d0Star, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].Alpha, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].Displacement, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].Mass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].EffectiveMass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].aCapacitySLD, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].d0Star, 1, 1, 2);
 									// This gives the period interval bounds used for the period
 									// cell below. The call is made per row, just before that cell
 									// is written.
 									_model.GetT1Interval(ref gr, ref gbo);
 									// Index 0 of aDemandSLD goes in the column labelled S(T=0),
 									// and index 1 goes in the displacement column before R.
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).aDemandSLD[0], 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).hg, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].aDemandSLD[0], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].hg, 1, 1, 2);
 									// When both bounds are equal, a single period is shown;
 									// otherwise both are shown joined by message 1525. For
 									// example, bounds 0.25 and 0.40 give a text like "0.2500" +
@@ -157,10 +157,10 @@ namespace ReportLibrary
 									{
 										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1525) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).aDemandSLD[1], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].aDemandSLD[1], 1, 1, 2);
 									// R is the check ratio for the SLD limit state, read from the
 									// same entry as the rest of the row.
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLD).RSLD, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLD].RSLD, 1, 1, 2);
 
 								}
 								// This mirrors the left-side block cell for cell. Any column
@@ -168,7 +168,7 @@ namespace ReportLibrary
 								if (checker.KinematicsRight != null &&
 										checker.KinematicsRight.Count > 0)
 								{
-									int NoKin = checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).Kinematics.
+									int NoKin = checker.KinematicsRight[checker.KinematicsRight.MinRSLD].Kinematics.
 										GetHinges(checker.KinematicsRight.MinRSLD, ref hFound, ref hCritical, ref hg);
 									SetRow(ref ts, ref c, ref r, checker.Trace.Strip.UserID, 1, 1);
 									SetRow(ref ts, ref c, ref r, SetProgressiveMessagges(1526), 1, 1); //"a valle"
@@ -183,15 +183,15 @@ namespace ReportLibrary
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 									}
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).Alpha, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).Displacement, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).Mass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).EffectiveMass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).aCapacitySLD, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).d0Star, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].Alpha, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].Displacement, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].Mass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].EffectiveMass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].aCapacitySLD, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].d0Star, 1, 1, 2);
 									_model.GetT1Interval(ref gr, ref gbo);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).aDemandSLD[0], 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).hg, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].aDemandSLD[0], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].hg, 1, 1, 2);
 									if (gr == gbo)
 									{
 										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
@@ -200,8 +200,8 @@ namespace ReportLibrary
 									{
 										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1527) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).aDemandSLD[1], 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLD).RSLD, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].aDemandSLD[1], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLD].RSLD, 1, 1, 2);
 								}
 							}
 						}
@@ -307,7 +307,7 @@ namespace ReportLibrary
 									// SLV rows are taken from the entry selected by MinRSLV, which
 									// need not be the same mechanism shown in the SLD table for
 									// the same checker.
-									int NoKin = checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).Kinematics.
+									int NoKin = checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].Kinematics.
 										GetHinges(checker.KinematicsLeft.MinRSLV, ref hFound, ref hCritical, ref hg);
 									SetRow(ref ts, ref c, ref r, checker.Trace.Strip.UserID, 1, 1);
 									SetRow(ref ts, ref c, ref r, SetProgressiveMessagges(1585), 1, 1); //"a monte"
@@ -322,17 +322,17 @@ namespace ReportLibrary
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 									}
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).Alpha, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).Displacement, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).Mass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).EffectiveMass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].Alpha, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].Displacement, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].Mass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].EffectiveMass, 1, 1, 2);
 									// SLV rows use the SLU capacity and demand values, not the SLD
 									// ones.
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).aCapacitySLU, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).d0Star, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].aCapacitySLU, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].d0Star, 1, 1, 2);
 									_model.GetT1Interval(ref gr, ref gbo);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).aDemandSLU[0], 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).hg, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].aDemandSLU[0], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].hg, 1, 1, 2);
 									if (gr == gbo)
 									{
 										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
@@ -345,17 +345,17 @@ namespace ReportLibrary
 									// placed between the period and the reduced displacement to
 									// match the header order.
 									SetRow(ref ts, ref c, ref r, _model.OutOfPlaneQFactor, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).aDemandSLU[1], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].aDemandSLU[1], 1, 1, 2);
 									// The strategy chosen for the model decides which ratio fills
 									// R. The table title further down switches on the same
 									// strategy, so title and values always agree.
 									if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.LinearAnalysis)
 									{
-										SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).RSLVlinear, 1, 1, 2);
+										SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].RSLVlinear, 1, 1, 2);
 									}
 									else
 									{
-										SetRow(ref ts, ref c, ref r, checker.KinematicsLeft.get_KinCollection(checker.KinematicsLeft.MinRSLV).RSLVnonlinear, 1, 1, 2);
+										SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].RSLVnonlinear, 1, 1, 2);
 									}
 								}
 								// This mirrors the left-side SLV block cell for cell, labelled
@@ -363,7 +363,7 @@ namespace ReportLibrary
 								if (checker.KinematicsRight != null &&
 										checker.KinematicsRight.Count > 0)
 								{
-									int NoKin = checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).Kinematics.
+									int NoKin = checker.KinematicsRight[checker.KinematicsRight.MinRSLV].Kinematics.
 										GetHinges(checker.KinematicsRight.MinRSLV, ref hFound, ref hCritical, ref hg);
 									SetRow(ref ts, ref c, ref r, checker.Trace.Strip.UserID, 1, 1);
 									SetRow(ref ts, ref c, ref r, SetProgressiveMessagges(1587), 1, 1); //"a valle"
@@ -378,15 +378,15 @@ namespace ReportLibrary
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 										SetRow(ref ts, ref c, ref r, "-", 1, 1);
 									}
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).Alpha, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).Displacement, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).Mass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).EffectiveMass, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).aCapacitySLU, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).d0Star, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].Alpha, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].Displacement, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].Mass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].EffectiveMass, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].aCapacitySLU, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].d0Star, 1, 1, 2);
 									_model.GetT1Interval(ref gr, ref gbo);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).aDemandSLU[0], 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).hg, 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].aDemandSLU[0], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].hg, 1, 1, 2);
 									if (gr == gbo)
 									{
 										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false), 1, 1);
@@ -396,14 +396,14 @@ namespace ReportLibrary
 										SetRow(ref ts, ref c, ref r, _l.UtilBase.Format(gr, 4, 0, false) + SetProgressiveMessagges(1588) + _l.UtilBase.Format(gbo, 4, 0, false), 1, 1); //"-"
 									}
 									SetRow(ref ts, ref c, ref r, _model.OutOfPlaneQFactor, 1, 1, 2);
-									SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).aDemandSLU[1], 1, 1, 2);
+									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].aDemandSLU[1], 1, 1, 2);
 									if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.LinearAnalysis)
 									{
-										SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).RSLVlinear, 1, 1, 2);
+										SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].RSLVlinear, 1, 1, 2);
 									}
 									else
 									{
-										SetRow(ref ts, ref c, ref r, checker.KinematicsRight.get_KinCollection(checker.KinematicsRight.MinRSLV).RSLVnonlinear, 1, 1, 2);
+										SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].RSLVnonlinear, 1, 1, 2);
 									}
 								}
 							}

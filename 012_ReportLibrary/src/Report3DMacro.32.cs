@@ -31,7 +31,7 @@ namespace ReportLibrary
             // order, each captioned with its view description.
             for (int ii = 0; ii < _model.SavedViews.Count; ii++)
             {
-                yield return AddImageAndCaption("mvs" + ii + ".bmp", lang3dm.Language.GetFromDictionary("frmTab", "ReportImg14") + _model.SavedViews.get_ViewSettingsCollection(ii).Description);
+                yield return AddImageAndCaption("mvs" + ii + ".bmp", lang3dm.Language.GetFromDictionary("frmTab", "ReportImg14") + _model.SavedViews[ii].Description);
             }
 
             yield return AddImageAndCaption("mvc1.bmp", lang3dm.Language.GetFromDictionary("frmTab", "ReportImg16"));
@@ -96,16 +96,16 @@ namespace ReportLibrary
             // the same start here and in ImagesDeformed3DMC so both sections list the same walls.
             for (int ii = 1; ii < _model.Elements.Walls.Count; ii++)
             {
-                string ff = _model.Elements.Walls.get_WallCollection(ii).GetBitmapFile(type);
+                string ff = _model.Elements.Walls[ii].GetBitmapFile(type);
 
                 float width = -1, height = -1;
                 // width and height start at -1 and are passed by ref for ResizeImage to fill from
                 // the wall bitmap size, with 10 and 20 as its limits. The sizing runs even when
                 // the file name turns out empty and the image is skipped.
-                ResizeImage(_model.Elements.Walls.get_WallCollection(ii).BitmapSize, 10, 20, ref width, ref height);
+                ResizeImage(_model.Elements.Walls[ii].BitmapSize, 10, 20, ref width, ref height);
                 if (!string.IsNullOrEmpty(ff))
                 {
-                    yield return AddImageAndCaption(ff, lang3dm.Language.GetFromDictionary("frmTab", "ReportImg24") + _model.Elements.Walls.get_WallCollection(ii).Id, width, height);
+                    yield return AddImageAndCaption(ff, lang3dm.Language.GetFromDictionary("frmTab", "ReportImg24") + _model.Elements.Walls[ii].Id, width, height);
                 }
             }
 
@@ -168,22 +168,22 @@ namespace ReportLibrary
 
                     // A wall with no deformed-image list is skipped; each list entry gives one
                     // image captioned with its analysis, limit state and step names.
-                    if (_model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo != null)
+                    if (_model.Elements.Walls[ii].DeformedWallImageInfo != null)
                     {
-                        for (int jj = 0; jj < _model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo.Count(); jj++)
+                        for (int jj = 0; jj < _model.Elements.Walls[ii].DeformedWallImageInfo.Count(); jj++)
                         {
-                            string ff = _model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo[jj].FileName;
+                            string ff = _model.Elements.Walls[ii].DeformedWallImageInfo[jj].FileName;
 
                             float width = -1, height = -1;
                             // Unlike the strain images, both limits here are 10.
-                            ResizeImage(_model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo[jj].BitmapSize, 10, 10, ref width, ref height);
+                            ResizeImage(_model.Elements.Walls[ii].DeformedWallImageInfo[jj].BitmapSize, 10, 10, ref width, ref height);
                             if (!string.IsNullOrEmpty(ff))
                             {
                                 string description = 
-                                    _model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo[jj].AnName + ". " + 
-                                    lang3dm.Language.GetFromDictionary("frmTab", "ReportImg31") + _model.Elements.Walls.get_WallCollection(ii).Id + 
-                                    lang3dm.Language.GetFromDictionary("frmTab", "ReportImg32") + _model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo[jj].LSName + 
-                                    lang3dm.Language.GetFromDictionary("frmTab", "ReportImg33") + _model.Elements.Walls.get_WallCollection(ii).DeformedWallImageInfo[jj].StepName + ")";                                
+                                    _model.Elements.Walls[ii].DeformedWallImageInfo[jj].AnName + ". " + 
+                                    lang3dm.Language.GetFromDictionary("frmTab", "ReportImg31") + _model.Elements.Walls[ii].Id + 
+                                    lang3dm.Language.GetFromDictionary("frmTab", "ReportImg32") + _model.Elements.Walls[ii].DeformedWallImageInfo[jj].LSName + 
+                                    lang3dm.Language.GetFromDictionary("frmTab", "ReportImg33") + _model.Elements.Walls[ii].DeformedWallImageInfo[jj].StepName + ")";                                
                                 yield return AddImageAndCaption(ff, description, width, height);
                             }
                         }
@@ -206,14 +206,14 @@ namespace ReportLibrary
             
                 for (int ii = 0; ii < mp.UserPushSets.Count; ii++)
                 {
-                    string name = mp.UserPushSets.get_PushSetCollection(ii).Name;
+                    string name = mp.UserPushSets[ii].Name;
 
                     // The file name is built from the push set name, so the image must have been
                     // saved as "p_" + name + ".bmp". Sets with no limit state marked for the
                     // report are skipped.
                     string ff = "p_" + name + ".bmp";
 
-                    if (mp.UserPushSets.get_PushSetCollection(ii).SomeLimiteStateIncludeInReport())
+                    if (mp.UserPushSets[ii].SomeLimiteStateIncludeInReport())
                     {
                         yield return AddImageAndCaption(ff, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg050") + "\"" + name + "\"" + lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg051"));
                     };
@@ -234,13 +234,13 @@ namespace ReportLibrary
             
                 for (int ii = 0; ii < mp.UserPushSets.Count; ii++)
                 {
-                    string name = mp.UserPushSets.get_PushSetCollection(ii).Name;
+                    string name = mp.UserPushSets[ii].Name;
 
                     // Same naming rule as the pushover images, with the "v_" prefix for the curve
                     // image.
                     string ff = "v_" + name + ".bmp";
 
-                    if (mp.UserPushSets.get_PushSetCollection(ii).SomeLimiteStateIncludeInReport())
+                    if (mp.UserPushSets[ii].SomeLimiteStateIncludeInReport())
                     {
                         yield return AddImageAndCaption(ff, lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg050") + "\"" + name + "\"" + lang3dm.Language.GetFromDictionary("ModelPostProcessor", "ModelPostProcessor_Msg057"));
                     };

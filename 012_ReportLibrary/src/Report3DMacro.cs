@@ -92,7 +92,7 @@ namespace ReportLibrary
             tableselected = _tableselected;
 
             // The active standard is read once, here, from the model's current regulation.
-            reg = _model.Regulations.get_RegulationCollection(_model.CurrentRegulation);
+            reg = _model.Regulations[_model.CurrentRegulation];
             this.FirstOutputTab = FirstOutputTab;
             _GeoAddOn = GeoAddOn;
             // The geometry add-on model is taken only when the flag is set and third-party models

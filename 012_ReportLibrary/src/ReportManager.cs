@@ -174,7 +174,7 @@ namespace ReportLibrary
             string numeroLicenza = "";
             bool useLicenseClaims = false;
             _model.GetUserInfo(ref license, ref numeroLicenza, ref useLicenseClaims, ref EUAddOn);
-            var reg = _model.Regulations.get_RegulationCollection(_model.CurrentRegulation);
+            var reg = _model.Regulations[_model.CurrentRegulation];
             dict.Add("MASSAEFF", "- POI LA CERCHIAMO -");
             dict.Add("COEFFPART", "- POI CERCHIAMO ANCHE QST -");
             dict.Add("VERSIONE", $"{_model.GetVersionMinor()} ({UtilBase.FormatAAGGMMnnVersion(_model.GetBuildVersion())})");

@@ -593,7 +593,7 @@ namespace ReportLibrary
 
                 // For the all-analyses entry, each definition is listed once, taken from the first
                 // assessed or updated analysis that has it.
-                foreach (LimitStateDefinition ls in _model.Regulations.get_RegulationCollection(_model.CurrentRegulation).LimitStateDefinitions)
+                foreach (LimitStateDefinition ls in _model.Regulations[_model.CurrentRegulation].LimitStateDefinitions)
                 {
                     bool found = false;
                     foreach (AUStatic analysis in _model.Elements.AUStatics)
@@ -618,7 +618,7 @@ namespace ReportLibrary
                     }
                 }
 
-                foreach (LimitStateDefinition ls in _model.Regulations.get_RegulationCollection(_model.CurrentRegulation).LimitStateDefinitions)
+                foreach (LimitStateDefinition ls in _model.Regulations[_model.CurrentRegulation].LimitStateDefinitions)
                 {
                     // Filter menu items for definitions no analysis provides are removed; they are
                     // never added back here.

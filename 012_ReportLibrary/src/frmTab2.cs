@@ -62,7 +62,7 @@ namespace ReportLibrary
             // model's current regulation. Each item shares one click handler, which is told apart
             // by the item's text.
             filterSL.DropDownItems.Clear();
-            foreach (LimitStateDefinition item in _model.Regulations.get_RegulationCollection(_model.CurrentRegulation).LimitStateDefinitions)
+            foreach (LimitStateDefinition item in _model.Regulations[_model.CurrentRegulation].LimitStateDefinitions)
             {
                 filterSL.DropDownItems.Add(item.Name).Click += new System.EventHandler(SLbyFilter_click);
             }

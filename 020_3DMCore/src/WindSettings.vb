@@ -101,7 +101,7 @@ Public Class WindSettings
     ''' ShoreDistance, Tr or the regulation, or later pressures use stale values.
     ''' </summary>
     Public Sub UpdateParameters()
-        If TypeOf model.Regulations.RegulationCollection(model.CurrentRegulation) Is RegulationITA18 Then
+        If model.CurrentRegulation = Regulation.RegulationType.ITA18 Then
             changeParametersToNTC2018()
         Else
             changeParametersToNTC2008()
@@ -398,7 +398,7 @@ unknownCode:
     ''' Results overwrite zVals on each call, so read zVals.p before the next call.
     ''' </summary>
     Public Sub Process(z As Single)
-        If TypeOf model.Regulations.RegulationCollection(model.CurrentRegulation) Is RegulationITA18 Then
+        If model.CurrentRegulation = Regulation.RegulationType.ITA18 Then
             zVals.ProcessNTC2018(z)
         Else
             zVals.ProcessNTC2008(z)

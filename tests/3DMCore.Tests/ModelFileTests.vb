@@ -1,0 +1,57 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports _3DMCore
+
+Public Class ModelFileTests
+
+    ' A model as MainForm builds it (the desktop constructor, then DefaultModel), with two levels,
+    ' a masonry material and a wall with one trace, saved as MainForm's Save does
+    ' (DataFile.xSaveToFile) and opened as its LoadNativeFile does (Serializer.LoadModelFromNativeFile).
+    Private Shared Function NewModel(f As Form) As Model
+        Dim m As New Model(f, New PictureBox, New Timer, New ToolStripLabel, New Timer, New Timer, New MainUISettings(New Timer, New ListView, 100),
+                           New SplitContainer, New Timer, New PictureBox, New TreeView, NewContextUI())
+        Return m
+    End Function
+
+    ' MainForm hands ContextUI its context toolbar's controls; here each is a new control of its type.
+    Private Shared Function NewContextUI() As ContextUI
+        Dim c = GetType(ContextUI).GetConstructors()(0)
+        Return CType(c.Invoke(c.GetParameters().Select(Function(p) Activator.CreateInstance(p.ParameterType)).ToArray()), ContextUI)
+    End Function
+
+    <Fact>
+    Public Sub SavedModelOpensAgainAsTheSameModel()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "t1tdm" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            m.AddLevel(300)
+            m.AddLevel(650)
+            m.Levels(1).Comment = "Primo"
+            Dim mat As New MasonryMaterial("Tufo", m, False)
+            mat.fm = 2.5F
+            m.Elements.MasonryMaterials.Add(mat)
+            Dim w As Wall = m.Elements.AddWall(1, False)
+            w.CreateReferenceSystem(0, 0, 0, 1, 0, 0, 0, 0, 1)
+            Dim sw As Boolean
+            w.AddTrace(0, 500, 0, 0, m.Levels(0), m.Levels(1), sw)
+            Dim fn As String = Path.Combine(dir, "casa.tdm")
+            Assert.True(DataFile.xSaveToFile(m, fn, True, False))
+
+            Dim m2 As Model = NewModel(f)
+            m2.PartialDefaults()
+            Assert.True(m2.Serializer.LoadModelFromNativeFile(dir, "casa.tdm"))
+            Assert.Equal("casa", m2.Name)
+            Assert.Equal(m.Levels.Count, m2.Levels.Count)
+            Assert.Equal(650.0F, m2.Levels(1).Level)
+            Assert.Equal("Primo", m2.Levels(1).Comment)
+            Assert.Equal(m.Elements.MasonryMaterials.Count, m2.Elements.MasonryMaterials.Count)
+            Assert.Equal(2.5F, CType(m2.Elements.MasonryMaterials(m2.Elements.MasonryMaterials.Count - 1), MasonryMaterial).fm)
+            Assert.Equal(m.Elements.Walls.Count, m2.Elements.Walls.Count)
+            Assert.Equal(1, m2.Elements.Walls(1).Traces.Count)
+        End Using
+    End Sub
+
+End Class
