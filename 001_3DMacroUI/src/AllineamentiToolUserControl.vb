@@ -55,7 +55,7 @@ Public Class AllineamentiToolUserControl
         _utility = utility
         'Inizializzo tutte le variabili nelle costanti
         'inizializzo
-        Me.PlumbingLine = PlumbingType.Centre
+        Me.PlumbingLine = PlumbingType.Middle
         Me.PlumbingColumn = PlumbingType.ColCentre
         ' Height is the header strip plus one alignment row plus 5 px of margin, e.g. 30 + 32 + 5
         ' = 67 with the designer sizes. It is computed from the beam row whichever rows end up
@@ -97,7 +97,7 @@ Public Class AllineamentiToolUserControl
             Call SetControlsForTexture("Floor")
             ' Texturing mode always starts from SlantedBottomRight, which checks
             ' ToolStripButtonAllineamentoSolaioX.
-            Me.TextureType = _3DMCore.FloorTexture.TextureTypes.SlantedBottomRight
+            Me.TextureType = _3DMCore.FloorTexture.TextureTypes.Single02
             Call Me.ShowTexture(Me.TextureType)
         End If
 
@@ -108,35 +108,35 @@ Public Class AllineamentiToolUserControl
     ''' </summary>
     Private Sub ShowTexture(ByVal ft As _3DMCore.FloorTexture.TextureTypes)
         Select Case ft
-            Case TextureTypes.SlantedBottomLeft
+            Case TextureTypes.Single13
                 ToolStripButtonAllineamentoSolaioY.Checked = True
                 ToolStripButtonAllineamentoSolaioX.Checked = False
                 ToolStripButtonAllineamentoDoppioX.Checked = False
                 ToolStripButtonAllineamentoDoppioY.Checked = False
                 ToolStripButtonOrdituraCustom.Checked = False
 
-            Case TextureTypes.SlantedBottomRight
+            Case TextureTypes.Single02
                 ToolStripButtonAllineamentoSolaioY.Checked = False
                 ToolStripButtonAllineamentoSolaioX.Checked = True
                 ToolStripButtonAllineamentoDoppioX.Checked = False
                 ToolStripButtonAllineamentoDoppioY.Checked = False
                 ToolStripButtonOrdituraCustom.Checked = False
 
-            Case TextureTypes.SlantedTopLeft
+            Case TextureTypes.Uniform02
                 ToolStripButtonAllineamentoSolaioX.Checked = False
                 ToolStripButtonAllineamentoSolaioY.Checked = False
                 ToolStripButtonAllineamentoDoppioX.Checked = True
                 ToolStripButtonAllineamentoDoppioY.Checked = False
                 ToolStripButtonOrdituraCustom.Checked = False
 
-            Case TextureTypes.SlantedTopRight
+            Case TextureTypes.Uniform13
                 ToolStripButtonAllineamentoSolaioX.Checked = False
                 ToolStripButtonAllineamentoSolaioY.Checked = False
                 ToolStripButtonAllineamentoDoppioX.Checked = False
                 ToolStripButtonAllineamentoDoppioY.Checked = True
                 ToolStripButtonOrdituraCustom.Checked = False
 
-            Case TextureTypes.SlantedFree
+            Case TextureTypes.Custom
                 ToolStripButtonAllineamentoSolaioX.Checked = False
                 ToolStripButtonAllineamentoSolaioY.Checked = False
                 ToolStripButtonAllineamentoDoppioX.Checked = False
@@ -249,20 +249,20 @@ Public Class AllineamentiToolUserControl
 
         'Riporta l'user control nell' i bottoni delle planline e delle columnline
         Select Case pl
-            Case PlumbingType.Left
+            Case PlumbingType.LeftOrInternal
                 ToolStripButtonAllineamentoSx.Checked = True
                 ToolStripButtonAllineamentoMidle.Checked = False
                 ToolStripButtonAllineamentoDx.Checked = False
-            Case PlumbingType.Centre
+            Case PlumbingType.Middle
                 ToolStripButtonAllineamentoSx.Checked = False
                 ToolStripButtonAllineamentoMidle.Checked = True
                 ToolStripButtonAllineamentoDx.Checked = False
-            Case PlumbingType.Right
+            Case PlumbingType.RightOrExternal
                 ToolStripButtonAllineamentoSx.Checked = False
                 ToolStripButtonAllineamentoMidle.Checked = False
                 ToolStripButtonAllineamentoDx.Checked = True
             ' Null unchecks all three beam buttons and leaves the column buttons untouched.
-            Case PlumbingType.Null
+            Case PlumbingType.NotSet
                 ToolStripButtonAllineamentoSx.Checked = False
                 ToolStripButtonAllineamentoMidle.Checked = False
                 ToolStripButtonAllineamentoDx.Checked = False
@@ -277,7 +277,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = False
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColDownLeft
+            Case PlumbingType.DownLeft
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = True
                 ToolStripButtonColDownRight.Checked = False
@@ -287,7 +287,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = False
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColDownRight
+            Case PlumbingType.DownRight
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = True
@@ -297,7 +297,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = False
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColUpLeft
+            Case PlumbingType.UpLeft
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -307,7 +307,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = False
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColUpRight
+            Case PlumbingType.UpRight
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -319,7 +319,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColMidRight.Checked = False
             ' ColMidDown checks ToolStripButtonColDownMid and ColMidUp checks
             ' ToolStripButtonColUpMid; the enum and button names put the words in opposite order.
-            Case PlumbingType.ColMidDown
+            Case PlumbingType.DownMid
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -329,7 +329,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = False
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColMidUp
+            Case PlumbingType.UpMid
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -339,7 +339,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = True
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColMidLeft
+            Case PlumbingType.MidLeft
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -349,7 +349,7 @@ Public Class AllineamentiToolUserControl
                 ToolStripButtonColUpMid.Checked = False
                 ToolStripButtonColMidLeft.Checked = True
                 ToolStripButtonColMidRight.Checked = False
-            Case PlumbingType.ColMidRight
+            Case PlumbingType.MidRight
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False

@@ -76,7 +76,7 @@ Partial Public Class CoordinateContainerControl2
         ' Reset on every call because the texture branch below replaces this caption with a
         ' different message.
         ToolStripLabel5.Text = Language.GetFromDictionary("CoordinateContainerControl", "ToolStripLabel5", "Text", "Controls")
-        If Purpose = PurposeType.PointCoord Then
+        If Purpose = PurposeType.NewInput Then
             If ft <> formatType.notDefined Then
                 SetFormatFromFilter(ft, _format, (EditingObject Is Nothing), False)
                 CFormatInput1.Enabled = True
@@ -95,21 +95,21 @@ Partial Public Class CoordinateContainerControl2
                 TableLayoutPanel1.RowStyles(1).Height = PlumbingPanelHeigth
                 ' New input always starts centred, for both line and column alignment, whatever
                 ' was selected before.
-                PlumbingLine = TDBDrawingTool.PlumbingType.Centre
-                PlumbingColumn = TDBDrawingTool.PlumbingType.Centre_Centre
+                PlumbingLine = TDBDrawingTool.PlumbingType.Middle
+                PlumbingColumn = TDBDrawingTool.PlumbingType.ColCentre
                 ShowPlumbing(PlumbingLine)
                 Select Case utility.Plumbing
-                    Case PlumbingType.Frame
+                    Case PlumbingType.DoublePlumbing
                         SetControlsForFramePlumbing(Language.GetFromDictionary("TDBDrawingToolPBFramePlane", "TDBDrawingToolPBFramePlane_Msg002"))
                         ' Frame modes check a column position as well as a line position, because
                         ' both strips are shown.
                         ShowPlumbing(PlumbingColumn)
-                    Case PlumbingType.FrameSecondPartPause
+                    Case PlumbingType.ColumnPlumbing
                         SetControlsForColumnPlumbing()
                         ShowPlumbing(PlumbingColumn)
-                    Case PlumbingType.OpenLine
+                    Case PlumbingType.LinePlumbing
                         SetControlsForOpenLinePlumbing(Language.GetFromDictionary("TDBDrawingTool", "TDBDrawingTool_Msg003"))
-                    Case PlumbingType.ClosedLine
+                    Case PlumbingType.RectPlumbing
                         SetControlsForClosedLinePlumbing(Language.GetFromDictionary("TDBDrawingTool", "TDBDrawingTool_Msg003"))
                 End Select
                 ' Set after the Select because the plumbing helpers only adjust the strips inside
@@ -128,14 +128,14 @@ Partial Public Class CoordinateContainerControl2
                 End If
                 ShowTexture(TextureType)
 
-            ElseIf utility.modeOfUseCurrent = ModeOfUseEnum.Reinforcement Then
+            ElseIf utility.modeOfUseCurrent = ModeOfUseEnum.DesignReinforcementDamage Then
                 EditAllineamenti.Visible = False
                 ' A row height of 0 collapses the alignment row in modes that have no alignment
                 ' options.
                 TableLayoutPanel1.RowStyles(1).Height = 0
                 ShowModifingFeatures(True, False)
                 SetControlsForReinforcement(Nothing)
-            ElseIf utility.modeOfUseCurrent = ModeOfUseEnum.PointDisposition Then
+            ElseIf utility.modeOfUseCurrent = ModeOfUseEnum.DesignPointDisp Then
                 EditAllineamenti.Visible = False
                 TableLayoutPanel1.RowStyles(1).Height = 0
                 SetControlForPointDisp(True)
@@ -165,13 +165,13 @@ Partial Public Class CoordinateContainerControl2
 
         EditPointDisp.Visible = show
         If show Then
-            UnitsControl1.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, "", Nothing, Nothing)
+            UnitsControl1.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, "", Nothing, Nothing)
             UnitsControl1.SetUnits(model.UnitSets.FindLen("cm"))
             UnitsControl1.Assign(1, True, 6)
             ComboBox1.Items.Clear()
             For Each cond As LoadCondition In model.Elements.LoadConditions
                 ' Only permanent and variable-by-person conditions can be picked for a point load.
-                If cond.ConditionType = LoadCondition.TypeCodeEnum.PermanentLoad Or cond.ConditionType = LoadCondition.TypeCodeEnum.VariableLoadByPerson Then
+                If cond.ConditionType = LoadCondition.TypeCodeEnum.StructuralPermanent Or cond.ConditionType = LoadCondition.TypeCodeEnum.Variable Then
                     ComboBox1.Items.Add(cond)
                 End If
             Next
@@ -309,17 +309,17 @@ Partial Public Class CoordinateContainerControl2
 
         Select Case pl
 
-            Case TDBDrawingTool.PlumbingType.Left
+            Case TDBDrawingTool.PlumbingType.LeftOrInternal
                 ToolStripButtonAllineamentoSx.Checked = True
                 ToolStripButtonAllineamentoMidle.Checked = False
                 ToolStripButtonAllineamentoDx.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Centre
+            Case TDBDrawingTool.PlumbingType.Middle
                 ToolStripButtonAllineamentoSx.Checked = False
                 ToolStripButtonAllineamentoMidle.Checked = True
                 ToolStripButtonAllineamentoDx.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Right
+            Case TDBDrawingTool.PlumbingType.RightOrExternal
                 ToolStripButtonAllineamentoSx.Checked = False
                 ToolStripButtonAllineamentoMidle.Checked = False
                 ToolStripButtonAllineamentoDx.Checked = True
@@ -331,7 +331,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonAllineamentoDx.Checked = False
 
 
-            Case TDBDrawingTool.PlumbingType.Centre_Centre
+            Case TDBDrawingTool.PlumbingType.ColCentre
                 ToolStripButtonColCentre.Checked = True
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -342,7 +342,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Column_DownLeft
+            Case TDBDrawingTool.PlumbingType.DownLeft
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = True
                 ToolStripButtonColDownRight.Checked = False
@@ -354,7 +354,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidRight.Checked = False
 
 
-            Case TDBDrawingTool.PlumbingType.Column_DownRight
+            Case TDBDrawingTool.PlumbingType.DownRight
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = True
@@ -365,7 +365,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Column_UpLeft
+            Case TDBDrawingTool.PlumbingType.UpLeft
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -376,7 +376,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Column_UpRight
+            Case TDBDrawingTool.PlumbingType.UpRight
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -387,7 +387,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Column_DownMid
+            Case TDBDrawingTool.PlumbingType.DownMid
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -398,7 +398,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidLeft.Checked = False
                 ToolStripButtonColMidRight.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Column_UpMid
+            Case TDBDrawingTool.PlumbingType.UpMid
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -411,7 +411,7 @@ Partial Public Class CoordinateContainerControl2
 
 
 
-            Case TDBDrawingTool.PlumbingType.Column_MidLeft
+            Case TDBDrawingTool.PlumbingType.MidLeft
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -422,7 +422,7 @@ Partial Public Class CoordinateContainerControl2
                 ToolStripButtonColMidLeft.Checked = True
                 ToolStripButtonColMidRight.Checked = False
 
-            Case TDBDrawingTool.PlumbingType.Column_MidRight
+            Case TDBDrawingTool.PlumbingType.MidRight
                 ToolStripButtonColCentre.Checked = False
                 ToolStripButtonColDownLeft.Checked = False
                 ToolStripButtonColDownRight.Checked = False
@@ -446,7 +446,7 @@ Partial Public Class CoordinateContainerControl2
         ' Left, Right] falls back to none.
         For Each TB_frame As Object In objs
             If TB_frame.plumbing <> Plu Then
-                Plu = TDBDrawingTool.PlumbingType.none
+                Plu = TDBDrawingTool.PlumbingType.NotSet
                 Exit For
             End If
 

@@ -101,14 +101,14 @@ Partial Public Class CoordinateContainerControl2
             ' SuspendEvent is held while the value, units and combo are filled, so handlers that
             ' honour it do not treat these as user edits.
             SuspendEvent = True
-            UnitsControl1.PrepareLen(model, UnitsControl.ValidationType.vt_num_greaterthanzero, 0.0F, 1.0F, "", Nothing, Nothing)
+            UnitsControl1.PrepareLen(model, UnitsControl.ValidationType.Positive, 0.0F, 1.0F, "", Nothing, Nothing)
             UnitsControl1.SetUnits(model.UnitSets.FindLen("cm"))
             UnitsControl1.Assign(tdbp.Value, True, 6)
             ComboBox1.Items.Clear()
             For Each Condition As _3DMCore.LoadCondition In model.Elements.LoadConditions
                 ' Only displacement-type load conditions are offered, so the load's own condition
                 ' must be one of these to appear selected.
-                If Condition.ConditionType = LoadCondition.TypeCodeEnum.LoadConsistOfPointDisp Or Condition.ConditionType = LoadCondition.TypeCodeEnum.LoadConsistOfPointDispDiagram Then
+                If Condition.ConditionType = LoadCondition.TypeCodeEnum.Displacement Or Condition.ConditionType = LoadCondition.TypeCodeEnum.UserDisplacement Then
                     ComboBox1.Items.Add(Condition)
                 End If
             Next
@@ -144,7 +144,7 @@ Partial Public Class CoordinateContainerControl2
 
     Public Sub SetCreate()
 
-        Select Case modeOfUseCurrent
+        Select Case utility.modeOfUseCurrent
             Case ModeOfUseEnum.draw_Wall_Plane
                 Label2.Text = lang3dm.Language.GetFromDictionary("TDBDrawingToolPBFramePlane", "TDBDrawingToolPBFramePlane_Msg003")
                 Label3.Text = ""
@@ -210,60 +210,60 @@ Partial Public Class CoordinateContainerControl2
     ''' </summary>
     Public Sub Enable()
         Select Case Me.Purpose
-            Case PurposeType.OPERATIONS
-                If modeOfUseCurrent = ModeOfUseEnum.create_FloorPlane Or modeOfUseCurrent = ModeOfUseEnum.create_ColumnLevels Then
+            Case PurposeType.NewInput
+                If utility.modeOfUseCurrent = ModeOfUseEnum.create_FloorPlane Or utility.modeOfUseCurrent = ModeOfUseEnum.create_ColumnLevels Then
                     ToolStripButtonAllineamentoSolaioX.Visible = True
                     ToolStripButtonAllineamentoSolaioY.Visible = True
                     ToolStripButtonAllineamentoDoppioX.Visible = True
                     ToolStripButtonAllineamentoDoppioY.Visible = True
                 End If
-            Case PurposeType.CHANGE
+            Case PurposeType.Edit
                 EditPanel.Visible = True
-                If TypeOf ModelSelector.ElementInEdit Is TDBGeometryRegion Then
-                    If PreFilterContext = BaseMain.PreFilterContextEnum.WallRegion Then
+                If TypeOf ModelManagement.ModelSelector.ElementInEdit Is TDBGeometryRegion Then
+                    If utility.PreFilterContext = BaseMain.PreFilterContextEnum.WallRegion Then
                         EditRectangleButton.Visible = True
                         EditRectangleButton.Enabled = True
-                        EditRectangleButton.Checked = modeOfUseCurrent = ModeOfUseEnum.edit_Wall_Rect
+                        EditRectangleButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.StrechObjectRect
                         EditPolylineButton.Visible = True
                         EditPolylineButton.Enabled = True
-                        EditPolylineButton.Checked = modeOfUseCurrent = ModeOfUseEnum.edit_Wall_Poly
+                        EditPolylineButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.StrechPolyObject
                         ' Regions may be moved or copied only when they are openings or mesh
                         ' conditioners.
-                        MoveButton.Visible = (CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
-                        MoveButton.Enabled = (CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
-                        MoveButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeMoveElement
-                        CopyButton.Visible = (CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
-                        CopyButton.Enabled = (CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
-                        CopyButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeCopyElement
+                        MoveButton.Visible = (CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
+                        MoveButton.Enabled = (CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
+                        MoveButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.MoveObject
+                        CopyButton.Visible = (CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
+                        CopyButton.Enabled = (CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsOpening() Or CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryRegion).IsMeshConditioner())
+                        CopyButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.CopyObject
                     End If
-                ElseIf TypeOf ModelSelector.ElementInEdit Is TDBGeometryFrame Then
+                ElseIf TypeOf ModelManagement.ModelSelector.ElementInEdit Is TDBGeometryFrame Then
                     ' In the wall-trace context a column cannot be edited as a single line, and
                     ' columns never get the break tool.
-                    EditSingleLineButton.Visible = Not (_PreFilterContext = BaseMain.PreFilterContextEnum.WallTrace And CType(ModelSelector.ElementInEdit, TDBGeometryFrame).Column)
-                    EditSingleLineButton.Enabled = Not (_PreFilterContext = BaseMain.PreFilterContextEnum.WallTrace And CType(ModelSelector.ElementInEdit, TDBGeometryFrame).Column)
-                    EditSingleLineButton.Checked = modeOfUseCurrent = ModeOfUseEnum.edit_tduLine
+                    EditSingleLineButton.Visible = Not (utility._PreFilterContext = BaseMain.PreFilterContextEnum.WallTrace And CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryFrame).Column)
+                    EditSingleLineButton.Enabled = Not (utility._PreFilterContext = BaseMain.PreFilterContextEnum.WallTrace And CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryFrame).Column)
+                    EditSingleLineButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.StrechObject
                     MoveButton.Visible = True
                     MoveButton.Enabled = True
-                    MoveButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeMoveElement
-                    BreakElementButton.Visible = Not CType(ModelSelector.ElementInEdit, TDBGeometryFrame).Column
-                    BreakElementButton.Enabled = Not CType(ModelSelector.ElementInEdit, TDBGeometryFrame).Column
-                    BreakElementButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeBreakElement
+                    MoveButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.MoveObject
+                    BreakElementButton.Visible = Not CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryFrame).Column
+                    BreakElementButton.Enabled = Not CType(ModelManagement.ModelSelector.ElementInEdit, TDBGeometryFrame).Column
+                    BreakElementButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.BreakObject
                     CopyButton.Visible = True
                     CopyButton.Enabled = True
-                    CopyButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeCopyElement
-                ElseIf TypeOf ModelSelector.ElementInEdit Is Trace Then
-                    If PreFilterContext = BaseMain.PreFilterContextEnum.WallTrace Then
+                    CopyButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.CopyObject
+                ElseIf TypeOf ModelManagement.ModelSelector.ElementInEdit Is Trace Then
+                    If utility.PreFilterContext = BaseMain.PreFilterContextEnum.WallTrace Then
                         EditSingleLineButton.Visible = True
                         EditSingleLineButton.Enabled = True
-                        EditSingleLineButton.Checked = modeOfUseCurrent = ModeOfUseEnum.edit_tduLine
+                        EditSingleLineButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.StrechObject
 
                         MoveButton.Visible = True
                         MoveButton.Enabled = True
-                        MoveButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeMoveElement
+                        MoveButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.MoveObject
 
                         BreakElementButton.Visible = True
                         BreakElementButton.Enabled = True
-                        BreakElementButton.Checked = modeOfUseCurrent = ModeOfUseEnum.modeBreakElement
+                        BreakElementButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.BreakObject
 
                         ' Copy is explicitly turned off for traces, even though it is hidden by
                         ' Disable.
@@ -271,9 +271,9 @@ Partial Public Class CoordinateContainerControl2
                         CopyButton.Enabled = False
                         CopyButton.Checked = False
                     End If
-                ElseIf TypeOf ModelSelector.ElementInEdit Is SimpleBody Then
+                ElseIf TypeOf ModelManagement.ModelSelector.ElementInEdit Is SimpleBody Then
                     EditSimpleBody.Visible = True
-                    Dim s As SimpleBody = CType(ModelSelector.ElementInEdit, SimpleBody)
+                    Dim s As SimpleBody = CType(ModelManagement.ModelSelector.ElementInEdit, SimpleBody)
                     ' AndAlso skips the rectangle test unless there are exactly four nodes. 0.01
                     ' is the tolerance passed to IsRectangle. Alignment buttons appear only for
                     ' such rectangles.
@@ -289,15 +289,15 @@ Partial Public Class CoordinateContainerControl2
                         ToolStripButtonAllineamentoDoppioY.Visible = False
                     End If
                     ' Rectangle and polyline reshaping need exactly one selected element.
-                    EditRectangleButton.Visible = (ModelSelector.ElementsSelected.Count = 1)
-                    EditRectangleButton.Enabled = (ModelSelector.ElementsSelected.Count = 1)
-                    EditRectangleButton.Checked = modeOfUseCurrent = ModeOfUseEnum.edit_Wall_Rect
-                    EditPolylineButton.Visible = (ModelSelector.ElementsSelected.Count = 1)
-                    EditPolylineButton.Enabled = (ModelSelector.ElementsSelected.Count = 1)
-                    EditPolylineButton.Checked = modeOfUseCurrent = ModeOfUseEnum.edit_Wall_Poly
-                ElseIf ModelSelector.ElementInEdit Is Nothing Then
+                    EditRectangleButton.Visible = (ModelManagement.ModelSelector.ElementsSelected.Count = 1)
+                    EditRectangleButton.Enabled = (ModelManagement.ModelSelector.ElementsSelected.Count = 1)
+                    EditRectangleButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.StrechObjectRect
+                    EditPolylineButton.Visible = (ModelManagement.ModelSelector.ElementsSelected.Count = 1)
+                    EditPolylineButton.Enabled = (ModelManagement.ModelSelector.ElementsSelected.Count = 1)
+                    EditPolylineButton.Checked = utility.modeOfUseCurrent = ModeOfUseEnum.StrechPolyObject
+                ElseIf ModelManagement.ModelSelector.ElementInEdit Is Nothing Then
                     ' With nothing in edit, the tool mode falls back to global.
-                    modeOfUseCurrent = ModeOfUseEnum.modeGlobal
+                    utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
                     ShowAllControls(False)
                 End If
                 EditPanel.AutoSize = True
@@ -314,9 +314,9 @@ Partial Public Class CoordinateContainerControl2
     Public Sub CheckEnable()
         Disable()
         Select Case Purpose
-            Case PurposeType.OPERATIONS
-            Case PurposeType.CHANGE
-                ModelSelector.SetElementInEdit()
+            Case PurposeType.NewInput
+            Case PurposeType.Edit
+                ModelManagement.ModelSelector.SetElementInEdit()
         End Select
         Enable()
     End Sub
@@ -328,13 +328,13 @@ Partial Public Class CoordinateContainerControl2
     End Sub
 
     Private Sub UpdateSimpleButtons()
-        MoveButton.Visible = Purpose = PurposeType.CHANGE
-        RotateButton.Visible = Purpose = PurposeType.CHANGE
-        EditSingleLineButton.Visible = Purpose = PurposeType.CHANGE
-        EditPolylineButton.Visible = Purpose = PurposeType.CHANGE
-        EditRectangleButton.Visible = Purpose = PurposeType.CHANGE
-        BreakElementButton.Visible = Purpose = PurposeType.CHANGE
-        CopyButton.Visible = Purpose = PurposeType.CHANGE
+        MoveButton.Visible = Purpose = PurposeType.Edit
+        RotateButton.Visible = Purpose = PurposeType.Edit
+        EditSingleLineButton.Visible = Purpose = PurposeType.Edit
+        EditPolylineButton.Visible = Purpose = PurposeType.Edit
+        EditRectangleButton.Visible = Purpose = PurposeType.Edit
+        BreakElementButton.Visible = Purpose = PurposeType.Edit
+        CopyButton.Visible = Purpose = PurposeType.Edit
         TwoTympanumButton.Visible = False
     End Sub
 
@@ -343,7 +343,7 @@ Partial Public Class CoordinateContainerControl2
     ''' </summary>
     Public Function GetDimensionX() As Single
         Dim sign As Integer = 1
-        If InsertPoint = InsertPointType.TopLeft Or InsertPoint = InsertPointType.BottomLeft Then
+        If InsertPoint = InsertPointType.UpLeft Or InsertPoint = InsertPointType.DownLeft Then
             sign = -1
         End If
         Return CurrentDimensionX * sign
@@ -354,41 +354,41 @@ Partial Public Class CoordinateContainerControl2
     ''' </summary>
     Public Function GetDimensionY() As Single
         Dim sign As Integer = 1
-        If InsertPoint = InsertPointType.BottomLeft Or InsertPoint = InsertPointType.BottomRight Then
+        If InsertPoint = InsertPointType.DownLeft Or InsertPoint = InsertPointType.DownRight Then
             sign = -1
         End If
         Return CurrentDimensionY * sign
     End Function
     Private Sub ToolStripButton8_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
-        CoordinateContainerDisposed()
-        HideCoordinateContainer()
-        ModelSelector.Unselect()
+        utility.CoordinateContainerDisposed()
+        utility.HideCoordinateContainer()
+        ModelManagement.ModelSelector.Unselect()
     End Sub
     Private Sub CFormatInput1_ValueChanged() Handles CFormatInput1.ValueChanged
         ' Format changes are applied to the selection only outside OPERATIONS. Each selected
         ' category receives the same template.
-        If Purpose <> PurposeType.OPERATIONS Then
-            If traceSelected.Count > 0 Then
+        If Purpose <> PurposeType.NewInput Then
+            If utility.traceSelected.Count > 0 Then
                 TraceOperations.ApplyTemplate(CFormatInput1.GetFormat())
             End If
-            If TDBRegionSelected.Count > 0 Then
+            If utility.TDBRegionSelected.Count > 0 Then
                 RegionOperations.ApplyTemplate(CFormatInput1.GetFormat())
             End If
-            If floorSelected.Count > 0 Then
+            If utility.floorSelected.Count > 0 Then
                 SimpleBodyOperations.ApplyTemplate(CFormatInput1.GetFormat())
             End If
-            If GframeSelected.Count > 0 Then
+            If utility.GframeSelected.Count > 0 Then
                 GFrameOperations.ApplyTemplate(CFormatInput1.GetFormat())
             End If
-            If PointLoadSelected.Count > 0 Then
+            If utility.PointLoadSelected.Count > 0 Then
                 PointLoadOperations.ApplyTemplate(CFormatInput1.GetFormat())
             End If
             ' Recolouring is needed only when colour follows format. Otherwise the existing
             ' colours stay valid.
-            If _frm.ColorCriterion = TDB.ColorCriteria.by_format Then
-                SetColorCriterion(TDB.ColorCriteria.by_format, False)
+            If utility._frm.ColorCriterion = TDB.ColorCriteria.Format Then
+                utility.SetColorCriterion(TDB.ColorCriteria.Format, False)
             End If
-            _frm.ExPictureBox1.Refresh()
+            utility._frm.ExPictureBox1.Refresh()
         End If
     End Sub
     Private Sub CFormatInput2_ValueChanged() Handles CFormatInput2.ValueChanged
@@ -428,11 +428,11 @@ Partial Public Class CoordinateContainerControl2
     Private Sub MoveTool()
         MoveButton.Checked = Not MoveButton.Checked
         If MoveButton.Checked Then
-            modeOfUseCurrent = ModeOfUseEnum.modeMoveElement
+            utility.modeOfUseCurrent = ModeOfUseEnum.MoveObject
         Else
-            modeOfUseCurrent = ModeOfUseEnum.modeGlobal
+            utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
         End If
-        UpdatePictureBox()
+        utility.UpdatePictureBox()
     End Sub
 
     Private Sub CopyButton_Click(sender As Object, e As EventArgs) Handles CopyButton.Click
@@ -443,13 +443,13 @@ Partial Public Class CoordinateContainerControl2
     Private Sub CopyTool()
         CopyButton.Checked = Not CopyButton.Checked
         If CopyButton.Checked Then
-            modeOfUseCurrent = ModeOfUseEnum.modeCopyElement
+            utility.modeOfUseCurrent = ModeOfUseEnum.CopyObject
         Else
-            modeOfUseCurrent = ModeOfUseEnum.modeGlobal
+            utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
             ' Leaving copy mode discards the temporary nodes created for placing copies.
             ModelDesigner.ClearTempNodes()
         End If
-        UpdatePictureBox()
+        utility.UpdatePictureBox()
     End Sub
 
 
@@ -482,45 +482,45 @@ Partial Public Class CoordinateContainerControl2
     Private Sub ActivateEditSingleTool()
         EditSingleLineButton.Checked = Not EditSingleLineButton.Checked
         If EditSingleLineButton.Checked Then
-            modeOfUseCurrent = ModeOfUseEnum.edit_tduLine
+            utility.modeOfUseCurrent = ModeOfUseEnum.StrechObject
         Else
-            modeOfUseCurrent = ModeOfUseEnum.modeGlobal
+            utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
         End If
-        UpdatePictureBox()
+        utility.UpdatePictureBox()
     End Sub
 
     Private Sub ActivateEditPolyTool()
         EditPolylineButton.Checked = Not EditPolylineButton.Checked
         If EditPolylineButton.Checked Then
-            modeOfUseCurrent = ModeOfUseEnum.edit_Wall_Poly
+            utility.modeOfUseCurrent = ModeOfUseEnum.StrechPolyObject
         Else
             ' Leaving polyline editing reloads the first selected floor's texture and properties,
             ' so the panel reflects the edited shape.
-            modeOfUseCurrent = ModeOfUseEnum.modeGlobal
-            If floorSelected IsNot Nothing AndAlso floorSelected.Count > 0 Then
+            utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
+            If utility.floorSelected IsNot Nothing AndAlso utility.floorSelected.Count > 0 Then
                 Enable()
-                ShowTexture(floorSelected(0))
-                SimpleBodyPropertyUserControl1.Init(floorSelected(0), _frm)
+                ShowTexture(utility.floorSelected(0))
+                SimpleBodyPropertyUserControl1.Init(utility.floorSelected(0), utility._frm)
             End If
         End If
-        UpdatePictureBox()
+        utility.UpdatePictureBox()
     End Sub
 
     Private Sub ActivateEditRectangleTool()
         EditRectangleButton.Checked = Not EditRectangleButton.Checked
         If EditRectangleButton.Checked Then
-            modeOfUseCurrent = ModeOfUseEnum.edit_Wall_Rect
+            utility.modeOfUseCurrent = ModeOfUseEnum.StrechObjectRect
         Else
             ' Same refresh as for polyline editing, for the first selected floor.
-            modeOfUseCurrent = ModeOfUseEnum.modeGlobal
-            If floorSelected IsNot Nothing AndAlso floorSelected.Count > 0 Then
+            utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
+            If utility.floorSelected IsNot Nothing AndAlso utility.floorSelected.Count > 0 Then
                 Enable()
-                ShowTexture(floorSelected(0))
-                SimpleBodyPropertyUserControl1.Init(floorSelected(0), _frm)
+                ShowTexture(utility.floorSelected(0))
+                SimpleBodyPropertyUserControl1.Init(utility.floorSelected(0), utility._frm)
             End If
 
         End If
-        UpdatePictureBox()
+        utility.UpdatePictureBox()
     End Sub
 
     Private Sub ToolStripButton5_Click(sender As Object, e As EventArgs) Handles ToolStripButton5.Click

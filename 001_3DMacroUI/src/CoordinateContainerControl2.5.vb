@@ -28,7 +28,7 @@ Partial Public Class CoordinateContainerControl2
     Private Sub SetPlumbingLine(ByVal pl As TDBDrawingTool.PlumbingType)
         PlumbingLine = pl
         ShowPlumbing(pl)
-        If Purpose = PurposeType.CHANGE Then
+        If Purpose = PurposeType.Edit Then
             ModelManagement.TraceOperations.ApplyPlumbing(pl)
             ModelManagement.GFrameOperations.ApplyPlumbing(pl)
             RefreshPlan()
@@ -36,15 +36,15 @@ Partial Public Class CoordinateContainerControl2
     End Sub
 
     Private Sub ToolStripButtonAllineamentoSx_Click(sender As Object, e As EventArgs) Handles ToolStripButtonAllineamentoSx.Click
-        SetPlumbingLine(TDBDrawingTool.PlumbingType.Left)
+        SetPlumbingLine(TDBDrawingTool.PlumbingType.LeftOrInternal)
     End Sub
 
     Private Sub ToolStripButtonAllineamentoMidle_Click(sender As Object, e As EventArgs) Handles ToolStripButtonAllineamentoMidle.Click
-        SetPlumbingLine(TDBDrawingTool.PlumbingType.Centre)
+        SetPlumbingLine(TDBDrawingTool.PlumbingType.Middle)
     End Sub
 
     Private Sub ToolStripButtonAllineamentoDx_Click(sender As Object, e As EventArgs) Handles ToolStripButtonAllineamentoDx.Click
-        SetPlumbingLine(TDBDrawingTool.PlumbingType.Right)
+        SetPlumbingLine(TDBDrawingTool.PlumbingType.RightOrExternal)
     End Sub
 
 #End Region
@@ -54,46 +54,46 @@ Partial Public Class CoordinateContainerControl2
     Private Sub SetPlumbingColumn(ByVal pl As TDBDrawingTool.PlumbingType)
         PlumbingColumn = pl
         ShowPlumbing(pl)
-        If Purpose = PurposeType.CHANGE Then
+        If Purpose = PurposeType.Edit Then
             ModelManagement.GFrameOperations.ApplyPlumbing(pl)
             RefreshPlan()
         End If
     End Sub
 
     Private Sub ToolStripButtonColCentre_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColCentre.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Centre_Centre)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.ColCentre)
     End Sub
 
     Private Sub ToolStripButtonColDownLeft_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColDownLeft.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_DownLeft)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.DownLeft)
     End Sub
 
     Private Sub ToolStripButtonColDownMid_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColDownMid.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_DownMid)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.DownMid)
     End Sub
 
     Private Sub ToolStripButtonColDownRight_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColDownRight.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_DownRight)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.DownRight)
     End Sub
 
     Private Sub ToolStripButtonColMidLeft_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColMidLeft.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_MidLeft)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.MidLeft)
     End Sub
 
     Private Sub ToolStripButtonColMidRight_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColMidRight.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_MidRight)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.MidRight)
     End Sub
 
     Private Sub ToolStripButtonColUpLeft_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColUpLeft.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_UpLeft)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.UpLeft)
     End Sub
 
     Private Sub ToolStripButtonColUpMid_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColUpMid.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_UpMid)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.UpMid)
     End Sub
 
     Private Sub ToolStripButtonColUpRight_Click(sender As Object, e As EventArgs) Handles ToolStripButtonColUpRight.Click
-        SetPlumbingColumn(TDBDrawingTool.PlumbingType.Column_UpRight)
+        SetPlumbingColumn(TDBDrawingTool.PlumbingType.UpRight)
     End Sub
 
     Private Sub ToolStripButtonCol_MouseDown(sender As Object, e As MouseEventArgs) Handles ToolStripButtonColCentre.MouseDown, ToolStripButtonColDownLeft.MouseDown, ToolStripButtonColDownMid.MouseDown, ToolStripButtonColDownRight.MouseDown,
@@ -110,7 +110,7 @@ Partial Public Class CoordinateContainerControl2
     ''' </summary>
     Private Sub SetTexture(ByVal tt As FloorTexture.TextureTypes)
         TextureType = tt
-        If Purpose = PurposeType.CHANGE Then
+        If Purpose = PurposeType.Edit Then
             ModelManagement.SimpleBodyOperations.ApplyTexture(tt)
             RefreshPlan()
         End If
@@ -149,11 +149,11 @@ Partial Public Class CoordinateContainerControl2
         DeactiveEditButtons(BreakElementButton)
         BreakElementButton.Checked = Not BreakElementButton.Checked
         If BreakElementButton.Checked Then
-            modeOfUseCurrent = ModeOfUseEnum.modeBreakElement
+            utility.modeOfUseCurrent = ModeOfUseEnum.BreakObject
         Else
-            modeOfUseCurrent = ModeOfUseEnum.modeGlobal
+            utility.modeOfUseCurrent = ModeOfUseEnum.SelectByClick
         End If
-        UpdatePictureBox()
+        utility.UpdatePictureBox()
     End Sub
 
 #End Region

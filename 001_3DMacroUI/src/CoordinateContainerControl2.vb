@@ -16,8 +16,8 @@ Partial Public Class CoordinateContainerControl2
     Friend WithEvents ToolStripButtonAllineamentoMidle As ToolStripButton
     Friend WithEvents ToolStripButtonAllineamentoDx As ToolStripButton
     Friend WithEvents ToolStripLabel7 As ToolStripLabel
-    Friend WithEvents EditFormato As Panel
-    Friend WithEvents EditSimpleBody As Panel
+    Friend WithEvents EditFormato As System.Windows.Forms.Panel
+    Friend WithEvents EditSimpleBody As System.Windows.Forms.Panel
     Friend WithEvents ToolStrip5 As ToolStrip
     Friend WithEvents ToolStripLabel4 As ToolStripLabel
     Friend WithEvents ToolStripButton27 As ToolStripButton
@@ -30,11 +30,11 @@ Partial Public Class CoordinateContainerControl2
     Friend WithEvents ToolStripButtonOrdituraCustom As ToolStripButton
     Friend WithEvents TableLayoutPanelAllineamenti As TableLayoutPanel
     Friend WithEvents SimpleBodyPropertyUserControl1 As SimpleBodyPropertyUserControl
-    Friend WithEvents EditRinforzi As Panel
+    Friend WithEvents EditRinforzi As System.Windows.Forms.Panel
     Friend WithEvents ReinforcementToolUserControl1 As ReinforcementToolUserControl2
     Friend WithEvents CopyButton As ToolStripButton
-    Friend WithEvents Panel1 As Panel
-    Friend WithEvents EditPointDisp As Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents EditPointDisp As System.Windows.Forms.Panel
     Friend WithEvents UnitsControl1 As _3DMCore.UnitsControl
     Friend WithEvents Label1 As Label
     Friend WithEvents ComboBox1 As ComboBox

@@ -20,7 +20,7 @@ Public Class ElementGroupResponseForm
         InitializeComponent()
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
-        ApplyThemeToControl(Me, False, False)
+        ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
 
     End Sub
     Public Sub Prepare(ByVal m As Model)
@@ -32,20 +32,20 @@ Public Class ElementGroupResponseForm
         ComboBoxSelezionaGruppi.Items.Add(tmp)
         tmp = "Tutti"
         ComboBoxSelezionaGruppi.Items.Add(tmp)
-        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Node)
+        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.NodeMurario)
 
         ComboBoxSelezionaGruppi.Items.Add(tmp)
-        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Panel)
+        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.MaschioMurario)
         ComboBoxSelezionaGruppi.Items.Add(tmp)
         tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Interface)
         ComboBoxSelezionaGruppi.Items.Add(tmp)
-        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Line)
+        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Trave)
         ComboBoxSelezionaGruppi.Items.Add(tmp)
-        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Wall)
+        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.MaschioMurario)
         ComboBoxSelezionaGruppi.Items.Add(tmp)
-        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Spandrel)
+        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.FasciaMuraria)
         ComboBoxSelezionaGruppi.Items.Add(tmp)
-        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.Lintel)
+        tmp = ElementGroup.TypeGroupString(ElementGroup.TypeGroupEnum.FasciaMuraria)
         ComboBoxSelezionaGruppi.Items.Add(tmp)
 
         ComboBoxSelezionaGruppi.DropDownStyle = ComboBoxStyle.DropDownList
@@ -58,12 +58,12 @@ Public Class ElementGroupResponseForm
         Dim idx As Integer
         ' The modal analysis is offered only when solved, while static analyses are offered when
         ' solved or unsolved.
-        If model.Elements.AUModal.CurrentState = AState.Solved Then
+        If model.Elements.AUModal.CurrentState = Analysis.anExec Then
             idx = Column1.Items.Add(model.Elements.AUModal.Name)
             analyses.Add(idx, model.Elements.AUModal)
         End If
         For Each item As AUStatic In model.Elements.AUStatics
-            If item.CurrentState = AState.Unsolved OrElse item.CurrentState = AState.Solved Then
+            If item.CurrentState = Analysis.anNotExec OrElse item.CurrentState = Analysis.anExec Then
                 idx = Column1.Items.Add(item.Name)
                 analyses.Add(idx, item)
             End If
@@ -141,7 +141,7 @@ Public Class ElementGroupResponseForm
                 End If
             Next
             If groups.Count = 0 Then
-                MessageBox.Show("Nessun gruppo selezionato", "3DMacro")
+                System.Windows.Forms.MessageBox.Show("Nessun gruppo selezionato", "3DMacro")
                 Exit Sub
             End If
             ' Check Table selected
@@ -153,12 +153,12 @@ Public Class ElementGroupResponseForm
             Next
 
             If tbls.Count = 0 Then
-                MessageBox.Show("Nessuna tabella selezionata", "3DMacro")
+                System.Windows.Forms.MessageBox.Show("Nessuna tabella selezionata", "3DMacro")
                 Exit Sub
             End If
             If Not bInput Then
                 If bOutput AndAlso DataGridView1.Rows.Count = 1 Then
-                    MessageBox.Show("Nessuna analisi selezionata", "3DMacro")
+                    System.Windows.Forms.MessageBox.Show("Nessuna analisi selezionata", "3DMacro")
                     Exit Sub
                 End If
             End If

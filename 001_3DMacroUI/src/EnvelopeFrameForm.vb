@@ -43,8 +43,8 @@ Public Class EnvelopeFrameForm
         ExDataGridView2.ReadOnly = False
         For i = 0 To f.Model.Elements.AUStatics.Count - 1
             Dim e As AUStatic = f.Model.Elements.AUStatics.AUStaticCollection(i)
-            If (e.CurrentState = Analysis.StateEnum.Executed Or _
-                e.CurrentState = Analysis.StateEnum.ExecutedWithWarnings) Then
+            If (e.CurrentState = Analysis.anExec Or _
+                e.CurrentState = Analysis.anIncomplete) Then
 
                 ' Every executed analysis starts checked, so it is included by default.
                 ExDataGridView2.Rows.Add(New Object() {True, e.Name})

@@ -560,7 +560,7 @@ Public Class ExPictureBox2
                 Me.Cursor = ThemeManagementUI.CustomCursors.CursorDrawFloorPolygon2
             Case ModeOfUseEnum.DRAW
                 Me.Cursor = ThemeManagementUI.CustomCursors.CursorDraw2
-            Case ModeOfUseEnum.DrawOpening
+            Case ModeOfUseEnum.DesignOpening
                 Me.Cursor = ThemeManagementUI.CustomCursors.CursorDrawOpening
             Case ModeOfUseEnum.PasteFormat
                 ' The wait cursor shows while no source format has been picked yet.

@@ -1067,7 +1067,7 @@ Partial Public Class ExcelOutputManager
                         pan = savePan
                         ' Moments on Down or Up edges change sign before summing; moments on
                         ' every other edge keep the sign GetNM returned.
-                        If pan.EdgePosition(i1) = _3DMCore.Panel.EdgePositionEnum.Down Or pan.EdgePosition(i1) = _3DMCore.Panel.EdgePositionEnum.Up Then
+                        If pan.EdgePosition(i1) = _3DMCore.Panel.EdgePositionEnum.Lower Or pan.EdgePosition(i1) = _3DMCore.Panel.EdgePositionEnum.Upper Then
                             MR_ = -MR_
                         Else
                             MR_ = MR_
@@ -1267,7 +1267,7 @@ Partial Public Class ExcelOutputManager
 
 
                     ' Only wall and lintel groups are written to this table.
-                    If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.WALLS_GROUP OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.LINTEL_GROUP Then
+                    If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.MaschioMurario OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.FasciaMuraria Then
 
                         tot = tot + 1
                         ProgressBar1.Invoke(Sub()
@@ -1326,7 +1326,7 @@ Partial Public Class ExcelOutputManager
 
                         For Each group As _3DMCore.ElementGroup In Me.groups
 
-                            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.WALLS_GROUP OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.LINTEL_GROUP Then
+                            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.MaschioMurario OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.FasciaMuraria Then
 
                                 If group.Panels.CountMasonry > 0 Then
 
@@ -1481,7 +1481,7 @@ Partial Public Class ExcelOutputManager
         ' maschio selects the pair of sides along the element's axis. It is 0 for walls (sides
         ' 0 and 2, bottom and top) and 1 for lintels (sides 1 and 3, XMax and XMin).
         Dim maschio As Integer = 0
-        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.LINTEL_GROUP Then
+        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.FasciaMuraria Then
             maschio = 1
         End If
 
@@ -1617,7 +1617,7 @@ Partial Public Class ExcelOutputManager
             status = "***"
         End If
 
-        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.WALLS_GROUP Then
+        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.MaschioMurario Then
             ' Moments are written multiplied by 10 to match the kNmm header, turning the kN*cm
             ' value that SollLati reports into kN*mm: 25 becomes 250. Walls report DriftH and
             ' lintels report DriftB.
@@ -2062,7 +2062,7 @@ Partial Public Class ExcelOutputManager
                                             End Sub)
 
 
-                        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.STEELBEAM_GROUP OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.CONCRETEBEAM_GROUP Then
+                        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Trave OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Colonna Then
 
                             For Each frame As _3DMCore.Frame In group.Frames
 
@@ -2089,7 +2089,7 @@ Partial Public Class ExcelOutputManager
                                         ' y-shear and z-bending terms, with "-" elsewhere. Any
                                         ' other behaviour fills only the axial terms. The row
                                         ' width stays 16 in every case.
-                                        If frame.GetBehaviour() = _3DMCore.FiberBeamTypeEnum.BEAM_3D Then
+                                        If frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.F3D Then
                                             Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
                                                             frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
                                                             frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), frame.CurrentZShearingExternal(i),
@@ -2098,7 +2098,7 @@ Partial Public Class ExcelOutputManager
                                                             frame.CurrentMomentYBendingExternal(i), frame.CurrentMomentZBendingExternal(i),
                                                             hinge)
 
-                                        ElseIf frame.GetBehaviour() = _3DMCore.FiberBeamTypeEnum.WALL_FRAME_R Then
+                                        ElseIf frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.BH Then
                                             Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
                                                             frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
                                                             frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), "-",
@@ -2151,7 +2151,7 @@ Partial Public Class ExcelOutputManager
 
                         For Each group As _3DMCore.ElementGroup In Me.groups
 
-                            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.STEELBEAM_GROUP OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.CONCRETEBEAM_GROUP Then
+                            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Trave OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Colonna Then
 
                                 hinge = "E"
 
@@ -2166,9 +2166,9 @@ Partial Public Class ExcelOutputManager
                                             hinge = "E"
 
                                             ' Here hinges are looked up only for behaviours
-                                            ' ordered after TRUSS in FiberBeamTypeEnum; other
+                                            ' ordered after Truss in FrameTemplate.BehaviourType; other
                                             ' frames keep "E".
-                                            If frame.GetBehaviour() > _3DMCore.FiberBeamTypeEnum.TRUSS Then
+                                            If frame.GetBehaviour() > _3DMCore.FrameTemplate.BehaviourType.Truss Then
 
                                                 If i = 0 Then
                                                     ph1 = frame.CreatePlasticHinge(0, centerPoint)
@@ -2182,7 +2182,7 @@ Partial Public Class ExcelOutputManager
 
                                             End If
 
-                                            If frame.GetBehaviour() = _3DMCore.FiberBeamTypeEnum.BEAM_3D Then
+                                            If frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.F3D Then
                                                 Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
                                                                 frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
                                                                 frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), frame.CurrentZShearingExternal(i),
@@ -2191,7 +2191,7 @@ Partial Public Class ExcelOutputManager
                                                                 frame.CurrentMomentYBendingExternal(i), frame.CurrentMomentZBendingExternal(i),
                                                                 hinge)
 
-                                            ElseIf frame.GetBehaviour() = _3DMCore.FiberBeamTypeEnum.WALL_FRAME_R Then
+                                            ElseIf frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.BH Then
                                                 Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
                                                                 frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
                                                                 frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), "-",
@@ -2269,7 +2269,7 @@ Partial Public Class ExcelOutputManager
                                                 ProgressBar1.Value = 100 * tot / nGr
                                             End Sub)
 
-                        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.STEELBEAM_GROUP OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.CONCRETEBEAM_GROUP Then
+                        If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Trave OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Colonna Then
                             hinge = "E"
                             For Each frame As _3DMCore.Frame In group.Frames
                                 If Not frame.FoundationBeam Then
@@ -2325,7 +2325,7 @@ Partial Public Class ExcelOutputManager
 
                         For Each group As _3DMCore.ElementGroup In Me.groups
 
-                            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.STEELBEAM_GROUP OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.CONCRETEBEAM_GROUP Then
+                            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Trave OrElse group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Colonna Then
                                 hinge = "E"
                                 For Each frame As _3DMCore.Frame In group.Frames
                                     If Not frame.FoundationBeam Then

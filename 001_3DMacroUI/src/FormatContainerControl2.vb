@@ -265,10 +265,10 @@ item_trovato:
                     reps = model.Elements.FrameTemplates
                 Case formatType.generic_frame
                     reps = model.Elements.FrameTemplates
-                    cond = PastableFormat.FormatConditionEnum.not_pilastro
+                    cond = PastableFormat.FormatConditionEnum.NotColumn
                 Case formatType.pilastro
                     reps = model.Elements.FrameTemplates
-                    cond = PastableFormat.FormatConditionEnum.pilastro
+                    cond = PastableFormat.FormatConditionEnum.Column
                 Case formatType.foundation
                     reps = model.Elements.FoundationTemplates
                 Case formatType.nlink
@@ -413,7 +413,7 @@ item_trovato:
     End Sub
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
-        utility._frm.ColorCriterion = TDB.ColorCriteria.Normal
+        utility._frm.ColorCriterion = TDB.ColorCriteria.None
         utility.FormatContainerDisposed()
     End Sub
     'setta la label sulla barra che e' stato selezionato con il dropdownbutton

@@ -91,10 +91,10 @@ Public Class FormatToolUserControl
                 ' enabled.
                 Select Case tdb.Type
 
-                    Case TDBObject.TDBObjectType.GeometryRegion, TDBObject.TDBObjectType.GeometryBase
+                    Case TDBObject.TDBObjectType.RegionGeometry, TDBObject.TDBObjectType.BaseClass
 
                         ' Openings take no format, so the whole panel is hidden.
-                        If tdb.Type = TDBObject.TDBObjectType.GeometryRegion AndAlso CType(tdb, TDBGeometryRegion).IsOpening Then
+                        If tdb.Type = TDBObject.TDBObjectType.RegionGeometry AndAlso CType(tdb, TDBGeometryRegion).IsOpening Then
 
                             EditFormato.Visible = False
 
@@ -104,15 +104,15 @@ Public Class FormatToolUserControl
 
                         End If
 
-                    Case TDBObject.TDBObjectType.GeometryLine, TDBObject.TDBObjectType.GeometryLine3D, TDBObject.TDBObjectType.GeometryPath
+                    Case TDBObject.TDBObjectType.PlanLine, TDBObject.TDBObjectType.ObjectLine, TDBObject.TDBObjectType.MeshLine
 
                         SetFormatFromFilter(Purpose, modeOfUseCurrent, Model, formatType.formatLine, tdb.Format, False, False)
 
-                    Case TDBObject.TDBObjectType.SimpleBody
+                    Case TDBObject.TDBObjectType.Floor
 
                         SetFormatFromFilter(Purpose, modeOfUseCurrent, Model, formatType.formatBody, tdb.Format, False, False)
 
-                    Case TDBObject.TDBObjectType.TDBGeometryFrame
+                    Case TDBObject.TDBObjectType.FrameGeometry
 
                         SetFormatFromFilter(Purpose, modeOfUseCurrent, Model, 101, tdb.Format, False, False)
 

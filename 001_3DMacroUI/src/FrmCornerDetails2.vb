@@ -20,13 +20,13 @@ Public Class frmCornerDetails2
 
         Select Case ii.Ammors
 
-            Case TDBIntersectionInfo.AmmorsEnum.Standard
+            Case TDBIntersectionInfo.AmmorsEnum.Ineffective
                 RadioButton4.Checked = True
 
-            Case TDBIntersectionInfo.AmmorsEnum.Full
+            Case TDBIntersectionInfo.AmmorsEnum.Perfect
                 RadioButton5.Checked = True
 
-            Case TDBIntersectionInfo.AmmorsEnum.Personalized
+            Case TDBIntersectionInfo.AmmorsEnum.Custom
                 RadioButton6.Checked = True
 
         End Select
@@ -112,20 +112,20 @@ Public Class frmCornerDetails2
         With IntersectionInfo
 
             If RadioButton4.Checked Then
-                If .Ammors <> TDBIntersectionInfo.AmmorsEnum.Standard Then IsModified = True
-                .Ammors = TDBIntersectionInfo.AmmorsEnum.Standard
+                If .Ammors <> TDBIntersectionInfo.AmmorsEnum.Ineffective Then IsModified = True
+                .Ammors = TDBIntersectionInfo.AmmorsEnum.Ineffective
 
             ElseIf RadioButton5.Checked Then
-                If .Ammors <> TDBIntersectionInfo.AmmorsEnum.Full Then IsModified = True
-                .Ammors = TDBIntersectionInfo.AmmorsEnum.Full
+                If .Ammors <> TDBIntersectionInfo.AmmorsEnum.Perfect Then IsModified = True
+                .Ammors = TDBIntersectionInfo.AmmorsEnum.Perfect
 
             Else
-                If .Ammors <> TDBIntersectionInfo.AmmorsEnum.Personalized Then IsModified = True
-                .Ammors = TDBIntersectionInfo.AmmorsEnum.Personalized
+                If .Ammors <> TDBIntersectionInfo.AmmorsEnum.Custom Then IsModified = True
+                .Ammors = TDBIntersectionInfo.AmmorsEnum.Custom
 
             End If
 
-            If .Ammors = TDBIntersectionInfo.AmmorsEnum.Personalized Then
+            If .Ammors = TDBIntersectionInfo.AmmorsEnum.Custom Then
                 ' Each stored quality is compared with slider/100, so a value off the 0.01 grid
                 ' reads as changed even if untouched. For example, 0.755 shows as 75 and is saved
                 ' as 0.75.

@@ -299,13 +299,13 @@ Partial Public Class frmPlanBuilder2
             ' labels can switch to their modify texts at once.
             If selectedRegion.Finishment IsNot Nothing Then
                 Select Case selectedRegion.Finishment.Finishment
-                    Case OpeningFinishment.FinishmentEnum.Architrove
+                    Case OpeningFinishment.FinishmentEnum.Architrave
                         CreaArchitraveToolStripMenuItem.Text = Language.GetFromDictionary("frmPlanBuilder", "CreaArchitraveToolStripMenuItem_mod", "Text", "Controls")
-                    Case OpeningFinishment.FinishmentEnum.Framing
+                    Case OpeningFinishment.FinishmentEnum.Surrounding
                         CreaCerchiaturaToolStripMenuItem.Text = Language.GetFromDictionary("frmPlanBuilder", "CreaCerchiaturaToolStripMenuItem_mod", "Text", "Controls")
                 End Select
             End If
-            If selectedRegion.Finishment2 IsNot Nothing AndAlso selectedRegion.Finishment2.Finishment = OpeningFinishment.FinishmentEnum.Arch Then
+            If selectedRegion.Finishment2 IsNot Nothing AndAlso selectedRegion.Finishment2.Finishment = OpeningFinishment.FinishmentEnum.ArchOnTop Then
                 CreaArcoToolStripMenuItem.Text = Language.GetFromDictionary("frmPlanBuilder", "CreaArcoToolStripMenuItem_mod", "Text", "Controls")
             End If
         End If
@@ -401,7 +401,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
     Private Sub ToolStripDropDownButton1_Click(sender As Object, e As EventArgs) Handles ToolStripDropDownButton1.Click
         ' In postprocess1 mode, opening the snap dropdown switches colouring to by materials.
-        If utility.modeOfUseCurrent = ModeOfUseEnum.postprocess1 Then utility.SetColorCriterion(TDB.ColorCriteria.ByMaterials, False)
+        If utility.modeOfUseCurrent = ModeOfUseEnum.postprocess1 Then utility.SetColorCriterion(TDB.ColorCriteria.Format, False)
         ToolStrip1.Refresh()
     End Sub
     Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
@@ -416,9 +416,9 @@ Partial Public Class frmPlanBuilder2
     End Sub
     Private Sub UpdateSnapButtons()
         SetSnapSetting(BaseLyr.SnapTypeEnum.ENDPOINT, EstremitàToolStripMenuItem.Checked)
-        SetSnapSetting(BaseLyr.SnapTypeEnum.CENTER, CentraleToolStripMenuItem.Checked)
-        SetSnapSetting(BaseLyr.SnapTypeEnum.NEAR, VicinoToolStripMenuItem.Checked)
-        SetSnapSetting(BaseLyr.SnapTypeEnum.INTERSECTION, IncrocioToolStripMenuItem.Checked)
+        SetSnapSetting(BaseLyr.SnapTypeEnum.MidlePoint, CentraleToolStripMenuItem.Checked)
+        SetSnapSetting(BaseLyr.SnapTypeEnum.NearPoint, VicinoToolStripMenuItem.Checked)
+        SetSnapSetting(BaseLyr.SnapTypeEnum.IntersectionPoint, IncrocioToolStripMenuItem.Checked)
         ' Grid snap is always on, whatever the menu shows.
         SetSnapSetting(BaseLyr.SnapTypeEnum.GRID, True)
     End Sub

@@ -23,7 +23,7 @@ Module Main
 
     Private versionCode As VersionCodeEnum
     Private isRunningAppDoEvents As Boolean
-    Private tr As Threading.Thread
+    Friend tr As Threading.Thread
 
 
     Sub Main()
@@ -32,7 +32,7 @@ Module Main
         Call CheckCompatibilityFlags()
         Application.EnableVisualStyles()
         Dim MyUser As New UserInfo
-        licenseController.Init()
+        BaseMain.licenseController.Init()
 
         MyUser.CheckVersion()
         ' Without administrator rights, both questions must be answered Yes to continue. Any
@@ -58,7 +58,7 @@ Module Main
         End If
 
         ' demo or standard license check
-        Demo = Not licenseController.isLicenseValid(False)
+        Demo = Not BaseMain.licenseController.isLicenseValid(False)
 
         ' set the language and the session dll directory
         Call SetPathSessionDir(Application.StartupPath, If(u.LicenseActive,
@@ -177,7 +177,7 @@ Module Main
 
         If ThisSoftware = SoftwareEnum.s3DMVuln Then
             frmVuln = New PushsetUI.frmPOvr18
-            Dim vc As New Model(frmVuln)
+            Dim vc As New Model(CType(frmVuln, Form))
             CType(frmVuln, PushsetUI.frmPOvr18).Prepare(vc, Nothing, Nothing, Nothing)
             CType(frmVuln, PushsetUI.frmPOvr18).CGraph1.Prepare(Color.LightYellow, "spostamento (cm)",
                                                                 "coeff. di taglio alla base", False, True,
@@ -228,7 +228,7 @@ Module Main
             SolverDllNotFound = False
             ' A result of "n/d" is treated as a missing solver DLL. The error is shown, but
             ' the run dialog still opens.
-            If GetSolverVersion("") = "n/d" Then
+            If DLLCaller.GetSolverVersion("") = "n/d" Then
 
                 SolverDllNotFound = True
                 tr.Abort()
@@ -256,7 +256,7 @@ Module Main
             End If        ' Apertura del programma di pre e post processing
         Else
             Application.DoEvents()
-            If GetSolverVersion("") = "n/d" Then
+            If DLLCaller.GetSolverVersion("") = "n/d" Then
                 StopSplash = True
                 SolverDllNotFound = True
                 tr = New Thread(AddressOf ShowSplashScreen)

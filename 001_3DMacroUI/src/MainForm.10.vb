@@ -33,7 +33,7 @@ Partial Public Class MainForm
         If utility.SimpleBodyErrorStateCheck AndAlso utility.SimpleBodyErrorNode Then
             ' Masonry models also need CheckSuperpositionColumnCorner to pass. Any failed check
             ' ends the run before passive mode is entered.
-            If model.Behaviour = Model.BehaviourType.Masonry AndAlso Not CheckSuperpositionColumnCorner() Then Exit Sub
+            If model.Behaviour = Model.BehaviourType.InPlane AndAlso Not CheckSuperpositionColumnCorner() Then Exit Sub
             If Not utility.CheckGroupElemetsForNTC18() Then Exit Sub
 
             If Not ToolStripButton37.Checked OrElse Not ToolStripButton38.Checked Then
@@ -42,7 +42,7 @@ Partial Public Class MainForm
 
             Dim CurrentModelFileName As String = ""
 
-            Dim SeismicLevels As List(Of SeismicLevel) = model.GetSeismicLevels
+            model.GetSeismicLevels()
 
             ' The view stays passive while the vulnerability form is open and is made active again
             ' after it returns.

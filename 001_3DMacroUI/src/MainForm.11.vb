@@ -29,7 +29,7 @@ Partial Public Class MainForm
 
             ' Input is locked: the editors are disabled and result items stay off. The plan and
             ' wall builders remain enabled but show the locked icons.
-            Case _3DMCore.Model.BlockLevels.InPropertyBlock
+            Case _3DMCore.Model.BlockLevels.Generated
                 ToolStripStatusLabel4.Visible = True
                 ToolStripStatusLabel3.Visible = False
                 Me.TabControl1.TabPages(1).Enabled = False
@@ -64,7 +64,7 @@ Partial Public Class MainForm
                     ' model.CurrentRegulation selects the entry in RegulationCollection, so it
                     ' must refer to an existing entry.
                     Dim currReg As Regulation = model.Regulations.RegulationCollection(model.CurrentRegulation)
-                    VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn AndAlso model.SomethingPresent()) AndAlso (currReg.Type() = Regulation.RegulationType.EC8_2005 OrElse currReg.Type() = Regulation.RegulationType.CAN_2011 OrElse currReg.Type() = Regulation.RegulationType.TWN_2015)
+                    VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn AndAlso model.SomethingPresent()) AndAlso (currReg.Type() = Regulation.RegulationType.EU OrElse currReg.Type() = Regulation.RegulationType.CAN_2011 OrElse currReg.Type() = Regulation.RegulationType.TWN_2015)
                     ToolStripButton9.Enabled = VerificheFuoriPianoToolStripMenuItem.Enabled
                 Else
                     VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn) And (model.SomethingPresent())
@@ -85,7 +85,7 @@ Partial Public Class MainForm
             ' Both levels get the same setup: result windows, events and static checks are
             ' enabled, and shear and node checks also require the mixed-structures add-on. The
             ' step slider text and the active tab are left unchanged here.
-            Case _3DMCore.Model.BlockLevels.PostBlock, _3DMCore.Model.BlockLevels.Postprocessing3D
+            Case _3DMCore.Model.BlockLevels.Results, _3DMCore.Model.BlockLevels.Results
                 ToolStripStatusLabel4.Visible = True
                 ToolStripStatusLabel3.Visible = False
                 Me.TabControl1.TabPages(1).Enabled = True
@@ -112,7 +112,7 @@ Partial Public Class MainForm
                 ToolStripButton_NodeChecks.Enabled = UserInfo.MixedStructuresAddOn
                 If Not model.Regulations Is Nothing Then
                     Dim currReg As Regulation = model.Regulations.RegulationCollection(model.CurrentRegulation)
-                    VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn AndAlso model.SomethingPresent()) AndAlso (currReg.Type() = Regulation.RegulationType.EC8_2005 OrElse currReg.Type() = Regulation.RegulationType.CAN_2011 OrElse currReg.Type() = Regulation.RegulationType.TWN_2015)
+                    VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn AndAlso model.SomethingPresent()) AndAlso (currReg.Type() = Regulation.RegulationType.EU OrElse currReg.Type() = Regulation.RegulationType.CAN_2011 OrElse currReg.Type() = Regulation.RegulationType.TWN_2015)
                     ToolStripButton9.Enabled = VerificheFuoriPianoToolStripMenuItem.Enabled
                 Else
                     VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn) And (model.SomethingPresent())
@@ -129,7 +129,7 @@ Partial Public Class MainForm
 
             ' The editors are enabled, the lock indicator and the unlock item are off, and every
             ' result item is disabled.
-            Case _3DMCore.Model.BlockLevels.Undefined
+            Case _3DMCore.Model.BlockLevels.None
                 ToolStripStatusLabel4.Visible = False
                 ToolStripStatusLabel3.Visible = True
                 Me.TabControl1.TabPages(1).Enabled = False
@@ -162,7 +162,7 @@ Partial Public Class MainForm
 
                 If Not model.Regulations Is Nothing Then
                     Dim currReg As Regulation = model.Regulations.RegulationCollection(model.CurrentRegulation)
-                    VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn AndAlso model.SomethingPresent()) AndAlso (currReg.Type() = Regulation.RegulationType.EC8_2005 OrElse currReg.Type() = Regulation.RegulationType.CAN_2011 OrElse currReg.Type() = Regulation.RegulationType.TWN_2015)
+                    VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn AndAlso model.SomethingPresent()) AndAlso (currReg.Type() = Regulation.RegulationType.EU OrElse currReg.Type() = Regulation.RegulationType.CAN_2011 OrElse currReg.Type() = Regulation.RegulationType.TWN_2015)
                     ToolStripButton9.Enabled = VerificheFuoriPianoToolStripMenuItem.Enabled
                 Else
                     VerificheFuoriPianoToolStripMenuItem.Enabled = (UserInfo.OutOfPlaneAddOn) And (model.SomethingPresent())
@@ -236,31 +236,31 @@ Partial Public Class MainForm
         End With
     End Sub
     Private Sub ToolStripButton18_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton18.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_Panel)
+        ToggleSelectionFilter(ElementType.Panel)
     End Sub
 
     Private Sub ToolStripButton19_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton19.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_Rigid)
+        ToggleSelectionFilter(ElementType.Rigid)
     End Sub
 
     Private Sub ToolStripButton20_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton20.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_Frame)
+        ToggleSelectionFilter(ElementType.Frame)
     End Sub
 
     Private Sub ToolStripButton21_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton21.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_Restraint)
+        ToggleSelectionFilter(ElementType.Restraint)
     End Sub
 
     Private Sub ToolStripButton22_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton22.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_NLink)
+        ToggleSelectionFilter(ElementType.NLink)
     End Sub
 
     Private Sub ToolStripButton23_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton23.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_NObj)
+        ToggleSelectionFilter(ElementType.Node)
     End Sub
 
     Private Sub ToolStripButton24_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton24.Click
-        ToggleSelectionFilter(ModelSelector.SelectablesTypes.ST_Interface)
+        ToggleSelectionFilter(ElementType.Interface)
     End Sub
 
     Private Sub ToolStripButton25_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton25.Click
@@ -272,31 +272,31 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub SoloPannelliToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloPannelliToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_Panel)
+        ActivateSingleSelectionFilter(ElementType.Panel)
     End Sub
 
     Private Sub SoloPannelliRigidToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloPannelliRigidToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_Rigid)
+        ActivateSingleSelectionFilter(ElementType.Rigid)
     End Sub
 
     Private Sub SoloAsteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloAsteToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_Frame)
+        ActivateSingleSelectionFilter(ElementType.Frame)
     End Sub
 
     Private Sub SoloVincoliToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloVincoliToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_Restraint)
+        ActivateSingleSelectionFilter(ElementType.Restraint)
     End Sub
 
     Private Sub SoloNLinksToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloNLinksToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_NLink)
+        ActivateSingleSelectionFilter(ElementType.NLink)
     End Sub
 
     Private Sub SoloNodiToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloNodiToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_NObj)
+        ActivateSingleSelectionFilter(ElementType.Node)
     End Sub
 
     Private Sub SoloInterfacceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SoloInterfacceToolStripMenuItem.Click
-        ActivateSingleSelectionFilter(ModelSelector.SelectablesTypes.ST_Interface)
+        ActivateSingleSelectionFilter(ElementType.Interface)
     End Sub
 
     Private Sub ToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem3.Click
@@ -304,15 +304,15 @@ Partial Public Class MainForm
 
     End Sub
     Private Sub ToolStripButton17_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton17.Click
-        model.Selector.SetSelectionMode(ModelSelector.SelectionModeType.Normal)
+        model.Selector.SetSelectionMode(ModelSelector.SelectionModeType.SingleSelection)
     End Sub
 
     Private Sub ToolStripButton39_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton39.Click
-        model.Selector.SetSelectionMode(ModelSelector.SelectionModeType.Additive)
+        model.Selector.SetSelectionMode(ModelSelector.SelectionModeType.AddToSelection)
     End Sub
 
     Private Sub ToolStripButton40_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton40.Click
-        model.Selector.SetSelectionMode(ModelSelector.SelectionModeType.Subtractive)
+        model.Selector.SetSelectionMode(ModelSelector.SelectionModeType.SubtractFromSeleciton)
     End Sub
 
     Private Sub ToolStripMenuItem7_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem7.Click
@@ -394,7 +394,7 @@ Partial Public Class MainForm
         If Not w Is Nothing Then
             ' A wall with ID 0 is shown alone only when the current selection is itself a wall. In
             ' any other case every wall is made visible instead.
-            If w.ID <> 0 OrElse (w.ID = 0 AndAlso model.Selector.Selection.Type = ModelSelector.SelectablesTypes.ST_Wall) Then
+            If w.ID <> 0 OrElse (w.ID = 0 AndAlso model.Selector.Selection.Type = ElementType.Wall) Then
                 w.Show = True
                 'Abilita la selezione dei frame posati sull'inviluppo del pannello
                 model.UI.SelectAllFrameInWallFittizia(w)
@@ -438,7 +438,7 @@ Partial Public Class MainForm
         End If
         ' Same ID 0 rule as when showing walls: that wall is hidden only when it was selected as a
         ' wall.
-        If w.ID <> 0 OrElse (w.ID = 0 AndAlso model.Selector.Selection.Type = ModelSelector.SelectablesTypes.ST_Wall) Then
+        If w.ID <> 0 OrElse (w.ID = 0 AndAlso model.Selector.Selection.Type = ElementType.Wall) Then
             w.Show = False
         End If
         model.Selector.SelectElementsInWall(w, False)
@@ -504,7 +504,7 @@ Partial Public Class MainForm
             ShowMessage.CustomBoxMsgs("MainForm_solai2", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "3DMacro")
             Exit Sub
         End If
-        If (model.Selector.Selection.Type <> ModelSelector.SelectablesTypes.ST_Wall) And (model.Selector.Selection.Type <> ModelSelector.SelectablesTypes.ST_CBody) Then
+        If (model.Selector.Selection.Type <> ElementType.Wall) And (model.Selector.Selection.Type <> ElementType.CompoundBody) Then
             ShowMessage.CustomBoxMsgs("MainForm_solai2", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "3DMacro")
             Exit Sub
         End If
@@ -512,7 +512,7 @@ Partial Public Class MainForm
         For Each cb As CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
             cb.Hide = True
         Next
-        If model.Selector.Selection.Type = ModelSelector.SelectablesTypes.ST_CBody Then
+        If model.Selector.Selection.Type = ElementType.CompoundBody Then
             model.Selector.Selection.GetAsCompoundBody().Hide = False
         Else
             ' The loop above may have hidden the enclosing compound body too, so it is unhidden

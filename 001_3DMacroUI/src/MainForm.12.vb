@@ -60,9 +60,9 @@ Partial Public Class MainForm
         ' Enabled, ReportScale and DX passive/active mode.
         Me.Enabled = False
         Model.ReportScale = True
-        Model.UI.SetDXPassiveMode()
+        Model.UI.SetDXPassiveMode(True)
         Model.UI.SaveBackupModel(MainUISettings.AutoSave)
-        Model.ViewOptions.ColoringCriterion = ViewOptions.ColoringCriterionEnum.Nothing
+        Model.ViewOptions.ColoringCriterion = ViewOptions.ColoringCriterionEnum.Standard
 
         piano = Model.Elements.AUStatics.FindVert
 
@@ -81,7 +81,7 @@ Partial Public Class MainForm
                 ' Positions the response on the last step (nStep) of the vertical statics' force
                 ' analysis, with every output parameter enabled.
                 Model.CurrentAn = StepSlider2.GetAnStep.GoToStepDirect(analisi, analisi.nStep, filtro)
-                Model.CurrentAn.AnType = Analysis.AnalysisType.forcedisplacement
+                Model.CurrentAn.AnType = _3DMCore.AnalysisType.StaticAnalysis
                 Model.ComputeForceCentre()
             End If
         End If
@@ -316,7 +316,7 @@ Partial Public Class MainForm
         t = CType(ToolStripMenuItem39.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(3))
         t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(0))
         ' Element response is offered only at the Response block level with a current analysis.
-        If Model.BlockLevel = Model.BlockLevels.Response And Not (Model.CurrentAn Is Nothing) Then
+        If Model.BlockLevel = Model.BlockLevels.Results And Not (Model.CurrentAn Is Nothing) Then
             RispostaDellelementoSelezionatoToolStripMenuItem.Enabled = True
         Else
             RispostaDellelementoSelezionatoToolStripMenuItem.Enabled = False
@@ -351,7 +351,7 @@ Partial Public Class MainForm
                 End If
             Next
             If Not done Then
-                MessageBox.Show("Nessun formato fondazione di punto definito. Il punto non sarà vincolato", "3DMacro")
+                System.Windows.Forms.MessageBox.Show("Nessun formato fondazione di punto definito. Il punto non sarà vincolato", "3DMacro")
                 CType(sender.tag.Element, Frame).NodeRestrained(i) = False
             End If
         Else
@@ -364,8 +364,8 @@ Partial Public Class MainForm
     Private Sub ClickOnNodeResponse(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Node response is available only under the NTC08 regulation.
-        If Model.Regulations.RegulationCollection(Model.CurrentRegulation).Type <> Regulation.RegulationType.NTC08 Then
-            MessageBox.Show("La visualizzazione della risposta dei nodi è disponibile esclusivamente impostando come normativa la NTC08. Impossibile procedere.", "3DMacro", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        If Model.Regulations.RegulationCollection(Model.CurrentRegulation).Type <> Regulation.RegulationType.ITA08 Then
+            System.Windows.Forms.MessageBox.Show("La visualizzazione della risposta dei nodi è disponibile esclusivamente impostando come normativa la NTC08. Impossibile procedere.", "3DMacro", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 

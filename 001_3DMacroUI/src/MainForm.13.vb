@@ -98,16 +98,16 @@ Partial Public Class MainForm
         If Not (model Is Nothing) Then
             Dim won As Boolean
 
-            If Not licenseController.isLicenseValid() Then
+            If Not BaseMain.licenseController.isLicenseValid() Then
                 won = False
                 If Not newLicenseActive(won) Then
                     Dim YourString As String = Language.GetFromDictionary("MainForm", "MainForm_Msg028") & Language.GetFromDictionary("MainForm", "MainForm_Msg029")
                     ' The error file is written only when the licence controller reported an
                     ' error. Its name comes from the language dictionary and it is placed in the
                     ' current directory.
-                    If licenseController.LastError <> "" Then
+                    If BaseMain.licenseController.LastError <> "" Then
                         Dim w As StreamWriter = New StreamWriter(Environment.CurrentDirectory & Language.GetFromDictionary("MainForm", "MainForm_Msg030"))
-                        w.WriteLine(licenseController.LastError)
+                        w.WriteLine(BaseMain.licenseController.LastError)
                         w.Close()
                     End If
                     ' The timer is stopped before the modal message. A Windows Forms timer keeps
@@ -130,7 +130,7 @@ Partial Public Class MainForm
 
             ' Right("0" & n, 2) pads month and day to two digits, so month 3 becomes "03". The
             ' final Right(..., 6) drops the century, leaving a fixed-width yymmdd string.
-            Dim odate As String = Right(DateTime.Today.Year.ToString & Right("0" & DateTime.Today.Month.ToString, 2) & Right("0" & DateTime.Today.Day.ToString, 2), 6)
+            Dim odate As String = Strings.Right(DateTime.Today.Year.ToString & Strings.Right("0" & DateTime.Today.Month.ToString, 2) & Strings.Right("0" & DateTime.Today.Day.ToString, 2), 6)
             ' LeaseDate and odate are compared as strings. The order is only correct when both
             ' have the same fixed width and digit layout.
             If Me.UserInfo.LeaseDate < odate Then
@@ -215,7 +215,7 @@ Partial Public Class MainForm
         ' Only a nonlinear static analysis refreshes the pushover graph. Any failure here is
         ' ignored because the list has already been shown.
         Try
-            If model.CurrentAn.AnType = AnalysisInfo.enumAType.staticoNonL Then
+            If model.CurrentAn.AnType = _3DMCore.AnalysisType.Static_NL Then
                 PushsetUI.MainPushSetUI.SetGraph(model.CurrentAn.An, CGraph1, SplitContainer3, Label2)
                 model.CurrentAn.SetTo(model.CurrentAn.An, model.CurrentAn.An.type, model.Elements.Analyses.Find(model.CurrentAn.An), StepSlider2.TrackBar1.Value, model.FilterDeformed)
                 model.UI.ShowSelectionInfo()
@@ -312,7 +312,7 @@ Partial Public Class MainForm
             Return True
         End If
 
-        If Not licenseController.isLicenseValid And Not tmrDongle.Enabled Then
+        If Not BaseMain.licenseController.isLicenseValid And Not tmrDongle.Enabled Then
             Dim won As Boolean
             won = False
             If Not newLicenseActive(won) Then
@@ -320,7 +320,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        If Not UserInfo.KeyPresent And Not licenseController.isLicenseValid Then
+        If Not UserInfo.KeyPresent And Not BaseMain.licenseController.isLicenseValid Then
             Dim won As Boolean
             won = False
             If Not newLicenseActive(won) Then
@@ -344,7 +344,7 @@ Partial Public Class MainForm
             Dim arel As String = FormatAAGGMMnnVersion(UserInfo.UpdateAllowed)
             Dim risp As MsgBoxResult = ShowMessage.ShowMsg(Language.GetString("MainForm_sentinel4") & arel & Language.GetString("MainForm_sentinel5"), MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "3DMacro")
             If (risp = MsgBoxResult.Yes) Then
-                If licenseController.isLicenseValid() Then
+                If BaseMain.licenseController.isLicenseValid() Then
                     utility.RunGSManager(Me.UserInfo.LicenseActive)
                 Else
                     Dim resp As MsgBoxResult = ThemeManagementUI.ShowMessage.ShowMsg(Language.GetFromDictionary("MainForm", "ContactUsForUpdate"), MsgBoxStyle.Exclamation, "3DMacro", False)

@@ -183,7 +183,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OutOfPlaneChecks()
-        If model.ModelSource.SourceType <> ModelSourceInfo.ModelSourceType.File Then
+        If model.ModelSource.SourceType <> ModelSourceInfo.ModelSourceType.NativeFile Then
             'l'utente non ha salvato il modello: gli propongo :
             'operazione non consentita se il modello non è stato precedentemente salvato
             Do
@@ -351,7 +351,7 @@ Partial Public Class MainForm
 
         ' For an unblocked model, IsToUpdate is set just for the forced UpdateModel call and
         ' cleared right after.
-        If model.BlockLevel = Model.BlockLevels.UnBlocked Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             model.IsToUpdate = True
             UpdateModel()
             model.IsToUpdate = False
@@ -455,7 +455,7 @@ Partial Public Class MainForm
         For Each ttpm As ThirdPartyModel In model.ThirdPartyModels
             Dim tMenuItem As ThirdPartyMenuItem
             For Each tMenuItem In ttpm.MenuItems
-                If tMenuItem.Context = ThirdPartyMenuItem.ContextEnum.ToolStripMenu Then
+                If tMenuItem.Context = ThirdPartyMenuItem.ContextEnum.MainForm Then
                     Dim tmi As ToolStripMenuItem
                     Dim root As ToolStripMenuItem
                     Dim rootFound As Boolean
@@ -561,8 +561,8 @@ Partial Public Class MainForm
             Case Model.ThirdPartyID.Geo
                 ' Geologic formats open only under these two regulation types. Under any other
                 ' type a warning is shown, and line foundations are not updated.
-                If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.eurocode602015 _
-                    Or model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.geo2008 Then
+                If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.EU _
+                    Or model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.ITA08 Then
                     _3DMGeoUI.Main.OpenFormats(model, tFormatInfo.tpModel, tFormatInfo.LocalID).ShowDialog(Me)
                 Else
                     ShowMessage.ShowMsg(LM.GetFromDictionary("MainForm", "MainForm_Msg168"), MsgBoxStyle.Exclamation, "3DMacro")
@@ -582,8 +582,8 @@ Partial Public Class MainForm
                 ShowMessage.ShowMsg(LM.GetFromDictionary("MainForm", "MainForm_Msg161"), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "3DMacro")
 
             Case Model.ThirdPartyID.Geo
-                If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.eurocode602015 _
-                    Or model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.geo2008 Then
+                If model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.EU _
+                    Or model.Regulations.RegulationCollection(model.CurrentRegulation).Type = RegulationType.ITA08 Then
                     _3DMGeoUI.Main.OpenOptions(tm).ShowDialog(Me)
                 Else
                     ShowMessage.ShowMsg(LM.GetFromDictionary("MainForm", "MainForm_Msg168"), MsgBoxStyle.Exclamation, "3DMacro")

@@ -467,7 +467,7 @@ Partial Public Class MainForm
         Next
 
         ' Response items need the Ammorsature block level and a current analysis.
-        If model.BlockLevel = Model.BlockLevels.Ammorsature And model.CurrentAn IsNot Nothing Then
+        If model.BlockLevel = Model.BlockLevels.Results And model.CurrentAn IsNot Nothing Then
             RisposToolStripMenuItem.Enabled = True
         Else
             RisposToolStripMenuItem.Enabled = False
@@ -520,7 +520,7 @@ Partial Public Class MainForm
     Private Sub AggiornaMedianteLEditorDiPiantaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AggiornaModelloComputazionaleToolStripMenuItem.Click
 
         ' Updating is refused on any block level other than Libero.
-        If model.BlockLevel <> Model.BlockLevels.Libero Then
+        If model.BlockLevel <> Model.BlockLevels.None Then
             ThemeManagementUI.ShowMessage.ShowMsg("Attenzione, a modello bloccato non è possibile procedere all'aggiornamento del modello. L'aggiornamento non sarà eseguito.", MsgBoxStyle.Exclamation, "3DMacro", False)
             Exit Sub
         End If
@@ -548,7 +548,7 @@ Partial Public Class MainForm
 
 
         ' For decorative floors the node submenu is hidden and left unfilled.
-        If model.Selector.Selection.GetAsSimpleBody.Format.StructuralBehaviour = FloorTemplate.StructuralType.Decorative Then
+        If model.Selector.Selection.GetAsSimpleBody.Format.StructuralBehaviour = FloorTemplate.StructuralType.LoadArea Then
             ToolStripMenuItem13.Visible = False
             Exit Sub
         Else
@@ -579,7 +579,7 @@ Partial Public Class MainForm
         ToolStripMenuItem16.Text = Language.GetFromDictionary("MainForm", "MainForm_Msg018") & model.Selector.Selection.GetAsGRestraint.Wall.GetNameQ & "..."
 
 
-        If model.BlockLevel = Model.BlockLevels.Ammorsature And model.CurrentAn IsNot Nothing Then
+        If model.BlockLevel = Model.BlockLevels.Results And model.CurrentAn IsNot Nothing Then
             RispostaDellaTraveDiFondazioneToolStripMenuItem.Enabled = True
         Else
             RispostaDellaTraveDiFondazioneToolStripMenuItem.Enabled = False
@@ -596,7 +596,7 @@ Partial Public Class MainForm
         Dim p As Surface = model.SelectedWall(False)
         If p Is Nothing Then Exit Sub
 
-        model.Selector.SelectWall(p)
+        model.Selector.SelectWall(p, _3DMCore.ModelSelector.SelectionModeType.SingleSelection)
         model.Drawer.ShowSelectionOnTreeView()
         model.UI.ShowSelectionInfo()
         Me.Refresh()

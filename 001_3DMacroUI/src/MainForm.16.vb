@@ -152,12 +152,12 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub tmrAutoSave_Tick(sender As Object, e As EventArgs) Handles tmrAutoSave.Tick
         If Not Model Is Nothing Then
-            If Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.MDL Then
+            If Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile Then
                 Dim Path = Model.ModelSource.SourcePath + "\autosave.3bk"
                 DataFile.xSaveToFile(Model, Path, True, True)
             Else
                 tmrAutoSave.Enabled = False
-                CustomBoxMsgs("MainForm_autosave", MsgBoxStyle.Information)
+                CustomBoxMsgs("MainForm_autosave", MsgBoxStyle.Information, "3DMacro")
                 tmrAutoSave.Enabled = True
             End If
         End If
@@ -367,7 +367,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub AskForUpdatesNow()
-        If CustomBoxMsgs("MainForm_updateprogram10", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+        If CustomBoxMsgs("MainForm_updateprogram10", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.Yes Then
             CheckUpdates(False)
         End If
 
@@ -400,7 +400,7 @@ Partial Public Class MainForm
     Private Sub AvviaSequenzaVisteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AvviaSequenzaVisteToolStripMenuItem.Click
         If tmrAutoView.Enabled = False Then
             If Model.SavedViews.CountAnimatedSequence < 2 Then
-                CustomBoxMsgs("MainForm_transview", MsgBoxStyle.Exclamation)
+                CustomBoxMsgs("MainForm_transview", MsgBoxStyle.Exclamation, "3DMacro")
                 Exit Sub
             End If
             tmrAutoView.Start()
@@ -500,7 +500,7 @@ Partial Public Class MainForm
     Private Sub ModificaArmaturaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ModificaArmaturaToolStripMenuItem.Click
         If UserInfo.MixedStructuresAddOn Then
             If Model.Selector.Selection IsNot Nothing Then
-                If Model.Selector.Selection.Type = Entities.EntityType.Frame Then
+                If Model.Selector.Selection.Type = ElementType.Frame Then
                     Dim gF As TDBGeometryFrame = CType(Model.Selector.Selection, Frame).GeometryFrame
                     If gF Is Nothing Then
                         ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg092"), MsgBoxStyle.Exclamation, "3DMacro")
@@ -558,16 +558,16 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub EliminaTutteLeVisteSalvateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EliminaTutteLeVisteSalvateToolStripMenuItem.Click
         If Model.SavedViews Is Nothing Then
-            CustomBoxMsgs("MainForm_nosavedview", MsgBoxStyle.Information)
+            CustomBoxMsgs("MainForm_nosavedview", MsgBoxStyle.Information, "3DMacro")
             Exit Sub
         Else
             If Model.SavedViews.Count = 0 Then
-                CustomBoxMsgs("MainForm_nosavedview", MsgBoxStyle.Information)
+                CustomBoxMsgs("MainForm_nosavedview", MsgBoxStyle.Information, "3DMacro")
                 Exit Sub
             End If
         End If
         If Model.SavedViews.Count = 1 Then
-            If CustomBoxMsgs("MainForm_eraseview1", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then Model.SavedViews.Clear()
+            If CustomBoxMsgs("MainForm_eraseview1", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.Yes Then Model.SavedViews.Clear()
             Exit Sub
         End If
         If CustomBoxMsgs("MainForm_eraseview2", MsgBoxStyle.Question + MsgBoxStyle.YesNo, Model.SavedViews.Count) = MsgBoxResult.Yes Then Model.SavedViews.Clear()

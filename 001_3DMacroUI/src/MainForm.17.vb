@@ -64,11 +64,11 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub RimuoviElementoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RimuoviElementoToolStripMenuItem.Click
         Select Case model.Selector.Selection.Type
-            Case Rendering.ElementType.Quad
+            Case _3DMCore.ElementType.Quad
                 Dim muro As Quad = model.Selector.Selection
                 ' The element is found again by its Id in the model before Remove is called on it.
                 model.Finder.FindQuad(muro.Id).Remove(False)
-            Case Rendering.ElementType.Vertex
+            Case _3DMCore.ElementType.Vertex
                 Dim nodo As Vertex = model.Selector.Selection
                 model.Finder.FindVertex(nodo.Id).Remove(False)
         End Select
@@ -343,14 +343,14 @@ Partial Public Class MainForm
         ' items differ only in the FiberTypeEnum value they pass.
         Call FormatRepositories.ctorRepFiber()
         Dim F As New frmEditTemplates
-        F.PrepareFiber(Me.model, Me.FormatRepositories, model.UI.UISettings, frmEditTemplates.FiberTypeEnum.Mix)
+        F.PrepareFiber(Me.model, Me.FormatRepositories, model.UI.UISettings, frmEditTemplates.FiberTypeEnum.FRP)
         F.ShowDialog(Me)
     End Sub
 
     Private Sub MuraturaArmataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MuraturaArmataToolStripMenuItem.Click
         Call FormatRepositories.ctorRepFiber()
         Dim F As New frmEditTemplates
-        F.PrepareFiber(Me.model, Me.FormatRepositories, model.UI.UISettings, frmEditTemplates.FiberTypeEnum.Brick)
+        F.PrepareFiber(Me.model, Me.FormatRepositories, model.UI.UISettings, frmEditTemplates.FiberTypeEnum.SteelMasonry)
         F.ShowDialog(Me)
     End Sub
 
@@ -370,8 +370,8 @@ Partial Public Class MainForm
     ''' Only the Euro and ItalianNTC18 regulation types may open the seismic summary sheet.
     ''' </summary>
     Private Sub SchedaDiSintesiDellaVerificaRalsalixToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SchedaDiSintesiDellaVerificaRalsalixToolStripMenuItem.Click
-        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.Euro Then
-            If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.ItalianNTC18 Then
+        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.EU Then
+            If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.ITA18 Then
                 Dim messaggio As String = Language.GetFromDictionary("MainForm", "MainForm_Msg114") 'Questa funzione non è ancora disponibile per l'attuale normativa scelta.
                 Dim livellomessaggio As Integer = MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly
                 Dim titolomessaggio As String = "3DMacro"
@@ -485,7 +485,13 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub tmrOrder_Tick(sender As System.Object, e As System.EventArgs) Handles tmrOrder.Tick
         tmrOrder.Stop()
+        ' Mono fires no timer again while its Tick runs, so an order that queues another order and
+        ' waits for it (UIOrders.AddOrder) would wait for ever inside this Tick: the order runs from
+        ' the message queue once the Tick has returned.
+        If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf RunNextOrder)) Else RunNextOrder()
+    End Sub
 
+    Private Sub RunNextOrder()
         If MainUISettings.UIOrders.Orders.Count <> 0 Then
             Dim NextOrder As UIOrder
 
@@ -507,7 +513,7 @@ Partial Public Class MainForm
                     Me.RigeneraTutto(model.ShowfrmwaitRegenAll, model.UpdateControl)
 
                 Case UIOrders.UIOrdersEnum.InitSlider
-                    Me.StepSlider2.VoidModel(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), _3DMCore.Model), Me, Me.FormatRepositories, StepSlider.BehaviourType.Default)
+                    Me.StepSlider2.VoidModel(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), _3DMCore.Model), Me, Me.FormatRepositories, StepSlider.BehaviourType.MainFormTimerDriven)
                 Case UIOrders.UIOrdersEnum.AddAnalysis
                     Me.StepSlider2.AddAnalysis(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), String), CType(CType(NextOrder.Arguments, System.Array).GetValue(1), Analysis), CType(CType(NextOrder.Arguments, System.Array).GetValue(2), System.Drawing.Image))
                 Case UIOrders.UIOrdersEnum.SetAnalysis
@@ -653,7 +659,7 @@ Partial Public Class MainForm
     ''' of 300 or more gets its own message, followed by one closing message.
     ''' </summary>
     Private Sub TrovaFrames300ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem30.Click
-        For Each f As Frame In CType(Me.model.Elements.Walls.WallCollection(0), Surface).Elements.Frames
+        For Each f As Frame In CType(Me.model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.Frames
             If f.Len >= 300 Then ShowMessage.ShowMsg(f.ElementName(False), 0, "3DMacro")
         Next
         ShowMessage.ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg153"), 0, "3DMacro")

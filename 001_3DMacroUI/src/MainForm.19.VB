@@ -112,7 +112,7 @@ Partial Public Class MainForm
 
     Public Sub ApplyDeformedScaleForMovie()
 
-        If model Is Nothing OrElse Me.model.UI.DXView().Parent Is Nothing Then Exit Sub
+        If model Is Nothing OrElse Me.model.UI.DXView.Parent Is Nothing Then Exit Sub
 
         'Aggiorno il frame 
         If ShowComputationalModel = False And model.BlockLevel = 0 Then
@@ -236,7 +236,7 @@ Partial Public Class MainForm
 
     Private Sub ToolStripMenuItemSismaBonus_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemSismaBonus.Click
 
-        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.NTC2008 AndAlso model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.NTC2018 Then
+        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.ITA08 AndAlso model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMCore.Regulation.RegulationType.ITA18 Then
             ThemeManagementUI.ShowMessage.ShowMsg("La procedura di calcolo automatico del Sisma Bonus è disponibile esclusivamente per le normativea NTC 2008 e NTC 2018. Impossibile procedere.", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "3DMacro", False)
             Exit Sub
         End If
@@ -398,16 +398,16 @@ Partial Public Class MainForm
 
     Private Sub ChangeFrame2DTo3DToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ChangeFrame2DTo3DToolStripMenuItem.Click
         For Each spr As _3DMCore.FrameTemplate In model.Elements.FrameTemplates
-            If spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Frame2D Then
-                spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Frame3D
+            If spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Beam2D Then
+                spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Beam3D
             End If
         Next
     End Sub
 
     Private Sub ChangeFrame3DTo2DToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem44.Click
         For Each spr As _3DMCore.FrameTemplate In model.Elements.FrameTemplates
-            If spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Frame3D Then
-                spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Frame2D
+            If spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Beam3D Then
+                spr.FrameType = _3DMCore.FrameTemplate.FrameTypeEnum.Beam2D
             End If
         Next
     End Sub

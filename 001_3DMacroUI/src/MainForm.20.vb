@@ -583,4 +583,47 @@ Partial Public Class MainForm
 
 #End Region
 
+#Region "Panel drag"
+
+    ''' <summary>
+    ''' The model tree's half of the panel drag (DragPanelPropsTo is the property box's): near the
+    ''' left or right edge of the window the tree docks on that side and the transparent overlay
+    ''' shows where it lands; elsewhere the tree stays hidden under the drag cursor.
+    ''' </summary>
+    Public Sub DragPanelTreeTo(ByVal p As Point)
+        p = PointToClient(p)
+        Dim geometry As Integer = 350
+        Dim PanelIsVisible As Boolean = TransparentPanelModelTree.Visible
+        Dim sc As SplitContainer = Nothing
+        If p.X < geometry Then
+            ShowModelTree()
+            MoveModelTreeToLeft()
+            sc = SplitContainerLeft
+        ElseIf p.X > Me.ClientSize.Width - geometry Then
+            ShowModelTree()
+            MoveModelTreeToRight()
+            sc = SplitContainerRight
+        End If
+        If sc IsNot Nothing Then
+            ResetCursor()
+            TransparentPanelModelTree.Location = PointToClient(sc.PointToScreen(sc.Panel1.Location))
+            TransparentPanelModelTree.Size = sc.Panel1.ClientSize
+            TransparentPanelModelTree.Visible = True
+            TransparentPanelModelTree.BringToFront()
+        Else
+            TransparentPanelModelTree.Visible = False
+            PictureBox2.Cursor = CustomCursors.CursorDragTree
+            HideModelTree()
+        End If
+        If PanelIsVisible <> TransparentPanelModelTree.Visible Then
+            SplitContainerView.Refresh()
+            SplitContainerLeft.Refresh()
+            SplitContainerRight.Refresh()
+            Me.Refresh()
+            Application.DoEvents()
+        End If
+    End Sub
+
+#End Region
+
 End Class

@@ -49,7 +49,7 @@ Partial Public Class MainForm
     Protected NodeDisplacement As Vector3F = New Vector3F
 
 
-    Public UserInfo As New UserInfo
+    Friend UserInfo As New UserInfo
 
 
     ''' <summary>
@@ -62,10 +62,10 @@ Partial Public Class MainForm
     ''' Each My.Resources getter builds a new object, so icons are loaded once here and the same
     ''' instances are reused.
     ''' </summary>
-    Private fileIcon As Icon = My.Resources.sm_3dmfile '3DM Native Icon
+    Private fileIcon As Image = My.Resources.sm_3dmfile '3DM Native Icon
 
 
-    Private unita As Icon = My.Resources.sm_units
+    Private unita As Image = My.Resources.sm_units
     Private planIcon As Bitmap = My.Resources.PlanEditor
     Private wallIcon As Bitmap = My.Resources.WallEditor
     ''' <summary>

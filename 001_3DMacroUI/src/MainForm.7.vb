@@ -84,39 +84,39 @@ Partial Public Class MainForm
         Try
             utility = New MainFormUtility()
             'Dichiarazione di variabili del modulo
-            Logger.Log("Form1_Load_1")
+            Logger.Log("Form1_Load_1", DebugLevel.NORMAL)
             ' Cursors are built for the two drag panels.
             CustomCursors.CreateCursorLibrary(New Control() {PanelDragTree, PanelDragProps})
-            Logger.Log("Form1_Load_2")
+            Logger.Log("Form1_Load_2", DebugLevel.NORMAL)
             RelocToolbars()
-            Logger.Log("Form1_Load_3")
+            Logger.Log("Form1_Load_3", DebugLevel.NORMAL)
             SplitContainerTree.Panel2Collapsed = True
             ToolStripTextBox1.Text = ""
-            Logger.Log("Form1_Load_4")
+            Logger.Log("Form1_Load_4", DebugLevel.NORMAL)
             HideUpdateIcon()
-            Logger.Log("Form1_Load_5")
+            Logger.Log("Form1_Load_5", DebugLevel.NORMAL)
             ' The drag panels are placed directly on the form and kept hidden until used.
             PanelDragTree.Parent = Me
             PanelDragTree.Visible = False
             PanelDragProps.Parent = Me
             PanelDragProps.Visible = False
 
-            Logger.Log("Form1_Load_6")
+            Logger.Log("Form1_Load_6", DebugLevel.NORMAL)
             TransparentPanelModelTree = New TransparentPanel()
             TransparentPanelModelTree.Visible = False
             Me.Controls.Add(TransparentPanelModelTree)
-            Logger.Log("Form1_Load_7")
+            Logger.Log("Form1_Load_7", DebugLevel.NORMAL)
             TransparentPanelPropertyBox = New TransparentPanel()
             TransparentPanelPropertyBox.Visible = False
             Me.Controls.Add(TransparentPanelPropertyBox)
 
             SplitContainerView.Dock = DockStyle.Fill
 
-            Logger.Log("Form1_Load_8")
+            Logger.Log("Form1_Load_8", DebugLevel.NORMAL)
             ' MainUISettings must exist before its flags are set below and before any later step
             ' reads them.
             MainUISettings = New MainUISettings(tmrOrder, ListView2, MaxWarningNumber)
-            Logger.Log("Form1_Load_9")
+            Logger.Log("Form1_Load_9", DebugLevel.NORMAL)
             MainUISettings.IgnoreResults = False
             MainUISettings.QuitNoAsk = False
             FormWait.IgnoreFrmWait = False
@@ -128,15 +128,15 @@ Partial Public Class MainForm
             'Questa sub cerca file su disco, e non tenendo conto delle variabili del registro può 
             'restituire mrChemin=mrAutoDetected
             'quando invece l'utente ha spostato 3dComponents
-            Logger.Log("Form1_Load_10")
+            Logger.Log("Form1_Load_10", DebugLevel.NORMAL)
             SystemInitialization()
-            Logger.Log("Form1_Load_11")
+            Logger.Log("Form1_Load_11", DebugLevel.NORMAL)
             LegendSetPanels()
-            Logger.Log("Form1_Load_12")
+            Logger.Log("Form1_Load_12", DebugLevel.NORMAL)
             HideLegend()
-            Logger.Log("Form1_Load_13")
+            Logger.Log("Form1_Load_13", DebugLevel.NORMAL)
             ClearWarnings()
-            Logger.Log("Form1_Load_14")
+            Logger.Log("Form1_Load_14", DebugLevel.NORMAL)
             UseImportGranularity = False
             ImportGranularity = 1
             ReadDoubleFile = False
@@ -144,7 +144,7 @@ Partial Public Class MainForm
                 ThemeManagementUI.ShowMessage.ShowMsg(Language.GetFromDictionary(Name, "LoadMsg01"), vbOKOnly + vbInformation, "3DMacro", False)
             End If
 
-            Logger.Log("Form1_Load_15")
+            Logger.Log("Form1_Load_15", DebugLevel.NORMAL)
             ' Lets queued window messages, such as painting, run during the long load.
             Application.DoEvents()
             ' Settings are read before the language is loaded and applied, and all of this happens
@@ -152,37 +152,37 @@ Partial Public Class MainForm
             ReadSettings()
             Language.GetLanguage(UserInfo.EUAddOn)
             SetLanguageNow()
-            Logger.Log("Form1_Load_16")
+            Logger.Log("Form1_Load_16", DebugLevel.NORMAL)
             UserInfo.CheckVersion()
-            Logger.Log("Form1_Load_17")
+            Logger.Log("Form1_Load_17", DebugLevel.NORMAL)
             NewModel()
-            Logger.Log("Form1_Load_18")
+            Logger.Log("Form1_Load_18", DebugLevel.NORMAL)
             ' This needs the model created by NewModel just above.
             FormsReponseUI = New FormsResponse(Me, Model, FormatRepositories)
-            Logger.Log("Form1_Load_19")
+            Logger.Log("Form1_Load_19", DebugLevel.NORMAL)
             Application.DoEvents()
             ' Loaded stays False during the rest of setup and becomes True once the status bar
             ' shows version info.
             Loaded = False
             NameCounter = 0
             DefaultGUIPreferences = True
-            Logger.Log("Form1_Load_20")
+            Logger.Log("Form1_Load_20", DebugLevel.NORMAL)
             MainUISettings.SuspendTreeView1AfterSelectEvent = False
             MainUISettings.SuspendSelectionFeedbackToCombo1 = False
             MainUISettings.SuspendPropertyBoxUpdate = False
-            Logger.Log("Form1_Load_21")
+            Logger.Log("Form1_Load_21", DebugLevel.NORMAL)
             PrepareImageLists()
             ' These image indices refer to the lists built by PrepareImageLists just above.
             Me.TabControl1.TabPages(0).ImageIndex = 1
             Me.TabControl1.TabPages(1).ImageIndex = 2
 
-            Logger.Log("Form1_Load_22")
+            Logger.Log("Form1_Load_22", DebugLevel.NORMAL)
 
-            Logger.Log("Form1_Load_23")
+            Logger.Log("Form1_Load_23", DebugLevel.NORMAL)
             Application.DoEvents()
 
             UpdateStatusBarVersionInfo()
-            Logger.Log("Form1_Load_24")
+            Logger.Log("Form1_Load_24", DebugLevel.NORMAL)
 
             Loaded = True
 
@@ -195,14 +195,14 @@ Partial Public Class MainForm
             DefPulseTimeScale = 0.05
 
             Application.DoEvents()
-            Logger.Log("Form1_Load_25")
+            Logger.Log("Form1_Load_25", DebugLevel.NORMAL)
             FilterInKeys = True
             UpdateFilterInKeysControl()
-            Logger.Log("Form1_Load_26")
+            Logger.Log("Form1_Load_26", DebugLevel.NORMAL)
             MainUISettings.CreateElementStatusVDLibrary()
-            Logger.Log("Form1_Load_27")
+            Logger.Log("Form1_Load_27", DebugLevel.NORMAL)
             FormatRepositories = New FormatRepositories()
-            Logger.Log("Form1_Load_28")
+            Logger.Log("Form1_Load_28", DebugLevel.NORMAL)
 
             ToolStripMenuItem21.Image = ToolStripMenuItem21Image
             ToolStripMenuItem21.ImageTransparentColor = Color.White
@@ -279,71 +279,71 @@ Partial Public Class MainForm
             VerificheFuoriPianoToolStripMenuItem.ImageScaling = ToolStripItemImageScaling.None
 
             Application.DoEvents()
-            Logger.Log("Form1_Load_29")
+            Logger.Log("Form1_Load_29", DebugLevel.NORMAL)
 
             Model.UI.MouseMgr.OnFlyNone()
-            Logger.Log("Form1_Load_30")
+            Logger.Log("Form1_Load_30", DebugLevel.NORMAL)
 
             Model.UI.ShowProps()
-            Logger.Log("Form1_Load_31")
+            Logger.Log("Form1_Load_31", DebugLevel.NORMAL)
             TemaScuroToolStripMenuItem.Checked = False
             TemaChiaroToolStripMenuItem.Checked = True
-            Logger.Log("Form1_Load_32")
+            Logger.Log("Form1_Load_32", DebugLevel.NORMAL)
             GetTheme()
-            Logger.Log("Form1_Load_33")
+            Logger.Log("Form1_Load_33", DebugLevel.NORMAL)
             ' The light theme is checked by default. The dark theme is checked and applied only
             ' when a custom theme was found.
             If ColorManagement.ApplyCustomTheme = True Then
                 TemaScuroToolStripMenuItem.Checked = True
                 TemaChiaroToolStripMenuItem.Checked = False
-                Logger.Log("Form1_Load_34")
+                Logger.Log("Form1_Load_34", DebugLevel.NORMAL)
                 ApplyTheme()
-                Logger.Log("Form1_Load_35")
+                Logger.Log("Form1_Load_35", DebugLevel.NORMAL)
             End If
-            Logger.Log("Form1_Load_36")
+            Logger.Log("Form1_Load_36", DebugLevel.NORMAL)
             ToolStripDropDownButton1.DropDownItems.Clear()
-            Logger.Log("Form1_Load_37")
+            Logger.Log("Form1_Load_37", DebugLevel.NORMAL)
             Dim us As UnitSet
             ' Each unit set gets a menu item whose Tag holds the UnitSet, for use by
             ' evtClickOnUnits.
             For Each us In Model.UnitSets
-                Dim TBD As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(us.Name, Nothing, AddressOf evtClickOnUnits)
+                Dim TBD As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(us.Name, Nothing, evtClickOnUnits)
                 TBD.Image = unita
                 TBD.ImageScaling = ToolStripItemImageScaling.None
                 TBD.ImageTransparentColor = Color.Magenta
                 TBD.Tag = us
             Next
             ToolStripDropDownButton1.DropDownItems.Add(New ToolStripSeparator())
-            Dim TBD2 As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(lang3dm.Language.GetFromDictionary(Name, "LoadMsg02"), Nothing, AddressOf evtClickOnUnitsOptions)
+            Dim TBD2 As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(lang3dm.Language.GetFromDictionary(Name, "LoadMsg02"), Nothing, evtClickOnUnitsOptions)
             ' The button caption shows the units the model is using now.
             ToolStripDropDownButton1.Text = Model.CurrentUnits.Name
-            Logger.Log("Form1_Load_38")
+            Logger.Log("Form1_Load_38", DebugLevel.NORMAL)
 
             FrameDiagramsAreShown = False
             DiagramScale = 50
             SplitContainerMain.Panel1Collapsed = True
 
             Application.DoEvents()
-            Logger.Log("Form1_Load_39")
+            Logger.Log("Form1_Load_39", DebugLevel.NORMAL)
 
             MainUISettings.SuspendDrawing = False
             Refresh()
-            Logger.Log("Form1_Load_40")
+            Logger.Log("Form1_Load_40", DebugLevel.NORMAL)
 
             ' The status bar shows the short name of the current regulation, looked up by
             ' Model.CurrentRegulation.
             ToolStripStatusLabel6.Text = Language.GetFromDictionary(Name, "LoadMsg03") & " " & Model.Regulations.RegulationCollection(Model.CurrentRegulation).GetShortName
 
-            Logger.Log("Form1_Load_41")
+            Logger.Log("Form1_Load_41", DebugLevel.NORMAL)
             Me.WindowState = FormWindowState.Maximized
             Model.UI.ZoomAll()
-            Logger.Log("Form1_Load_42")
+            Logger.Log("Form1_Load_42", DebugLevel.NORMAL)
             utility.ActivateRotateViewFreeOrElementSelection(ToolStripButton37, ToolStripButton38, False)
-            Logger.Log("Form1_Load_43")
+            Logger.Log("Form1_Load_43", DebugLevel.NORMAL)
             PictureBox2.EventsModel = Model
-            Logger.Log("Form1_Load_44")
+            Logger.Log("Form1_Load_44", DebugLevel.NORMAL)
             AnalysisSelected(Nothing, 0)
-            Logger.Log("Form1_Load_45")
+            Logger.Log("Form1_Load_45", DebugLevel.NORMAL)
 
             ' Demo mode shows the demo label, the purchase info item and a notice. Other modes
             ' hide both.
@@ -367,7 +367,7 @@ Partial Public Class MainForm
 
 
             End If
-            Logger.Log("Form1_Load_46")
+            Logger.Log("Form1_Load_46", DebugLevel.NORMAL)
 
             ' The installed version and update checks run only when quitting without prompt has
             ' not been requested. Demo mode never checks for updates.
@@ -388,7 +388,7 @@ Partial Public Class MainForm
             End If
             ' The update timer is started whether or not the startup check ran.
             TimerUpdates.Enabled = True
-            Logger.Log("Form1_Load_47")
+            Logger.Log("Form1_Load_47", DebugLevel.NORMAL)
         Catch ex As System.IO.FileNotFoundException
             tr.Abort()
             ' The window is restored and hidden before the modal error box, so the box is not
@@ -410,7 +410,7 @@ Partial Public Class MainForm
             Me.Close()
         End Try
 
-        Logger.Log("Form1_Load_48")
+        Logger.Log("Form1_Load_48", DebugLevel.NORMAL)
         ' The toolbar icon matches the view shown, computational or geometric.
         If ShowComputationalModel = True Then
             ToolStripButton55.Image = ComputationalIconMAXI
@@ -428,7 +428,7 @@ Partial Public Class MainForm
             MainUISettings.QuitNoAsk = True
             Me.Close()
         End If
-        Logger.Log("Form1_Load_End")
+        Logger.Log("Form1_Load_End", DebugLevel.NORMAL)
         Main.RunIdle(File, CloseAndRestart)
 
     End Sub
@@ -457,7 +457,7 @@ Partial Public Class MainForm
         'seguendo il metodo agli elementi finiti non posso trazzarli.
 
 
-        If ShowComputationalModel = False And Model.BlockLevel = Model.BlockLevels.Free Then
+        If ShowComputationalModel = False And Model.BlockLevel = Model.BlockLevels.None Then
             For Each s As Section In Model.Elements.FrameSections
                 s.UpdateVertices()
             Next

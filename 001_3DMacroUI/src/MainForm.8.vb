@@ -72,14 +72,14 @@ Partial Public Class MainForm
         If An IsNot Nothing Then
             ' A combo is replaced by its force analysis, so the branches below and SetTo work
             ' on that analysis instead of on the combo.
-            If An.type = AnalysisType.Combo Then
+            If An.type = _3DMCore.AnalysisType.AUStatic Then
                 An = CType(An, AUStatic).ForceAnalysis
             End If
 
-            If An.type = AnalysisType.Static Then
+            If An.type = _3DMCore.AnalysisType.StaticAnalysis Then
                 SplitContainer4.Panel2Collapsed = True
                 PushsetUI.MainPushSetUI.SetGraph(CType(An, _3DMCore.StaticAnalysis), CGraph1, SplitContainer3, Label2)
-            ElseIf An.type = AnalysisType.Dynamics Then
+            ElseIf An.type = _3DMCore.AnalysisType.Dynamic Then
                 SplitContainer4.Panel1Collapsed = True
 
                 ' disegno il grafico delle somme
@@ -88,10 +88,10 @@ Partial Public Class MainForm
                 ' Only the direction of the first accelerogram picks the plotted shear: X and
                 ' RBR plot Vx, Y and LBR plot Vy.
                 Select Case CType(An, AUDynamic).AccList.AccelerogramCollection(0).DirEnum
-                    Case Accelerogram.DirectionType.X, Accelerogram.DirectionType.RBR
+                    Case Accelerogram.DirectionType.PositiveX, Accelerogram.DirectionType.NegativeX
                         CGraphDyn.Prepare(model, System.Drawing.Color.LightYellow, GetFromDictionary(name, "AnalysisSelectedMsg01"), "Vx (KN)", True, True)
                         accList = An.AnalysisResponse.Vx
-                    Case Accelerogram.DirectionType.Y, Accelerogram.DirectionType.LBR
+                    Case Accelerogram.DirectionType.PositiveY, Accelerogram.DirectionType.NegativeY
                         CGraphDyn.Prepare(model, System.Drawing.Color.LightYellow, GetFromDictionary(name, "AnalysisSelectedMsg01"), "Vy (KN)", True, True)
                         accList = An.AnalysisResponse.Vy
                 End Select
@@ -157,7 +157,7 @@ Partial Public Class MainForm
         Application.DoEvents()
         model.UI.ShowSelectionInfo()
         ' Only dynamic analyses call GlobalGdlAfference, with the solver step index plus one.
-        If model.CurrentAn.AnType = _3DMCore.AnStep.AnalysisTypeCode.Dynamics Then
+        If model.CurrentAn.AnType = _3DMCore.AnalysisType.Dynamic Then
             model.GlobalGdlAfference(model.CurrentAn.AnStepSolver + 1)
         End If
         RigeneraTutto(True, True)
@@ -647,8 +647,8 @@ Partial Public Class MainForm
     ''' returns the default False.
     ''' </summary>
     Public Function RequiresBlockNone() As Boolean
-        If model.BlockLevel <> Model.BlockLevels.Unblocked Then
-            ThemeManagementUI.ShowMessage.CustomBoxMsgs("MainForm_sblocco3")
+        If model.BlockLevel <> Model.BlockLevels.None Then
+            ThemeManagementUI.ShowMessage.CustomBoxMsgs("MainForm_sblocco3", MsgBoxStyle.OkOnly, "3DMacro")
 
             Return True
         End If
@@ -659,7 +659,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Function RequiresBlockResults() As Boolean
         If model.BlockLevel <> Model.BlockLevels.Results Then
-            ThemeManagementUI.ShowMessage.CustomBoxMsgs("MainForm_noresult")
+            ThemeManagementUI.ShowMessage.CustomBoxMsgs("MainForm_noresult", MsgBoxStyle.OkOnly, "3DMacro")
             Return True
         End If
     End Function

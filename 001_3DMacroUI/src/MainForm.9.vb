@@ -334,7 +334,7 @@ Partial Public Class MainForm
         UpdatePropertyBoxForTreeView()
         UpdateModelBlockControls()
 
-        If Model.Regulations.RegulationCollection(Model.CurrentRegulation).Type = Regulation.RegulationType.ITALY18 AndAlso sRegType <> Regulation.RegulationType.ITALY18 Then
+        If Model.Regulations.RegulationCollection(Model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 AndAlso sRegType <> Regulation.RegulationType.ITA18 Then
             UpdateGeo(DirectCast(Model.Regulations.RegulationCollection(Model.CurrentRegulation), RegulationITA18))
         End If
 
@@ -342,7 +342,7 @@ Partial Public Class MainForm
     Private Sub UpdateGeo(ByVal reg As RegulationITA18)
         For Each m As ThirdPartyModel In Model.ThirdPartyModels
             If m.GetID() = Model.ThirdPartyID.Geo Then
-                CType(m, ModelGeo).Approccio = ModelGeo.ApproccioEnum.Approccio2
+                CType(m, ModelGeo).Approccio = ModelGeo.ApproccioEnum.Due
             End If
         Next
     End Sub
@@ -415,7 +415,7 @@ Partial Public Class MainForm
         ' A new model is saved without asking. Otherwise any answer except No goes ahead. When
         ' nothing is saved, the function returns Nothing, which VB treats as equal to "", and
         ' LoadNativeFile reads that as a cancel.
-        If Model.BlockLevel = Model.BlockLevels.[New] OrElse
+        If Model.BlockLevel = Model.BlockLevels.None OrElse
             ShowMessage.CustomBoxMsgs("MainForm_saveas", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "3DMacro") <> MsgBoxResult.No Then
 
             Dim newfilename = Model.UI.xSaveModel(Me, True, SuggestFileName)
@@ -463,7 +463,7 @@ Partial Public Class MainForm
         Model.UpdateStrips()
 
         ' Backup model
-        If Model.BlockLevel = Model.BlockLevels.[New] Then
+        If Model.BlockLevel = Model.BlockLevels.None Then
             Model.UI.SaveBackupModel(MainUISettings.AutoSave)
         End If
 
@@ -496,7 +496,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        If Model.BlockLevel = Model.BlockLevels.[New] Then
+        If Model.BlockLevel = Model.BlockLevels.None Then
             Model.SetModified()
         End If
 
@@ -510,7 +510,7 @@ Partial Public Class MainForm
                 Case ElementType.SimpleBody
                     Q = Model.Selector.Selection.GetAsSimpleBody().CBody.FloorLevel.Level
                     found = True
-                Case ElementType.Compound
+                Case ElementType.CompoundBody
                     Q = Model.Selector.Selection.GetAsCompoundBody().FloorLevel.Level
                     found = True
                 Case ElementType.Panel

@@ -80,7 +80,7 @@ Partial Public Class MainForm
 
         ' Element response is offered only at FlashBlockLevel with a current analysis; any other
         ' state leaves it disabled.
-        If model.BlockLevel = Model.BlockLevels.FlashBlockLevel And Not (model.CurrentAn) Is Nothing Then
+        If model.BlockLevel = Model.BlockLevels.Results And Not (model.CurrentAn) Is Nothing Then
             Me.RispostaDellelementoSelezionatoToolStripMenuItem2.Enabled = True
         Else
             Me.RispostaDellelementoSelezionatoToolStripMenuItem2.Enabled = False
@@ -93,7 +93,7 @@ Partial Public Class MainForm
 
         f = model.SelectedWall(False)
         If f Is Nothing Then Exit Sub
-        model.Selector.SelectWall(f, ModelSelector.SelectionModeType.Normal)
+        model.Selector.SelectWall(f, ModelSelector.SelectionModeType.SingleSelection)
         model.Drawer.ShowSelectionOnTreeView()
         model.UI.ShowSelectionInfo()
         Refresh()

@@ -43,7 +43,7 @@ Partial Public Class MainForm
                 If Not model.Selector.Selection Is Nothing Then
                     ' With a surface frame selected, a right click copies its format into
                     ' CFormatInput1. Any other button clears the selection instead.
-                    If model.Selector.Selection.Type = SelectableElement.SelEleTypeEnum.SurfaceFrameEle Then
+                    If model.Selector.Selection.Type = ElementType.Frame Then
                         If e.Button = Windows.Forms.MouseButtons.Right Then
                             CFormatInput1.SetFormat(model.Selector.Selection.GetAsFrame.Format, False)
                         Else
@@ -309,13 +309,13 @@ Partial Public Class MainForm
         If model.Selector.MultipleSelection.Count <> 1 Then
             CustomBoxMsgs("MainForm_solai2", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
-        ElseIf model.Selector.Selection.Type <> SelectableElement.SelEleTypeEnum.SimpleBodyEle _
-            And model.Selector.Selection.Type <> SelectableElement.SelEleTypeEnum.CompoundBodyEle Then
+        ElseIf model.Selector.Selection.Type <> ElementType.SimpleBody _
+            And model.Selector.Selection.Type <> ElementType.CompoundBody Then
             CustomBoxMsgs("IT_MainForm_solai2", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
 
-        If model.Selector.Selection.Type = SelectableElement.SelEleTypeEnum.CompoundBodyEle Then
+        If model.Selector.Selection.Type = ElementType.CompoundBody Then
             model.Selector.Selection.GetAsCompoundBody.Hide = True
         Else
             model.Selector.Selection.GetAsSimpleBody.Hide = True
@@ -371,28 +371,28 @@ Partial Public Class MainForm
         ' PrepareToMove must come before the view change and MoveNow after it. zoom_all_nomoving
         ' fits the model without starting the move itself.
         model.UI.Camera.PrepareToMove()
-        model.UI.Camera.SetStandard(AxoIsoViewSel.IsoTypeEnum.IsoStandard)
+        model.UI.Camera.SetStandard(1)
         model.UI.Camera.zoom_all_nomoving()
         model.UI.Camera.MoveNow()
     End Sub
 
     Private Sub VistaAssonometricaStardard2ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VistaAssonometricaStardard2ToolStripMenuItem.Click
         model.UI.Camera.PrepareToMove()
-        model.UI.Camera.SetStandard(AxoIsoViewSel.IsoTypeEnum.Axonometric1)
+        model.UI.Camera.SetStandard(2)
         model.UI.Camera.zoom_all_nomoving()
         model.UI.Camera.MoveNow()
     End Sub
 
     Private Sub VistaAssonometricaStandard3ToolStripMenuItem_Click(sender As Object, e As EventArgs)
         model.UI.Camera.PrepareToMove()
-        model.UI.Camera.SetStandard(AxoIsoViewSel.IsoTypeEnum.Axonometric2)
+        model.UI.Camera.SetStandard(3)
         model.UI.Camera.zoom_all_nomoving()
         model.UI.Camera.MoveNow()
     End Sub
 
     Private Sub VistaAssonoToolStripMenuItem_Click(sender As Object, e As EventArgs)
         model.UI.Camera.PrepareToMove()
-        model.UI.Camera.SetStandard(AxoIsoViewSel.IsoTypeEnum.Isometric)
+        model.UI.Camera.SetStandard(5)
         model.UI.Camera.zoom_all_nomoving()
         model.UI.Camera.MoveNow()
     End Sub
@@ -400,9 +400,9 @@ Partial Public Class MainForm
     Private Sub RigidoCompostoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RigidoCompostoToolStripMenuItem.Click
         ' Replaces the selection with the compound body that owns the selected simple body. Other
         ' selection types are ignored.
-        If Not model.Selector.Selection Is Nothing AndAlso model.Selector.Selection.Type = SelectableElement.SelEleTypeEnum.SimpleBodyEle Then
+        If Not model.Selector.Selection Is Nothing AndAlso model.Selector.Selection.Type = ElementType.SimpleBody Then
             With CType(model.Selector.Selection, SimpleBody)
-                model.Selector.SelectCompoundBody(.CBody, ModelSelector.SelectionModeType.selNewSel)
+                model.Selector.SelectCompoundBody(.CBody, ModelSelector.SelectionModeType.SingleSelection)
                 model.Drawer.ShowSelectionOnTreeView()
                 model.UI.ShowSelectionInfo()
                 Me.Refresh()
@@ -489,8 +489,8 @@ Partial Public Class MainForm
         ' two digits: 7 gives "r08_idx.dat" and "r08_zone.dat".
         regione = 7
 
-        FileOpen(idxFileN, BaseMain.ApplicationDataFolder + "res\geo\r" + Right("00" + Trim(Str(regione + 1)), 2) + "_idx.dat", OpenMode.Binary) ' Open file.
-        FileOpen(dataFileN, BaseMain.ApplicationDataFolder + "res\geo\r" + Right("00" + Trim(Str(regione + 1)), 2) + "_zone.dat", OpenMode.Binary) ' Open file.
+        FileOpen(idxFileN, BaseMain.ApplicationDataFolder + "res\geo\r" + Strings.Right("00" + Trim(Str(regione + 1)), 2) + "_idx.dat", OpenMode.Binary) ' Open file.
+        FileOpen(dataFileN, BaseMain.ApplicationDataFolder + "res\geo\r" + Strings.Right("00" + Trim(Str(regione + 1)), 2) + "_zone.dat", OpenMode.Binary) ' Open file.
 
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(BaseMain.ApplicationDataFolder + "src\geo\" + ridx(regione) + ".txt")
             MyReader.TextFieldType = FileIO.FieldType.Delimited
@@ -542,11 +542,9 @@ Partial Public Class MainForm
 
     Private Sub ModalitàNormalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ModalitàNormalToolStripMenuItem.Click
         ' Runs when the menu opens, so the checks always match the current execution mode.
-        With BaseMain
-            UtenteNormaleToolStripMenuItem.Checked = (.ExecutionMode = BaseMain.ExecutionModeType.normal)
-            UtenteAvanzatoToolStripMenuItem.Checked = (.ExecutionMode = BaseMain.ExecutionModeType.advanced)
-            DeveloperToolStripMenuItem.Checked = (.ExecutionMode = BaseMain.ExecutionModeType.develop)
-        End With
+        UtenteNormaleToolStripMenuItem.Checked = (BaseMain.ExecutionMode = BaseMain.ExecutionModeType.normal)
+        UtenteAvanzatoToolStripMenuItem.Checked = (BaseMain.ExecutionMode = BaseMain.ExecutionModeType.advanced)
+        DeveloperToolStripMenuItem.Checked = (BaseMain.ExecutionMode = BaseMain.ExecutionModeType.develop)
     End Sub
 
     Private Sub ControllaNodiMeshDeiSolaiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ControllaNodiMeshDeiSolaiToolStripMenuItem.Click

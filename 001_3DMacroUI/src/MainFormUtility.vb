@@ -141,7 +141,7 @@ Public Class MainFormUtility
             For Each sb As _3DMCore.SimpleBody In cb.Elements
                 ' Bodies without a statics role, or with behaviour -1, are not checked for unused
                 ' nodes.
-                If sb.Format.StructuralBehaviour <> _3DMCore.FloorTemplate.StructuralType.None_Statics And CInt(sb.Format.StructuralBehaviour) <> -1 Then
+                If sb.Format.StructuralBehaviour <> _3DMCore.FloorTemplate.StructuralType.Undefined And CInt(sb.Format.StructuralBehaviour) <> -1 Then
                     For Each n As _3DMCore.Node In CType(sb, _3DMCore.WallElement).Node
                         If Not model.InfoProvider.IsNodeUsed(n, cb) Then
                             ErrorString = n.Id.ToString & Language.GetFromDictionary("Messages", "SimpleBodyErrorNode1") & sb.Id.ToString
@@ -178,7 +178,7 @@ Public Class MainFormUtility
 
         ' All checks below apply only when the current regulation is NTC18. Otherwise the method
         ' returns True.
-        If r.Type = _3DMCore.Regulation.RegulationType.NTC18 Then
+        If r.Type = _3DMCore.Regulation.RegulationType.ITA18 Then
 
             Dim SLDCriteria As _3DMCore.LimitStateDefinition
             SLDCriteria = CType(r.LimitStateDefinitions.FindLimitState("SLD"), _3DMCore.LimitStateDefinition)
@@ -195,8 +195,8 @@ Public Class MainFormUtility
                         ' No also returns early, while Cancel stops the analysis.
                         If sldResult = MsgBoxResult.Yes Then
                             model.AutomaticGroups = True
-                            For Each w As _3DMCore.Wall In model.Elements.Walls.WallCollection
-                                w.AutoGroup = True
+                            For Each w As _3DMCore.Wall In model.Elements.Walls
+                                w.AutomaticGroups = True
                             Next
                             ModelManagement.ModelMesher.IdentifyMaschiFasce(model, False, , , True)
                             ' IsToUpdate is cleared after detection, so the caller does not
@@ -229,8 +229,8 @@ Public Class MainFormUtility
                         "Clicca su ""No"" per ignorare la individuazione dei maschi e lanciare comunque le analisi.", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation, "3DMacro"))
                         If slcResult = MsgBoxResult.Yes Then
                             model.AutomaticGroups = True
-                            For Each w As _3DMCore.Wall In model.Elements.Walls.WallCollection
-                                w.AutoGroup = True
+                            For Each w As _3DMCore.Wall In model.Elements.Walls
+                                w.AutomaticGroups = True
                             Next
                             ModelManagement.ModelMesher.IdentifyMaschiFasce(model, False, , , True)
                             model.IsToUpdate = False
@@ -252,7 +252,7 @@ Public Class MainFormUtility
                     If ls.Auto = False Then
                         ' A manual limit state needs piers only if it uses the masonry, strip
                         ' displacement or strip rotation criteria.
-                        If ls.LimitDisplacementCriteria(_3DMCore.LimitState.Criteria.Masonry) OrElse ls.LimitDisplacementCriteria(_3DMCore.LimitState.Criteria.Strip_Displ) OrElse ls.LimitDisplacementCriteria(_3DMCore.LimitState.Criteria.Strip_Rot) Then
+                        If ls.LimitDisplacementCriteria(_3DMCore.LimitStateDefinition.LDType.AllPiersShearStrength) OrElse ls.LimitDisplacementCriteria(_3DMCore.LimitStateDefinition.LDType.AllPiersShearDeformation) OrElse ls.LimitDisplacementCriteria(_3DMCore.LimitStateDefinition.LDType.AllPiersRotation) Then
                             If Not (model.AutomaticGroups AndAlso model.Elements.SomeWallsHasAutoGroups) Then
                                 Select Case ShowMessage.ShowMsg("Attenzione: per lo " & ls.Name & " sono stati attivati i criteri che prevedono i controlli sui maschi murari, ma non è stata rilevata la " &
                                     "presenza di maschi murari nel modello. Si consiglia di attivare la individuazione automatica dei maschi prima di avviare " &
@@ -261,8 +261,8 @@ Public Class MainFormUtility
                                     Case MsgBoxResult.Yes
                                         'Abbiamo inserito muri muratura e bisogna rimeshare
                                         model.AutomaticGroups = True
-                                        For Each w As _3DMCore.Wall In model.Elements.Walls.WallCollection
-                                            w.AutoGroup = True
+                                        For Each w As _3DMCore.Wall In model.Elements.Walls
+                                            w.AutomaticGroups = True
                                         Next
                                         ModelManagement.ModelMesher.IdentifyMaschiFasce(model, False, , , True)
                                         model.IsToUpdate = False
@@ -288,7 +288,7 @@ Public Class MainFormUtility
     Public Sub ExportReportTable(ByVal FileName As String)
         model = frmMain.model
 
-        If model.BlockLevel = _3DMCore.Model.BlockLevels.Unblocked Then
+        If model.BlockLevel = _3DMCore.Model.BlockLevels.None Then
             Call ShowMessage.ShowMsg("No analysis available.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "3DMacro")
         End If
         If model.PostProcessor.UserPushSets Is Nothing Or model.PostProcessor.UserPushSets.Count = 0 Then
@@ -328,8 +328,8 @@ Public Class MainFormUtility
         bookSheet3 = wbXl.Worksheets.Add
         ' UnitSet1 and UnitSet2 differ only in the length unit index. Stiffness, time and force
         ' use UnitSet1, while masses and displacements use UnitSet2.
-        Dim UnitSet1 As BaseLyr.UnitSet = model.UnitSets.Find(BaseLyr.DimensionalFiguresLibrary.dfForce.StandardUnits(0), BaseLyr.DimensionalFiguresLibrary.dfLen.StandardUnits(1), BaseLyr.DimensionalFiguresLibrary.dfTime.StandardUnits(1))
-        Dim UnitSet2 As BaseLyr.UnitSet = model.UnitSets.Find(BaseLyr.DimensionalFiguresLibrary.dfForce.StandardUnits(0), BaseLyr.DimensionalFiguresLibrary.dfLen.StandardUnits(2), BaseLyr.DimensionalFiguresLibrary.dfTime.StandardUnits(1))
+        Dim UnitSet1 As BaseLyr.UnitSet = model.UnitSets.Find("kN", "m", "s")
+        Dim UnitSet2 As BaseLyr.UnitSet = model.UnitSets.Find("kN", "cm", "s")
         PushTable = 8
         'Push set table
         With bookSheet1
@@ -471,7 +471,7 @@ Public Class MainFormUtility
             For i As Integer = 0 To model.PostProcessor.UserPushSets.Count - 1
                 Dim PushSet As _3DMCore.PushSet = model.PostProcessor.UserPushSets.PushSetCollection(i)
                 For Each LimitState As _3DMCore.LimitState In PushSet.LimitStates
-                    If (LimitState.MustBeConsideredForAssessment = _3DMCore.LimitState.LDToBeConsidered.ToAssessment) Then
+                    If (LimitState.MustBeConsideredForAssessment = _3DMCore.LimitState.LDToBeConsidered.ToBeConsidered) Then
                         .Cells(4 + i + Limit, 1).value = PushSet.Name
                         .Cells(4 + i + Limit, 2).value = LimitState.Name
                         .Cells(4 + i + Limit, 3).value = LimitState.ag
@@ -642,7 +642,7 @@ Public Class MainFormUtility
             End If
         Next
 
-        If CheckersPresent = True And model.Regulations.RegulationCollection(model.CurrentRegulation).Type = _3DMCore.Regulation.RegulationType.NTC18 Then
+        If CheckersPresent = True And model.Regulations.RegulationCollection(model.CurrentRegulation).Type = _3DMCore.Regulation.RegulationType.ITA18 Then
             ' Saved checks are removed only for NTC18 models whose release is below 3. Both
             ' Checkers and EnvelopeCheckers are cleared for every frame.
             If model.GetModelRelease < 3 Then
@@ -717,7 +717,7 @@ Public Class MainFormUtility
         model = frmMain.model
 
         ' Attachments can be changed only on an unblocked model.
-        If model.BlockLevel <> _3DMCore.Model.BlockLevels.Unblocked Then
+        If model.BlockLevel <> _3DMCore.Model.BlockLevels.None Then
             ShowMessage.ShowMsg("Modello bloccato. Sbloccare e riprovare.", MsgBoxStyle.Exclamation, "Debug", False)
             Return
         End If
@@ -725,8 +725,8 @@ Public Class MainFormUtility
         If Not CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface) Is Nothing AndAlso Not CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Traces.TraceCollection(0) Is Nothing Then
             ' Both ends of every frame in the first trace of the first wall are reset to NoAttach.
             For Each frame As _3DMCore.TDBGeometryFrame In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Traces.TraceCollection(0).GFrames
-                frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.NoAttach
-                frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.NoAttach
+                frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.None
+                frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.None
             Next
         End If
         ' IsToUpdate is raised so UpdateModel rebuilds from the new attachments, then lowered once

@@ -70,10 +70,10 @@ Public Class MaterialPropertiesUserControl2
         ' selector. Only panels and bodies add an id to the message; any other selection keeps
         ' Msg_001.
         If masonryBase.Model.Selector.Selection IsNot Nothing Then
-            If masonryBase.Model.Selector.Selection.Type = StructuralElement.objType.otPanel Then
+            If masonryBase.Model.Selector.Selection.Type = ElementType.Panel Then
                 message = Language.GetFromDictionary("MaterialPropertiesUserControl", "Msg_002", "Text", "Messages") + DirectCast(masonryBase.Model.Selector.Selection, _3DMCore.Panel).Id.ToString
             End If
-            If masonryBase.Model.Selector.Selection.Type = StructuralElement.objType.otBody Then
+            If masonryBase.Model.Selector.Selection.Type = ElementType.Body Then
                 message = Language.GetFromDictionary("MaterialPropertiesUserControl", "Msg_003", "Text", "Messages") + DirectCast(masonryBase.Model.Selector.Selection, Body).Id.ToString
             End If
         End If
@@ -93,8 +93,8 @@ Public Class MaterialPropertiesUserControl2
         Me.ExDataGridView1.BackgroundColor = Color.Gray
 
         ' Il datagrid e' tutto read only. Quindi non e' necessario (forse controproducente) eseguire il Prepare delle colonne
-        DirectCast(Me.ExDataGridView1.Columns(1), _3DMCore.UnitsColumn).Prepare(DimensionalFiguresLibrary.dfForcePerSurface, masonryBase.Model.CurrentUnits, UnitsControl.ValidationType.vtDefault, 0, 1, "")
-        DirectCast(Me.ExDataGridView1.Columns(2), _3DMCore.UnitsColumn).Prepare(DimensionalFiguresLibrary.dfForcePerSurface, masonryBase.Model.CurrentUnits, UnitsControl.ValidationType.vtDefault, 0, 1, "")
+        DirectCast(Me.ExDataGridView1.Columns(1), _3DMCore.UnitsColumn).Prepare(DimensionalFiguresLibrary.dfForcePerSurface, masonryBase.Model.CurrentUnits, UnitsControl.ValidationType.None, 0, 1, "")
+        DirectCast(Me.ExDataGridView1.Columns(2), _3DMCore.UnitsColumn).Prepare(DimensionalFiguresLibrary.dfForcePerSurface, masonryBase.Model.CurrentUnits, UnitsControl.ValidationType.None, 0, 1, "")
 
         Me.ExDataGridView1.ReadOnly = True
 
@@ -184,7 +184,7 @@ Public Class MaterialPropertiesUserControl2
         ' override fibres, and use FRG reinforcement.
         If Not masonryReinforced Is masonryBase AndAlso _
            Not Me.OverridingFeatures Is Nothing AndAlso Me.OverridingFeatures.OverrideFibers AndAlso _
-           Me.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.FRG Then
+           Me.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Then
 
             ' A delta of exactly 0.6 takes the else branch. These rows fill only three cells, so
             ' the increment column stays empty and column 2 holds the status text.
@@ -252,7 +252,7 @@ Public Class MaterialPropertiesUserControl2
         ' break is appended.
         If Not masonryReinforced Is masonryBase AndAlso _
            Not Me.OverridingFeatures Is Nothing AndAlso Me.OverridingFeatures.OverrideFibers AndAlso _
-           Me.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Bands Then
+           Me.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Strip Then
             Dim messageRICH As String = ""
             ' The trailing line break puts Msg_031 on its own line when both notes apply.
             If masonryBase.fmt = masonryReinforced._fmtOr Then

@@ -89,7 +89,7 @@ Public Class ReinforcementToolUserControl2
         Material_CFormatInput.SetAllowNothing(True)
 
         ' The thickness must be at least 0.
-        UnitsControl1.PrepareLen(_model, UnitsControl.ValidationType.MustBeGreaterEqualThanMin, 0, 1, "", Nothing, Nothing)
+        UnitsControl1.PrepareLen(_model, UnitsControl.ValidationType.LargerOrEqual, 0, 1, "", Nothing, Nothing)
         UnitsControl1.SetUnits(_model.UnitSets.UnitSetCollection(1))
         ' The stored thickness is loaded before CheckBox1 is set, because CheckBox1's handler
         ' reads it back into oFeats.Thickness.
@@ -135,10 +135,10 @@ Public Class ReinforcementToolUserControl2
             ElseIf oFeats.OverrideFibers Then
                 ' CracksSealing, FracturesSealing and Composites all map to index 2.
                 Select Case oFeats.Fibers.ReinforceType
-                    Case FibersTemplate.ReinforceTypeEnum.CracksSealing, FibersTemplate.ReinforceTypeEnum.FracturesSealing, FibersTemplate.ReinforceTypeEnum.Composites
+                    Case FibersTemplate.ReinforceTypeEnum.CracksSealing, FibersTemplate.ReinforceTypeEnum.FracturesSealing, FibersTemplate.ReinforceTypeEnum.Drape
                         ComboBox1.SelectedIndex = 2
                         AllFormatTypeCFI.PrepareFIL(_model, formatType.Fiber, Nothing, "")
-                    Case FibersTemplate.ReinforceTypeEnum.MasonryInnerSteel
+                    Case FibersTemplate.ReinforceTypeEnum.MuraturaArmata
                         ComboBox1.SelectedIndex = 3
                         AllFormatTypeCFI.PrepareFIL(_model, formatType.InnerSteel, Nothing, "")
                     Case FibersTemplate.ReinforceTypeEnum.Armox
@@ -276,7 +276,7 @@ Public Class ReinforcementToolUserControl2
         ' A Nothing fibre means no reinforcement is selected, so the material is applied without a
         ' check.
         If Not Fiber Is Nothing AndAlso FENSALIX2parent.utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.RegionReinforcement Then
-            If Fiber.ReinforceType = FibersTemplate.ReinforceTypeEnum.Composites Then
+            If Fiber.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Then
                 Dim originalReg As TDBGeometryRegion = DirectCast(ModelManagement.ModelSelector.GetSelectedMeshConditioner(False).WBRegionCollection(0), TDBGeometryRegion)
                 Dim testreg As New TDBGeometryRegion(Nothing, originalReg)
                 testreg.OverridingFeatures = New PanelOverridingFeatures(originalReg.OverridingFeatures)
@@ -305,7 +305,7 @@ Public Class ReinforcementToolUserControl2
     Private Function Override(thickness As Single, Fiber As FibersTemplate) As Boolean
 
         If Not Fiber Is Nothing AndAlso FENSALIX2parent.utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.RegionReinforcement Then
-            If Fiber.ReinforceType = FibersTemplate.ReinforceTypeEnum.Composites Then
+            If Fiber.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Then
                 Dim originalReg As TDBGeometryRegion = DirectCast(ModelManagement.ModelSelector.GetSelectedMeshConditioner(False).WBRegionCollection(0), TDBGeometryRegion)
                 Dim testreg As New TDBGeometryRegion(Nothing, originalReg)
                 testreg.OverridingFeatures = New PanelOverridingFeatures(originalReg.OverridingFeatures)
@@ -346,8 +346,8 @@ Public Class ReinforcementToolUserControl2
                 AllFormatTypeCFI.SetFormat(Nothing, False)
                 ' CAM and fibres are exclusive. Indices 2 to 4 all live in oFeats.Fibers, so each
                 ' other case clears only the other kind.
-                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideCAM)
-                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideFibers)
+                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.CAM)
+                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.Fibers)
             Case 1
                 ' If an overlapping region already carries a reinforcement, oFeats stays unchanged
                 ' and no refresh happens.
@@ -357,8 +357,8 @@ Public Class ReinforcementToolUserControl2
                 AllFormatTypeCFI.SetAllowNothing(True)
                 AllFormatTypeCFI.Enabled = True
                 AllFormatTypeCFI.SetFirstValid()
-                oFeats.Override(AllFormatTypeCFI.GetFormat)
-                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideFibers)
+                oFeats.Override(CType(AllFormatTypeCFI.GetFormat, CAMStripesTemplate))
+                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.Fibers)
             Case 2
                 If CheckReinforceSuperposition("a Fibre") Then Exit Sub
 
@@ -371,7 +371,7 @@ Public Class ReinforcementToolUserControl2
                 If Not Override(AllFormatTypeCFI.GetFormat) Then
                     Exit Sub
                 End If
-                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideCAM)
+                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.CAM)
             Case 3
                 If CheckReinforceSuperposition("Muratura armata") Then Exit Sub
 
@@ -379,8 +379,8 @@ Public Class ReinforcementToolUserControl2
                 AllFormatTypeCFI.SetAllowNothing(True)
                 AllFormatTypeCFI.Enabled = True
                 AllFormatTypeCFI.SetFirstValid()
-                oFeats.Override(AllFormatTypeCFI.GetFormat)
-                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideCAM)
+                oFeats.Override(CType(AllFormatTypeCFI.GetFormat, FibersTemplate))
+                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.CAM)
             Case 4
                 If CheckReinforceSuperposition("Armox") Then Exit Sub
 
@@ -388,8 +388,8 @@ Public Class ReinforcementToolUserControl2
                 AllFormatTypeCFI.SetAllowNothing(True)
                 AllFormatTypeCFI.Enabled = True
                 AllFormatTypeCFI.SetFirstValid()
-                oFeats.Override(AllFormatTypeCFI.GetFormat)
-                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideCAM)
+                oFeats.Override(CType(AllFormatTypeCFI.GetFormat, FibersTemplate))
+                oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.CAM)
         End Select
 
 
@@ -407,14 +407,14 @@ Public Class ReinforcementToolUserControl2
                 Exit Sub
             Case 1
                 If AllFormatTypeCFI.GetFormat Is Nothing Then
-                    oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideCAM)
+                    oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.CAM)
                 Else
                     oFeats.Override(DirectCast(AllFormatTypeCFI.GetFormat, CAMStripesTemplate))
                 End If
 
             Case 2
                 If AllFormatTypeCFI.GetFormat Is Nothing Then
-                    oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideFibers)
+                    oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.Fibers)
                 Else
 
                     ' A rejected composite restores the previous fibres and skips the refresh.
@@ -427,7 +427,7 @@ Public Class ReinforcementToolUserControl2
             ' Masonry steel and Armox are stored as fibres, but no material check is run for them.
             Case 3, 4
                 If AllFormatTypeCFI.GetFormat Is Nothing Then
-                    oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.OverrideFibers)
+                    oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.Fibers)
                 Else
                     oFeats.Override(DirectCast(AllFormatTypeCFI.GetFormat, FibersTemplate))
                 End If
@@ -479,7 +479,7 @@ Public Class ReinforcementToolUserControl2
     ''' </summary>
     Private Function Override(format As FibersTemplate) As Boolean
         If FENSALIX2parent.utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.RegionReinforcement Then
-            If format.ReinforceType = FibersTemplate.ReinforceTypeEnum.Composites Then
+            If format.ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Then
                 Dim originalReg As TDBGeometryRegion = DirectCast(ModelManagement.ModelSelector.GetSelectedMeshConditioner(False).WBRegionCollection(0), TDBGeometryRegion)
                 Dim testreg As New TDBGeometryRegion(Nothing, originalReg)
                 testreg.OverridingFeatures = New PanelOverridingFeatures(originalReg.OverridingFeatures)

@@ -64,13 +64,13 @@ Public Class ResponseToFileOperations
                     ie = iEdge + 1
                     If ie > 3 Then ie = 0
                     If (iEdge = 0) Then
-                        s = Format(4, p.Id)
+                        s = UtilBase.Format(4, p.Id)
                     Else
                         s = ""
                     End If
 
                     'lunghezza dell'edge
-                    lung = DistanceBetween(p.ComputationalNode(iEdge), p.ComputationalNode(ie))
+                    lung = UtilModel.DistanceBetween(p.ComputationalNode(iEdge), p.ComputationalNode(ie))
 
                     Ntot(iEdge) = 0
 
@@ -118,7 +118,7 @@ lMD1:
 
                             ' Normal force is negated on Top and Sinistra edges and kept as
                             ' computed on the others.
-                            If ((p.EdgePosition(iEdge) = EdgePositionEnum.Top) Or (p.EdgePosition(iEdge) = EdgePositionEnum.Sinistra)) Then
+                            If ((p.EdgePosition(iEdge) = EdgePositionEnum.Upper) Or (p.EdgePosition(iEdge) = EdgePositionEnum.Left)) Then
                                 Vn = -Nint
                             Else
                                 Vn = Nint

@@ -34,10 +34,10 @@ Public Class TDBToolStripRenderer2
     ''' </summary>
     Public Sub SetTDB(ByVal IsPlanbuilder As Boolean, utility_ As frmPlanBuilder2Utility)
         If IsPlanbuilder Then
-            Me.TDBType = TDB.TDBType.TDBPlanBuilder
+            Me.TDBType = TDB.TDBType.Plan
             Me.utility = utility_
         Else
-            Me.TDBType = TDB.TDBType.TDB3DMac
+            Me.TDBType = TDB.TDBType.Wall
         End If
     End Sub
 
@@ -48,7 +48,7 @@ Public Class TDBToolStripRenderer2
             Exit Sub
         End If
 
-        If Me.TDBType = TDB.TDBType.TDBPlanBuilder Then
+        If Me.TDBType = TDB.TDBType.Plan Then
             If e.Item.Name = "link1" Then
                 e.Graphics.DrawImage(My.Resources.Resources.bk_50x30_link, 0, 0)
             ElseIf e.Item.Name = "void1" Then
@@ -69,7 +69,7 @@ Public Class TDBToolStripRenderer2
             Else
                 MyBase.OnRenderSplitButtonBackground(e)
             End If
-        ElseIf Me.TDBType = TDB.TDBType.TDB3DMac Then
+        ElseIf Me.TDBType = TDB.TDBType.Wall Then
             If e.Item.Name = "link1" Then
                 e.Graphics.DrawImage(My.Resources.Resources.bk_50x30_link, 0, 0)
             ElseIf e.Item.Name = "void1" Then
@@ -100,7 +100,7 @@ Public Class TDBToolStripRenderer2
             Exit Sub
         End If
 
-        If Me.TDBType = TDB.TDBType.TDBPlanBuilder Then
+        If Me.TDBType = TDB.TDBType.Plan Then
             If e.Item.Name = "ToolStripButton15" Then
                 e.Graphics.DrawImage(My.Resources.Resources.bk_tdb_55x55_link, 0, 0)
 
@@ -121,7 +121,7 @@ Public Class TDBToolStripRenderer2
             Else
                 MyBase.OnRenderButtonBackground(e)
             End If
-        ElseIf Me.TDBType = TDB.TDBType.TDB3DMac Then
+        ElseIf Me.TDBType = TDB.TDBType.Wall Then
             If e.Item.Name = "ToolStripButton2" Then
                 e.Graphics.DrawImage(My.Resources.Resources.bk_tdb_55x55_link, 0, 0)
             ElseIf e.Item.Name = "bSelectionMode" Or

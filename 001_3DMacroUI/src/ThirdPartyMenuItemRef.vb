@@ -48,11 +48,3 @@ Public Class ThirdPartyMenuItemRefCollection
         End Set
     End Property
 End Class
-
-Public Class ThirdPartyUIMessageFilter
-    Public Overridable Function TryMouseWheelZoom(ByVal delta As Integer) As Boolean
-        ' Nothing converts to False, so the base filter never handles the wheel; a subclass
-        ' overrides this to take it.
-        Return Nothing
-    End Function
-End Class

@@ -29,6 +29,8 @@ Friend Module VersionManagement
         NoReport = 5
         StartUpNoReport = 6
         Developer = 7
+        ' release-candidate build
+        RC = 8
     End Enum
 
     Friend Function GetVersionCodeByString(ByVal versioncode As String) As VersionCodeEnum

@@ -14,6 +14,8 @@ Public Class frmCopyToLevels2
         DownLevel
         Uplevel
         AllUpperlevel
+        ' no copy: the element-crossing check of a newly drawn element
+        Undefined
     End Enum
 
     Dim currentLevel As TDBFloorLevel
@@ -96,18 +98,18 @@ Public Class frmCopyToLevels2
         FontBold = New Drawing.Font(Font, FontStyle.Bold)
 
         model = _model
-        CollOpenings = ModelSelector.GetSelectedOpenings(False)
-        CollMeshModifier = ModelSelector.GetSelectedMeshConditioner(False)
-        CollTraces = ModelSelector.GetSelectedTraces()
-        CollSimpleBody = ModelSelector.GetSelectedSimpleBody()
-        CollBeams = ModelSelector.GetSelectedBeams
-        CollColumns = ModelSelector.GetSelectedColumns
-        CopyOpenings = ModelSelector.GetSelectedOpenings(False).Count > 0
-        CopyMeshModifier = ModelSelector.GetSelectedMeshConditioner(False).Count > 0
-        CopyTraces = ModelSelector.GetSelectedTraces().Count > 0
-        CopySimpleBody = ModelSelector.GetSelectedSimpleBody().Count > 0
-        CopyBeams = ModelSelector.GetSelectedBeams().Count > 0
-        CopyColumns = ModelSelector.GetSelectedColumns().Count > 0
+        CollOpenings = ModelManagement.ModelSelector.GetSelectedOpenings(False)
+        CollMeshModifier = ModelManagement.ModelSelector.GetSelectedMeshConditioner(False)
+        CollTraces = ModelManagement.ModelSelector.GetSelectedTraces()
+        CollSimpleBody = ModelManagement.ModelSelector.GetSelectedSimpleBody()
+        CollBeams = ModelManagement.ModelSelector.GetSelectedBeams
+        CollColumns = ModelManagement.ModelSelector.GetSelectedColumns
+        CopyOpenings = ModelManagement.ModelSelector.GetSelectedOpenings(False).Count > 0
+        CopyMeshModifier = ModelManagement.ModelSelector.GetSelectedMeshConditioner(False).Count > 0
+        CopyTraces = ModelManagement.ModelSelector.GetSelectedTraces().Count > 0
+        CopySimpleBody = ModelManagement.ModelSelector.GetSelectedSimpleBody().Count > 0
+        CopyBeams = ModelManagement.ModelSelector.GetSelectedBeams().Count > 0
+        CopyColumns = ModelManagement.ModelSelector.GetSelectedColumns().Count > 0
 
         ' UpDateCurrentLevel runs before _level is read, so with the current-level prefilter
         ' currentLevel holds the refreshed level rather than a stale one.

@@ -62,10 +62,10 @@ Public Class frmDXFImport2
     End Sub
     ''' <summary> Prepara la pagina </summary>
     Private Sub do_prepare(model As Model, FileName_ As String)
-        UnitsControl1.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.ValMaggiore, 0, 1, Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg001"), Nothing, Nothing)
+        UnitsControl1.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.Larger, 0, 1, Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg001"), Nothing, Nothing)
         UnitsControl1.Assign(1, True, 6)
-        UnitsControl2.PreparePure(model, _3DMCore.UnitsControl.ValidationType.ValNone, 0, 1, Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg002"), Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg003"), Nothing, Nothing, Nothing, Nothing, False)
-        UnitsControl3.PreparePure(model, _3DMCore.UnitsControl.ValidationType.ValNone, 0, 1, Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg004"), Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg005"), Nothing, Nothing, Nothing, Nothing, False)
+        UnitsControl2.PreparePure(model, _3DMCore.UnitsControl.ValidationType.None, 0, 1, Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg002"), Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg003"), Nothing, Nothing, Nothing, Nothing, False)
+        UnitsControl3.PreparePure(model, _3DMCore.UnitsControl.ValidationType.None, 0, 1, Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg004"), Language.GetFromDictionary("frmDXFImport", "frmDXFImport_Msg005"), Nothing, Nothing, Nothing, Nothing, False)
         UnitsControl2.Assign(0, True, 6)
         UnitsControl3.Assign(0, True, 6)
         PrepareControlsForImport(False)

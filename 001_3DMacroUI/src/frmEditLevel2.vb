@@ -49,23 +49,23 @@ Public Class frmEditLevel2
             Me.PrevLevel = Nothing
             If Me.curModel.Levels.Count = 0 Then
                 Me.NextLevel = Nothing
-                Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.ValAny ,0 ,1 ,"" ,Nothing ,Nothing)
+                Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.None ,0 ,1 ,"" ,Nothing ,Nothing)
             Else
                 ' For the base level, the model's first level is taken as the only neighbour, and
                 ' the new base level is validated against its elevation.
                 Me.NextLevel = Me.curModel.Levels.TDBFloorLevelCollection(0)
                 Me.next = Me.NextLevel.Level
-                Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.ValMore ,Me.next ,1 ,"" ,Nothing ,Nothing)
+                Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.Larger ,Me.next ,1 ,"" ,Nothing ,Nothing)
             End If
             ' The base level has no lower neighbour, and UpdateIntervalLabel does not show prev in
             ' this case.
             Me.prev = 0
-            Me.UnitsControl1.PrepareLen(Me.curModel ,UnitsControl.ValidationType.ValAny ,0 ,1 ,"" ,Nothing ,Nothing)
+            Me.UnitsControl1.PrepareLen(Me.curModel ,UnitsControl.ValidationType.None ,0 ,1 ,"" ,Nothing ,Nothing)
             ' UnitsControl1 only displays the stored elevation; UnitsControl4 holds the edited
             ' one.
             Me.UnitsControl1.SetReadOnly(True, False)
-            Me.UnitsControl1.Assign(Me.curModel.BaseLevel ,True ,TDQUnits.DQ_LEN)
-            Me.UnitsControl4.Assign(Me.curModel.BaseLevel ,True ,TDQUnits.DQ_LEN)
+            Me.UnitsControl1.Assign(Me.curModel.BaseLevel ,True)
+            Me.UnitsControl4.Assign(Me.curModel.BaseLevel ,True)
             Me.TextBox5.Text = lang3dm.Language.GetFromDictionary("frmEditLevel" ,"frmEditLevel_Msg002")
             Me.TextBox5.Enabled = False
             Me.CheckBox1.Checked = False
@@ -86,11 +86,11 @@ Public Class frmEditLevel2
                 ' With no level above, 9999 is used as the upper bound of the range.
                 Me.next = 9999
             End If
-            Me.UnitsControl1.PrepareLen(Me.curModel ,UnitsControl.ValidationType.ValAny ,0 ,1 ,"" ,Nothing ,Nothing)
+            Me.UnitsControl1.PrepareLen(Me.curModel ,UnitsControl.ValidationType.None ,0 ,1 ,"" ,Nothing ,Nothing)
             Me.UnitsControl1.SetReadOnly(True, False)
-            Me.UnitsControl1.Assign(Me.CurrentLevel.Level ,True ,TDQUnits.DQ_LEN)
-            Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.ValBetween ,prev ,[next] ,"" ,Nothing ,Nothing)
-            Me.UnitsControl4.Assign(Me.CurrentLevel.Level ,True ,TDQUnits.DQ_LEN)
+            Me.UnitsControl1.Assign(Me.CurrentLevel.Level ,True)
+            Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.Interval ,prev ,[next] ,"" ,Nothing ,Nothing)
+            Me.UnitsControl4.Assign(Me.CurrentLevel.Level ,True)
             Me.TextBox5.Text = oldlev.Comment
             Me.TextBox5.Enabled = True
             ' Foundations are searched only when the flag is off. A level that is already seismic

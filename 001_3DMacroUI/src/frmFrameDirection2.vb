@@ -204,12 +204,12 @@ Public Class frmFrameDirection2
 
             If Frames.Count > 0 Then
                 orient = Frames(0).Orientation
-                If orient = Frame.SectionOrientationEnum.Angle Then
+                If orient = Frame.SectionOrientationEnum.Biased Then
                     bias = Frames(0).Bias
                 End If
             Else
                 orient = Columns(0).Orientation
-                If orient = Frame.SectionOrientationEnum.Angle Then
+                If orient = Frame.SectionOrientationEnum.Biased Then
                     bias = Columns(0).Bias
                 End If
             End If
@@ -221,7 +221,7 @@ Public Class frmFrameDirection2
                 If fr.Orientation <> orient Then
                     GoTo b
                 Else
-                    If fr.Orientation = Frame.SectionOrientationEnum.Angle And fr.Bias <> bias Then GoTo b
+                    If fr.Orientation = Frame.SectionOrientationEnum.Biased And fr.Bias <> bias Then GoTo b
 
                 End If
 
@@ -230,7 +230,7 @@ Public Class frmFrameDirection2
 
             For Each fr As TDBGeometryFrame In Columns
                 If fr.Orientation <> orient Then GoTo b
-                If fr.Orientation = Frame.SectionOrientationEnum.Angle And fr.Bias <> bias Then GoTo b
+                If fr.Orientation = Frame.SectionOrientationEnum.Biased And fr.Bias <> bias Then GoTo b
             Next
 
             GoTo c
@@ -259,13 +259,13 @@ c:
     Private Sub Apply()
         Dim orient As Frame.SectionOrientationEnum
         If RadioButton1.Checked = True Then
-            orient = Frame.SectionOrientationEnum.Y
+            orient = Frame.SectionOrientationEnum.Axis2
 
         ElseIf RadioButton2.Checked = True Then
-            orient = Frame.SectionOrientationEnum.Z
+            orient = Frame.SectionOrientationEnum.Axis3
 
         Else
-            orient = Frame.SectionOrientationEnum.Angle
+            orient = Frame.SectionOrientationEnum.Biased
 
         End If
 
@@ -427,11 +427,11 @@ c:
         End If
 
         Select Case orient
-            Case Frame.SectionOrientationEnum.Y
+            Case Frame.SectionOrientationEnum.Axis2
                 RadioButton1.Checked = True
-            Case Frame.SectionOrientationEnum.Z
+            Case Frame.SectionOrientationEnum.Axis3
                 RadioButton2.Checked = True
-            Case Frame.SectionOrientationEnum.Angle
+            Case Frame.SectionOrientationEnum.Biased
                 RadioButton3.Checked = True
 
         End Select
@@ -452,13 +452,13 @@ c:
 
         ' Only Angle is converted. Y and Z only show a message and are left as they are.
         Select Case orient
-            Case Frame.SectionOrientationEnum.Z
+            Case Frame.SectionOrientationEnum.Axis3
                 ShowMsg(Language.GetFromDictionary("frmFrameDirection", "frmFrameDirection_Msg018"), vbOKOnly, "3DMacro", False, False, -1)
                 Exit Sub
-            Case Frame.SectionOrientationEnum.Y
+            Case Frame.SectionOrientationEnum.Axis2
                 ShowMsg(Language.GetFromDictionary("frmFrameDirection", "frmFrameDirection_Msg019"), vbOKOnly, "3DMacro", False, False, -1)
                 Exit Sub
-            Case Frame.SectionOrientationEnum.Angle
+            Case Frame.SectionOrientationEnum.Biased
 
             Case Else
                 Exit Sub
@@ -467,14 +467,14 @@ c:
         ' Example with WallAngle 30: bias 120 gives |120-30|-90 = 0, so the result is Z; bias 50
         ' stays Angle and becomes 80.
         If Math.Abs((Math.Abs(bias - WallAngle) - 90)) < tol Then
-            orient = Frame.SectionOrientationEnum.Z : Exit Sub
+            orient = Frame.SectionOrientationEnum.Axis3 : Exit Sub
         End If
 
         If Math.Abs((Math.Abs(bias - WallAngle) - 0)) < tol Then
-            orient = Frame.SectionOrientationEnum.Y : Exit Sub
+            orient = Frame.SectionOrientationEnum.Axis2 : Exit Sub
         End If
 
-        orient = Frame.SectionOrientationEnum.Angle
+        orient = Frame.SectionOrientationEnum.Biased
         bias = bias + WallAngle
 
 
@@ -493,32 +493,32 @@ c:
         ' becomes 90 and is then turned into Z.
         Select Case orient
 
-            Case Frame.SectionOrientationEnum.Z
-                orient = Frame.SectionOrientationEnum.Angle
+            Case Frame.SectionOrientationEnum.Axis3
+                orient = Frame.SectionOrientationEnum.Biased
                 bias = WallAngle - 90
                 Exit Sub
 
-            Case Frame.SectionOrientationEnum.Y
-                orient = Frame.SectionOrientationEnum.Angle
+            Case Frame.SectionOrientationEnum.Axis2
+                orient = Frame.SectionOrientationEnum.Biased
                 bias = WallAngle
                 Exit Sub
 
-            Case Frame.SectionOrientationEnum.Angle
+            Case Frame.SectionOrientationEnum.Biased
 
             Case Else
                 Exit Sub
         End Select
 
-        orient = Frame.SectionOrientationEnum.Angle
+        orient = Frame.SectionOrientationEnum.Biased
 
         bias = bias - WallAngle
 
         If Math.Abs(bias - 90) < tol Then
-            orient = Frame.SectionOrientationEnum.Z : Exit Sub
+            orient = Frame.SectionOrientationEnum.Axis3 : Exit Sub
         End If
 
         If Math.Abs(bias - 0) < tol Then
-            orient = Frame.SectionOrientationEnum.Y : Exit Sub
+            orient = Frame.SectionOrientationEnum.Axis2 : Exit Sub
         End If
 
     End Sub

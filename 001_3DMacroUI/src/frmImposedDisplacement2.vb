@@ -94,7 +94,7 @@ Public Class frmImposedDisplacement2
             ' Only Displacement and DisplacementVariable conditions are offered, so the list can
             ' hold fewer items than the model has conditions.
             For Each temp As LoadCondition In m.Elements.LoadConditions
-                If temp.ConditionType = LoadCondition.TypeCodeEnum.Displacement Or temp.ConditionType = LoadCondition.TypeCodeEnum.DisplacementVariable Then
+                If temp.ConditionType = LoadCondition.TypeCodeEnum.Displacement Or temp.ConditionType = LoadCondition.TypeCodeEnum.UserDisplacement Then
                     ComboBox1.Items.Add(temp)
                 End If
             Next

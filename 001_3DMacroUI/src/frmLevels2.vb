@@ -62,7 +62,7 @@ Public Class frmLevels2
 
 
         ' Levels can be added, edited or deleted only when BlockLevel is model_nolevels.
-        If model.BlockLevel = Model.BlockLevels.model_nolevels Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             ToolStripLevelbuttons.Enabled = True
         Else
             ToolStripLevelbuttons.Enabled = False

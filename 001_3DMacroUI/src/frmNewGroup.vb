@@ -4,7 +4,7 @@ Public Class frmNewGroup
 
     Dim model As Model
     Public _Name As String
-    Public TypeGroup As _3DMCore.ElementGroup.TypeGroupEnum = ElementGroup.TypeGroupEnum.Masonry
+    Public TypeGroup As _3DMCore.ElementGroup.TypeGroupEnum = ElementGroup.TypeGroupEnum.MaschioMurario
     Public Ok As Boolean = False
 
     Public AddElement As Boolean
@@ -49,19 +49,19 @@ Public Class frmNewGroup
         ' result is always Masonry.
         Select Case ComboBox1.SelectedIndex
             Case 0
-                TypeGroup = ElementGroup.TypeGroupEnum.Masonry
+                TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario
             Case 1
-                TypeGroup = ElementGroup.TypeGroupEnum.BandMasonry
+                TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria
             Case 2
-                TypeGroup = ElementGroup.TypeGroupEnum.NodeMasonry
+                TypeGroup = ElementGroup.TypeGroupEnum.NodeMurario
             Case 3
-                TypeGroup = ElementGroup.TypeGroupEnum.Beam
+                TypeGroup = ElementGroup.TypeGroupEnum.Trave
             Case 4
-                TypeGroup = ElementGroup.TypeGroupEnum.Column
+                TypeGroup = ElementGroup.TypeGroupEnum.Colonna
             Case 5
-                TypeGroup = ElementGroup.TypeGroupEnum.Joist
+                TypeGroup = ElementGroup.TypeGroupEnum.Solaio
             Case Else
-                TypeGroup = ElementGroup.TypeGroupEnum.Masonry
+                TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario
         End Select
 
         ' Ok stays False if the window is closed any other way.

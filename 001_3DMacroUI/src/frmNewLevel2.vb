@@ -40,7 +40,7 @@ Public Class frmNewLevel2
 
 
         ' prepara l'aggiornamento del testo della quota
-        UnitsControlAbsNewQuote.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.U5, model.BaseLevel, 1, "", Nothing, Nothing)
+        UnitsControlAbsNewQuote.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.Larger, model.BaseLevel, 1, "", Nothing, Nothing)
         UnitsControlAbsNewQuote.SetUnits(u)
         If floorList.Count = 0 Then
             ' With no levels the suggestion is 300 above model.BaseLevel.

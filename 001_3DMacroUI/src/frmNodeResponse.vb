@@ -8,7 +8,7 @@ Public Class frmNodeResponse
     Sub New()
         InitializeComponent()
         If ThemeManagementUI.ColorManagement.ApplyCustomTheme Then
-            Dim t As ThemeManagementUI.IReadableTheme = ThemeManagementUI.ColorManagement.Theme
+            Dim t As ThemeManagementUI.Theme = ThemeManagementUI.ColorManagement.Theme
             ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
         End If
     End Sub
@@ -37,8 +37,8 @@ Public Class frmNodeResponse
         For Each a As AUStatic In model.Elements.AUStatics
             ' Only executed analyses start ticked; rows of analyses not yet run are read-only, so
             ' they cannot be ticked.
-            DataGridView2.Rows.Add(a.CurrentState <> BaseLyr.AUState.NotExecuted, a.Name)
-            DataGridView2.Rows(DataGridView2.Rows.Count - 1).ReadOnly = a.CurrentState = BaseLyr.AUState.NotExecuted
+            DataGridView2.Rows.Add(a.CurrentState <> Analysis.anNotExec, a.Name)
+            DataGridView2.Rows(DataGridView2.Rows.Count - 1).ReadOnly = a.CurrentState = Analysis.anNotExec
         Next
 
         Dim asp As New AnStep(m)

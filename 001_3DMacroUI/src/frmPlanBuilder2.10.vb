@@ -283,7 +283,7 @@ fine:
         For Each s As FibersTemplate In model.Elements.Fibers
             ' MasonrySeel and Armox templates are left out here because they are listed under the
             ' reinforced masonry and mesh menus.
-            If s.ReinforceType <> FibersTemplate.ReinforceTypeEnum.MasonrySeel AndAlso s.ReinforceType <> FibersTemplate.ReinforceTypeEnum.Armox Then
+            If s.ReinforceType <> FibersTemplate.ReinforceTypeEnum.MuraturaArmata AndAlso s.ReinforceType <> FibersTemplate.ReinforceTypeEnum.Armox Then
                 item = New ToolStripMenuItem(s.ToString, FibersImage)
                 AddHandler item.Click, AddressOf utility.ClickOnFibers
                 item.Tag = s
@@ -301,7 +301,7 @@ fine:
         Dim oCheckNone As Boolean = False
         Dim oCheckItem As FibersTemplate = Nothing
         Dim notHomogeneous As Boolean = False
-        CheckFiberItem(CheckNone, CheckItem, oCheckNone, oCheckItem, notHomogeneous, FibersTemplate.ReinforceTypeEnum.MasonrySeel)
+        CheckFiberItem(CheckNone, CheckItem, oCheckNone, oCheckItem, notHomogeneous, FibersTemplate.ReinforceTypeEnum.MuraturaArmata)
 
         MuraturaArmataToolStripMenuItem.DropDownItems.Clear()
 
@@ -316,7 +316,7 @@ fine:
         Me.MuraturaArmataToolStripMenuItem.DropDownItems.Add(item)
 
         For Each s As FibersTemplate In model.Elements.Fibers
-            If s.ReinforceType = FibersTemplate.ReinforceTypeEnum.MasonrySeel Then
+            If s.ReinforceType = FibersTemplate.ReinforceTypeEnum.MuraturaArmata Then
                 item = New ToolStripMenuItem(s.ToString, MasonrySeelImage)
                 AddHandler item.Click, AddressOf utility.ClickOnFibers
                 item.Tag = s
@@ -415,7 +415,7 @@ fine:
                     oCheckNone = True
                 Else
                     If reinforceType = -1 Then
-                        If r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.MasonrySeel OrElse _
+                        If r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.MuraturaArmata OrElse _
                             r.OverridingFeatures.Fibers.ReinforceType = FibersTemplate.ReinforceTypeEnum.Armox Then
                             oCheckNone = True
                             GoTo fine

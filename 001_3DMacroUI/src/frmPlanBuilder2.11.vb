@@ -63,7 +63,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub SeparaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SeparaToolStripMenuItem1.Click
 
-        Dim lista = ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
+        Dim lista = ModelManagement.ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
 
         For Each currentWall As Wall In Me.model.Elements.Walls
             ' Walls with Id 0 are skipped.
@@ -92,7 +92,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub AssegnaStratigrafiaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AssegnaStratigrafiaToolStripMenuItem.Click
 
-        Dim lista = ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
+        Dim lista = ModelManagement.ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
 
         If lista IsNot Nothing AndAlso lista.Count > 0 Then
 
@@ -120,7 +120,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub EliminaStratigrafiaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EliminaStratigrafiaToolStripMenuItem.Click
 
-        Dim lista = ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
+        Dim lista = ModelManagement.ModelSelector.GetListOfElementsSelected(Of LineFoundation)()
 
         If lista IsNot Nothing AndAlso lista.Count > 0 Then
             Dim ModelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.Geo), ModelGeo)
@@ -244,7 +244,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub SortPointsRegionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SortPointsRegionToolStripMenuItem.Click
 
-        Dim lista = ModelSelector.GetListOfElementsSelected(Of TDBGeometryRegion)()
+        Dim lista = ModelManagement.ModelSelector.GetListOfElementsSelected(Of TDBGeometryRegion)()
         For Each item In lista
             item.SortPoints()
             ' Runs after SortPoints, so it works on the reordered points.

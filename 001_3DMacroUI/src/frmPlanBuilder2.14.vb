@@ -318,7 +318,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub LineFoundation_Click(sender As Object, e As EventArgs) Handles LineFoundationToolStripMunuItem.Click, ToolStripMenuItem65.Click
         ' Clicks are ignored outside the plan context.
-        If utility.PreFilterContext = PreFilterContextEnum.Piante Then SelectDesignTool(ModeOfUseEnum.AddLine, LineFoundationToolStripMunuItem, PlumbingType.Foundation, formatType.Piano, formatType.Pilastro)
+        If utility.PreFilterContext = PreFilterContextEnum.Piante Then SelectDesignTool(ModeOfUseEnum.DesignLineFoundation, LineFoundationToolStripMunuItem, PlumbingType.LinePlumbing, formatType.Piano, formatType.Pilastro)
     End Sub
 
 
@@ -327,7 +327,7 @@ Partial Public Class frmPlanBuilder2
     Private Sub RegioniPieneToollStripMenuItem_DropDownOpening(sender As Object, e As EventArgs) Handles RegioniPieneToollStripMenuItem.DropDownOpening
         ' The enabled state is set per selected region, so the last region with a regular fill
         ' decides it. With no such region, the items keep their previous state.
-        For Each elem In ModelSelector.ElementsSelected
+        For Each elem In ModelManagement.ModelSelector.ElementsSelected
             If TypeOf elem Is TDBGeometryRegion Then
                 Dim d_region = TryCast(elem, TDBGeometryRegion)
                 If d_region.IsFillRegular Then
@@ -361,7 +361,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub ToolStripMenuItem67_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem67.Click
-        utility.Delete(GetType(TDBGeometryRegion), False, Findings.ProtectionCriteria.PropertyInstance, False)
+        utility.Delete(GetType(TDBGeometryRegion), False, 2, False)
     End Sub
 
     Private Sub CreaNuovoMaschioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreaNuovoMaschioToolStripMenuItem.Click
@@ -404,7 +404,7 @@ Partial Public Class frmPlanBuilder2
         ToolStripMenuItem66.DropDownItems.Add(stripMenuItem)
 
         For Each group As _3DMCore.ElementGroup In model.Elements.ElementGroups
-            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.Maschio Then
+            If group.TypeGroup = _3DMCore.ElementGroup.TypeGroupEnum.MaschioMurario Then
                 ' The item name drops spaces from the group name. The Tag carries the group object
                 ' for the click handler.
                 stripMenuItem = New ToolStripMenuItem() With {.Text = group.Name, .Name = group.Name.Replace(" ", ""), .Tag = group}
@@ -418,7 +418,7 @@ Partial Public Class frmPlanBuilder2
         For Each group_item As ToolStripDropDownItem In ToolStripMenuItem66.DropDownItems
             ' Group membership can be changed only while the model is unlocked or has only piers
             ' defined.
-            group_item.Enabled = (model.BlockLevel = _3DMCore.Model.BlockLevels.None) OrElse (model.BlockLevel = _3DMCore.Model.BlockLevels.PiersDefined)
+            group_item.Enabled = (model.BlockLevel = _3DMCore.Model.BlockLevels.None) OrElse (model.BlockLevel = _3DMCore.Model.BlockLevels.FreezeEditing)
         Next
     End Sub
 

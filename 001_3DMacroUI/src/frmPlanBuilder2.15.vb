@@ -12,14 +12,14 @@ Partial Public Class frmPlanBuilder2
         For Each EG As ElementGroup In model.Elements.ElementGroups
             ' One message is shown per non-rectangular group; nothing appears when all are
             ' rectangular.
-            If Not ElementGroup.IsRectangol(EG) Then ' Se una delle maschere non è rettangolare
+            If Not ElementGroup.IsRectangol(EG, 0.1F) Then ' Se una delle maschere non è rettangolare
                 ShowMessage.ShowMsg("Attenzione: il " & EG.Name & " non è rettangolare. Si consiglia di verificare.")
             End If
         Next
     End Sub
 
     Private Sub GeneraMaschiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GeneraMaschiToolStripMenuItem.Click
-        ModelMesher.IdentifyMaschiFasce(model, True, utility.WallSelected, CreationPhaseIndex:=-1, Visualize:=True)
+        ModelMesher.IdentifyMaschiFasce(model, True, utility.WallSelected)
         ' Runs after generation so the legend lists the piers just created.
         utility.ShowPiersLegend(model)
         Me.Refresh()

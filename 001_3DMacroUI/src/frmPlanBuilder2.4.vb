@@ -95,7 +95,7 @@ Partial Public Class frmPlanBuilder2
         PB_WB_AperturaMenuItem.Visible = True
         ShowColumnsAxes = False
         ShowColumnsInsertion = False
-        MainToolStripRenderer = New ToolStripRendererSirio.TDBToolStripRenderer2
+        MainToolStripRenderer = New TDBToolStripRenderer2
         ExPictureBox1.SuspendEvents = False
         ' The title is captured here, before anything below changes it.
         Basetext = Me.Text
@@ -117,10 +117,10 @@ Partial Public Class frmPlanBuilder2
         ' The units list is cleared first, so calling Prepare again does not duplicate unit
         ' entries.
         ToolStripDropDownButton2.DropDownItems.Clear()
-        For Each unit As UnitSet In model.UnitSets
+        For Each unit As BaseLyr.UnitSet In model.UnitSets
 
             Dim nuovo As ToolStripDropDownItem
-            nuovo = ToolStripDropDownButton2.DropDownItems.Add(unit.Name, Nothing, AddressOf evtClickOnUnits)
+            nuovo = ToolStripDropDownButton2.DropDownItems.Add(unit.Name, Nothing, evtClickOnUnits)
             nuovo.ImageTransparentColor = Color.Magenta
             nuovo.Image = UnitsImage
             nuovo.Tag = unit
@@ -236,7 +236,7 @@ Partial Public Class frmPlanBuilder2
         Next
         For Each frameTemp As FrameTemplate In model.Elements.FrameTemplates
             ' Column frame templates are left out of the beam menu.
-            If frameTemp.FrameType <> FrameTemplate.FrameTypeEnum.StructureColumn Then
+            If frameTemp.FrameType <> FrameTemplate.FrameTypeEnum.Column Then
                 buttonItem = New ToolStripMenuItem(frameTemp.Name, Nothing)
                 AddHandler buttonItem.Click, AddressOf utility.ApplyFrameTemplate
                 buttonItem.Tag = frameTemp
@@ -262,13 +262,13 @@ Partial Public Class frmPlanBuilder2
         utility.UpdateModeOfUseButtons(Nothing)
 
 
-        SetColorCriterion(model.ColorCriterion, False)
+        SetColorCriterion(ColorCriterion, False)
         If PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.WallBuilder Then
             utility.PreFilterContext = PreFilterContext
 
             utility.WallSelected = model.SelectedWall(False)
             ElementsSelected.Clear()
-            If model.Selector.SelectionMode = _3DMCore.ModelSelector.SelectionModeType.SingleElement Then
+            If model.Selector.SelectionMode = _3DMCore.ModelSelector.SelectionModeType.SingleSelection Then
                 If model.Selector.Selection IsNot Nothing Then
                     ' With the computational model shown, the selection is kept as is. Otherwise
                     ' it is mapped to the drawable Region that this editor highlights.
@@ -276,17 +276,17 @@ Partial Public Class frmPlanBuilder2
                         ElementsSelected.Add(model.Selector.Selection)
                     Else
                         Select Case model.Selector.Selection.Type
-                            Case ModelObjectTypes.Panel
+                            Case ElementType.Panel
                                 DirectCast(DirectCast(model.Selector.Selection, Panel).Region, TDBObject).Selected = True
                                 ElementsSelected.Add(DirectCast(model.Selector.Selection, Panel).Region)
-                            Case ModelObjectTypes.Body
+                            Case ElementType.Body
                                 DirectCast(DirectCast(model.Selector.Selection, _3DMCore.Body).Region, TDBObject).Selected = True
                                 ElementsSelected.Add(DirectCast(model.Selector.Selection, _3DMCore.Body).Region)
-                            Case ModelObjectTypes.Frame
+                            Case ElementType.Frame
                                 ' For a foundation beam, the foundation of its trace is
                                 ' highlighted instead of its geometry frame.
                                 If DirectCast(model.Selector.Selection, Frame).FoundationBeam Then
-                                    DirectCast(DirectCast(model.Selector.Selection, Frame).Trace.Foundation, Foundation).Selected = True
+                                    DirectCast(DirectCast(model.Selector.Selection, Frame).Trace.Foundation, LineFoundation).Selected = True
                                     ElementsSelected.Add(DirectCast(model.Selector.Selection, Frame).Trace.Foundation)
                                 Else
                                     DirectCast(DirectCast(model.Selector.Selection, Frame).GeometryFrame, TDBObject).Selected = True
@@ -335,21 +335,21 @@ Partial Public Class frmPlanBuilder2
         Else
             ModelManagement.ModelOperations.GetWallSelected(model, utility.WallSelected)
             ElementsSelected.Clear()
-            If model.Selector.SelectionMode = _3DMCore.ModelSelector.SelectionModeType.SingleElement Then
+            If model.Selector.SelectionMode = _3DMCore.ModelSelector.SelectionModeType.SingleSelection Then
                 If model.Selector.Selection IsNot Nothing Then
 
                     ' In the plan context the selection maps to its Trace, not its Region as in
                     ' the wall-builder branch.
                     Select Case model.Selector.Selection.Type
-                        Case ModelObjectTypes.Panel
+                        Case ElementType.Panel
                             DirectCast(DirectCast(model.Selector.Selection, Panel).Trace, TDBObject).Selected = True
                             ElementsSelected.Add(DirectCast(model.Selector.Selection, Panel).Trace)
-                        Case ModelObjectTypes.Body
+                        Case ElementType.Body
                             DirectCast(DirectCast(model.Selector.Selection, _3DMCore.Body).Trace, TDBObject).Selected = True
                             ElementsSelected.Add(DirectCast(model.Selector.Selection, _3DMCore.Body).Trace)
-                        Case ModelObjectTypes.Frame
+                        Case ElementType.Frame
                             If DirectCast(model.Selector.Selection, Frame).FoundationBeam Then
-                                DirectCast(DirectCast(model.Selector.Selection, Frame).Trace.Foundation, Foundation).Selected = True
+                                DirectCast(DirectCast(model.Selector.Selection, Frame).Trace.Foundation, LineFoundation).Selected = True
                                 ElementsSelected.Add(DirectCast(model.Selector.Selection, Frame).Trace.Foundation)
                             Else
                                 DirectCast(DirectCast(model.Selector.Selection, Frame).GeometryFrame, TDBObject).Selected = True

@@ -515,7 +515,7 @@ Partial Public Class frmPlanBuilder2
 
             ShowMsg(Language.GetFromDictionary("frmPlanBuilder", "Undeletable"), MsgBoxStyle.Exclamation)
         Else
-            utility.Delete()
+            utility.Delete(Nothing, False, 0, False)
 
 
         End If

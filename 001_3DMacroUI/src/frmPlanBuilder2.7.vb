@@ -67,7 +67,7 @@ Partial Public Class frmPlanBuilder2
         For i = model.Elements.Walls.Count - 1 To 0 Step -1
             Dim w As Wall
             w = model.Elements.Walls.WallCollection(i)
-            If CType(w, Surface).Traces.Count = 0 Then model.Elements.Walls.RemoveObj(w)
+            If CType(w, _3DMCore.Surface).Traces.Count = 0 Then model.Elements.Walls.RemoveObj(w)
         Next
     End Sub
 
@@ -85,11 +85,11 @@ Partial Public Class frmPlanBuilder2
         utility.UpdateModel(False, False, True, True)
         ' Empty walls are purged only at the Plan block level. At other levels, walls without
         ' traces are kept.
-        If model.BlockLevel = Model.BlockLevels.Plan Then removeVoidWalls()
+        If model.BlockLevel = Model.BlockLevels.None Then removeVoidWalls()
 
         CaptureSilhouette()
-        ModelSelector.UnHighlighted()
-        ModelSelector.Unselect()
+        ModelManagement.ModelSelector.UnHighlighted()
+        ModelManagement.ModelSelector.Unselect()
         ' Selection may be Nothing. Its Selected flag is cleared before the reference is dropped,
         ' so the element does not stay marked as selected.
         If Not model.Selector.Selection Is Nothing Then
@@ -106,7 +106,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub ToolStripMenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem19.Click
-        If utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.Assign Then utility.SetColorCriterion(TDB.ColorCriteria.Ambient, False)
+        If utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.Assign Then utility.SetColorCriterion(TDB.ColorCriteria.None, False)
         ' Choosing scale-reference-elements also turns orthogonal direction lines off and updates
         ' their controls.
         utility.DesignTool(BaseLyr.ModeOfUseEnum.ScaleRefElements)
@@ -156,7 +156,7 @@ Partial Public Class frmPlanBuilder2
                 ElseIf utility._PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextWall Then
                     ' The wall context requires a selected wall, since the cast and Clear run on
                     ' utility.WallSelected.
-                    CType(utility.WallSelected, Surface).ReferenceLines.Clear()
+                    CType(utility.WallSelected, _3DMCore.Surface).ReferenceLines.Clear()
                 End If
             End If
         End If
@@ -176,7 +176,7 @@ Partial Public Class frmPlanBuilder2
     Private Sub CornerToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_CornerToolStripMenuItem.Click, CornerToolStripMenuItem.Click
         ' The corner tool works only in the plan context. Clicks in other contexts do nothing.
         If utility.PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextPlan Then
-            SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_CornerButton, PB_CornerToolStripMenuItem)
+            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignCorner, PB_CornerToolStripMenuItem)
         End If
     End Sub
 
@@ -184,13 +184,13 @@ Partial Public Class frmPlanBuilder2
         ' Plan and wall contexts start different modes with the same item, plumbing and format.
         ' Outside these two contexts no tool is selected.
         If utility.PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextPlan Then
-            SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_PlanLine, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.Asta, formatType.Spessore)
+            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignLineaDiPianta, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.Spessore)
         ElseIf utility.PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextWall Then
-            SelectDesignTool(BaseLyr.ModeOfUseEnum.WB_Plan_Line, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.Asta, formatType.Spessore)
+            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignTraceWB, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.Spessore)
         End If
     End Sub
     Private Sub ToolStripMenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_MuroRettMenuItem.Click, LineaDiPiantaRettangolareToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WallRect, PB_MuroRettMenuItem, BaseLyr.PlumbingType.Muri, formatType.Spessore)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignRectangle, PB_MuroRettMenuItem, BaseLyr.PlumbingType.RectPlumbing, formatType.Spessore)
     End Sub
 
     Private Sub ToolStripMenuItem48_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_WB_AperturaMenuItem.Click, AperturaToolStripMenuItem.Click
@@ -208,29 +208,29 @@ Partial Public Class frmPlanBuilder2
         End If
 
 
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.Door, PB_WB_AperturaMenuItem)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignOpening, PB_WB_AperturaMenuItem)
 
 
     End Sub
 
     Private Sub ReinforceDamageButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WB_ReinforceDamageButton.Click, ReinforcementDamageToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.ReinforceDamage, WB_ReinforceDamageButton)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignReinforcementDamage, WB_ReinforceDamageButton)
 
     End Sub
 
     Private Sub WB_PiersButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WB_PiersButton.Click, PiersToolStripMenuItem.Click
         ' OrElse stops the cast from running when no wall is selected. The same message is shown
         ' both when no wall is selected and when automatic pier generation is on.
-        If utility.WallSelected Is Nothing OrElse CType(utility.WallSelected, Surface).AutomaticGroups = True Then
+        If utility.WallSelected Is Nothing OrElse CType(utility.WallSelected, _3DMCore.Surface).AutomaticGroups = True Then
             ThemeManagementUI.ShowMessage.ShowMsg("Impossibile utilizzare lo strumento disegna Maschi murari, perchè è attiva la generazione automatica dei maschi.", MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, "Debug", False, False, -1)
         Else
 
-            SelectDesignTool(BaseLyr.ModeOfUseEnum.Wall2P_Pier, WB_PiersButton)
+            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignPiers, WB_PiersButton)
         End If
     End Sub
 
     Private Sub AstaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_WB_AstaToolStripMenuItem.Click, AstaToolStripMenuItem1.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_Beam, PB_WB_AstaToolStripMenuItem, BaseLyr.PlumbingType.Asta, formatType.Spessore_x_Altezza)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignBeam, PB_WB_AstaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.Spessore_x_Altezza)
 
         ' This cast requires the last control in SplitContainer1.Panel2 to be a
         ' CoordinateContainerControl2, otherwise it throws InvalidCastException. The Boolean is
@@ -241,7 +241,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub PilastroToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PilastroToolStripMenuItem1.Click, PB_WB_PilastroToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_Column, PB_WB_PilastroToolStripMenuItem, BaseLyr.PlumbingType.Pilastro, formatType.Spessore_x_Spessore)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignColumn, PB_WB_PilastroToolStripMenuItem, BaseLyr.PlumbingType.ColumnPlumbing, formatType.Spessore_x_Spessore)
 
         ' Same cast precondition as the beam tool. True matches the Spessore_x_Spessore format of
         ' the column.
@@ -249,7 +249,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub ToolStripMenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem29.Click, PB_WB_ToolStripMenuItem22.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_WallTraceandHeight, PB_WB_ToolStripMenuItem22, BaseLyr.PlumbingType.Quadro, formatType.Spessore_x_Altezza, formatType.Spessore_x_Spessore)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_WallTraceandHeight, PB_WB_ToolStripMenuItem22, BaseLyr.PlumbingType.DoublePlumbing, formatType.Spessore_x_Altezza, formatType.Spessore_x_Spessore)
         ' The two inputs follow the two formats passed above. The first input takes
         ' Spessore_x_Altezza (False) and the second takes Spessore_x_Spessore (True).
         utility.CheckcFormatInputFormat(CType(SplitContainer1.Panel2.Controls.Item(SplitContainer1.Panel2.Controls.Count - 1), CoordinateContainerControl2).CFormatInput1, False)
@@ -257,11 +257,11 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub ToolStripMenuItem24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolaioRettangolareToolStripMenuItem.Click, PBSolaioRettToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_SolaioRect, PBSolaioRettToolStripMenuItem, , formatType.Profondita)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignSolaioRect, PBSolaioRettToolStripMenuItem, , formatType.Profondita)
     End Sub
 
     Private Sub SolaioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolaioPoligonaleToolStripMenuItem.Click, PB_SolaioPolToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_Slab, PB_SolaioPolToolStripMenuItem, , formatType.Profondita)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignSolaioPoligonale, PB_SolaioPolToolStripMenuItem, , formatType.Profondita)
     End Sub
 
     Private Sub LineaDiTaglioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WB_LineaDiTaglioToolStripMenuItem.Click, LineeDiTaglioToolStripMenuItem.Click
@@ -275,17 +275,17 @@ Partial Public Class frmPlanBuilder2
     Private Sub ToolStripButton16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton16.Click, MisuraDistanzaToolStripMenuItem.Click
         ' SelectDesignTool needs a ToolStripMenuItem. For the toolbar button, a new item is built
         ' from the button's text and image.
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DIM_Measure, New ToolStripMenuItem(ToolStripButton16.Text, ToolStripButton16.Image))
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.MisureDistance, New ToolStripMenuItem(ToolStripButton16.Text, ToolStripButton16.Image))
 
     End Sub
 
     Private Sub ToolStripMenuItemCaricoPuntuale_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemCaricoPuntuale.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PointLoad, ToolStripMenuItemCaricoPuntuale, , formatType.CaricoPuntuale)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignPointLoad, ToolStripMenuItemCaricoPuntuale, , formatType.CaricoPuntuale)
 
     End Sub
 
     Private Sub ToolStripMenuItemPointDispe_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemPointDisp.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignTool_Disp_Point, ToolStripMenuItemCaricoPuntuale)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignPointDisp, ToolStripMenuItemCaricoPuntuale)
 
     End Sub
 
@@ -297,34 +297,34 @@ Partial Public Class frmPlanBuilder2
     Private Sub SelectDesignTool(ByVal ModeOfUse As BaseLyr.ModeOfUseEnum, ByVal tsmi As ToolStripMenuItem, Optional ByVal plumbing As BaseLyr.PlumbingType = BaseLyr.PlumbingType.None, Optional ByVal format1 As formatType = Nothing, Optional ByVal format2 As formatType = Nothing)
         ' Leaving the Assign mode resets the colour criterion to Ambient before the new tool is
         ' activated.
-        If utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.Assign Then utility.SetColorCriterion(TDB.ColorCriteria.Ambient, False)
+        If utility.modeOfUseCurrent = BaseLyr.ModeOfUseEnum.Assign Then utility.SetColorCriterion(TDB.ColorCriteria.None, False)
         utility.DesignTool(ModeOfUse)
         ' Wall-rectangle, rectangular slab, reinforce-damage and pier tools always turn orthogonal
         ' direction lines off. The opening tool turns them off only in the wall context.
         Select Case ModeOfUse
-            Case BaseLyr.ModeOfUseEnum.PB_WallRect
+            Case BaseLyr.ModeOfUseEnum.DesignRectangle
                 model.DirectionLinesOrtho = False
                 UpdateDirectionLinesControls()
                 utility.UpdateModeOfUseButtons(tsmi)
-            Case BaseLyr.ModeOfUseEnum.Door
+            Case BaseLyr.ModeOfUseEnum.DesignOpening
                 If utility._PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextWall Then
                     model.DirectionLinesOrtho = False
                     UpdateDirectionLinesControls()
                 End If
                 utility.UpdateModeOfUseButtons(tsmi)
 
-            Case BaseLyr.ModeOfUseEnum.PB_SolaioRect, BaseLyr.ModeOfUseEnum.ReinforceDamage, BaseLyr.ModeOfUseEnum.Wall2P_Pier
+            Case BaseLyr.ModeOfUseEnum.DesignSolaioRect, BaseLyr.ModeOfUseEnum.DesignReinforcementDamage, BaseLyr.ModeOfUseEnum.DesignPiers
                 model.DirectionLinesOrtho = False
                 UpdateDirectionLinesControls()
                 utility.UpdateModeOfUseButtons(tsmi)
 
-            Case BaseLyr.ModeOfUseEnum.DIM_Measure
+            Case BaseLyr.ModeOfUseEnum.MisureDistance
                 ' Measuring passes Nothing, so no mode button is shown as active for it.
                 utility.UpdateModeOfUseButtons(Nothing)
             Case Else
                 ' Point load and point displacement leave the mode buttons as they were.
-                If ModeOfUse = BaseLyr.ModeOfUseEnum.PointLoad Then
-                ElseIf ModeOfUse = BaseLyr.ModeOfUseEnum.DesignTool_Disp_Point Then
+                If ModeOfUse = BaseLyr.ModeOfUseEnum.DesignPointLoad Then
+                ElseIf ModeOfUse = BaseLyr.ModeOfUseEnum.DesignPointDisp Then
                 Else
                     utility.UpdateModeOfUseButtons(tsmi)
                 End If
@@ -575,11 +575,11 @@ Partial Public Class frmPlanBuilder2
         If Not p Is Nothing Then
             Dim valueX As String = String.Empty
             Dim valueY As String = String.Empty
-            DimensionalValueSplitted(p.x, dfLen, NoDimFig, valueX, valueY, model.CurrentUnits)
+            DimensionalValueSplitted(p.x, dfLen, valueX, valueY, model.CurrentUnits)
             ToolStripStatusLabel1.Text = valueX.ToString()
 
 
-            DimensionalValueSplitted(p.y, dfLen, NoDimFig, valueX, valueY, model.CurrentUnits)
+            DimensionalValueSplitted(p.y, dfLen, valueX, valueY, model.CurrentUnits)
             ToolStripStatusLabel3.Text = valueX.ToString()
             ToolStripStatusLabel4.Text = valueY
             ' A yellow background marks an axis whose coordinate was snapped. The Control colour
@@ -602,32 +602,32 @@ Partial Public Class frmPlanBuilder2
     ''' element. An empty selection hides both labels.
     ''' </summary>
     Friend Sub ShowFormat()
-        If ModelSelector.ElementsSelectable.Count > 0 Then
+        If ModelManagement.ModelSelector.ElementsSelectable.Count > 0 Then
             ToolStripStatusLabelElement.Visible = True
-            If ModelSelector.ElementsSelectable.Count = 1 Then
-                ToolStripStatusLabelElement.Text = ModelSelector.GetTypeDescription(0)
-                If ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
+            If ModelManagement.ModelSelector.ElementsSelectable.Count = 1 Then
+                ToolStripStatusLabelElement.Text = ModelManagement.ModelSelector.GetTypeDescription(0)
+                If ModelManagement.ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
                     ToolStripStatusLabelFormat.Visible = True
-                    ToolStripStatusLabelFormat.Text = ModelSelector.ElementsSelectable.Item(0).format.name
+                    ToolStripStatusLabelFormat.Text = ModelManagement.ModelSelector.ElementsSelectable.Item(0).format.name
                 Else
                     ToolStripStatusLabelFormat.Visible = False
                 End If
 
             Else
-                For i = 0 To ModelSelector.ElementsSelectable.Count - 1
-                    Dim o As Object = ModelSelector.ElementsSelectable.Item(i)
+                For i = 0 To ModelManagement.ModelSelector.ElementsSelectable.Count - 1
+                    Dim o As Object = ModelManagement.ModelSelector.ElementsSelectable.Item(i)
                     If TypeOf (o) Is _3DMCore.Trace Then
-                        ToolStripStatusLabelElement.Text = ModelSelector.GetTypeDescription(i)
+                        ToolStripStatusLabelElement.Text = ModelManagement.ModelSelector.GetTypeDescription(i)
                         ' A Trace without a section falls back to the description and section of
                         ' element 0, not of the trace.
                         If Not o.format Is Nothing Then
                             ToolStripStatusLabelFormat.Visible = True
                             ToolStripStatusLabelFormat.Text = o.format.name
                         Else
-                            ToolStripStatusLabelElement.Text = ModelSelector.GetTypeDescription(0)
-                            If ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
+                            ToolStripStatusLabelElement.Text = ModelManagement.ModelSelector.GetTypeDescription(0)
+                            If ModelManagement.ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
                                 ToolStripStatusLabelFormat.Visible = True
-                                ToolStripStatusLabelFormat.Text = ModelSelector.ElementsSelectable.Item(0).format.name
+                                ToolStripStatusLabelFormat.Text = ModelManagement.ModelSelector.ElementsSelectable.Item(0).format.name
                             Else
                                 ToolStripStatusLabelFormat.Visible = False
                             End If
@@ -638,18 +638,18 @@ Partial Public Class frmPlanBuilder2
                     End If
                 Next
 
-                For i = 0 To ModelSelector.ElementsSelectable.Count - 1
-                    Dim o As Object = ModelSelector.ElementsSelectable.Item(i)
+                For i = 0 To ModelManagement.ModelSelector.ElementsSelectable.Count - 1
+                    Dim o As Object = ModelManagement.ModelSelector.ElementsSelectable.Item(i)
                     If TypeOf (o) Is _3DMCore.TDBGeometryFrame Then
                         If Not o.format Is Nothing Then
-                            ToolStripStatusLabelElement.Text = ModelSelector.GetTypeDescription(i)
+                            ToolStripStatusLabelElement.Text = ModelManagement.ModelSelector.GetTypeDescription(i)
                             ToolStripStatusLabelFormat.Visible = True
                             ToolStripStatusLabelFormat.Text = o.format.name
                         Else
-                            ToolStripStatusLabelElement.Text = ModelSelector.GetTypeDescription(0)
-                            If ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
+                            ToolStripStatusLabelElement.Text = ModelManagement.ModelSelector.GetTypeDescription(0)
+                            If ModelManagement.ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
                                 ToolStripStatusLabelFormat.Visible = True
-                                ToolStripStatusLabelFormat.Text = ModelSelector.ElementsSelectable.Item(0).format.name
+                                ToolStripStatusLabelFormat.Text = ModelManagement.ModelSelector.ElementsSelectable.Item(0).format.name
                             Else
                                 ToolStripStatusLabelFormat.Visible = False
                             End If
@@ -660,10 +660,10 @@ Partial Public Class frmPlanBuilder2
                     End If
                 Next
 
-                ToolStripStatusLabelElement.Text = ModelSelector.GetTypeDescription(0)
-                If ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
+                ToolStripStatusLabelElement.Text = ModelManagement.ModelSelector.GetTypeDescription(0)
+                If ModelManagement.ModelSelector.ElementsSelectable.Item(0).format IsNot Nothing Then
                     ToolStripStatusLabelFormat.Visible = True
-                    ToolStripStatusLabelFormat.Text = ModelSelector.ElementsSelectable.Item(0).format.name
+                    ToolStripStatusLabelFormat.Text = ModelManagement.ModelSelector.ElementsSelectable.Item(0).format.name
                 Else
                     ToolStripStatusLabelFormat.Visible = False
                 End If

@@ -48,7 +48,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub CaricoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CaricoToolStripMenuItem.Click
-        SetColorCriterion(ColorCriteria.ByLoad)
+        SetColorCriterion(ColorCriteria.Load)
     End Sub
 
     Private Sub ZoomPanToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZoomPanToolStripMenuItem.Click
@@ -170,7 +170,7 @@ Partial Public Class frmPlanBuilder2
                 ShowLevels = False
                 ShowReferenceSystem = False
                 utility.HideLegendAndNotes = True
-                SetColorCriterion(ColorCriteria.ByLoad)
+                SetColorCriterion(ColorCriteria.Load)
                 SetFilterAll(ShowFilter)
                 ShowFilter = ShowFilter - ElementFilter.Floors
                 ShowOutOfFilterHides = True
@@ -232,7 +232,7 @@ Partial Public Class frmPlanBuilder2
         ' Wall index 0 is not visited; both passes start at 1.
         For i = 1 To Model.Elements.Walls.Count - 1
 
-            utility.WallSelected = model.Elements.Walls.Item(i)
+            utility.WallSelected = model.Elements.Walls(i)
 
             PassaAWallBuilder()
             ShowWallID = True
@@ -252,15 +252,15 @@ Partial Public Class frmPlanBuilder2
                 maxfx = newfix
             End If
 
-            Model.Elements.Walls.Item(i).BitmapPrintWidth = newfix
+            Model.Elements.Walls(i).BitmapPrintWidth = newfix
         Next
         ' Stored before the second pass, so the widest wall's value is known before any image is
         ' written.
         model.ReportWBMaxPrintWidth = maxfx
 
         For i = 1 To Model.Elements.Walls.Count - 1
-            frmWait.SetString(Language.GetFromDictionary("frmPlanBuilder", "ImageCapure"), i, Model.Elements.Walls.Count - 2)
-            utility.WallSelected = model.Elements.Walls.Item(i)
+            FormWait.frmWait.SetString(Language.GetFromDictionary("frmPlanBuilder", "ImageCapure"), i, Model.Elements.Walls.Count - 2)
+            utility.WallSelected = model.Elements.Walls(i)
             PassaAWallBuilder()
             ComboBoxWall.SelectedItem = utility.WallSelected
 
@@ -289,16 +289,16 @@ Partial Public Class frmPlanBuilder2
             Dim fname = "wall_" & Trim(Str(i)) & ".bmp"
 
             PaintOnBitmap(ReportTempFolder + fname, sz)
-            model.Elements.Walls.Item(i).BitmapFileStandard = fname
-            model.Elements.Walls.Item(i).BitmapSize = sz
-            model.Elements.Walls.Item(i).BitmapScaleFactor = ExPictureBox1.View.ScaleFactor
+            model.Elements.Walls(i).BitmapFileStandard = fname
+            model.Elements.Walls(i).BitmapSize = sz
+            model.Elements.Walls(i).BitmapScaleFactor = ExPictureBox1.View.ScaleFactor
 
             ' Only the first wall asks for the full legend. The legend bitmaps are drawn from it
             ' right after the first format image.
             If i = 1 Then
-                SetColorCriterion(ColorCriteria.ByWallFormat, True)
+                SetColorCriterion(ColorCriteria.Wall, True)
             Else
-                SetColorCriterion(ColorCriteria.ByWallFormat)
+                SetColorCriterion(ColorCriteria.Wall)
             End If
 
             ' The format image is painted without the computational model and without legend and
@@ -309,7 +309,7 @@ Partial Public Class frmPlanBuilder2
             fname = "wallfmt_" & Trim(Str(i)) & ".bmp"
 
             PaintOnBitmap(ReportTempFolder + fname, sz)
-            model.Elements.Walls.Item(i).BitmapFileFormats = fname
+            model.Elements.Walls(i).BitmapFileFormats = fname
 
             If i = 1 Then
 
@@ -323,10 +323,10 @@ Partial Public Class frmPlanBuilder2
                     ' At least 5 per row, otherwise the template count divided by 60.
                     ' Convert.ToInt32 rounds half to even, so 420 templates give 7 and 150 give 2,
                     ' which becomes 5.
-                    If k = 0 Then Line = Math.Max(5, Convert.ToInt32(Model.Elements.PanelTemplates.Count / 60))
-                    If k = 1 Then Line = Math.Max(5, Convert.ToInt32(Model.Elements.RCWallTemplates.Count / 60))
-                    If k = 2 Then Line = Math.Max(5, Convert.ToInt32(Model.Elements.FrameTemplates.Count / 60))
-                    If k = 3 Then Line = Math.Max(5, Convert.ToInt32(Model.Elements.FoundationTemplates.Count / 60))
+                    If k = 0 Then Line = Math.Max(5, System.Convert.ToInt32(Model.Elements.PanelTemplates.Count / 60))
+                    If k = 1 Then Line = Math.Max(5, System.Convert.ToInt32(Model.Elements.RCWallTemplates.Count / 60))
+                    If k = 2 Then Line = Math.Max(5, System.Convert.ToInt32(Model.Elements.FrameTemplates.Count / 60))
+                    If k = 3 Then Line = Math.Max(5, System.Convert.ToInt32(Model.Elements.FoundationTemplates.Count / 60))
                     model.BitmatWallFormatLegend(k) = "wallfmtlegend" & Trim(Str(k)) & ".bmp"
                     utility.Legend.HideTitle = 1
                     utility.Legend.DisponeInRow(Line)
@@ -639,7 +639,7 @@ Partial Public Class frmPlanBuilder2
 
         ' At block level Condition, the panel, body and model-update items below stay enabled even
         ' when the caller passed False.
-        If Me.model.BlockLevel = BlockLevels.Condition Then
+        If Me.model.BlockLevel = BlockLevels.FreezeEditing Then
             enabled = True
         End If
         SetModelBlockModeItem(PanelToolStripMenuItem, enabled)
@@ -800,7 +800,7 @@ Partial Public Class frmPlanBuilder2
 
     '------------------------------------------------------------------------------------
     Private Sub OffsetPlaneLine_TSMI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OffsetPlaneLine_TSMI.Click
-        utility.OffsetToolStripMenuItem()
+        utility.OffsetToolStripMenuItem(False)
     End Sub
 
     Private Sub CaricoDaVentoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem54.Click, CaricoDaVentoToolStripMenuItem.Click

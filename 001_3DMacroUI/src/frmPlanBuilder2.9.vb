@@ -60,9 +60,9 @@ Partial Public Class frmPlanBuilder2
     Private Function PreferredZCheck(currentLevel As Single, newLevel As Single, ByVal PreferredZ As TDBFloor.PreferredZEnum) As Single
         ' Only the two known preferences pick a level; any other value returns -1.
         Select Case PreferredZ
-            Case TDBFloor.PreferredZEnum.topLevel
+            Case TDBFloor.PreferredZEnum.Higher
                 Return UtilBase.Max(currentLevel, newLevel) 'Livello Maggiore
-            Case TDBFloor.PreferredZEnum.lowerLevel
+            Case TDBFloor.PreferredZEnum.Lower
                 Return UtilBase.Min(currentLevel, newLevel) 'Livello Minore
             Case Else
                 Return -1
@@ -159,15 +159,15 @@ Partial Public Class frmPlanBuilder2
 
 
     Private Sub SinistraToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SinistraToolStripMenuItem.Click
-        utility.ApplyPlumbingWall(TDBDrawingTool.PlumbingType.Left)
+        utility.ApplyPlumbingWall(TDBDrawingTool.PlumbingType.LeftOrInternal)
     End Sub
 
     Private Sub CentroToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CentroToolStripMenuItem.Click
-        utility.ApplyPlumbingWall(TDBDrawingTool.PlumbingType.Center)
+        utility.ApplyPlumbingWall(TDBDrawingTool.PlumbingType.Middle)
     End Sub
 
     Private Sub DestraToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestraToolStripMenuItem.Click
-        utility.ApplyPlumbingWall(TDBDrawingTool.PlumbingType.Right)
+        utility.ApplyPlumbingWall(TDBDrawingTool.PlumbingType.RightOrExternal)
     End Sub
 
     Private Sub FiloFissoToolStripMenuItem_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FiloFissoToolStripMenuItem.DropDownOpening
@@ -343,7 +343,7 @@ Partial Public Class frmPlanBuilder2
             UnisciseparaFasceToolStripMenuItem.Text = lang3dm.Language.GetFromDictionary("frmPlanBuilder", "UnisciseparaFasceToolStripMenuItem", "Text", "Controls")
 
         Else
-            UnisciseparaFasceToolStripMenuItem.Enabled = model.BlockLevel = Model.BlockLevels.Unlocked
+            UnisciseparaFasceToolStripMenuItem.Enabled = model.BlockLevel = Model.BlockLevels.None
             UnisciseparaFasceToolStripMenuItem.Checked = Not coll(0).wall.StripsWallLinked
             UnisciseparaFasceToolStripMenuItem.Text = lang3dm.Language.GetFromDictionary("frmPlanBuilder", "UnisciseparaFasceToolStripMenuItem", "Text", "Controls") & " " & coll(0).wall.Id.ToString
         End If
@@ -531,10 +531,10 @@ Partial Public Class frmPlanBuilder2
         Try
             If w IsNot Nothing Then
 
-                GFrameOperations.ToDrawWB(w)
+                ModelManagement.GFrameOperations.ToDrawWB(w)
                 ' Added-object undo history is cleared so it does not carry over into the wall
                 ' view.
-                UndoAndRedoOperations.UndoAddedObj.Clear()
+                ModelManagement.UndoAndRedoOperations.UndoAddedObj.Clear()
 
                 ' The utility's context and BaseMain's context are both set so they agree on the
                 ' active view.
@@ -628,7 +628,7 @@ Partial Public Class frmPlanBuilder2
         utility.InvertedX = False
 
         ' As when entering the wall view, added-object undo history does not survive the switch.
-        UndoAndRedoOperations.UndoAddedObj.Clear()
+        ModelManagement.UndoAndRedoOperations.UndoAddedObj.Clear()
         utility.PreFilterContext = PreFilterContextEnum.planbuilder
         BaseMain.PreFilteringContext = PreFilterContextEnum.planbuilder
 
@@ -747,7 +747,7 @@ Partial Public Class frmPlanBuilder2
 
         Select Case utility.PreFilterContext
             Case PreFilterContextEnum.wallbuilder
-                utility.DesignTool(ModeOfUseEnum.WB_wall4click)
+                utility.DesignTool(ModeOfUseEnum.DesignTraceWB4Click)
                 utility.UpdateModeOfUseButtons(WB_Muro4ClickMenuItem)
                 ToolStripSplitButton1.Select()
                 utility.Plumbing = BaseLyr.PlumbingType.None

@@ -69,7 +69,7 @@ Partial Public Class frmPlanBuilder2Utility
                 j += 1
             End If
             If model.ShowOpening = False Then
-                image = ColorManagement.GetImageViewFilter(ColorManagement.FilterImageView.Openings)
+                image = ColorManagement.GetImageViewFilter(ColorManagement.FilterImageView.Opening)
                 gr.FillRectangle(ColorManagement.Theme.FilterViewBackGroundPen, New Rectangle(j * image.Width, 0, image.Width, image.Height))
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
                 j += 1
@@ -155,31 +155,31 @@ Partial Public Class frmPlanBuilder2Utility
 
     Public Sub UpdateModeOfUseButtons(Optional MenuItem As ToolStripMenuItem = Nothing)
         If _frm Is Nothing Then Return
-        _frm.ToolStripButton1.Checked = modeOfUseCurrent = ModeOfUseEnum.SelectObject Or modeOfUseCurrent = ModeOfUseEnum.MoveSelected
+        _frm.ToolStripButton1.Checked = modeOfUseCurrent = ModeOfUseEnum.SelectByClick Or modeOfUseCurrent = ModeOfUseEnum.MoveObject
         _frm.ToolStripButton1.Invalidate()
         _frm.ToolStripButton9.Checked = modeOfUseCurrent = ModeOfUseEnum.EditObject
         _frm.ToolStripButton9.Invalidate()
         _frm.ToolStripButton2.Checked = modeOfUseCurrent = ModeOfUseEnum.Zoom
         _frm.ToolStripButton2.Invalidate()
-        _frm.ToolStripButton16.Checked = modeOfUseCurrent = ModeOfUseEnum.Ruler
+        _frm.ToolStripButton16.Checked = modeOfUseCurrent = ModeOfUseEnum.MisureDistance
         _frm.ToolStripButton16.Invalidate()
         ' The split button shows as checked whenever any drawing mode is active, whichever
         ' sub-item started it.
-        _frm.ToolStripSplitButton1.isChecked = modeOfUseCurrent = ModeOfUseEnum.Trace Or
-                                    modeOfUseCurrent = ModeOfUseEnum.Column Or
+        _frm.ToolStripSplitButton1.isChecked = modeOfUseCurrent = ModeOfUseEnum.DesignTraceWB Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignColumn Or
                                     modeOfUseCurrent = ModeOfUseEnum.PointSupport Or
-                                    modeOfUseCurrent = ModeOfUseEnum.PointLoad Or
-                                    modeOfUseCurrent = ModeOfUseEnum.LineLoad Or
-                                    modeOfUseCurrent = ModeOfUseEnum.Opening Or
-                                    modeOfUseCurrent = ModeOfUseEnum.Floor Or
-                                    modeOfUseCurrent = ModeOfUseEnum.AddBeam Or
-                                    modeOfUseCurrent = ModeOfUseEnum.GFrames Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignPointLoad Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignLineLoad Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignOpening Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignSolaioPoligonale Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignBeam Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignFrame Or
                                     modeOfUseCurrent = ModeOfUseEnum.RegionToBox Or
-                                    modeOfUseCurrent = ModeOfUseEnum.TDBWall Or
+                                    modeOfUseCurrent = ModeOfUseEnum.DesignLineaDiPianta Or
                                     modeOfUseCurrent = ModeOfUseEnum.TDBCatene Or
                                        modeOfUseCurrent = ModeOfUseEnum.FillRegion Or
-                                        modeOfUseCurrent = ModeOfUseEnum.TDBRinforzi Or
-                                       modeOfUseCurrent = ModeOfUseEnum.TDBLineaGuida Or
+                                        modeOfUseCurrent = ModeOfUseEnum.DesignReinforcementDamage Or
+                                       modeOfUseCurrent = ModeOfUseEnum.DesignGuideLine Or
                                        modeOfUseCurrent = ModeOfUseEnum.Altezza Or
                                        modeOfUseCurrent = ModeOfUseEnum.Multiple
         _frm.ToolStripSplitButton1.Invalidate()
@@ -214,11 +214,11 @@ Partial Public Class frmPlanBuilder2Utility
         ' create state.
         If CoordinateContainerControl Is Nothing Then
             CoordinateContainerControl = New CoordinateContainerControl2
-            CoordinateContainerControl.Prepare(Me, _frm.model, PurposeType.NotDefined, False, False, False)
+            CoordinateContainerControl.Prepare(Me, _frm.model, PurposeType.NewInput, False, False, False)
         End If
 
-        If CoordinateContainerControl.Purpose <> PurposeType.NotDefined Then
-            CoordinateContainerControl.Prepare(Me, _frm.model, PurposeType.NotDefined, False, False, False)
+        If CoordinateContainerControl.Purpose <> PurposeType.NewInput Then
+            CoordinateContainerControl.Prepare(Me, _frm.model, PurposeType.NewInput, False, False, False)
         End If
 
         CoordinateContainerControl.SetSize(_frm.SplitContainer1, _frm.SplitContainer1.Panel2, tsmi.Text)
@@ -252,10 +252,10 @@ Partial Public Class frmPlanBuilder2Utility
             End If
             ' Purpose is reset to NotDefined so that the next SetDesignMode can reuse the
             ' container without preparing it again.
-            CoordinateContainerControl.Purpose = PurposeType.NotDefined
+            CoordinateContainerControl.Purpose = PurposeType.NewInput
         End If
         ' The element in edit is cleared even when no container exists.
-        ModelSelector.ElementInEdit = Nothing
+        ModelManagement.ModelSelector.ElementInEdit = Nothing
     End Sub
     Public Sub CollapseSide()
         If _frm Is Nothing Then Exit Sub
@@ -268,7 +268,7 @@ Partial Public Class frmPlanBuilder2Utility
         HideFormatContainer()
         ' The mode is set before the buttons are refreshed, so their checked states reflect
         ' selection mode.
-        modeOfUseCurrent = ModeOfUseEnum.SelectObject
+        modeOfUseCurrent = ModeOfUseEnum.SelectByClick
         UpdateModeOfUseButtons()
     End Sub
     Sub SetMoveAndStretchMode()
@@ -276,12 +276,12 @@ Partial Public Class frmPlanBuilder2Utility
         ' At any block level other than None the model cannot be edited. The selection is cleared
         ' and the form goes back to plain selection.
         If _frm.model.BlockLevel <> _3DMCore.Model.BlockLevels.None Then
-            ModelSelector.Unselect()
+            ModelManagement.ModelSelector.Unselect()
             SetSelectionByClick()
             Exit Sub
         End If
         Dim openingsSelected As _3DMCore.TDBWallRegionCollection
-        openingsSelected = ModelSelector.GetSelectedOpenings
+        openingsSelected = ModelManagement.ModelSelector.GetSelectedOpenings
         ' In the small precast walls context, openings can never be edited, so they are dropped
         ' from the selection instead of refusing it.
         If _PreFilterContext = PreFilterContextEnum.SmallPrecastWalls Then
@@ -290,69 +290,69 @@ Partial Public Class frmPlanBuilder2Utility
                 For Each opening As _3DMCore.TDBGeometryRegion In openingsSelected
                     opening.Selected = False
                     opening.Highlighted = False
-                    ModelSelector.ElementsSelected.Remove(opening)
+                    ModelManagement.ModelSelector.ElementsSelected.Remove(opening)
                 Next
             End If
         End If
         ' Guide lines, mesh divider lines, mesh links and line foundations are always removed from
         ' the selection before editing starts, so they never reach the edit panel.
-        For Each guideline As _3DMCore.TDBGuideLine In ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine), False, )
+        For Each guideline As _3DMCore.TDBGuideLine In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine), False, )
             guideline.Selected = False
             guideline.Highlighted = False
-            ModelSelector.ElementsSelected.Remove(guideline)
+            ModelManagement.ModelSelector.ElementsSelected.Remove(guideline)
         Next
-        For Each mdl As _3DMCore.TDBMeshDividerLine In ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBMeshDividerLine), False, )
+        For Each mdl As _3DMCore.TDBMeshDividerLine In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBMeshDividerLine), False, )
             mdl.Selected = False
             mdl.Highlighted = False
-            ModelSelector.ElementsSelected.Remove(mdl)
+            ModelManagement.ModelSelector.ElementsSelected.Remove(mdl)
         Next
-        For Each ml As _3DMCore.TDBMeshLink In ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBMeshLink), False, )
+        For Each ml As _3DMCore.TDBMeshLink In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBMeshLink), False, )
             ml.Selected = False
             ml.Highlighted = False
-            ModelSelector.ElementsSelected.Remove(ml)
+            ModelManagement.ModelSelector.ElementsSelected.Remove(ml)
         Next
-        For Each fnd As _3DMCore.LineFoundation In ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.LineFoundation), False, )
+        For Each fnd As _3DMCore.LineFoundation In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.LineFoundation), False, )
             fnd.Selected = False
             fnd.Highlighted = False
-            ModelSelector.ElementsSelected.Remove(fnd)
+            ModelManagement.ModelSelector.ElementsSelected.Remove(fnd)
         Next
 
         Dim frames As List(Of _3DMCore.TDBGeometryFrame) = Nothing
         ' frames is reset to Nothing before the column query, so the beams just found are not
         ' passed on into it. A selection that holds both beams and columns is refused.
-        If ModelSelector.GetSelectedBeams(frames).Count > 0 Then
-            frames = Nothing : If ModelSelector.GetSelectedColumns(frames).Count > 0 Then
+        If ModelManagement.ModelSelector.GetSelectedBeams(frames).Count > 0 Then
+            frames = Nothing : If ModelManagement.ModelSelector.GetSelectedColumns(frames).Count > 0 Then
                 Dim message As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg003")
                 ShowMessage.ShowMsg(message, vbExclamation, "3DMacro")
-                ModelSelector.Unselect()
+                ModelManagement.ModelSelector.Unselect()
                 SetSelectionByClick()
                 Exit Sub
             End If
         End If
 
         Dim fillRegionSelected As _3DMCore.TDBWallRegionCollection
-        fillRegionSelected = ModelSelector.GetSelectedFillRegion
-        openingsSelected = ModelSelector.GetSelectedOpenings
+        fillRegionSelected = ModelManagement.ModelSelector.GetSelectedFillRegion
+        openingsSelected = ModelManagement.ModelSelector.GetSelectedOpenings
         Dim scSelected As _3DMCore.TDBWallRegionCollection
-        scSelected = ModelSelector.GetSelectedMeshConditioner
+        scSelected = ModelManagement.ModelSelector.GetSelectedMeshConditioner
         ' Any two of fill regions, openings and mesh conditioners together are refused.
         ' openingsSelected is read again because the precast-wall step above may have removed
         ' openings.
         If (fillRegionSelected.Count > 0 AndAlso (openingsSelected.Count > 0 Or scSelected.Count > 0)) OrElse (openingsSelected.Count > 0 AndAlso scSelected.Count > 0) Then
             Dim message As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg004")
             ShowMessage.ShowMsg(message, vbExclamation, "3DMacro")
-            ModelSelector.Unselect()
+            ModelManagement.ModelSelector.Unselect()
             SetSelectionByClick()
             Exit Sub
         End If
-        For Each obj In ModelSelector.ElementsSelected
+        For Each obj In ModelManagement.ModelSelector.ElementsSelected
             ' Every selected element must have the same runtime type as the first one. The
             ' comparison is exact, so two different subclasses also count as a mix and the whole
             ' selection is dropped.
-            If obj.GetType IsNot ModelSelector.ElementsSelected.First().GetType Then
+            If obj.GetType IsNot ModelManagement.ModelSelector.ElementsSelected.First().GetType Then
                 Dim message As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg005")
                 ShowMessage.ShowMsg(message, vbExclamation, "3DMacro")
-                ModelSelector.Unselect()
+                ModelManagement.ModelSelector.Unselect()
                 SetSelectionByClick()
                 Exit Sub
             End If
@@ -361,7 +361,7 @@ Partial Public Class frmPlanBuilder2Utility
         ' existing one.
         Me.CoordinateContainerControl = New CoordinateContainerControl2
         CoordinateContainerControl.Prepare(Me, _frm.model, PurposeType.edit, False, False, False)
-        CoordinateContainerControl.SetFormat()
+        CoordinateContainerControl.SetFormat(formatType.notDefined, formatType.notDefined, Nothing, Nothing, False)
         CoordinateContainerControl.SetSize(_frm.SplitContainer1, _frm.SplitContainer1.Panel2, Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg049"))
         CoordinateContainerControl.SetIcon(_frm.ToolStripButton9)
         CoordinateContainerControl.SetEdit()
@@ -371,12 +371,12 @@ Partial Public Class frmPlanBuilder2Utility
         ShowSide()
         ' The side panel is already shown at this point, so an empty selection leaves an empty
         ' edit panel open.
-        If ModelSelector.ElementsSelected.Count = 0 Then Exit Sub
-        traceSelected = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace))
-        floorSelected = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.SimpleBody))
-        ModelSelector.GetSelectedAllRegions(TDBRegionSelected)
-        GframeSelected = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGeometryFrame))
-        PointLoadSelected = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBPointLoad))
+        If ModelManagement.ModelSelector.ElementsSelected.Count = 0 Then Exit Sub
+        traceSelected = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace))
+        floorSelected = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.SimpleBody))
+        ModelManagement.ModelSelector.GetSelectedAllRegions(TDBRegionSelected)
+        GframeSelected = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGeometryFrame))
+        PointLoadSelected = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBPointLoad))
         If traceSelected.Count > 0 Then
             CoordinateContainerControl.SetFormatForObjects(traceSelected)
             CoordinateContainerControl.SetControlsForOpenLinePlumbing(Language.GetFromDictionary("TDBDrawingTool", "TDBDrawingTool_Msg003"))

@@ -145,7 +145,7 @@ Partial Public Class frmPlanBuilder2Utility
                 If Not toTest Is Nothing AndAlso toTest.Column Then
                     ' Or keeps the result True once any earlier element has crossed.
                     CrossingRegistered = CrossingRegistered Or GFrameOperations.CheckElementCrossing(_frm.model, New TDBPoint(toTest.V0.GetAsVector2F), Quotes2(j), Levels2(j), Not WhereToCopy = CType(-1, frmCopyToLevels2.WhereToCopyEnum))
-                ElseIf Not toTest Is Nothing AndAlso toTest.Format.FrameType <> FrameTemplate.FrameTypeEnum.Sinumerica Then
+                ElseIf Not toTest Is Nothing AndAlso CType(toTest.Format, FrameTemplate).FrameType <> FrameTemplate.FrameTypeEnum.Tie Then
                     If TraceOperations.CheckElementCrossing(_frm.model, New TDBPoint(toTest.V0.GetAsVector2F), New TDBPoint(toTest.V1.GetAsVector2F), Levels2(j).Level, CSsFound, TrsFound, PtsOnTrs, GFsFound) Then
                         PointsFounded.AddRange(CSsFound)
                         PointsFounded.AddRange(PtsOnTrs)
@@ -173,7 +173,7 @@ Partial Public Class frmPlanBuilder2Utility
     ''' </summary>
     Private Sub StrechModeByClick()
 
-        If Not ModelSelector.ElementInEdit Is Nothing Then
+        If Not ModelManagement.ModelSelector.ElementInEdit Is Nothing Then
             If ModelDesigner.Nodes.Count > 0 AndAlso SnapWarning() Then Exit Sub
             ModelDesigner.TryAddNode(_frm.model, _level, modeOfUseCurrent)
 
@@ -182,8 +182,8 @@ Partial Public Class frmPlanBuilder2Utility
                 If CheckElementCrossing(AddedTrs, AddedGFs) Then
 
                     modeOfUseCurrent = ModeOfUseEnum.Find
-                    ModelSelector.ElementInEdit = Nothing
-                    ModelSelector.ElementsSelected.Clear()
+                    ModelManagement.ModelSelector.ElementInEdit = Nothing
+                    ModelManagement.ModelSelector.ElementsSelected.Clear()
 
                     SetMoveAndStretchMode()
 
@@ -205,7 +205,7 @@ Partial Public Class frmPlanBuilder2Utility
 
     Private Sub StrechModeByRect()
 
-        If Not ModelSelector.ElementInEdit Is Nothing Then
+        If Not ModelManagement.ModelSelector.ElementInEdit Is Nothing Then
             If ModelDesigner.Nodes.Count > 0 AndAlso SnapWarning() Then Exit Sub
             ModelDesigner.TryAddNode(_frm.model, _level, modeOfUseCurrent)
 
@@ -220,7 +220,7 @@ Partial Public Class frmPlanBuilder2Utility
 
     Private Sub StrechModePoly()
 
-        If Not ModelSelector.ElementInEdit Is Nothing Then
+        If Not ModelManagement.ModelSelector.ElementInEdit Is Nothing Then
             If ModelDesigner.Nodes.Count > 0 AndAlso SnapWarning() Then Exit Sub
             ModelDesigner.TryAddNode(_frm.model, _level, modeOfUseCurrent)
 
@@ -246,7 +246,7 @@ Partial Public Class frmPlanBuilder2Utility
             If CheckElementCrossing(AddedTrs, AddedGFs) Then
 
                 modeOfUseCurrent = ModeOfUseEnum.Find
-                ModelSelector.ElementInEdit = Nothing
+                ModelManagement.ModelSelector.ElementInEdit = Nothing
                 Unselect()
                 SetMoveAndStretchMode()
 
@@ -277,7 +277,7 @@ Partial Public Class frmPlanBuilder2Utility
             If CheckElementCrossing(AddedTrs, AddedGFs) Then
 
                 _modeOfUseCurrent = ModeOfUseEnum.Find
-                ModelSelector.ElementInEdit = Nothing
+                ModelManagement.ModelSelector.ElementInEdit = Nothing
                 Unselect()
                 SetMoveAndStretchMode()
 
@@ -306,9 +306,9 @@ Partial Public Class frmPlanBuilder2Utility
         If TryBreakElementByClick(_frm.model, modeOfUseCurrent, _PreFilterContext, WallSelected) Then
 
             ' This must run before ElementInEdit is cleared below. Only traces trigger the update.
-            If TypeOf ModelSelector.ElementInEdit Is Trace Then UpdateDeltaModelAndArretramenti(_frm.model)
-            ModelSelector.ElementInEdit = Nothing
-            ModelSelector.ElementsSelected.Clear()
+            If TypeOf ModelManagement.ModelSelector.ElementInEdit Is Trace Then UpdateDeltaModelAndArretramenti(_frm.model)
+            ModelManagement.ModelSelector.ElementInEdit = Nothing
+            ModelManagement.ModelSelector.ElementsSelected.Clear()
             SetMoveAndStretchMode()
 
             CoordinateContainerControl.EditSingleLineButton.Checked = False
@@ -375,7 +375,7 @@ Partial Public Class frmPlanBuilder2Utility
 
             ' Rejects only an input direction exactly along an axis, e.g. two clicks with the same
             ' y give (±1, 0). The rectangle would then have zero width or height.
-            If Abs(ModelDesigner.GetDirInputLine.x) = 1 And Abs(ModelDesigner.GetDirInputLine.y) = 0 OrElse Abs(ModelDesigner.GetDirInputLine.x) = 0 And Abs(ModelDesigner.GetDirInputLine.y) = 1 Then
+            If Math.Abs(ModelDesigner.GetDirInputLine.x) = 1 And Math.Abs(ModelDesigner.GetDirInputLine.y) = 0 OrElse Math.Abs(ModelDesigner.GetDirInputLine.x) = 0 And Math.Abs(ModelDesigner.GetDirInputLine.y) = 1 Then
                 MessageBox("Impossibile aggiungere questo solaio: devi imputare 2 punti non allineati secondo le direzioni verticali ed orizzontali", "3DMacro", MessageBoxButtons.OK)
             Else
 
@@ -406,7 +406,7 @@ Partial Public Class frmPlanBuilder2Utility
 
         Dim allOK As Boolean = False
         Select Case modeOfUseCurrent
-            Case ModeOfUseEnum.Opening
+            Case ModeOfUseEnum.DesignOpening
                 If _PreFilterContext = PreFilterContextEnum.Wall Then
                     If ModelDesigner.Nodes.Count = 2 Then
                         Dim frmSetOpe As New frmSetOpening2
@@ -490,7 +490,7 @@ Partial Public Class frmPlanBuilder2Utility
         ' Uses the plan form's model when there is one, otherwise the panel's. If neither is set,
         ' Nothing is passed.
         If Not _frm Is Nothing Then _mod = _frm.model Else If Not _frmWN Is Nothing Then _mod = _frmWN.model
-        ModelSelector.SelectByRect(_mod, p1, p2, _level, ModelSelector.ElementsSelected, _addInSelection, _PreFilterContext, WallSelected)
+        ModelManagement.ModelSelector.SelectByRect(_mod, p1, p2, _level, ModelManagement.ModelSelector.ElementsSelected, _addInSelection, _PreFilterContext, WallSelected)
 
     End Sub
 

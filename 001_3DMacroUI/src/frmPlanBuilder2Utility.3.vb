@@ -47,7 +47,7 @@ Partial Public Class frmPlanBuilder2Utility
         ' then added to the view as two corner points.
         Dim minimumX, maximumX, minimumY, maximumY As Single
 
-        If _PreFilterContext = PBCurrentLevel Then
+        If _PreFilterContext = CurrentLevel Then
             ' Plan guidelines are skipped when only the structure is wanted. X and Y guidelines
             ' are always considered.
             If Not OnlyStructure Then
@@ -80,7 +80,7 @@ Partial Public Class frmPlanBuilder2Utility
             ' The wall with Id 0 has no plan outline of its own, so only its frames and compound
             ' bodies count toward the extent.
             If wall.Id <> 0 Then
-                If _PreFilterContext = PBCurrentLevel Then
+                If _PreFilterContext = CurrentLevel Then
                     ' Zero offsets are passed for all four sides.
                     wall.GetWallPlanExtension(minimumX, maximumX, minimumY, maximumY, 0.0F, 0.0F, 0.0F, 0.0F)
                 ElseIf _PreFilterContext = PBCurrentSurface Then
@@ -100,7 +100,7 @@ Partial Public Class frmPlanBuilder2Utility
                 view.Extension.Include(maximumX, maximumY)
             Else
                 For Each Frame As _3DMCore.Frame In wall.Elements.Frames
-                    If _PreFilterContext = PBCurrentLevel Then
+                    If _PreFilterContext = CurrentLevel Then
                         ' Frames are kept only when their level lies between the level below and
                         ' the current level, both ends included.
                         If Frame.GetLevel <= _level.Level AndAlso Frame.GetLevel >= _level.GetLevelDown() Then
@@ -121,7 +121,7 @@ Partial Public Class frmPlanBuilder2Utility
                         End If
                     End If
                 Next
-                If _PreFilterContext = PBCurrentLevel Then
+                If _PreFilterContext = CurrentLevel Then
                     ' Compound bodies are included only on the floor level they belong to, and
                     ' only in the level context.
                     For Each cb As _3DMCore.CompoundBody In DirectCast(wall, _3DMCore.Surface).Elements.CBodies
@@ -139,7 +139,7 @@ Partial Public Class frmPlanBuilder2Utility
         If Not WallSelected Is Nothing AndAlso WallSelected.Id < 0 Then
             For Each frame As _3DMCore.Frame In mod0.Elements.Walls.WallCollection(0).Elements.Frames
                 If GFrameOperations.GFrameIsInPlane(mod0, frame.GeometryFrame, WallSelected) Then
-                    If _PreFilterContext = PBCurrentLevel Then
+                    If _PreFilterContext = CurrentLevel Then
                         view.Extension.Include(frame.Node(0).x, frame.Node(0).y)
                         view.Extension.Include(frame.Node(1).x, frame.Node(1).y)
                     Else
@@ -204,19 +204,19 @@ Partial Public Class frmPlanBuilder2Utility
         ' Deletion needs an unlocked model, a mode other than CheckOut and the user's
         ' confirmation. The confirmation is asked last, so no dialog appears when either earlier
         ' check fails.
-        If _frm.model.BlockLevel = Model.BlockLevels.Unlocked AndAlso modeOfUseCurrent <> ModeOfUseEnum.CheckOut AndAlso AskBeforeDelete(type) Then
+        If _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.None AndAlso modeOfUseCurrent <> ModeOfUseEnum.CheckOut AndAlso AskBeforeDelete(type) Then
 
-            ModelSelector.Delete(_frm.model, type, _PreFilterContext, WallSelected, IsColumn, WhatRegionIs, IsLineFoundation)
+            ModelManagement.ModelSelector.Delete(_frm.model, type, _PreFilterContext, WallSelected, IsColumn, WhatRegionIs, IsLineFoundation)
 
             ' After deleting, the selection and temporary nodes are cleared and the tool goes back
             ' to selection by click, so nothing points at removed elements.
-            ModelSelector.Unselect()
+            ModelManagement.ModelSelector.Unselect()
             ModelDesigner.ClearTempNodes()
             SetSelectionByClick()
 
             ' Only in the level context is the selected wall released. In the surface context the
             ' wall being edited stays selected.
-            If _PreFilterContext = PBCurrentLevel Then WallSelected = Nothing
+            If _PreFilterContext = CurrentLevel Then WallSelected = Nothing
         End If
 
     End Sub
@@ -226,19 +226,19 @@ Partial Public Class frmPlanBuilder2Utility
         ' Only an untyped delete builds the per-type summary. With a given type, the user is asked
         ' the generic question alone.
         If type Is Nothing Then
-            Dim nLines As Integer = ModelSelector.GetSelectedTraces.Count
-            Dim nRegions As Integer = ModelSelector.GetSelectedFillRegion(False).Count
-            Dim nOpenings As Integer = ModelSelector.GetSelectedOpenings(False).Count
-            Dim nMesh As Integer = ModelSelector.GetSelectedMeshConditioner(False).Count
-            Dim nBeam As Integer = ModelSelector.GetSelectedBeams(Nothing).Count
-            Dim nColumns As Integer = ModelSelector.GetSelectedColumns(Nothing).Count
-            Dim nFloors As Integer = ModelSelector.GetSelectedSimpleBody.Count
-            Dim nLineGuidelines As Integer = ModelSelector.GetSelectedLines.Count
-            Dim nLineFoundation As Integer = ModelSelector.GetListOfElementsSelected(GetType(LineFoundation), False, False).Count
-            Dim nPointFoundation As Integer = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.PointFoundation), False, False).Count
-            Dim nDividerLine As Integer = ModelSelector.GetListOfElementsSelected(GetType(TDBMeshDividerLine), False, False).Count
-            Dim nLink As Integer = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBMeshLink), False, False).Count
-            Dim nCorner As Integer = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBIntersectionInfo), False, False).Count
+            Dim nLines As Integer = ModelManagement.ModelSelector.GetSelectedTraces.Count
+            Dim nRegions As Integer = ModelManagement.ModelSelector.GetSelectedFillRegion(False).Count
+            Dim nOpenings As Integer = ModelManagement.ModelSelector.GetSelectedOpenings(False).Count
+            Dim nMesh As Integer = ModelManagement.ModelSelector.GetSelectedMeshConditioner(False).Count
+            Dim nBeam As Integer = ModelManagement.ModelSelector.GetSelectedBeams(Nothing).Count
+            Dim nColumns As Integer = ModelManagement.ModelSelector.GetSelectedColumns(Nothing).Count
+            Dim nFloors As Integer = ModelManagement.ModelSelector.GetSelectedSimpleBody.Count
+            Dim nLineGuidelines As Integer = ModelManagement.ModelSelector.GetSelectedLines.Count
+            Dim nLineFoundation As Integer = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(LineFoundation), False, False).Count
+            Dim nPointFoundation As Integer = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.PointFoundation), False, False).Count
+            Dim nDividerLine As Integer = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(TDBMeshDividerLine), False, False).Count
+            Dim nLink As Integer = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBMeshLink), False, False).Count
+            Dim nCorner As Integer = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBIntersectionInfo), False, False).Count
             msg = Language.GetFromDictionary("frmPlanBuilder", "SelectedObj", "Text", "Messages")
             If nLines = 1 Then msg = msg & nLines.ToString & Language.GetFromDictionary("frmPlanBuilder", "SingleLine", "Text", "Messages")
             If nRegions = 1 Then msg = msg & nRegions.ToString & Language.GetFromDictionary("frmPlanBuilder", "SingleRegion", "Text", "Messages")
@@ -286,7 +286,7 @@ Partial Public Class frmPlanBuilder2Utility
 #Region " Deselect "
 
     Friend Sub Deselect()
-        ModelSelector.Unselect()
+        ModelManagement.ModelSelector.Unselect()
         ModelDesigner.ClearTempNodes()
         ' The colour criterion is reset only in Visual mode. Other modes keep their colouring.
         If modeOfUseCurrent = ModeOfUseEnum.Visual Then SetColorCriterion(TDB.ColorCriteria.None, False)
@@ -298,8 +298,8 @@ Partial Public Class frmPlanBuilder2Utility
 
     Friend Sub UnselectAndUnHightligtElementsAllGuideLine()
         ' Guidelines are unselected first, then their highlight is removed.
-        ModelSelector.UnselectElementsAllGuideLine(_frm.model)
-        ModelSelector.UnHighlightedAllGuideLine(_frm.model)
+        ModelManagement.ModelSelector.UnselectElementsAllGuideLine(_frm.model)
+        ModelManagement.ModelSelector.UnHighlightedAllGuideLine(_frm.model)
     End Sub
 
 #End Region
@@ -310,7 +310,7 @@ Partial Public Class frmPlanBuilder2Utility
 
     Public Sub ButtonCancAndDelete(ByVal model As Model)
         ' Deletion from the key or button works only in Select mode.
-        If modeOfUseCurrent = ModeOfUseEnum.Select Then
+        If modeOfUseCurrent = ModeOfUseEnum.SelectByClick Then
             ' In the surface context, nothing is deleted while the computational model is shown.
             ' The user gets a message instead.
             If _PreFilterContext = PBCurrentSurface AndAlso _
@@ -366,7 +366,7 @@ Partial Public Class frmPlanBuilder2Utility
                 _frm.ContextMenuObject.Items(i).Enabled = False
             Next
 
-            If ModelSelector.ElementsSelected.Count > 0 Then
+            If ModelManagement.ModelSelector.ElementsSelected.Count > 0 Then
                 ' The last item is shown whenever anything is selected, regardless of type.
                 _frm.ContextMenuObject.Items(_frm.ContextMenuObject.Items.Count - 1).Visible = True
                 _frm.ContextMenuObject.Items(_frm.ContextMenuObject.Items.Count - 1).Enabled = True
@@ -375,7 +375,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'linea
                 i = 2
-                nE = ModelSelector.GetNumOfElements(GetType(_3DMCore.Trace), 0, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(_3DMCore.Trace), 0, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -386,7 +386,7 @@ Partial Public Class frmPlanBuilder2Utility
                 i = 3
                 ' The second and third arguments split one element type into kinds, e.g. regions
                 ' 1, 3 and 2 feed items 3, 4 and 16.
-                nE = ModelSelector.GetNumOfElements(GetType(TDBGeometryRegion), 1, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBGeometryRegion), 1, -1)
                 ' Regions are listed only in the surface context, even when some are selected.
                 If nE > 0 And _PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PBCurrentSurface Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
@@ -395,7 +395,7 @@ Partial Public Class frmPlanBuilder2Utility
                 End If
                 'vano
                 i = 4
-                nE = ModelSelector.GetNumOfElements(GetType(TDBGeometryRegion), 3, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBGeometryRegion), 3, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -404,7 +404,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'floor
                 i = 5
-                nE = ModelSelector.GetNumOfElements(GetType(SimpleBody), 0, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(SimpleBody), 0, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -413,7 +413,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'pin
                 i = 6
-                nE = ModelSelector.GetNumOfElements(GetType(TDBGeometryFrame), 0, 0)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBGeometryFrame), 0, 0)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -422,7 +422,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'tirante
                 i = 7
-                nE = ModelSelector.GetNumOfElements(GetType(TDBGeometryFrame), 0, 1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBGeometryFrame), 0, 1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -431,7 +431,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'ammorsamento
                 i = 8
-                nE = ModelSelector.GetNumOfElements(GetType(TDBIntersectionInfo), 0, 1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBIntersectionInfo), 0, 1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -440,7 +440,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'fondazione
                 i = 9
-                nE = ModelSelector.GetNumOfElements(GetType(LineFoundation), 0, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(LineFoundation), 0, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -450,7 +450,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'linea_guida
                 i = 11
-                nE = ModelSelector.GetNumOfElements(GetType(TDBGuideLine), 0, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBGuideLine), 0, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -459,18 +459,18 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'carico
                 i = 15
-                nE = ModelSelector.GetNumOfElements(GetType(TDBPointLoad), 0, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBPointLoad), 0, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
                     _frm.ContextMenuObject.Items(i).Text = Language.GetFromDictionary("frmWallBuilder", "ToolStripMenuItem5", "Text", "Controls") & " (" & nE.ToString & ")"
                     ' Only the first selected point load decides whether the format item appears.
-                    _frm.CarichiPuntualiFormatoToolStripMenuItem.Visible = ModelSelector.GetListOfElementsSelected(Of TDBPointLoad)()(0).Format IsNot Nothing
+                    _frm.CarichiPuntualiFormatoToolStripMenuItem.Visible = ModelManagement.ModelSelector.GetListOfElementsSelected(Of TDBPointLoad)()(0).Format IsNot Nothing
                 End If
 
                 'rinforzo/ammaloramento
                 i = 16
-                nE = ModelSelector.GetNumOfElements(GetType(TDBGeometryRegion), 2, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBGeometryRegion), 2, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -479,7 +479,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'linea taglio
                 i = 17
-                nE = ModelSelector.GetNumOfElements(GetType(_3DMCore.TDBMeshDividerLine), 2, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(_3DMCore.TDBMeshDividerLine), 2, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -488,7 +488,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'cerotti
                 i = 18
-                nE = ModelSelector.GetNumOfElements(GetType(TDBMeshLink), 2, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(TDBMeshLink), 2, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     _frm.ContextMenuObject.Items(i).Visible = True
@@ -497,7 +497,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'pannello_facade
                 i = 19
-                nE = ModelSelector.GetNumOfElements(GetType(_3DMCore.Panel), 2, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(_3DMCore.Panel), 2, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     ' Enabled but kept invisible. The panel groups are added to the menu by
@@ -509,7 +509,7 @@ Partial Public Class frmPlanBuilder2Utility
 
                 'pannello_rigido
                 i = 20
-                nE = ModelSelector.GetNumOfElements(GetType(_3DMCore.Body), 2, -1)
+                nE = ModelManagement.ModelSelector.GetNumOfElements(GetType(_3DMCore.Body), 2, -1)
                 If nE > 0 Then
                     _frm.ContextMenuObject.Items(i).Enabled = True
                     ' Visible only when UserInfo.OneOfUs is set.

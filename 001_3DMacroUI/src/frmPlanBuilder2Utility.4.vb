@@ -34,11 +34,11 @@ Partial Public Class frmPlanBuilder2Utility
                 ModelDesigner.TryAddElementByClick(_frm.model, _level, WallSelected, modeOfUseCurrent, _PreFilterContext, CoordinateContainerControl.GetProperties)
                 _frm.suspendEvent = False
 
-            Case ModeOfUseEnum.Copy, ModeOfUseEnum.CreateCopy
+            Case ModeOfUseEnum.CopyObject, ModeOfUseEnum.CreateCopy
                 ' The model is rebuilt only if something was added during the mode. The flag is
                 ' then cleared so the next mode starts clean.
                 If AddedElement Then
-                    UpdateDeltaModelAndArretramenti(_frm.model, , True)
+                    ModelMesher.UpdateDeltaModelAndArretramenti(_frm.model, , True)
                 End If
                 AddedElement = False
 
@@ -65,17 +65,17 @@ Partial Public Class frmPlanBuilder2Utility
     Friend Sub OffsetToolStripMenuItem(ByVal IsGuideLine As Boolean)
         Dim frmGuideLineOffset As New frmGuideLineOffset2
         Dim ChangeTrace As Boolean = False
-        If Not IsGuideLine AndAlso ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace)).Count = 1 Then
-            Dim OperatingTrace As Trace = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace))(0)
+        If Not IsGuideLine AndAlso ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace)).Count = 1 Then
+            Dim OperatingTrace As Trace = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace))(0)
             If Not frmGuideLineOffset.Prepare(OperatingTrace, Nothing, WallSelected, _level, _PreFilterContext,
                                           _frm.model, _frm.ExPictureBox1) Then Exit Sub
             ChangeTrace = True
-        ElseIf IsGuideLine AndAlso ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine)).Count = 1 Then
-            Dim OperatingTrace As TDBGuideLine = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine))(0)
+        ElseIf IsGuideLine AndAlso ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine)).Count = 1 Then
+            Dim OperatingTrace As TDBGuideLine = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine))(0)
             If Not frmGuideLineOffset.Prepare(Nothing, OperatingTrace, WallSelected, _level, _PreFilterContext,
                                           _frm.model, _frm.ExPictureBox1) Then Exit Sub
-        ElseIf ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace)).Count = 0 AndAlso
-            ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine)).Count = 0 Then
+        ElseIf ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.Trace)).Count = 0 AndAlso
+            ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGuideLine)).Count = 0 Then
             ShowMessage.CustomBoxMsgs("frmPlanBuilder_noselected", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         Else
@@ -89,10 +89,10 @@ Partial Public Class frmPlanBuilder2Utility
         ' nothing else here.
         If ChangeTrace Then
 
-            UpdateDeltaModelAndArretramenti(_frm.model, , True)
+            ModelMesher.UpdateDeltaModelAndArretramenti(_frm.model, , True)
             If CheckElementCrossing(ModelDesigner.AddedTrs, ModelDesigner.AddedGFs, CType(-1, frmCopyToLevels2.WhereToCopyEnum)) Then
                 ' A second rebuild and redraw run only when the crossing check reports a crossing.
-                UpdateDeltaModelAndArretramenti(_frm.model, , True)
+                ModelMesher.UpdateDeltaModelAndArretramenti(_frm.model, , True)
                 _frm.Refresh()
             End If
 
@@ -101,22 +101,22 @@ Partial Public Class frmPlanBuilder2Utility
         ' The added traces and temporary nodes are cleared after the dialog in both cases. The
         ' early exits above return before reaching this.
         ModelDesigner.AddedTrs.Clear()
-        Nodes.Clear()
+        ModelDesigner.Nodes.Clear()
 
     End Sub
 
     Friend Sub SpintaToolStripMenuItem()
         ' Any selection other than exactly one region exits silently, with no message.
-        If ModelSelector.GetListOfElementsSelected(Of TDBGeometryRegion).Count <> 1 Then Exit Sub
+        If ModelManagement.ModelSelector.GetListOfElementsSelected(Of TDBGeometryRegion).Count <> 1 Then Exit Sub
 
-        Dim trace As Trace = ModelSelector.GetListOfElementsSelected(Of TDBGeometryRegion)(0).Trace
+        Dim trace As Trace = ModelManagement.ModelSelector.GetListOfElementsSelected(Of TDBGeometryRegion)()(0).Trace
         ' The lateral load display is switched on before the message or dialog and stays on
         ' afterwards.
         _frm.ShowPlanLineUserLateralLoads = True
         _frm.Refresh()
 
         If _frm.UserInfo.HideWindAndStress Then
-            ShowMsg(Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder_Msg169"), MsgBoxStyle.Information, UtilMsgBox.Caption)
+            ShowMsg(Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder_Msg169"), MsgBoxStyle.Information, "3DMacro")
         Else
 
             Dim frmRL As New frmRegionLoad2
@@ -191,10 +191,10 @@ Partial Public Class frmPlanBuilder2Utility
                     ' Temporary nodes are cleared before each TryAddNode, so every corner is built
                     ' from that single endpoint node.
                     ModelDesigner.ClearTempNodes()
-                    ModelDesigner.TryAddNode(_frm.model, Nothing, ModeOfUseEnum.Corner, True, tr.cs1.Point, 0, Nothing)
+                    ModelDesigner.TryAddNode(_frm.model, Nothing, ModeOfUseEnum.DesignCorner, True, tr.cs1.Point, 0, Nothing)
                     ModelDesigner.TryAddCorner(_frm.model, _PreFilterContext, False, True, False)
                     ModelDesigner.ClearTempNodes()
-                    ModelDesigner.TryAddNode(_frm.model, Nothing, ModeOfUseEnum.Corner, True, tr.cs2.Point, 0, Nothing)
+                    ModelDesigner.TryAddNode(_frm.model, Nothing, ModeOfUseEnum.DesignCorner, True, tr.cs2.Point, 0, Nothing)
                     ModelDesigner.TryAddCorner(_frm.model, _PreFilterContext, False, True, False)
                     currentWall.model.SomeToUpdate = True
                 Next
@@ -229,14 +229,14 @@ Partial Public Class frmPlanBuilder2Utility
         ' A missing, disposed or hidden form is left alone.
         If Not frmPlanLineWall Is Nothing Then
             If Not frmPlanLineWall.IsDisposed AndAlso frmPlanLineWall.Visible Then
-                If ModelSelector.GetListOfElementsSelected(GetType(Trace)).Count = 0 Then
+                If ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace)).Count = 0 Then
                     frmPlanLineWall.ShowNone()
                 Else
                     ' With several traces selected, the first one is shown, the same as with one.
-                    If ModelSelector.GetListOfElementsSelected(GetType(Trace)).Count = 1 Then
-                        frmPlanLineWall.ShowPlanLine(DirectCast(ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Trace))
+                    If ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace)).Count = 1 Then
+                        frmPlanLineWall.ShowPlanLine(DirectCast(ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Trace))
                     Else
-                        frmPlanLineWall.ShowPlanLine(DirectCast(ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Trace))
+                        frmPlanLineWall.ShowPlanLine(DirectCast(ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Trace))
                     End If
                 End If
             End If
@@ -247,16 +247,16 @@ Partial Public Class frmPlanBuilder2Utility
 
     Public Sub ImpostaQuoteDiSommità()
         ' Needs exactly one selected trace whose tympanum is editable.
-        If ModelSelector.GetListOfElementsSelected(GetType(Trace)).Count <> 1 Then
+        If ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace)).Count <> 1 Then
             ShowMessage.CustomBoxMsgs("frmPlanBuilder_needselection2", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
-        If Not ModelSelector.GetListOfElementsSelected(GetType(Trace))(0).IsTympanumEditable Then
+        If Not ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0).IsTympanumEditable Then
             ShowMessage.CustomBoxMsgs("frmPlanBuilder_noupperlevel", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
 
-        For Each reg As TDBGeometryRegion In ModelSelector.GetListOfElementsSelected(GetType(Trace))(0).Regions
+        For Each reg As TDBGeometryRegion In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0).Regions
             ' Only regions with FillRegular become tympanum regions. Others keep their flag
             ' unchanged.
             If reg.FillRegular Then
@@ -264,24 +264,24 @@ Partial Public Class frmPlanBuilder2Utility
             End If
         Next
 
-        TraceOperations.UpdateTympanumLine(ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), 0.1F, _level.Level)
+        TraceOperations.UpdateTympanumLine(ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), 0.1F, _level.Level)
 
         _frm.ShowLevels = True
         _frm.Refresh()
 
         Dim frmTymp As New frmPlanLineTympanum2
         If PreFilterContext = BaseMain.PreFilterContextEnum.planline Then
-            frmTymp.Init(ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Me)
+            frmTymp.Init(ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Me)
 
         ElseIf PreFilterContext = BaseMain.PreFilterContextEnum.planlineWallByFloor Then
-            frmTymp.InitWB(ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Me)
+            frmTymp.InitWB(ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Trace))(0), Me)
 
         End If
         frmTymp.ShowDialog(_frm)
     End Sub
     Public Sub ImpostaQuoteDiSommitàFloor()
 
-        If ModelSelector.GetListOfElementsSelected(GetType(SimpleBody)).Count <> 1 Then
+        If ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(SimpleBody)).Count <> 1 Then
             ShowMessage.CustomBoxMsgs("frmPlanBuilder_needselection1", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
@@ -294,7 +294,7 @@ Partial Public Class frmPlanBuilder2Utility
         ' Only the planline context is supported. Any other context raises run-time error 101
         ' before the dialog opens.
         If PreFilterContext = BaseMain.PreFilterContextEnum.planline Then
-            frmTymp.InitFloor(ModelSelector.GetListOfElementsSelected(GetType(SimpleBody))(0), Me)
+            frmTymp.InitFloor(ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(SimpleBody))(0), Me)
         Else
             Error 101
         End If
@@ -304,10 +304,10 @@ Partial Public Class frmPlanBuilder2Utility
 
     Public Sub SetOpening()
         Dim trs As New List(Of Object)
-        trs = ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGeometryRegion), True)
+        trs = ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(_3DMCore.TDBGeometryRegion), True)
 
         If trs.Count <> 1 Then
-            ShowMsg(Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder_Msg178"), MsgBoxStyle.Information, UtilMsgBox.Caption)
+            ShowMsg(Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder_Msg178"), MsgBoxStyle.Information, "3DMacro")
             Exit Sub
         End If
 
@@ -323,7 +323,7 @@ Partial Public Class frmPlanBuilder2Utility
             ModelDesigner.Hbot = frmSO.GetHbot()
             ModelDesigner.Htop = frmSO.GetHtop()
             RegionOperations.ModifyRegionGeometry(CurrentRegion, frmSO.GetHbot(), frmSO.GetHtop(), frmSO.GetDist(), frmSO.GetB())
-            UpdateDeltaModelAndArretramenti(_frm.model, , True)
+            ModelMesher.UpdateDeltaModelAndArretramenti(_frm.model, , True)
             _frm.Refresh()
         End If
 
@@ -492,7 +492,7 @@ Partial Public Class frmPlanBuilder2Utility
 
         ' A legend with no items is not drawn.
         If Not Legend Is Nothing And Not HideLegendAndNotes AndAlso Legend.Items.Count > 0 Then
-            Legend.Draw(gr, X, _Y + Y, 0, BaseLyr.VLegendBase.Alignment.Top, False, False, -1)
+            Legend.Draw(gr, X, _Y + Y, 0, BaseLyr.VLegendBase.Alignment.UpLeft, False, False, -1)
         End If
 
 

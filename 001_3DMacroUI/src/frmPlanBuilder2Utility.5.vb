@@ -89,7 +89,7 @@ Partial Public Class frmPlanBuilder2Utility
   Public Sub SetPasteFormatMode(f As formatDescriptor2)
     SetPasteFormatModeBase(f)
     If f Is Nothing Then
-      _frm.SetColorCriterion(ColorCriteria.FormatColor)
+      _frm.SetColorCriterion(ColorCriteria.Format)
     End If
     _frm.ShowMeshDown = False
     _frm.ShowMeshUp = False
@@ -125,14 +125,14 @@ Partial Public Class frmPlanBuilder2Utility
 
     Select Case Format
       Case formatType.Wall, formatType.Wall_Masonry
-        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Wall)
+        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.PlanLines)
       Case formatType.Frame
-        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.GFrame)
-        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Pilastrate)
+        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Frames)
+        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Columns)
       Case formatType.Floor
-        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Floor)
+        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Floors)
       Case formatType.Foundation
-        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.TDBFoundation)
+        _frm.ToggleFilter(_frm.ShowFilter, ElementFilter.Foundations)
       Case Else
         _frm.SetFilterAll(_frm.ShowFilter)
     End Select
@@ -184,7 +184,7 @@ Partial Public Class frmPlanBuilder2Utility
         ' In the wall case, the selection is cleared and format colours are set even when nothing
         ' was applied. The other cases do this only after applying.
         ModelManagement.ModelSelector.ElementsSelected.Clear()
-        SetColorCriterion(ColorCriteria.FormatColor)
+        SetColorCriterion(ColorCriteria.Format)
       Case formatType.Frame
         ' Column templates are applied only where the frame check reports a column, and other
         ' frame templates only where it does not.
@@ -193,14 +193,14 @@ Partial Public Class frmPlanBuilder2Utility
             ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0))
             GFrameOperations.ApplyTemplate(CurrentFormat.Format)
             ModelManagement.ModelSelector.ElementsSelected.Clear()
-            SetColorCriterion(ColorCriteria.FormatColor)
+            SetColorCriterion(ColorCriteria.Format)
           End If
         Else
           If ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Count > 0 AndAlso Not ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Last.Column Then
             ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0))
             GFrameOperations.ApplyTemplate(CurrentFormat.Format)
             ModelManagement.ModelSelector.ElementsSelected.Clear()
-            SetColorCriterion(ColorCriteria.FormatColor)
+            SetColorCriterion(ColorCriteria.Format)
           End If
         End If
       Case formatType.Floor
@@ -208,15 +208,15 @@ Partial Public Class frmPlanBuilder2Utility
           ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of SimpleBody).ElementAtOrDefault(0))
           SimpleBodyOperations.ApplyTemplate(CType(CurrentFormat.Format, FloorTemplate))
           ModelManagement.ModelSelector.ElementsSelected.Clear()
-          SetColorCriterion(ColorCriteria.FormatColor)
+          SetColorCriterion(ColorCriteria.Format)
         End If
       Case formatType.Foundation
-        If CType(CurrentFormat.Format, FoundationTemplate).FoundationShape = FoundationTemplate.FoundationShapeEnum.Linear Then 'LineFoundation
+        If CType(CurrentFormat.Format, FoundationTemplate).FoundationShape = FoundationTemplate.FoundationShapeEnum.Line Then 'LineFoundation
           If ModelManagement.ModelSelector.ElementsSelectable.OfType(Of LineFoundation).Count > 0 Then
             ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of LineFoundation).ElementAtOrDefault(0))
             LineFoundationOperations.ApplyTemplate(CType(CurrentFormat.Format, FoundationTemplate))
             ModelManagement.ModelSelector.ElementsSelected.Clear()
-            SetColorCriterion(ColorCriteria.FormatColor)
+            SetColorCriterion(ColorCriteria.Format)
           End If
         Else 'PointFoundation
           ' A point foundation needs a column frame. It is attached at the current level through
@@ -225,7 +225,7 @@ Partial Public Class frmPlanBuilder2Utility
             ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0))
             PointFoundationOperations.AddOrModifyColonnaBase(_frm.model, Me._level.Level, CType(CurrentFormat.Format, FoundationTemplate))
             ModelManagement.ModelSelector.ElementsSelected.Clear()
-            SetColorCriterion(ColorCriteria.FormatColor)
+            SetColorCriterion(ColorCriteria.Format)
           End If
         End If
     End Select
@@ -254,7 +254,7 @@ Partial Public Class frmPlanBuilder2Utility
         Legend = Nothing
         VisualizationNotes = ""
         ColorCriterion_ = c
-      Case ColorCriteria.FormatColor
+      Case ColorCriteria.Format
         Legend = New VLegend
         Legend.SetTitle(Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg118").ToString)
         VisualizationNotes = Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg119").ToString
@@ -282,7 +282,7 @@ Partial Public Class frmPlanBuilder2Utility
           UpdateFormatLegend()
         End If
         ColorCriterion_ = c
-      Case ColorCriteria.loads
+      Case ColorCriteria.Load
         Legend = New VLegend
         Legend.SetTitle(Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg126").ToString)
         VisualizationNotes = Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg127").ToString
@@ -301,7 +301,7 @@ Partial Public Class frmPlanBuilder2Utility
           Legend.Add(NewFormat.MyColor, NewFormat.Name, Nothing, VLegendBaseItem.LegendItemType.RegularElement, Nothing, 1, True, HatchStyle.BackwardDiagonal)
         Next
         ColorCriterion_ = c
-      Case ColorCriteria.Image
+      Case ColorCriteria.Wall
         Legend = New VLegend
         Legend.SetTitle(Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg129").ToString)
         VisualizationNotes = Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg130").ToString

@@ -250,13 +250,13 @@ Partial Public Class frmPlanBuilder2Utility
             ' that are parallel or at right angles. With no afference walls, the list is
             ' returned empty.
             alfa = CSng(Math.Atan2(wall.PBDir.y, wall.PBDir.x) * 180 / Math.PI)
-            added = alfaList.AddIfNotPresent(alfa, 0.1F)
-            added = alfaList.AddIfNotPresent(alfa + 90.0F, 0.1F)
+            alfaList.AddIfNotPresent(alfa, 0.1F)
+            alfaList.AddIfNotPresent(alfa + 90.0F, 0.1F)
         Next
         Return alfaList
     End Function
     Public Sub ClickOnCAMNone(ByVal sender As Object, ByVal e As System.EventArgs)
-        For Each O As Object In ModelSelector.ElementsSelected
+        For Each O As Object In ModelManagement.ModelSelector.ElementsSelected
             If TypeOf O Is TDBGeometryRegion AndAlso CType(O, TDBGeometryRegion).IsFillRegular Then
                 Dim r As TDBGeometryRegion = CType(O, TDBGeometryRegion)
                 If r.IsFillRegular Then
@@ -275,7 +275,7 @@ Partial Public Class frmPlanBuilder2Utility
     End Sub
     Public Sub ClickOnCAM(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim _sott As CAMStripesTemplate = CType(CType(sender, ToolStripMenuItem).Tag, CAMStripesTemplate)
-        For Each O As Object In ModelSelector.ElementsSelected
+        For Each O As Object In ModelManagement.ModelSelector.ElementsSelected
             If TypeOf O Is TDBGeometryRegion AndAlso CType(O, TDBGeometryRegion).IsFillRegular Then
                 Dim r As TDBGeometryRegion = CType(O, TDBGeometryRegion)
                 ' On one region, CAM and fibers exclude each other. While fibers are
@@ -307,7 +307,7 @@ Partial Public Class frmPlanBuilder2Utility
         _frm.Refresh()
     End Sub
     Public Sub ClickOnFibersNone(ByVal sender As Object, ByVal e As System.EventArgs)
-        For Each O As Object In ModelSelector.ElementsSelected
+        For Each O As Object In ModelManagement.ModelSelector.ElementsSelected
             If TypeOf O Is TDBGeometryRegion AndAlso CType(O, TDBGeometryRegion).IsFillRegular Then
                 Dim r As TDBGeometryRegion = CType(O, TDBGeometryRegion)
                 If Not (r.OverridingFeatures Is Nothing) Then
@@ -322,7 +322,7 @@ Partial Public Class frmPlanBuilder2Utility
     End Sub
     Public Sub ClickOnFibers(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim _sott As FibersTemplate = CType(CType(sender, ToolStripMenuItem).Tag, FibersTemplate)
-        For Each O As Object In ModelSelector.ElementsSelected
+        For Each O As Object In ModelManagement.ModelSelector.ElementsSelected
             If TypeOf O Is TDBGeometryRegion AndAlso CType(O, TDBGeometryRegion).IsFillRegular Then
                 Dim r As TDBGeometryRegion = CType(O, TDBGeometryRegion)
                 ' On one region, fibers and CAM exclude each other. While CAM is overridden
@@ -406,7 +406,7 @@ Partial Public Class frmPlanBuilder2Utility
             ShowMessage.ShowMsg(msg, MsgBoxStyle.Critical, "3DMacro", False, False, -1)
             CoordinateContainerDisposed()
             HideCoordinateContainer()
-            ModelSelector.Unselect()
+            ModelManagement.ModelSelector.Unselect()
         End If
     End Sub
     Public Sub UpdateModel(Optional ByVal suspend As Boolean = True, Optional ByVal UpdateAll As Boolean = False, Optional ByVal FromClosing As Boolean = False, Optional ByVal ShowFrmWait As Boolean = False)

@@ -44,13 +44,13 @@ Partial Public Class frmPlanBuilder2Utility
     ''' the first selected element is of another type.
     ''' </summary>
     Sub UpDateCurrentLevel(ByVal model As Model, ByVal MinLevel As Boolean)
-        If ModelSelector.ElementsSelected.Count > 0 Then
+        If ModelManagement.ModelSelector.ElementsSelected.Count > 0 Then
             ' Distinct levels are gathered from every selected trace, region and beam, and the
             ' lowest is then resolved through FindLevel. For example, traces at 3.0 and 6.0 and a
             ' beam at 3.0 give the list {3.0, 6.0}, so the search uses 3.0.
             If MinLevel Then
                 Dim levels As New List(Of Single)
-                Dim trsc As TraceCollection = ModelSelector.GetSelectedTraces
+                Dim trsc As TraceCollection = ModelManagement.ModelSelector.GetSelectedTraces
                 If trsc.Count > 0 Then
                     For Each tr As Trace In trsc
                         If Not levels.Contains(tr.UpLevel.Level) Then
@@ -59,7 +59,7 @@ Partial Public Class frmPlanBuilder2Utility
                     Next
                 End If
                 Dim ListOfTDBobject As New List(Of Object)
-                Dim Regs As BaseNodeCollection = ModelSelector.GetSelectedAllRegions(ListOfTDBobject)
+                Dim Regs As TDBWallRegionCollection = ModelManagement.ModelSelector.GetSelectedAllRegions(ListOfTDBobject)
                 If Regs.Count > 0 Then
                     ' This loops over the objects that GetSelectedAllRegions fills in, not over
                     ' Regs itself.
@@ -71,7 +71,7 @@ Partial Public Class frmPlanBuilder2Utility
                     Next
                 End If
                 Dim ListOfTDBFrame As List(Of TDBGeometryFrame) = Nothing
-                Dim Beams As TDBGeometryFrameCollection = ModelSelector.GetSelectedBeams(ListOfTDBFrame)
+                Dim Beams As TDBGeometryFrameCollection = ModelManagement.ModelSelector.GetSelectedBeams(ListOfTDBFrame)
                 If Beams.Count > 0 Then
                     For Each tr As TDBGeometryFrame In Beams
                         Dim foundLevel As Single = tr.Level
@@ -87,7 +87,7 @@ Partial Public Class frmPlanBuilder2Utility
                 ' Without MinLevel, only the first selected element decides the level. A trace
                 ' uses its UpLevel directly, while regions and frames go through FindLevel.
                 Dim obj As Object
-                obj = (ModelSelector.ElementsSelected(0))
+                obj = (ModelManagement.ModelSelector.ElementsSelected(0))
                 Select Case obj.GetType
                     Case GetType(Trace)
                         _level = CType(obj, Trace).UpLevel
@@ -113,7 +113,7 @@ Partial Public Class frmPlanBuilder2Utility
         End If
     End Sub
     Public Sub AddSelectedPanelToGroup(ByRef g As ElementGroup)
-        For Each p As Panel In ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
+        For Each p As Panel In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
             Dim oldgroup As ElementGroup
             ' The panel is detached from its current group before being added, so it never sits in
             ' two groups at once.
@@ -132,7 +132,7 @@ Partial Public Class frmPlanBuilder2Utility
                 ' Once a failed add leaves every group empty, the model goes back to blocking all
                 ' levels.
                 If AllGroupEmpty() Then
-                    _frm.model.BlockLevel = Model.BlockLevels.All
+                    _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.Generated
                     _frm.SetModelBlockMode(True)
                 End If
             ElseIf PanelOperations.CheckLevelGroup(g, p) = False Then
@@ -141,12 +141,12 @@ Partial Public Class frmPlanBuilder2Utility
                 ", perché non appartiene allo stesso livello del maschio.", MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
                 g.RemoveFromGroup(p)
                 If AllGroupEmpty() Then
-                    _frm.model.BlockLevel = Model.BlockLevels.All
+                    _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.Generated
                     _frm.SetModelBlockMode(True)
                 End If
             Else
                 ' A successful add switches the block level to Some.
-                _frm.model.BlockLevel = Model.BlockLevels.Some
+                _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.FreezeEditing
                 _frm.SetModelBlockMode(False)
             End If
         Next
@@ -160,7 +160,7 @@ Partial Public Class frmPlanBuilder2Utility
         Dim bool As Boolean = True
         Dim groupItem As ElementGroup = Nothing
         Dim notFirst As Boolean = True
-        For Each item As Panel In ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
+        For Each item As Panel In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
             Dim group As ElementGroup = Nothing
             If PanelOperations.BelowToGroup(group, item) Then
                 bool = False
@@ -180,7 +180,7 @@ Partial Public Class frmPlanBuilder2Utility
     End Sub
 
     Public Sub ClickOnGroupNone(ByVal sender As Object, ByVal e As System.EventArgs)
-        For Each p As Panel In ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
+        For Each p As Panel In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
             Dim g As ElementGroup
             PanelOperations.BelowToGroup(g, p)
             ' Unlike the add path, p is passed here while it is still in the group.
@@ -191,7 +191,7 @@ Partial Public Class frmPlanBuilder2Utility
             Else
                 g.RemoveFromGroup(p)
                 If AllGroupEmpty() Then
-                    _frm.model.BlockLevel = Model.BlockLevels.All
+                    _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.Generated
                     _frm.SetModelBlockMode(True)
                 End If
             End If
@@ -215,8 +215,8 @@ Partial Public Class frmPlanBuilder2Utility
         If m.ShowLegendaMaschi AndAlso m.ShowComputationalModel AndAlso PreFilterContext = BaseMain.PreFilterContextEnum.ModelOnWalls Then
             ' Only groups of WallSelected count, both for the existence check and for the items
             ' listed.
-            maschiExist = m.Elements.ElementGroups.AtLeastOneGroupType(ElementGroup.TypeGroupEnum.Maschio, WallSelected)
-            fasceExist = m.Elements.ElementGroups.AtLeastOneGroupType(ElementGroup.TypeGroupEnum.Fascia, WallSelected)
+            maschiExist = m.Elements.ElementGroups.AtLeastOneGroupType(ElementGroup.TypeGroupEnum.MaschioMurario, WallSelected)
+            fasceExist = m.Elements.ElementGroups.AtLeastOneGroupType(ElementGroup.TypeGroupEnum.FasciaMuraria, WallSelected)
             If ((m.ShowMaschi) Or (m.ShowFasce)) AndAlso ((maschiExist) Or (fasceExist)) Then
                 Legend = New VLegend
                 Legend.SetTitle(Language.GetFromDictionary("frmPlanBuilder", "Legend_Gruppi", "Text", "Messages"))
@@ -230,7 +230,7 @@ Partial Public Class frmPlanBuilder2Utility
                             For Each gro As ElementGroup In _frm.model.Elements.ElementGroups
                                 If gro.GetWallParent Is WallSelected Then
                                     ' Groups with no panels are left out of the legend.
-                                    If gro.TypeGroup = ElementGroup.TypeGroupEnum.Maschio AndAlso gro.Panels.Count > 0 Then
+                                    If gro.TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario AndAlso gro.Panels.Count > 0 Then
                                         Legend.Add(
                                             gro.MyColor,
                                             gro.GetName,
@@ -251,7 +251,7 @@ Partial Public Class frmPlanBuilder2Utility
                             Legend.AddSubTitle(Language.GetFromDictionary("frmPlanBuilder", "Legend_Fasce", "Text", "Messages"))
                             For Each gro As ElementGroup In _frm.model.Elements.ElementGroups
                                 If gro.GetWallParent Is WallSelected Then
-                                    If gro.TypeGroup = ElementGroup.TypeGroupEnum.Fascia AndAlso gro.Panels.Count > 0 Then
+                                    If gro.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria AndAlso gro.Panels.Count > 0 Then
                                         Legend.Add(
                                         gro.MyColor,
                                         gro.GetName,

@@ -17,10 +17,10 @@ Partial Public Class frmPlanBuilder2Utility
     Public _frmWN As SelectWallPanel2
     Private _pb As ExPictureBox2
     Public _PreFilterContext As BaseLyr.BaseMain.PreFilterContextEnum
-    Friend MouseMode As TDB.TDBMouseMode = TDB.TDBMouseMode.None
+    Friend MouseMode As TDB.TDBMouseMode = TDB.TDBMouseMode.Normal
     Friend _level As TDBFloorLevel = Nothing
-    Friend _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.SelectAndSeeProperty
-    Friend _modeOfUsePrevious = BaseLyr.ModeOfUseEnum.SelectAndSeeProperty
+    Friend _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.SelectByClick
+    Friend _modeOfUsePrevious = BaseLyr.ModeOfUseEnum.SelectByClick
     Private _wallSelected As Wall = Nothing
     Private CoordinateLabelX As System.Windows.Forms.ToolStripStatusLabel
     Private CoordinateLabelY As System.Windows.Forms.ToolStripStatusLabel
@@ -56,6 +56,7 @@ Partial Public Class frmPlanBuilder2Utility
     Public VNRectangle As RectangleF
     Public InvertedX As Boolean = False
     Private AddedElement As Boolean = False
+    Private EndInput As Boolean
 
     Public Property PreFilterContext As BaseLyr.BaseMain.PreFilterContextEnum
         Get
@@ -96,11 +97,11 @@ Partial Public Class frmPlanBuilder2Utility
         _pb = pb
 
         ModelManagement.ModelOperations.CheckVersion()
-        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.Extremity, ModelManagement.ModelDesigner.SnapSetting.EndPoint)
+        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.EndPoint, ModelManagement.ModelDesigner.SnapSetting.EndPoint)
         ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.MidlePoint, ModelManagement.ModelDesigner.SnapSetting.MidlePoint)
-        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.Near, ModelManagement.ModelDesigner.SnapSetting.NearPoint)
-        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.Intersection, ModelManagement.ModelDesigner.SnapSetting.IntersectionPoint)
-        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.Perpendicular, ModelManagement.ModelDesigner.SnapSetting.PerpendicularPoint)
+        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.NearPoint, ModelManagement.ModelDesigner.SnapSetting.NearPoint)
+        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.IntersectionPoint, ModelManagement.ModelDesigner.SnapSetting.IntersectionPoint)
+        ModelManagement.ModelDesigner.SetSnapSetting(BaseLyr.SnapTypeEnum.PerpendicularPoint, ModelManagement.ModelDesigner.SnapSetting.PerpendicularPoint)
 
         ' This keeps the model's draw level in step with _level.
         m.DrawLevel = _level.Level
@@ -131,7 +132,7 @@ Partial Public Class frmPlanBuilder2Utility
     Public Sub Draw(ByVal gr As Graphics)
         Dim m As Model
         Dim showLevels As Boolean = False, showID As Boolean = True, showReferenceLevel As Boolean = False
-        Dim colorCriteria As TDB.ColorCriteria = TDB.ColorCriteria.CategoryID
+        Dim colorCriteria As TDB.ColorCriteria = TDB.ColorCriteria.None
 
         ' The plan-builder form takes precedence over the wall panel. With neither form, nothing
         ' is drawn.
@@ -218,10 +219,10 @@ Partial Public Class frmPlanBuilder2Utility
         ' in edit first.
         ChangeElementInEdit(m, p)
         Select Case modeOfUseCurrent
-            Case modeOfUseEnum.SelectAndSeeProperty
-                ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectAndSeeProperty)
+            Case modeOfUseEnum.SelectByClick
+                ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectByClick)
 
-            Case modeOfUseEnum.DesignRectMd, modeOfUseEnum.DesignRectMdCentered, modeOfUseEnum.DesignSolaioRect, modeOfUseEnum.DesignIfcSpace
+            Case modeOfUseEnum.DesignRectangle, modeOfUseEnum.DesignRectMdCentered, modeOfUseEnum.DesignSolaioRect, modeOfUseEnum.DesignIfcSpace
                 DesignModeByClick()
             Case modeOfUseEnum.DesignSolaio4
                 DesignModeBy4Click()
@@ -231,7 +232,7 @@ Partial Public Class frmPlanBuilder2Utility
                 DesignModeByClick()
             Case modeOfUseEnum.DesignBezier
                 DesignModeByClick()
-            Case modeOfUseEnum.DesignPline
+            Case modeOfUseEnum.DesignLineaDiPianta
                 DesignModeByClick()
             Case modeOfUseEnum.DesignPlineMd
                 DesignModeByClick()
@@ -252,11 +253,11 @@ Partial Public Class frmPlanBuilder2Utility
                 DesignModeByClick()
             Case modeOfUseEnum.StrechModeByweb
                 DesignModeByClick()
-            Case modeOfUseEnum.StrechModeByClick
+            Case modeOfUseEnum.StrechObject
                 StrechModeByClick()
-            Case modeOfUseEnum.StrechModeByRect
+            Case modeOfUseEnum.StrechObjectRect
                 StrechModeByRect()
-            Case modeOfUseEnum.StrechModePoly
+            Case modeOfUseEnum.StrechPolyObject
                 StrechModePoly()
             Case modeOfUseEnum.MoveLine
                 MoveLine()
@@ -272,7 +273,7 @@ Partial Public Class frmPlanBuilder2Utility
                 ' The wall selected before the click is kept so it can be restored when the click
                 ' hits neither a trace nor a beam.
                 Dim wallselected_old As Wall = _frmWN.frmPlanBuilder.utility.WallSelected
-                ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectAndSeeProperty)
+                ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectByClick)
                 If ModelManagement.ModelSelector.GetSelectedTraces().Count > 0 Then
                     _frmWN.frmPlanBuilder.utility.WallSelected = WallSelected
                     _frmWN.frmPlanBuilder.PassaAWallBuilder()
@@ -333,7 +334,7 @@ Partial Public Class frmPlanBuilder2Utility
     End Sub
     Friend Sub MouseRightPressed(p As Point)
         Select Case modeOfUseCurrent
-            Case modeOfUseEnum.SelectAndSeeProperty
+            Case modeOfUseEnum.SelectByClick
                 Me.RepeatLastCommandOrShowContextMenuObject(p)
 
 
@@ -359,9 +360,9 @@ Partial Public Class frmPlanBuilder2Utility
         ElseIf ModelManagement.ModelSelector.ElementsSelectable.Count > 0 Then
             ' This selects at the picture box's current point rather than at p, and it needs _frm,
             ' so it only works with the plan-builder constructor.
-            ModelManagement.ModelSelector.SelectByClick(_frm.model, _pb.CurrentPoint, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectAndSeeProperty)
+            ModelManagement.ModelSelector.SelectByClick(_frm.model, _pb.CurrentPoint, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectByClick)
             ShowContextMenuObject(p)
-        ElseIf ModelManagement.ModelDesigner.SnapFounded.SnapType <> BaseLyr.SnapTypeEnum.NoSnap Then
+        ElseIf ModelManagement.ModelDesigner.SnapFounded.SnapType <> BaseLyr.SnapTypeEnum.None Then
             ShowContextMenuObject(p)
         ElseIf Not String.IsNullOrEmpty(_modeOfUsePrevious.ToString) Then
             modeOfUseCurrent = _modeOfUsePrevious

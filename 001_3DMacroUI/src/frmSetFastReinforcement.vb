@@ -40,12 +40,12 @@ Public Class frmSetFastReinforcement
 
         ' Openings-level blocking disables the model-changing sections. Ties depend on the
         ' out-of-plane add-on, and wall reinforcement also needs the CAM add-on.
-        CB_Cerchiature.Enabled = _model.BlockLevel <> Model.BlockLevels.openings
-        CB_Cordoli.Enabled = _model.BlockLevel <> Model.BlockLevels.openings
-        CB_Maschi.Enabled = _model.BlockLevel <> Model.BlockLevels.openings
-        CB_Fasce_.Enabled = _model.BlockLevel <> Model.BlockLevels.openings
+        CB_Cerchiature.Enabled = _model.BlockLevel <> Model.BlockLevels.Generated
+        CB_Cordoli.Enabled = _model.BlockLevel <> Model.BlockLevels.Generated
+        CB_Maschi.Enabled = _model.BlockLevel <> Model.BlockLevels.Generated
+        CB_Fasce_.Enabled = _model.BlockLevel <> Model.BlockLevels.Generated
         CB_Catene.Enabled = Me.MainForm.UserInfo.OutOfPlaneAddOn
-        CB_Wall.Enabled = (_model.BlockLevel <> Model.BlockLevels.openings AndAlso Me.MainForm.UserInfo.CAMAddOn)
+        CB_Wall.Enabled = (_model.BlockLevel <> Model.BlockLevels.Generated AndAlso Me.MainForm.UserInfo.CAMAddOn)
 
 
         RB_AllLevel_Cerchiature.Enabled = False
@@ -110,7 +110,7 @@ Public Class frmSetFastReinforcement
         CForm_Armox_Wall.Visible = FibersTemplate.ArmoXAddOn(_model)
         RB_Armox_Wall.Visible = FibersTemplate.ArmoXAddOn(_model)
 
-        UnitsControl2.PreparePure(_model, UnitsControl.ValidationType.Current, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing, True)
+        UnitsControl2.PreparePure(_model, UnitsControl.ValidationType.None, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing, True)
         ' This is the default fraction for the tie height between floors (0.75) used in
         ' ApplicaCatene.
         UnitsControl2.Assign(0.75, True, 6)
@@ -506,7 +506,7 @@ Public Class frmSetFastReinforcement
                             ' finishment.
                             If Not hasfinishment Then
                                 If Not openingRegion.Finishment Is Nothing Then
-                                    If openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.native Or openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.external Then
+                                    If openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.None Or openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.external Then
                                         hasfinishment = True
                                     End If
                                 End If
@@ -776,7 +776,7 @@ Public Class frmSetFastReinforcement
             End If
         Next
         For Each egroup As ElementGroup In _model.Elements.ElementGroups
-            If Not egroup.TypeGroup = ElementGroup.TypeGroupEnum.pier Then Continue For
+            If Not egroup.TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario Then Continue For
             If checkLevel AndAlso Not egroup.GetUpLevel Is Me.CombB_Wall.SelectedItem Then Continue For
 
             Dim TraceMap As List(Of Trace) = egroup.GetAllTraces
@@ -792,8 +792,8 @@ Public Class frmSetFastReinforcement
                 Dim SnPtC As New List(Of ModelManagement.SnapPoint)
                 Dim SnPt1 As SnapPoint = New ModelManagement.SnapPoint()
                 Dim SnPt2 As SnapPoint = New ModelManagement.SnapPoint()
-                SnPt1.SetSnap(BaseLyr.SnapTypeEnum.SnapNone, New TDBPoint(gpts(0)))
-                SnPt2.SetSnap(BaseLyr.SnapTypeEnum.SnapNone, New TDBPoint(gpts(2)))
+                SnPt1.SetSnap(BaseLyr.SnapTypeEnum.None, New TDBPoint(gpts(0)))
+                SnPt2.SetSnap(BaseLyr.SnapTypeEnum.None, New TDBPoint(gpts(2)))
 
                 SnPtC.Add(SnPt1)
                 SnPtC.Add(SnPt2)
@@ -805,7 +805,7 @@ Public Class frmSetFastReinforcement
                 If Me.RB_Fibers_Wall.Checked OrElse Me.RB_MuraturaArmata_Wall.Checked OrElse Me.RB_Armox_Wall.Checked Then bhasOverriding.Override(CType(FrmReinf, FibersTemplate))
                 If Me.RB_CAM_Wall.Checked Then bhasOverriding.Override(CType(FrmReinf, CAMStripesTemplate))
 
-                If ModelDesigner.TryAddReinforceDamage(_model, egroup.GetUpLevel, egroup.GetWallParent, BaseMain.PreFilterContextEnum.forsubitem, bhasOverriding, SnPtC, False, Nothing, False, True, ElementGroup.TypeGroupEnum.pier, dsaMaschiFasceMsg, Nothing, Nothing) Then ApplicationDone = True
+                If ModelDesigner.TryAddReinforceDamage(_model, egroup.GetUpLevel, egroup.GetWallParent, BaseMain.PreFilterContextEnum.forsubitem, bhasOverriding, SnPtC, False, Nothing, False, True, ElementGroup.TypeGroupEnum.MaschioMurario, dsaMaschiFasceMsg, Nothing, Nothing) Then ApplicationDone = True
             Next
         Next
         Return ApplicationDone
@@ -852,7 +852,7 @@ Public Class frmSetFastReinforcement
         End If
 
         For Each egroup As ElementGroup In _model.Elements.ElementGroups
-            If Not egroup.TypeGroup = ElementGroup.TypeGroupEnum.facade Then Continue For
+            If Not egroup.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria Then Continue For
             If checkLevel AndAlso Not egroup.GetUpLevel Is Me.CombB_Wall.SelectedItem Then Continue For
 
             Dim TraceMap As List(Of Trace) = egroup.GetAllTraces
@@ -865,8 +865,8 @@ Public Class frmSetFastReinforcement
                 Dim SnPtC As New List(Of ModelManagement.SnapPoint)
                 Dim SnPt1 As SnapPoint = New ModelManagement.SnapPoint()
                 Dim SnPt2 As SnapPoint = New ModelManagement.SnapPoint()
-                SnPt1.SetSnap(BaseLyr.SnapTypeEnum.SnapNone, New TDBPoint(gpts(0)))
-                SnPt2.SetSnap(BaseLyr.SnapTypeEnum.SnapNone, New TDBPoint(gpts(2)))
+                SnPt1.SetSnap(BaseLyr.SnapTypeEnum.None, New TDBPoint(gpts(0)))
+                SnPt2.SetSnap(BaseLyr.SnapTypeEnum.None, New TDBPoint(gpts(2)))
 
                 SnPtC.Add(SnPt1)
                 SnPtC.Add(SnPt2)
@@ -875,7 +875,7 @@ Public Class frmSetFastReinforcement
                 If Me.RB_Fibers_Wall.Checked OrElse Me.RB_MuraturaArmata_Wall.Checked OrElse Me.RB_Armox_Wall.Checked Then bhasOverriding.Override(CType(FrmReinf, FibersTemplate))
                 If Me.RB_CAM_Wall.Checked Then bhasOverriding.Override(CType(FrmReinf, CAMStripesTemplate))
 
-                If ModelDesigner.TryAddReinforceDamage(_model, egroup.GetUpLevel, egroup.GetWallParent, BaseMain.PreFilterContextEnum.forsubitem, bhasOverriding, SnPtC, False, Nothing, False, True, ElementGroup.TypeGroupEnum.facade, dsaMaschiFasceMsg, Nothing, Nothing) Then ApplicationDone = True
+                If ModelDesigner.TryAddReinforceDamage(_model, egroup.GetUpLevel, egroup.GetWallParent, BaseMain.PreFilterContextEnum.forsubitem, bhasOverriding, SnPtC, False, Nothing, False, True, ElementGroup.TypeGroupEnum.FasciaMuraria, dsaMaschiFasceMsg, Nothing, Nothing) Then ApplicationDone = True
             Next
         Next
         Return ApplicationDone
@@ -927,7 +927,7 @@ Public Class frmSetFastReinforcement
                                 ' For NET fiber reinforcement, the material check runs on a
                                 ' temporary copy of the region carrying the new override. The real
                                 ' region is changed only after the check passes.
-                                If FrmFiber.ReinforceType = FibersTemplate.ReinforceTypeEnum.NET Then
+                                If FrmFiber.ReinforceType = FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato Then
                                     Dim myreg As New TDBGeometryRegion(Nothing, region)
                                     myreg.OverridingFeatures = New PanelOverridingFeatures(region.OverridingFeatures)
                                     myreg.OverridingFeatures.Fibers = FrmFiber
@@ -1089,8 +1089,8 @@ Public Class frmSetFastReinforcement
                             ' AndAlso binds tighter than OrElse, so this reads as (pier and
                             ' CB_Maschi) or (facade and CB_Fasce_). Each region type is deleted
                             ' only when its own box is checked.
-                            If region.TypeGroup = ElementGroup.TypeGroupEnum.pier AndAlso Me.CB_Maschi.Checked _
-                            OrElse region.TypeGroup = ElementGroup.TypeGroupEnum.facade AndAlso Me.CB_Fasce_.Checked Then
+                            If region.TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario AndAlso Me.CB_Maschi.Checked _
+                            OrElse region.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria AndAlso Me.CB_Fasce_.Checked Then
                                 'ora rimuovo sia la region sia l'area di rinforzo
                                 RegionOperations.Delete(region.Trace, region)
                                 hasBeenDeleted = True
@@ -1336,7 +1336,7 @@ Public Class frmSetFastReinforcement
                                     ' or lintels. Other finishment kinds don't trigger the
                                     ' warning.
                                     If Not openingRegion.Finishment Is Nothing AndAlso _
-                                    (openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.native OrElse openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.external) Then Return True
+                                    (openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.None OrElse openingRegion.Finishment.Finishment = OpeningFinishment.FinishmentEnum.external) Then Return True
                                 End If
                             Next
                         Next
@@ -1365,8 +1365,8 @@ Public Class frmSetFastReinforcement
                                     If Me.RB_OneLevel_Wall.Checked AndAlso Not region.Trace.UpLevel Is Me.CombB_Wall.SelectedItem Then Continue For
                                     ' Regions with TypeGroup none also count here, so they trigger
                                     ' the warning for both maschi and fasce.
-                                    If region.TypeGroup = ElementGroup.TypeGroupEnum.pier OrElse _
-                                    region.TypeGroup = ElementGroup.TypeGroupEnum.none Then Return True
+                                    If region.TypeGroup = ElementGroup.TypeGroupEnum.MaschioMurario OrElse _
+                                    region.TypeGroup = ElementGroup.TypeGroupEnum.NotSpecified Then Return True
                                 End If
                             Next
 
@@ -1383,8 +1383,8 @@ Public Class frmSetFastReinforcement
                                 Dim region As TDBGeometryRegion = Trace.Regions.WBRegionCollection(i)
                                 If region.IsMeshConditioner Then
                                     If Me.RB_OneLevel_Wall.Checked AndAlso Not region.Trace.UpLevel Is Me.CombB_Wall.SelectedItem Then Continue For
-                                    If region.TypeGroup = ElementGroup.TypeGroupEnum.facade OrElse _
-                                    region.TypeGroup = ElementGroup.TypeGroupEnum.none Then Return True
+                                    If region.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria OrElse _
+                                    region.TypeGroup = ElementGroup.TypeGroupEnum.NotSpecified Then Return True
                                 End If
                             Next
 

@@ -36,10 +36,10 @@ Public Class frmSetOpening2
         ToolStripButton2.ImageTransparentColor = Color.Magenta
         Opening = op
         ' The abscissa and elevation accept any sign, while B and H must be positive.
-        UnitsControl4.PrepareLen(Opening.model, UnitsControl.ValidationType.any, 0, 1, "", Nothing, Nothing) 'ascissa
+        UnitsControl4.PrepareLen(Opening.model, UnitsControl.ValidationType.None, 0, 1, "", Nothing, Nothing) 'ascissa
         UnitsControl1.PrepareLen(Opening.model, UnitsControl.ValidationType.positive, 0, 1, "", Nothing, Nothing) 'B
         UnitsControl2.PrepareLen(Opening.model, UnitsControl.ValidationType.positive, 0, 1, "", Nothing, Nothing) 'H
-        UnitsControl3.PrepareLen(Opening.model, UnitsControl.ValidationType.any, 0, 1, "", Nothing, Nothing)
+        UnitsControl3.PrepareLen(Opening.model, UnitsControl.ValidationType.None, 0, 1, "", Nothing, Nothing)
         UnitsControl4.Assign(Opening.GetDistance, True, 6)
         UnitsControl1.Assign(Opening.GetB, True, 6)
         ' This overload has no door flag, so a zero elevation is read as a door.
@@ -70,10 +70,10 @@ Public Class frmSetOpening2
         ToolStripButton2.Image = My.Resources.Resources.sm_plan_opening
         ToolStripButton2.ImageScaling = ToolStripItemImageScaling.None
         ToolStripButton2.ImageTransparentColor = Color.Magenta
-        UnitsControl4.PrepareLen(m, UnitsControl.ValidationType.any, 0, 1, "", Nothing, Nothing) 'ascissa
+        UnitsControl4.PrepareLen(m, UnitsControl.ValidationType.None, 0, 1, "", Nothing, Nothing) 'ascissa
         UnitsControl1.PrepareLen(m, UnitsControl.ValidationType.positive, 0, 1, "", Nothing, Nothing) 'B
         UnitsControl2.PrepareLen(m, UnitsControl.ValidationType.positive, 0, 1, "", Nothing, Nothing) 'H
-        UnitsControl3.PrepareLen(m, UnitsControl.ValidationType.any, 0, 1, "", Nothing, Nothing)
+        UnitsControl3.PrepareLen(m, UnitsControl.ValidationType.None, 0, 1, "", Nothing, Nothing)
         UnitsControl4.Assign(dist, True, 6)
         UnitsControl1.Assign(B, True, 6)
         CheckBox1.Checked = door

@@ -16,8 +16,8 @@ Public Class frmSimpleGrid2
         model = m
         currentLevel = level
         ' GreaterThan 0 keeps width and height positive.
-        UnitsControl1.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.GreaterThan, 0.0!, 1.0!, "", Nothing, Nothing)
-        UnitsControl2.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.GreaterThan, 0.0!, 1.0!, "", Nothing, Nothing)
+        UnitsControl1.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.Larger, 0.0!, 1.0!, "", Nothing, Nothing)
+        UnitsControl2.PrepareLen(model, _3DMCore.UnitsControl.ValidationType.Larger, 0.0!, 1.0!, "", Nothing, Nothing)
 
         UnitsControl1.Assign(500, True, 6)
         UnitsControl2.Assign(500, True, 6)

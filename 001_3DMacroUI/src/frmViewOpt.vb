@@ -217,7 +217,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
         RadioButton8.Enabled = frm.model.ViewOptions.ShowGround
 
         ' Any ground type other than Asphalt shows as Grass.
-        If frm.model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Asphalt Then
+        If frm.model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Picture Then
             RadioButton7.Checked = True
         Else
             RadioButton8.Checked = True
@@ -236,14 +236,14 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
 
         ' A value matching no case leaves all three buttons as they were.
         Select Case frm.model.ViewOptions.ShowNodesID
-            Case ViewOptions.ShowNodesIDEnum.None : RadioButton1.Checked = True
-            Case ViewOptions.ShowNodesIDEnum.Global : RadioButton2.Checked = True
-            Case ViewOptions.ShowNodesIDEnum.Local : RadioButton3.Checked = True
+            Case ViewOptions.ShowNodesIDEnum.Never : RadioButton1.Checked = True
+            Case ViewOptions.ShowNodesIDEnum.All : RadioButton2.Checked = True
+            Case ViewOptions.ShowNodesIDEnum.OnlyComputational : RadioButton3.Checked = True
         End Select
 
         Select Case frm.model.ViewOptions.ColoringCriterion
-            Case ViewOptions.ColoringCriterionEnum.None : RadioButton6.Checked = True
-            Case ViewOptions.ColoringCriterionEnum.ColorMat : RadioButton5.Checked = True
+            Case ViewOptions.ColoringCriterionEnum.Standard : RadioButton6.Checked = True
+            Case ViewOptions.ColoringCriterionEnum.Formats : RadioButton5.Checked = True
             Case ViewOptions.ColoringCriterionEnum.ErrorCodes : RadioButton4.Checked = True
         End Select
 
@@ -580,7 +580,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
     Private Sub RadioButton1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton1.CheckedChanged
         If frm IsNot Nothing Then
             If RadioButton1.Checked Then
-                frm.model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.None
+                frm.model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.Never
                 frm.model.Drawer.UpdateLabelIDs()
                 frm.RidisegnaTutto()
             End If
@@ -591,7 +591,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
     Private Sub RadioButton2_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton2.CheckedChanged
         If frm IsNot Nothing Then
             If RadioButton2.Checked Then
-                frm.model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.Global
+                frm.model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.All
                 frm.model.Drawer.UpdateLabelIDs()
                 frm.RidisegnaTutto()
             End If
@@ -602,7 +602,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
     Private Sub RadioButton3_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton3.CheckedChanged
         If frm IsNot Nothing Then
             If RadioButton3.Checked Then
-                frm.model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.Local
+                frm.model.ViewOptions.ShowNodesID = ViewOptions.ShowNodesIDEnum.OnlyComputational
                 frm.model.Drawer.UpdateLabelIDs()
                 frm.RidisegnaTutto()
             End If
@@ -612,7 +612,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
 
     Private Sub RadioButton6_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton6.CheckedChanged
         If RadioButton6.Checked Then
-            frm.model.ViewOptions.ColoringCriterion = ViewOptions.ColoringCriterionEnum.None
+            frm.model.ViewOptions.ColoringCriterion = ViewOptions.ColoringCriterionEnum.Standard
             If DoNotRegen = False Then
                 frm.RidisegnaTutto()
             End If
@@ -622,7 +622,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
 
     Private Sub RadioButton5_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton5.CheckedChanged
         If RadioButton5.Checked Then
-            frm.model.ViewOptions.ColoringCriterion = ViewOptions.ColoringCriterionEnum.ColorMat
+            frm.model.ViewOptions.ColoringCriterion = ViewOptions.ColoringCriterionEnum.Formats
             If DoNotRegen = False Then
                 frm.RidisegnaTutto()
             End If
@@ -757,7 +757,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
     ''' </summary>
     Private Sub RadioButton7_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton7.CheckedChanged
         If RadioButton7.Checked Then
-            frm.model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Asphalt
+            frm.model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Picture
         End If
         If DoNotRegen = False Then
             frm.RidisegnaTutto()
@@ -766,7 +766,7 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
 
     Private Sub RadioButton8_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton8.CheckedChanged
         If RadioButton8.Checked Then
-            frm.model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Grass
+            frm.model.ViewOptions.GroundType = ViewOptions.GroundTypeEnum.Grid
         End If
         If DoNotRegen = False Then
             frm.RidisegnaTutto()

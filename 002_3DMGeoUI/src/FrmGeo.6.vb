@@ -27,7 +27,7 @@ Partial Public Class frmGEO
                         Else
 
                             Select Case myreport.CodeError
-                                Case ReportSLUgeoA.CodeErrorEnum.NoCalcoloFla
+                                Case ReportSLUgeoA.CodeErrorEnum.UndefinedParameters
                                     Dim condizione As String
                                     ' CD selects which of two condition texts is inserted between
                                     ' the fixed message parts. The report name is appended at the
@@ -41,11 +41,11 @@ Partial Public Class frmGEO
                                     Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg149") & condizione & Language.GetFromDictionary("frmGEO", "frmGEO_Msg150") & myreport.Name
                                     ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 
-                                Case ReportSLUgeoA.CodeErrorEnum.NoCalcoloPrev
+                                Case ReportSLUgeoA.CodeErrorEnum.UndefinedSollecitaction
                                     Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg151") & Language.GetFromDictionary("frmGEO", "frmGEO_Msg152")
                                     ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 
-                                Case ReportSLUgeoA.CodeErrorEnum.NoTipoFondazione
+                                Case ReportSLUgeoA.CodeErrorEnum.UndefinedStratigrafia
                                     Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg153") & myreport.NomeFondazione
                                     ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 
@@ -56,12 +56,12 @@ Partial Public Class frmGEO
                                     ' model. The text therefore depends on modelGeo as well as on
                                     ' the report.
                                     Select Case modelGeo.CalcoloCapPortRalsalix
-                                        Case ModelGeo.CalcoloCapPortRalsalixEnum.No_ralsalix
+                                        Case ModelGeo.CalcoloCapPortRalsalixEnum.PaolucciPecker1
                                             Dim MetodoCalcoloCapPortRalsalix As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg154")
                                             Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg155") & MetodoCalcoloCapPortRalsalix & Language.GetFromDictionary("frmGEO", "frmGEO_Msg156")
                                             ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 
-                                        Case ModelGeo.CalcoloCapPortRalsalixEnum.Ghosh_Madabhushi
+                                        Case ModelGeo.CalcoloCapPortRalsalixEnum.PaolucciPecker2
                                             Dim MetodoCalcoloCapPortRalsalix As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg157")
                                             ' With the Ghosh_Madabhushi method, the message
                                             ' differs depending on whether the report's cohesion
@@ -77,7 +77,7 @@ Partial Public Class frmGEO
                                             End If
 
 
-                                        Case ModelGeo.CalcoloCapPortRalsalixEnum.Cascone_et_al
+                                        Case ModelGeo.CalcoloCapPortRalsalixEnum.CasconeMaugeri
                                             ' The method name is a literal rather than a
                                             ' dictionary entry, so it stays the same in every
                                             ' language.
@@ -182,7 +182,7 @@ Partial Public Class frmGEO
 
                             ' Error codes other than the three listed show no message for sliding.
                             Select Case myreport.CodeError
-                                Case ReportSLUgeoB.CodeErrorEnum.NoCalcoloFla
+                                Case ReportSLUgeoB.CodeErrorEnum.UndefinedParameters
                                     Dim condizione As String
                                     If myreport.CD Then
                                         condizione = Language.GetFromDictionary("frmGEO", "frmGEO_Msg167")
@@ -193,11 +193,11 @@ Partial Public Class frmGEO
                                     Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg169") & condizione & Language.GetFromDictionary("frmGEO", "frmGEO_Msg170") & myreport.Name
                                     ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 
-                                Case ReportSLUgeoB.CodeErrorEnum.NoCalcoloPrev
+                                Case ReportSLUgeoB.CodeErrorEnum.UndefinedSollecitaction
                                     Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg171") & Language.GetFromDictionary("frmGEO", "frmGEO_Msg172")
                                     ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 
-                                Case ReportSLUgeoB.CodeErrorEnum.NoTipoFondazione
+                                Case ReportSLUgeoB.CodeErrorEnum.UndefinedStratigrafia
                                     Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg173") & myreport.NomeFondazione
                                     ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
 

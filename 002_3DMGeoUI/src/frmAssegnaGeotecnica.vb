@@ -46,18 +46,18 @@ Public Class frmAssegnaGeotecnica
         For i = 0 To dati_.GetUpperBound(0)
             DatiVeri(i) = dati_(i)
         Next
-        Dati = New _3DMGeoCore.DatiFondazione(ModelGeo, dati_(0))
+        Dati = New _3DMGeoCore.DatiFondazione(ModelGeo, CType(dati_(0), _3DMGeoCore.DatiFondazione))
         cStratigrafia.PrepareCollection(Model, ModelGeo.Stratigrafie, Nothing, Dati.Stratigrafia, lang3dm.Language.GetFromDictionary("frmAssegnaGeotecnica", "frmAssegnaGeotecnica_Msg001"))
         cStratigrafia.SetAllowNothing(True)
         If Dati.Stratigrafia IsNot Nothing Then
             ' Without a stratigraphy the depth range cannot come from MaxProfondita, but the
             ' inputs are disabled further down anyway.
-            ucProfondita.PrepareLen(Model, _3DMCore.UnitsControl.ValidationType.AllowedRange, 0, Dati.Stratigrafia.MaxProfondita(), "", Nothing, Nothing)
+            ucProfondita.PrepareLen(Model, _3DMCore.UnitsControl.ValidationType.Interval, 0, Dati.Stratigrafia.MaxProfondita(), "", Nothing, Nothing)
         Else
-            ucProfondita.PrepareLen(Model, _3DMCore.UnitsControl.ValidationType.GreaterThanValue, 0, 1, "", Nothing, Nothing)
+            ucProfondita.PrepareLen(Model, _3DMCore.UnitsControl.ValidationType.Larger, 0, 1, "", Nothing, Nothing)
         End If
-        ucInclPC.PrepareAngle(Model, _3DMCore.UnitsControl.ValidationType.AllowedRange, 0, 44, "", "", Nothing, Nothing, Nothing, Nothing)
-        UcInclPF.PrepareAngle(Model, _3DMCore.UnitsControl.ValidationType.AllowedRange, 0, 44, "", "", Nothing, Nothing, Nothing, Nothing)
+        ucInclPC.PrepareAngle(Model, _3DMCore.UnitsControl.ValidationType.Interval, 0, 44, "", "", Nothing, Nothing, Nothing, Nothing)
+        UcInclPF.PrepareAngle(Model, _3DMCore.UnitsControl.ValidationType.Interval, 0, 44, "", "", Nothing, Nothing, Nothing, Nothing)
 
         ucProfondita.Assign(Dati.D, True, 6)
         ucInclPC.Assign(Dati.beta, True, 6)
@@ -95,7 +95,7 @@ Public Class frmAssegnaGeotecnica
         If Dati.Stratigrafia IsNot Nothing Then
             ' The depth range follows the newly chosen stratigraphy, so the current depth may now
             ' fall outside it.
-            ucProfondita.PrepareLen(Model, _3DMCore.UnitsControl.ValidationType.AllowedRange, 0, Dati.Stratigrafia.MaxProfondita(), "", Nothing, Nothing)
+            ucProfondita.PrepareLen(Model, _3DMCore.UnitsControl.ValidationType.Interval, 0, Dati.Stratigrafia.MaxProfondita(), "", Nothing, Nothing)
         End If
     End Sub
 

@@ -86,31 +86,31 @@ Public Class frmDettagliParametriTerreno
         ' The five unit-weight controls are forced to the model's kgf, m, s unit set, so they show
         ' force per volume in those units.
         Dim kgf_m_s As BaseLyr.UnitSet = terrenoCorrente.Model.UnitSets.Find("kgf", "m", "s")
-        ucGamma.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucGamma.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGamma.SetUnits(kgf_m_s)
-        ucGammaS.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucGammaS.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                 Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaS.SetUnits(kgf_m_s)
-        ucGammaSat.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucGammaSat.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg003"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaSat.SetUnits(kgf_m_s)
-        ucGammaD.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucGammaD.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg004"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaD.SetUnits(kgf_m_s)
-        ucGammaEff.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucGammaEff.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerVolume, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg005"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaEff.SetUnits(kgf_m_s)
         'Tutte le percentuali
-        ucAcqua.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucAcqua.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg006"), "%", Nothing, Nothing, Nothing, Nothing, False)
-        ucAcquaSat.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucAcquaSat.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg007"), "%", Nothing, Nothing, Nothing, Nothing, False)
-        ucPorosita.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucPorosita.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg008"), "%", Nothing, Nothing, Nothing, Nothing, False)
-        ucIndicePori.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucIndicePori.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg009"), "%", Nothing, Nothing, Nothing, Nothing, False)
-        ucSr.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.GreaterThanZero, 0, 1, _
+        ucSr.Prepare(terrenoCorrente.Model, BaseLyr.DimensionalFiguresLibrary.dfPercent, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, _
                         Language.GetFromDictionary("frmDettagliParametriTerreno", "frmDettagliParametriTerreno_Msg010"), "%", Nothing, Nothing, Nothing, Nothing, False)
 
         'tutti readonly

@@ -34,15 +34,15 @@ Public Class frmDettagliStratigrafia
         unit2 = model.UnitSets.Find("kgf", "m", "s")
         ' The geo model must be set before the soil selector, which reads its Terreni. Item 0 is
         ' passed, so at least one soil template is expected.
-        CType(ThirdPartyForm, frmSchedaStratigrafia).modelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID._3DMGeo), ModelGeo)
+        CType(ThirdPartyForm, frmSchedaStratigrafia).modelGeo = CType(model.ThirdPartyModels.Find(Model.ThirdPartyID.Geo), ModelGeo)
         CType(ThirdPartyForm, frmSchedaStratigrafia).cTerreno.PrepareCollection(model, CType(ThirdPartyForm, frmSchedaStratigrafia).modelGeo.Terreni, Nothing, CType(ThirdPartyForm, frmSchedaStratigrafia).modelGeo.Terreni.PastableFormatCollection(0))
-        CType(ThirdPartyForm, frmSchedaStratigrafia).ucH.Prepare(model, DimensionalFiguresLibrary.dfLen, UnitsControl.ValidationType.GreaterThanZero, Nothing, 1, lang3dm.Language.GetFromDictionary("frmDettagliStratigrafia", "frmDettagliStratigrafia_Msg002"))
+        CType(ThirdPartyForm, frmSchedaStratigrafia).ucH.Prepare(model, DimensionalFiguresLibrary.dfLen, UnitsControl.ValidationType.Positive, Nothing, 1, lang3dm.Language.GetFromDictionary("frmDettagliStratigrafia", "frmDettagliStratigrafia_Msg002"))
         CType(ThirdPartyForm, frmSchedaStratigrafia).ucH.SetUnits(unit2)
         ' Water table depths accept 0 and keep the units Prepare gives them.
-        CType(ThirdPartyForm, frmSchedaStratigrafia).ucProfonditaFaldaCD.PrepareLen(model, UnitsControl.ValidationType.GreaterThanOrEqualZero)
-        CType(ThirdPartyForm, frmSchedaStratigrafia).ucProfonditaFaldaCND.PrepareLen(model, UnitsControl.ValidationType.GreaterThanOrEqualZero)
+        CType(ThirdPartyForm, frmSchedaStratigrafia).ucProfonditaFaldaCD.PrepareLen(model, UnitsControl.ValidationType.PositiveOrZero)
+        CType(ThirdPartyForm, frmSchedaStratigrafia).ucProfonditaFaldaCND.PrepareLen(model, UnitsControl.ValidationType.PositiveOrZero)
 
-        CType(ThirdPartyForm, frmSchedaStratigrafia).ucCedimento.PrepareLen(model, UnitsControl.ValidationType.GreaterThanZero)
+        CType(ThirdPartyForm, frmSchedaStratigrafia).ucCedimento.PrepareLen(model, UnitsControl.ValidationType.Positive)
         CType(ThirdPartyForm, frmSchedaStratigrafia).ucCedimento.SetUnits(unit1)
 
         CType(ThirdPartyForm, frmSchedaStratigrafia).AggiornaStratoVerificaControlli()

@@ -13,7 +13,7 @@ Partial Public Class frmDettaglioVerificaGeoA
         Dim myModel As _3DMGeoCore.ModelGeo
         ' This line dereferences rA and then rA.Model. A Nothing in either one stops the whole
         ' method before any caption is set, so the window keeps its designer text.
-        myModel = Me.rA.Model.ThirdPartyModels.Find(_3DMCore.Model.ThirdPartyID.GeoTre)
+        myModel = Me.rA.Model.ThirdPartyModels.Find(_3DMCore.Model.ThirdPartyID.Geo)
 
         'dizionario dei controlli
         Me.GroupBox1.Text = lang3dm.Language.GetFromDictionary("frmDettaglioVerificaGeoA", "GroupBox1", "Text", "Controls")

@@ -108,7 +108,7 @@ Partial Class frmDettaglioVerificaGeoA
                 PictureBoxTabCD.Visible = False
             End If
             LabelEc8F1.BackColor = System.Drawing.Color.WhiteSmoke
-            If rA.CodeError = _3DMGeoCore.ReportSLUgeoA.CodeErrorEnum.EC8FormulazioneNonValida Then
+            If rA.CodeError = _3DMGeoCore.ReportSLUgeoA.CodeErrorEnum.InvalidFormulation Then
                 LabelEc8F1.Text = "---"
                 RichTextBoxEc8Error.Visible = True
                 RichTextBoxEc8Error.Text = "Formulazione non valida (cfr. Appendice F, EC8-5):"
@@ -191,7 +191,7 @@ Partial Class frmDettaglioVerificaGeoA
             ucZc.Assign(rA.Zc, True, -4)
             ucZq.Assign(rA.Zq, True, -4)
         End If
-        If rA.CodeError = _3DMGeoCore.ReportSLUgeoA.CodeErrorEnum.NoError Then
+        If rA.CodeError = _3DMGeoCore.ReportSLUgeoA.CodeErrorEnum.none Then
             If Single.IsNaN(rA.Fs) Then
                 ucFs.Assign(Single.PositiveInfinity, True, 6)
             ElseIf rA.Fs < 100.0F Then

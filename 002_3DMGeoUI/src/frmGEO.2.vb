@@ -95,7 +95,7 @@ Partial Public Class frmGEO
     Public Function Prepare(ByVal model As Model, ByVal f As LineFoundation)
 
         '3DMGEOUI-II
-        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.TECHNICAL_STANDARDS And model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.EUROCODE_2 Then
+        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.ITA18 And model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.EU Then
             ' Only TECHNICAL_STANDARDS and EUROCODE_2 are accepted. Any other code shows a message
             ' and returns False before the form is touched.
             ShowMessage.ShowMsg((Language.GetFromDictionary("frmGEO", "frmGEO_Msg200")), MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
@@ -115,7 +115,7 @@ Partial Public Class frmGEO
         ' Any analysis in AUStatics counts here, including seismic ones. The loop stops at the
         ' first one that is Updated or ToBeRestored.
         For Each a As AUStatic In model.Elements.AUStatics
-            If a.CurrentState = Analysis.states.Updated Or a.CurrentState = Analysis.states.ToBeRestored Then
+            If a.CurrentState = Analysis.anExec Or a.CurrentState = Analysis.anIncomplete Then
                 AUStaticPresenti = True
                 Exit For
             End If
@@ -149,7 +149,7 @@ Partial Public Class frmGEO
 
         ' By this point the trace links above have already been rewritten, even if this check
         ' fails and Prepare returns False.
-        modelGeo = model.thirdPartyModels.Find(_3DMCore.Model.ThirdPartyID.Res3dmLine)
+        modelGeo = model.thirdPartyModels.Find(_3DMCore.Model.ThirdPartyID.Geo)
         If modelGeo Is Nothing Then
             ShowMessage.ShowMsg((Language.GetFromDictionary("frmGEO", "frmGEO_Msg002")), MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
             Prepare = False
@@ -164,13 +164,13 @@ Partial Public Class frmGEO
                 ' In VB `And` binds tighter than `Or`, so this means Statical with SLU_GEO, or
                 ' Statical with SLU_STR. Both operators evaluate both sides, so LoadCombination is
                 ' read for every analysis.
-                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Statical And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_GEO Or lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Statical And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_STR Then
+                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Or lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then
                     ' Only combinations with Generated = False are listed. One qualifies by its
                     ' own Updated or ToBeRestored state, or through HasGenerated and
                     ' GeneratedState with those same two states.
-                    If lc.Generated = False And (lc.CurrentState = Analysis.states.Updated Or lc.CurrentState = Analysis.states.ToBeRestored Or (lc.HasGenerated(False) And lc.GeneratedState(Analysis.states.Updated, Analysis.states.ToBeRestored))) Then
+                    If lc.Generated = False And (lc.CurrentState = Analysis.anExec Or lc.CurrentState = Analysis.anIncomplete Or (lc.HasGenerated(False) And lc.GeneratedState(Analysis.anExec, Analysis.anIncomplete))) Then
                         item = New ListViewItem(lc.Name)
-                        If lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU_GEO Then
+                        If lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Then
                             item.SubItems.Add("SLU.GEO, " & lc.GetCombinationNumberString)
                         Else
                             item.SubItems.Add("SLU.STR, " & lc.GetCombinationNumberString)
@@ -189,8 +189,8 @@ Partial Public Class frmGEO
             For Each lc As AUStatic In model.Elements.AUStatics
                 ' The three checks below run on the same analysis. Each tests a different
                 ' CombinationType, so an analysis adds at most one row.
-                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Statical And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEFrequent Then
-                    If lc.CurrentState = Analysis.states.Updated Or lc.CurrentState = Analysis.states.ToBeRestored Then
+                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEFrequente Then
+                    If lc.CurrentState = Analysis.anExec Or lc.CurrentState = Analysis.anIncomplete Then
                         item = New ListViewItem(lc.ToString)
                         item.SubItems.Add(Language.GetFromDictionary("frmGEO", "frmGEO_Msg003"))
                         item.Group = ListViewAnalisi.Groups.Item(1)
@@ -198,8 +198,8 @@ Partial Public Class frmGEO
                         ListViewAnalisi.Items.Add(item)
                     End If
                 End If
-                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Statical And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEQuasiPermanent Then
-                    If lc.CurrentState = Analysis.states.Updated Or lc.CurrentState = Analysis.states.ToBeRestored Then
+                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLEQuasiPermanente Then
+                    If lc.CurrentState = Analysis.anExec Or lc.CurrentState = Analysis.anIncomplete Then
                         item = New ListViewItem(lc.ToString)
                         item.SubItems.Add(Language.GetFromDictionary("frmGEO", "frmGEO_Msg004"))
                         item.Group = ListViewAnalisi.Groups.Item(1)
@@ -207,8 +207,8 @@ Partial Public Class frmGEO
                         ListViewAnalisi.Items.Add(item)
                     End If
                 End If
-                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Statical And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLERare Then
-                    If lc.CurrentState = Analysis.states.Updated Or lc.CurrentState = Analysis.states.ToBeRestored Then
+                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLERara Then
+                    If lc.CurrentState = Analysis.anExec Or lc.CurrentState = Analysis.anIncomplete Then
                         item = New ListViewItem(lc.ToString)
                         ' This label is fixed text, unlike the dictionary lookups used for the
                         ' other two rows.
@@ -224,10 +224,10 @@ Partial Public Class frmGEO
 
             'prendo gli AUStatic SLV
             For Each lc As AUStatic In model.Elements.AUStatics
-                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Seismic Then
+                If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
 
                     ' Seismic analyses are listed by state alone, with no combination type filter.
-                    If (lc.CurrentState = Analysis.states.Updated) Or (lc.CurrentState = Analysis.states.ToBeRestored) Then
+                    If (lc.CurrentState = Analysis.anExec) Or (lc.CurrentState = Analysis.anIncomplete) Then
                         item = New ListViewItem(lc.ToString)
                         ' The row text is the dictionary prefix followed by the direction and
                         ' shape names, separated by a space.

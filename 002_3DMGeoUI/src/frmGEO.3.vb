@@ -56,26 +56,26 @@ Partial Public Class frmGEO
 
             ' Any error code, warnings included, sends the row to the dash-only branch, so warning
             ' rows show no figures and only get the yellow background.
-            If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.NoError Then
+            If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.none Then
                 ReportSLU.IsNotError = False
             End If
 
             If ReportSLU.IsNotError Then
 
-                itemNew.SubItems.Add(ReportSLU.Nsd.FormatStd()) 'NFd (kN)
+                itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLU.Nsd)) 'NFd (kN)
 
-                If ModelGeo.CalcoloCapPortRalsalix = ModelGeo.CalcoloCapPortRalsalixEnum.QlimMNC Then
+                If ModelGeo.CalcoloCapPortRalsalix = ModelGeo.CalcoloCapPortRalsalixEnum.EC8 Then
                     itemNew.SubItems.Add("-") 'Rd (kN)
                 Else
-                    itemNew.SubItems.Add(ReportSLU.Nrd.FormatStd()) 'Rd (kN)
+                    itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLU.Nrd)) 'Rd (kN)
                 End If
 
                 ' Demand divided by B and by L, then scaled by 100, e.g. 200 / 2 / 1 * 100 =
                 ' 10000.
-                itemNew.SubItems.Add((ReportSLU.Nsd / ReportSLU.B / ReportSLU.L * 100).FormatStd) 's (kPa)
+                itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd((ReportSLU.Nsd / ReportSLU.B / ReportSLU.L * 100))) 's (kPa)
 
-                If ModelGeo.CalcoloCapPortRalsalix = ModelGeo.CalcoloCapPortRalsalixEnum.QlimMNC Then
-                    If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.NoError Then
+                If ModelGeo.CalcoloCapPortRalsalix = ModelGeo.CalcoloCapPortRalsalixEnum.EC8 Then
+                    If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.none Then
                         itemNew.SubItems.Add("-") 'Rd (%)
                         itemNew.SubItems.Add("-") 'Tipo di rottura
                     Else
@@ -84,13 +84,13 @@ Partial Public Class frmGEO
                     End If
                 Else
                     ' NrdTensione is a fraction shown as a percentage, e.g. 0.85 is shown as 85.
-                    itemNew.SubItems.Add((100 * ReportSLU.NrdTensione).FormatStd()) 'Rd (%)
+                    itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd((100 * ReportSLU.NrdTensione))) 'Rd (%)
                     itemNew.SubItems.Add(ReportSLU.TipoRottura) 'Tipo di rottura
                 End If
 
                 itemNew.SubItems.Add(ReportSLU.Verifica) 'Verifica
                 'fs
-                If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.NoError Then
+                If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.none Then
                     itemNew.SubItems.Add("-") 'Fs
                 ElseIf Single.IsNaN(ReportSLU.Fs) Then
                     itemNew.SubItems.Add("Inf") 'Fs
@@ -107,7 +107,7 @@ Partial Public Class frmGEO
                     ' Factors of 100 or more are shown as "Inf" and count as 10, like the NaN
                     ' case.
                     If ReportSLU.Fs < 100 Then
-                        itemNew.SubItems.Add(ReportSLU.Fs.FormatStd) 'Fs
+                        itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLU.Fs)) 'Fs
                         If FirstFsValueSluGeoA Then
                             FsSluGeoA = ReportSLU.Fs
                             FirstFsValueSluGeoA = False
@@ -124,7 +124,7 @@ Partial Public Class frmGEO
                         End If
                     End If
                 End If
-                If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.NoError Then
+                If ReportSLU.CodeError <> ReportSLUgeoA.CodeErrorEnum.none Then
                     itemNew.ForeColor = RighaOk
                 ElseIf Single.IsInfinity(ReportSLU.Fs) Then
                     itemNew.ForeColor = ColorSluOk
@@ -179,15 +179,15 @@ Partial Public Class frmGEO
             itemNew.SubItems.Add(ReportSLU.CoeffSic)
             itemNew.SubItems.Add(ReportSLU.Condizione)
 
-            If ReportSLU.CodeError <> ReportSLUgeoB.CodeErrorEnum.NoError Then
+            If ReportSLU.CodeError <> ReportSLUgeoB.CodeErrorEnum.none Then
                 ReportSLU.IsNotError = False
             End If
 
             If ReportSLU.IsNotError Then
 
                 'scorrimento
-                itemNew.SubItems.Add(ReportSLU.Vsd.FormatStd) 'Vsd (kN)
-                itemNew.SubItems.Add(ReportSLU.Vrd.FormatStd) 'Vrd (kN)
+                itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLU.Vsd)) 'Vsd (kN)
+                itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLU.Vrd)) 'Vrd (kN)
                 itemNew.SubItems.Add(ReportSLU.Verifica) 'Verifica
                 ' With almost no sliding force and resistance above it, a near-zero factor means
                 ' unbounded safety, so it is shown as "Inf" and counts as 10.
@@ -201,7 +201,7 @@ Partial Public Class frmGEO
                         FsSluGeoB = Math.Min(FsSluGeoB, 10)
                     End If
                 ElseIf ReportSLU.Fs < 100 Then
-                    itemNew.SubItems.Add(ReportSLU.Fs.FormatStd) 'Fs
+                    itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLU.Fs)) 'Fs
                     If Single.IsInfinity(ReportSLU.Fs) Then
                         itemNew.ForeColor = ColorSluOk
                     ElseIf ReportSLU.Fs < 1.0 Then
@@ -262,7 +262,7 @@ Partial Public Class frmGEO
             itemNew.SubItems.Add(ReportSLE.Posizione)
 
 
-            If ReportSLE.CodeError <> ReportSLE.CodeErrorEnum.NoError Then
+            If ReportSLE.CodeError <> ReportSLE.CodeErrorEnum.none Then
                 ReportSLE.IsNotError = False
             End If
 
@@ -286,7 +286,7 @@ Partial Public Class frmGEO
                     itemNew.SubItems.Add(ReportSLE.Verifica) 'Verifica
                     ' Unlike the SLU checks, settlement factors are not capped at 10 before taking
                     ' the minimum.
-                    itemNew.SubItems.Add(ReportSLE.Fs.FormatStd) 'Fs
+                    itemNew.SubItems.Add(BaseLyr.UtilBase.FormatStd(ReportSLE.Fs)) 'Fs
                     If Single.IsInfinity(ReportSLE.Fs) Then
                         itemNew.ForeColor = ColorSleOk
                     ElseIf ReportSLE.Fs < 1.0 Then
@@ -323,7 +323,7 @@ Partial Public Class frmGEO
                     itemNew.BackColor = RighaWarning
                 Case ReportSLE.CodeErrorEnum.WarningMissingLc
                     itemNew.BackColor = RighaWarning
-                Case ReportSLE.CodeErrorEnum.ClayLtError
+                Case ReportSLE.CodeErrorEnum.StratigrafiaIncoerente
                     itemNew.BackColor = RighaWarning
             End Select
 

@@ -21,7 +21,7 @@ Partial Public Class frmGEO
         'MODIFICA 22/06/2018
         'PER CALCOLO CEDIMENTI NTC2018
         'CONTROLLO SE INCLUSA CATEGORIA SUOLO E CONDIZIONI TOPORGRAFICHE
-        If modelGeo.CalcoloCapPortRalsalix = _3DMGeoCore.ModelGeo.CalcoloCapPortRalsalixEnum.NTC2018 Then
+        If modelGeo.CalcoloCapPortRalsalix = _3DMGeoCore.ModelGeo.CalcoloCapPortRalsalixEnum.EC8 Then
             'SICCOME IL CALCOLO DELLE CEDIMENTI E AUTOMATICO
             'BASTA CERCARE SE AG è NULLA E CASO IN CUI FORZO A FARE UNA VOTA IL RESET DELLE CATEGORIE SUOLO
             If modelGeo.model.Regulations.RegulationCollection(modelGeo.model.CurrentRegulation).GetReference_ag_50 = 0 Then
@@ -31,7 +31,7 @@ Partial Public Class frmGEO
         End If
         If Not modelGeo.model.Response Is Nothing AndAlso modelGeo.model.Response.IsSimpleMode Then modelGeo.model.Response = Nothing
         ' The model response is replaced on every run, whatever was there before.
-        modelGeo.model.Response = New ModelResponse(modelGeo.model)
+        modelGeo.model.Response = New ModelResponse(modelGeo.model, modelGeo.model.IsSimpleMode)
         ' This is cleared before anything is recomputed, and this method never sets it back to
         ' True.
         HasVerifiche = False
@@ -138,7 +138,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg008")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg009")
                                     'PREPARO SOLLECTAZIONI
-                                    Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.U    'vedi default
+                                    Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA    'vedi default
                                     ' A wall with no line foundations adds nothing. With no walls
                                     ' at all, every combination passes through without a check,
                                     ' and the run still ends with the done message.
@@ -165,7 +165,7 @@ Partial Public Class frmGEO
                                     ' GEO, or generated and plain analyses, get checked
                                     ' differently.
                                     doSLA = True
-                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.U    'Pesi Propri
+                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA    'Pesi Propri
                                     doSLE = False
                                     If modelGeo.CD_SLUgeoA Then
                                         Dim muro As Wall
@@ -184,7 +184,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg014")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg015")
                                     doSLA = True                          'Combinazioni A
-                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.P    'Ponderato
+                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB    'Ponderato
                                     doSLE = False
                                     If modelGeo.CD_SLUgeoB Then
                                         Dim muro As Wall
@@ -202,7 +202,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg017")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg018")
                                     doSLA = False
-                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.U    'Pesi propri
+                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA    'Pesi propri
                                     doSLE = False
                                     If modelGeo.CND_SLUgeoA Then
                                         Dim muro As Wall
@@ -219,7 +219,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg020")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg021")
                                     doSLA = False
-                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.P    'Ponderato
+                                    SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB    'Ponderato
                                     doSLE = False
                                     If modelGeo.CND_SLUgeoB Then
                                         Dim muro As Wall
@@ -232,13 +232,13 @@ Partial Public Class frmGEO
                                         Next
                                     End If
                                 End If
-                                If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.GEO Then
+                                If a.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Then
                                     ' FONDAZIONI
                                     'PREPARO SOLLECTAZIONI
                                     Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg022")
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg023")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg024")
-                                    Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.U    'vedi default
+                                    Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA    'vedi default
                                     For Each we As Wall In modelGeo.model.Elements.Walls
                                         For Each fo As LineFoundation In we.Elements.LineFoundations
                                             tStatus.Text = Elem1 & a.Name & Elem2 & " " & fo.Id & " " & Elem3
@@ -254,7 +254,7 @@ Partial Public Class frmGEO
                                     ' These passes use doSL instead of SornLive. doSL is shared by
                                     ' all three groups, and the service group assigns SE before
                                     ' reading it, so the U or P left here is not carried over.
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.U   'Pesi Propri
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA   'Pesi Propri
                                     doSLE = True
                                     If modelGeo.CD_SLUgeoA Then
                                         Dim muro As Wall
@@ -271,7 +271,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg029")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg030")
                                     doSLA = True
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.P   'Ponderato
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB   'Ponderato
                                     doSLE = True
                                     If modelGeo.CD_SLUgeoB Then
                                         Dim muro As Wall
@@ -289,7 +289,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg032")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg033")
                                     doSLA = False                      'Combinazioni B
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.U   'Pesi Propri
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA   'Pesi Propri
                                     doSLE = True
                                     If modelGeo.CND_SLUgeoA Then
                                         Dim muro As Wall
@@ -306,7 +306,7 @@ Partial Public Class frmGEO
                                     Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg035")
                                     Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg036")
                                     doSLA = False                      'Combinazioni B
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.P   'Ponderato
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB   'Ponderato
                                     doSLE = True
                                     If modelGeo.CND_SLUgeoB Then
                                         Dim muro As Wall
@@ -329,7 +329,7 @@ Partial Public Class frmGEO
                             Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg037")
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg038")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg039")
-                            Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.U
+                            Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             ' PREPARO SOLLECITAZIONI
                             For Each we As Wall In modelGeo.model.Elements.Walls
                                 For Each fo As LineFoundation In we.Elements.LineFoundations
@@ -342,7 +342,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg041")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg042")
                             doSLA = True
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.U
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             doSLE = False
                             If modelGeo.CD_SLUgeoA Then
                                 Dim muro As Wall
@@ -359,7 +359,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg044")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg045")
                             doSLA = True
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.P
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                             doSLE = False
                             If modelGeo.CD_SLUgeoB Then
                                 Dim muro As Wall
@@ -376,7 +376,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg047")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg048")
                             doSLA = False
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.U
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             doSLE = False
                             If modelGeo.CND_SLUgeoA Then
                                 Dim muro As Wall
@@ -393,7 +393,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg050")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg051")
                             doSLA = False
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.P
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                             doSLE = False
                             If modelGeo.CND_SLUgeoB Then
                                 Dim muro As Wall
@@ -408,13 +408,13 @@ Partial Public Class frmGEO
                         End If
                         ' These are the same GEO passes as the generated branch above, run on aus
                         ' itself, with SornLive carrying U or P instead of doSL.
-                        If aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.GEO Then
+                        If aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Then
                             ' FONDAZIONI
                             'PREPARO SOLLECTAZIONI
                             Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg052")
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg053")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg054")
-                            Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.U
+                            Dim SornLive As _3DMGeoCore.ModelGeo.SLenum = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             For Each we As Wall In modelGeo.model.Elements.Walls
                                 For Each fo As LineFoundation In we.Elements.LineFoundations
                                     tStatus.Text = Elem1 & aus.Name & Elem2 & " " & fo.Id & " " & Elem3
@@ -427,7 +427,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg056")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg057")
                             doSLA = True
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.U
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             doSLE = True
                             If modelGeo.CD_SLUgeoA Then
                                 Dim muro As Wall
@@ -444,7 +444,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg059")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg060")
                             doSLA = True
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.P
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                             doSLE = True
                             If modelGeo.CD_SLUgeoB Then
                                 Dim muro As Wall
@@ -462,7 +462,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg062")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg063")
                             doSLA = False
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.U
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             doSLE = True
                             If modelGeo.CND_SLUgeoA Then
                                 Dim muro As Wall
@@ -479,7 +479,7 @@ Partial Public Class frmGEO
                             Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg065")
                             Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg066")
                             doSLA = False
-                            SornLive = _3DMGeoCore.ModelGeo.SLenum.P
+                            SornLive = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                             doSLE = True
                             If modelGeo.CND_SLUgeoB Then
                                 Dim muro As Wall
@@ -502,7 +502,7 @@ Partial Public Class frmGEO
             ' SE is set once for the whole group, so loads and every check of every combination
             ' here use it. doSLE plays no part: the last DoCheck argument is False in every
             ' service pass.
-            doSL = _3DMGeoCore.ModelGeo.SLenum.SE
+            doSL = _3DMGeoCore.ModelGeo.SLenum.SLE
             ' Only checked items are processed, but unchecked ones still advance the progress bar.
             For Each gr As ListViewItem In ListViewAnalisi.Groups(1).Items
                 nRep += 1
@@ -661,7 +661,7 @@ Partial Public Class frmGEO
                         For Each a As AUStatic In modelGeo.model.Elements.AUStatics
                             If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = 2 Or a.CurrentState = 1) Then
                                 'SISMAA
-                                doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                                doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg097")
                                 Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg098")
                                 Elem3 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg099")
@@ -684,10 +684,10 @@ Partial Public Class frmGEO
                                 ' gives True with P, and CND_SLUgeoB gives False with P. The order
                                 ' is CD then CND for U, then CD then CND for P. In the static
                                 ' group both CD passes come first instead.
-                                doSL = _3DMGeoCore.ModelGeo.SLenum.U             'Pesi Propri
+                                doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA             'Pesi Propri
                                 ' InclusoEθE goes in the last argument of DoCheck, where the
                                 ' static group passes doSLE. The four passes below all use False.
-                                ' Under ApproccioEnum.Variabili the same four passes run again
+                                ' Under ApproccioEnum.Uno the same four passes run again
                                 ' with True, so any other approach gets half as many checks per
                                 ' combination.
                                 Dim InclusoEθE As Boolean = False       'se è incluso eθE della distribuzione dinamica
@@ -705,7 +705,7 @@ Partial Public Class frmGEO
                                 End If
                                 'NUOVO VALUTO IL CASO CON I PESI PROPRI E SENZA EθE
                                 doSLA = False
-                                doSL = _3DMGeoCore.ModelGeo.SLenum.U               'Pesi Propri
+                                doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA               'Pesi Propri
                                 InclusoEθE = False
                                 If modelGeo.CND_SLUgeoA_Seismic Then
                                     Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg107")
@@ -721,7 +721,7 @@ Partial Public Class frmGEO
                                 End If
                                 ' Ponderate
                                 doSLA = True                       'Combinazioni A
-                                doSL = _3DMGeoCore.ModelGeo.SLenum.P             'Ponderato
+                                doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB             'Ponderato
                                 InclusoEθE = False
                                 If modelGeo.CD_SLUgeoB Then
                                     Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg103")
@@ -735,7 +735,7 @@ Partial Public Class frmGEO
                                     Next
                                 End If
                                 doSLA = False
-                                doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                                doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                                 InclusoEθE = False
                                 If modelGeo.CND_SLUgeoB Then
                                     Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg106")
@@ -749,13 +749,13 @@ Partial Public Class frmGEO
                                     Next
                                 End If
                                 'CASO DINAMICI
-                                If modelGeo.Approccio = _3DMGeoCore.ModelGeo.ApproccioEnum.Variabili Then
+                                If modelGeo.Approccio = _3DMGeoCore.ModelGeo.ApproccioEnum.Uno Then
                                     '    SLU(A×Geo- Sisma)
                                     '    η Pesi Propri + (EθE)I + 1.4EθE
                                     doSLA = True                       'Combinazioni A
                                     ' This repeats the four passes above in the same order and
                                     ' with the same flags, only with InclusoEθE True.
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                                     InclusoEθE = True
                                     If modelGeo.CD_SLUgeoA_Seismic Then
                                         Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg109")
@@ -771,7 +771,7 @@ Partial Public Class frmGEO
                                     '    SLU(A×Geo- Sisma)
                                     '    η Pesi Propri + (EθE)I + EθE
                                     doSLA = False
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                                     InclusoEθE = True
                                     If modelGeo.CND_SLUgeoA_Seismic Then
                                         Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg107")
@@ -787,7 +787,7 @@ Partial Public Class frmGEO
                                     '    SLU(B×Geo- Sisma)
                                     '    Ponderato  + (EθE)I + 1.4EθE
                                     doSLA = True
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                                     InclusoEθE = True
                                     If modelGeo.CD_SLUgeoB Then
                                         Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg112")
@@ -803,7 +803,7 @@ Partial Public Class frmGEO
                                     '    SLU(B×Geo- Sisma)
                                     '    Ponderato  + (EθE)I + EθE
                                     doSLA = False
-                                    doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                                    doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                                     InclusoEθE = True
                                     If modelGeo.CND_SLUgeoB Then
                                         Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg115")
@@ -822,7 +822,7 @@ Partial Public Class frmGEO
                     ElseIf aus.CurrentState = 2 Or aus.CurrentState = 1 Then
                         ' As in the generated branch, U is used only for the loads, and the
                         ' weighted passes get P through DoCheck.
-                        doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                        doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                         'SISMAA
                         Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg118")
                         Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg119")
@@ -842,7 +842,7 @@ Partial Public Class frmGEO
                         ' Approccio 1   (Autonomo)
                         ' Pesi Propri
                         doSLA = True                     'Combinazioni A
-                        doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                        doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                         Dim InclusoEθE As Boolean = False       'se è incluso eθE della distribuzione dinamica
                         If modelGeo.CD_SLUgeoA_Seismic Then
                             Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg121")
@@ -858,7 +858,7 @@ Partial Public Class frmGEO
                         End If
                         'NUOVO VALUTO IL CASO CON I PESI PROPRI E SENZA EθE
                         doSLA = False
-                        doSL = _3DMGeoCore.ModelGeo.SLenum.U               'Pesi Propri
+                        doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA               'Pesi Propri
                         InclusoEθE = False
                         If modelGeo.CND_SLUgeoA_Seismic Then
                             Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg107")
@@ -874,7 +874,7 @@ Partial Public Class frmGEO
                         End If
                         ' Ponderate
                         doSLA = True                       'Combinazioni A
-                        doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                        doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                         InclusoEθE = False
                         If modelGeo.CD_SLUgeoB Then
                             Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg124")
@@ -888,7 +888,7 @@ Partial Public Class frmGEO
                             Next
                         End If
                         doSLA = False
-                        doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                        doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                         InclusoEθE = False
                         If modelGeo.CND_SLUgeoB Then
                             Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg127")
@@ -902,11 +902,11 @@ Partial Public Class frmGEO
                             Next
                         End If
                         'CASO DINAMICI
-                        If modelGeo.Approccio = _3DMGeoCore.ModelGeo.ApproccioEnum.Variabili Then
+                        If modelGeo.Approccio = _3DMGeoCore.ModelGeo.ApproccioEnum.Uno Then
                             '    SLU(A×Geo- Sisma)
                             '    η Pesi Propri + (EθE)I + 1.4EθE
                             doSLA = True                       'Combinazioni A
-                            doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                            doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             InclusoEθE = True
                             If modelGeo.CD_SLUgeoA_Seismic Then
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg130")
@@ -922,7 +922,7 @@ Partial Public Class frmGEO
                             '    SLU(A×Geo- Sisma)
                             '    η Pesi Propri + (EθE)I + EθE
                             doSLA = False
-                            doSL = _3DMGeoCore.ModelGeo.SLenum.U
+                            doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                             InclusoEθE = True
                             If modelGeo.CND_SLUgeoA_Seismic Then
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg107")
@@ -938,7 +938,7 @@ Partial Public Class frmGEO
                             '    SLU(B×Geo- Sisma)
                             '    Ponderato  + (EθE)I + 1.4EθE
                             doSLA = True                       'Combinazioni B
-                            doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                            doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                             InclusoEθE = True
                             If modelGeo.CD_SLUgeoB Then
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg133")
@@ -954,7 +954,7 @@ Partial Public Class frmGEO
                             '    SLU(B×Geo- Sisma)
                             '    Ponderato  + (EθE)I + EθE
                             doSLA = False                        'Combinazioni B
-                            doSL = _3DMGeoCore.ModelGeo.SLenum.P
+                            doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoB
                             InclusoEθE = True
                             If modelGeo.CND_SLUgeoB Then
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg136")

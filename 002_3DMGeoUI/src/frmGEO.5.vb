@@ -86,7 +86,7 @@ Partial Public Class frmGEO
             ' keeps the value from the previous report. Only NoError marks the section as having a
             ' result; reports with other codes are still coloured.
             Select Case r.CodeError
-                Case ReportSLUgeoA.CodeErrorEnum.NoError
+                Case ReportSLUgeoA.CodeErrorEnum.none
                     SectionHasResult = True
                     IsCrashVerifyed = False
                 Case ReportSLUgeoA.CodeErrorEnum.ErrorResults
@@ -138,7 +138,7 @@ Partial Public Class frmGEO
             If (r.foundation Is Nothing) Then Continue For
             Dim SName As String = lang3dm.Language.GetFromDictionary("frmGEO", "frmGEO_Msg142") & r.IdCombinazione & " - " & r.Condizione & " - " & r.CoeffSic
             Select Case r.CodeError
-                Case ReportSLUgeoB.CodeErrorEnum.NoError
+                Case ReportSLUgeoB.CodeErrorEnum.none
                     IsCrashVerifyed = False
                     SectionHasResult = True
                 Case ReportSLUgeoB.CodeErrorEnum.ErrorResults
@@ -179,7 +179,7 @@ Partial Public Class frmGEO
             ' Str puts a leading space before non-negative numbers, so Posizione 2 gives "Pos= 2".
             Dim SName As String = lang3dm.Language.GetFromDictionary("frmGEO", "frmGEO_Msg144") & r.IdCombinazione & " - " & r.Condizione & " - Pos=" & Str(r.Posizione)
             Select Case r.CodeError
-                Case ReportSLE.CodeErrorEnum.NoError
+                Case ReportSLE.CodeErrorEnum.none
                     IsCrashVerifyed = False
                     SectionHasResult = True
                 Case ReportSLE.CodeErrorEnum.ErrorResults

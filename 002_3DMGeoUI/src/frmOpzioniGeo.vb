@@ -41,11 +41,11 @@ Public Class frmOpzioniGeo
         ' Edits go to this copy, so closing with Button2 leaves modelGeo unchanged.
         modelGeoTemp = New ModelGeo(modelGeo.model, False)
         modelGeoTemp.CopyFrom(modelGeo)
-        notlocked = (modelGeo.model.BlockLevel <> Model.BlockLevels.ApprovedAndBlocked)
+        notlocked = (modelGeo.model.BlockLevel <> Model.BlockLevels.FreezeEditing)
 
         ' Under Eurocodici only approach 2 is offered and the combo is locked. Handlers are
         ' suspended here, so the stored Approccio is left as it was.
-        If modelGeo_.model.Regulations.RegulationCollection(modelGeo_.model.CurrentRegulation).Type = Regulation.RegulationType.Eurocodici Then
+        If modelGeo_.model.Regulations.RegulationCollection(modelGeo_.model.CurrentRegulation).Type = Regulation.RegulationType.EU Then
             Label4.Text = "Approccio di verifica (cfr. NTC 2018, § 6.2.3.1, § 6.4.2.1)"
             cbApproccio.Items.Clear()
             cbApproccio.Items.Add(2)
@@ -112,7 +112,7 @@ Public Class frmOpzioniGeo
 
         ' The lock icon appears only for ApprovedAndBlocked. ButtonAccetta_Click still asks for
         ' confirmation at any level other than None.
-        If modelGeo.model.BlockLevel = Model.BlockLevels.ApprovedAndBlocked Then
+        If modelGeo.model.BlockLevel = Model.BlockLevels.FreezeEditing Then
             ButtonAccetta.Image = okLockImage
         Else
             ButtonAccetta.Image = Nothing
@@ -275,11 +275,11 @@ Public Class frmOpzioniGeo
         ' SelectedIndex is compared with CalcoloCedCNDEnum values, so the item order must match
         ' the enum. An index of -1 matches no case and shows no message.
         Select Case modelGeoTemp.CalcoloCedCND
-            Case ModelGeo.CalcoloCedCNDEnum.MetodoEdintegrato
+            Case ModelGeo.CalcoloCedCNDEnum.Edometrico
                 ShowMessage.ShowMsg(Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg002"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
-            Case ModelGeo.CalcoloCedCNDEnum.MetodoSkemptonBjerrum
+            Case ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum
                 ShowMessage.ShowMsg(Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg003"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
-            Case ModelGeo.CalcoloCedCNDEnum.MetodoPadfieldSherrock
+            Case ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock
                 ShowMessage.ShowMsg(Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg004"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
         End Select
 
@@ -301,7 +301,7 @@ Public Class frmOpzioniGeo
                 ShowMessage.ShowMsg(Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg007"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
                 ' Burland and Burbidge requires a time of at least 3. A stored time of 1 is raised
                 ' to 3 in the copy. Schmertmann accepts any positive value.
-                ucTempoCD.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.GreaterAndEqualThan, 3.0, 1.0, Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg008"), "", Nothing, Nothing, Nothing, Nothing, False)
+                ucTempoCD.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.LargerOrEqual, 3.0, 1.0, Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg008"), "", Nothing, Nothing, Nothing, Nothing, False)
                 If modelGeoTemp.TempoCD < 3 Then modelGeoTemp.TempoCD = 3
         End Select
 

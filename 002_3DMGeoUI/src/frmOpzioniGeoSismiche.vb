@@ -35,7 +35,7 @@ Public Class frmOpzioniGeoSismiche
         ' default rbMinDomandaCapacita stays checked, while modelGeoTemp keeps its value until the
         ' user picks an option.
         Select Case modelGeoTemp.OpzRalsalix
-            Case ModelGeo.OpzRalsalixEnum.MAX_STICAZZI
+            Case ModelGeo.OpzRalsalixEnum.DomandaCapacita
                 rbMinDomandaCapacita.Checked = True
             Case ModelGeo.OpzRalsalixEnum.DOMANDA
                 rbDomanda.Checked = True
@@ -119,7 +119,7 @@ Public Class frmOpzioniGeoSismiche
     ''' </summary>
     Private Sub rbMinDomandaCapacita_CheckedChanged(sender As Object, e As EventArgs) Handles rbMinDomandaCapacita.CheckedChanged
         If Not suspendupdate AndAlso rbMinDomandaCapacita.Checked Then
-            modelGeoTemp.OpzRalsalix = ModelGeo.OpzRalsalixEnum.MAX_STICAZZI
+            modelGeoTemp.OpzRalsalix = ModelGeo.OpzRalsalixEnum.DomandaCapacita
         End If
     End Sub
 

@@ -69,27 +69,27 @@ Public Class frmParametriGeneraliTerreno
         ' G is shown in kgf and cm units; the weights and Vs use kgf and m.
         Dim unitsetSNMKS2 As UnitSet = terrenoTemp.Model.UnitSets.Find("kgf", "cm", "s")
 
-        ucGamma.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucGamma.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGamma.SetUnits(unitsetSNMKS)
 
-        ucGammaS.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucGammaS.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaS.SetUnits(unitsetSNMKS)
 
-        ucGammaSat.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg003"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucGammaSat.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg003"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaSat.SetUnits(unitsetSNMKS)
 
-        ucGammaEff.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg004"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucGammaEff.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerVolume, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg004"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucGammaEff.SetUnits(unitsetSNMKS)
 
-        ucAcqua.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfPercent, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg005"), "%", Nothing, Nothing, Nothing, Nothing, False)
+        ucAcqua.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfPercent, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg005"), "%", Nothing, Nothing, Nothing, Nothing, False)
 
         ' The saturated weight is never typed in; it is only displayed from terrenoTemp.
         ucGammaSat.SetReadOnly(True, False)
 
-        ucVelocitaVs.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfVelocity, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg006"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucVelocitaVs.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfVelocity, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg006"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucVelocitaVs.SetUnits(unitsetSNMKS)
 
-        ucG.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.NonNullPositive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg007"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucG.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametriGeneraliTerreno", "frmParametriGeneraliTerreno_Msg007"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucG.SetUnits(unitsetSNMKS2)
 
         ' This runs before the values are assigned, so read-only states and radio selection match

@@ -146,9 +146,9 @@ Public Class frmParametri_CD_SLE_Terreno
         ' Moduli are shown in kgf/cm² regardless of the model's default units.
         ucE_CD.SetUnits(Force_kgf_cmq)
         ' OCR is bounded above by OCRmax, computed from φ.
-        ucOCR.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.OCR, 0, OCRmax, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg002"))
+        ucOCR.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Interval, 0, OCRmax, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg002"))
         ' Vp is bounded below by VpMin, computed from Vs.
-        ucVelocitaVp_CD.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfVelocity, _3DMCore.UnitsControl.ValidationType.minMaxValue, VpMin, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg003"))
+        ucVelocitaVp_CD.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfVelocity, _3DMCore.UnitsControl.ValidationType.LargerOrEqual, VpMin, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg003"))
 
         ucN_CD.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg004"))
 
@@ -162,15 +162,15 @@ Public Class frmParametri_CD_SLE_Terreno
         ucEu.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg007"))
         ucEu.SetUnits(Force_kgf_cmq)
 
-        ucA.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.MinmaxInclude, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg008"))
+        ucA.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Interval, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg008"))
 
         'Padfield&Sharrock
         ucEed3.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, _3DMCore.UnitsControl.ValidationType.Positive, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg009"))
         ucEed3.SetUnits(Force_kgf_cmq)
 
-        ucR0.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Sforzo, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg010"))
+        ucR0.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Interval, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg010"))
 
-        ucRc.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Sforzo, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg011"))
+        ucRc.Prepare(TerrenoTemp.Model, BaseLyr.DimensionalFiguresLibrary.dfPure, _3DMCore.UnitsControl.ValidationType.Interval, 0, 1, lang3dm.Language.GetFromDictionary("frmParametri_CD_SLE_Terreno", "frmParametri_CD_SLE_Terreno_Msg011"))
 
         ' Only the panel for the short-term method chosen in the model is shown: Schmertmann or
         ' Burland and Burbidge.
@@ -356,7 +356,7 @@ Public Class frmParametri_CD_SLE_Terreno
 
                 Case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock
                     Select Case TerrenoTemp.PStype
-                        Case _3DMGeoCore.Terreno.PsTypeEnum.Predefinito_OCR2
+                        Case _3DMGeoCore.Terreno.PsTypeEnum.PsArgillaSC
                             ' The preset type overwrites both ratios on every refresh. Any value
                             ' the user typed is replaced until Personalizzato is chosen.
                             TerrenoTemp.PSCedIniziale = 0.6
@@ -365,7 +365,7 @@ Public Class frmParametri_CD_SLE_Terreno
                             ucR0.SetReadOnly(True, False)
                             ucRc.Assign(TerrenoTemp.PSCedConsolidamento, True)
                             ucRc.SetReadOnly(True, False)
-                        Case _3DMGeoCore.Terreno.PsTypeEnum.Predefinito_OCR1
+                        Case _3DMGeoCore.Terreno.PsTypeEnum.PsArgillaNC
                             TerrenoTemp.PSCedIniziale = 0.1
                             TerrenoTemp.PSCedConsolidamento = 1
                             ucR0.Assign(TerrenoTemp.PSCedIniziale, True)
@@ -373,7 +373,7 @@ Public Class frmParametri_CD_SLE_Terreno
                             ucRc.Assign(TerrenoTemp.PSCedConsolidamento, True)
                             ucRc.SetReadOnly(True, False)
                         ' Custom type keeps whatever ratios are stored and makes them editable.
-                        Case _3DMGeoCore.Terreno.PsTypeEnum.Personalizzato
+                        Case _3DMGeoCore.Terreno.PsTypeEnum.PsPersonalizzato
                             ucR0.SetReadOnly(False, False)
                             ucRc.SetReadOnly(False, False)
 

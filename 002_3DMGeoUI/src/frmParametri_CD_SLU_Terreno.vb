@@ -58,9 +58,9 @@ Public Class frmParametri_CD_SLU_Terreno
         UnitsAdimensionali = terrenoTemp.model.UnitSets.Find("kgf", "m", "s") 'In Applicazioni Geotecniche il grado è ammesso e ci si aspetta angoli in gradi
         UnitsCoesione = terrenoTemp.model.UnitSets.Find("kgf", "cm", "s") 'unità uniche pressione e tensione forza/area ENL(carichi verticali,stime modulo di elasticità da prove)
         ' The friction angle is accepted only between the bounds 0 and 80.
-        ucAttrito.PrepareAngle(terrenoTemp.model, UnitsControl.ValidationType.ValidationAngle, 0, 80, Language.GetFromDictionary("frmParametri_CD_SLU_Terreno", "frmParametri_CD_SLU_Terreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing)
+        ucAttrito.PrepareAngle(terrenoTemp.model, UnitsControl.ValidationType.Interval, 0, 80, Language.GetFromDictionary("frmParametri_CD_SLU_Terreno", "frmParametri_CD_SLU_Terreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing)
         ' Cohesion may be zero or positive, and is shown in the kgf/cm/s unit set.
-        uCoesione.Prepare(terrenoTemp.model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.ValidationPositiveOrNull, 0, 1, Language.GetFromDictionary("frmParametri_CD_SLU_Terreno", "frmParametri_CD_SLU_Terreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
+        uCoesione.Prepare(terrenoTemp.model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.PositiveOrZero, 0, 1, Language.GetFromDictionary("frmParametri_CD_SLU_Terreno", "frmParametri_CD_SLU_Terreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
         uCoesione.SetUnits(UnitsCoesione)
         suspendevents = False
 

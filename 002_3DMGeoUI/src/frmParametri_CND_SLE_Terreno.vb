@@ -65,21 +65,21 @@ Public Class frmParametri_CND_SLE_Terreno
         Dim unitset1 As UnitSet = TerrenoTemp.Model.UnitSets.Find("kgf", "cm", "s")
 
         'Prepara i controlli di unità di misura
-        ucEed1.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Greater_Than_Zero, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucEed1.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
         ' Only the force-per-surface controls get the kgf/cm/s unit set; A, R0 and Rc are
         ' dimensionless and keep no unit set.
         ucEed1.SetUnits(unitset1)
 
-        ucEed2.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Greater_Than_Zero, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucEed2.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg002"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucEed2.SetUnits(unitset1)
 
-        ucEu.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Greater_Than_Zero, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg003"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucEu.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg003"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucEu.SetUnits(unitset1)
 
         ' A uses Range validation, while the two ratios below only need to be positive.
-        ucA.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.Range, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg004"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucA.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.Interval, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg004"), "", Nothing, Nothing, Nothing, Nothing, False)
 
-        ucEed3.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Greater_Than_Zero, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg005"), "", Nothing, Nothing, Nothing, Nothing, False)
+        ucEed3.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg005"), "", Nothing, Nothing, Nothing, Nothing, False)
         ucEed3.SetUnits(unitset1)
 
         ucR0.Prepare(TerrenoTemp.Model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLE_Terreno", "frmParametri_CND_SLE_Terreno_Msg006"), "", Nothing, Nothing, Nothing, Nothing, False)
@@ -164,14 +164,14 @@ Public Class frmParametri_CND_SLE_Terreno
                     ' Preset soil types overwrite any custom ratios in the copy. For example, with
                     ' an oedometric settlement of 10 cm, 0.6 and 0.4 give 6 cm immediate and 4 cm
                     ' consolidation settlement, by the labels' meaning.
-                    Case Terreno.PsTypeEnum.ArgillaSovraconsolidata
+                    Case Terreno.PsTypeEnum.PsArgillaSC
                         TerrenoTemp.PSCedIniziale = 0.6
                         TerrenoTemp.PSCedConsolidamento = 0.4
                         ucR0.Assign(TerrenoTemp.PSCedIniziale, True, 6)
                         ucR0.SetReadOnly(True, False)
                         ucRc.Assign(TerrenoTemp.PSCedConsolidamento, True, 6)
                         ucRc.SetReadOnly(True, False)
-                    Case Terreno.PsTypeEnum.ArgillaNormalmenteConsolidata
+                    Case Terreno.PsTypeEnum.PsArgillaNC
                         TerrenoTemp.PSCedIniziale = 0.1
                         TerrenoTemp.PSCedConsolidamento = 1
                         ucR0.Assign(TerrenoTemp.PSCedIniziale, True, 6)
@@ -180,7 +180,7 @@ Public Class frmParametri_CND_SLE_Terreno
                         ucRc.SetReadOnly(True, False)
                     ' Personalizzato keeps whatever ratios the copy already holds and only unlocks
                     ' the fields.
-                    Case Terreno.PsTypeEnum.Personalizzato
+                    Case Terreno.PsTypeEnum.PsPersonalizzato
                         ucR0.SetReadOnly(False, False)
                         ucRc.SetReadOnly(False, False)
                 End Select

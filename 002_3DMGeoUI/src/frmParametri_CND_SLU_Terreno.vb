@@ -47,7 +47,7 @@ Public Class frmParametri_CND_SLU_Terreno
         Dim units As UnitSet = terrenoTemp.Model.UnitSets.Find("kgf", "cm", "s")
         ' OnlyZeroOrPositive makes a negative cohesion invalid, so Accept refuses it and shows the
         ' message instead.
-        uCoesione.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.OnlyZeroOrPositive, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLU_Terreno", "frmParametri_CND_SLU_Terreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
+        uCoesione.Prepare(terrenoTemp.Model, DimensionalFiguresLibrary.dfForcePerSurface, UnitsControl.ValidationType.PositiveOrZero, 0, 1, Language.GetFromDictionary("frmParametri_CND_SLU_Terreno", "frmParametri_CND_SLU_Terreno_Msg001"), "", Nothing, Nothing, Nothing, Nothing, False)
         uCoesione.SetUnits(units)
         uCoesione.Assign(terrenoTemp.Cu, True, 6)
 

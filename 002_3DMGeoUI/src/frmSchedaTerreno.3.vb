@@ -424,78 +424,78 @@ Partial Public Class frmSchedaTerreno
 
             ' The three granular types up to Ghiaia offer only two choices: index 0 gives D and
             ' index 1 gives E.
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.SabbiaGhiaia_ConElevatoNum_dei_Colpi_Standard_Penetrometer_Test   '- Terreno granulare
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.ArgillaConsistente   '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.D
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleNonSensibili
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.E
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleSensibili
                     ' Exit Sub leaves straight after E is assigned. Nothing follows the Select
                     ' block in this method, so it only ends the call early.
                     Exit Sub
                 End If
 
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Miste   '- Terreno granulare
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.ArgillaMontmorillonitica   '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.D
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleNonSensibili
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.E
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleSensibili
                     Exit Sub
                 End If
 
 
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Ghiaia '- Terreno granulare
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.ArgillaTenera '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.D
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleNonSensibili
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.E
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleSensibili
                     Exit Sub
                 End If
 
 
             ' SabbiaGhiaia is the only type that offers all five categories. Its order is D, E, A,
             ' C, B.
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.SabbiaGhiaia '- Terreno granulare
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Personalizzato '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.D
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleNonSensibili
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.E
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleSensibili
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 2 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.A
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieDense
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 3 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.C
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSature
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 4 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.B
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSecche
                 End If
 
 
             ' Sabbia, Argilla and Limo_Argilloso_Limo share the three-entry order A, C, B.
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Sabbia '- Terreno granulare
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.SabbiaAssortitaAddensata '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.A
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieDense
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.C
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSature
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 2 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.B
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSecche
                 End If
 
 
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Argilla
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.SabbiaUniformeAddensata
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.A
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieDense
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.C
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSature
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 2 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.B
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSecche
                 End If
 
 
-            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Limo_Argilloso_Limo
+            Case _3DMGeoCore.Terreno.TipoTerrenoEnum.SabbiaUniformeNonAddensata
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.A
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieDense
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 1 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.C
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSature
                 ElseIf ComboBoxTypeSoilEC8.SelectedIndex = 2 Then
-                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.B
+                    terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieSciolteSecche
                 End If
 
         End Select

@@ -42,7 +42,7 @@ Partial Public Class frmSchedaTerreno
                     ' For clay layers only TypeSoilC maps to index 0, and every other EC8 value
                     ' falls to index 1. The index order set in each branch must match wherever the
                     ' chosen index is turned back into a TypeSoilEC8 value.
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilC Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.ArgilleNonSensibili Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
                     Else
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
@@ -53,7 +53,7 @@ Partial Public Class frmSchedaTerreno
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille non sensibili")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille sensibili")
 
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilC Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.ArgilleNonSensibili Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
                     Else
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
@@ -63,12 +63,12 @@ Partial Public Class frmSchedaTerreno
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille non sensibili")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille sensibili")
 
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilC Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.ArgilleNonSensibili Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
                     Else
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
                     End If
-                Case Terreno.TipoTerrenoEnum.Roccia
+                Case Terreno.TipoTerrenoEnum.Personalizzato
 
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille non sensibili")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille sensibili")
@@ -79,19 +79,19 @@ Partial Public Class frmSchedaTerreno
                     ' For rock the five entries map as C, D, A, E, B to indexes 0 to 4. A value
                     ' outside these five leaves the list unselected, since Clear reset
                     ' SelectedIndex to -1.
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilC Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.ArgilleNonSensibili Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilD Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.ArgilleSensibili Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilA Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieDense Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 2
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilE Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSature Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 3
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilB Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSecche Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 4
                     End If
 
-                Case Terreno.TipoTerrenoEnum.SabbiaAssortita_Addensata
+                Case Terreno.TipoTerrenoEnum.SabbiaAssortitaAddensata
 
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie da medio dense a dense")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie sciolte sature")
@@ -100,37 +100,37 @@ Partial Public Class frmSchedaTerreno
                     ' For sand layers the order is A, E, B to indexes 0 to 2. Any other value,
                     ' such as a clay class carried over from an earlier soil type, leaves nothing
                     ' selected.
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilA Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieDense Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilE Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSature Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilB Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSecche Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 2
                     End If
 
-                Case Terreno.TipoTerrenoEnum.SabbiaUniforme_Addensata
+                Case Terreno.TipoTerrenoEnum.SabbiaUniformeAddensata
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie da medio dense a dense")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie sciolte sature")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie sciolte secche")
 
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilA Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieDense Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilE Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSature Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilB Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSecche Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 2
                     End If
-                Case Terreno.TipoTerrenoEnum.SabbiaUniforme_NonAddensata
+                Case Terreno.TipoTerrenoEnum.SabbiaUniformeNonAddensata
 
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie da medio dense a dense")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie sciolte sature")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Sabbie sciolte secche")
 
-                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilA Then
+                    If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieDense Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 0
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilE Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSature Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 1
-                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.TypeSoilB Then
+                    ElseIf terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.SabbieSciolteSecche Then
                         Me.ComboBoxTypeSoilEC8.SelectedIndex = 2
                     End If
 
@@ -196,9 +196,9 @@ Partial Public Class frmSchedaTerreno
             ' There is no Case Else. Any other CalcoloCedCD value leaves LabelCD_SLE with whatever
             ' text it had from an earlier call.
             Select Case frm.terreno.modelGeo.CalcoloCedCD
-                Case ModelGeo.CalcoloCedCDEnum.Costanti_Edometriche
+                Case ModelGeo.CalcoloCedCDEnum.Schmertmann
                     frm.LabelCD_SLE.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg013")
-                Case ModelGeo.CalcoloCedCDEnum.Moduli_Edometrici
+                Case ModelGeo.CalcoloCedCDEnum.BurlandBurbidge
                     frm.LabelCD_SLE.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg014")
             End Select
             Me.LabelE_CD.Text = Str(CSng(Math.Round(terreno.E * 100, 2))) & lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg015")
@@ -216,15 +216,15 @@ Partial Public Class frmSchedaTerreno
             ' There is no Case Else here either. An unlisted CalcoloCedCND keeps the previous
             ' texts of all three labels.
             Select Case frm.terreno.modelGeo.CalcoloCedCND
-                Case ModelGeo.CalcoloCedCNDEnum.Costanti_Edometriche_Drenate
+                Case ModelGeo.CalcoloCedCNDEnum.Edometrico
                     frm.LabelCND_SLE.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg017")
                     Me.LabelEed.Text = Str(CSng(Math.Round(terreno.Eed * 100, 2))) & lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg018")
                     Me.LabelEu.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg019")
-                Case ModelGeo.CalcoloCedCNDEnum.Costanti_Edometriche_DrenateNonDrenate
+                Case ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum
                     frm.LabelCND_SLE.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg020")
                     Me.LabelEed.Text = Str(CSng(Math.Round(terreno.Eed * 100, 2))) & lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg021")
                     Me.LabelEu.Text = Str(CSng(Math.Round(terreno.Eu * 100, 2))) & lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg022")
-                Case ModelGeo.CalcoloCedCNDEnum.Moduli_Edometrici
+                Case ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock
                     frm.LabelCND_SLE.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg023")
                     Me.LabelEed.Text = Str(CSng(Math.Round(terreno.Eed * 100, 2))) & lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg024")
                     Me.LabelEu.Text = lang3dm.Language.GetFromDictionary("frmSchedaTerreno", "frmSchedaTerreno_Msg025")
@@ -274,13 +274,13 @@ Partial Public Class frmSchedaTerreno
 
         If terreno.AllowAdvanced = True Then
             Select Case terreno.TipoTerreno
-                Case Terreno.TipoTerrenoEnum.SabbiaUniforme_NonAddensata
+                Case Terreno.TipoTerrenoEnum.SabbiaUniformeNonAddensata
                     frm.terreno.ImpostaSabbiaUniformeNonAddensata()
                     frm.cbValoriDefault.Enabled = True
-                Case Terreno.TipoTerrenoEnum.SabbiaUniforme_Addensata
+                Case Terreno.TipoTerrenoEnum.SabbiaUniformeAddensata
                     frm.terreno.ImpostaSabbiaUniformeAddensata()
                     frm.cbValoriDefault.Enabled = True
-                Case Terreno.TipoTerrenoEnum.SabbiaAssortita_Addensata
+                Case Terreno.TipoTerrenoEnum.SabbiaAssortitaAddensata
                     frm.terreno.ImpostaSabbiaAssortitaAddensata()
                     frm.cbValoriDefault.Enabled = True
                 Case Terreno.TipoTerrenoEnum.ArgillaTenera
@@ -294,14 +294,14 @@ Partial Public Class frmSchedaTerreno
                     frm.cbValoriDefault.Enabled = True
                 ' Rock has no default set. The box is cleared and disabled, and all fields are
                 ' unlocked so the values must be typed in.
-                Case Terreno.TipoTerrenoEnum.Roccia
+                Case Terreno.TipoTerrenoEnum.Personalizzato
                     frm.cbValoriDefault.Checked = False
                     frm.cbValoriDefault.Enabled = False
                     Call ucSetReadOnly(frm, False)
             End Select
         Else
             ' Rock forces the same unlocked state even when defaults are already off.
-            If terreno.TipoTerreno = Terreno.TipoTerrenoEnum.Roccia Then
+            If terreno.TipoTerreno = Terreno.TipoTerrenoEnum.Personalizzato Then
                 frm.cbValoriDefault.Checked = False
                 frm.cbValoriDefault.Enabled = False
                 Call ucSetReadOnly(frm, False)

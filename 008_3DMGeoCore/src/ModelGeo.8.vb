@@ -9,6 +9,9 @@ Partial Public Class ModelGeo
     Public Enum ApproccioEnum
         Uno
         Due
+        ' Names the report (012) reads; nothing in this part sets them.
+        Geo_707853
+        Geo_6133
     End Enum
 
     Public Enum CalcoloCapPortRalsalixEnum
@@ -16,17 +19,32 @@ Partial Public Class ModelGeo
         PaolucciPecker2
         CasconeMaugeri
         EC8
+        ' Names the report (012) reads; nothing in this part sets them.
+        Bustamante_Doix
+        Kumbasar_ElSharif
+        Richards_Elms_Budhu_Choudury
+        Vesic
+        ' The seismic bearing-capacity check is not run (002 frmOpzioniGeoSismiche); outside the
+        ' 0..3 that the options combo offers.
+        DA_NON_ESEGUIRE = -1
     End Enum
 
     Public Enum CalcoloCedCDEnum
         Schmertmann
         BurlandBurbidge
+        ' Names the report (012) reads; nothing in this part sets them.
+        Richards_Elms_Budhu_Choudhury
+        Whitman_Liao
     End Enum
 
     Public Enum CalcoloCedCNDEnum
         Edometrico
         SkemptonBjerrum
         PadfieldSharrock
+        ' Names the report (012) reads; nothing in this part sets them.
+        Richards_Elms_Budhu_Choudhury_e_Newmark
+        Richards_Elms_Budhu_Choudhury
+        Newmark
     End Enum
 
     Public Enum MyColorCriteria

@@ -208,6 +208,14 @@ Public Class ReportSLE
         UndefinedSollecitaction = 11
         InvalidFormulation = 12
         StratigrafiaIncoerente = 13
+        ' Codes the geotechnics forms (002) colour and flag rows by; no check in this part sets them.
+        WarningMissingInfluenceDistance = 20
+        WarningMissingLc = 21
+        ErrorResults = 30
+        ErrorAccidentalWithoutSeismic = 31
+        ErrorLoadFactors = 32
+        ErrorSeismicLoad = 33
+        ErrorAccidentalWithMultipleDss = 34
 
     End Enum
 

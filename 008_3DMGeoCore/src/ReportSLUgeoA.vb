@@ -263,6 +263,13 @@ Public Class ReportSLUgeoA
         UndefinedParameters = 10
         UndefinedSollecitaction = 11
         InvalidFormulation = 12
+        ' Codes the geotechnics forms (002) colour and flag rows by; no check in this part sets them.
+        WarningMissingInfluenceDistance = 20
+        WarningMissingStaticSurfacDistance = 21
+        ErrorResults = 30
+        ErrorNoStabilita = 31
+        FsCrashVerifyed = 32
+        FsCrashVerifyedAndError = 33
     End Enum
 
     ''' <summary>

@@ -94,6 +94,11 @@ Public Class ReportSLUgeoB
         UndefinedStratigrafia = 1
         UndefinedParameters = 10
         UndefinedSollecitaction = 11
+        ' Codes the geotechnics forms (002) colour and flag rows by; no check in this part sets them.
+        WarningMissingInfluenceDistance = 20
+        ErrorResults = 30
+        ErrorNoStabilita = 31
+        FsCrashVerifyed = 32
     End Enum
 
     Public Sub New(ByVal name_ As String, ByVal m As Model)

@@ -34,7 +34,7 @@ Public Module MainPushSetUI
 			label2.Text = lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg001") & vbCrLf & vbCrLf & lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg002")
 			Exit Sub
 		Else
-			If An.ParentPush.AUAnalysisType = AUAnalysisTypeEnum.auNone Then
+			If An.ParentPush.AUAnalysisType = AUAnalysisTypeEnum.NotSeismic Then
 				'la parent è una analisi oggetto ma non di push => non sono interessato al grafico push
 				cGraph1.Visible = False
 				SplitContainer3.Panel1Collapsed = True
@@ -42,14 +42,14 @@ Public Module MainPushSetUI
 			Else
 				' A modal parent passes even without a PushSet, because its curve is drawn from
 				' the parent's own ModelPoints.
-				If An.ParentPush.PushSet Is Nothing AndAlso An.ParentPush.AUAnalysisType <> AUAnalysisTypeEnum.auModal Then
+				If An.ParentPush.PushSet Is Nothing AndAlso An.ParentPush.AUAnalysisType <> AUAnalysisTypeEnum.Displacement Then
 					'coniugata ma senza pushset singolo associato => non sono interessato al grafico push
 					cGraph1.Visible = False
 					SplitContainer3.Panel1Collapsed = True
 					label2.Text = lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg005") & vbCrLf & vbCrLf & lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg006")
 
 				Else
-					If An.ParentPush.AUAnalysisType = AUAnalysisTypeEnum.auModal Then
+					If An.ParentPush.AUAnalysisType = AUAnalysisTypeEnum.Displacement Then
 						'coniugata di tipo modale => grafico NL
 						cGraph1.Prepare(Color.LightYellow, lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg007") & " (" & An.model.CurrentUnits.Len.Symbol & ")", "Cb=Vb/W", True, True)
 						cGraph1.Area.XAxis.NoExponent = True
@@ -63,7 +63,7 @@ Public Module MainPushSetUI
 							label2.Text = lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg009") & vbCrLf & vbCrLf & lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg010")
 						Else
 							'l'analisi è modale e la coniugata è analisi push => il ModelPoint può essere uno qualsiasi di quelli coniugati
-							cGraph1.AddPushover("Push", An.ParentPush, An.ParentPush.ModelPoints.Count - 1)
+							cGraph1.AddPushover("Push", An.ParentPush, An.ParentPush.ModelPoints.Count - 1, 1)
 							cGraph1.Visible = True
 							' Plotted paths collapse Panel2 and hidden paths collapse Panel1, so
 							' the graph and the message never show together.
@@ -99,7 +99,7 @@ Public Module MainPushSetUI
 										Exit For
 									End If
 								Next
-								cGraph1.AddPushover("Push", PushSet, MJmaxC)
+								cGraph1.AddPushover("Push", PushSet, MJmaxC, 1)
 								cGraph1.Visible = True
 								SplitContainer3.Panel2Collapsed = True
 							End If

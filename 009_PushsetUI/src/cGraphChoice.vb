@@ -70,13 +70,13 @@ Public Class cGraphChoice
         ' p.DirectionVector.
         If p IsNot Nothing Then
             Select Case p.Direction
-                Case _3DMCore.AUStatic.DirectionType.FromEast
+                Case _3DMCore.AUStatic.DirectionType.NegativeX
                     CGraph1.ArrowBack = BaseLyr.cGraph.ArrowBackEnum.FromXpositive
-                Case _3DMCore.AUStatic.DirectionType.FromWest
+                Case _3DMCore.AUStatic.DirectionType.PositiveX
                     CGraph1.ArrowBack = BaseLyr.cGraph.ArrowBackEnum.FromXnegative
-                Case _3DMCore.AUStatic.DirectionType.FromNorth
+                Case _3DMCore.AUStatic.DirectionType.NegativeY
                     CGraph1.ArrowBack = BaseLyr.cGraph.ArrowBackEnum.FromYpositive
-                Case _3DMCore.AUStatic.DirectionType.FromSouth
+                Case _3DMCore.AUStatic.DirectionType.PositiveY
                     CGraph1.ArrowBack = BaseLyr.cGraph.ArrowBackEnum.FromYnegative
                 Case Else
                     CGraph1.ArrowBack = BaseLyr.cGraph.ArrowBackEnum.CustomDir
@@ -360,10 +360,10 @@ Public Class cGraphChoice
                     ' Offsets are divided by Scale because ScaleTransform is already active. With
                     ' a 291-pixel-wide panel at Scale 0.25, (291 - 100) * 0.5 = 95.5 pixels
                     ' becomes 382 in scaled units, which centres the silhouette.
-                    e.Graphics.DrawImage(model.Silhouette, 1.0 / Scale * (Panel2.ClientSize.Width - maxLenght) * 0.5, 1.0 / Scale * (Panel2.ClientSize.Height - maxLenght) * 0.5)
+                    e.Graphics.DrawImage(model.Silhouette, 1.0F / Scale * (Panel2.ClientSize.Width - maxLenght) * 0.5F, 1.0F / Scale * (Panel2.ClientSize.Height - maxLenght) * 0.5F)
                     ' A gray overlay at alpha 150 covers the silhouette, using the same scaled
                     ' origin and the silhouette's own size.
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(150, Color.Gray)), 1.0 / Scale * (Panel2.ClientSize.Width - maxLenght) * 0.5, 1.0 / Scale * (Panel2.ClientSize.Height - maxLenght) * 0.5, CSng(model.SilhouetteSize.Width), CSng(model.SilhouetteSize.Height))
+                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(150, Color.Gray)), 1.0F / Scale * (Panel2.ClientSize.Width - maxLenght) * 0.5F, 1.0F / Scale * (Panel2.ClientSize.Height - maxLenght) * 0.5F, CSng(model.SilhouetteSize.Width), CSng(model.SilhouetteSize.Height))
 
                 End If
 
@@ -389,25 +389,25 @@ Public Class cGraphChoice
                 ' Each arrow starts at the side its direction names and points to the opposite
                 ' side. Any other direction draws no arrow.
                 Select Case p.Direction
-                    Case _3DMCore.AUStatic.DirectionType.FromWest
+                    Case _3DMCore.AUStatic.DirectionType.PositiveX
                         BaseLyr.UtilDrawing.DrawArrow(e.Graphics,
                                           New BaseLyr.Vector2F(0, CSng(w * 0.5), 0, False),
                                           New BaseLyr.Vector2F(w, w * 0.5, 0, False),
                                           0.3, -0.2, -0.1,
                                           New SolidBrush(Color.FromArgb(200, Color.White)), Nothing)
-                    Case _3DMCore.AUStatic.DirectionType.FromEast
+                    Case _3DMCore.AUStatic.DirectionType.NegativeX
                         BaseLyr.UtilDrawing.DrawArrow(e.Graphics,
                                           New BaseLyr.Vector2F(w, CSng(w * 0.5), 0, False),
                                           New BaseLyr.Vector2F(0, w * 0.5, 0, False),
                                           0.3, -0.2, -0.1,
                                           New SolidBrush(Color.FromArgb(200, Color.White)), Nothing)
-                    Case _3DMCore.AUStatic.DirectionType.FromNorth
+                    Case _3DMCore.AUStatic.DirectionType.NegativeY
                         BaseLyr.UtilDrawing.DrawArrow(e.Graphics,
                                           New BaseLyr.Vector2F(w * 0.5, 0, 0, False),
                                           New BaseLyr.Vector2F(w * 0.5, w, 0, False),
                                           0.3, -0.2, -0.1,
                                           New SolidBrush(Color.FromArgb(200, Color.White)), Nothing)
-                    Case _3DMCore.AUStatic.DirectionType.FromSouth
+                    Case _3DMCore.AUStatic.DirectionType.PositiveY
                         BaseLyr.UtilDrawing.DrawArrow(e.Graphics,
                                           New BaseLyr.Vector2F(w * 0.5, w, 0, False),
                                           New BaseLyr.Vector2F(w * 0.5, 0, 0, False),

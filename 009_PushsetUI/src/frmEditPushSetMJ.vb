@@ -11,7 +11,7 @@ Public Class frmEditPushSetMJ
         ' Only seismic analyses are listed, and each item's Tag keeps its AUStatic for the
         ' handlers below.
         For Each au As _3DMCore.AUStatic In Me.model.Elements.AUStatics
-            If au.AUAnalysisType = _3DMCore.Analysis.AUAnalysisTypeEnum.SEISMIC Then
+            If au.AUAnalysisType = _3DMCore.Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
                 Dim lvi As New ListViewItem(au.Name)
                 Me.ListView4.Items.Add(lvi)
                 lvi.SubItems.Add(au.GetControlTypeString())

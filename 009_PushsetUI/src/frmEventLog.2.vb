@@ -13,13 +13,13 @@ Partial Public Class frmEventLog
 
 
     ''' <summary>
-    ''' The seismic check panel and ToolStripButton14 apply only to Seismic_LSU and Pushover
+    ''' The seismic check panel and ToolStripButton14 apply only to pushover (SeismicOrDynamic)
     ''' analyses. For any other type, or when nothing is selected, the panel is hidden and the lower
     ''' pane of SplitContainer2 is collapsed.
     ''' </summary>
     Private Sub UpdateControlsForAnalysis()
         'Mostro i controlli che riportano le verifiche sismiche
-        If ToolStripComboBox1.SelectedItem IsNot Nothing AndAlso (CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.Seismic_LSU Or CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.Pushover) Then
+        If ToolStripComboBox1.SelectedItem IsNot Nothing AndAlso (CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Or CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic) Then
             ToolStripButton14.Enabled = True
             Panel4.Visible = True
             SplitContainer2.Panel2Collapsed = False
@@ -61,7 +61,7 @@ Partial Public Class frmEventLog
             ListViewItem1.SubItems.Add("")
             ' nStepCapacity is 0-based while GetCb takes a 1-based step, so capacity step 9 reads
             ' Cb at step 10.
-            D = CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Find(aus).GetCb(als.nStepCapacity + 1, PushSetBase.CbContextEnum.Normal)
+            D = CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Find(aus).GetCb(als.nStepCapacity + 1, PushSetBase.CbContextEnum.RealCurve)
             ListViewItem1.SubItems.Add(UtilBase.Format(D, 3, 0, False, False, False))
 
             ListViewItem1.ForeColor = Color.Black
@@ -242,8 +242,8 @@ Partial Public Class frmEventLog
                 ' The graph curve is cut at the capacity step of the last limit state of the push
                 ' set, then rescaled to fit.
                 Dim ls As LimitState = CType(aus.PushSet, PushSet).LimitStates.LimitStateCollection(CType(aus.PushSet, PushSet).LimitStates.Count - 1)
-                CGraph1.Series.OutputPlotSeriesCollection(0).XData.SetValidUntil(ls.nStepCapacity)
-                CGraph1.Series.OutputPlotSeriesCollection(0).YData.SetValidUntil(ls.nStepCapacity)
+                CGraph1.Series.OutputPlotSeriesCollection(0).XData.RestrictValidityUntil(ls.nStepCapacity)
+                CGraph1.Series.OutputPlotSeriesCollection(0).YData.RestrictValidityUntil(ls.nStepCapacity)
                 CGraph1.ScaleFit()
 
             End If
@@ -487,15 +487,15 @@ Partial Public Class frmEventLog
         If Me.ListView1.SelectedItems.Count = 0 Then
 
             ' With no event selected, only the step is sent to the main view.
-            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SubStepToShow, New Object() {ToolStripComboBox1.SelectedItem, flim})
+            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SetAnalysis, New Object() {ToolStripComboBox1.SelectedItem, flim})
         ElseIf Me.ListView1.SelectedItems(0).Tag Is Nothing Then
-            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SubStepToShow, New Object() {ToolStripComboBox1.SelectedItem, flim})
+            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SetAnalysis, New Object() {ToolStripComboBox1.SelectedItem, flim})
 
         ElseIf TypeOf (Me.ListView1.SelectedItems(0).Tag) IsNot EventRecord Then
-            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SubStepToShow, New Object() {ToolStripComboBox1.SelectedItem, flim})
+            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SetAnalysis, New Object() {ToolStripComboBox1.SelectedItem, flim})
         Else
             Dim ev As EventRecord = Me.ListView1.SelectedItems(0).Tag
-            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SubStepToShow, New Object() {ToolStripComboBox1.SelectedItem, flim})
+            model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.SetAnalysis, New Object() {ToolStripComboBox1.SelectedItem, flim})
 
             If (Not ev.Element Is Nothing) Then
 
@@ -530,10 +530,10 @@ Partial Public Class frmEventLog
                         End If
                     End If
                 Else
-                    model.Selector.SelectElement(ev.Element)
+                    model.Selector.SelectElement(ev.Element, ModelSelector.SelectionModeType.SingleSelection)
                 End If
 
-                If (ev.Element.Type = ElementTypeEnum.Frame) Then
+                If (ev.Element.Type = ElementType.Frame) Then
                     Dim wall As Wall
                     wall = CType(ev.Element, Frame).GetReferenceWall
                     ' A frame with a reference wall whose Id is above 0 is shown in its wall view.

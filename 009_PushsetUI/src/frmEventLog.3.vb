@@ -384,7 +384,7 @@ Partial Public Class frmEventLog
         ' show values, taken from the graph's current point. Drift stays at -1, so the drift block
         ' after the jump shows "0%" and "--".
         If push Is Nothing OrElse push.Bilinear Is Nothing OrElse push.Reduced Is Nothing Then
-            If CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.AU_CAPBST_DYNAMICSTEP Then
+            If CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement Then
                 'display displacement info
                 Cb = CGraph1.YCurrent
                 CPdisp = CGraph1.XCurrent
@@ -404,7 +404,7 @@ Partial Public Class frmEventLog
         End If
         ' Push-set queries take a 1-based step, which is why CurrentStep + 1 is passed.
         Cb = push.GetCb(CEventSequencer1.GetCAnalysisBar1.CurrentStep + 1)
-        push.GetCb(CEventSequencer1.GetCAnalysisBar1.CurrentStep + 1, PushSetBase.CbContextEnum.Bilinear)
+        push.GetCb(CEventSequencer1.GetCAnalysisBar1.CurrentStep + 1, PushSetBase.CbContextEnum.UnreducedBilinear)
         reduceddisp = push.GetReducedDisplacement(CEventSequencer1.GetCAnalysisBar1.CurrentStep + 1)
         ' The control point is taken from the combo box and displacements are recomputed before
         ' the step value is read, so the label follows the current choice.
@@ -422,7 +422,7 @@ Partial Public Class frmEventLog
         Dim dec As Integer = -3
         ' This applies the same trailing-zero test as above to choose the decimals argument.
         If FormatStd(CPdisp, dec).TrimEnd("0").Last = "." Then dec = -1
-        Label17.Text = FormatUnits(CPdisp, DimensionalFiguresLibrary.dfLen, model.CurrentUnits, dec)
+        Label17.Text = UtilBase.FormatUnits(CPdisp, DimensionalFiguresLibrary.dfLen, model.CurrentUnits, dec)
 1:      If drift * 100 > 0.0001 Then
             Label10.Text = FormatStd(drift * 100, 3) & "%"
             Label14.Text = droftstory

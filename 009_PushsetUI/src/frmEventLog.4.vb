@@ -95,7 +95,7 @@ Partial Public Class frmEventLog
 
             ' The gauge and event list change only for limit states that must be considered for
             ' assessment.
-            If ls.MustBeConsideredForAssessment() = LimitState.LDToBeConsidered.Yes Then
+            If ls.MustBeConsideredForAssessment() = LimitState.LDToBeConsidered.ToBeConsidered Then
                 ' R is scaled to a percentage, and Int rounds down, so R = 0.876 sets the gauge to
                 ' 87.
                 Dim Rod_Normalizzato As Single = ls.R * 100
@@ -192,13 +192,13 @@ Partial Public Class frmEventLog
         Dim efs As _3DMcore.AUStatic = CType(ToolStripComboBox1.SelectedItem, _3DMcore.AUStatic)
 
         ' Nothing is written unless a push set exists or the analysis is incremental.
-        If Not efs.PushSet Is Nothing OrElse efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Incremental Then
+        If Not efs.PushSet Is Nothing OrElse efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Displacement Then
 
             Dim flag As Integer = 1
 
             ' OpenMode.Output creates the file or overwrites an existing one.
             FileOpen(flag, FileName, OpenMode.Output)
-            If Not efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Incremental Then
+            If Not efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Displacement Then
                 ' By default the last valid row is dropped. It is kept only when the displacement
                 ' analysis has displacement series. For example, GetLastValid = 20 writes rows 0
                 ' to 19, or 0 to 20 when kept.
@@ -241,13 +241,13 @@ Partial Public Class frmEventLog
         ' The chosen response component is multiplied by the matching direction vector component,
         ' so the exported load carries its sign and scale.
         Select Case aus.Direction
-            Case _3DMcore.AUStatic.DirectionType.DirectionX, _3DMcore.AUStatic.DirectionType.DirectionHmax
+            Case _3DMcore.AUStatic.DirectionType.PositiveX, _3DMcore.AUStatic.DirectionType.NegativeX
                 LoadData.Add(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.Vx)
                 LoadData.Multiply(CType(aus, _3DMcore.AUStatic).DirectionVector.x)
-            Case _3DMcore.AUStatic.DirectionType.DirectionY, _3DMcore.AUStatic.DirectionType.DirectionHmin
+            Case _3DMcore.AUStatic.DirectionType.PositiveY, _3DMcore.AUStatic.DirectionType.NegativeY
                 LoadData.Add(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.Vy)
                 LoadData.Multiply(CType(aus, _3DMcore.AUStatic).DirectionVector.y)
-            Case _3DMcore.AUStatic.DirectionType.DirectionZ
+            Case _3DMcore.AUStatic.DirectionType.NegativeZ
                 LoadData.Add(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.Vz)
                 LoadData.Multiply(CType(aus, _3DMcore.AUStatic).DirectionVector.z)
             Case Else
@@ -294,7 +294,7 @@ Partial Public Class frmEventLog
             model.CurrentWorkPath = ""
             s.Add(model.GetWorkPath)
             Dim t As ReadOnlyCollection(Of String) = FileSystem.GetDirectories(Slashed(model.ModelSource.SourcePath))
-            For Each dir In t
+            For Each dir As String In t
                 ' Only subfolders of the model source folder whose name contains this "Risultati
                 ' di ..._0" prefix are offered as extra work paths.
                 If dir.Contains("Risultati di " & SubSpacesWithUnderscore(model.Name) & "_0") Then

@@ -91,7 +91,7 @@ Partial Public Class frmEventLog
         Dim aus_ok As Boolean
         ToolStripComboBox1.Items.Clear()
         For Each aus As _3DMCore.AUStatic In m.Elements.AUStatics
-            If aus.CurrentState = Analysis.StateEnum.Ruled Or aus.CurrentState = Analysis.StateEnum.RunOK Then
+            If aus.CurrentState = Analysis.anIncomplete Or aus.CurrentState = Analysis.anExec Then
                 ToolStripComboBox1.Items.Add(aus)
                 If aus.PushSet IsNot Nothing Then
                     ' NTC2018 regulations use their own assessment routine. All other regulations
@@ -120,7 +120,7 @@ Partial Public Class frmEventLog
             cGraph1.Area.Title = ToolStripComboBox1.SelectedItem.Name
             ' Push analyses are named after direction and shape suffix. Immediate ones use the
             ' analysis name.
-            If ToolStripComboBox1.SelectedItem.Direction <> AUStatic.DirectionType.Immediate Then
+            If ToolStripComboBox1.SelectedItem.Direction <> AUStatic.DirectionType.NotAsigned Then
                 Me.CGraph1.Name = "Graph_PO_" + ToolStripComboBox1.SelectedItem.DirectionName & "_" & ToolStripComboBox1.SelectedItem.ShapeSuffix
             Else
                 Me.CGraph1.Name = "Graph_PO_" + ToolStripComboBox1.SelectedItem.Name
@@ -246,7 +246,7 @@ Partial Public Class frmEventLog
     ''' whole push is listed.
     ''' </summary>
     Public Sub ShowEventsFull(ByVal an As Analysis)
-        If an.type = Analysis.StaticAnalysisType Then
+        If an.type = Model.anStatic Then
             If CType(an, StaticAnalysis).ParentPush Is Nothing Then
                 ShowEvents(CType(an, StaticAnalysis))
             Else
@@ -362,9 +362,9 @@ Partial Public Class frmEventLog
                 Else
                     lvi.SubItems.Add(er.Element.GetWallName)
                     lvi.SubItems.Add(er.Element.ElementName(False) + " " + er.ExtraString)
-                    If er.Element.type = element.TypeEnum.BL Then
+                    If er.Element.type = ElementType.Body Then
                         lvi.SubItems.Add("-")
-                    ElseIf er.Element.type = element.TypeEnum.Frame Then
+                    ElseIf er.Element.type = ElementType.Frame Then
                         'se l'elemento è un frame andiamo a visualizzare il subelement con relativo riferimento
                         lvi.SubItems.Add(er.SubElement)
                     Else
@@ -438,7 +438,7 @@ Partial Public Class frmEventLog
                 'Normalmente un solo punto, il centro di rotazione globale CR2D del 2D
                 ControlPointComboB.Items.Add(point)
             Next
-        ElseIf (aus IsNot Nothing AndAlso aus.ModelPoints IsNot Nothing AndAlso aus.ModelPoints.Count > 0 AndAlso aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.StepByStepAnalysis) Then
+        ElseIf (aus IsNot Nothing AndAlso aus.ModelPoints IsNot Nothing AndAlso aus.ModelPoints.Count > 0 AndAlso aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement) Then
             For Each amj As AnalysisModelJoint In aus.ModelPoints
                 ControlPointComboB.Items.Add(amj)
             Next
@@ -452,7 +452,7 @@ Partial Public Class frmEventLog
             ' The push set control point gives the default index. Without one, the last model
             ' point is used.
             index_cp = If(pp.ControlPoint Is Nothing, pp.ModelPoints.Count - 1, pp.ControlPoint.ModelPoint1)
-        ElseIf (aus IsNot Nothing AndAlso aus.ModelPoints IsNot Nothing AndAlso aus.ModelPoints.Count > 0 AndAlso aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.StepByStepAnalysis) Then
+        ElseIf (aus IsNot Nothing AndAlso aus.ModelPoints IsNot Nothing AndAlso aus.ModelPoints.Count > 0 AndAlso aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement) Then
             index_cp = aus.ModelPoints.Count - 1
         End If
 
@@ -471,8 +471,8 @@ Partial Public Class frmEventLog
         cGraph1.Area.Title = ToolStripComboBox1.SelectedItem.Name
         ' Only push analyses get the "Graph_PO_" prefix. Other types use "Graph_" plus the
         ' analysis name.
-        If CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.PushAnalysis Then
-            If ToolStripComboBox1.SelectedItem.Direction <> AUStatic.DirectionType.Immediate Then
+        If CType(ToolStripComboBox1.SelectedItem, AUStatic).AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
+            If ToolStripComboBox1.SelectedItem.Direction <> AUStatic.DirectionType.NotAsigned Then
                 Me.CGraph1.Name = "Graph_PO_" + ToolStripComboBox1.SelectedItem.DirectionName & "_" & ToolStripComboBox1.SelectedItem.ShapeSuffix
             Else
                 Me.CGraph1.Name = "Graph_PO_" + ToolStripComboBox1.SelectedItem.Name
@@ -494,7 +494,7 @@ Partial Public Class frmEventLog
         Dim index_pss As Integer = 0
         ' Users passing IsMe may keep existing curves and overlay the new one. Everyone else
         ' always gets the series cleared, so only one curve is shown.
-        If UserInfo.IsMe Then
+        If UserInfo.OneOfUs Then
             If ShowMessage.ShowMsg("Aggiungi curva?", MsgBoxStyle.YesNo, "Debug", False, False, -1) = MsgBoxResult.Yes Then
                 index_pss = ControlPointComboB.SelectedIndex
             Else

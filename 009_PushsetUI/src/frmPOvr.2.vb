@@ -38,7 +38,7 @@ Partial Public Class frmPOvr
       ToolStripButton4.DropDownItems.Clear()
       For i As Integer = 1 To model.Elements.Walls.Count - 1
         Dim tsi = ToolStripButton4.DropDownItems.Add(model.Elements.Walls.WallCollection(i).ElementName(False), My.Resources.sm_wall,
-          AddressOf evtWall)
+          evtWall)
         tsi.ImageTransparentColor = Color.Magenta
         tsi.ImageScaling = ToolStripItemImageScaling.None
         tsi.Tag = model.Elements.Walls.WallCollection(i)
@@ -152,7 +152,7 @@ Partial Public Class frmPOvr
     SuspendEvaluationEvents = False
 
     ' The group is hidden for dam structures.
-    GroupBox1.Visible = model.BuildingStructure <> Model.BuildingStructureType.Dam
+    GroupBox1.Visible = model.BuildingStructure <> Model.BuildingStructureType.ReinforcedConcrete
 
     HideDetails()
 
@@ -242,15 +242,15 @@ Partial Public Class frmPOvr
     ' The combo order is TDFormula1, UserValues, UserGamma, Other. Only UserGamma loads the user
     ' gamma and mass into the unit controls.
     Select Case CurrentPushSet.PhiType
-      Case PushSet.PhiTypes.TDFormula1
+      Case Model.PhiTypeEnum.MassUser
         ComboBox1.SelectedIndex = 0
-      Case PushSet.PhiTypes.UserValues
+      Case Model.PhiTypeEnum.User
         ComboBox1.SelectedIndex = 1
-      Case PushSet.PhiTypes.UserGamma
+      Case Model.PhiTypeEnum.Elastic
         ComboBox1.SelectedIndex = 2
         UnitsControl4.Assign(CurrentPushSet.UserGammaValue, True, 6)
         UnitsControl2.Assign(CurrentPushSet.UserMassValue, True, 6)
-      Case PushSet.PhiTypes.Other
+      Case Model.PhiTypeEnum.Modal
         ComboBox1.SelectedIndex = 3
     End Select
     SuspendEvaluationEvents = False

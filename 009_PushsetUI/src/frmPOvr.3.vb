@@ -181,7 +181,7 @@ Partial Public Class frmPOvr
             For Each p As LimitState In CurrentPushSet.LimitStates
                 ' Only limit states marked Yes are listed, and each item keeps its LimitState in
                 ' Tag.
-                If p.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.Yes Then
+                If p.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                     Dim newItem As ListViewItem
                     newItem = ListView7.Items.Add(p.Name)  '"SLV - R=50% [Tr=300 s.]"
                     newItem.Tag = p

@@ -130,7 +130,7 @@ Partial Public Class frmPOvr
                         ' 94.
                         Dim RowIndex As Integer = 0
                         For Each Limit In CurrentPushSet.LimitStates
-                            If Limit.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.Yes Then
+                            If Limit.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                                 CGraph1.AddShaderLine("LS", 0, 0, Limit.LimitDisplacement, 0, gray, 20, 1, 1, False, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg073") & Limit.Name, False, True, 0, 15 + (RowIndex * 32), -2, pn, 1, "", "")
                                 ' The marker height and the top of the vertical line both use
                                 ' VbAt(d) / Weigth, so they meet at the same point. Markers are
@@ -191,7 +191,7 @@ Partial Public Class frmPOvr
 
                         RowIndex = 0
                         For Each Limit In CurrentPushSet.LimitStates
-                            If Limit.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.Yes Then
+                            If Limit.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                                 ' R exactly 1 takes the Else branch. GraphColor colours the demand
                                 ' marker, iR the demand vertical line and LSColor the demand bar.
                                 If Limit.R > 1 Then

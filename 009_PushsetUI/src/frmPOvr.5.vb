@@ -99,7 +99,7 @@ Partial Public Class frmPOvr
         If ThisSoftware = SoftwareEnum.Macro3D Then
 
             For Each AUS As AUStatic In model.Elements.AUStatics
-                If (AUS.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Ralsalix) Then
+                If (AUS.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic) Then
 
                     ' A push set is created on demand. It is checked again below because creation
                     ' may still leave it unset.
@@ -239,7 +239,7 @@ Partial Public Class frmPOvr
         If model.ModelModified_NeedToSave Then
             ' Cancel stops the open and No continues without saving. Any other answer continues
             ' only if the model no longer needs saving.
-            Select Case CustomBoxMsgs("frmPOvr_save", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
+            Select Case CustomBoxMsgs("frmPOvr_save", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "3DMacro")
                 Case MsgBoxResult.Cancel
                     Return False
                 Case MsgBoxResult.No
@@ -320,7 +320,7 @@ Partial Public Class frmPOvr
 
         ' Invalid input is rejected before the point's mass is changed.
         If Not UnitsControl3.IsValid Then
-            CustomBoxMsgs("frmPOvr_invalidmass", MsgBoxStyle.Exclamation)
+            CustomBoxMsgs("frmPOvr_invalidmass", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
 
@@ -470,12 +470,12 @@ Partial Public Class frmPOvr
     Private Sub ToolStripButton15_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton15.Click
         ' The confirmation text differs for one and for several selections.
         If lwLimitStates.SelectedItems.Count = 0 Then
-            CustomBoxMsgs("frmPOvr_needslselection1", MsgBoxStyle.Exclamation)
+            CustomBoxMsgs("frmPOvr_needslselection1", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         ElseIf lwLimitStates.SelectedItems.Count = 1 Then
-            If CustomBoxMsgs("frmPOvr_erasesl1", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+            If CustomBoxMsgs("frmPOvr_erasesl1", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.No Then Exit Sub
         Else
-            If CustomBoxMsgs("frmPOvr_erasesl2", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+            If CustomBoxMsgs("frmPOvr_erasesl2", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.No Then Exit Sub
         End If
         For Each it As ListViewItem In lwLimitStates.SelectedItems
             ' Removal goes through each item's Tag, so every list item must carry its LimitState.

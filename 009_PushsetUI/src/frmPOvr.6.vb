@@ -194,7 +194,7 @@ Partial Public Class frmPOvr
         Dim include_in_report As New List(Of LimitState.IncludeInReportEnum)
         For Each l As LimitState In CurrentPushSet.LimitStates
             include_in_report.Add(l.IncludeInReport)
-            l.IncludeInReport = LimitState.IncludeInReportEnum.Include
+            l.IncludeInReport = LimitState.IncludeInReportEnum.Both
         Next
 
         Dim tb As New frmTab2(Me.model, Me, Nothing, Nothing, UserInfo.GeoAddOn, False)

@@ -141,7 +141,7 @@ Partial Public Class frmPOvr18
                     Dim i As Integer = 0
                     For Each ls As LimitState In CurrentPushSet.LimitStates
                         Dim bil = CurrentPushSet.Bilinear
-                        If ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.Yes Then
+                        If ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             ' Each considered limit state gets its own label row at 15 + i * 32,
                             ' and its vertical-line label sits 15 below that. Because i counts
                             ' only considered states, rows stay packed: the third considered state
@@ -206,7 +206,7 @@ Partial Public Class frmPOvr18
 
                     For Each ls As LimitState In CurrentPushSet.LimitStates
                         Dim bil = CurrentPushSet.Bilinear
-                        If ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.Yes Then
+                        If ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered Then
                             Dim ccap As cGraph.cGraphColor
                             Dim iCapacity As Integer
                             Dim ccolor As Color

@@ -34,7 +34,7 @@ Partial Public Class frmPOvr18
             ' item.
             For j = 1 To model.Elements.Walls.Count - 1
                 ' The wall object goes in Tag so that evtWall can tell which wall was picked.
-                Dim NewItem As ToolStripItem = ToolStripButton4.DropDownItems.Add(model.Elements.Walls.WallCollection(j).ElementName(False), My.Resources.sm_wall, AddressOf evtWall)
+                Dim NewItem As ToolStripItem = ToolStripButton4.DropDownItems.Add(model.Elements.Walls.WallCollection(j).ElementName(False), My.Resources.sm_wall, evtWall)
                 NewItem.ImageTransparentColor = Drawing.Color.Magenta
                 NewItem.ImageScaling = ToolStripItemImageScaling.None
                 NewItem.Tag = model.Elements.Walls.WallCollection(j)
@@ -97,15 +97,15 @@ Partial Public Class frmPOvr18
 
         CurrentCodeToolSL.Text = Language.GetFromDictionary("frmVulnerability", "ToolStripStatusLabel3", "Text", "Controls") & " " & model.Regulations.RegulationCollection((model.CurrentRegulation)).ShortName
 
-        UnitsControl2.PrepareMass(model, UnitsControl.ValidationType.Ge0, 0, 1, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg012"), Nothing, Nothing)
+        UnitsControl2.PrepareMass(model, UnitsControl.ValidationType.PositiveOrZero, 0, 1, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg012"), Nothing, Nothing)
         ' Unlike UnitsControl2, this control rejects zero (Gt0).
-        UnitsControl3.PrepareMass(model, UnitsControl.ValidationType.Gt0, 0, 1, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg013"), Nothing, Nothing)
-        UnitsControl4.PreparePure(model, UnitsControl.ValidationType.Ge0, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing, False)
+        UnitsControl3.PrepareMass(model, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg013"), Nothing, Nothing)
+        UnitsControl4.PreparePure(model, UnitsControl.ValidationType.PositiveOrZero, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing, False)
         UnitsControl2.Visible = True
         UnitsControl4.Visible = True
 
-        UnitsControl5.PrepareForce(model, UnitsControl.ValidationType.Any, 0, 1, "", Nothing, Nothing)
-        UnitsControl6.PrepareForce(model, UnitsControl.ValidationType.Any, 0, 1, "", Nothing, Nothing)
+        UnitsControl5.PrepareForce(model, UnitsControl.ValidationType.None, 0, 1, "", Nothing, Nothing)
+        UnitsControl6.PrepareForce(model, UnitsControl.ValidationType.None, 0, 1, "", Nothing, Nothing)
         UnitsControl5.SetReadOnly(True, False)
         UnitsControl6.SetReadOnly(True, False)
         UnitsControl5.Visible = True
@@ -192,7 +192,7 @@ Partial Public Class frmPOvr18
         Me.SuspendEvaluationEvents = False
 
         ' This group is hidden for bridge piers.
-        GroupBox1.Visible = model.BuildingStructure <> Model.BuildingStructureType.BridgePier
+        GroupBox1.Visible = model.BuildingStructure <> Model.BuildingStructureType.ReinforcedConcrete
 
         HideDetails()
 

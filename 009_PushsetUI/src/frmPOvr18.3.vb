@@ -380,7 +380,7 @@ Partial Public Class frmPOvr18
             For Each ls In CurrentPushSet.LimitStates
                 ' Only limit states that allow bilinear assessment are listed for the displacement
                 ' check.
-                If ls.MustBeConsideredForAssessment() = LimitState.LDToBeConsidered.BilinearAllowed Then
+                If ls.MustBeConsideredForAssessment() = LimitState.LDToBeConsidered.ToBeConsidered Then
                     Dim lis As ListViewItem = ListView7.Items.Add(ls.Name)
                     lis.Tag = ls
                     lis.ImageIndex = ls.LSD.Index + 2
@@ -447,7 +447,7 @@ Partial Public Class frmPOvr18
         ' Choosing a vibration mode applies only to PhiType 3, and only with a modal analysis that
         ' ran correctly.
         If Not CurrentPushSet.PhiType = 3 Then Exit Sub
-        If Not model.Elements.AUModal.CurrentState = Analysis.AnalysisState.ExecutedCorrectly Then Exit Sub
+        If Not model.Elements.AUModal.CurrentState = Analysis.anExec Then Exit Sub
         If model.Elements.AUModal.T Is Nothing Then Exit Sub
         Dim nmodes As Integer = model.Elements.AUModal.GetNumModes
         ' The mode number is 1-based. For example, index 2 selects mode 3, and no selection (-1)
@@ -468,7 +468,7 @@ Partial Public Class frmPOvr18
         ' combo is reverted with events suspended so the revert does not trigger another
         ' assessment.
         If ComboBox1.SelectedIndex = 3 Then
-            If model.Elements.AUModal Is Nothing OrElse model.Elements.AUModal.GetNumModes < 1 OrElse Not model.Elements.AUModal.CurrentState = Analysis.AnalysisState.ExecutedCorrectly Then
+            If model.Elements.AUModal Is Nothing OrElse model.Elements.AUModal.GetNumModes < 1 OrElse Not model.Elements.AUModal.CurrentState = Analysis.anExec Then
                 SuspendEvaluationEvents = True
                 ComboBox1.SelectedIndex = CurrentPushSet.PhiType
                 ShowMessage.ShowMsg("Non è stata rilevata la presenza di un'analisi modale correttamente eseguita. Impossibile utilizzare l'opzione """ & ComboBox1.Items(3).ToString & """.", MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
@@ -521,7 +521,7 @@ Partial Public Class frmPOvr18
 
         ' This block reads ControlPoint.ModelPoint1 and AUStatic, so both must be set whenever
         ' PhiType is 3.
-        If CurrentPushSet IsNot Nothing AndAlso CurrentPushSet.PhiType = 3 AndAlso model.Elements.AUModal.CurrentState = Analysis.AnalysisState.ExecutedCorrectly AndAlso model.Elements.AUModal.T IsNot Nothing Then
+        If CurrentPushSet IsNot Nothing AndAlso CurrentPushSet.PhiType = 3 AndAlso model.Elements.AUModal.CurrentState = Analysis.anExec AndAlso model.Elements.AUModal.T IsNot Nothing Then
 
             ComboBoxModoVibrare.Enabled = True
             ComboBoxModoVibrare.Items.Clear()

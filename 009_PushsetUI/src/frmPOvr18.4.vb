@@ -212,7 +212,7 @@ Partial Public Class frmPOvr18
 
         If ThisSoftware = SoftwareEnum.Sirio Then
             For Each cns As AUStatic In Me.model.Elements.AUStatics
-                If cns.AUAnalysisType = Analysis.AUAnalysisTypeEnum.PushOver Then
+                If cns.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
                     If cns.PushSet Is Nothing Then
                         ' A pushover static analysis without a push set gets one here. It is
                         ' skipped if PushSet or its AUStatic is still Nothing afterwards.

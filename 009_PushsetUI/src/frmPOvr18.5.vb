@@ -56,9 +56,9 @@ Partial Public Class frmPOvr18
 
         ' Force-analysis displacements come first and displacement-analysis steps are appended
         ' after them, so d must be filled in the same order as the shear lists.
-        CurrentPushSet.AUStatic.ForceAnalysis.AnalysisResponse.mjDisp.Item(selJoint.Index).AddDataToAnotherDataList(d)
+        CurrentPushSet.AUStatic.ForceAnalysis.AnalysisResponse.mjDisp(selJoint.Index).AddDataToAnotherDataList(d)
         If CurrentPushSet.AUStatic.DisplacementAnalysis IsNot Nothing AndAlso CurrentPushSet.AUStatic.DisplacementAnalysis.AnalysisResponse IsNot Nothing Then
-            CurrentPushSet.AUStatic.DisplacementAnalysis.AnalysisResponse.mjDisp.Item(selJoint.Index).AddDataToAnotherDataList(d)
+            CurrentPushSet.AUStatic.DisplacementAnalysis.AnalysisResponse.mjDisp(selJoint.Index).AddDataToAnotherDataList(d)
         End If
 
 
@@ -101,7 +101,7 @@ Partial Public Class frmPOvr18
         End If
 
         ' Wall shears are computed on demand the first time they are missing.
-        If CurrentPushSet.AUStatic.ForceAnalysis.AnalysisResponse.VxWall Is Nothing Then _3DOutFile.ProcessAllAnalyses3DJ(CurrentPushSet.model, , )
+        If CurrentPushSet.AUStatic.ForceAnalysis.AnalysisResponse.VxWall Is Nothing Then _3DOutFile.ProcessAllAnalyses3DJ(CurrentPushSet.model, False, True)
         Dim Vxw As New NumericList(CInt(CurrentPushSet.Vb.NumOfData), False)
 
         With CurrentPushSet.AUStatic
@@ -111,11 +111,11 @@ Partial Public Class frmPOvr18
             If .DirectionVector.IsParallel(New Vector3F(1.0!, 0.0!, 0.0!), 0.1) Then
                 If .ForceAnalysis.AnalysisResponse.VxWall IsNot Nothing Then
                     ' ModelIndex counts from 1 while the shear list counts from 0.
-                    .ForceAnalysis.AnalysisResponse.VxWall.Item(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
+                    .ForceAnalysis.AnalysisResponse.VxWall(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
 
                     If .DisplacementAnalysis IsNot Nothing AndAlso .DisplacementAnalysis.AnalysisResponse IsNot Nothing Then
                         If .DisplacementAnalysis.AnalysisResponse.VxWall IsNot Nothing Then
-                            .DisplacementAnalysis.AnalysisResponse.VxWall.Item(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
+                            .DisplacementAnalysis.AnalysisResponse.VxWall(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
                         End If
                     End If
 
@@ -123,11 +123,11 @@ Partial Public Class frmPOvr18
 
             ElseIf .DirectionVector.IsParallel(New Vector3F(0.0!, 1.0!, 0.0!), 0.1) Then
                 If .ForceAnalysis.AnalysisResponse.VyWall IsNot Nothing Then
-                    .ForceAnalysis.AnalysisResponse.VyWall.Item(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
+                    .ForceAnalysis.AnalysisResponse.VyWall(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
 
                     If .DisplacementAnalysis IsNot Nothing AndAlso .DisplacementAnalysis.AnalysisResponse IsNot Nothing Then
                         If .DisplacementAnalysis.AnalysisResponse.VyWall IsNot Nothing Then
-                            .DisplacementAnalysis.AnalysisResponse.VyWall.Item(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
+                            .DisplacementAnalysis.AnalysisResponse.VyWall(w.ModelIndex - 1).AddDataToAnotherDataList(Vxw)
                         End If
                     End If
                 End If
@@ -253,7 +253,7 @@ Partial Public Class frmPOvr18
             ' restored afterwards by position.
             For Each LimitState As LimitState In CurrentPushSet.LimitStates
                 IncludeInReport.Add(LimitState.IncludeInReport)
-                LimitState.IncludeInReport = LimitState.IncludeInReportEnum.ReportOnlyImages
+                LimitState.IncludeInReport = LimitState.IncludeInReportEnum.Both
             Next
 
             Dim frmTab As New ReportLibrary.frmTab2(model, Me, Nothing, Nothing, UserInfo.GeoAddOn, False)
@@ -292,7 +292,7 @@ Partial Public Class frmPOvr18
                 IncludeInReport(IndexPushSet) = New List(Of LimitState.IncludeInReportEnum)
                 For Each LimitState As LimitState In pset.PushSetCollection(IndexPushSet).LimitStates
                     IncludeInReport(IndexPushSet).Add(LimitState.IncludeInReport)
-                    LimitState.IncludeInReport = LimitState.IncludeInReportEnum.ReportOnlyImages
+                    LimitState.IncludeInReport = LimitState.IncludeInReportEnum.Both
                 Next
             Next
 

@@ -19,7 +19,7 @@ Partial Class frmWeight
 	'Non modificarla mediante l'editor del codice.
 	<System.Diagnostics.DebuggerStepThrough()> _
 	Private Sub InitializeComponent()
-		Dim resources As System.Resources.ComponentResourceManager = New System.Resources.ComponentResourceManager(GetType(frmWeight))
+		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmWeight))
 		Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
 		Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
 		Me.DataGridView1 = New System.Windows.Forms.DataGridView()

@@ -16,7 +16,7 @@ Public Class frmWeight
 		Dim n As Integer = 0
 		Me.DataGridView1.Rows.Clear()
 		For Each el As AUStatic In model.Elements.AUStatics
-			If el.AUAnalysisType = Analysis.AUAnalysisTypeEnum.auLinModal OrElse el.AUAnalysisType = Analysis.AUAnalysisTypeEnum.auModal Then
+			If el.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic OrElse el.AUAnalysisType = Analysis.AUAnalysisTypeEnum.Displacement Then
 				el.UpdateWeight()
 				Me.DataGridView1.Rows.Add()
 				Me.DataGridView1.Item(0, n).Value = el.Name
@@ -39,7 +39,7 @@ Public Class frmWeight
 					Me.DataGridView1.Item(3, n).Style.ForeColor = Color.Black
 				Else
 					Me.DataGridView1.Item(2, n).ReadOnly = False
-					Me.DataGridView1.Item(2, n).Value = (el.WeightMode = AUStatic.WeightModeType.masses)
+					Me.DataGridView1.Item(2, n).Value = (el.WeightMode = AUStatic.WeightModeType.AnalysisInitial)
 					' Column 3 is editable only while masses is unchecked.
 					If CType(Me.DataGridView1.Item(2, n).Value, Boolean) Then
 						Me.DataGridView1.Item(2, n).ReadOnly = False
@@ -75,7 +75,7 @@ Public Class frmWeight
 			If Not m Is Nothing Then
 				Dim r As Integer = e.RowIndex
 				If CType(DataGridView1.Item(2, r).Value, Boolean) Then
-					m.SetWeight(AUStatic.WeightModeType.masses, 0)
+					m.SetWeight(AUStatic.WeightModeType.AnalysisInitial, 0)
 					DataGridView1.Item(3, r).Value = UtilBase.FormatStd(m.Weight)
 					DataGridView1.Item(2, r).ReadOnly = False
 					DataGridView1.Item(3, r).ReadOnly = True
@@ -84,7 +84,7 @@ Public Class frmWeight
 				Else
 					' Val reads only the leading number with '.' as decimal separator: "12.5 kN"
 					' gives 12.5, "12,5" gives 12 and "abc" gives 0.
-					m.SetWeight(AUStatic.WeightModeType.weights, Val(DataGridView1.Item(3, r).Value))
+					m.SetWeight(AUStatic.WeightModeType.Assigned, Val(DataGridView1.Item(3, r).Value))
 					DataGridView1.Item(3, r).ReadOnly = False
 					DataGridView1.Item(3, r).Style.BackColor = Color.White
 					DataGridView1.Item(3, r).Style.ForeColor = Color.Black

@@ -47,6 +47,35 @@ namespace mdlr3dm
             return uiToolCreateFrame.Panel1;
         }
 
+        /// <summary>
+        /// Builds what the elastic line shows: a frame of CurrentFormat, its section turned by
+        /// CurrentAngle, between each pair of consecutive points, on the nodes found (or made) at
+        /// those points, in the model's wall 0 like the other free frames. A column format only
+        /// builds vertical members (CheckForColumn tells the user about the others). Nothing is
+        /// built without a format.
+        /// </summary>
+        public override void Completed()
+        {
+            if (CurrentFormat == null) return;
+            bool column = CurrentFormat.FrameType == FrameTemplate.FrameTypeEnum.Column;
+            ElasticLine3D e = Modeller.ElasticLine;
+            Surface w0 = model.Elements.Walls[0];
+            for (int i = 0; i <= e.Points.Count - 2; i++)
+            {
+                BaseLyr.Vector3F a = e.Points[i];
+                BaseLyr.Vector3F b = e.Points[i + 1];
+                if (column && !CheckForColumn(a, b, "creata")) continue;
+                Node n1 = model.Elements.CatchNode(1, a, ModelElementFinder.ToleranceType.Minimum);
+                Node n2 = model.Elements.CatchNode(1, b, ModelElementFinder.ToleranceType.Minimum);
+                if (n1 == n2) continue;
+                Frame f = w0.AddFrame(model.Numberer.GenerateNextFrameId(), n1, n2, null, null, CurrentFormat, -1, 0, 0, null,
+                                      Frame.SectionOrientationEnum.Biased, CurrentAngle, Frame.FrameFunctionEnum.Standard, column,
+                                      TDBDrawingTool.PlumbingType.ColCentre, null, false, true);
+                f.setComputationalNodes2();
+                f.CalculateDirection(null);
+            }
+        }
+
         #region Elastic Line
 
         public override void ElasticLineDrawing(Modeller mdl, ElasticLine3D e)

@@ -228,7 +228,7 @@ namespace ReportLibrary
         /// </summary>
         private IEnumerable<Table> Tables32Combinazioninonsismiche()
         {
-            Regulation reg = _model.GetUsedRegulation();
+            Regulation reg = _model.GetCurrentRegulation();
             if (reg is RegulationITA08 || reg is RegulationITA18 || reg is RegulationEU)
             {
                 Int32 libreriaMAX = 999;
@@ -248,6 +248,44 @@ namespace ReportLibrary
 
                 }
             }
+        }
+
+        /// <summary>
+        /// The non-seismic combinations that the members of material library l (concrete, steel:
+        /// SectionMaterial.IdLibreria) are checked with: one row per load condition of each
+        /// non-seismic analysis, with its combination type and coefficient; the legend lists the
+        /// members. Null when the model has no non-seismic analysis.
+        /// </summary>
+        private Table Tables_Combinazioninonsismiche(int l)
+        {
+            int index = 0;
+            string[] strUnitInTitle = null;
+            string[] strFormatInTitle = null;
+            List<AUStatic> analyses = _model.Elements.AUStatics.Cast<AUStatic>().Where(a => a.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && a.LoadCombination != null).ToList();
+            if (analyses.Count == 0) return null;
+
+            Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 4);
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab95"), 1);
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab97"), 1);
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab98"), 1);
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab99"), 1);
+            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            foreach (AUStatic a in analyses)
+            {
+                foreach (LoadCombinationItem item in a.LoadCombination.Items)
+                {
+                    SetRow(ref table, ref strUnitInTitle, ref index, a.Name);
+                    SetRow(ref table, ref strUnitInTitle, ref index, a.LoadCombination.ToString());
+                    SetRow(ref table, ref strUnitInTitle, ref index, item.Condition != null ? item.Condition.Name : "-");
+                    SetRow(ref table, ref strUnitInTitle, ref index, item.Coefficient, 1, 1, 2);
+                }
+            }
+            table.text = Language.GetFromDictionary("frmTab", "ReportTab114") + " - " + ((SectionMaterial.SectionMaterialType)l).ToString();
+            SetLegend(ref table, rient(2) + string.Join(", ", _model.aste.Where(x => x.materiale?.IdLibreria == l).Select(x => ((StructuralElement)x).Id.ToString())));
+            return table;
         }
 
         private Table Table33Categoriadiesposizione()
@@ -289,7 +327,7 @@ namespace ReportLibrary
                 case WindSettings.ZoneEnum.Zone5:
                     SetRow(ref table, ref strUnitInTitle, ref index, "5");
                     break;
-                case WindSettings.ZoneEnum.ZoneSpeciale:
+                case WindSettings.ZoneEnum.Zone6:
                     // The special zone is written as "6", in sequence between Zone5 and Zone7.
                     SetRow(ref table, ref strUnitInTitle, ref index, "6");
                     break;
@@ -307,16 +345,16 @@ namespace ReportLibrary
             //Categoria di rugosità
             switch (_model.WindSettings.Roughness)
             {
-                case WindSettings.RoughnessEnum.A_coast:
+                case WindSettings.RoughnessEnum.ClassA:
                     SetRow(ref table, ref strUnitInTitle, ref index, "A");
                     break;
-                case WindSettings.RoughnessEnum.B:
+                case WindSettings.RoughnessEnum.ClassB:
                     SetRow(ref table, ref strUnitInTitle, ref index, "B");
                     break;
-                case WindSettings.RoughnessEnum.C:
+                case WindSettings.RoughnessEnum.ClassC:
                     SetRow(ref table, ref strUnitInTitle, ref index, "C");
                     break;
-                case WindSettings.RoughnessEnum.D:
+                case WindSettings.RoughnessEnum.ClassD:
                     SetRow(ref table, ref strUnitInTitle, ref index, "D");
                     break;
             }
@@ -328,19 +366,19 @@ namespace ReportLibrary
             //Categoria di Esposizione
             switch (_model.WindSettings.Exposition)
             {
-                case WindSettings.ExpositionEnum.I:
+                case WindSettings.ExpositionEnum.CatI:
                     SetRow(ref table, ref strUnitInTitle, ref index, "I");
                     break;
-                case WindSettings.ExpositionEnum.II:
+                case WindSettings.ExpositionEnum.CatII:
                     SetRow(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab264")); //"II significativa (sovrastanti ostacoli di ridotte dimensioni)"
                     break;
-                case WindSettings.ExpositionEnum.III:
+                case WindSettings.ExpositionEnum.CatIII:
                     SetRow(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab265")); //"III ordinaria"
                     break;
-                case WindSettings.ExpositionEnum.IV:
+                case WindSettings.ExpositionEnum.CatIV:
                     SetRow(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab266")); // "IV Aree urbane industriali e silvestri circondati ostacoli di grandi dimensioni"
                     break;
-                case WindSettings.ExpositionEnum.V:
+                case WindSettings.ExpositionEnum.CatV:
                     SetRow(ref table, ref strUnitInTitle, ref index, "V");
                     break;
             }

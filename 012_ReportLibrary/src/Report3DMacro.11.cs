@@ -250,7 +250,7 @@ namespace ReportLibrary
             this.SetRow(ref t, ref names, ref i, R.GetTopographicString(), 1, 1);
             // On flat terrain H and H_opera are replaced by "-", but the two cells are still
             // written so that St stays in the last column.
-            if (R.TopographicCondition == RegulationEU.TopographicConditionType.pianeggiante)
+            if (R.TopographicCondition == RegulationEU.TopographicConditionType.T1)
             {
                 this.SetRow(ref t, ref names, ref i, "-", 1, 1);
                 this.SetRow(ref t, ref names, ref i, "-", 1, 1);
@@ -433,7 +433,7 @@ namespace ReportLibrary
             AUModal a = _model.Elements.AUModal;
 
             int nm = a.GetNumModes();
-            if (a.CurrentState == Analysis.StateIdentifier.OK || a.CurrentState == Analysis.StateIdentifier.Warning)
+            if (a.CurrentState == Analysis.anExec || a.CurrentState == Analysis.anIncomplete)
             {
                 if (nm > 0)
                 {

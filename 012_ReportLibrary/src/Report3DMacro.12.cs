@@ -23,7 +23,7 @@ namespace ReportLibrary
 
             // Modes are reported only when the modal analysis is DONE or READY. In any other state
             // the table comes back with headers but no columns or rows.
-            if (ModalMod.CurrentState == Analysis.State.DONE | ModalMod.CurrentState == Analysis.State.READY)
+            if (ModalMod.CurrentState == Analysis.anExec | ModalMod.CurrentState == Analysis.anIncomplete)
             {
 
                 if (numModes > 0)
@@ -140,7 +140,7 @@ namespace ReportLibrary
             {
                 // This condition must stay the same as the one in the filling loop. Otherwise the
                 // early return and the rows written would disagree.
-                if (staticm.IsMultimodal() && staticm.CurrentState == Analysis.State.DONE | staticm.CurrentState == Analysis.State.READY)
+                if (staticm.IsMultimodal() && staticm.CurrentState == Analysis.anExec | staticm.CurrentState == Analysis.anIncomplete)
                 {
                     MulticaseNum = MulticaseNum + 1;
                 }
@@ -183,7 +183,7 @@ namespace ReportLibrary
 
                 foreach (_3DMCore.AUStatic staticm in _model.Elements.AUStatics)
                 {
-                    if (staticm.IsMultimodal() && staticm.CurrentState == Analysis.State.DONE | staticm.CurrentState == Analysis.State.READY)
+                    if (staticm.IsMultimodal() && staticm.CurrentState == Analysis.anExec | staticm.CurrentState == Analysis.anIncomplete)
                     {
                         // The modal results and this analysis's multimodal results are both
                         // reloaded for every qualifying analysis, before their arrays are read.
@@ -229,7 +229,7 @@ namespace ReportLibrary
                             // use the X shares and Y1/Y2 use the Y shares, each with its own
                             // running total up to mode ii.
                             sumPaMaPer = 0;
-                            if (staticm.Direction == AUStatic.DirectionType.X1 | staticm.Direction == AUStatic.DirectionType.X2)
+                            if (staticm.Direction == AUStatic.DirectionType.PositiveX | staticm.Direction == AUStatic.DirectionType.NegativeX)
                             {
                                 this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -2, showexp: false), 1, 1);
                                 var ForLoopTo1 = ii;
@@ -238,7 +238,7 @@ namespace ReportLibrary
                                     sumPaMaPer = sumPaMaPer + ModalMod.ParticipatingMassPercentX[jj];
                                 }
                             }
-                            else if (staticm.Direction == AUStatic.DirectionType.Y1 | staticm.Direction == AUStatic.DirectionType.Y2)
+                            else if (staticm.Direction == AUStatic.DirectionType.PositiveY | staticm.Direction == AUStatic.DirectionType.NegativeY)
                             {
                                 this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -2, showexp: false), 1, 1);
                                 var ForLoopTo2 = ii;

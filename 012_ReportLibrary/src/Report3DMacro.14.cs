@@ -241,8 +241,8 @@ namespace ReportLibrary
 
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);//descrizione 
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww),ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPermill);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfMiniPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfMiniPure);
+                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
                 AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
                 AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
@@ -400,8 +400,8 @@ namespace ReportLibrary
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "V", ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M", ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPermill);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfMiniPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfMiniPure);
+                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
                     AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);

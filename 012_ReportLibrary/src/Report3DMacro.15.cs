@@ -66,7 +66,7 @@ namespace ReportLibrary
                 {
                     switch (terreno.modelGeo.CalcoloCedCD)
                     {
-                        case ModelGeo.CalcoloCedCDEnum.Cedimenti:
+                        case ModelGeo.CalcoloCedCDEnum.Schmertmann:
 
                             // Direct-modulus method: E, ν and OCR are filled, and the three cells
                             // of the blow-count method are "ND".
@@ -89,7 +89,7 @@ namespace ReportLibrary
                         // Blow-count method: the first three cells (E, ν, OCR) are "ND", then Nspt
                         // and two localized text cells. This makes six, the same as the other
                         // case.
-                        case ModelGeo.CalcoloCedCDEnum.NumeroColpi:
+                        case ModelGeo.CalcoloCedCDEnum.BurlandBurbidge:
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
@@ -131,7 +131,7 @@ namespace ReportLibrary
                 {
                     switch (terreno.modelGeo.CalcoloCedCND)
                     {
-                        case ModelGeo.CalcoloCedCNDEnum.Cedimenti:
+                        case ModelGeo.CalcoloCedCNDEnum.Edometrico:
                             // Only Eed is used by this method; the remaining four cells are "ND".
                             SetRow(ref table, ref Headers, ref PrecisionDefault, terreno.Eed);
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
@@ -139,7 +139,7 @@ namespace ReportLibrary
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
                             break;
-                        case ModelGeo.CalcoloCedCNDEnum.Metodo2:
+                        case ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum:
                             // Eed, Eu and the Askempton value are filled; the two cells read by
                             // Metodo3 are "ND".
                             SetRow(ref table, ref Headers, ref PrecisionDefault, terreno.Eed);
@@ -148,7 +148,7 @@ namespace ReportLibrary
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
                             SetRow(ref table, ref Headers, ref PrecisionDefault, "ND");
                             break;
-                        case ModelGeo.CalcoloCedCNDEnum.Metodo3:
+                        case ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock:
                             // Eed plus the two PS settlement values, which sit in the last two
                             // columns. The Eu and Askempton cells are "ND".
                             SetRow(ref table, ref Headers, ref PrecisionDefault, terreno.Eed);

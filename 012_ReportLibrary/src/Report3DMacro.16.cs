@@ -124,12 +124,12 @@ namespace ReportLibrary
 						// Edometric fills only Ed. SPT fills Nspt and the BBc code instead.
 						switch (this._ModelGeo.CalcoloCedCD)
 						{
-						case _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Edometrico:
+						case _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Schmertmann:
 							this.SetRow(ref table, ref array, ref num, terreno.E, 1, 1, 2, "", 0, 0);
 							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							break;
-						case _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.SPT:
+						case _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.BurlandBurbidge:
 							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							this.SetRow(ref table, ref array, ref num, terreno.Nspt, 1, 1, 2, "", 0, 0);
 							// BBc code: 1 when the sand flag is set, 2 for gravel, and 0
@@ -164,8 +164,8 @@ namespace ReportLibrary
 					bool cnd_SLE = terreno.CND_SLE;
 					if (cnd_SLE)
 					{
-						// Eed is written for every method. Eu is written only with Edometrico_Eu,
-						// and the two Skempton ratios only with Skempton.
+						// Eed is written for every method. Eu is written only with SkemptonBjerrum,
+						// and the two Padfield-Sharrock ratios only with PadfieldSharrock.
 						switch (this._ModelGeo.CalcoloCedCND)
 						{
 						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico:
@@ -176,13 +176,13 @@ namespace ReportLibrary
 							// `continue` moves to the next soil. It is safe here only because
 							// these four cells are the last ones in the row.
 							continue;
-						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico_Eu:
+						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum:
 							this.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
 							this.SetRow(ref table, ref array, ref num, terreno.Eu, 1, 1, 2, "", 0, 0);
 							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							continue;
-						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Skempton:
+						case _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock:
 							this.SetRow(ref table, ref array, ref num, terreno.Eed, 1, 1, 2, "", 0, 0);
 							this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 							this.SetRow(ref table, ref array, ref num, terreno.PSCedIniziale, 1, 1, 2, "", 0, 0);
@@ -226,14 +226,14 @@ namespace ReportLibrary
 					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg130"), null, true);
 					// Only the legend line for the active CD settlement method is added, matching
 					// the cells filled in the rows.
-					bool flag4 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Edometrico;
+					bool flag4 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Schmertmann;
 					if (flag4)
 					{
 						this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg131"), null, false);
 					}
 					else
 					{
-						bool flag5 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.SPT;
+						bool flag5 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.BurlandBurbidge;
 						if (flag5)
 						{
 							this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg132"), null, false);
@@ -247,7 +247,7 @@ namespace ReportLibrary
 					this.SetLegend(ref table, this.rient(6) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg138"), null, false);
 					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg139"), null, true);
 					// The same applies to the CND method: one legend line is added for Edometrico,
-					// Edometrico_Eu or Skempton.
+					// SkemptonBjerrum or PadfieldSharrock.
 					bool flag6 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico;
 					if (flag6)
 					{
@@ -255,14 +255,14 @@ namespace ReportLibrary
 					}
 					else
 					{
-						bool flag7 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico_Eu;
+						bool flag7 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum;
 						if (flag7)
 						{
 							this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg141"), null, false);
 						}
 						else
 						{
-							bool flag8 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Skempton;
+							bool flag8 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock;
 							if (flag8)
 							{
 								this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg142"), null, false);
@@ -467,7 +467,7 @@ namespace ReportLibrary
 								this.SetRow(ref table3, ref array, ref num, datiFondazione.beta, 1, 1, 2, "", 0, 0);
 								// Rigid foundations are marked "FR". Every other foundation type
 								// is marked "FD".
-								bool flag17 = datiFondazione.TypeFoundation == _3DMGeoCore.ModelGeo.TypeFoundationEnum.Rigid;
+								bool flag17 = datiFondazione.TypeFoundation == _3DMGeoCore.ModelGeo.TypeFoundationEnum.Rigido;
 								if (flag17)
 								{
 									this.SetRow(ref table3, ref array, ref num, "FR", 1, 1, 0, 0);

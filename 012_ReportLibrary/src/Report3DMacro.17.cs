@@ -626,15 +626,15 @@ namespace ReportLibrary
                 // Iz, R0, w0), and non-linear uses 9 (Eu, w0, no Iz). Any other method leaves nCol
                 // at 0.
                 int nCol = 0;
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                 {
                     nCol = 10;
                 }
-                else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
                     nCol = 11;
                 }
-                else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
                     nCol = 9;
                 }
@@ -650,7 +650,7 @@ namespace ReportLibrary
                 // The header, unit and cell branches all test the method with the same conditions
                 // in the same order. Changing one branch without the others breaks column
                 // alignment.
-                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
                     AddMainColumn(ref SLE, ref row, ref col, "E");
                 }
@@ -658,15 +658,15 @@ namespace ReportLibrary
                 {
                     AddMainColumn(ref SLE, ref row, ref col, "E" + Sub("u"));
                 }
-                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
                     AddMainColumn(ref SLE, ref row, ref col, "I" + Sub("z"));
                 }
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
                     AddMainColumn(ref SLE, ref row, ref col, "R" + Sub("0"));
                 }
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                 {
                     AddMainColumn(ref SLE, ref row, ref col, "w");
                 }
@@ -682,11 +682,11 @@ namespace ReportLibrary
                 AddColumn(ref SLE, ref row, ref col, "", ref proper);
                 AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
                 AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
                     AddColumn(ref SLE, ref row, ref col, "", ref proper);
                 }
-                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
                     AddColumn(ref SLE, ref row, ref col, "", ref proper);
                 }
@@ -724,7 +724,7 @@ namespace ReportLibrary
                                 SetRow(ref SLE, ref row, ref col, i.p, iSup, 1);
                                 SetRow(ref SLE, ref row, ref col, i.Posizione, iSup, 1);
                                 SetRow(ref SLE, ref row, ref col, i.Dz[j]);
-                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.E[j]);
                                 }
@@ -732,15 +732,15 @@ namespace ReportLibrary
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.Eu[j]);
                                 }
-                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.Iz[j]);
                                 }
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.R0[j]);
                                 }
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.W_strato[j]);
                                 }
@@ -758,7 +758,7 @@ namespace ReportLibrary
                                 SetRow(ref SLE, ref row, ref col, "@");
                                 SetRow(ref SLE, ref row, ref col, "@");
                                 SetRow(ref SLE, ref row, ref col, i.Dz[j]);
-                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.E[j]);
                                 }
@@ -766,15 +766,15 @@ namespace ReportLibrary
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.Eu[j]);
                                 }
-                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.Iz[j]);
                                 }
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.R0[j]);
                                 }
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.W_strato[j]);
                                 }
@@ -785,7 +785,7 @@ namespace ReportLibrary
                             }
                             else
                             {
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
                                     // In the standard method nCol is 10, so a span of 9 equals
                                     // nCol - 1 and leaves the last cell for the total.
@@ -805,15 +805,15 @@ namespace ReportLibrary
                                 SetRow(ref SLE, ref row, ref col, "@");
                                 SetRow(ref SLE, ref row, ref col, "@");
                                 SetRow(ref SLE, ref row, ref col, "@");
-                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                                if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
                                     SetRow(ref SLE, ref row, ref col, "@");
                                 }
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
                                     SetRow(ref SLE, ref row, ref col, "@");
                                 }
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
                                     SetRow(ref SLE, ref row, ref col, i.W);
                                 }
@@ -833,15 +833,15 @@ namespace ReportLibrary
                 if (SLE != null)
                 {
                     //** AGGIUNGO LEGENDA
-                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                     {
                         SLE.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg637");
                     }
-                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                     {
                         SLE.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg674");
                     }
-                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                     {
                         SLE.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg721");
                     }
@@ -855,7 +855,7 @@ namespace ReportLibrary
                     SetLegend(ref SLE, rient(4) + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg647"));
                     SetLegend(ref SLE, rient(4) + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg648"));
                     SetLegend(ref SLE, rient(2) + "Δ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg649"));
-                    if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                    if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                     {
                         SetLegend(ref SLE, rient(2) + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg650"));
                     }
@@ -863,15 +863,15 @@ namespace ReportLibrary
                     {
                         SetLegend(ref SLE, rient(2) + "E" + Sub("u") + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg735"));
                     }
-                    if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                    if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                     {
                         SetLegend(ref SLE, rient(2) + "I" + Sub("z") + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg651"));
                     }
-                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                     {
                         SetLegend(ref SLE, rient(2) + "R" + Sub("0") + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg689"));
                     }
-                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_Standard)
+                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                     {
                         SetLegend(ref SLE, rient(2) + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg652"));
                     }
@@ -890,11 +890,11 @@ namespace ReportLibrary
             {
                 // Consolidation uses 11 columns (adds Iz and Rc). Non-linear uses 9.
                 int nCol = 0;
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
                     nCol = 11;
                 }
-                else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
                     nCol = 9;
                 }
@@ -908,7 +908,7 @@ namespace ReportLibrary
                 AddMainColumn(ref SLEC, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg803"));
                 AddMainColumn(ref SLEC, ref row, ref col, "Δz");
                 AddMainColumn(ref SLEC, ref row, ref col, "E" + Sub("ed"));
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
                     AddMainColumn(ref SLEC, ref row, ref col, "I" + Sub("z"));
                     AddMainColumn(ref SLEC, ref row, ref col, "R" + Sub("c"));
@@ -922,7 +922,7 @@ namespace ReportLibrary
                 AddColumn(ref SLEC, ref row, ref col, "", ref proper);
                 AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
                 AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
                     AddColumn(ref SLEC, ref row, ref col, "", ref proper);
                     AddColumn(ref SLEC, ref row, ref col, "", ref proper);
@@ -955,7 +955,7 @@ namespace ReportLibrary
                                 SetRow(ref SLEC, ref row, ref col, i.Posizione, iSup, 1);
                                 SetRow(ref SLEC, ref row, ref col, i.Dz[j]);
                                 SetRow(ref SLEC, ref row, ref col, i.E[j]);
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
                                     SetRow(ref SLEC, ref row, ref col, i.Iz[j]);
                                     SetRow(ref SLEC, ref row, ref col, i.Rc[j]);
@@ -972,7 +972,7 @@ namespace ReportLibrary
                                 SetRow(ref SLEC, ref row, ref col, "@");
                                 SetRow(ref SLEC, ref row, ref col, i.Dz[j]);
                                 SetRow(ref SLEC, ref row, ref col, i.E[j]);
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
                                     SetRow(ref SLEC, ref row, ref col, i.Iz[j]);
                                     SetRow(ref SLEC, ref row, ref col, i.Rc[j]);
@@ -991,7 +991,7 @@ namespace ReportLibrary
                                 SetRow(ref SLEC, ref row, ref col, "@");
                                 SetRow(ref SLEC, ref row, ref col, "@");
                                 SetRow(ref SLEC, ref row, ref col, "@");
-                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                                if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
                                     SetRow(ref SLEC, ref row, ref col, "@");
                                     SetRow(ref SLEC, ref row, ref col, "@");
@@ -1006,11 +1006,11 @@ namespace ReportLibrary
                 if (SLEC != null)
                 {
                     //** AGGIUNGO LEGENDA
-                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                     {
                         SLEC.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg763");
                     }
-                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                     {
                         SLEC.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg808");
                     }
@@ -1025,7 +1025,7 @@ namespace ReportLibrary
                     SetLegend(ref SLEC, rient(4) + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg774"));
                     SetLegend(ref SLEC, rient(2) + "Δ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg775"));
                     SetLegend(ref SLEC, rient(2) + "E" + Sub("ed") + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg776"));
-                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                     {
                         SetLegend(ref SLEC, rient(2) + "I" + Sub("z") + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg777"));
                         SetLegend(ref SLEC, rient(2) + "R" + Sub("c") + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg779"));
@@ -1082,11 +1082,11 @@ namespace ReportLibrary
                 if (SLE != null)
                 {
                     //** AGGIUNGO LEGENDA
-                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_di_Condolidazione)
+                    if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                     {
                         SLE.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg850");
                     }
-                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Analisi_non_Lineare)
+                    else if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                     {
                         SLE.text = Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg895");
                     }

@@ -188,16 +188,16 @@ namespace ReportLibrary
                                                     else
                                                         switch (OOPStressChecker.Result.Result)
                                                         {
-                                                            case OOPStressCheckResult.CheckResultEnum.Accepted:
+                                                            case OOPStressCheckResult.CheckResultEnum.Satisfied:
                                                                 SetRow(ref t, ref adws, ref j, "OK");
                                                                 break;
-                                                            case OOPStressCheckResult.CheckResultEnum.Unfeasible:
+                                                            case OOPStressCheckResult.CheckResultEnum.NoForce:
                                                                 SetRow(ref t, ref adws, ref j, "NF");
                                                                 break;
-                                                            case OOPStressCheckResult.CheckResultEnum.Refused:
+                                                            case OOPStressCheckResult.CheckResultEnum.NotSatisfiedSlendernessAndExcentricity:
                                                                 SetRow(ref t, ref adws, ref j, "EX");
                                                                 break;
-                                                            case OOPStressCheckResult.CheckResultEnum.Rejected:
+                                                            case OOPStressCheckResult.CheckResultEnum.NotSatisfied:
                                                                 SetRow(ref t, ref adws, ref j, "NO");
                                                                 break;
                                                         }
@@ -262,7 +262,7 @@ namespace ReportLibrary
         /// </summary>
         private Image ImageNADZONE()
         {
-            if (reg.Type() != Regulation.RegulationType.RV2007)
+            if (reg.Type() != Regulation.RegulationType.EU)
                 return null;
             else
             {
@@ -351,7 +351,7 @@ namespace ReportLibrary
         /// </summary>
         private IEnumerable<Image> ImagesMODELPLANSFIGURES()
         {
-            int ND = _model.Elements.Floors.CountLevels();
+            int ND = _model.Levels.Count;
             var actualindex = 0;
             if (ND == 0)
             {
@@ -364,7 +364,7 @@ namespace ReportLibrary
                 if (File.Exists(BaseMain.ReportTempFolder + urlMODELPLAN))
                 {
                     // Under RV2007 the caption adds the CM text of the floor at that level.
-                    yield return AddImageAndCaption(urlMODELPLAN, Language.GetFromDictionary("frmTab", "ReportImg31") + "" + actualindex + (reg.Type() == Regulation.RegulationType.RV2007 ? " (" + ((RegulationEU)reg).GetCMString((Floor)_model.Elements.Floors.GetFromLevel(i), true) + ")" : ""));
+                    yield return AddImageAndCaption(urlMODELPLAN, Language.GetFromDictionary("frmTab", "ReportImg31") + "" + actualindex + (reg.Type() == Regulation.RegulationType.EU ? " (" + ((RegulationEU)reg).GetCMString(_model.Levels[i], true) + ")" : ""));
                 }
             }
         }
@@ -372,7 +372,7 @@ namespace ReportLibrary
         private IEnumerable<Image> ImagesMODELPLANSLOADSFIGURES()
         {
 
-            int ND = _model.Elements.Floors.CountLevels();
+            int ND = _model.Levels.Count;
             // Levels are walked from top to bottom. The caption number is one less than the file
             // number: with ND = 3, MODELLOAD3 is captioned 2 and MODELLOAD1 is captioned 0.
             var actualindex = ND;
@@ -386,7 +386,7 @@ namespace ReportLibrary
                 string urlMODELLOAD = "MODELLOAD" + (i + 1) + ".bmp";
                 if (File.Exists(BaseMain.ReportTempFolder + urlMODELLOAD))
                 {
-                    yield return AddImageAndCaption(urlMODELLOAD, Language.GetFromDictionary("frmTab", "ReportImg37") + "" + actualindex + (reg.Type() == Regulation.RegulationType.RV2007 ? " (" + ((RegulationEU)reg).GetCMString((Floor)_model.Elements.Floors.GetFromLevel(i), true) + ")" : ""));
+                    yield return AddImageAndCaption(urlMODELLOAD, Language.GetFromDictionary("frmTab", "ReportImg37") + "" + actualindex + (reg.Type() == Regulation.RegulationType.EU ? " (" + ((RegulationEU)reg).GetCMString(_model.Levels[i], true) + ")" : ""));
                 }
             }
         }
@@ -397,17 +397,17 @@ namespace ReportLibrary
 
         private IEnumerable<Image> ImagesMODELWALLSFIGURES()
         {
-            return addImageModelWalls(Wall.WallBitmapTypeEnum.WallNormal);
+            return addImageModelWalls(Wall.WallBitmapTypeEnum.Standard);
         }
 
         private IEnumerable<Image> ImagesMODELWALLSFORMATSFIGURES()
         {
-            return addImageModelWalls(Wall.WallBitmapTypeEnum.WallFormats);
+            return addImageModelWalls(Wall.WallBitmapTypeEnum.Formats);
         }
 
         private IEnumerable<Image> ImagesMODELWALLSCAMFIGURES()
         {
-            return addImageModelWalls(Wall.WallBitmapTypeEnum.WallCam);
+            return addImageModelWalls(Wall.WallBitmapTypeEnum.CAM);
         }
 
         /// <summary>
@@ -419,9 +419,9 @@ namespace ReportLibrary
         {
             foreach (Surface sup in _model.Elements.Walls)
             {
-                if (sup.Visible)
+                if (sup.Show)
                 {
-                    if (type == Wall.WallBitmapTypeEnum.WallNormal && _model.OptBackupSettings.GeneratePdf)
+                    if (type == Wall.WallBitmapTypeEnum.Standard && _model.OptBackupSettings.GeneratePdf)
                     {
 
                         // Name prefixes choose the bitmap file prefix. The order matters because
@@ -430,35 +430,35 @@ namespace ReportLibrary
                         {
                             // Structural is forced on only while the bitmap is drawn, then
                             // restored to the wall's own value.
-                            bool _structural = ((Wall)sup).Structural;
-                            ((Wall)sup).Structural = true;
-                            // A numeric UserID1 is prefixed with "0" ("7" becomes "07").
+                            bool _structural = ((Wall)sup).IncludeInCalculation;
+                            ((Wall)sup).IncludeInCalculation = true;
+                            // A numeric wall id is prefixed with "0" ("7" becomes "07").
                             // Non-numeric ids are used as they are, and an empty or null id
                             // becomes "NoNumberID".
-                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : "NoNumberID")), false, false, type);
-                            ((Wall)sup).Structural = _structural;
+                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : "NoNumberID")), false, false, type);
+                            ((Wall)sup).IncludeInCalculation = _structural;
                         }
                         else if (sup.ElementName().StartsWith("Muro di", false, null))
-                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_SLMSS" + ((((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : "NoNumberID")), false, false, type);
+                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_SLMSS" + ((sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : "NoNumberID")), false, false, type);
                         else if (sup.ElementName().StartsWith("Muro", false, null))
-                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_SLM" + ((((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : "NoNumberID")), false, false, type);
+                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_SLM" + ((sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : "NoNumberID")), false, false, type);
                         else
-                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : ((3) + "NoNumberID"))), false, false, type);
+                            sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : ((3) + "NoNumberID"))), false, false, type);
                         
-                        yield return AddImageAndCaption(String.Format("Wall_{0}.bmp", (((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : "NoNumberID")), sup.ElementName());
+                        yield return AddImageAndCaption(String.Format("Wall_{0}.bmp", (sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : "NoNumberID")), sup.ElementName());
 
                     }
-                    if ((type == Wall.WallBitmapTypeEnum.WallFormats && _model.OptBackupSettings.GeneratePdf))
+                    if ((type == Wall.WallBitmapTypeEnum.Formats && _model.OptBackupSettings.GeneratePdf))
                     {
-                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : ((3) + "NoNumberID"))), false, false, type);
+                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : ((3) + "NoNumberID"))), false, false, type);
 
-                        yield return AddImageAndCaption(String.Format("Wall_{0}_f.bmp", (((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : "NoNumberID")), sup.ElementName());
+                        yield return AddImageAndCaption(String.Format("Wall_{0}_f.bmp", (sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : "NoNumberID")), sup.ElementName());
                     }
-                    if ((type == Wall.WallBitmapTypeEnum.WallCam && _model.OptBackupSettings.GeneratePdf_Cam))
+                    if ((type == Wall.WallBitmapTypeEnum.CAM && _model.OptBackupSettings.GeneratePdf_Cam))
                     {
-                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : ((3) + "NoNumberID"))), false, false, type);
+                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : ((3) + "NoNumberID"))), false, false, type);
 
-                        yield return AddImageAndCaption(String.Format("Wall_{0}_cam.bmp", (((_3DMCore.Element)sup).UserID1 != null && ((_3DMCore.Element)sup).UserID1 != "" ? ((int.TryParse(((_3DMCore.Element)sup).UserID1, out _)) ? "0" + ((_3DMCore.Element)sup).UserID1 : ((_3DMCore.Element)sup).UserID1) : "NoNumberID")), sup.ElementName());
+                        yield return AddImageAndCaption(String.Format("Wall_{0}_cam.bmp", (sup.Id.ToString() != null && sup.Id.ToString() != "" ? ((int.TryParse(sup.Id.ToString(), out _)) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : "NoNumberID")), sup.ElementName());
                     }
                 }
             }
@@ -467,24 +467,24 @@ namespace ReportLibrary
         #region DEFORMED ELEMENTS plz 
         /// <summary>
         /// Draws and yields the deformed shape of each visible wall. The file name follows the same
-        /// "0" prefix rule for numeric UserID1, with a localized "User" text when the id is
+        /// "0" prefix rule for numeric wall ids, with a localized "User" text when the id is
         /// missing.
         /// </summary>
         private IEnumerable<Image> ImagesWALLSDEFORMEDFIGURES()
         {
             foreach (Wall sup in _model.Elements.Walls)
             {
-                if (sup.Visible)
+                if (sup.Show)
                 {
                     if (sup.ElementName().StartsWith("SL", false, null))
-                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Deformed_Wall_" + ((sup.UserID1 != null && sup.UserID1 != "") ? (int.TryParse(sup.UserID1, out _) ? "0" + sup.UserID1 : sup.UserID1) : ("User" + "NoNumberID")), false, false, Wall.WallBitmapTypeEnum.WallDeformed);
+                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Deformed_Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "") ? (int.TryParse(sup.Id.ToString(), out _) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : ("User" + "NoNumberID")), false, false, Wall.WallBitmapTypeEnum.WallDeformed);
                     else if (sup.ElementName().StartsWith("Muro di"))
                         sup.CreateBitmap(BaseMain.ReportTempFolder + "Deformed_Wall_" +
-                            ((sup.UserID1 != null && sup.UserID1 != "") ? (int.TryParse(sup.UserID1, out _) ? "0" + sup.UserID1 : sup.UserID1) : (Language.GetFromDictionary("frmElementVaults", "User") + "NoNumberID")), false, false, Wall.WallBitmapTypeEnum.WallDeformed);
+                            ((sup.Id.ToString() != null && sup.Id.ToString() != "") ? (int.TryParse(sup.Id.ToString(), out _) ? "0" + sup.Id.ToString() : sup.Id.ToString()) : (Language.GetFromDictionary("frmElementVaults", "User") + "NoNumberID")), false, false, Wall.WallBitmapTypeEnum.WallDeformed);
                     else
-                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Deformed_Wall_" + ((sup.UserID1 != null && sup.UserID1 != "") ? (int.TryParse(sup.UserID1, out _) ? ("0" + sup.UserID1) : sup.UserID1) : (Language.GetFromDictionary("frmElementVaults", "User") + "NoNumberID")), false, false, Wall.WallBitmapTypeEnum.WallDeformed);
+                        sup.CreateBitmap(BaseMain.ReportTempFolder + "Deformed_Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "") ? (int.TryParse(sup.Id.ToString(), out _) ? ("0" + sup.Id.ToString()) : sup.Id.ToString()) : (Language.GetFromDictionary("frmElementVaults", "User") + "NoNumberID")), false, false, Wall.WallBitmapTypeEnum.WallDeformed);
 
-                    yield return AddImageAndCaption("Deformed_Wall_" + ((sup.UserID1 != null && sup.UserID1 != "") ? (int.TryParse(sup.UserID1, out _) ? ("0" + sup.UserID1) : sup.UserID1) : (Language.GetFromDictionary("frmElementVaults", "User") + "NoNumberID")) + ".bmp", sup.ElementName());
+                    yield return AddImageAndCaption("Deformed_Wall_" + ((sup.Id.ToString() != null && sup.Id.ToString() != "") ? (int.TryParse(sup.Id.ToString(), out _) ? ("0" + sup.Id.ToString()) : sup.Id.ToString()) : (Language.GetFromDictionary("frmElementVaults", "User") + "NoNumberID")) + ".bmp", sup.ElementName());
 
                     // The control point oscillation bitmap is drawn only for walls whose name ends
                     // in "(1)", when control points exist and CU is below 1. This needs reg to be
@@ -492,7 +492,7 @@ namespace ReportLibrary
                     if (_model.GetControlPointPoints(sup) != null && _model.ControlPointsR1 != null
                         && sup.ElementName().EndsWith("(1)")
                         &&
-                        ((RegulationEU)reg).CU < 1)
+                        ((RegulationEU)reg).Cu < 1)
                         //ControlPoints Oscillation (1-2-3) - Push Pull
                         sup.CreateControlPointsOscillationBitmap(BaseMain.ReportTempFolder + "Wall_OscControlPoints_", _model.GetControlPointPoints(sup), _model.ControlPointsR1[0], _model.ControlPointsU, false);
                 }
@@ -527,8 +527,8 @@ namespace ReportLibrary
                     // When this flag is true, the oscillation captions omit their appended text.
                     // It requires masonry structure type 0 or 3, option 0 for the PGA setting, and
                     // at least one SAP pushover.
-                    var typePostfix = (((RegulationEU)reg).TypeOfStructure == 0/*Muratura*/ ||
-                                       ((RegulationEU)reg).TypeOfStructure == 3/*Masonry*/) && ((RegulationEU)reg).OptionSamePGA == 0/*Tutti uguali*/ &&
+                    var typePostfix = ((int)_model.BuildingStructure == 0/*Muratura*/ ||
+                                       (int)_model.BuildingStructure == 3/*Masonry*/) && ((RegulationEU)reg).OptionSamePGA == 0/*Tutti uguali*/ &&
                                       _model.OOPMechanisms.Any(op => op.AnalysisType == OOPAnalysisType.Pushover_SAP);
                     
                     if (_model.OOPMechanisms.Any(op => op.AnalysisType == OOPAnalysisType.Pushover_SAP))
@@ -573,7 +573,7 @@ namespace ReportLibrary
                         firstPath = false;
                         yield return AddImage(BaseMain.ReportTempFolder + "KinematicSAGOscill.bmp", 1, -1);
                         yield return AddImage(BaseMain.ReportTempFolder + "KinematicSAGMonotone.bmp", 1, -1);
-                        if (((RegulationEU)reg).TypeOfStructure == 0/*Muratura*/)
+                        if ((int)_model.BuildingStructure == 0/*Muratura*/)
                         {
                             yield return AddImage(BaseMain.ReportTempFolder + "TranslationalSAPP.bmp", 1, -1);
                             yield return AddImage(BaseMain.ReportTempFolder + "TranslationalU.bmp", 1, -1);
@@ -596,9 +596,9 @@ namespace ReportLibrary
         {
             foreach (LimitStateDefinition ls in reg.LimitStateDefinitions)
             {
-                if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.NotViolated)
+                if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLV)
                     return (AddImageAndCaption("kin_plan_1.bmp", Language.GetFromDictionary("frmTab", "ReportImg39")));
-                else if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.Violated)
+                else if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLC)
                     return (AddImageAndCaption("kin_plan_1.bmp", Language.GetFromDictionary("frmTab", "ReportImg41")));
             }
 
@@ -613,10 +613,10 @@ namespace ReportLibrary
             // limit states are never reached.
             foreach (LimitStateDefinition ls in reg.LimitStateDefinitions)
             {
-                if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.NotViolated)
+                if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLV)
                     yield return AddImageAndCaption("kin_plan_1.bmp", Language.GetFromDictionary("frmTab", "ReportImg39"));
                 else
-                    if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.Violated)
+                    if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLC)
                     yield return AddImageAndCaption("kin_plan_1.bmp", Language.GetFromDictionary("frmTab", "ReportImg41"));
                 else break; //questo break serve in caso di controllo vulnerabilità. il secondo LS non è selezionato
             }
@@ -626,7 +626,7 @@ namespace ReportLibrary
         private IEnumerable<Image> ImagesKINEMATICSPLANSLDFIGURES()
         {
             foreach (LimitStateDefinition ls in reg.LimitStateDefinitions)
-                foreach (var kinImg in ImagesKINEMATICSPLANSLDFIGURES(ls.ID))
+                foreach (var kinImg in ImagesKINEMATICSPLANSLDFIGURES(ls.Index))
                 {
                     yield return kinImg;
                 }
@@ -640,8 +640,8 @@ namespace ReportLibrary
         private IEnumerable<Image> ImagesKINEMATICSPLANSLDFIGURES(int limitStateId)
         {
             {
-                int[] shownLimitState1 = new[] { (int)LimitStateDefinition.OutOfPlaneRoleEnum.Violated };
-                int[] shownLimitState0 = new[] { (int)LimitStateDefinition.OutOfPlaneRoleEnum.NotViolated };
+                int[] shownLimitState1 = new[] { (int)LimitStateDefinition.OutOfPlaneRoleEnum.SLC };
+                int[] shownLimitState0 = new[] { (int)LimitStateDefinition.OutOfPlaneRoleEnum.SLV };
 
                 // With one level, a figure is produced when the file exists, and a second figure
                 // may follow based on visibility. That second figure reuses the same file.
@@ -651,7 +651,7 @@ namespace ReportLibrary
                     level.addObjectOpt("ls", ((LimitStateDefinition)reg.LimitStateDefinitions[limitStateId]).OutOfPlaneRole);
                     string imgFile = "kin_plan_" + level.ItalianCode + "_" + ((LimitStateDefinition)reg.LimitStateDefinitions[limitStateId]).OutOfPlaneRole + ".bmp";
                     if (File.Exists(BaseMain.ReportTempFolder + imgFile))
-                        yield return AddImageAndCaption(imgFile, level.ItalianCode + (((LimitStateDefinition)reg.LimitStateDefinitions[limitStateId]).OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.NotViolated ? Language.GetFromDictionary("frmTab", "ReportImg40").Remove(0, 2) : Language.GetFromDictionary("frmTab", "ReportImg42").Remove(0, 2)));
+                        yield return AddImageAndCaption(imgFile, level.ItalianCode + (((LimitStateDefinition)reg.LimitStateDefinitions[limitStateId]).OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLV ? Language.GetFromDictionary("frmTab", "ReportImg40").Remove(0, 2) : Language.GetFromDictionary("frmTab", "ReportImg42").Remove(0, 2)));
                     if (level.IsVisible(shownLimitState1)) yield return AddImageAndCaption(imgFile, level.ItalianCode + Language.GetFromDictionary("frmTab", "ReportImg43").Remove(0, 2));
                     else if (level.IsVisible(shownLimitState0)) yield return AddImageAndCaption(imgFile, level.ItalianCode + Language.GetFromDictionary("frmTab", "ReportImg44").Remove(0, 2));
                 }
@@ -689,7 +689,7 @@ namespace ReportLibrary
                             if (ch.Trace.Strip.GroupID == 0)
                                 sCaption = Language.GetFromDictionary("frmTab", "frmTab_Msg1000") + " " + ch.Trace.Strip.UserID.Trim();
                             else
-                                sCaption = _model.Strips.GetGroupCollection(ch.Trace.Strip.GroupID).GetCollectionAsString(
+                                sCaption = UtilBase.GetCollectionAsString(_model.Strips.GetGroupCollection(ch.Trace.Strip.GroupID),
                                     Language.GetFromDictionary("frmOutOfPlaneChecks", "frmOutOfPlaneChecks_Msg008"),
                                     Language.GetFromDictionary("frmOutOfPlaneChecks", "frmOutOfPlaneChecks_Msg009"),
                                     Language.GetFromDictionary("frmOutOfPlaneChecks", "frmOutOfPlaneChecks_Msg010"), ", ",

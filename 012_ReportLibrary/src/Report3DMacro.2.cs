@@ -121,7 +121,7 @@ namespace ReportLibrary
 							foreach (object restraintItem in ((Surface)wall).Elements.Restraints)
 							{
 								Restraint restraint = (Restraint)restraintItem;
-								if (restraint.RestraintType == Restraint.ResType.Surface)
+								if (restraint.RestraintType == Restraint.ResType.Line)
 								{
 									// Midpoint of the restraint edge (factor 0.5). It is the
 									// reference point for N and M and the lever arm origin below.
@@ -215,7 +215,7 @@ namespace ReportLibrary
 								}
 								if (!hasOutTable)
 								{
-									if (restraint.RestraintType == Restraint.ResType.Surface)
+									if (restraint.RestraintType == Restraint.ResType.Line)
 									{
 										// The row label depends on the element attached to the
 										// restraint: none, a vertical element or another element
@@ -225,7 +225,7 @@ namespace ReportLibrary
 										{
 											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1811), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
-										else if (((Element)wallElement).Type == Element.eType.VerticalElement)
+										else if (((Element)wallElement).Type == Model.elemPanel)
 										{
 											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1812) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
@@ -269,7 +269,7 @@ namespace ReportLibrary
 								}
 								else
 								{
-									if (restraint.RestraintType == Restraint.ResType.Surface)
+									if (restraint.RestraintType == Restraint.ResType.Line)
 									{
 										OutTable.set_EnvelopeValue(outRow, 0, normalForce);
 										OutTable.set_EnvelopeValue(outRow, 1, tangentialForce);

@@ -25,7 +25,7 @@ namespace ReportLibrary
 				_3DMCore.LimitState limitState = (_3DMCore.LimitState)array[0];
 				AUStatic POvr = limitState.POvr.AUStatic;
 				int num = (int)array[1];
-				if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.ANLYS_AU_MPO)
+				if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
 				{
 					string text2 = "_capacity";
 					bool flag = (bool)array[2];
@@ -49,7 +49,7 @@ namespace ReportLibrary
 
 					text = text + "- " + POvr.Name + "_step_" + text3 + text2 + "<br/>";
 				}
-				else if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.ANLYS_AU_TH)
+				else if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.Displacement)
 				{
 					text = text + "- " + POvr.Name + "_step_" + num.ToString() + "<br/>";
 				}

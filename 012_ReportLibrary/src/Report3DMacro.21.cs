@@ -44,7 +44,7 @@ namespace ReportLibrary
                 this.AddMainColumn(ref table, ref arrays, ref col, SetProgressiveMessagges(ref tmp), 1, Alignment.Left);
                 // The reinforcement group header and its sub-columns are added only under these
                 // two regulations.
-                if (this.reg.Type() == Regulation.RegulationType.NTC08 || this.reg.Type() == Regulation.RegulationType.NTC18)
+                if (this.reg.Type() == Regulation.RegulationType.ITA08 || this.reg.Type() == Regulation.RegulationType.ITA18)
                 {
                     string txt = SetProgressiveMessagges(ref tmp);
                     this.AddMainColumn(ref table, ref arrays, ref col, txt, this.reg.Reinforces.Count, Alignment.Left);
@@ -55,7 +55,7 @@ namespace ReportLibrary
                 this.AddColumn(ref table, ref arrays, ref col, "", ref unitArrays);
                 this.AddColumn(ref table, ref arrays, ref col, "", ref unitArrays);
                 this.AddColumn(ref table, ref arrays, ref col, "", ref unitArrays);
-                if (this.reg.Type() == Regulation.RegulationType.NTC08 || this.reg.Type() == Regulation.RegulationType.NTC18)
+                if (this.reg.Type() == Regulation.RegulationType.ITA08 || this.reg.Type() == Regulation.RegulationType.ITA18)
                 {
                     for (i = 0; i < this.reg.Reinforces.Count; i++)
                     {
@@ -114,7 +114,7 @@ namespace ReportLibrary
                             {
                                 // "x" marks a reinforcement applied to this material, and an empty
                                 // string keeps the cell for one that is not.
-                                if (mit.CC.get_OverridingReinforceCollection(i).ReinforceState == OverridingReinforce.ReinforceStateEnum.Rinforzato)
+                                if (mit.CC.get_OverridingReinforceCollection(i).ReinforceState == OverridingReinforce.ReinforceStateEnum.Applied)
                                 {
                                     this.SetRow(ref table, ref arrays, ref col, "x", 1, 1);
                                 }
@@ -235,7 +235,7 @@ namespace ReportLibrary
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(ref tmp), 1, 1);
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(ref tmp), 1, 1);
                             break;
-                        case MasonryMaterial.ElementTypeEnum.Pietra:
+                        case MasonryMaterial.ElementTypeEnum.Lapideo:
                             // Stone takes two fixed, non-consecutive messages, 159 and 164,
                             // instead of a consecutive pair.
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(159), 1, 1);
@@ -248,7 +248,7 @@ namespace ReportLibrary
                             break;
                     }
                     // Any category other than TypeI is printed as "II".
-                    if (mit.ElementCategory == MasonryMaterial.ElementCategoryEnum.TypeI)
+                    if (mit.ElementCategory == MasonryMaterial.ElementCategoryEnum.I)
                     {
                         this.SetRow(ref t, ref arrays, ref col, "I", 1, 1);
                     }
@@ -414,7 +414,7 @@ namespace ReportLibrary
                     this.SetRow(ref t, ref arrays, ref col, mit.w, 1, 1, 2, "");
                     // Any criterion other than MC is printed as "TC"; the legend below spells out
                     // both.
-                    if (mit.YieldingCriterion == MasonryMaterial.YieldingCriteria.MC)
+                    if (mit.YieldingCriterion == MasonryMaterial.YieldingCriteria.MohrCoulomb)
                     {
                         this.SetRow(ref t, ref arrays, ref col, "MC", 1, 1);
                     }
@@ -627,7 +627,7 @@ namespace ReportLibrary
                 // Only steel marked for steel work belongs here. Bars go to the next table.
                 foreach (_3DMCore.SteelMaterial mit in this._model.Elements.SteelMaterials)
                 {
-                    if (mit.Purpose == SteelMaterial.SteelPurpose.SteelWork)
+                    if (mit.Purpose == SteelMaterial.SteelPurpose.SteelWorks)
                     {
                         this.SetRow(ref t, ref arrays, ref col, mit.Name, 1, 1);
                         if (mit.NewMaterial)
@@ -693,7 +693,7 @@ namespace ReportLibrary
                 {
                     // Only bar steel is listed. The layout is the same as the frame-steel table,
                     // with its own message numbers.
-                    if (mit.Purpose == SteelMaterial.SteelPurpose.SteelBar)
+                    if (mit.Purpose == SteelMaterial.SteelPurpose.ReinforcedConcrete)
                     {
                         this.SetRow(ref t, ref arrays, ref col, mit.Name, 1, 1);
                         if (mit.NewMaterial)

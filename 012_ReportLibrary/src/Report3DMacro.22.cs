@@ -188,7 +188,7 @@ namespace ReportLibrary
                     foreach (Section section in _model.Elements.FrameSections)
                     {
                         SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.Name);
-                        SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.GetDescription());
+                        SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.GetDescription(0));
                         SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.GetDescription(1, false, "", "-"));
                         SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.Material.Name);
                         // The reinforcement material is shown only for composite sections that
@@ -494,7 +494,7 @@ namespace ReportLibrary
                         AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ww), ref legenda);
                         foreach (Section section4 in _model.Elements.FrameSections)
                         {
-                            if (section4.ReinforcementType == Section.ReinforcementTypeEnum.FRP_lamina)
+                            if (section4.ReinforcementType == Section.ReinforcementTypeEnum.Fiber)
                             {
                                 // Four rows are written per FRP section, one per fiber set 0..3.
                                 // FiberSets must therefore hold at least four entries, and
@@ -626,7 +626,7 @@ namespace ReportLibrary
                     }
                     if (FrameSectionCAMCount > 0)
                     {
-                        // Only sections with Rebars or Anchorage reinforcement give rows here, so
+                        // Only sections with CAM or Calastrellature reinforcement give rows here, so
                         // other kinds of reinforced sections are left out of this table.
                         Table armatmatest = InitArray(ref legenda, ref totalColumns, 16);
                         ww = 1843;
@@ -652,11 +652,11 @@ namespace ReportLibrary
                         AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
                         foreach (Section section5 in _model.Elements.FrameSections)
                         {
-                            if (section5.ReinforcementType == Section.ReinforcementTypeEnum.Rebars || section5.ReinforcementType == Section.ReinforcementTypeEnum.Anchorage )
+                            if (section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM || section5.ReinforcementType == Section.ReinforcementTypeEnum.Calastrellature )
                             {
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.Name);
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.ReinforcementDescrition());
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.MaterialCAMDescrition());
+                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.MaterialCAMDescrition(false));
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.La, 1, 1, 2);
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.sa, 1, 1, 2);
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.ra, 1, 1, 2);
@@ -672,7 +672,7 @@ namespace ReportLibrary
                                 }
                                 // The angle-support choice and dw2 apply only to rebar sections;
                                 // anchorage gets two "--" cells so the row keeps its width.
-                                if (section5.ReinforcementType == Section.ReinforcementTypeEnum.Rebars)
+                                if (section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM)
                                 {
                                     if (section5.WithoutAngSup)
                                     {
@@ -691,12 +691,12 @@ namespace ReportLibrary
                                 }
                                 // The second argument chooses the rebar variant of the material
                                 // description when the section uses rebars.
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.MaterialCAMDescrition(false, section5.ReinforcementType == Section.ReinforcementTypeEnum.Rebars));
+                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.MaterialCAMDescrition(false, section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM));
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.fyt, 1, 1, 2);
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.Lt, 1, 1, 2);
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.st, 1, 1, 2);
                                 SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.pt, 1, 1, 2);
-                                if (section5.ReinforcementType == Section.ReinforcementTypeEnum.Rebars)
+                                if (section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM)
                                 {
                                     SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.nt);
                                 }
@@ -766,16 +766,16 @@ namespace ReportLibrary
                         // the section name into the type column.
                         switch (frame.FrameType)
                         {
-                            case FrameTemplate.FrameTypeEnum.Other:
+                            case FrameTemplate.FrameTypeEnum.Beam3D:
                                 SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(464));
                                 break;
-                            case FrameTemplate.FrameTypeEnum.Beam:
+                            case FrameTemplate.FrameTypeEnum.Beam2D:
                                 SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(465));
                                 break;
                             case FrameTemplate.FrameTypeEnum.Column:
                                 SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(466));
                                 break;
-                            case FrameTemplate.FrameTypeEnum.Brace:
+                            case FrameTemplate.FrameTypeEnum.Tie:
                                 SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(467));
                                 break;
                         }
@@ -827,22 +827,22 @@ namespace ReportLibrary
                         // Foundation types other than Rigid or Compliant write no type cell.
                         switch (fond.FoundationType)
                         {
-                            case FoundationTemplate.FoundationTypeEnum.Rigid:
+                            case FoundationTemplate.FoundationTypeEnum.RigidRestraint:
                                 SetRow(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(485));
                                 break;
-                            case FoundationTemplate.FoundationTypeEnum.Compliant:
+                            case FoundationTemplate.FoundationTypeEnum.FoundationElement:
                                 SetRow(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(486));
                                 break;
                         }
                         // Rigid foundations have no soil or sub-foundation data. They fill those
                         // cells with dashes and list the six restraints, while compliant ones do
                         // the reverse.
-                        if (fond.FoundationType == FoundationTemplate.FoundationTypeEnum.Rigid)
+                        if (fond.FoundationType == FoundationTemplate.FoundationTypeEnum.RigidRestraint)
                         {
                             SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
                             SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
                             // Only wall-shaped rigid foundations have a width to report.
-                            if (fond.FoundationShape == FoundationTemplate.FoundationShapeEnum.Wall)
+                            if (fond.FoundationShape == FoundationTemplate.FoundationShapeEnum.Line)
                             {
                                 SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.RigidFoundationWidth, 1, 1, 2);
                             }
@@ -933,7 +933,7 @@ namespace ReportLibrary
                         {
                             // For wall-shaped compliant foundations the width comes from the
                             // section's B dimension and there is no length.
-                            if (fond.FoundationShape == FoundationTemplate.FoundationShapeEnum.Wall)
+                            if (fond.FoundationShape == FoundationTemplate.FoundationShapeEnum.Line)
                             {
                                 SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Section.Name);
                                 SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.SubFoundationExtraWidth, 1, 1, 2);
@@ -1014,7 +1014,7 @@ namespace ReportLibrary
                         // the switch write none, which shifts the common values that follow.
                         switch (sciagnf.Slab)
                         {
-                            case FloorSection.SlabType.LaterCement:
+                            case FloorSection.SlabType.LateroCemento:
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_hc, 1, 1, 2);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_lt, 1, 1, 2);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_hs, 1, 1, 2);
@@ -1023,7 +1023,7 @@ namespace ReportLibrary
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_matCls.Name);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 break;
-                            case FloorSection.SlabType.Soletta:
+                            case FloorSection.SlabType.SolettaPiena:
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.SoPi_hs, 1, 1, 2);
@@ -1041,7 +1041,7 @@ namespace ReportLibrary
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tavo_matTavo.Name);
                                 break;
-                            case FloorSection.SlabType.TavolatoSoletta:
+                            case FloorSection.SlabType.TavolatoESoletta:
                                 // The first cell for this slab type joins two values as text
                                 // without rounding, unlike the other numeric cells.
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_hc + " | " + sciagnf.TaSo_st);
@@ -1052,7 +1052,7 @@ namespace ReportLibrary
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_matSol.Name);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_matTavo.Name);
                                 break;
-                            case FloorSection.SlabType.Tavella:
+                            case FloorSection.SlabType.Tavelloni:
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_hc, 1, 1, 2);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
@@ -1061,7 +1061,7 @@ namespace ReportLibrary
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_matSol.Name);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_secPutr.Name);
                                 break;
-                            case FloorSection.SlabType.Volterrana:
+                            case FloorSection.SlabType.Voltine:
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_sc, 1, 1, 2);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
@@ -1070,7 +1070,7 @@ namespace ReportLibrary
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_matSol.Name);
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_secPutr.Name);
                                 break;
-                            case FloorSection.SlabType.Generic:
+                            case FloorSection.SlabType.Personalizzato:
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
                                 SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
@@ -1373,7 +1373,7 @@ namespace ReportLibrary
                     AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Fy_v", ref legenda, DimensionalFiguresLibrary.dfForcePerLen, UnitsNm);
                     foreach (FibersTemplate fibrafog in _model.Elements.Fibers)
                     {
-                        if (fibrafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip || fibrafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.FRP)
+                        if (fibrafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip || fibrafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Drape)
                         {
                             SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.Name);
                             FibersTemplate.ReinforceTypeEnum reinforceType = fibrafog.ReinforceType;
@@ -1381,7 +1381,7 @@ namespace ReportLibrary
                             // only FRP and Strip through.
                             switch (reinforceType)
                             {
-                                case FibersTemplate.ReinforceTypeEnum.FRP:
+                                case FibersTemplate.ReinforceTypeEnum.Drape:
                                     SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(597));
                                     break;
                                 case FibersTemplate.ReinforceTypeEnum.Strip:
@@ -1397,7 +1397,7 @@ namespace ReportLibrary
                             // any data cells.
                             switch (reinforceType )
                             {
-                                case FibersTemplate.ReinforceTypeEnum.FRP:
+                                case FibersTemplate.ReinforceTypeEnum.Drape:
                                     SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.MaterialName(fibrafog.FiberType));
                                     SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.grm_h, 1, 1, 2);
                                     SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.grm_v, 1, 1, 2);
@@ -1536,7 +1536,7 @@ namespace ReportLibrary
                     // Only Strip_sheets templates give rows in this table.
                     foreach (FibersTemplate fibrarettafog in _model.Elements.Fibers)
                     {
-                        if (fibrarettafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip_sheets)
+                        if (fibrarettafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip)
                         {
                             SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.Name);
                             SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_GetTipoIntervento());
@@ -1633,7 +1633,7 @@ namespace ReportLibrary
                     AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab108"), ref legenda);
                     foreach (FibersTemplate fibrarettafog2 in _model.Elements.Fibers)
                     {
-                        if (fibrarettafog2.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip_sheets)
+                        if (fibrarettafog2.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip)
                         {
                             SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.Name);
                             if (fibrarettafog2.IsLimited_tau0)
@@ -1721,7 +1721,7 @@ namespace ReportLibrary
                     AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "n" + Sub("o"), ref legenda);
                     foreach (FibersTemplate muriturrinf in _model.Elements.Fibers)
                     {
-                        if (muriturrinf.ReinforceType == FibersTemplate.ReinforceTypeEnum.Reinfmasonry)
+                        if (muriturrinf.ReinforceType == FibersTemplate.ReinforceTypeEnum.MuraturaArmata)
                         {
                             SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.Name);
                             SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.MaterialeArmatura.Name);

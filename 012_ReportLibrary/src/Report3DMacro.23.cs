@@ -175,9 +175,9 @@ namespace ReportLibrary
 								// features replace the fibres with one of these three
 								// reinforcement types. Any other panel, or one with no overriding
 								// features, is left out without a placeholder row.
-								if (panelOverridingFeatures != null && panelOverridingFeatures.OverrideFibers && (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.GFRP_MASONRYUNIT || panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.FRCM || panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.SRG))
+								if (panelOverridingFeatures != null && panelOverridingFeatures.OverrideFibers && (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato || panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.MuraturaArmata || panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.Armox))
 								{
-									if (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.GFRP_MASONRYUNIT)
+									if (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato)
 									{
 										// The generate_material call for the matching type comes
 										// first. The SpecificMaterialCC values read below depend
@@ -185,12 +185,12 @@ namespace ReportLibrary
 										_3DMCore.ModelElementManager.generate_material_DalterenIntonacoArmato(panel2);
 									}
 
-									if (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.FRCM)
+									if (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.MuraturaArmata)
 									{
 										_3DMCore.ModelElementManager.generate_material_MuraturaArmata(panel2);
 									}
 
-									if (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.SRG)
+									if (panelOverridingFeatures.Fibers.ReinforceType == _3DMCore.FibersTemplate.ReinforceTypeEnum.Armox)
 									{
 										_3DMCore.ModelElementManager.generate_material_Armox(panel2, false);
 									}

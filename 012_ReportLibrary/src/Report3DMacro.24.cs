@@ -119,22 +119,22 @@ namespace ReportLibrary
                     // This filter must stay identical to the one in the non-seismic analysis
                     // table, so both tables list the same analyses. It keeps static analyses only
                     // and leaves out the two with these exact names.
-                    if (austatic2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Static && !((Analysis)austatic2).Name.Equals("Statica SLU") && !((Analysis)austatic2).Name.Equals("Statica SLU.GEO"))
+                    if (austatic2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && !((Analysis)austatic2).Name.Equals("Statica SLU") && !((Analysis)austatic2).Name.Equals("Statica SLU.GEO"))
                     {
                         this.WriteFill(ref table2, ((Analysis)austatic2).Name);
                         // Each listed case writes one cell. Any other combination type writes no
                         // cell here, so the rest of that row moves one column left.
                         switch (austatic2.LoadCombination.CombinationType)
                         {
-                            case LoadCombination.CombinationTypeEnum.SLE:
+                            case LoadCombination.CombinationTypeEnum.SLERara:
                                 // SLE, SLF, SLEq and GEO are labelled from the dictionary, while
                                 // SLU and STR use fixed text.
                                 this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.SLF:
+                            case LoadCombination.CombinationTypeEnum.SLEFrequente:
                                 this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.SLEq:
+                            case LoadCombination.CombinationTypeEnum.SLEQuasiPermanente:
                                 this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab107"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLU:
@@ -143,10 +143,10 @@ namespace ReportLibrary
                             case LoadCombination.CombinationTypeEnum.STR:
                                 this.SetRow(ref table2, ref text, ref num, "SLU.GEO", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.GEO:
+                            case LoadCombination.CombinationTypeEnum.SLUGeo:
                                 this.SetRow(ref table2, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab109"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.Ralsalix:
+                            case LoadCombination.CombinationTypeEnum.ProRalsalix:
                                 this.SetRow(ref table2, ref text, ref num, this.SetProgressiveMessagges(861), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
@@ -217,7 +217,7 @@ namespace ReportLibrary
                 foreach (object obj4 in this._model.Elements.AUStatics)
                 {
                     AUStatic austatic3 = (AUStatic)obj4;
-                    if (austatic3.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Static && !((Analysis)austatic3).Name.Equals("Statica SLU") && !((Analysis)austatic3).Name.Equals("Statica SLU.GEO"))
+                    if (austatic3.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && !((Analysis)austatic3).Name.Equals("Statica SLU") && !((Analysis)austatic3).Name.Equals("Statica SLU.GEO"))
                     {
                         this.SetRow(ref table3, ref text, ref num, ((Analysis)austatic3).Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         // With no initial analysis, a message is shown in the base column instead
@@ -234,13 +234,13 @@ namespace ReportLibrary
                         // every combination type fills its cell.
                         switch (austatic3.LoadCombination.CombinationType)
                         {
-                            case LoadCombination.CombinationTypeEnum.SLE:
+                            case LoadCombination.CombinationTypeEnum.SLERara:
                                 this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.SLF:
+                            case LoadCombination.CombinationTypeEnum.SLEFrequente:
                                 this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.SLEq:
+                            case LoadCombination.CombinationTypeEnum.SLEQuasiPermanente:
                                 this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab107"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             case LoadCombination.CombinationTypeEnum.SLU:
@@ -249,10 +249,10 @@ namespace ReportLibrary
                             case LoadCombination.CombinationTypeEnum.STR:
                                 this.SetRow(ref table3, ref text, ref num, "SLU.GEO", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.GEO:
+                            case LoadCombination.CombinationTypeEnum.SLUGeo:
                                 this.SetRow(ref table3, ref text, ref num, Language.GetFromDictionary("frmTab", "ReportTab109"), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case LoadCombination.CombinationTypeEnum.Ralsalix:
+                            case LoadCombination.CombinationTypeEnum.ProRalsalix:
                                 this.SetRow(ref table3, ref text, ref num, this.SetProgressiveMessagges(888), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             default:
@@ -266,16 +266,16 @@ namespace ReportLibrary
                         // writes no cell.
                         switch (((Analysis)austatic3).CurrentState)
                         {
-                            case Analysis.CurrentStateEnum.BaseE:
+                            case Analysis.anExec:
                                 this.SetRow(ref table3, ref text, ref num, "E", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case Analysis.CurrentStateEnum.BaseN:
+                            case Analysis.anNotExec:
                                 this.SetRow(ref table3, ref text, ref num, "N", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case Analysis.CurrentStateEnum.BaseI:
+                            case Analysis.anIncomplete:
                                 this.SetRow(ref table3, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case Analysis.CurrentStateEnum.Undefined:
+                            case Analysis.anFileNotFound:
                                 this.SetRow(ref table3, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }
@@ -334,7 +334,7 @@ namespace ReportLibrary
                 {
                     AUStatic austatic4 = (AUStatic)obj5;
                     // Only dynamic analyses go into the seismic table.
-                    if (austatic4.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Dynamic)
+                    if (austatic4.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
                     {
                         this.SetRow(ref table4, ref text, ref num, ((Analysis)austatic4).Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         if (austatic4.Initial != null)
@@ -357,7 +357,7 @@ namespace ReportLibrary
                             this.SetRow(ref table4, ref text, ref num, this.SetProgressiveMessagges(923), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
                         // Any control other than F is printed as "FS".
-                        if (austatic4.Control == AUStatic.ControlType.F)
+                        if (austatic4.Control == AUStatic.ControlType.Force)
                         {
                             this.SetRow(ref table4, ref text, ref num, "F", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         }
@@ -386,18 +386,18 @@ namespace ReportLibrary
                         this.SetRow(ref table4, ref text, ref num, austatic4.DisplacementTargetDisplacement, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                         switch (((Analysis)austatic4).CurrentState)
                         {
-                            case Analysis.CurrentStateEnum.BaseE:
+                            case Analysis.anExec:
                                 this.SetRow(ref table4, ref text, ref num, "E", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case Analysis.CurrentStateEnum.BaseN:
+                            case Analysis.anNotExec:
                                 this.SetRow(ref table4, ref text, ref num, "N", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
-                            case Analysis.CurrentStateEnum.BaseI:
+                            case Analysis.anIncomplete:
                                 this.SetRow(ref table4, ref text, ref num, "I", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                             // Here Undefined prints "-", while the non-seismic table prints "I"
                             // for the same state.
-                            case Analysis.CurrentStateEnum.Undefined:
+                            case Analysis.anFileNotFound:
                                 this.SetRow(ref table4, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                 break;
                         }

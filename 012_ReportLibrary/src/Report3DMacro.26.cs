@@ -243,10 +243,10 @@ namespace ReportLibrary
                                     BaseLyr.Vector3F direction = null;
                                     float n = rate.GetNM(panel, i, midPoint, ref momentValue, side, ref direction);
                                     float moment;
-                                    // The moment sign is flipped on Esterno and Sinistro edges, so
+                                    // The moment sign is flipped on Upper and Left edges, so
                                     // that moments summed around the panel follow one sign
                                     // convention.
-                                    if (panel.EdgePosition(i) == EdgePositionEnum.Esterno || panel.EdgePosition(i) == EdgePositionEnum.Sinistro)
+                                    if (panel.EdgePosition(i) == EdgePositionEnum.Upper || panel.EdgePosition(i) == EdgePositionEnum.Left)
                                     {
                                         moment = 0f - momentValue;
                                     }
@@ -463,18 +463,18 @@ namespace ReportLibrary
                             // and any other state prints "RT".
                             switch (panel.SpringsDiagonal[0].CurrentState())
                             {
-                                case ModelElementState.Eliminate:
-                                case ModelElementState.NotActive:
-                                case ModelElementState.Yielded0:
-                                case ModelElementState.ElasticLimit:
+                                case SpringState.Unloaded:
+                                case SpringState.ElasticTraction:
+                                case SpringState.CoulombElastic:
+                                case SpringState.CoulombElasticReturn:
                                     this.SetRow(ref result3, ref array, ref num, "EL", 1, 1);
                                     break;
-                                case ModelElementState.Cracked:
-                                case ModelElementState.Closed:
-                                case ModelElementState.Crushed:
-                                case ModelElementState.Yielded1:
-                                case ModelElementState.Yielded2:
-                                case ModelElementState.Plasticized:
+                                case SpringState.CoulombPlastic1:
+                                case SpringState.CoulombPlastic2:
+                                case SpringState.CoulombSoft:
+                                case SpringState.CoulombSlip:
+                                case SpringState.PlasticTraction:
+                                case SpringState.PlasticCompression:
                                     this.SetRow(ref result3, ref array, ref num, "SN", 1, 1);
                                     break;
                                 default:

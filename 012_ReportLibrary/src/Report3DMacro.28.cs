@@ -72,7 +72,7 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 				// Skips bodies with no format and bodies that are not suspended deformable slabs.
 				if (TeltaZo.ReflectUti.IsNull(cBody2.GetFormat()) ||
 				    cBody2.GetFormat().StructuralBehaviour !=
-				    FloorTemplate.StructuralType.SuspendedDeformableSlab) continue;
+				    FloorTemplate.StructuralType.Plate) continue;
 				bool flag2 = true;
 				// num2 is reset only per compound body, so node ids of every element in the same
 				// floor body go into one array.
@@ -219,7 +219,7 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 			{
 				bool flag2 = true;
 				if (!TeltaZo.ReflectUti.IsNull(cBody.GetFormat()) &&
-				    cBody.GetFormat().StructuralBehaviour == FloorTemplate.StructuralType.SuspendedRigidSlab)
+				    cBody.GetFormat().StructuralBehaviour == FloorTemplate.StructuralType.Rigid)
 				{
 					foreach (SimpleBody simpleBody in cBody.Elements)
 					{

@@ -267,9 +267,9 @@ namespace ReportLibrary
                                         // capacity step, and as a nonlinear step otherwise.
                                         // IsLimitState then compares the current step against that
                                         // pair.
-                                        AnalysisLimitStateStep.AnalysisLimitStateStepType d = AnalysisLimitStateStep.AnalysisLimitStateStepType.NonLinearStep;
+                                        AnalysisLimitStateStep.AnalysisLimitStateStepType d = AnalysisLimitStateStep.AnalysisLimitStateStepType.Demand;
                                         if (ch.nStep == ch.LimitState.nStepCapacity)
-                                            d = AnalysisLimitStateStep.AnalysisLimitStateStepType.CollapseStep;
+                                            d = AnalysisLimitStateStep.AnalysisLimitStateStepType.Capacity;
                                         // The single & evaluates IsLimitState even when the parent
                                         // push does not match.
                                         if ((((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) & (_model.CurrentAn.IsLimitState(ch.LimitState, d))))
@@ -279,7 +279,7 @@ namespace ReportLibrary
                                     {
                                         // Checkers without a limit state match on parent pushover
                                         // analysis and the current static step number.
-                                        if (ch.Analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.nonlinear_static)
+                                        if (ch.Analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
                                         {
                                             if (((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) && (_model.CurrentAn.AUStaticStep == ch.nStep))
                                             { SetMinChecker(item3, ch, ref cmin, ref min); }
@@ -321,15 +321,15 @@ namespace ReportLibrary
                                     Checker ch = item3.Checkers[jj];
                                     if (ch.LimitState != null)
                                     {
-                                        AnalysisLimitStateStep.AnalysisLimitStateStepType d = AnalysisLimitStateStep.AnalysisLimitStateStepType.NonLinearStep;
+                                        AnalysisLimitStateStep.AnalysisLimitStateStepType d = AnalysisLimitStateStep.AnalysisLimitStateStepType.Demand;
                                         if (ch.nStep == ch.LimitState.nStepCapacity)
-                                            d = AnalysisLimitStateStep.AnalysisLimitStateStepType.CollapseStep;
+                                            d = AnalysisLimitStateStep.AnalysisLimitStateStepType.Capacity;
                                         if ((((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) & (_model.CurrentAn.IsLimitState(ch.LimitState, d))))
                                         { SetShearChecker(ref res, ref matrix, ref sizejl, item3, ch); }
                                     }
                                     else
                                     {
-                                        if (ch.Analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.nonlinear_static)
+                                        if (ch.Analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
                                         {
                                             if (((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) && (_model.CurrentAn.AUStaticStep == ch.nStep))
                                             { SetShearChecker(ref res, ref matrix, ref sizejl, item3, ch); }
@@ -418,7 +418,7 @@ namespace ReportLibrary
                 // The parent pushover and the current static step are read once and reused by all
                 // three joint tables. A node record is shown only if it belongs to that analysis
                 // and step.
-                StaticAnalysis ga = (_model.CurrentAn.An as StaticAnalysis).ParentPush;
+                AUStatic ga = (_model.CurrentAn.An as StaticAnalysis).ParentPush;
                 int gb = _model.CurrentAn.AUStaticStep;
                 foreach (FrameCheckNodo item3 in _model.Elements.FrameCheckNodes)
                 {
@@ -669,6 +669,45 @@ namespace ReportLibrary
                 yield return res;
             }
             #endregion 
+        }
+
+        /// <summary>
+        /// Keeps in cmin the checker of frame with the lowest safety factor, as frmChecks reads it:
+        /// the y-direction ratio for a plane beam, the lower of the two ratios for a space frame
+        /// (behaviour 3). The strict comparison keeps the earlier checker on a tie.
+        /// </summary>
+        private void SetMinChecker(Frame frame, Checker ch, ref Checker cmin, ref float min)
+        {
+            float ratio = frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.F3D ? Math.Min(ch.SafetyRatio2, ch.SafetyRatio3) : ch.SafetyRatio2;
+            if (min > ratio)
+            {
+                min = ratio;
+                cmin = ch;
+            }
+        }
+
+        /// <summary>
+        /// One row (twelve cells) of the shear check table: frame id, its two end nodes, the
+        /// abscissa of the check and the shear span Lv, the ductility demand, the acting shear
+        /// Vsd, the resisting shears Vrsd (reinforcement), Vrcd (concrete) and Vrd, the safety
+        /// ratio and the outcome. A space frame (behaviour 3) reports the direction with the lower
+        /// ratio, direction 3 on a tie, as the envelope table does.
+        /// </summary>
+        private void SetShearChecker(ref Table res, ref string[] matrix, ref int sizejl, Frame frame, Checker ch)
+        {
+            bool dir2 = frame.GetBehaviour() != (int)FrameTemplate.BehaviourType.F3D || ch.SafetyRatio2 < ch.SafetyRatio3;
+            SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)frame).Id);
+            SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)((WallElement)frame).ComputationalNode[0]).Id);
+            SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)((WallElement)frame).ComputationalNode[1]).Id);
+            SetRow(ref res, ref matrix, ref sizejl, ch.FrameAbscissa, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Lv2 : ch.Lv3, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Duct2 : ch.Duct3, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vsd2 : ch.Vsd3, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vrsd2 : ch.Vrsd3, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vrcd2 : ch.Vrcd3, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vrd2 : ch.Vrd3, 1, 1, 2);
+            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.SafetyRatio2 : ch.SafetyRatio3, 1, 1, 3);
+            SetRow(ref res, ref matrix, ref sizejl, (dir2 ? ch.check2 : ch.check3) ? "OK" : "NO");
         }
     }
 }

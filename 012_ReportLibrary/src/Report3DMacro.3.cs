@@ -83,13 +83,13 @@ namespace ReportLibrary
             {
                 switch (iFiber.ReinforceType)
                 {
-                    // Tirant is counted with Fiber, so the fiber template table also covers
-                    // tie-rod templates.
-                    case FibersTemplate.ReinforceTypeEnum.Fiber:
-                    case FibersTemplate.ReinforceTypeEnum.Tirant:
+                    // Strip is counted with Drape, so the fiber template table covers both
+                    // kinds of FRP templates.
+                    case FibersTemplate.ReinforceTypeEnum.Drape:
+                    case FibersTemplate.ReinforceTypeEnum.Strip:
                         FiberCount++;
                         break;
-                    case FibersTemplate.ReinforceTypeEnum.DalteRen:
+                    case FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato:
                         DalterenCount++;
                         // The flag is set only when a reinforcement template is actually in use,
                         // while the type counter includes unused templates. The reinforced panels
@@ -97,7 +97,7 @@ namespace ReportLibrary
                         if (iFiber.IsUsedNoCopy())
                             MasonryReinforceUsed = true;
                         break;
-                    case FibersTemplate.ReinforceTypeEnum.Reinforcedmasonry:
+                    case FibersTemplate.ReinforceTypeEnum.MuraturaArmata:
                         ReinforcedmasonryCount++;
                         if (iFiber.IsUsedNoCopy())
                             MasonryReinforceUsed = true;
@@ -137,7 +137,7 @@ namespace ReportLibrary
             // Any steel whose purpose is not ForSteelWork is counted as reinforcing bar steel. For
             // example, 5 steels with 2 for steel work give 2 steel-work materials and 3 bar
             // materials.
-            IEnumerable<SteelMaterial> sm = _model.Elements.SteelMaterials.Cast<SteelMaterial>().Where(sm1 => sm1.Purpose == SteelMaterial.SteelPurpose.ForSteelWork);
+            IEnumerable<SteelMaterial> sm = _model.Elements.SteelMaterials.Cast<SteelMaterial>().Where(sm1 => sm1.Purpose == SteelMaterial.SteelPurpose.SteelWorks);
             SteelWorksCount = sm.Count();
             ReinforcedConcreteCount = _model.Elements.SteelMaterials.Count - SteelWorksCount;
             #endregion
@@ -147,19 +147,19 @@ namespace ReportLibrary
             // reinforcement count and a specific type count.
             foreach (Section item in _model.Elements.FrameSections)
             {
-                // Every type except InFrame counts as reinforcement, so an FRPFrame, Tuff or CAM
+                // Every type except Nessuno counts as reinforcement, so a Fiber, Calastrellature or CAM
                 // section also adds to this total besides its own counter below.
-                if (item.ReinforcementType != Section.ReinforcementTypeEnum.InFrame)
+                if (item.ReinforcementType != Section.ReinforcementTypeEnum.Nessuno)
                     FrameSectionReinforcementCount++;
 
                 switch (item.ReinforcementType)
                 {
-                    case Section.ReinforcementTypeEnum.FRPFrame:
+                    case Section.ReinforcementTypeEnum.Fiber:
                         FrameSectionFRPCount++;
                         break;
-                    // Tuff sections are counted together with CAM, so the CAM template section
+                    // Calastrellature sections are counted together with CAM, so the CAM template section
                     // appears for either.
-                    case Section.ReinforcementTypeEnum.Tuff:
+                    case Section.ReinforcementTypeEnum.Calastrellature:
                     case Section.ReinforcementTypeEnum.CAM:
                         FrameSectionCAMCount++;
                         break;
@@ -173,18 +173,18 @@ namespace ReportLibrary
             {
                 // Joints are counted only from analyses that have run at least partly, because
                 // analyses not yet done contribute no model points.
-                if (Ana.CurrentState != Analysis.AnalysisState.NotDone)
+                if (Ana.CurrentState != Analysis.anNotExec)
                     ModeljointCount += Ana.ModelPoints.Count;
 
-                // Every analysis type other than NonSismic counts as seismic, so new analysis
+                // Every analysis type other than NotSeismic counts as seismic, so new analysis
                 // types fall into the seismic tally by default.
-                if (Ana.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NonSismic)
+                if (Ana.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic)
                     NonSeismicCount++;
                 else
                     SeismicCount++;
                 // A multimodal analysis counts only when its state is Done or Partially, because
                 // one that has not run has no results to report.
-                if(Ana.IsMultimodal() && (Ana.CurrentState == Analysis.AnalysisState.Done  || Ana.CurrentState == Analysis.AnalysisState.Partially))
+                if(Ana.IsMultimodal() && (Ana.CurrentState == Analysis.anExec  || Ana.CurrentState == Analysis.anIncomplete))
                     HasMultimodalAnalysis = true;
             }
             foreach (Node Nd in _model.Elements.ComputationalNodes)
@@ -385,7 +385,7 @@ namespace ReportLibrary
                     // op field must still be assigned before this condition runs.
                     return ((tableselected.Contains(ReportTableEnum.ShearChecksInPlane) && File.Exists(op.fileNameShearChecker)) ||
                             (tableselected.Contains(ReportTableEnum.BucklingChecksInPlane) && File.Exists(op.fileNamePM)) ||
-                            (tableselected.Contains(ReportTableEnum.BucklingChecksOutOfPlane) && (OOPStressCheckersCount > 0) && ((_3DMCore.StaticAnalysis)_model.CurrentAn.An).ParentPush.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NonSismic));
+                            (tableselected.Contains(ReportTableEnum.BucklingChecksOutOfPlane) && (OOPStressCheckersCount > 0) && ((_3DMCore.StaticAnalysis)_model.CurrentAn.An).ParentPush.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic));
                 #endregion
 
                 #region Geomecanica

@@ -184,20 +184,20 @@ namespace ReportLibrary
                                     // masonry, else Element[1]. If neither is masonry, MEtemp
                                     // stays null and no row is written, but the wall heading above
                                     // may already have been emitted.
-                                    if (IPSTemp.Element.Element[0].IsMasonryElement())
+                                    if (((_Interface)IPSTemp.Element).Element[0].IsMasonryElement())
                                     {
-                                        MEtemp = IPSTemp.Element.Element[0];
+                                        MEtemp = ((_Interface)IPSTemp.Element).Element[0];
                                         index = 0;
                                     }
-                                    else if (IPSTemp.Element.Element[1].IsMasonryElement())
+                                    else if (((_Interface)IPSTemp.Element).Element[1].IsMasonryElement())
                                     {
-                                        MEtemp = IPSTemp.Element.Element[1];
+                                        MEtemp = ((_Interface)IPSTemp.Element).Element[1];
                                         index = 1;
                                     }
 
                                     // ElementEdge[index] is the edge of the chosen masonry
                                     // element. Its end nodes are taken as edge and edge + 1.
-                                    var iEdge = IPSTemp.Element.ElementEdge[index];
+                                    var iEdge = ((_Interface)IPSTemp.Element).ElementEdge[index];
                                     var iEdge2 = iEdge + 1;
                                     // Wraps the second node back to the first when the edge is the
                                     // last one. For example, with 4 computational nodes, edge 3
@@ -209,8 +209,8 @@ namespace ReportLibrary
                                         // Both element names are shown even though only one of
                                         // them supplied the nodes.
                                         SetRow(ref tabPM, ref arr, ref c,
-                                            IPSTemp.Element.Element[0].ElementName() + " - " +
-                                            IPSTemp.Element.Element[1].ElementName());
+                                            ((_Interface)IPSTemp.Element).Element[0].ElementName() + " - " +
+                                            ((_Interface)IPSTemp.Element).Element[1].ElementName());
                                         SetRow(ref tabPM, ref arr, ref c,
                                             " " + UtilBase.Format(4, MEtemp.ComputationalNode[iEdge].Id) + " -" +
                                             UtilBase.Format(4, MEtemp.ComputationalNode[iEdge2].Id));
@@ -267,7 +267,7 @@ namespace ReportLibrary
             // StaticAnalysis. It runs even when the out-of-plane table is not selected.
             var TabInputOut = ((StaticAnalysis)_model.CurrentAn.An).ParentPush;
             //Buckling Fuori Piano
-            if (TabInputOut.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Static && tableselected.Contains(ReportTableEnum.BucklingChecksOutOfPlane) && OOPStressCheckersCount > 0)
+            if (TabInputOut.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && tableselected.Contains(ReportTableEnum.BucklingChecksOutOfPlane) && OOPStressCheckersCount > 0)
             {
                 //ArchScorrimento
                 var tabOOP2A = InitArray(ref UnitsKNcm, ref arr, 12);
@@ -355,16 +355,16 @@ namespace ReportLibrary
                                                     else
                                                         switch (u.Result.Result)
                                                         {
-                                                            case OOPStressCheckResult.CheckResultEnum.Ok:
+                                                            case OOPStressCheckResult.CheckResultEnum.Satisfied:
                                                                 SetRow(ref tabOOP2A, ref arr, ref c, "OK");
                                                                 break;
-                                                            case OOPStressCheckResult.CheckResultEnum.Failed:
+                                                            case OOPStressCheckResult.CheckResultEnum.NotSatisfied:
                                                                 SetRow(ref tabOOP2A, ref arr, ref c, "NO");
                                                                 break;
-                                                            case OOPStressCheckResult.CheckResultEnum.NotExecuted:
+                                                            case OOPStressCheckResult.CheckResultEnum.NoForce:
                                                                 SetRow(ref tabOOP2A, ref arr, ref c, "NF");
                                                                 break;
-                                                            case OOPStressCheckResult.CheckResultEnum.InvalidParams:
+                                                            case OOPStressCheckResult.CheckResultEnum.NotSatisfiedSlendernessAndExcentricity:
                                                                 SetRow(ref tabOOP2A, ref arr, ref c, "EX");
                                                                 break;
                                                         }

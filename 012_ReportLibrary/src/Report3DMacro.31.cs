@@ -349,7 +349,7 @@ namespace ReportLibrary
 									// The strategy chosen for the model decides which ratio fills
 									// R. The table title further down switches on the same
 									// strategy, so title and values always agree.
-									if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.LinearAnalysis)
+									if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.Linear)
 									{
 										SetRow(ref ts, ref c, ref r, checker.KinematicsLeft[checker.KinematicsLeft.MinRSLV].RSLVlinear, 1, 1, 2);
 									}
@@ -397,7 +397,7 @@ namespace ReportLibrary
 									}
 									SetRow(ref ts, ref c, ref r, _model.OutOfPlaneQFactor, 1, 1, 2);
 									SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].aDemandSLU[1], 1, 1, 2);
-									if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.LinearAnalysis)
+									if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.Linear)
 									{
 										SetRow(ref ts, ref c, ref r, checker.KinematicsRight[checker.KinematicsRight.MinRSLV].RSLVlinear, 1, 1, 2);
 									}
@@ -412,7 +412,7 @@ namespace ReportLibrary
 					if (ts != null)
 					{
 						// Messages 7 and 8 title the linear and nonlinear variants of the table.
-						if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.LinearAnalysis)
+						if (_model.OutOfPlaneSLVStrategy == Model.OutOfPlaneSLVStrategyEnum.Linear)
 						{
 							ts.text = SetProgressiveMessagges(7); // "Controllo dei cinematismi";
 						}

@@ -114,7 +114,7 @@ namespace ReportLibrary
             // alone.
             switch (type)
             {
-                case Surface.WallBitmapTypeEnum.STRAIN_RANGE:
+                case Surface.WallBitmapTypeEnum.Formats:
                     // stress range 
                     string fle = "";
                     // Four legend bitmaps are read from BitmatWallFormatLegend[0..3], each paired
@@ -138,7 +138,7 @@ namespace ReportLibrary
 
                     }
                     break;
-                case Surface.WallBitmapTypeEnum.STRAIN_CRACK_APERTURE:
+                case Surface.WallBitmapTypeEnum.CAM:
                     string ffa = _model.BitmatWallCAMLegend;
                     yield return AddImageAndCaption(ffa, lang3dm.Language.GetFromDictionary("frmTab", "ReportImg30"));
 

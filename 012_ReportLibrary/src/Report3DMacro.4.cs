@@ -36,22 +36,22 @@ namespace ReportLibrary
             // The zone is written as localized text. Zona1 uses the literal "I".
             switch (r5.Zone)
             {
-                case RegulationITA05.ZoneType.Zona1:
+                case RegulationITA05.ZoneType.I:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, "I", 1, 1, 0, 0);
                     break;
                 }
-                case RegulationITA05.ZoneType.Zone2:
+                case RegulationITA05.ZoneType.II:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab17"), 1, 1, 0, 0);
                     break;
                 }
-                case RegulationITA05.ZoneType.Zone3:
+                case RegulationITA05.ZoneType.III:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab18"), 1, 1, 0, 0);
                     break;
                 }
-                case RegulationITA05.ZoneType.zone4:
+                case RegulationITA05.ZoneType.IV:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab19"), 1, 1, 0, 0);
                     break;
@@ -84,12 +84,12 @@ namespace ReportLibrary
             var r5 = (RegulationITA05)reg;
             switch (r5.Construction)
             {
-                case RegulationITA05.ConstructionType.ordinaryBuilding:
+                case RegulationITA05.ConstructionType.Classe1:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab23"), 1, 1, 0, 0);
                     break;
                 }
-                case RegulationITA05.ConstructionType.strategicBuilding:
+                case RegulationITA05.ConstructionType.Classe2:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab24"), 1, 1, 0, 0);
                     break;
@@ -99,7 +99,7 @@ namespace ReportLibrary
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab25"), 1, 1, 0, 0);
                     break;
                 }
-                case RegulationITA05.ConstructionType.temporaryBuilding:
+                case RegulationITA05.ConstructionType.StruttureProvvisorie:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab26"), 1, 1, 0, 0);
                     break;
@@ -227,9 +227,9 @@ namespace ReportLibrary
             // coordinates, so "-" fills those places.
             switch (_model.LocationData.Type)
             {
-                case LocationData.LocationType.Region:
-                case LocationData.LocationType.City:
-                case LocationData.LocationType.ZoneMarked:
+                case LocationData.LocationType.Address:
+                case LocationData.LocationType.Town:
+                case LocationData.LocationType.OldTown:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, _model.LocationData.RegionName, 1, 1, 0, 0);
                     SetRow(ref novoTable, ref texts, ref idx, _model.LocationData.Town, 1, 1, 0, 0);
@@ -237,7 +237,7 @@ namespace ReportLibrary
                     SetRow(ref novoTable, ref texts, ref idx, UtilBase.FormatLongitude(_model.LocationData.Coordinates.longitude, true), 1, 1, 0, 0);
                     break;
                 }
-                case LocationData.LocationType.Offshore:
+                case LocationData.LocationType.Coordinates:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, "-", 1, 1, 0, 0);
                     SetRow(ref novoTable, ref texts, ref idx, "-", 1, 1, 0, 0);
@@ -245,7 +245,7 @@ namespace ReportLibrary
                     SetRow(ref novoTable, ref texts, ref idx, UtilBase.FormatLongitude(_model.LocationData.Coordinates.longitude, true), 1, 1, 0, 0);
                     break;
                 }
-                case LocationData.LocationType.MinorIsland:
+                case LocationData.LocationType.MinorIslands:
                 {
                     SetRow(ref novoTable, ref texts, ref idx, Language.GetFromDictionary("frmTab", "ReportTab37"), 1, 1, 0, 0);
                     // MinorIslandIndex is used directly as an index into MinorIslands, so an index

@@ -94,9 +94,9 @@ namespace ReportLibrary
                 if (s.NewMaterial == true)
                 {
                     NewElement = true;
-                    // Every steel type other than SteelPurpose.Steel takes the second label. The
+                    // Every steel type other than SteelPurpose.SteelWorks takes the second label. The
                     // cell count is the same for both branches.
-                    if (s.Purpose == SteelMaterial.SteelPurpose.Steel)
+                    if (s.Purpose == SteelMaterial.SteelPurpose.SteelWorks)
                         SetRow(ref TheTable, ref VetUnits, ref iRow, Language.GetFromDictionary("frmTab", "ReportTab64"));
                     else
                         SetRow(ref TheTable, ref VetUnits, ref iRow, Language.GetFromDictionary("frmTab", "ReportTab65"));
@@ -201,7 +201,7 @@ namespace ReportLibrary
                 if (s.NewMaterial == false)
                 {
                     NewElement = true;
-                    if (s.Purpose == SteelMaterial.SteelPurpose.Steel)
+                    if (s.Purpose == SteelMaterial.SteelPurpose.SteelWorks)
                         SetRow(ref TheTable, ref VetUnits, ref iRow, Language.GetFromDictionary("frmTab", "ReportTab73"));
                     else
                         SetRow(ref TheTable, ref VetUnits, ref iRow, Language.GetFromDictionary("frmTab", "ReportTab74"));

@@ -111,7 +111,7 @@ namespace ReportLibrary
 			int num2 = 3;
 			foreach (AUStatic analysis in this._model.Elements.AUStatics)
 			{
-				if (analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.AUAnalysisNonSeismic && !analysis.HasGenerated(false))
+				if (analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && !analysis.HasGenerated(false))
 				{
 					num2++;
 				}
@@ -139,7 +139,7 @@ namespace ReportLibrary
 			this.AddColumn(ref result, ref format, ref num, "", ref row, null, null, null, 0, VerticalAlignment.Middle);
 			foreach (AUStatic analysis2 in this._model.Elements.AUStatics)
 			{
-				if (analysis2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.AUAnalysisNonSeismic && !analysis2.HasGenerated(false))
+				if (analysis2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && !analysis2.HasGenerated(false))
 				{
 					this.SetRow(ref result, ref format, ref num, analysis2.Name, 1, 1, 0, VerticalAlignment.Middle);
 					if (analysis2.Initial != null)
@@ -157,7 +157,7 @@ namespace ReportLibrary
 					case LoadCombination.CombinationTypeEnum.SLU:
 						this.SetRow(ref result, ref format, ref num, Language.GetFromDictionary("frmTab", "ReportTab105"), 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case LoadCombination.CombinationTypeEnum.SLE:
+					case LoadCombination.CombinationTypeEnum.SLERara:
 						this.SetRow(ref result, ref format, ref num, Language.GetFromDictionary("frmTab", "ReportTab106"), 1, 1, 0, VerticalAlignment.Middle);
 						break;
 					case LoadCombination.CombinationTypeEnum.SLD:
@@ -184,7 +184,7 @@ namespace ReportLibrary
 					// Only force-controlled analyses fill the three control sub-columns. Every
 					// other control type writes three "-" cells, so the column count stays the
 					// same.
-					if (analysis2.Control == AUStatic.ControlType.ForceLoad)
+					if (analysis2.Control == AUStatic.ControlType.Force)
 					{
 						if (analysis2.ForceAnalysis == null)
 						{
@@ -213,10 +213,10 @@ namespace ReportLibrary
 					}
 					switch (analysis2.CurrentState)
 					{
-					case Analysis.StateEnum.Runned:
+					case Analysis.anExec:
 						this.SetRow(ref result, ref format, ref num, "E", 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case Analysis.StateEnum.NotRunned:
+					case Analysis.anNotExec:
 						// Rows only get here when HasGenerated(false) is false, so this branch
 						// always writes "N".
 						if (analysis2.HasGenerated(false))
@@ -228,10 +228,10 @@ namespace ReportLibrary
 							this.SetRow(ref result, ref format, ref num, "N", 1, 1, 0, VerticalAlignment.Middle);
 						}
 						break;
-					case Analysis.StateEnum.RunReady:
+					case Analysis.anIncomplete:
 						this.SetRow(ref result, ref format, ref num, "I", 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case Analysis.StateEnum.Outdated:
+					case Analysis.anFileNotFound:
 						this.SetRow(ref result, ref format, ref num, "I", 1, 1, 0, VerticalAlignment.Middle);
 						break;
 					}
@@ -258,7 +258,7 @@ namespace ReportLibrary
 			int num2 = 3;
 			foreach (AUStatic analysis in this._model.Elements.AUStatics)
 			{
-				if (analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.AUAnalysisSeismic)
+				if (analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
 				{
 					num2++;
 				}
@@ -290,7 +290,7 @@ namespace ReportLibrary
 			this.AddColumn(ref result, ref format, ref num, "", ref row, null, null, null, 0, VerticalAlignment.Middle);
 			foreach (AUStatic analysis2 in this._model.Elements.AUStatics)
 			{
-				if (analysis2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.AUAnalysisSeismic)
+				if (analysis2.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
 				{
 					this.SetRow(ref result, ref format, ref num, analysis2.Name, 1, 1, 0, VerticalAlignment.Middle);
 					if (analysis2.Initial != null)
@@ -302,7 +302,7 @@ namespace ReportLibrary
 						this.SetRow(ref result, ref format, ref num, Language.GetFromDictionary("frmTab", "ReportTab126"), 1, 1, 0, VerticalAlignment.Middle);
 					}
 					this.SetRow(ref result, ref format, ref num, analysis2.DirectionName, 1, 1, 0, VerticalAlignment.Middle);
-					// User and USer are separate enum members, and each maps to its own caption.
+					// User and UserDefined are separate enum members, and each maps to its own caption.
 					// An unknown shape writes an empty cell so the row keeps its cell count.
 					switch (analysis2.Shape)
 					{
@@ -321,7 +321,7 @@ namespace ReportLibrary
 					case AUStatic.ShapeType.User:
 						this.SetRow(ref result, ref format, ref num, Language.GetFromDictionary("frmTab", "ReportTab131"), 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case AUStatic.ShapeType.USer:
+					case AUStatic.ShapeType.UserDefined:
 						this.SetRow(ref result, ref format, ref num, Language.GetFromDictionary("frmTab", "ReportTab132"), 1, 1, 0, VerticalAlignment.Middle);
 						break;
 					default:
@@ -353,16 +353,16 @@ namespace ReportLibrary
 					// cell.
 					switch (analysis2.CurrentState)
 					{
-					case Analysis.StateEnum.Runned:
+					case Analysis.anExec:
 						this.SetRow(ref result, ref format, ref num, "E", 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case Analysis.StateEnum.NotRunned:
+					case Analysis.anNotExec:
 						this.SetRow(ref result, ref format, ref num, "N", 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case Analysis.StateEnum.RunReady:
+					case Analysis.anIncomplete:
 						this.SetRow(ref result, ref format, ref num, "I", 1, 1, 0, VerticalAlignment.Middle);
 						break;
-					case Analysis.StateEnum.Outdated:
+					case Analysis.anFileNotFound:
 						this.SetRow(ref result, ref format, ref num, "-", 1, 1, 0, VerticalAlignment.Middle);
 						break;
 					}

@@ -23,7 +23,7 @@ namespace ReportLibrary
             if (_model.BuildingStructure != Model.BuildingStructureType.Irregular)
             {
                 // NTC2008  
-                if (reg.Type() == Regulation.RegulationType.rt_NTC2008)
+                if (reg.Type() == Regulation.RegulationType.ITA08)
                 {
                     int n = 2;
                     ModelPostProcessor nPP = _model.PostProcessor as ModelPostProcessor;
@@ -43,10 +43,10 @@ namespace ReportLibrary
                     AddColumn(ref nTable, ref b, ref y, "", ref t, DimensionalFiguresLibrary.dfForce, UnitsKNcm, null);
                     AddColumn(ref nTable, ref b, ref y, "", ref t);
                     AddColumn(ref nTable, ref b, ref y, "", ref t);
-                    // This branch is entered only for rt_NTC2008, so the DCPM2020 test just below
+                    // This branch is entered only for ITA08, so the ITA18 (DCPM2020) test just below
                     // never succeeds and the threshold stays 3 here.
                     int nMinForceRatio = 3;
-                    if (reg.Type() == Regulation.RegulationType.rt_DCPM2020)
+                    if (reg.Type() == Regulation.RegulationType.ITA18)
                     {
                         nMinForceRatio = 4;
                     }
@@ -78,7 +78,7 @@ namespace ReportLibrary
                     return nTable;
                 }
                 // DCPM2020
-                if (reg.Type() == Regulation.RegulationType.rt_DCPM2020)
+                if (reg.Type() == Regulation.RegulationType.ITA18)
                 {
                     // The DCPM2020 layout has a name column plus two groups of four columns, one
                     // group for each assessed limit state.
@@ -120,7 +120,7 @@ namespace ReportLibrary
                                     // The definition is looked up by one dictionary key, but the
                                     // push set's state is looked up by a different key. Both
                                     // lookups depend on the localized dictionary text.
-                                    if (reg.LimitStateDefinitions.FindLimitState(Language.GetFromDictionary("frmTab", "ReportTab139")).MustBeConsideredForAssessment() == LimitState.LDToBeConsidered.Yes)
+                                    if (reg.LimitStateDefinitions.FindLimitState(Language.GetFromDictionary("frmTab", "ReportTab139")).MustBeConsideredForAssessment() == LimitState.LDToBeConsidered.ToBeConsidered)
                                     {
                                         ls = ps.LimitStates.get_LimitStateCollection(ps.LimitStates.FindIndex(Language.GetFromDictionary("frmTab", "ReportTab140")));
                                     }
@@ -130,7 +130,7 @@ namespace ReportLibrary
                                 }
                                 if (li == 1)
                                 {
-                                    if (reg.LimitStateDefinitions.FindLimitState(Language.GetFromDictionary("frmTab", "ReportTab141")).MustBeConsideredForAssessment() == LimitState.LDToBeConsidered.Yes)
+                                    if (reg.LimitStateDefinitions.FindLimitState(Language.GetFromDictionary("frmTab", "ReportTab141")).MustBeConsideredForAssessment() == LimitState.LDToBeConsidered.ToBeConsidered)
                                     {
                                         ls = ps.LimitStates.get_LimitStateCollection(ps.LimitStates.FindIndex(Language.GetFromDictionary("frmTab", "ReportTab142")));
                                     }
@@ -294,7 +294,7 @@ namespace ReportLibrary
                     SetRow(ref nTable, ref b, ref y, ps.Bilinear.m, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                     // The reduced ratio uses the maximum base shear of the reduced curve, divided
                     // by the same total weight as the original system.
-                    SetRow(ref nTable, ref b, ref y, ps.Reduced.Vb.Data[ps.Reduced.Vb.DataMaxIndex] / nWeight, 1, 1, 3, "", Alignment.Center, VerticalAlignment.Middle);
+                    SetRow(ref nTable, ref b, ref y, ps.Reduced.Vb.Data[ps.Reduced.Vb.DataMaxIndex()] / nWeight, 1, 1, 3, "", Alignment.Center, VerticalAlignment.Middle);
                     SetRow(ref nTable, ref b, ref y, ps.Reduced.Displ.Data[ps.Reduced.Displ.GetLastValid()], 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                 }
                 else

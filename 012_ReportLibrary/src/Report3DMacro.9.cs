@@ -54,7 +54,7 @@ namespace ReportLibrary
                             // or rows could be skipped. For MRF frames, a checker fails if either
                             // check2 or check3 is false. The single bar evaluates both operands,
                             // which has no effect on plain booleans.
-                            if (frame.GetBehaviour() == Frame.FrameBehaviour.FrameBehaviourEnumerator.MRF)
+                            if (frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.F3D)
                             {
                                 // Checkers flagged EnvelopeNew are excluded from both the count
                                 // and the rows.
@@ -64,7 +64,7 @@ namespace ReportLibrary
                                         num = num + 1; 
                                     }
                             }
-                            else if (frame.GetBehaviour() == Frame.FrameBehaviour.FrameBehaviourEnumerator.Beam)
+                            else if (frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.BH)
                             {
                                 // Beam frames are judged on check2 alone. check3 is not considered
                                 // for them here or in the filling loop.
@@ -125,7 +125,7 @@ namespace ReportLibrary
                         for (var index = 0; index <= frame.EnvelopeCheckers.Count - 1; index++)
                         {
 
-                            if (frame.GetBehaviour() == Frame.FrameBehaviour.FrameBehaviourEnumerator.MRF)
+                            if (frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.F3D)
                             {
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (!frame.EnvelopeCheckers[index].check2 | !frame.EnvelopeCheckers[index].check3)
@@ -320,7 +320,7 @@ namespace ReportLibrary
                             // An MRF checker passes only when both check2 and check3 are true. The
                             // single ampersand evaluates both operands. Every other behaviour
                             // passes on check2 alone, and the filling loop must use the same rule.
-                            if (frame.GetBehaviour() == Frame.FrameBehaviour.FrameBehaviourEnumerator.MRF)
+                            if (frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.F3D)
                             {
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (frame.EnvelopeCheckers[index].check2 & frame.EnvelopeCheckers[index].check3)
@@ -374,7 +374,7 @@ namespace ReportLibrary
 
                         for (var index = 0; index <= frame.EnvelopeCheckers.Count - 1; index++)
                         {
-                            if (frame.GetBehaviour() == Frame.FrameBehaviour.FrameBehaviourEnumerator.MRF)
+                            if (frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.F3D)
                             {
 
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)

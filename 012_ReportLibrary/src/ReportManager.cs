@@ -149,7 +149,7 @@ namespace ReportLibrary
             {
                 dict.Add("OLDNEW", Language.GetFromDictionary("frmTab", "ReportVar03"));
             }
-            if (_model.BuildingStructure == Model.BuildingStructureType.CLASSIC)
+            if (_model.BuildingStructure == Model.BuildingStructureType.Masonry)
             {
                 dict.Add("STRUTTURA", Language.GetFromDictionary("frmTab", "ReportVar05"));
             }
@@ -157,7 +157,7 @@ namespace ReportLibrary
             {
                 dict.Add("STRUTTURA", Language.GetFromDictionary("frmTab", "ReportVar07"));
             }
-            if (_model.BuildingPositioning == Model.BuildingPositioningType.BUILD)
+            if (_model.BuildingPositioning == Model.BuildingPositioningType.StandAlone)
             {
                 dict.Add("POSIZIONE", Language.GetFromDictionary("frmTab", "ReportVar09"));
                 dict.Add("POSIZIONER", Language.GetFromDictionary("frmTab", "ReportVar11"));
@@ -177,7 +177,7 @@ namespace ReportLibrary
             var reg = _model.Regulations[_model.CurrentRegulation];
             dict.Add("MASSAEFF", "- POI LA CERCHIAMO -");
             dict.Add("COEFFPART", "- POI CERCHIAMO ANCHE QST -");
-            dict.Add("VERSIONE", $"{_model.GetVersionMinor()} ({UtilBase.FormatAAGGMMnnVersion(_model.GetBuildVersion())})");
+            dict.Add("VERSIONE", $"{UIConnection.CurrentVersion} ({UtilBase.FormatAAGGMMnnVersion(UIConnection.CurrentDataVersion)})");
             dict.Add("SOLVER", _model.GetSolverVersion(""));
             dict.Add("LICENSE", license);
             dict.Add("NLICENSE", numeroLicenza);
@@ -230,12 +230,12 @@ namespace ReportLibrary
                 foreach (LimitStateDefinition ls in reg.LimitStateDefinitions)
                 {
 
-                    if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLU)
+                    if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLV)
                     {
                         dict.Add("SLU", "SLV");
                         break;
                     }
-                    else if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLE)
+                    else if (ls.OutOfPlaneRole == LimitStateDefinition.OutOfPlaneRoleEnum.SLC)
                     {
                         dict.Add("SLU", "SLC");
                         break;
@@ -310,7 +310,7 @@ namespace ReportLibrary
                     case ModelGeo.CalcoloCedCDEnum.Schmertmann:
                         dict.Add("METODOCDSLE", "di Schmertmann");
                         break;
-                    case ModelGeo.CalcoloCedCDEnum.Terzaghi:
+                    case ModelGeo.CalcoloCedCDEnum.BurlandBurbidge:
                         dict.Add("METODOCDSLE", Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg966"));
                         break;
                 }
@@ -319,14 +319,14 @@ namespace ReportLibrary
                     case ModelGeo.CalcoloCedCNDEnum.Edometrico:
                         dict.Add("METODOCNDSLE", "edometrico");
                         break;
-                    case ModelGeo.CalcoloCedCNDEnum.SkemptonEBjerrum:
+                    case ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum:
                         dict.Add("METODOCNDSLE", "di Skempton & Bjerrum");
                         break;
-                    case ModelGeo.CalcoloCedCNDEnum.Combinato:
+                    case ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock:
                         dict.Add("METODOCNDSLE", Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg967"));
                         break;
                 }
-                if (geo.Approccio == ModelGeo.ApproccioEnum.DA1C1)
+                if (geo.Approccio == ModelGeo.ApproccioEnum.Uno)
                 {
                     dict.Add("APPROCCIO", Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg960"));
                 }

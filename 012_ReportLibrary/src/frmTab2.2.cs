@@ -523,7 +523,7 @@ namespace ReportLibrary
                     // With the simplified formulation only one leaf is added, under enum 123, so
                     // slots 25 and 26 go unused. Either way, slot 24 maps to enum 123, though its
                     // caption differs between the two branches.
-                    if (_modelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.FormulazioneSemplificata)
+                    if (_modelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                         rootTabGeo.Children[0].Children[1].Children.Add(new FooViewModel((ReportTableEnum)123, isRootNode: _modelGeo.HasReportCND_SLE, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg113"), resTreeViewGeo[kk+24]));
                     else
                     {

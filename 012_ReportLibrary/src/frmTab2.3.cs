@@ -69,8 +69,8 @@ namespace ReportLibrary
             ComboBox1.SelectedIndex = 0;
             foreach (AUStatic Analysis in _model.Elements.AUStatics)
             {
-                // Only analyses in the Minimized or Maximized state are offered.
-                if (Analysis.CurrentState == _3DMCore.Analysis.AnalysisStatesEnum.Minimized | Analysis.CurrentState == _3DMCore.Analysis.AnalysisStatesEnum.Maximized)
+                // Only analyses that were run, fully or in part, are offered.
+                if (Analysis.CurrentState == _3DMCore.Analysis.anExec | Analysis.CurrentState == _3DMCore.Analysis.anIncomplete)
                 {
                     ComboBox1.Items.Add(Analysis);
                 }
@@ -741,14 +741,14 @@ namespace ReportLibrary
                         if (model.Elements.AUStatics.Find(objName) != null)
                         {
                             AUS = model.Elements.AUStatics.Find(objName);
-                            if (AUS.AUAnalysisType == Analysis.AUAnalysisTypeEnum.AURelocationDisplacement)
+                            if (AUS.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Displacement)
                             {
                                 AddTreeNode(AUS, Capacity, "", null, true, false, bool.Parse(values[3]));
                             }
                         }
                         else
                         {
-                            if (AUS != null && AUS.PushSet != null && AUS.AUAnalysisType == Analysis.AUAnalysisTypeEnum.AUPushover)
+                            if (AUS != null && AUS.PushSet != null && AUS.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
                             {
                                 // The limit state is looked up by the first three characters of
                                 // the trimmed name, so step names must be at least three

@@ -139,9 +139,9 @@ namespace ReportLibrary
                             // rebuilt from the saved step with an unnamed limit state; otherwise
                             // the step column is ignored and the step comes from the named limit
                             // state and the capacity flag.
-                            if (aus.AUAnalysisType == Analysis.AUAnalysisTypeEnum.InputData)
+                            if (aus.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Displacement)
                             {
-                                var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus));
+                                var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus, true));
                                 analysisList.Add(CreateDescriptorAtStep(limitStateDef, step));
                             }
                             else
@@ -234,7 +234,7 @@ namespace ReportLibrary
                             // always added; demand only when its step is positive.
                             switch (ls.MustBeConsideredForAssessment())
                             {
-                                case LimitState.LDToBeConsidered.Yes:
+                                case LimitState.LDToBeConsidered.ToBeConsidered:
                                     AddTreeNode(aus, ls.nStepCapacity, " " + ls.LSD.ToString() + " " + capacity + " (" + step + ": " + ls.nStepCapacity + ")", ls);
                                     if (ls.nStepDemand > 0)
                                     {
@@ -367,7 +367,7 @@ namespace ReportLibrary
                 };
                 if (Custom)
                 {
-                    var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus));
+                    var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus, true));
                     tl.Tag = CreateDescriptorAtStep(limitStateDef, LSstep);
                 }
                 else
@@ -402,7 +402,7 @@ namespace ReportLibrary
             }
             else
             {
-                var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus));
+                var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus, true));
                 TreeNode tl = new TreeNode
                 {
                     Text = aus.Name + " (" + step + ": " + LSstep.ToString() + ")"
@@ -598,7 +598,7 @@ namespace ReportLibrary
                     bool found = false;
                     foreach (AUStatic analysis in _model.Elements.AUStatics)
                     {
-                        if (analysis.CurrentState == Element.ElementStateEnum.ASSESS | analysis.CurrentState == Element.ElementStateEnum.UPDATED)
+                        if (analysis.CurrentState == Analysis.anExec | analysis.CurrentState == Analysis.anIncomplete)
                         {
                             if (analysis.LimitStates != null)
                             {
@@ -718,19 +718,19 @@ namespace ReportLibrary
                         var ls = (LimitState)foo[0];
                         switch (ls.IncludeInReport)
                         {
-                            case LimitState.IncludeInReportEnum.CapacityAndDemand:
+                            case LimitState.IncludeInReportEnum.Both:
                                 if ((bool)foo[2])
-                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.Demand;
+                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.Dem;
                                 else
-                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.Capacity;
+                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.Cap;
                                 break;
-                            case LimitState.IncludeInReportEnum.Capacity:
+                            case LimitState.IncludeInReportEnum.Cap:
                                 if ((bool)foo[2])
-                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.NoReport;
+                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.None;
                                 break;
-                            case LimitState.IncludeInReportEnum.Demand:
+                            case LimitState.IncludeInReportEnum.Dem:
                                 if (!(bool)foo[2])
-                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.NoReport;
+                                    ls.IncludeInReport = LimitState.IncludeInReportEnum.None;
                                 break;
                         }
                     }
@@ -856,35 +856,35 @@ namespace ReportLibrary
 
             switch (ls.IncludeInReport)
             {
-                case LimitState.IncludeInReportEnum.NoReport:
+                case LimitState.IncludeInReportEnum.None:
                     if (Checked)
                     {
                         if (cap)
-                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Capacity;
+                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Cap;
                         else
-                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Demand;
+                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Dem;
                     }
                     break;
-                case LimitState.IncludeInReportEnum.CapacityAndDemand:
+                case LimitState.IncludeInReportEnum.Both:
                     if (!Checked)
                     {
                         if (cap)
-                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Demand;
+                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Dem;
                         else
-                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Capacity;
+                            ls.IncludeInReport = LimitState.IncludeInReportEnum.Cap;
                     }
                     break;
-                case LimitState.IncludeInReportEnum.Capacity:
+                case LimitState.IncludeInReportEnum.Cap:
                     if (cap && !Checked)
-                        ls.IncludeInReport = LimitState.IncludeInReportEnum.NoReport;
+                        ls.IncludeInReport = LimitState.IncludeInReportEnum.None;
                     else if (!cap && Checked)
-                        ls.IncludeInReport = LimitState.IncludeInReportEnum.CapacityAndDemand;
+                        ls.IncludeInReport = LimitState.IncludeInReportEnum.Both;
                     break;
-                case LimitState.IncludeInReportEnum.Demand:
+                case LimitState.IncludeInReportEnum.Dem:
                     if (!cap && !Checked)
-                        ls.IncludeInReport = LimitState.IncludeInReportEnum.NoReport;
+                        ls.IncludeInReport = LimitState.IncludeInReportEnum.None;
                     else if (cap && Checked)
-                        ls.IncludeInReport = LimitState.IncludeInReportEnum.CapacityAndDemand;
+                        ls.IncludeInReport = LimitState.IncludeInReportEnum.Both;
                     break;
             }
         }

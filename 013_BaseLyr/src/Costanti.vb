@@ -74,6 +74,107 @@ Public Enum ModeOfUseEnum
     DesignPiers = 37
     CopyObject = 38 ' Copylines
     DesignPointDisp = 39
+    ' Modes of 001's plan and wall editors (frmPlanBuilder2, CoordinateContainerControl2), set by their tools and read by their handlers
+    AdvancedTexturing = 100
+    Altezza = 101
+    Assign = 102
+    BeamEditorByFloor = 103
+    CADTool = 104
+    CheckOut = 105
+    ClosedFrameBuild = 106
+    colorCriterion = 107
+    ColorTempLayout = 108
+    ColumnBuild = 109
+    CopyAndMove = 110
+    create_BeamPlane = 111
+    create_ColumnLevels = 112
+    create_ColumnPlane = 113
+    create_FloorPlane = 114
+    create_FrameLevels = 115
+    CreateCopy = 116
+    Cuts = 117
+    design_Wall = 118
+    DesignArrow = 119
+    DesignBezier = 120
+    designByrectangularSelection = 121
+    DesignCircle = 122
+    DesignIfcSpace = 123
+    DesignObject = 124
+    DesignPlanes = 125
+    DesignPlineMd = 126
+    DesignPoint = 127
+    DesignRectMdCentered = 128
+    DesignRectMultiplaFill = 129
+    DesignSolaio4 = 130
+    designSolaioRectBRS = 131
+    DesignSolaioRectMultiplaFill = 132
+    DesignWallsWithMasonry = 133
+    DesignWallsWithMasonrynew = 134
+    DesignWallsWithSteel = 135
+    DesignWallsWithWood = 136
+    DragLine = 137
+    DRAW = 138
+    draw_Wall_Plane = 139
+    DrawLineTapeMeasure = 140
+    DrawParallelLine = 141
+    DrawPlanArc = 142
+    DRAWPLANLine = 143
+    DrawPlanLineDimensioning = 144
+    DrawPlanLineDimensioningAngular = 145
+    DrawPlanLineExtension = 146
+    DrawPlanLineInsideFloor = 147
+    DrawPlanLineOffset = 148
+    DRAWPLANLineRectangle = 149
+    DrawPlanLineWithAngleConstraint = 150
+    DRAWPLANPoint = 151
+    DrawPlanPolygon = 152
+    DrawPlanPolygonHole = 153
+    DrawTwinWalls = 154
+    DrawTwinWallsCut = 155
+    DrawWallFromSectionLine = 156
+    EditDraw = 157
+    FillRegion = 158
+    Filter = 159
+    Find = 160
+    FloorPlanBuild = 161
+    FloorSelect = 162
+    FrameBuild = 163
+    ImportEntityDrawing = 164
+    ImportWallsFromDWG = 165
+    LayoutCameraSetting = 166
+    LoadSpanSelectTemplate = 167
+    MeasureArea = 168
+    MK_AddElement = 169
+    MK_SnapOnLine = 170
+    modeGenerateSimpleBody = 171
+    ModeOfUseEnum_B_Build_WallBuilder2 = 172
+    MoveLine = 173
+    Multiple = 174
+    PB_WB_WallTraceandHeight = 175
+    PipelineSurface = 176
+    PointLoadEdition = 177
+    PointSupport = 178
+    postprocess1 = 179
+    RegionReinforcement = 180
+    RegionToBox = 181
+    ScaleRefElements = 182
+    SetMeshSection = 183
+    SketchCurtainWall = 184
+    Softsurface = 185
+    StrechModeByweb = 186
+    StretchAndMoveElement = 187
+    TabellaF = 188
+    TDBCatene = 189
+    UniFilar = 190
+    Visual = 191
+    WallCut = 192
+    WallSelectTemplate = 193
+    WB_SplitDrawLine = 194
+    WB_SplitDrawReplaceCertMu = 195
+    WithdrawEntityDrawing = 196
+    XRefObject = 197
+    Zoom = 198
+    ZoomWindow = 199
 End Enum
 
 Public Enum FrameOperationType
@@ -146,6 +247,8 @@ Public Enum InsertPointType
     ''' </summary>
     UpLeft = 3
     UpRight = 4
+    ' Read by 001_3DMacroUI (CoordinateContainerControl2)
+    Center = 2
 End Enum
 
 
@@ -157,6 +260,10 @@ Public Enum SnapTypeEnum
     NearPoint = 4   'Punto generico sull'entità
     PerpendicularPoint = 5
     Ortho = 6
+    ' Read by 001_3DMacroUI (plan editor snaps)
+    GRID = 7
+    Parallel = 8
+    Traces = 9
 End Enum
 
 
@@ -226,6 +333,8 @@ End Enum
 Public Enum PurposeType
     NewInput = 0
     Edit = 1
+    ' Read by 001_3DMacroUI (FormatToolUserControl)
+    CAD = 2
 End Enum
 
 Public Enum SolutionType

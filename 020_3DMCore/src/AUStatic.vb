@@ -60,6 +60,8 @@ Public Class AUStatic
         OnXPos253_30Deg
         OnXPos286_70Deg
         OnXPos343_30Deg
+        ' Read by 001_3DMacroUI (chart name of the pushover curves)
+        NC60
     End Enum
 
 
@@ -74,6 +76,14 @@ Public Class AUStatic
         Group1PositiveE
         Group1NegativeE
         LAST_ITEM = 5
+        ' Names the report (012) reads; nothing in this part sets them.
+        Modal
+        Uniform
+        Parabolic
+        Triangular_3DMacro
+        User
+        UserDefined
+        Not_Reinf
     End Enum
     Enum ShapeDetailsGroup2
         Mass = 0
@@ -234,7 +244,7 @@ Public Class AUStatic
     Public FirstLimitAllPiersShearDeformation As EventStep
     Public FirstLimitAllPiersRotationAndShearDeformation As EventStep
     Public FirstLimitAllPiersShearStrength As EventStep
-    Public PushSet As PushSetBase
+    Public PushSet As PushSet
     Public WallPushSets As CollectionBase
     Public N As Single
     Public WeightMode As WeightModeType

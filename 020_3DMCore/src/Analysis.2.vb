@@ -60,6 +60,9 @@ Public Class Analysis
         NotSeismic = 0
         SeismicOrDynamic = 1
         Displacement = 2
+        ' Read by 001_3DMacroUI
+        Bar
+        Cable
     End Enum
 
     ''' <summary>
@@ -82,6 +85,7 @@ Public Class Analysis
     Public Enum SetIfEnum
         ToBeExecuted
         Executed
+        ALLWAYS
     End Enum
 
     ''' <summary>

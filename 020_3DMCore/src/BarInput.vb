@@ -173,6 +173,8 @@ Public Class BarSection
         Area
         Phi
         Rectangle
+        ' Read by 001_3DMacroUI (frmSetFastReinforcement)
+        Generic
     End Enum
 
     Public Sub New(ByVal type As BarSectionTypeEnum, ByVal dim0 As Single, ByVal dim1 As Single, ByVal area_ As Single)

@@ -20,6 +20,8 @@ Public Class CAMStripesTemplate
     Public Enum CAMCollocationEnum
         Quinconce
         Rectangular
+        ' Names the report (012) reads; nothing in this part sets them.
+        NastroImpregnatoSuSislanato
     End Enum
 
     ''' <summary>

@@ -2674,6 +2674,8 @@ termina:
         Trave = 4
         Colonna = 5
         Solaio = 6
+        ' Read by 001_3DMacroUI (ElementGroupResponseForm)
+        [Interface] = 7
     End Enum
 
 #End Region

@@ -58,4 +58,13 @@ Public Enum ElementType
     Face3D = 19
     Column = 20
     CustomMacro = 21
+    ' Read by 001_3DMacroUI (MainForm's element list, where these select nothing): codes no element of the model carries
+    AnalysisCombo = 900
+    TextBlock = 901
+    Load_AnalysisCombo = 902
+    VibrationMode = 903
+    ElementsList = 904
+    File_MaxCode = 905
+    MaxCode = 906
+    None = Undefined
 End Enum

@@ -22,6 +22,10 @@ Public Class FibersTemplate
         MuraturaArmata
         DalterenIntonacoArmato
         Armox
+        ' Read by 001_3DMacroUI (reinforcement tool)
+        CracksSealing
+        FracturesSealing
+        MeshConditioner
     End Enum
 
     ''' <summary>
@@ -52,6 +56,10 @@ Public Class FibersTemplate
         Paste = 0
         Optimal
         Mechanic
+        ' Names the report (012) reads; nothing in this part sets them.
+        Present
+        Calculated
+        NotMade
     End Enum
 
     ''' <summary>
@@ -72,6 +80,9 @@ Public Class FibersTemplate
         IntonacoArmatoSuUnaFaccia
         ReticolaTWIN
         ReticolaPLUS
+        ' Names the report (012) reads; nothing in this part sets them.
+        TrefoliAncoraggiDistribuiti
+        TrefoliAncoraggiRidotti
     End Enum
     ''' <summary>
     ''' Stored as an integer under BFILE_TipoDiMaglia. SetMagliaFibranet maps each member to its

@@ -42,6 +42,16 @@ Public Class FloorTexture
         Half1
         Half2
         Half3
+        ' Names the report (012) reads; nothing in this part sets them.
+        Beton = 13
+        Concr
+        ConcrAlveol
+        Iron
+        GenericCr
+        WoodSq
+        ' Read by 001_3DMacroUI (CoordinateContainerControl2 floor texture strip)
+        Layer
+        InteriorSimpleBody
     End Enum
     
     Public Direction As Vector3F

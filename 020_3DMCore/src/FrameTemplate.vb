@@ -75,6 +75,8 @@ Public Class FrameTemplate
         BH = 2
         F3D = 3
         SpandrelBH = 4
+        ' Truss: the pin-ended bar (frmElementResponse.FrameFormat.FrameFormatBehaviour.Truss), read by 001's Excel export
+        Truss = 1
     End Enum
 
     Enum FrameTypeEnum

@@ -41,6 +41,13 @@ Public Class MasonryMaterial
         CalcestruzzoSemipieno = 4
         CalcestruzzoForato = 5
         Lapideo = 6
+        ' Names the report (012) reads; nothing in this part sets them.
+        Laterizio = 7
+        Cemento = 8
+        CaSi = 9
+        MalteAlleggerite = 10
+        GettoCls = 11
+        Generico = 12
     End Enum
 
     Public Enum ElementCategoryEnum As Integer

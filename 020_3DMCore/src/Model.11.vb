@@ -18,6 +18,8 @@ Partial Public Class Model
     Public Enum SolverTypeEnum
         x86
         x64
+        ' Read by 001_3DMacroUI
+        ExternalPlastic
     End Enum
 
     Public Enum ProjectOnType
@@ -59,6 +61,8 @@ Partial Public Class Model
         Masonry = 0
         Mixed
         ReinforcedConcrete
+        ' Names the report (012) reads; nothing in this part sets them.
+        Irregular
     End Enum
 
 #Region "Plane Spec"

@@ -185,7 +185,7 @@ Partial Public Class Model
     Public Selector As ModelSelector
     Public Serializer As ModelSerializer
     Public Clipboard As ModelClipboard
-    Public PostProcessor As ModelPostProcessorBase
+    Public PostProcessor As ModelPostProcessor
 
 
     Public ShearChecksOptions As ShearChecksOptions

@@ -108,9 +108,9 @@ Public Class NationalAnnex
 	''' </summary>
 	Private Sub SetImages()
 
-		Dim EUMap1 As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\EU_map.png")
-		Dim CountryMap1 As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\" & ShortName & "_map.png")
-		Dim CountryMap2 As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\" & ShortName & "_map2.png")
+		Dim EUMap1 As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", "EU_map.png")
+		Dim CountryMap1 As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", ShortName & "_map.png")
+		Dim CountryMap2 As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", ShortName & "_map2.png")
 
 		' If neither map file exists, Map1 stays Nothing. Map2 has no EU fallback and is Nothing
 		' when the country has no second map.
@@ -127,8 +127,8 @@ Public Class NationalAnnex
 			Map2.Tag = CountryMap2
 		End If
 
-		Dim EUImportanceFactorTab As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\EU_IFtab.png")
-		Dim CountryImportanceFactorTab As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\" & ShortName & "_IFtab.png")
+		Dim EUImportanceFactorTab As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", "EU_IFtab.png")
+		Dim CountryImportanceFactorTab As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", ShortName & "_IFtab.png")
 		If UtilBase.FileExists(CountryImportanceFactorTab) Then
 			ImportanceFactorTab = Image.FromFile(CountryImportanceFactorTab)
 		Else
@@ -137,8 +137,8 @@ Public Class NationalAnnex
 			ImportanceFactorTab = Image.FromFile(EUImportanceFactorTab)
 		End If
 
-		Dim EUflag As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\EU_flag.png")
-		Dim countryflag As String = System.IO.Path.Combine(Application.StartupPath, "res\NAD\" & ShortName & "_flag.png")
+		Dim EUflag As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", "EU_flag.png")
+		Dim countryflag As String = System.IO.Path.Combine(Application.StartupPath, "res", "NAD", ShortName & "_flag.png")
 
 		If UtilBase.FileExists(countryflag) Then
 			Flag = Image.FromFile(countryflag)

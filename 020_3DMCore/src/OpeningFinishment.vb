@@ -16,6 +16,8 @@ Public Class OpeningFinishment
         Architrave
         Surrounding
         ArchOnTop
+        ' Read by 001_3DMacroUI (frmSetFastReinforcement)
+        External
     End Enum
 
     ''' <summary>

@@ -16,6 +16,9 @@ Public Class Regulation
         ITA08 = 2
         EU = 3
         ITA18 = 4
+        ' Read by 001_3DMacroUI (out-of-plane checks menu)
+        CAN_2011 = 5
+        TWN_2015 = 6
     End Enum
     Public Name, ShortName, ConnectedRegulations As String
     Public LimitStateDefinitions As LimitStateDefinitionCollection

@@ -587,6 +587,8 @@ datafileend:
         ComponentiSostituibili = 1
         Classe1 = 2
         Classe2 = 3
+        ' Names the report (012) reads; nothing in this part sets them.
+        importantBuilding = 4
     End Enum
 
 #End Region

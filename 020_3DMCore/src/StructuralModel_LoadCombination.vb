@@ -13,6 +13,13 @@ Public Class LoadCombination
         ProRalsalix         ''Ralsalix
         Unit               ''1
         SLUGeo             ''SLU geotecnico
+        ' Names the report (012) reads; nothing in this part sets them.
+        STR
+        SLD
+        SLV
+        PushOver
+        NonLinear
+        None
     End Enum
     ''' <summary>
     ''' ToString maps every member of the enum to a label, so a new member needs a case there too.

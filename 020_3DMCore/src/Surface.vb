@@ -1204,6 +1204,8 @@ qui:
         Formats = 1
         Thickness = 2
         CAM = 3
+        ' Names the report (012) reads; nothing in this part sets them.
+        WallDeformed = 4
     End Enum
     ''' <summary>
     ''' Wall details are shown only for ModelIndex &gt; 0. The GBox is cleared and tagged with this

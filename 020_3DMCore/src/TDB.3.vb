@@ -97,6 +97,12 @@ Partial Public Class TDB
         Columns = 512
         MeshLinks = 1024
         Intersections = 2048
+        ' Read by 001_3DMacroUI (plan editor view filter)
+        Slab = 4096
+        GeometryOutline = 8192
+        BackgroundGeometryFull = 16384
+        BackgroundImageOutline = 32768
+        All = 4095
     End Enum
 
     Enum ColorCriteria
@@ -108,6 +114,8 @@ Partial Public Class TDB
         Thickness = 5
         CorrectiveCoefficients = 6
         ThirdParty = 999
+        ' Read by 001_3DMacroUI (plan editor)
+        IfcClass = 7
     End Enum
 
     Public MultipleObjectCurrentlyEditing As TDBObjectCollection

@@ -35,6 +35,10 @@ Public Class TDBObject
         RefLine = 18
         MeshLink = 19
         Vault = 20
+        ' Read by 001_3DMacroUI (FormatToolUserControl)
+        PushSet = 21
+        TDBAnnotation = 22
+        TDBText = 23
     End Enum
 
     Public Parent As TDB

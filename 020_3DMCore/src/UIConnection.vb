@@ -79,9 +79,9 @@ Public Class UIConnection
 
     Sub InitDirectX(ByVal uiform_ As Form, ByVal dxsplit_ As SplitContainer, ByVal tmrUpdates_ As Timer, ByVal passivePB As PictureBox)
         ' The DirectX view and the form, split container, update timer and picture box are set
-        ' only for _3MURI models; SetDXPassiveMode and SetDXActiveMode need these fields, so
+        ' only for desktop models; SetDXPassiveMode and SetDXActiveMode need these fields, so
         ' they can only run after this branch.
-        If Me.model.Software = BaseMain.SoftwareEnum._3MURI Then
+        If Me.model.Software = BaseMain.SoftwareEnum.Macro3D Then
             Me.DXView = New DXModelView
             Me.DXView.Init(Me.model, Me.DrawingContext, Me.Camera, Me.MouseMgr, False)
             Me.DXPassiveMode = False

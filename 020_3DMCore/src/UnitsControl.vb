@@ -78,6 +78,8 @@ Public Class UnitsControl
         LargerOrEqualThanOther
         OtherToOther
         ZeroToValue1MinusOther
+        ' Read by 001_3DMacroUI
+        NoZero
     End Enum
     ''' <summary>
     ''' The bounds below are in base units.

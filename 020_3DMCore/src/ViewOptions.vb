@@ -279,6 +279,8 @@ Public Class ViewOptions
 		Standard = 0
 		Formats = 1
 		Loads = 2
+	    ' Read by 001_3DMacroUI (frmViewOpt)
+	    ErrorCodes = 3
 	End Enum
 
 	Public ColoringCriterion As ColoringCriterionEnum

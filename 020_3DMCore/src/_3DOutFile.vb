@@ -600,10 +600,13 @@ Partial Public Module _3DOutFile
         'i 3DO segmentati hanno in generale estensione *.numero.3do (dove numero è il parametro che indica lo step di partenza del segmento)
 
         Try
-            ' Kill raises FileNotFoundException when nothing matches, so a missing set of files is
-            ' only logged, not reported.
+            ' Kill raises FileNotFoundException when nothing matches (under Mono
+            ' DirectoryNotFoundException when the work folder is not there yet), so a missing set
+            ' of files is only logged, not reported.
             Kill(FileNameAllSegments)
         Catch ex As FileNotFoundException
+            Logger.Log(ex, "", DebugLevel.Normal, False)
+        Catch ex As DirectoryNotFoundException
             Logger.Log(ex, "", DebugLevel.Normal, False)
         Catch ex As Exception
             Logger.Log(ex, "", DebugLevel.Normal, False)

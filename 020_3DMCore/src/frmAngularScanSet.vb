@@ -39,7 +39,7 @@ Public Class frmAngularScanSet
         Analyses = analyses_
         ComboBox1.Items.Clear()
         For Each s As AUStatic.ShapeType In [Enum].GetValues(GetType(AUStatic.ShapeType))
-            ComboBox1.Items.Add(s)
+            If s <= AUStatic.ShapeType.LAST_ITEM Then ComboBox1.Items.Add(s)
         Next
         ComboBox1.SelectedIndex = 0
         CheckedListBox1.Items.Clear()

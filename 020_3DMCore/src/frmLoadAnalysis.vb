@@ -11,6 +11,8 @@ Public Class frmLoadAnalysis
     Public Enum OutputFormatCode
         PPABIN
         OUT3D
+        ' Read by 001_3DMacroUI
+        DirectlyFromElements
     End Enum
 
     Private model As Model

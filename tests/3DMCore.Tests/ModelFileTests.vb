@@ -8,18 +8,6 @@ Public Class ModelFileTests
     ' A model as MainForm builds it (the desktop constructor, then DefaultModel), with two levels,
     ' a masonry material and a wall with one trace, saved as MainForm's Save does
     ' (DataFile.xSaveToFile) and opened as its LoadNativeFile does (Serializer.LoadModelFromNativeFile).
-    Private Shared Function NewModel(f As Form) As Model
-        Dim m As New Model(f, New PictureBox, New Timer, New ToolStripLabel, New Timer, New Timer, New MainUISettings(New Timer, New ListView, 100),
-                           New SplitContainer, New Timer, New PictureBox, New TreeView, NewContextUI())
-        Return m
-    End Function
-
-    ' MainForm hands ContextUI its context toolbar's controls; here each is a new control of its type.
-    Private Shared Function NewContextUI() As ContextUI
-        Dim c = GetType(ContextUI).GetConstructors()(0)
-        Return CType(c.Invoke(c.GetParameters().Select(Function(p) Activator.CreateInstance(p.ParameterType)).ToArray()), ContextUI)
-    End Function
-
     <Fact>
     Public Sub SavedModelOpensAgainAsTheSameModel()
         Dim dir As String = Path.Combine(Path.GetTempPath(), "t1tdm" & Guid.NewGuid().ToString("N"))

@@ -1,0 +1,54 @@
+Imports System.Windows.Forms
+Imports BaseLyr
+Imports BaseLyr.BaseMain
+Imports _3DMCore
+Imports ModelManagement
+
+Public Class ModelDesignerTests
+
+    ' Draws a plan line from a to b on the storey below the level at 300, as the plan builder does
+    ' for two clicks (the coordinate panel hands over the wall template and the plumbing).
+    Private Shared Function DrawLine(m As Model, a As TDBPoint, b As TDBPoint) As Boolean
+        ModelDesigner.ClearTempNodes()
+        ModelDesigner.TryAddNode(m, m.Levels(0), ModeOfUseEnum.DesignLineaDiPianta, True, a)
+        ModelDesigner.TryAddNode(m, m.Levels(0), ModeOfUseEnum.DesignLineaDiPianta, True, b)
+        Return ModelDesigner.TryAddElement(m, m.Levels(0), Nothing, ModeOfUseEnum.DesignLineaDiPianta, False, Nothing,
+                                           PreFilterContextEnum.PlanBuild, {m.Elements.PanelTemplates(0), TDBDrawingTool.PlumbingType.Middle})
+    End Function
+
+    <Fact>
+    Public Sub WallDrawnOnThePlanIsMeshedIntoPanels()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            m.MeshLenCheck = True
+            m.maxMeshLen = 100
+            Assert.True(DrawLine(m, New TDBPoint(0, 0), New TDBPoint(400, 0)))
+            Dim w As Wall = m.Elements.Walls(1)
+            ModelMesher.UpdateModel(m, False, True)
+
+            Assert.Equal(2, m.Elements.Walls.Count)
+            Assert.Equal(12, w.Elements.Panels.Count)
+            Dim area As Single = 0
+            For Each p As _3DMCore.Panel In w.Elements.Panels
+                area += (p.Node(1).x - p.Node(0).x) * (p.Node(3).z - p.Node(0).z)
+            Next
+            Assert.Equal(400.0F * 300.0F, area, 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LineOnTheSameAlignmentJoinsTheWallAndAnotherMakesANewOne()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Assert.True(DrawLine(m, New TDBPoint(0, 0), New TDBPoint(400, 0)))
+            Assert.True(DrawLine(m, New TDBPoint(400, 0), New TDBPoint(700, 0)))
+            Assert.Equal(2, m.Elements.Walls.Count)
+            Assert.Equal(2, m.Elements.Walls(1).Traces.Count)
+            Assert.True(DrawLine(m, New TDBPoint(700, 0), New TDBPoint(700, 500)))
+            Assert.Equal(3, m.Elements.Walls.Count)
+        End Using
+    End Sub
+
+End Class
