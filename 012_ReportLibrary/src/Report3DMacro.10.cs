@@ -266,9 +266,10 @@ namespace ReportLibrary
 
             Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 4);
             AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab95"), 1);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab97"), 1);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab98"), 1);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab99"), 1);
+            // The captions of the load combination table: combination type, condition, coefficient.
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, SetProgressiveMessagges(854), 1);
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, SetProgressiveMessagges(855), 1);
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, SetProgressiveMessagges(856), 1);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);

@@ -209,7 +209,7 @@ namespace ReportLibrary
 								}
 								else
 								{
-									// Only surface restraints are resolved here. Any other type
+									// Only line (edge) restraints are resolved here. Any other type
 									// raises a warning that names the wall id.
 									ShowMessage.ShowMsg(this.SetProgressiveMessagges(1810) + Strings.Trim(Conversion.Str(((StructuralElement)wall).Id)) + ".", MsgBoxStyle.Exclamation, "3DMacro", ref suppressMessage, false, -1);
 								}

@@ -218,12 +218,8 @@ Public Module UtilBase
     ''' Returns everything after the last "\"; "/" is not treated as a separator.
     ''' </summary>
     Public Function FileNameWithExt(ByVal s As String) As String
-        Dim n As Integer = InStr(1, s, "\")
-        Dim nr As Integer = 0
-        Do While n <> 0
-            nr = n
-            n = InStr(n + 1, s, "\")
-        Loop
+        ' the last separator, "\" or "/" (a path as Mono's file dialogs give it)
+        Dim nr As Integer = s.LastIndexOfAny({"\"c, "/"c}) + 1
         s = Mid(s, nr + 1)
         Return s
     End Function
@@ -237,12 +233,8 @@ Public Module UtilBase
     ''' comes back unchanged, so a bare file name is returned as if it were a folder.
     ''' </summary>
     Public Function FilePathOnly(ByVal s As String) As String
-        Dim n As Integer = InStr(1, s, "\")
-        Dim nr As Integer = 0
-        Do While n <> 0
-            nr = n
-            n = InStr(n + 1, s, "\")
-        Loop
+        ' the last separator, "\" or "/" (a path as Mono's file dialogs give it)
+        Dim nr As Integer = s.LastIndexOfAny({"\"c, "/"c}) + 1
         If nr = 0 Then
             Return s
         Else

@@ -1272,6 +1272,9 @@ Public Class MasonryMaterial
             End Select
             code = BinRead.GetCode(nfile)
         Loop
+        ' The record closes with 253 and one more code (BDataFileBracketClose), which is consumed
+        ' here as the other format loaders do, so the next record or block starts clean.
+        BinRead.GetCode(nfile)
 
 
         If (NewMaterial = True) Then   ' materiale nuovo da acquisire dopo la lettura

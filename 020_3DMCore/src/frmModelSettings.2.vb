@@ -109,7 +109,7 @@ Partial Public Class frmModelSettings
 
         ' Image.FromFile throws FileNotFoundException if the flag file is missing from the
         ' application folder.
-        Me.PictureBox_Flag.Image = System.Drawing.Image.FromFile(System.IO.Path.Combine(Application.StartupPath, "res\NAD\IT_flag.png"))
+        Me.PictureBox_Flag.Image = System.Drawing.Image.FromFile(System.IO.Path.Combine(Application.StartupPath, "res", "NAD", "IT_flag.png"))
 
         Me.bkRegulations = New RegulationCollection
         Dim newRegulation As Regulation

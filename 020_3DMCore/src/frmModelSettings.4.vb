@@ -93,7 +93,7 @@ Partial Public Class frmModelSettings
                     ' Resets everything to the defaults first: Italian flag, GroupBox1 and the NAD
                     ' selector hidden, rupture and EC-control flags off, limit states locked. The
                     ' per-code setup below then only has to turn on what it needs.
-                    PictureBox_Flag.Image = Image.FromFile(Path.Combine(Application.StartupPath, "res\NAD\IT_flag.png"))
+                    PictureBox_Flag.Image = Image.FromFile(Path.Combine(Application.StartupPath, "res", "NAD", "IT_flag.png"))
                     GroupBox1.Visible = False
                     model.OnShearRupture = False
                     model.OnFlexuralRupture = False

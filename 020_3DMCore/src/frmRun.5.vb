@@ -285,9 +285,14 @@ Partial Public Class frmRun
     Private Function StartProcess(ByVal fileName As String, ByVal WorkingDirectory As String, ByVal args As String, ByVal WaitForExit As Boolean) As Integer
         Try
             Using p As New Process
-                p.StartInfo.FileName = fileName
+                ' The executable sits in WorkingDirectory (ShellExecute looks there on Windows; Mono
+                ' looks in the current folder, so the full path is given).
+                p.StartInfo.FileName = IO.Path.Combine(WorkingDirectory, fileName)
                 p.StartInfo.WorkingDirectory = WorkingDirectory
-                p.StartInfo.Arguments = args
+                ' Mono splits the command line as a shell does, where a backslash escapes the next
+                ' character (the paths' "\" would vanish and a trailing one would join two
+                ' arguments); "/" separates folders on both systems.
+                p.StartInfo.Arguments = args.Replace("\", "/")
                 p.Start()
                 If WaitForExit Then
                     p.WaitForExit()

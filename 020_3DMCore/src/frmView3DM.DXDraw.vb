@@ -785,7 +785,7 @@ Public Class DXModelView
 
 
         ' preparazione all'operazione suddetta
-        model.CurrentAn.SetTo(Nothing)
+        model.CurrentAn.SetTo(Nothing, 0, Nothing)
         model.UI.MouseMgr.ActivateElementSelection(False)
         Application.DoEvents()
         model.ShowComputationalModel = False

@@ -1,15 +1,22 @@
-Imports System.Drawing
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 Imports _3DMCore
 
+' The run form's jobs on a small model, through frmRun as the main window opens it
+' (FormsVulnerability.LaunchFormRun): the solver data file, and a run of slvr.exe on the solver
+' stand-in whose results are read back onto the model's analyses.
 Public Class AnalysisJobTests
+    Implements IDisposable
 
     ' The messages the program showed; each was answered with its first button (OK, Cancel or No),
     ' as a person at the screen would.
     Private ReadOnly Messages As New List(Of String)
     Private ReadOnly Answerer As New Timer With {.Interval = 50}
+    Private ReadOnly Host As New Form
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "t2run" & Guid.NewGuid().ToString("N"))
+    Private m As Model
 
     Public Sub New()
         AddHandler Answerer.Tick, Sub()
@@ -21,36 +28,92 @@ Public Class AnalysisJobTests
                                       Next
                                   End Sub
         Answerer.Start()
-        lang3dm.Language.SetPathSessionDir(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c), False)
-        Dim nad As String = Path.Combine(Application.StartupPath, "res", "NAD")
-        Directory.CreateDirectory(nad)
-        For Each n In {"EU_IFtab.png", "EU_flag.png"}
-            If Not File.Exists(Path.Combine(nad, n)) Then
-                Using b As New Bitmap(2, 2)
-                    b.Save(Path.Combine(nad, n))
-                End Using
-            End If
-        Next
+        ' The solver stand-in beside slvr.exe and 3DMCore.dll, where their dllmaps find it.
+        Dim so As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "lib3DMSolver.so")
+        If Not File.Exists(so) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "bin", "lib3DMSolver.so"), so)
+        ' A one-storey model with one wall, saved as casa.tdm under a path written as the program's
+        ' file dialog gives it, with the x86 solver of Advanced options (slvr.exe beside the program).
+        m = TestHost.NewModel(Host)
+        BaseLyr.BaseMain.frmMain = Host
+        m.DefaultModel()
+        m.AddLevel(300)
+        Dim w As Wall = m.Elements.AddWall(1, False)
+        w.CreateReferenceSystem(0, 0, 0, 1, 0, 0, 0, 0, 1)
+        Dim tr As Trace = w.AddTrace(0, 500, 0, 300, m.Levels(0), m.Levels(1), False)
+        tr.Index = 0
+        tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
+        tr.wall = w
+        tr.Format = m.Elements.PanelTemplates(0)
+        m.SolverType = Model.SolverTypeEnum.x86
+        Directory.CreateDirectory(Dir)
+        Assert.True(DataFile.xSaveToFile(m, Dir.Replace("/", "\") & "\casa.tdm", True, False))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answerer.Dispose()
+        Host.Dispose()
+    End Sub
+
+    ' Opens the run form, ticks the rows of the given analyses and presses the given tool button.
+    Private Sub RunForm(button As String, ParamArray ticked As AUStatic())
+        Using run As New frmRun
+            Assert.True(run.Prepare(m, New LocalUI With {.UIForm = Host}, New FormatRepositories))
+            run.Show(Host)
+            For Each r As DataGridViewRow In CType(run.Controls.Find("DataGridView1", True)(0), DataGridView).Rows
+                If ticked.Contains(TryCast(r.Tag, AUStatic)) Then r.Cells(0).Value = True
+            Next
+            CType(GetType(frmRun).GetProperty(button, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(run), ToolStripButton).PerformClick()
+        End Using
+    End Sub
+
+    Private ReadOnly Property WorkPath As String
+        Get
+            Return Path.Combine(Dir, "Risultati di casa")
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub PreparedRunWritesTheDataFileOfTheTickedAnalysis()
+        Dim vert As AUStatic = m.Elements.AUStatics(0)
+        RunForm("ToolStripButton2", vert)
+
+        Dim text As String = File.ReadAllText(Directory.GetFiles(WorkPath, "3dm*.tmp").Single())
+        Dim blocks = text.Split({vbLf}, StringSplitOptions.None).Where(Function(l) l.StartsWith("[")).ToList()
+        Assert.Equal({"[Model]", "[Materials]", "[Walls]", "[Static]"}, blocks.Where(Function(b) {"[Model]", "[Materials]", "[Walls]", "[Static]"}.Contains(b)))
+        Assert.Contains("    ID = casa" & vbLf, text)
+        Assert.Contains("[Walls]" & vbLf & "Add {" & vbLf & "    ID = 1" & vbLf & "    DirX = (1,0,0)" & vbLf & "    DirY = (0,0,1)" & vbLf & "}", text)
+        ' Only the ticked analysis is written, to be executed; no solver runs, no session is logged.
+        Assert.Contains("[Static]" & vbLf & "Add {" & vbLf & "    ID = " & vert.ForceAnalysis.Name & vbLf, text)
+        Assert.Equal(1, text.Split({"    Exec = 1"}, StringSplitOptions.None).Length - 1)
+        Assert.DoesNotContain(m.Elements.AUStatics(1).ForceAnalysis.Name, text)
+        Assert.False(File.Exists(Path.Combine(WorkPath, "session.log")))
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
-    Public Sub Probe()
-        Using fo As New Form
-            Dim m As Model = TestHost.NewModel(fo)
-            m.DefaultModel()
-            m.AddLevel(300)
-            Dim w As Wall = m.Elements.AddWall(1, False)
-            w.CreateReferenceSystem(0, 0, 0, 1, 0, 0, 0, 0, 1)
-            Dim sw As Boolean
-            w.AddTrace(0, 500, 0, 0, m.Levels(0), m.Levels(1), sw)
-            m.UpdateGeometricModel(False, False, "", False)
-            Dim dir As String = Path.Combine(Path.GetTempPath(), "t2probe")
-            Directory.CreateDirectory(dir)
-            Assert.True(DataFile.xSaveToFile(m, Path.Combine(dir, "casa.tdm"), True, False))
-            m.UpdateSimpleAnalyses()
-            Assert.True(DataFile.CreateDataFile(Nothing, Path.Combine(dir, "m.tmp"), m, Nothing))
-            File.WriteAllLines(Path.Combine(dir, "msgs.txt"), Messages)
-        End Using
+    Public Sub RunOfTheTickedAnalysisLoadsItsResultsOnTheModel()
+        Dim vert As AUStatic = m.Elements.AUStatics(0)
+        RunForm("ToolStripButton1", vert)
+
+        ' slvr.exe ran on the stand-in and wrote solver.log, which the run form read and removed.
+        Assert.True(vert.ForceAnalysis.ExecutedNow)
+        Assert.False(File.Exists(Path.Combine(WorkPath, "solver.log")))
+        ' The results read back from the .3do file: executed, one time per step up to 1.
+        Assert.Equal(Analysis.anExec, vert.ForceAnalysis.CurrentState)
+        Assert.Equal(vert.ForceAnalysis.MaxSteps, vert.ForceAnalysis.Time.NextEntry)
+        Assert.Equal(1.0F, vert.ForceAnalysis.Time.LastData)
+        Assert.Equal(2, vert.CurrentState)
+        Assert.False(m.Elements.AUStatics(1).ForceAnalysis.ExecutedNow)
+        Assert.Equal(Analysis.anNotExec, m.Elements.AUStatics(1).ForceAnalysis.CurrentState)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub RunWithNothingTickedTellsTheUserAndWritesNoDataFile()
+        RunForm("ToolStripButton1")
+
+        Assert.Single(Messages)
+        Assert.Empty(Directory.GetFiles(WorkPath, "3dm*.tmp"))
     End Sub
 
 End Class

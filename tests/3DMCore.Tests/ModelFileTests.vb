@@ -21,16 +21,23 @@ Public Class ModelFileTests
             Dim mat As New MasonryMaterial("Tufo", m, False)
             mat.fm = 2.5F
             m.Elements.MasonryMaterials.Add(mat)
+            ' A wall as the plan builder draws it (ModelDesigner.TryAddTraceWB): a trace between
+            ' two levels on two new corner stones, with the material's template.
             Dim w As Wall = m.Elements.AddWall(1, False)
             w.CreateReferenceSystem(0, 0, 0, 1, 0, 0, 0, 0, 1)
-            Dim sw As Boolean
-            w.AddTrace(0, 500, 0, 0, m.Levels(0), m.Levels(1), sw)
-            Dim fn As String = Path.Combine(dir, "casa.tdm")
+            Dim tr As Trace = w.AddTrace(0, 500, 300, 650, m.Levels(0), m.Levels(1), False)
+            tr.Index = 0
+            tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
+            tr.wall = w
+            tr.Format = m.Elements.PanelTemplates(0)
+            Dim fn As String = dir & "\casa.tdm"
             Assert.True(DataFile.xSaveToFile(m, fn, True, False))
 
             Dim m2 As Model = NewModel(f)
             m2.PartialDefaults()
+            FormWait.ShowFrmWait(f, True, "", 100, Nothing, False)
             Assert.True(m2.Serializer.LoadModelFromNativeFile(dir, "casa.tdm"))
+            FormWait.HideFrmWait()
             Assert.Equal("casa", m2.Name)
             Assert.Equal(m.Levels.Count, m2.Levels.Count)
             Assert.Equal(650.0F, m2.Levels(1).Level)
@@ -38,7 +45,10 @@ Public Class ModelFileTests
             Assert.Equal(m.Elements.MasonryMaterials.Count, m2.Elements.MasonryMaterials.Count)
             Assert.Equal(2.5F, CType(m2.Elements.MasonryMaterials(m2.Elements.MasonryMaterials.Count - 1), MasonryMaterial).fm)
             Assert.Equal(m.Elements.Walls.Count, m2.Elements.Walls.Count)
-            Assert.Equal(1, m2.Elements.Walls(1).Traces.Count)
+            Dim tr2 As Trace = m2.Elements.Walls(1).Traces(0)
+            Assert.Equal(500.0F, tr2.Len())
+            Assert.Same(m2.Levels(1), tr2.UpLevel)
+            Assert.Equal(tr.Format.Name, tr2.Format.Name)
         End Using
     End Sub
 

@@ -1,0 +1,171 @@
+Imports System.IO
+Imports System.Threading
+Imports System.Windows.Forms
+
+''' <summary>
+''' Runs the program from its own Sub Main in an application domain based on the test's folder
+''' (the program reads its dictionaries, data and solver beside itself) and plays its user: the
+''' licence dialog is left with its close-and-run button, the start wizard with its close button,
+''' messages with their first button; a job's steps then run on the program's thread through the
+''' main window's own menu items and buttons, and the main window is closed.
+''' </summary>
+Public Class ProgramDriver
+    Inherits MarshalByRefObject
+
+    Private Job As Action(Of Facts)
+    Private ReadOnly F As New Facts
+    Private Done As Boolean
+    ''' <summary>Files the next file dialogs take, in order.</summary>
+    Friend Shared ReadOnly FileAnswers As New Queue(Of String)
+
+    ''' <summary>
+    ''' Starts the program in a new domain, runs the job named (a Shared Sub of Jobs taking Facts)
+    ''' once its main window waits for input, and returns what the job wrote down.
+    ''' </summary>
+    Public Shared Function Run(ByVal jobName As String) As Facts
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        ' The program reads its data beside the running program (Application.StartupPath), which
+        ' under the test runner is the runner's folder: the data is put there.
+        For Each d0 As String In {"XML", "res"}
+            CopyFolder(Path.Combine(bin, d0), Path.Combine(Application.StartupPath, d0))
+        Next
+        Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "3DMacroUI.exe.config")}
+        Dim d As AppDomain = AppDomain.CreateDomain("3DMacro " & jobName, Nothing, setup)
+        Try
+            Dim drv As ProgramDriver = CType(d.CreateInstanceAndUnwrap(GetType(ProgramDriver).Assembly.FullName, GetType(ProgramDriver).FullName), ProgramDriver)
+            drv.Start(jobName)
+            d.ExecuteAssembly(Path.Combine(bin, "3DMacroUI.exe"))
+            Return drv.Result()
+        Finally
+            AppDomain.Unload(d)
+        End Try
+    End Function
+
+    Private Shared Sub CopyFolder(ByVal from As String, ByVal [to] As String)
+        Directory.CreateDirectory([to])
+        For Each f0 As String In Directory.GetFiles(from)
+            File.Copy(f0, Path.Combine([to], Path.GetFileName(f0)), True)
+        Next
+        For Each d0 As String In Directory.GetDirectories(from)
+            CopyFolder(d0, Path.Combine([to], Path.GetFileName(d0)))
+        Next
+    End Sub
+
+    Public Sub Start(ByVal jobName As String)
+        Job = CType([Delegate].CreateDelegate(GetType(Action(Of Facts)), GetType(Jobs).GetMethod(jobName)), Action(Of Facts))
+        Dim t As New Thread(AddressOf Play) With {.IsBackground = True}
+        t.Start()
+    End Sub
+
+    Public Function Result() As Facts
+        Return F
+    End Function
+
+    ''' <summary>
+    ''' Answers the dialogs as they come; once the main window has its model, no dialog is open and
+    ''' the splash is stopped (RunIdle, at the end of the main window's Load, stops it),
+    ''' runs the job on the program's thread (its own dialogs are answered the same way meanwhile),
+    ''' then closes the main window without asking.
+    ''' </summary>
+    Private Sub Play()
+        Dim t0 As Date = Now
+        Dim started As Boolean = False
+        While (Now - t0).TotalSeconds < 600
+            Thread.Sleep(300)
+            Try
+                Dim forms() As Form = Application.OpenForms.Cast(Of Form).ToArray()
+                Dim dialogOpen As Boolean = False
+                For Each frm As Form In forms
+                    Trace(frm.GetType().Name & " visible=" & frm.Visible)
+                    ' The main window and the splash and wait windows, which run beside it, wait for no answer.
+                    If frm Is _3DMacroUI.Main.frmMain OrElse Not frm.Visible OrElse frm.GetType().Name = "SplashScreen1" OrElse frm.GetType().Name = "frmWait" Then Continue For
+                    dialogOpen = True
+                    frm.BeginInvoke(New Action(Sub() Answer(frm)))
+                Next
+                Dim mf As _3DMacroUI.MainForm = _3DMacroUI.Main.frmMain
+                If Not started AndAlso Not dialogOpen AndAlso mf IsNot Nothing AndAlso mf.Visible AndAlso mf.model IsNot Nothing AndAlso BaseLyr.BaseMain.frmMain IsNot Nothing AndAlso BaseLyr.BaseMain.StopSplash Then
+                    started = True
+                    Trace("job")
+                    mf.BeginInvoke(New Action(Sub()
+                                                  Try
+                                                      Job(F)
+                                                  Catch ex As Exception
+                                                      F("error") = ex.ToString()
+                                                  End Try
+                                                  Quit(mf)
+                                              End Sub))
+                End If
+            Catch ex As Exception
+                ' A form closing while it is looked at: the next pass sees the new state.
+            End Try
+        End While
+    End Sub
+
+    Private Shared Sub Trace(ByVal s As String)
+        Dim p As String = Environment.GetEnvironmentVariable("DRIVERLOG")
+        If p <> "" Then File.AppendAllText(p, Now.ToString("HH:mm:ss.f") & " " & s & vbLf)
+    End Sub
+
+    Private Sub Quit(ByVal mf As _3DMacroUI.MainForm)
+        Done = True
+        Trace("quit")
+        mf.MainUISettings.QuitNoAsk = True
+        BaseLyr.BaseMain.mQuit = True
+        mf.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The answer a user gives each dialog the jobs meet.
+    ''' </summary>
+    Private Shared Sub Answer(ByVal frm As Form)
+        If frm.IsDisposed OrElse Not frm.Visible Then Exit Sub
+        Trace("answer " & frm.GetType().Name & " " & String.Join("|", AllControls(frm).Where(Function(c) c.Visible AndAlso (TypeOf c Is Button OrElse TypeOf c Is Label)).Select(Function(c) c.Name & "=" & c.Text)))
+        Select Case frm.GetType().Name
+            Case "frmActiveLicense"
+                Click(frm, "closeAndRun_Btn")
+            Case "frmWizard"
+                Click(frm, "Button2")
+            Case "CustomForm3", "frmMsgBox"
+                Dim b As Button = frm.Controls.Find("Button1", True).OfType(Of Button).FirstOrDefault()
+                If b Is Nothing Then b = AllControls(frm).OfType(Of Button).FirstOrDefault(Function(x) x.Visible)
+                If b IsNot Nothing Then b.PerformClick() Else frm.Close()
+            Case Else
+                ' A file dialog: its file name box takes the next answer, then its accept button.
+                Dim box As Control = AllControls(frm).FirstOrDefault(Function(c) TypeOf c Is ComboBox AndAlso c.Visible)
+                If box IsNot Nothing AndAlso FileAnswers.Count > 0 AndAlso frm.GetType().FullName.Contains("FileDialog") Then
+                    box.Text = FileAnswers.Dequeue()
+                    Dim ok As Button = CType(frm.AcceptButton, Button)
+                    ok.PerformClick()
+                End If
+        End Select
+    End Sub
+
+    Private Shared Sub Click(ByVal frm As Form, ByVal name As String)
+        For Each b As Button In frm.Controls.Find(name, True).OfType(Of Button)
+            b.PerformClick()
+            Exit Sub
+        Next
+    End Sub
+
+    Friend Shared Iterator Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y As Control In AllControls(x)
+                Yield y
+            Next
+        Next
+    End Function
+End Class
+
+''' <summary>
+''' What a job saw, carried back from the program's domain.
+''' </summary>
+<Serializable>
+Public Class Facts
+    Inherits Dictionary(Of String, String)
+    Public Sub New()
+    End Sub
+    Protected Sub New(info As Runtime.Serialization.SerializationInfo, context As Runtime.Serialization.StreamingContext)
+        MyBase.New(info, context)
+    End Sub
+End Class
