@@ -138,10 +138,12 @@ Partial Public Class frmEditTemplates
     Private ThirdPartyFormats As PastableFormatCollection
     Private bkThirdPartyFormats As PastableFormatCollection
     ''' <summary>
-    ''' These flags start False, so nothing is suppressed until code in this class sets one. A flag
-    ''' left True after an exception stays True for the rest of the form's life.
+    ''' These flags start False, so nothing is suppressed until code in this class sets one, except
+    ''' SuspendRowsRemovedEvents: it starts True so the rows the grid drops while InitializeComponent
+    ''' adds its columns (Mono raises RowsRemoved there) are ignored until PostPrepare clears it. A
+    ''' flag left True after an exception stays True for the rest of the form's life.
     ''' </summary>
-    Private SuspendRowsRemovedEvents As Boolean
+    Private SuspendRowsRemovedEvents As Boolean = True
     Private SuspendFormatCellEdit As Boolean
     Private SuspendDetailsNameEvent As Boolean
     Private SuspendFormatChanged As Boolean

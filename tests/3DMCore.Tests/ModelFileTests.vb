@@ -21,15 +21,17 @@ Public Class ModelFileTests
             Dim mat As New MasonryMaterial("Tufo", m, False)
             mat.fm = 2.5F
             m.Elements.MasonryMaterials.Add(mat)
+            Dim tpl As New MasonryWallTemplate("Muro 45", m) With {.MasonryMaterial = mat, .Thickness = 45}
+            m.Elements.PanelTemplates.Add(tpl)
             ' A wall as the plan builder draws it (ModelDesigner.TryAddTraceWB): a trace between
-            ' two levels on two new corner stones, with the material's template.
+            ' two levels on two new corner stones, with a template of the new material.
             Dim w As Wall = m.Elements.AddWall(1, False)
             w.CreateReferenceSystem(0, 0, 0, 1, 0, 0, 0, 0, 1)
             Dim tr As Trace = w.AddTrace(0, 500, 300, 650, m.Levels(0), m.Levels(1), False)
             tr.Index = 0
             tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
             tr.wall = w
-            tr.Format = m.Elements.PanelTemplates(0)
+            tr.Format = tpl
             Dim fn As String = dir & "\casa.tdm"
             Assert.True(DataFile.xSaveToFile(m, fn, True, False))
 
@@ -43,12 +45,25 @@ Public Class ModelFileTests
             Assert.Equal(650.0F, m2.Levels(1).Level)
             Assert.Equal("Primo", m2.Levels(1).Comment)
             Assert.Equal(m.Elements.MasonryMaterials.Count, m2.Elements.MasonryMaterials.Count)
-            Assert.Equal(2.5F, CType(m2.Elements.MasonryMaterials(m2.Elements.MasonryMaterials.Count - 1), MasonryMaterial).fm)
+            Assert.Equal(m.Elements.PanelTemplates.Count, m2.Elements.PanelTemplates.Count)
             Assert.Equal(m.Elements.Walls.Count, m2.Elements.Walls.Count)
             Dim tr2 As Trace = m2.Elements.Walls(1).Traces(0)
             Assert.Equal(500.0F, tr2.Len())
+            Assert.Same(m2.Levels(0), tr2.DownLevel)
             Assert.Same(m2.Levels(1), tr2.UpLevel)
-            Assert.Equal(tr.Format.Name, tr2.Format.Name)
+            Dim tpl2 = CType(tr2.Format, MasonryWallTemplate)
+            Assert.Equal(("Muro 45", 45.0F, "Tufo", 2.5F), (tpl2.Name, tpl2.Thickness, tpl2.MasonryMaterial.Name, tpl2.MasonryMaterial.fm))
+
+            ' The same file cut in half does not open: the user is told the file could not be read.
+            Dim b As Byte() = File.ReadAllBytes(fn)
+            File.WriteAllBytes(dir & "\half.tdm", b.Take(b.Length \ 2).ToArray())
+            Dim m3 As Model = NewModel(f)
+            m3.PartialDefaults()
+            Prompts.Clear()
+            FormWait.ShowFrmWait(f, True, "", 100, Nothing, False)
+            Assert.False(m3.Serializer.LoadModelFromNativeFile(dir, "half.tdm"))
+            FormWait.HideFrmWait()
+            Assert.Equal(lang3dm.Language.GetFromDictionary("ModelSerializer", "ModelSerializer_Msg004") & """" & dir & "\half.tdm""", Prompts.Last())
         End Using
     End Sub
 

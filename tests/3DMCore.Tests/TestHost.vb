@@ -2,6 +2,9 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports _3DMCore
 
+' The tests share the program's global state (FormWait, BaseMain, the order timer): one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ' Plays MainForm for the tests: the desktop model constructor queues UI orders and waits until
 ' MainForm's order timer takes them, one per tick, last first (MainForm.17.vb tmrOrder_Tick). The
 ' model's own ModelPostProcessor stands for the one PushsetUI would create.

@@ -12,21 +12,22 @@ Imports System.Windows.Forms
 Public Class ProgramDriver
     Inherits MarshalByRefObject
 
-    Private Job As Action(Of Facts)
+    Private Steps As Queue(Of JobStep)
+    Private ReadOnly Busy As New HashSet(Of Form)
     Private ReadOnly F As New Facts
     Private Done As Boolean
     ''' <summary>Files the next file dialogs take, in order.</summary>
     Friend Shared ReadOnly FileAnswers As New Queue(Of String)
 
     ''' <summary>
-    ''' Starts the program in a new domain, runs the job named (a Shared Sub of Jobs taking Facts)
-    ''' once its main window waits for input, and returns what the job wrote down.
+    ''' Starts the program in a new domain, plays the steps of the job named (a Shared Function of
+    ''' Jobs taking Facts) and returns what they wrote down.
     ''' </summary>
     Public Shared Function Run(ByVal jobName As String) As Facts
         Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
         ' The program reads its data beside the running program (Application.StartupPath), which
         ' under the test runner is the runner's folder: the data is put there.
-        For Each d0 As String In {"XML", "res"}
+        For Each d0 As String In {"XML", "res", "x64"}
             CopyFolder(Path.Combine(bin, d0), Path.Combine(Application.StartupPath, d0))
         Next
         Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "3DMacroUI.exe.config")}
@@ -52,7 +53,7 @@ Public Class ProgramDriver
     End Sub
 
     Public Sub Start(ByVal jobName As String)
-        Job = CType([Delegate].CreateDelegate(GetType(Action(Of Facts)), GetType(Jobs).GetMethod(jobName)), Action(Of Facts))
+        Steps = New Queue(Of JobStep)(CType(GetType(Jobs).GetMethod(jobName).Invoke(Nothing, {F}), IEnumerable(Of JobStep)))
         Dim t As New Thread(AddressOf Play) With {.IsBackground = True}
         t.Start()
     End Sub
@@ -62,41 +63,57 @@ Public Class ProgramDriver
     End Function
 
     ''' <summary>
-    ''' Answers the dialogs as they come; once the main window has its model, no dialog is open and
-    ''' the splash is stopped (RunIdle, at the end of the main window's Load, stops it),
-    ''' runs the job on the program's thread (its own dialogs are answered the same way meanwhile),
-    ''' then closes the main window without asking.
+    ''' Runs each step of the job on the program's thread when its window is on top and free, answers
+    ''' the other dialogs as they come, and after the last step ends the program's idle loop.
     ''' </summary>
     Private Sub Play()
         Dim t0 As Date = Now
-        Dim started As Boolean = False
+        Dim lastTop As Form = Nothing
         While (Now - t0).TotalSeconds < 600
             Thread.Sleep(300)
             Try
-                Dim forms() As Form = Application.OpenForms.Cast(Of Form).ToArray()
-                Dim dialogOpen As Boolean = False
-                For Each frm As Form In forms
-                    Trace(frm.GetType().Name & " visible=" & frm.Visible)
-                    ' The main window and the splash and wait windows, which run beside it, wait for no answer.
-                    If frm Is _3DMacroUI.Main.frmMain OrElse Not frm.Visible OrElse frm.GetType().Name = "SplashScreen1" OrElse frm.GetType().Name = "frmWait" Then Continue For
-                    dialogOpen = True
-                    frm.BeginInvoke(New Action(Sub() Answer(frm)))
+                ' The window on top: the last one open that waits for the user (the splash and wait
+                ' windows run beside the program and wait for nobody).
+                Dim top As Form = Nothing
+                For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If frm.Visible AndAlso frm.GetType().Name <> "SplashScreen1" AndAlso frm.GetType().Name <> "frmWait" Then top = frm
                 Next
+                If top Is Nothing Then Continue While
+                If top IsNot lastTop Then Trace("top " & top.GetType().Name) : lastTop = top
                 Dim mf As _3DMacroUI.MainForm = _3DMacroUI.Main.frmMain
-                If Not started AndAlso Not dialogOpen AndAlso mf IsNot Nothing AndAlso mf.Visible AndAlso mf.model IsNot Nothing AndAlso BaseLyr.BaseMain.frmMain IsNot Nothing AndAlso BaseLyr.BaseMain.StopSplash Then
-                    started = True
-                    Trace("job")
-                    mf.BeginInvoke(New Action(Sub()
-                                                  Try
-                                                      Job(F)
-                                                  Catch ex As Exception
-                                                      F("error") = ex.ToString()
-                                                  End Try
-                                                  Quit(mf)
-                                              End Sub))
+                ' The main window waits for the user once RunIdle, at the end of its Load, has
+                ' stopped the splash.
+                Dim ready As Boolean = top IsNot mf OrElse (mf.model IsNot Nothing AndAlso BaseLyr.BaseMain.StopSplash)
+                Dim isBusy As Boolean
+                SyncLock Busy
+                    isBusy = Busy.Contains(top)
+                End SyncLock
+                If Not Done AndAlso Steps.Count > 0 AndAlso Steps.Peek().Form = top.GetType().Name AndAlso ready AndAlso Not isBusy Then
+                    Dim st As JobStep = Steps.Dequeue()
+                    Trace("step " & st.Form)
+                    SyncLock Busy
+                        Busy.Add(top)
+                    End SyncLock
+                    Dim target As Form = top
+                    top.BeginInvoke(New Action(Sub()
+                                                   Try
+                                                       st.Act(target)
+                                                   Catch ex As Exception
+                                                       F("error") = ex.ToString()
+                                                       Steps.Clear()
+                                                   End Try
+                                                   SyncLock Busy
+                                                       Busy.Remove(target)
+                                                   End SyncLock
+                                               End Sub))
+                ElseIf top IsNot mf AndAlso Not isBusy Then
+                    top.BeginInvoke(New Action(Sub() Answer(top)))
+                ElseIf Not Done AndAlso Steps.Count = 0 AndAlso top Is mf AndAlso ready AndAlso Not isBusy Then
+                    Quit(mf)
                 End If
             Catch ex As Exception
                 ' A form closing while it is looked at: the next pass sees the new state.
+                Trace("pass: " & ex.Message)
             End Try
         End While
     End Sub
@@ -109,9 +126,9 @@ Public Class ProgramDriver
     Private Sub Quit(ByVal mf As _3DMacroUI.MainForm)
         Done = True
         Trace("quit")
+        ' As the program's own quit does: Main's idle loop ends, and with it the program.
         mf.MainUISettings.QuitNoAsk = True
         BaseLyr.BaseMain.mQuit = True
-        mf.Close()
     End Sub
 
     ''' <summary>
@@ -167,5 +184,17 @@ Public Class Facts
     End Sub
     Protected Sub New(info As Runtime.Serialization.SerializationInfo, context As Runtime.Serialization.StreamingContext)
         MyBase.New(info, context)
+    End Sub
+End Class
+
+''' <summary>
+''' One step of a job: what the user does on the window named (its class name) when it is on top.
+''' </summary>
+Public Class JobStep
+    Public ReadOnly Form As String
+    Public ReadOnly Act As Action(Of Form)
+    Public Sub New(ByVal form As String, ByVal act As Action(Of Form))
+        Me.Form = form
+        Me.Act = act
     End Sub
 End Class
