@@ -1,6 +1,5 @@
 using System;
 using System.Drawing;
-using System.Drawing.Imaging;
 using System.IO;
 using Xunit;
 
@@ -8,26 +7,14 @@ namespace ModelThumbnailExt.Tests
 {
     public class ThumbnailTests
     {
-        // The end of a model file as 020's serializer writes it: model blocks, the preview tag,
-        // then (when the view gave an image) the JPEG, its length as Int32 and "THMB".
+        // A model saved by 020's DataFile.xSaveToFile: model blocks, the preview tag, then the
+        // view's preview image, its length as Int32 and "THMB".
         static MemoryStream ModelFile(bool withPreview)
         {
+            var b = File.ReadAllBytes(Path.Combine(Path.GetDirectoryName(typeof(ThumbnailTests).Assembly.Location), "data", "casa.tdm"));
+            int cut = withPreview ? 0 : BitConverter.ToInt32(b, b.Length - 8) + 8;   // as saved when the view gives no image
             var ms = new MemoryStream();
-            var body = new byte[300];
-            new Random(1).NextBytes(body);
-            ms.Write(body, 0, body.Length);
-            if (withPreview)
-            {
-                var jpeg = new MemoryStream();
-                using (var bmp = new Bitmap(40, 30))
-                {
-                    using (var g = Graphics.FromImage(bmp)) g.Clear(Color.SteelBlue);
-                    bmp.Save(jpeg, ImageFormat.Jpeg);
-                }
-                ms.Write(jpeg.ToArray(), 0, (int)jpeg.Length);
-                ms.Write(BitConverter.GetBytes((int)jpeg.Length), 0, 4);
-                ms.Write(System.Text.Encoding.ASCII.GetBytes("THMB"), 0, 4);
-            }
+            ms.Write(b, 0, b.Length - cut);
             ms.Position = 0;
             return ms;
         }
@@ -45,7 +32,7 @@ namespace ModelThumbnailExt.Tests
             using (var bmp = Thumbnail(ModelFile(true)))
             {
                 Assert.NotNull(bmp);
-                Assert.Equal(new Size(40, 30), bmp.Size);
+                Assert.Equal(256, Math.Max(bmp.Width, bmp.Height));   // the view's preview: longer side 256 px
             }
         }
 
