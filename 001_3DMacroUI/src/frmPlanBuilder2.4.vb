@@ -438,6 +438,9 @@ Partial Public Class frmPlanBuilder2
         ToolStripComboBoxLevel.ComboBox.DisplayMember = "ShortName"
         ToolStripComboBoxLevel.ComboBox.ValueMember = "Value"
 
+        ' The combo sits in a tool strip panel, from which Mono passes no BindingContext down: the
+        ' form's is given, or the list would not bind.
+        ToolStripComboBoxLevel.ComboBox.BindingContext = Me.BindingContext
         ToolStripComboBoxLevel.ComboBox.DataSource = model.Levels
         ToolStripComboBoxLevel.Visible = True
 
@@ -472,6 +475,7 @@ Partial Public Class frmPlanBuilder2
         ComboBoxWall.ComboBox.DisplayMember = "ShortName"
         ComboBoxWall.ComboBox.ValueMember = "Value"
 
+        ComboBoxWall.ComboBox.BindingContext = Me.BindingContext
         ComboBoxWall.ComboBox.DataSource = walls
 
         If utility IsNot Nothing Then ComboBoxWall.SelectedItem = utility.WallSelected

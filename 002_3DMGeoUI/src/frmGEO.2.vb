@@ -95,8 +95,8 @@ Partial Public Class frmGEO
     Public Function Prepare(ByVal model As Model, ByVal f As LineFoundation)
 
         '3DMGEOUI-II
-        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.ITA18 And model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.EU Then
-            ' Only TECHNICAL_STANDARDS and EUROCODE_2 are accepted. Any other code shows a message
+        If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.ITA08 And model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> Regulation.RegulationType.ITA18 Then
+            ' Only NTC 2008 (ITA08) and NTC 2018 (ITA18) are accepted. Any other code shows a message
             ' and returns False before the form is touched.
             ShowMessage.ShowMsg((Language.GetFromDictionary("frmGEO", "frmGEO_Msg200")), MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
             Prepare = False
@@ -161,8 +161,8 @@ Partial Public Class frmGEO
 
             'prendo gli AUStatic SLU.GEO, SLU.STR, e SLE.GEO
             For Each lc As AUStatic In model.Elements.AUStatics
-                ' In VB `And` binds tighter than `Or`, so this means Statical with SLU_GEO, or
-                ' Statical with SLU_STR. Both operators evaluate both sides, so LoadCombination is
+                ' In VB `And` binds tighter than `Or`, so this means NotSeismic with SLUGeo, or
+                ' NotSeismic with SLU. Both operators evaluate both sides, so LoadCombination is
                 ' read for every analysis.
                 If lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo Or lc.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And lc.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then
                     ' Only combinations with Generated = False are listed. One qualifies by its

@@ -19,7 +19,7 @@ Public Class frmOpzioniGeo
     ''' </summary>
     Public suspendupdate As Boolean
     ''' <summary>
-    ''' False only for ApprovedAndBlocked. The settlement method combos then stay disabled even when
+    ''' False only for FreezeEditing. The settlement method combos then stay disabled even when
     ''' their check box is ticked.
     ''' </summary>
     Public notlocked As Boolean
@@ -32,7 +32,7 @@ Public Class frmOpzioniGeo
         InitializeComponent()
         ' Must run before the SelectedIndex assignments below. It clears and refills
         ' ComboBoxTeoria, cbCedCD and cbCedCND, and clearing drops any selection. It also sets
-        ' Label4.Text, which the Eurocodici branch then overrides.
+        ' Label4.Text, which the NTC 2018 branch then overrides.
         InitDictionary()
 
         ' Add any initialization after the InitializeComponent() call.
@@ -43,9 +43,9 @@ Public Class frmOpzioniGeo
         modelGeoTemp.CopyFrom(modelGeo)
         notlocked = (modelGeo.model.BlockLevel <> Model.BlockLevels.FreezeEditing)
 
-        ' Under Eurocodici only approach 2 is offered and the combo is locked. Handlers are
+        ' Under NTC 2018 (ITA18) only approach 2 is offered and the combo is locked. Handlers are
         ' suspended here, so the stored Approccio is left as it was.
-        If modelGeo_.model.Regulations.RegulationCollection(modelGeo_.model.CurrentRegulation).Type = Regulation.RegulationType.EU Then
+        If modelGeo_.model.Regulations.RegulationCollection(modelGeo_.model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 Then
             Label4.Text = "Approccio di verifica (cfr. NTC 2018, § 6.2.3.1, § 6.4.2.1)"
             cbApproccio.Items.Clear()
             cbApproccio.Items.Add(2)
@@ -110,7 +110,7 @@ Public Class frmOpzioniGeo
             okLockImage = newTheme.AcceptLocked_Icon_16
         End If
 
-        ' The lock icon appears only for ApprovedAndBlocked. ButtonAccetta_Click still asks for
+        ' The lock icon appears only for FreezeEditing. ButtonAccetta_Click still asks for
         ' confirmation at any level other than None.
         If modelGeo.model.BlockLevel = Model.BlockLevels.FreezeEditing Then
             ButtonAccetta.Image = okLockImage

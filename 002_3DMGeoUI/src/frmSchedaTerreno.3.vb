@@ -412,7 +412,7 @@ Partial Public Class frmSchedaTerreno
 
     ''' <summary>
     ''' The combo index means a different EC8 ground category for each soil type. For example, index
-    ''' 2 gives A for SabbiaGhiaia but B for Sabbia, Argilla and Limo_Argilloso_Limo. Whatever fills
+    ''' 2 gives A for Personalizzato but B for the three sands. Whatever fills
     ''' ComboBoxTypeSoilEC8 for a soil type must list the categories in the same order as that soil
     ''' type's case below.
     ''' </summary>
@@ -422,8 +422,7 @@ Partial Public Class frmSchedaTerreno
         ' combo from code also writes into terreno.
         Select Case terreno.TipoTerreno
 
-            ' The three granular types up to Ghiaia offer only two choices: index 0 gives D and
-            ' index 1 gives E.
+            ' The three clays offer only two choices: index 0 gives D and index 1 gives E.
             Case _3DMGeoCore.Terreno.TipoTerrenoEnum.ArgillaConsistente   '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
                     terreno.TypeSoilEC8 = TypeSoilEC8Enum.ArgilleNonSensibili
@@ -452,7 +451,7 @@ Partial Public Class frmSchedaTerreno
                 End If
 
 
-            ' SabbiaGhiaia is the only type that offers all five categories. Its order is D, E, A,
+            ' Personalizzato is the only type that offers all five categories. Its order is D, E, A,
             ' C, B.
             Case _3DMGeoCore.Terreno.TipoTerrenoEnum.Personalizzato '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
@@ -468,7 +467,7 @@ Partial Public Class frmSchedaTerreno
                 End If
 
 
-            ' Sabbia, Argilla and Limo_Argilloso_Limo share the three-entry order A, C, B.
+            ' The three sands share the three-entry order A, C, B.
             Case _3DMGeoCore.Terreno.TipoTerrenoEnum.SabbiaAssortitaAddensata '- Terreno granulare
                 If ComboBoxTypeSoilEC8.SelectedIndex = 0 Then
                     terreno.TypeSoilEC8 = TypeSoilEC8Enum.SabbieDense

@@ -39,7 +39,7 @@ Partial Public Class frmSchedaTerreno
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille non sensibili")
                     Me.ComboBoxTypeSoilEC8.Items.Add("Argille sensibili")
 
-                    ' For clay layers only TypeSoilC maps to index 0, and every other EC8 value
+                    ' For clay layers only ArgilleNonSensibili maps to index 0, and every other EC8 value
                     ' falls to index 1. The index order set in each branch must match wherever the
                     ' chosen index is turned back into a TypeSoilEC8 value.
                     If terreno.TypeSoilEC8 = ModelGeo.TypeSoilEC8Enum.ArgilleNonSensibili Then
@@ -292,7 +292,7 @@ Partial Public Class frmSchedaTerreno
                 Case Terreno.TipoTerrenoEnum.ArgillaMontmorillonitica
                     frm.terreno.ImpostaArgillaMontmorillonitica()
                     frm.cbValoriDefault.Enabled = True
-                ' Rock has no default set. The box is cleared and disabled, and all fields are
+                ' A custom soil has no default set. The box is cleared and disabled, and all fields are
                 ' unlocked so the values must be typed in.
                 Case Terreno.TipoTerrenoEnum.Personalizzato
                     frm.cbValoriDefault.Checked = False
@@ -300,7 +300,7 @@ Partial Public Class frmSchedaTerreno
                     Call ucSetReadOnly(frm, False)
             End Select
         Else
-            ' Rock forces the same unlocked state even when defaults are already off.
+            ' A custom soil forces the same unlocked state even when defaults are already off.
             If terreno.TipoTerreno = Terreno.TipoTerrenoEnum.Personalizzato Then
                 frm.cbValoriDefault.Checked = False
                 frm.cbValoriDefault.Enabled = False

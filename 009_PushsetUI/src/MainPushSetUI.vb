@@ -40,7 +40,7 @@ Public Module MainPushSetUI
 				SplitContainer3.Panel1Collapsed = True
 				label2.Text = lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg003") & vbCrLf & vbCrLf & lang3dm.Language.GetFromDictionary("MainPushSetUI", "MainPushSetUI_Msg004")
 			Else
-				' A modal parent passes even without a PushSet, because its curve is drawn from
+				' A displacement parent passes even without a PushSet, because its curve is drawn from
 				' the parent's own ModelPoints.
 				If An.ParentPush.PushSet Is Nothing AndAlso An.ParentPush.AUAnalysisType <> AUAnalysisTypeEnum.Displacement Then
 					'coniugata ma senza pushset singolo associato => non sono interessato al grafico push

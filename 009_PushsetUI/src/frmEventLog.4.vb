@@ -191,7 +191,7 @@ Partial Public Class frmEventLog
 
         Dim efs As _3DMcore.AUStatic = CType(ToolStripComboBox1.SelectedItem, _3DMcore.AUStatic)
 
-        ' Nothing is written unless a push set exists or the analysis is incremental.
+        ' Nothing is written unless a push set exists or the analysis is a displacement one.
         If Not efs.PushSet Is Nothing OrElse efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Displacement Then
 
             Dim flag As Integer = 1
@@ -213,7 +213,7 @@ Partial Public Class frmEventLog
                     PrintLine(flag, " ") 'Nuova riga
                 Next i
             Else
-                ' Incremental analyses write all model point displacements through the same open
+                ' Displacement analyses write all model point displacements through the same open
                 ' file number.
                 ExportAUSDisp(efs, flag)
             End If

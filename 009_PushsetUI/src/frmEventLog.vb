@@ -118,8 +118,8 @@ Partial Public Class frmEventLog
                 ToolStripComboBox1.SelectedItem = ToolStripComboBox1.Items(ToolStripComboBox1.Items.Count - 1)
             End If
             cGraph1.Area.Title = ToolStripComboBox1.SelectedItem.Name
-            ' Push analyses are named after direction and shape suffix. Immediate ones use the
-            ' analysis name.
+            ' Push analyses are named after direction and shape suffix. Those with no direction
+            ' assigned use the analysis name.
             If ToolStripComboBox1.SelectedItem.Direction <> AUStatic.DirectionType.NotAsigned Then
                 Me.CGraph1.Name = "Graph_PO_" + ToolStripComboBox1.SelectedItem.DirectionName & "_" & ToolStripComboBox1.SelectedItem.ShapeSuffix
             Else
@@ -430,7 +430,7 @@ Partial Public Class frmEventLog
         cGraph1.Series.Clear()
         ControlPointComboB.Items.Clear()
 
-        ' Control points come from the push set when it defines them. Step-by-step analyses
+        ' Control points come from the push set when it defines them. Displacement analyses
         ' without them fall back to the analysis joints.
         If aus IsNot Nothing AndAlso aus.PushSet IsNot Nothing AndAlso aus.PushSet.ModelPoints IsNot Nothing AndAlso aus.PushSet.ModelPoints.Count > 0 Then
             'la tipologia push_set definisce i nodi di controllo

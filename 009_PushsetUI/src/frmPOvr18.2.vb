@@ -98,7 +98,7 @@ Partial Public Class frmPOvr18
         CurrentCodeToolSL.Text = Language.GetFromDictionary("frmVulnerability", "ToolStripStatusLabel3", "Text", "Controls") & " " & model.Regulations.RegulationCollection((model.CurrentRegulation)).ShortName
 
         UnitsControl2.PrepareMass(model, UnitsControl.ValidationType.PositiveOrZero, 0, 1, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg012"), Nothing, Nothing)
-        ' Unlike UnitsControl2, this control rejects zero (Gt0).
+        ' Unlike UnitsControl2, this control rejects zero (Positive).
         UnitsControl3.PrepareMass(model, UnitsControl.ValidationType.Positive, 0, 1, Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg013"), Nothing, Nothing)
         UnitsControl4.PreparePure(model, UnitsControl.ValidationType.PositiveOrZero, 0, 1, "", "", Nothing, Nothing, Nothing, Nothing, False)
         UnitsControl2.Visible = True

@@ -267,7 +267,7 @@ Partial Public Class frmPOvr18
 
             ' The file name is "Assessment" followed by day, month and four-digit year with no
             ' separators.
-            frmTab.SaveAs(ReportTables, Nothing, Nothing, False, "Assessment" & Date.Now.ToString("ddMMyyyy"))
+            frmTab.SaveAs(ReportTables, Nothing, Nothing, False, "Assessment" & Date.Now.ToString("ddMMyyyy"), ReportTableEnum.None)
 
             For i As Integer = 0 To CurrentPushSet.LimitStates.Count - 1
                 ' Restoring by index relies on LimitStateCollection having the same order as the
@@ -306,7 +306,7 @@ Partial Public Class frmPOvr18
             ReportTables.Add(ReportTableEnum.PushsetMPFImageOrCAD)
             ReportTables.Add(ReportTableEnum.PushsetCurveImage)
 
-            frmTab.SaveAs(ReportTables, Nothing, Nothing, False, "Assessment" & Date.Now.ToString("ddMMyyyy"))
+            frmTab.SaveAs(ReportTables, Nothing, Nothing, False, "Assessment" & Date.Now.ToString("ddMMyyyy"), ReportTableEnum.None)
 
             For IndexPushSet = 0 To pset.Count - 1
                 For i As Integer = 0 To pset.PushSetCollection(IndexPushSet).LimitStates.Count - 1

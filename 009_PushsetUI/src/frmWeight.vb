@@ -3,7 +3,7 @@ Imports BaseLyr
 Imports lang3dm
 
 ''' <summary>
-''' Grid with one row per modal or linear modal analysis. Column 0 is the name, 1 the initial
+''' Grid with one row per pushover or displacement analysis. Column 0 is the name, 1 the initial
 ''' analysis (greyed), 2 the masses flag and 3 the weight. Each row's Tag holds its AUStatic.
 ''' </summary>
 Public Class frmWeight
@@ -12,7 +12,7 @@ Public Class frmWeight
 
 	Public Sub Prepare(ByVal m As Model)
 		model = m
-		' n counts grid rows separately, because only modal-type analyses get a row.
+		' n counts grid rows separately, because only pushover and displacement analyses get a row.
 		Dim n As Integer = 0
 		Me.DataGridView1.Rows.Clear()
 		For Each el As AUStatic In model.Elements.AUStatics

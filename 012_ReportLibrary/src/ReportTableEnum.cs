@@ -1,7 +1,7 @@
 namespace ReportLibrary {
     /// <summary>
-    /// Values are explicit and run without gaps from 0 to 130. A stored or cast number keeps its
-    /// meaning only while existing values stay unchanged, so new members go after 130.
+    /// Values are explicit and run without gaps from 0 to 137. A stored or cast number keeps its
+    /// meaning only while existing values stay unchanged, so new members go after 137.
     /// </summary>
     public enum ReportTableEnum {
         
@@ -282,5 +282,24 @@ namespace ReportLibrary {
         CapcityDominium = 129,
         
         ReactionCalculations = 130,
+
+        /// <summary>
+        /// The push set tables the pushover forms of PushsetUI (009) ask for: frmPOvr (model points,
+        /// push set, vulnerability) and frmPOvr18 (results, display settings, MPF image or CAD,
+        /// curve image). No chapter of this library writes them yet.
+        /// </summary>
+        ModelPointTable = 131,
+
+        PushSetTable = 132,
+
+        VulnerabilityTable = 133,
+
+        PushsetResults = 134,
+
+        PushsetDisplaySettings = 135,
+
+        PushsetMPFImageOrCAD = 136,
+
+        PushsetCurveImage = 137,
     }
 }

@@ -166,7 +166,7 @@ Public Module BaseMain
         [generale] = 89
         [nessuno] = 90
         [SmallPrecastWalls] = 91
-        [Planbulder] = 92
+        [Planbulder] = 1 ' the plan editor of the main window; 017's ModelSelector tests the plan context by this value (1)
         [notDefined] = 93
         [All] = 94
         [ConsegnaACQ] = 95

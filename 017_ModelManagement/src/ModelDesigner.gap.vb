@@ -117,7 +117,8 @@ Partial Public Class ModelDesigner
         Select Case c
             Case PreFilterContextEnum.PlanBuild, PreFilterContextEnum.PlanPreFilterContext, PreFilterContextEnum.Floor,
                  PreFilterContextEnum.Plan, PreFilterContextEnum.planbuilder, PreFilterContextEnum.LineeDiPianta,
-                 PreFilterContextEnum.MODEL, PreFilterContextEnum.planviewPrefilter, PreFilterContextEnum.LevelContext
+                 PreFilterContextEnum.MODEL, PreFilterContextEnum.planviewPrefilter, PreFilterContextEnum.LevelContext,
+                 PreFilterContextEnum.Planbulder
                 Return True
         End Select
         Return False

@@ -18,7 +18,8 @@ Public Enum formatType
     Floor = 9
     Foundation = 10
     NLink = 11
-    ThirdParty = 12
+    ' The geotechnics formats (008 Terreno, ReportSLUgeoB, ReportSLE) set 999 for it.
+    ThirdParty = 999
 
     ' Materials
     MasonryMaterial = 20
@@ -70,9 +71,10 @@ Public Enum formatType
     Piano = 84
     free = 85
 
-    ' Geotechnical reports (008)
-    PROF_CONVENTION = 90
-    QFSLUGeoA = 91
+    ' Geotechnical formats (008 Stratigrafia, ReportSLUgeoA): third-party formats like the others,
+    ' which the template editor shows in its third-party panel.
+    PROF_CONVENTION = ThirdParty
+    QFSLUGeoA = ThirdParty
 
     ' Other names the callers use for the same kinds
     NotDefined = Nothing_

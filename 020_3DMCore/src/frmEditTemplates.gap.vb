@@ -47,6 +47,8 @@ Partial Public Class frmEditTemplates
                 CommitFormats(RepFiber.bkFiberReinforceTemplate, model.Elements.Fibers)
             Case PurposeType.TerrainThrusts
                 CommitFormats(RepTerrainThrust.bkTerrainThrusts, model.Elements.TerrainThrustTemplates)
+            Case PurposeType.ThirdParty
+                CommitFormats(bkThirdPartyFormats, ThirdPartyFormats)
         End Select
     End Sub
 

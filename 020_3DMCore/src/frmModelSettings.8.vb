@@ -409,9 +409,11 @@ Partial Public Class frmModelSettings
 
             End If
 
-            ' UserCancel is cleared before disposal so that FormClosing, if raised, skips the
-            ' unsaved-changes prompt.
+            ' UserCancel is cleared before closing so that FormClosing skips the unsaved-changes
+            ' prompt. Closed before disposed: under Mono a modal form disposed without closing leaves
+            ' its owner window disabled.
             UserCancel = False
+            Me.Close()
             Me.Dispose()
 
         End If

@@ -9,6 +9,12 @@ Public Class JobTests
     End Function
 
     <Fact>
+    Public Sub Probe()
+        Dim f As Facts = ProgramDriver.Run("Probe")
+        IO.File.WriteAllText("/tmp/ui1/probe.txt", String.Join(vbLf, f.Select(Function(k) k.Key & "=" & k.Value)))
+    End Sub
+
+    <Fact>
     Public Sub TheStartReachesTheMainWindowInDemo()
         Dim f As Facts = Run("Start")
         Assert.Equal("True", f("visible"))

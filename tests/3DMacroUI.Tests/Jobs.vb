@@ -29,7 +29,7 @@ Public Class Jobs
     Public Shared Function NewModelWalls(ByVal f As Facts) As IEnumerable(Of JobStep)
         Dim file As String = Path.Combine(Path.GetTempPath(), "ui1walls" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".tdm")
         f("file") = file
-        Return {New JobStep("MainForm", Sub(w) Main.NewToolStripMenuItem.PerformClick()),
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
                 New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
                 New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
                 New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ToolStripButton1.PerformClick()),
@@ -51,12 +51,42 @@ Public Class Jobs
                                         End Sub)}
     End Function
 
+    ''' <summary>
+    ''' The program started under the test runner takes the runner's last argument for a model file
+    ''' and fails to open it, which leaves a model marked as changed: the new model is made without
+    ''' the question to save that one.
+    ''' </summary>
+    Private Shared Sub NewModel()
+        Main.model.ModelModified_NeedToSave = False
+        Main.NewToolStripMenuItem.PerformClick()
+    End Sub
+
     Private Shared Function Traces(ByVal m As _3DMCore.Model) As Integer
         Dim n As Integer = 0
         For Each wall As _3DMCore.Wall In m.Elements.Walls
             n += wall.Traces.Count
         Next
         Return n
+    End Function
+
+    Public Shared Function Probe(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) f("w0") = Main.model.Elements.Walls.Count.ToString()),
+                New JobStep("MainForm", Sub(w)
+                                            NewModel()
+                                            f("w05") = Main.model.Elements.Walls.Count.ToString() & " " & Main.model.GetHashCode()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            f("h1") = Main.model.GetHashCode().ToString()
+                                            f("w1") = Main.model.Elements.Walls.Count.ToString()
+                                            f("e1") = (Main.model.Elements.Walls(0).Elements Is Nothing).ToString()
+                                            f("fr") = (Main.model.Elements.Walls(0).Elements.Frames Is Nothing).ToString()
+                                            Try
+                                                Main.model.SetAllWallShow(True)
+                                                f("show") = "ok"
+                                            Catch ex As Exception
+                                                f("show") = ex.ToString()
+                                            End Try
+                                        End Sub)}
     End Function
 
     Private Shared Sub NewLevel(ByVal w As frmNewLevel2, ByVal z As Single)

@@ -1,18 +1,20 @@
 Imports System.IO
 Imports System.Threading
+Imports System.Diagnostics
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Runs the program from its own Sub Main in an application domain based on the test's folder
-''' (the program reads its dictionaries, data and solver beside itself) and plays its user: the
+''' Runs the program from its own Sub Main in an application domain based on the test's folder,
+''' which holds the program with its dictionaries, data and solver stand-in (the runner is run from
+''' there, as .ci/run does, so Application.StartupPath is that folder too), and plays its user: the
 ''' licence dialog is left with its close-and-run button, the start wizard with its close button,
-''' messages with their first button; a job's steps then run on the program's thread through the
+''' questions with Yes and messages with OK; a job's steps then run on the program's thread through the
 ''' main window's own menu items and buttons, and the main window is closed.
 ''' </summary>
 Public Class ProgramDriver
     Inherits MarshalByRefObject
 
-    Private Steps As Queue(Of JobStep)
+    Private Steps As List(Of JobStep)
     Private ReadOnly Busy As New HashSet(Of Form)
     Private ReadOnly F As New Facts
     Private Done As Boolean
@@ -25,11 +27,6 @@ Public Class ProgramDriver
     ''' </summary>
     Public Shared Function Run(ByVal jobName As String) As Facts
         Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
-        ' The program reads its data beside the running program (Application.StartupPath), which
-        ' under the test runner is the runner's folder: the data is put there.
-        For Each d0 As String In {"XML", "res", "x64"}
-            CopyFolder(Path.Combine(bin, d0), Path.Combine(Application.StartupPath, d0))
-        Next
         Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "3DMacroUI.exe.config")}
         Dim d As AppDomain = AppDomain.CreateDomain("3DMacro " & jobName, Nothing, setup)
         Try
@@ -42,18 +39,8 @@ Public Class ProgramDriver
         End Try
     End Function
 
-    Private Shared Sub CopyFolder(ByVal from As String, ByVal [to] As String)
-        Directory.CreateDirectory([to])
-        For Each f0 As String In Directory.GetFiles(from)
-            File.Copy(f0, Path.Combine([to], Path.GetFileName(f0)), True)
-        Next
-        For Each d0 As String In Directory.GetDirectories(from)
-            CopyFolder(d0, Path.Combine([to], Path.GetFileName(d0)))
-        Next
-    End Sub
-
     Public Sub Start(ByVal jobName As String)
-        Steps = New Queue(Of JobStep)(CType(GetType(Jobs).GetMethod(jobName).Invoke(Nothing, {F}), IEnumerable(Of JobStep)))
+        Steps = New List(Of JobStep)(CType(GetType(Jobs).GetMethod(jobName).Invoke(Nothing, {F}), IEnumerable(Of JobStep)))
         Dim t As New Thread(AddressOf Play) With {.IsBackground = True}
         t.Start()
     End Sub
@@ -88,8 +75,9 @@ Public Class ProgramDriver
                 SyncLock Busy
                     isBusy = Busy.Contains(top)
                 End SyncLock
-                If Not Done AndAlso Steps.Count > 0 AndAlso Steps.Peek().Form = top.GetType().Name AndAlso ready AndAlso Not isBusy Then
-                    Dim st As JobStep = Steps.Dequeue()
+                If Not Done AndAlso Steps.Count > 0 AndAlso Steps(0).Form = top.GetType().Name AndAlso ready AndAlso Not isBusy Then
+                    Dim st As JobStep = Steps(0)
+                    Steps.RemoveAt(0)
                     Trace("step " & st.Form)
                     SyncLock Busy
                         Busy.Add(top)
@@ -97,9 +85,16 @@ Public Class ProgramDriver
                     Dim target As Form = top
                     top.BeginInvoke(New Action(Sub()
                                                    Try
-                                                       st.Act(target)
+                                                       If target Is mf AndAlso Not InIdle() Then
+                                                           ' The main window is still busy in its own
+                                                           ' code (Load, RunIdle's model file): later.
+                                                           Steps.Insert(0, st)
+                                                       Else
+                                                           st.Act(target)
+                                                       End If
                                                    Catch ex As Exception
                                                        F("error") = ex.ToString()
+                                                       Trace("error " & ex.ToString())
                                                        Steps.Clear()
                                                    End Try
                                                    SyncLock Busy
@@ -117,6 +112,20 @@ Public Class ProgramDriver
             End Try
         End While
     End Sub
+
+    ''' <summary>
+    ''' True when the program's thread runs this from Main's idle loop, with no code of the program
+    ''' in between: the main window waits for the user.
+    ''' </summary>
+    Private Shared Function InIdle() As Boolean
+        For Each fr As StackFrame In New StackTrace().GetFrames()
+            Dim t As Type = fr.GetMethod().DeclaringType
+            If t Is Nothing OrElse t.Assembly Is GetType(ProgramDriver).Assembly Then Continue For
+            If t Is GetType(_3DMacroUI.Main) Then Return fr.GetMethod().Name = "Idle"
+            If Not t.Assembly.GetName().Name.StartsWith("System") AndAlso Not t.Assembly.GetName().Name.StartsWith("mscorlib") Then Return False
+        Next
+        Return False
+    End Function
 
     Private Shared Sub Trace(ByVal s As String)
         Dim p As String = Environment.GetEnvironmentVariable("DRIVERLOG")
@@ -143,8 +152,9 @@ Public Class ProgramDriver
             Case "frmWizard"
                 Click(frm, "Button2")
             Case "CustomForm3", "frmMsgBox"
-                Dim b As Button = frm.Controls.Find("Button1", True).OfType(Of Button).FirstOrDefault()
-                If b Is Nothing Then b = AllControls(frm).OfType(Of Button).FirstOrDefault(Function(x) x.Visible)
+                ' Yes (or OK) to every question.
+                Dim b As Button = AllControls(frm).OfType(Of Button).FirstOrDefault(Function(x) x.Visible AndAlso {"yes", "sì", "si", "ok"}.Contains(x.Text.Trim().ToLowerInvariant()))
+                If b Is Nothing Then b = frm.Controls.Find("Button1", True).OfType(Of Button).FirstOrDefault()
                 If b IsNot Nothing Then b.PerformClick() Else frm.Close()
             Case Else
                 ' A file dialog: its file name box takes the next answer, then its accept button.

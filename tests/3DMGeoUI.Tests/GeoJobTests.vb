@@ -1,0 +1,158 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports _3DMCore
+Imports _3DMGeoCore
+Imports _3DMGeoUI
+Imports _3DMGeoUI.Tests.TestHost
+
+Public Class GeoJobTests
+
+    ' The geotechnics of a new NTC 2018 model, as 001 creates it (Main.CreateModel on the
+    ' CreateGeoModel order), with a consistent clay entered in the soil editor and a stratigraphy
+    ' of 8 m of it entered in the stratigraphy editor (both accepted with OK).
+    Private Shared Function NewGeo(m As Model, ByRef soil As Terreno, ByRef st As Stratigrafia) As ModelGeo
+        m.DefaultModel()
+        m.CurrentRegulation = Regulation.RegulationType.ITA18
+        Dim g As ModelGeo = CType(Main.CreateModel(m, True), ModelGeo)
+        m.ThirdPartyModels.Add(g)
+        Dim ft As frmEditTemplates = CType(Main.OpenFormats(m, g, 1), frmEditTemplates)
+        Dim s As Terreno = Nothing
+        Use(ft, Sub()
+                    s = CType(ft.CreateNewFormat("Argilla"), Terreno)
+                    ft.ShowDetails(True)
+                    Ctl(Of ComboBox)(ft.ThirdPartyForm, "cbTipoTerreno").SelectedIndex = Terreno.TipoTerrenoEnum.ArgillaConsistente
+                    Ctl(Of ToolStripButton)(ft, "ToolStripButton6").PerformClick()
+                End Sub)
+        Dim fs As frmEditTemplates = CType(Main.OpenFormats(m, g, 2), frmEditTemplates)
+        Dim p As Stratigrafia = Nothing
+        Use(fs, Sub()
+                    p = CType(fs.CreateNewFormat("S1"), Stratigrafia)
+                    fs.ShowDetails(True)
+                    Ctl(Of cFormatInput)(fs.ThirdPartyForm, "cTerreno").SetFormat(s)
+                    Ctl(Of UnitsControl)(fs.ThirdPartyForm, "ucH").Assign(800)
+                    Ctl(Of Button)(fs.ThirdPartyForm, "ButtonAggiungi").PerformClick()
+                    ' The new stratigraphy starts with a layer of the first soil: the user removes it.
+                    Ctl(Of ListView)(fs.ThirdPartyForm, "ListViewStrati").Items(0).Selected = True
+                    Ctl(Of Button)(fs.ThirdPartyForm, "ButtonElimina").PerformClick()
+                    Ctl(Of ToolStripButton)(fs, "ToolStripButton6").PerformClick()
+                End Sub)
+        soil = s : st = p
+        Return g
+    End Function
+
+    ' A 5 m line foundation under a wall, with the geotechnical data that the plan's menu item
+    ' attaches to its trace.
+    Private Shared Function NewFoundation(m As Model, g As ModelGeo, ByRef d As DatiFondazione) As LineFoundation
+        m.AddLevel(300)
+        Dim w As Wall = m.Elements.AddWall(1, False)
+        w.CreateReferenceSystem(0, 0, 0, 1, 0, 0, 0, 0, 1)
+        Dim sw As Boolean
+        w.AddTrace(0, 500, 0, 0, m.Levels(0), m.Levels(1), sw)
+        Dim tr As Trace = w.Traces(0)
+        tr.ThirdPartyData = New ThirdPartyDataCollection(tr)
+        d = CType(g.CreateDefaultData(g.MenuItems.Find(ModelGeo.MenuItemID.AssegnaGeotecnica)), DatiFondazione)
+        tr.ThirdPartyData.Add(d)
+        Return New LineFoundation(m) With {.Trace = tr, .Wall = w, .Format = CType(m.Elements.FoundationTemplates(0), FoundationTemplate), .Id = 1, .nNodes = 2,
+                                           .Node = {New Node(m, 1, 0, 0, 0, 0), New Node(m, 2, 1, 500, 0, 0)}}
+    End Function
+
+    <Fact>
+    Public Sub SoilAndStratigraphyFromTheirEditorsGiveTheBearingCheckOfTheFoundation()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            Dim soil As Terreno = Nothing, st As Stratigrafia = Nothing, d As DatiFondazione = Nothing
+            Dim g As ModelGeo = NewGeo(m, soil, st)
+            Assert.Contains(soil, g.Terreni.Cast(Of Terreno))
+            Assert.Contains(st, g.Stratigrafie.Cast(Of Stratigrafia))
+            Assert.Equal(800.0F, st.MaxProfondita())
+            Dim lf As LineFoundation = NewFoundation(m, g, d)
+
+            ' Geotechnics > assign: the stratigraphy and a 1 m deep foundation base.
+            Dim fa As New frmAssegnaGeotecnica
+            fa.Prepare(m, g, {d})
+            Use(fa, Sub()
+                        Ctl(Of cFormatInput)(fa, "cStratigrafia").SetFormat(st, True)
+                        Ctl(Of UnitsControl)(fa, "ucProfondita").Assign(100)
+                        Ctl(Of Button)(fa, "Accetta").PerformClick()
+                    End Sub)
+            Assert.Same(st, d.Stratigrafia)
+            Assert.Equal(100.0F, d.D)
+
+            ' The undrained bearing check (SLU GEO A) ModelGeo.DoCheck makes of it under the
+            ' foundation forces of an analysis step: 50 t down, 2 t along the wall.
+            Dim fond As New Fondazione(m)
+            fond.assegna(lf, lf.GetNameFoundation(), lf.GetTotalLength(), lf.GetGeoBContactMaster(), d.D, d.beta, d.alpha, d.Stratigrafia, d.TypeFoundation)
+            fond.TerrenoVerificaSLU = g.TerrenoVerificaSLU(fond.Stratigrafia, fond.D, fond.B)
+            g.VerificaSLUgeoA(m.Elements.AUStatics(0), False, 0, lf, fond, False, New LineFoundationForces(50000, 0, 2000, 0, 0, 0, 0, 0), True, True, False)
+            Dim r As ReportSLUgeoA = g.ReportsSLUgeoA(0)
+            Assert.Equal("Argilla", r.Name)
+            Assert.Equal(ReportSLUgeoA.CodeErrorEnum.none, r.CodeError)
+            Assert.Equal(soil.Cu, r.c)
+            Assert.Equal(500.0F, r.L)
+            ' Approach 2 (NTC 2018): Rd = qlim B L / 2.3, against the 50 t it fails.
+            Assert.True(r.qlim > 1 AndAlso Math.Abs(r.Nrd - r.qlim * r.B * r.L / 2.3) < 1, r.qlim & " " & r.Nrd)
+            Assert.Equal(Math.Round(r.Nrd / r.Nsd, 2), r.Fs, 2)
+            Using fd As New frmDettaglioVerificaGeoA(r)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFoundationBaseBelowTheStratigraphyIsRefused()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            Dim soil As Terreno = Nothing, st As Stratigrafia = Nothing, d As DatiFondazione = Nothing
+            Dim g As ModelGeo = NewGeo(m, soil, st)
+            NewFoundation(m, g, d)
+            Dim fa As New frmAssegnaGeotecnica
+            fa.Prepare(m, g, {d})
+            Messages.Clear()
+            Use(fa, Sub()
+                        Ctl(Of cFormatInput)(fa, "cStratigrafia").SetFormat(st, True)
+                        Ctl(Of UnitsControl)(fa, "ucProfondita").Assign(900)
+                        Ctl(Of Button)(fa, "Accetta").PerformClick()
+                        Ctl(Of Button)(fa, "Annulla").PerformClick()
+                    End Sub)
+            ' The message names the stratigraphy and its depth: 8 m.
+            Assert.Matches("S1.*8[.,0]* m$", Assert.Single(Messages))
+            Assert.Null(d.Stratigrafia)
+            Assert.Equal(0.0F, d.D)
+        End Using
+    End Sub
+
+    ' Under the EC8 bearing formula the soil sheet offers the EC8 soil categories that fit the
+    ' soil type (frmSchedaTerreno.4 ImpostaUI) and stores the one picked (frmSchedaTerreno.3):
+    ' each pick must read back as the same entry. Closing the editor without OK keeps no soil.
+    <Fact>
+    Public Sub EachEC8SoilCategoryPickedReadsBackAndCancelKeepsNoSoil()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            m.CurrentRegulation = Regulation.RegulationType.ITA18
+            Dim g As ModelGeo = CType(Main.CreateModel(m, True), ModelGeo)
+            m.ThirdPartyModels.Add(g)
+            g.CalcoloCapPortRalsalix = ModelGeo.CalcoloCapPortRalsalixEnum.EC8
+            Dim ft As frmEditTemplates = CType(Main.OpenFormats(m, g, 1), frmEditTemplates)
+            Dim picks As New List(Of String)
+            Use(ft, Sub()
+                        Dim s As Terreno = CType(ft.CreateNewFormat("T2"), Terreno)
+                        ft.ShowDetails(True)
+                        Dim sheet As frmSchedaTerreno = CType(ft.ThirdPartyForm, frmSchedaTerreno)
+                        Dim ec8 As ComboBox = Ctl(Of ComboBox)(sheet, "ComboBoxTypeSoilEC8")
+                        For t As Integer = 0 To 6
+                            Ctl(Of ComboBox)(sheet, "cbTipoTerreno").SelectedIndex = t
+                            For i As Integer = 0 To ec8.Items.Count - 1
+                                ec8.SelectedIndex = i
+                                sheet.ImpostaUI(sheet)
+                                picks.Add(t & ":" & i & (If(ec8.SelectedIndex = i, "", " read back as " & ec8.SelectedIndex & " " & s.TypeSoilEC8.ToString)))
+                            Next
+                        Next
+                        Ctl(Of ToolStripButton)(ft, "ToolStripButton8").PerformClick()
+                    End Sub)
+            Assert.Equal(3 * 2 + 5 + 3 * 3, picks.Count)
+            Assert.All(picks, Sub(p) Assert.DoesNotContain("read back", p))
+            Assert.Equal(1, g.Terreni.Count)
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,96 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports _3DMCore
+Imports PushsetUI
+Imports PushsetUI.Tests.TestHost
+
+Public Class PushsetJobTests
+
+    ' The 3DMacro Vulnerability program (001 Main, s3DMVuln): frmPOvr18 on a model of its own, its
+    ' model settings confirmed (NTC 2018) with a minor island of the Lampedusa group as site (F0
+    ' 2.7 and TC* 0.4 s at every return period, soil A), which enables the curve import.
+    Private Shared Function NewVulnerability() As frmPOvr18
+        Start()
+        Dim frm As New frmPOvr18
+        Dim vc As New Model(frm)
+        frm.Prepare(vc, Nothing, Nothing, Nothing)
+        frm.Show()
+        vc.LocationData.SetIslands()
+        vc.LocationData.MinorIslandIndex = 12
+        WhenShown(Of frmModelSettings)(Sub(fms) Ctl(Of ToolStripButton)(fms, "ToolStripButton6").PerformClick())
+        Dim link As LinkLabel = Ctl(Of LinkLabel)(frm, "LinkLabel3")
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+        Return frm
+    End Function
+
+    ' Imports a capacity curve file through the button and its open-file dialog, as the user does.
+    Private Shared Sub Import(frm As frmPOvr18, ParamArray rows() As String)
+        Dim file As String = Path.Combine(BaseLyr.BaseMain.ApplicationDataFolder, "curva.txt")
+        IO.File.WriteAllLines(file, rows)
+        Dim w As New Timer With {.Interval = 50}
+        AddHandler w.Tick, Sub()
+                               Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.GetType().Assembly Is GetType(Form).Assembly)
+                               If d Is Nothing Then Return
+                               w.Stop()
+                               Dim all = d.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).ToList()
+                               all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+                               all.OfType(Of Button).First(Function(c) c.Text = "Open").PerformClick()
+                           End Sub
+        w.Start()
+        Ctl(Of Button)(frm, "importCapacityCurveBtn").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ACapacityCurveImportedFromFileGivesTheBilinearSystemAndTheRiskIndex()
+        Dim frm As frmPOvr18 = NewVulnerability()
+        ' Cb = Vb/W and the control point displacement (cm), as the pushover export writes them; X.
+        Ctl(Of ComboBox)(frm, "DirCombo").SelectedIndex = 1
+        Import(frm, " Cb, Disp1", "0, 0", "0.1, 0.05", "0.2, 0.1", "0.25, 0.2", "0.26, 0.4", "0.25, 0.6")
+        Dim p As PushSet = frm.CurrentPushSet
+        Assert.Equal("curva", p.Name)
+
+        ' One point of unit mass (W = 980.7, Gamma 1): k* is the first slope, Fy* gives the area
+        ' under the curve up to du* = 0.6, and T* = 2 pi sqrt(m*/k*).
+        Dim W As Single = 980.7F, k As Single = 0.1F * W / 0.05F
+        Dim A As Single = W * (0.05F * 0.1F + 0.05F * 0.3F + 0.1F * 0.45F + 0.2F * 0.51F + 0.2F * 0.51F) / 2
+        Assert.Equal(k, p.Bilinear.k, 1)
+        Assert.Equal(k * (0.6F - Math.Sqrt(0.36F - 2 * A / k)), p.Bilinear.Fy, 1)
+        Assert.Equal(2 * Math.PI * Math.Sqrt(1 / k), p.Bilinear.T, 4)
+
+        ' N2 (T* < TC): du* = de*/q* (1 + (q* - 1) TC/T*), de* = 2.7 ag (T*/2 pi)^2, q* = 2.7 ag m*/Fy*.
+        Dim T As Double = p.Bilinear.T, Fy As Double = p.Bilinear.Fy
+        Dim agC As Double = (1 + (0.6 / ((T / 2 / Math.PI) ^ 2 * Fy) - 1) * T / 0.4) * Fy / (2.7 * 980.7)
+        WhenShown(Of frmRiskIndex)(Sub(ri) Return)
+        Ctl(Of Button)(frm, "riskIndexBtn").PerformClick()
+        Dim slv As LimitStateDefinition = frm.model.Regulations.RegulationCollection(frm.model.CurrentRegulation).LimitStateDefinitions.FindLimitState("SLV")
+        Assert.Equal(agC, slv.Capacity_agX, 0.001)
+        ' The risk index in PGA of the life-safety state: capacity over the site's demand.
+        Assert.Equal(agC / slv.ag, frm.model.RiskFactorPGA(12, slv.Index), 0.01)
+        frm.Dispose()
+    End Sub
+
+    ' A file whose rows are not all numbers of one width is no curve: the user is told, and the
+    ' curves stay as they were. Delete removes the curve shown, or every curve with allRB.
+    <Fact>
+    Public Sub AFileThatIsNoCurveIsRefusedAndDeleteRemovesTheCurveShownOrAll()
+        Dim frm As frmPOvr18 = NewVulnerability()
+        Dim sets As PushSetcollection = CType(frm.model.PostProcessor, ModelPostProcessor).UserPushSets
+        Messages.Clear()
+        Import(frm, "Cb, Disp1", "0, 0", "0.1, 0.05, 0.2")
+        Assert.Contains("curva.txt", Assert.Single(Messages))
+        Assert.Equal(0, sets.Count)
+        Import(frm, "0, 0", "0.1, 0.05", "0.2, 0.1")
+        Import(frm, "0, 0", "0.1, 0.05", "0.2, 0.2")
+        Assert.Equal(2, sets.Count)
+        Ctl(Of RadioButton)(frm, "curremtRB").Checked = True
+        Ctl(Of Button)(frm, "DeleteBtn").PerformClick()
+        Assert.Equal(1, sets.Count)
+        Import(frm, "0, 0", "0.1, 0.05", "0.2, 0.3")
+        Ctl(Of RadioButton)(frm, "allRB").Checked = True
+        Ctl(Of Button)(frm, "DeleteBtn").PerformClick()
+        Assert.Equal(0, sets.Count)
+        frm.Dispose()
+    End Sub
+
+End Class
