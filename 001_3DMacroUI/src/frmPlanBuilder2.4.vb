@@ -333,6 +333,9 @@ Partial Public Class frmPlanBuilder2
             End If
             model.DSA_autoattach = False
         Else
+            ' The plan editor works in the context it was opened in (the utility starts in
+            ' Background).
+            utility.PreFilterContext = PreFilterContext
             ModelManagement.ModelOperations.GetWallSelected(model, utility.WallSelected)
             ElementsSelected.Clear()
             If model.Selector.SelectionMode = _3DMCore.ModelSelector.SelectionModeType.SingleSelection Then

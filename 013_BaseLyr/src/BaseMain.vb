@@ -73,16 +73,20 @@ Public Module BaseMain
         [Active] = 3
     End Enum
 
+    ''' <summary>
+    ''' The context a view or editor works in. The plan editor's names are one context (1: 017's
+    ''' ModelSelector tests the plan context by that value) and the wall editor's names another (2).
+    ''' </summary>
     Public Enum PreFilterContextEnum
         [None] = 0
-        [FraminGeometryFrameDims] = 1
-        [QuotesCalculation] = 2
+        [FraminGeometryFrameDims] = 92
+        [QuotesCalculation] = 96
         [NOCHECK_FORM] = 3
         [Undefined] = 4
         [SectionNMBehaviour] = 5
         [OnlyOpening] = 6
         [Floor] = 7
-        [Wall] = 8
+        [Wall] = 2
         [TraceFromPoint] = 9
         [WallBoxes] = 10
         [IrregularBodies] = 11
@@ -92,8 +96,8 @@ Public Module BaseMain
         [GENERIC] = 15
         [EDITING_VRLS_CONTROL_DEFINITION] = 16
         [Other] = 17
-        [WallBuild] = 18
-        [PlanBuild] = 19
+        [WallBuild] = 2
+        [PlanBuild] = 1
         [WallBox] = 20
         [PlateBox] = 21
         [PILA_BASE] = 22
@@ -103,7 +107,7 @@ Public Module BaseMain
         [RectangleSelection] = 26
         [PianoBase] = 27
         [InWallBase] = 28
-        [Plan] = 29
+        [Plan] = 1
         [bidim] = 30
         [FilterInPB] = 31
         [FilterInWB] = 32
@@ -117,16 +121,16 @@ Public Module BaseMain
         [Edit] = 40
         [Setup] = 41
         [CanaliSuParete] = 42
-        [Pareti] = 43
-        [PlanPreFilterContext] = 44
+        [Pareti] = 2
+        [PlanPreFilterContext] = 1
         [WallBasePrefilterContext] = 45
         [LAYER_SIMPLEBODY] = 46
         [WallBased] = 47
         [LineeDiPianta] = 48
         [LevelContext] = 49
-        [WallContext] = 50
-        [wallbuilder] = 51
-        [planbuilder] = 52
+        [WallContext] = 2
+        [wallbuilder] = 2
+        [planbuilder] = 1
         [ByProposal] = 53
         [ByWorkBase] = 54
         [Level] = 55
@@ -135,8 +139,8 @@ Public Module BaseMain
         [ForDataImport] = 58
         [WallRegion] = 59
         [WallTrace] = 60
-        [PreFilterContextPlan] = 61
-        [PreFilterContextWall] = 62
+        [PreFilterContextPlan] = 1
+        [PreFilterContextWall] = 2
         [UpdateMainFormCommandsWithoutPreFilter] = 63
         [ContextOrTrim1] = 64
         [ContextOrTrim2] = 65
@@ -151,11 +155,11 @@ Public Module BaseMain
         [WallEditing] = 74
         [PBCurrentSurface] = 75
         [CurrentLevel] = 76
-        [InputPlans] = 77
+        [InputPlans] = 1
         [NoPreFilter] = 78
         [planline] = 79
         [planlineWallByFloor] = 80
-        [Piante] = 81
+        [Piante] = 1
         [FrontView] = 82
         [WALL_PIER] = 83
         [WALLPLANT] = 84
@@ -166,7 +170,7 @@ Public Module BaseMain
         [generale] = 89
         [nessuno] = 90
         [SmallPrecastWalls] = 91
-        [Planbulder] = 1 ' the plan editor of the main window; 017's ModelSelector tests the plan context by this value (1)
+        [Planbulder] = 1
         [notDefined] = 93
         [All] = 94
         [ConsegnaACQ] = 95
