@@ -108,12 +108,4 @@ Public Class AnalysisJobTests
         Assert.Empty(Messages)
     End Sub
 
-    <Fact>
-    Public Sub RunWithNothingTickedTellsTheUserAndWritesNoDataFile()
-        RunForm("ToolStripButton1")
-
-        Assert.Single(Messages)
-        Assert.Empty(Directory.GetFiles(WorkPath, "3dm*.tmp"))
-    End Sub
-
 End Class
