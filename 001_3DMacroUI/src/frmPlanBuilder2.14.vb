@@ -318,7 +318,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub LineFoundation_Click(sender As Object, e As EventArgs) Handles LineFoundationToolStripMunuItem.Click, ToolStripMenuItem65.Click
         ' Clicks are ignored outside the plan context.
-        If utility.PreFilterContext = PreFilterContextEnum.Piante Then SelectDesignTool(ModeOfUseEnum.DesignLineFoundation, LineFoundationToolStripMunuItem, PlumbingType.LinePlumbing, formatType.Piano, formatType.Pilastro)
+        If utility.PreFilterContext = PreFilterContextEnum.Piante Then SelectDesignTool(ModeOfUseEnum.DesignLineFoundation, LineFoundationToolStripMunuItem, PlumbingType.LinePlumbing, formatType.Foundation, formatType.Pilastro)
     End Sub
 
 

@@ -184,13 +184,13 @@ Partial Public Class frmPlanBuilder2
         ' Plan and wall contexts start different modes with the same item, plumbing and format.
         ' Outside these two contexts no tool is selected.
         If utility.PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextPlan Then
-            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignLineaDiPianta, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.Spessore)
+            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignLineaDiPianta, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.MasonryPanel)
         ElseIf utility.PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextWall Then
-            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignTraceWB, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.Spessore)
+            SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignTraceWB, PL_WB_LineaDiPiantaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.MasonryPanel)
         End If
     End Sub
     Private Sub ToolStripMenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_MuroRettMenuItem.Click, LineaDiPiantaRettangolareToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignRectangle, PB_MuroRettMenuItem, BaseLyr.PlumbingType.RectPlumbing, formatType.Spessore)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignRectangle, PB_MuroRettMenuItem, BaseLyr.PlumbingType.RectPlumbing, formatType.MasonryPanel)
     End Sub
 
     Private Sub ToolStripMenuItem48_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_WB_AperturaMenuItem.Click, AperturaToolStripMenuItem.Click
@@ -230,7 +230,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub AstaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PB_WB_AstaToolStripMenuItem.Click, AstaToolStripMenuItem1.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignBeam, PB_WB_AstaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.Spessore_x_Altezza)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignBeam, PB_WB_AstaToolStripMenuItem, BaseLyr.PlumbingType.LinePlumbing, formatType.FrameNotColumn)
 
         ' This cast requires the last control in SplitContainer1.Panel2 to be a
         ' CoordinateContainerControl2, otherwise it throws InvalidCastException. The Boolean is
@@ -241,7 +241,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub PilastroToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PilastroToolStripMenuItem1.Click, PB_WB_PilastroToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignColumn, PB_WB_PilastroToolStripMenuItem, BaseLyr.PlumbingType.ColumnPlumbing, formatType.Spessore_x_Spessore)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignColumn, PB_WB_PilastroToolStripMenuItem, BaseLyr.PlumbingType.ColumnPlumbing, formatType.FrameColumn)
 
         ' Same cast precondition as the beam tool. True matches the Spessore_x_Spessore format of
         ' the column.
@@ -249,7 +249,7 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub ToolStripMenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem29.Click, PB_WB_ToolStripMenuItem22.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_WallTraceandHeight, PB_WB_ToolStripMenuItem22, BaseLyr.PlumbingType.DoublePlumbing, formatType.Spessore_x_Altezza, formatType.Spessore_x_Spessore)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.PB_WB_WallTraceandHeight, PB_WB_ToolStripMenuItem22, BaseLyr.PlumbingType.DoublePlumbing, formatType.FrameNotColumn, formatType.FrameColumn)
         ' The two inputs follow the two formats passed above. The first input takes
         ' Spessore_x_Altezza (False) and the second takes Spessore_x_Spessore (True).
         utility.CheckcFormatInputFormat(CType(SplitContainer1.Panel2.Controls.Item(SplitContainer1.Panel2.Controls.Count - 1), CoordinateContainerControl2).CFormatInput1, False)
@@ -257,11 +257,11 @@ Partial Public Class frmPlanBuilder2
     End Sub
 
     Private Sub ToolStripMenuItem24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolaioRettangolareToolStripMenuItem.Click, PBSolaioRettToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignSolaioRect, PBSolaioRettToolStripMenuItem, , formatType.Profondita)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignSolaioRect, PBSolaioRettToolStripMenuItem, , formatType.Floor)
     End Sub
 
     Private Sub SolaioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolaioPoligonaleToolStripMenuItem.Click, PB_SolaioPolToolStripMenuItem.Click
-        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignSolaioPoligonale, PB_SolaioPolToolStripMenuItem, , formatType.Profondita)
+        SelectDesignTool(BaseLyr.ModeOfUseEnum.DesignSolaioPoligonale, PB_SolaioPolToolStripMenuItem, , formatType.Floor)
     End Sub
 
     Private Sub LineaDiTaglioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WB_LineaDiTaglioToolStripMenuItem.Click, LineeDiTaglioToolStripMenuItem.Click

@@ -70,23 +70,31 @@ Public Class Jobs
     End Function
 
     Public Shared Function Probe(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Return {New JobStep("MainForm", Sub(w) f("w0") = Main.model.Elements.Walls.Count.ToString()),
-                New JobStep("MainForm", Sub(w)
-                                            NewModel()
-                                            f("w05") = Main.model.Elements.Walls.Count.ToString() & " " & Main.model.GetHashCode()
-                                        End Sub),
-                New JobStep("MainForm", Sub(w)
-                                            f("h1") = Main.model.GetHashCode().ToString()
-                                            f("w1") = Main.model.Elements.Walls.Count.ToString()
-                                            f("e1") = (Main.model.Elements.Walls(0).Elements Is Nothing).ToString()
-                                            f("fr") = (Main.model.Elements.Walls(0).Elements.Frames Is Nothing).ToString()
-                                            Try
-                                                Main.model.SetAllWallShow(True)
-                                                f("show") = "ok"
-                                            Catch ex As Exception
-                                                f("show") = ex.ToString()
-                                            End Try
-                                        End Sub)}
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
+                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
+                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   Dim pb As frmPlanBuilder2 = CType(w, frmPlanBuilder2)
+                                                   pb.PL_WB_LineaDiPiantaToolStripMenuItem.PerformClick()
+                                                   Dim cc = pb.utility.CoordinateContainerControl
+                                                   f("fmt") = If(cc.GetProperties()(0) Is Nothing, "Nothing", cc.GetProperties()(0).ToString())
+                                                   f("mode") = pb.utility.modeOfUseCurrent.ToString()
+                                                   f("ctx") = pb.utility.PreFilterContext.ToString()
+                                                   Dim n As Integer = 0
+                                                   For Each t As Object In [Enum].GetValues(GetType(_3DMCore.formatType))
+                                                   Next
+                                                   f("repos") = ""
+                                                   f("bounds") = pb.Bounds.ToString() & " " & pb.ExPictureBox1.Bounds.ToString() & " " & pb.SplitContainer1.Bounds.ToString()
+                                                   DrawRectangle(pb, 500, 400)
+                                                   Dim s0 As String = ""
+                                                   For Each wall As _3DMCore.Wall In pb.model.Elements.Walls
+                                                       For Each tr As _3DMCore.Trace In wall.Traces
+                                                           s0 &= wall.ID & ":" & If(tr.Format Is Nothing, "noformat", tr.Format.ToString()) & ";"
+                                                       Next
+                                                   Next
+                                                   f("traces") = s0
+                                               End Sub)}
     End Function
 
     Private Shared Sub NewLevel(ByVal w As frmNewLevel2, ByVal z As Single)

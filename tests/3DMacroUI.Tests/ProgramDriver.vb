@@ -102,7 +102,9 @@ Public Class ProgramDriver
                                                    End SyncLock
                                                End Sub))
                 ElseIf top IsNot mf AndAlso Not isBusy Then
-                    top.BeginInvoke(New Action(Sub() Answer(top)))
+                    ' A window the job has no step for any more (its steps done or failed) is
+                    ' closed, so that the program comes back to the main window and ends.
+                    top.BeginInvoke(New Action(Sub() If Not Answer(top) AndAlso Steps.Count = 0 Then top.Close()))
                 ElseIf Not Done AndAlso Steps.Count = 0 AndAlso top Is mf AndAlso ready AndAlso Not isBusy Then
                     Quit(mf)
                 End If
@@ -134,17 +136,17 @@ Public Class ProgramDriver
 
     Private Sub Quit(ByVal mf As _3DMacroUI.MainForm)
         Done = True
-        Trace("quit")
+        Trace("quit " & String.Join("; ", F.Select(Function(k) k.Key & "=" & k.Value)))
         ' As the program's own quit does: Main's idle loop ends, and with it the program.
         mf.MainUISettings.QuitNoAsk = True
         BaseLyr.BaseMain.mQuit = True
     End Sub
 
     ''' <summary>
-    ''' The answer a user gives each dialog the jobs meet.
+    ''' The answer a user gives each dialog the jobs meet; False for a window with no answer.
     ''' </summary>
-    Private Shared Sub Answer(ByVal frm As Form)
-        If frm.IsDisposed OrElse Not frm.Visible Then Exit Sub
+    Private Shared Function Answer(ByVal frm As Form) As Boolean
+        If frm.IsDisposed OrElse Not frm.Visible Then Return True
         Trace("answer " & frm.GetType().Name & " " & String.Join("|", AllControls(frm).Where(Function(c) c.Visible AndAlso (TypeOf c Is Button OrElse TypeOf c Is Label)).Select(Function(c) c.Name & "=" & c.Text)))
         Select Case frm.GetType().Name
             Case "frmActiveLicense"
@@ -163,9 +165,12 @@ Public Class ProgramDriver
                     box.Text = FileAnswers.Dequeue()
                     Dim ok As Button = CType(frm.AcceptButton, Button)
                     ok.PerformClick()
+                Else
+                    Return False
                 End If
         End Select
-    End Sub
+        Return True
+    End Function
 
     Private Shared Sub Click(ByVal frm As Form, ByVal name As String)
         For Each b As Button In frm.Controls.Find(name, True).OfType(Of Button)
