@@ -75,7 +75,9 @@ Public Module BaseMain
 
     ''' <summary>
     ''' The context a view or editor works in. The plan editor's names are one context (1: 017's
-    ''' ModelSelector tests the plan context by that value) and the wall editor's names another (2).
+    ''' ModelSelector tests the plan context by that value) and the wall editor's names another (2):
+    ''' each file of 017 and 001 names the pair in its own way (PlanBuild/WallBuild, MODEL/SECTIONwb,
+    ''' ActivePlan/WallSelected, PlateBox/WallBox, Floor/Wall, ...), and the editors pass theirs on.
     ''' </summary>
     Public Enum PreFilterContextEnum
         [None] = 0
@@ -85,55 +87,55 @@ Public Module BaseMain
         [Undefined] = 4
         [SectionNMBehaviour] = 5
         [OnlyOpening] = 6
-        [Floor] = 7
+        [Floor] = 1
         [Wall] = 2
         [TraceFromPoint] = 9
-        [WallBoxes] = 10
-        [IrregularBodies] = 11
-        [MODEL] = 12
-        [SECTIONwb] = 13
+        [WallBoxes] = 1
+        [IrregularBodies] = 2
+        [MODEL] = 1
+        [SECTIONwb] = 2
         [ForSelection] = 14
         [GENERIC] = 15
         [EDITING_VRLS_CONTROL_DEFINITION] = 16
         [Other] = 17
         [WallBuild] = 2
         [PlanBuild] = 1
-        [WallBox] = 20
-        [PlateBox] = 21
-        [PILA_BASE] = 22
-        [WALL_BASE] = 23
+        [WallBox] = 2
+        [PlateBox] = 1
+        [PILA_BASE] = 1
+        [WALL_BASE] = 2
         [InPrintingPlanDesign] = 24
         [InElevationDesign] = 25
         [RectangleSelection] = 26
-        [PianoBase] = 27
-        [InWallBase] = 28
+        [PianoBase] = 1
+        [InWallBase] = 2
         [Plan] = 1
-        [bidim] = 30
-        [FilterInPB] = 31
-        [FilterInWB] = 32
-        [Plumbing] = 33
-        [WallBase] = 34
-        [planviewPrefilter] = 35
-        [wallPrefilter] = 36
-        [ActivePlan] = 37
-        [WallSelected] = 38
+        [bidim] = 2
+        [FilterInPB] = 1
+        [FilterInWB] = 2
+        [Plumbing] = 1
+        [WallBase] = 2
+        [planviewPrefilter] = 1
+        [wallPrefilter] = 2
+        [ActivePlan] = 1
+        [WallSelected] = 2
         [MapIsDrawnOnSnapModel1] = 39
         [Edit] = 40
         [Setup] = 41
-        [CanaliSuParete] = 42
+        [CanaliSuParete] = 1
         [Pareti] = 2
         [PlanPreFilterContext] = 1
-        [WallBasePrefilterContext] = 45
+        [WallBasePrefilterContext] = 2
         [LAYER_SIMPLEBODY] = 46
-        [WallBased] = 47
-        [LineeDiPianta] = 48
-        [LevelContext] = 49
+        [WallBased] = 2
+        [LineeDiPianta] = 1
+        [LevelContext] = 1
         [WallContext] = 2
         [wallbuilder] = 2
         [planbuilder] = 1
         [ByProposal] = 53
         [ByWorkBase] = 54
-        [Level] = 55
+        [Level] = 1
         [ModelOnWalls] = 56
         [forsubitem] = 57
         [ForDataImport] = 58
@@ -152,9 +154,9 @@ Public Module BaseMain
         [ContextSectionsWallsVoid] = 71
         [ContextPushsetMain2] = 72
         [ContextMainMdlr3dm] = 73
-        [WallEditing] = 74
-        [PBCurrentSurface] = 75
-        [CurrentLevel] = 76
+        [WallEditing] = 2
+        [PBCurrentSurface] = 1
+        [CurrentLevel] = 1
         [InputPlans] = 1
         [NoPreFilter] = 78
         [planline] = 79
@@ -163,7 +165,7 @@ Public Module BaseMain
         [FrontView] = 82
         [WALL_PIER] = 83
         [WALLPLANT] = 84
-        [CurrentWall] = 85
+        [CurrentWall] = 2
         [set_fondazione] = 86
         [Background] = 87
         [Structure] = 88

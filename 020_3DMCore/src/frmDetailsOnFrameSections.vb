@@ -103,7 +103,8 @@ Public Class frmDetailsOnFrameSections
     End Function
 
     Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
-        If SuspendValuesReading OrElse CurrentFormat Is Nothing OrElse e.RowIndex < 0 Then Exit Sub
+        ' As in frmDetailsOnMaterials: the editor's SuspendValuesReading does not stop the edits.
+        If FormatFieldGrid.Filling OrElse CurrentFormat Is Nothing OrElse e.RowIndex < 0 Then Exit Sub
         If FormatFieldGrid.Write(DataGridView1, CurrentFormat, e.RowIndex) Then
             If Not SuspendSetNeedUpdate Then CType(CurrentFormat, Section).NeedUpdate = True
             If ParentFormEditTemplates IsNot Nothing Then ParentFormEditTemplates.Modified = True

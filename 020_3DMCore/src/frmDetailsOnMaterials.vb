@@ -104,8 +104,13 @@ Public Class frmDetailsOnMaterials
         End Select
     End Sub
 
+    ''' <summary>
+    ''' SuspendValuesReading is the editor's flag for the detail windows' reading of the shown values
+    ''' (frmEditTemplates sets it after each ShowDetails, while the user edits): it does not stop
+    ''' the edits, which only the grid's own filling does.
+    ''' </summary>
     Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
-        If SuspendValuesReading OrElse CurrentFormat Is Nothing OrElse e.RowIndex < 0 Then Exit Sub
+        If FormatFieldGrid.Filling OrElse CurrentFormat Is Nothing OrElse e.RowIndex < 0 Then Exit Sub
         If FormatFieldGrid.Write(DataGridView1, CurrentFormat, e.RowIndex) AndAlso ParentFormEditTemplates IsNot Nothing Then
             ParentFormEditTemplates.Modified = True
         End If
@@ -147,8 +152,20 @@ Friend Module FormatFieldGrid
         Return list
     End Function
 
+    ''' <summary> True while Fill writes the values into a grid (its value changes are no edits). </summary>
+    Friend Filling As Boolean
+
     ''' <summary> names, when given, limits the rows to those values, in that order. </summary>
     Friend Sub Fill(ByVal grid As System.Windows.Forms.DataGridView, ByVal p As Object, Optional ByVal names As String() = Nothing)
+        Filling = True
+        Try
+            FillRows(grid, p, names)
+        Finally
+            Filling = False
+        End Try
+    End Sub
+
+    Private Sub FillRows(ByVal grid As System.Windows.Forms.DataGridView, ByVal p As Object, ByVal names As String())
         grid.Rows.Clear()
         Dim list As List(Of MemberInfo) = Members(p)
         If names IsNot Nothing Then

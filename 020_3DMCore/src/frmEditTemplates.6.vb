@@ -335,7 +335,7 @@ Partial Public Class frmEditTemplates
             CreateNewFormat(NewName)
             ' CopyFrom runs before the name and colour are set, so the copy ends up with its own
             ' name and a colour no other format uses.
-            CurrentFormat.CopyFrom(Formats(index))
+            CopyAsNew(CurrentFormat, Formats(index))
             CurrentFormat.Name = NewName
             CurrentFormat.MyColor = Formats.NotUsedColor(model.ColorDispenser)
             ShowFormats()
@@ -355,7 +355,7 @@ Partial Public Class frmEditTemplates
 
                 Dim NewName As String = GetUniqueName(Formats(index).Name & "_" & Language.GetFromDictionary("frmEditTemplates", "frmEditTemplates_Msg059"))
                 CreateNewFormat(NewName)
-                CurrentFormat.CopyFrom(Formats(index))
+                CopyAsNew(CurrentFormat, Formats(index))
                 CurrentFormat.Name = NewName
                 CurrentFormat.MyColor = Formats.NotUsedColor(model.ColorDispenser)
             Next

@@ -73,4 +73,17 @@ Partial Public Class frmEditTemplates
         Next
     End Sub
 
+    ''' <summary>
+    ''' The copy button's copy: the values of the working copy src, as a new template. CopyFrom also
+    ''' links the two (each one's Copy), which would leave the new template looking like the working
+    ''' copy of a model template (OkAndClose adds only unlinked ones) and src linked away from its
+    ''' own model template: both links are put back.
+    ''' </summary>
+    Private Shared Sub CopyAsNew(ByVal created As PastableFormat, ByVal src As PastableFormat)
+        Dim srcLink As PastableFormat = src.Copy
+        created.CopyFrom(src)
+        created.Copy = Nothing
+        src.Copy = srcLink
+    End Sub
+
 End Class

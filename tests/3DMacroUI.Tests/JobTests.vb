@@ -8,10 +8,17 @@ Public Class JobTests
         Return f
     End Function
 
-    <Fact>
-    Public Sub Probe()
-        Dim f As Facts = ProgramDriver.Run("Probe")
-        IO.File.WriteAllText("/tmp/ui1/probe.txt", String.Join(vbLf, f.Select(Function(k) k.Key & "=" & k.Value)))
+    ''' <summary>
+    ''' The files a job wrote (f("file"), its backup and the results folder of a model).
+    ''' </summary>
+    Private Shared Sub Delete(ByVal f As Facts)
+        If Not f.ContainsKey("file") Then Exit Sub
+        Dim file As String = f("file")
+        For Each x As String In {file, IO.Path.ChangeExtension(file, ".bak")}
+            If IO.File.Exists(x) Then IO.File.Delete(x)
+        Next
+        Dim results As String = IO.Path.Combine(IO.Path.GetDirectoryName(file), "Risultati di " & IO.Path.GetFileNameWithoutExtension(file))
+        If IO.Directory.Exists(results) Then IO.Directory.Delete(results, True)
     End Sub
 
     <Fact>
@@ -25,11 +32,45 @@ Public Class JobTests
     <Fact>
     Public Sub ANewModelsLevelsAndWallsAreSavedAndOpenedAgain()
         Dim f As Facts = Run("NewModelWalls")
+        Delete(f)
         Assert.Equal("2", f("levels"))
         Assert.Equal("4", f("traces"))
         Assert.Equal("True", f("saved"))
+        Assert.Equal("0", f("traces1"))
         Assert.Equal("2", f("levels2"))
         Assert.Equal("4", f("traces2"))
+    End Sub
+
+    <Fact>
+    Public Sub ADxfFilesLinesAreImportedIntoThePlanEditor()
+        Dim f As Facts = Run("DxfImport")
+        Delete(f)
+        Assert.Equal("MURI,TESTO", f("layers"))
+        Assert.Equal("3", f("lines"))
+        Assert.Contains("500 400 0 400", f("ends"))
+    End Sub
+
+    <Fact>
+    Public Sub AMasonryMaterialAndALoadConditionAreEntered()
+        Dim f As Facts = Run("MaterialsAndLoads")
+        Assert.Equal("1", f("materials0"))
+        Assert.Equal(2, f("materials").Split(","c).Length)
+        Assert.EndsWith(f("copy"), f("materials"))
+        Assert.Equal("0.35", f("fm").Split(","c)(1))
+        Assert.EndsWith(",Neve", f("listed"))
+        Assert.EndsWith(",Neve", f("conditions"))
+        Assert.Equal(CInt(f("conditions0")) + 1, f("conditions").Split(","c).Length)
+    End Sub
+
+    <Fact>
+    Public Sub AnAnalysisRunsThroughTheSolverAndItsResultsAreShown()
+        Dim f As Facts = Run("Analysis")
+        Delete(f)
+        Assert.Equal("x86", f("solver"))
+        Assert.Equal("True", f("executed"))
+        Assert.Equal("Completed", f("endcode"))
+        Assert.Equal(f("aus"), f("shown"))
+        Assert.NotEqual("", f("message"))
     End Sub
 
 End Class

@@ -24,20 +24,12 @@ Public Class Jobs
     ''' <summary>
     ''' A new model; the plan editor, which asks for the levels first (300 and 600 cm); four walls
     ''' drawn as plan lines round a 500 x 400 cm rectangle; the model saved as a .tdm file and
-    ''' opened again.
+    ''' opened again (File, Save as and Open, answering their file dialogs).
     ''' </summary>
     Public Shared Function NewModelWalls(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Dim file As String = Path.Combine(Path.GetTempPath(), "ui1walls" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".tdm")
-        f("file") = file
-        Return {New JobStep("MainForm", Sub(w) NewModel()),
-                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
-                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
-                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ToolStripButton1.PerformClick()),
-                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 600)),
-                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
-                New JobStep("frmPlanBuilder2", Sub(w) DrawRectangle(CType(w, frmPlanBuilder2), 500, 400)),
-                New JobStep("frmPlanBuilder2", Sub(w) CType(w, frmPlanBuilder2).TornaA3D.PerformClick()),
-                New JobStep("MainForm", Sub(w)
+        Dim file As String = TempFile(f, ".tdm")
+        Return Walls().Concat(
+               {New JobStep("MainForm", Sub(w)
                                             f("levels") = Main.model.Levels.Count.ToString()
                                             f("traces") = Traces(Main.model).ToString()
                                             ProgramDriver.FileAnswers.Enqueue(file)
@@ -45,10 +37,181 @@ Public Class Jobs
                                         End Sub),
                 New JobStep("MainForm", Sub(w)
                                             f("saved") = IO.File.Exists(file).ToString()
-                                            Main.LoadNativeFile(file)
+                                            NewModel()
+                                            f("traces1") = Traces(Main.model).ToString()
+                                            ProgramDriver.FileAnswers.Enqueue(file)
+                                            Main.OpenToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w)
                                             f("levels2") = Main.model.Levels.Count.ToString()
                                             f("traces2") = Traces(Main.model).ToString()
-                                        End Sub)}
+                                        End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' The steps of a new model with two levels and four walls, back in the main window.
+    ''' </summary>
+    Private Shared Function Walls() As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
+                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
+                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ToolStripButton1.PerformClick()),
+                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 600)),
+                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
+                New JobStep("frmPlanBuilder2", Sub(w) DrawRectangle(CType(w, frmPlanBuilder2), 500, 400)),
+                New JobStep("frmPlanBuilder2", Sub(w) CType(w, frmPlanBuilder2).TornaA3D.PerformClick())}
+    End Function
+
+    ''' <summary>
+    ''' The walls model; x86 chosen as the solver in Advanced options (the solver shipped for
+    ''' Linux); the model saved; the analysis window (Run analyses) with the first analysis ticked
+    ''' and run, which runs slvr.exe on the solver stand-in; its details window (the row's details
+    ''' icon) shows its results.
+    ''' </summary>
+    Public Shared Function Analysis(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".tdm")
+        Return Walls().Concat(
+               {New JobStep("MainForm", Sub(w) Main.OpzioniAvanzateToolStripMenuItem.PerformClick()),
+                New JobStep("frmAdvancedOptions", Sub(w)
+                                                      Member(Of RadioButton)(w, "RB_x86").Checked = True
+                                                      Member(Of Button)(w, "Button1").PerformClick()
+                                                  End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            f("solver") = Main.model.SolverType.ToString()
+                                            ProgramDriver.FileAnswers.Enqueue(file)
+                                            Main.SalvaConNomeToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w) Main.EseguiAnalisiToolStripMenuItem.PerformClick()),
+                New JobStep("frmRun", Sub(w)
+                                          Dim first As _3DMCore.AUStatic = Main.model.Elements.AUStatics(0)
+                                          f("aus") = first.Name
+                                          Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
+                                          Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Tag Is first).Index
+                                          grid.Rows(row).Cells(0).Value = True
+                                          Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()
+                                          ' Closing the window clears the flags of this session's runs.
+                                          f("executed") = first.ForceAnalysis.ExecutedNow.ToString()
+                                          f("endcode") = first.ForceAnalysis.SolverEndCode.ToString()
+                                          GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(6, row)})
+                                      End Sub),
+                New JobStep("frmAnalysisDetails", Sub(w)
+                                                      f("shown") = Member(Of Label)(w, "Label3").Text
+                                                      f("message") = Member(Of Label)(w, "Label1").Text
+                                                      w.Close()
+                                                  End Sub),
+                New JobStep("frmRun", Sub(w) w.Close())})
+    End Function
+
+    Private Shared Function TempFile(ByVal f As Facts, ByVal ext As String) As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), "ui1" & Guid.NewGuid().ToString("N").Substring(0, 8) & ext)
+        f("file") = file
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' A new model with one level (300 cm); in the plan editor, the reference lines imported from
+    ''' a DXF file of three lines on layer MURI and one on layer TESTO, only MURI ticked.
+    ''' </summary>
+    Public Shared Function DxfImport(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".dxf")
+        IO.File.WriteAllText(file, Dxf({"MURI", 0, 0, 500, 0}, {"MURI", 500, 0, 500, 400}, {"MURI", 500, 400, 0, 400}, {"TESTO", 0, 0, 500, 400}))
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
+                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
+                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   ProgramDriver.FileAnswers.Enqueue(file)
+                                                   CType(w, frmPlanBuilder2).ImportaDaDXFToolStripMenuItem1.PerformClick()
+                                               End Sub),
+                New JobStep("frmDXFImport2", Sub(w)
+                                                 Dim d As frmDXFImport2 = CType(w, frmDXFImport2)
+                                                 f("layers") = String.Join(",", d.CheckedListBox1.Items.Cast(Of String)())
+                                                 d.CheckedListBox1.SetItemChecked(d.CheckedListBox1.Items.IndexOf("MURI"), True)
+                                                 d.ButtonImporta.PerformClick()
+                                             End Sub),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   Dim pb As frmPlanBuilder2 = CType(w, frmPlanBuilder2)
+                                                   Dim lines As _3DMCore.TDBReferenceLineCollection = pb.utility._level.ReferenceLines
+                                                   f("lines") = lines.Count.ToString()
+                                                   f("ends") = String.Join(";", lines.Cast(Of _3DMCore.TDBReferenceLine)().Select(Function(l) String.Join(" ", l.p0.x, l.p0.y, l.p1.x, l.p1.y)))
+                                                   pb.TornaA3D.PerformClick()
+                                               End Sub)}
+    End Function
+
+    ''' <summary>
+    ''' A DXF file (its ENTITIES section only) of LINE entities: layer, x0, y0, x1, y1.
+    ''' </summary>
+    Private Shared Function Dxf(ParamArray lines As Object()()) As String
+        Dim s As New Text.StringBuilder
+        s.Append("0" & vbCrLf & "SECTION" & vbCrLf & "2" & vbCrLf & "ENTITIES" & vbCrLf)
+        For Each l As Object() In lines
+            s.Append("0" & vbCrLf & "LINE" & vbCrLf & "8" & vbCrLf & l(0).ToString() & vbCrLf)
+            For Each c As Object In {10, l(1), 20, l(2), 30, 0, 11, l(3), 21, l(4), 31, 0}
+                s.Append(c.ToString() & vbCrLf)
+            Next
+        Next
+        s.Append("0" & vbCrLf & "ENDSEC" & vbCrLf & "0" & vbCrLf & "EOF" & vbCrLf)
+        Return s.ToString()
+    End Function
+
+    ''' <summary>
+    ''' Materials and a load condition: in the masonry materials editor of the main window the first
+    ''' material copied (the editor's copy button), the copy's compressive strength (fm_base) typed in
+    ''' its details grid, OK; in the load conditions window a new condition "Neve" added.
+    ''' </summary>
+    Public Shared Function MaterialsAndLoads(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w)
+                                            f("materials0") = Main.model.Elements.MasonryMaterials.Count.ToString()
+                                            Main.MaterialiMuraturaToolStripMenuItem1.PerformClick()
+                                        End Sub),
+                New JobStep("frmEditTemplates", Sub(w)
+                                                    Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView2")
+                                                    grid.CurrentCell = grid(0, 0)
+                                                    Member(Of ToolStripButton)(w, "ToolStripButton11").PerformClick()
+                                                    Dim fs As _3DMCore.PastableFormatCollection = Member(Of _3DMCore.PastableFormatCollection)(w, "Formats")
+                                                    Dim copy As _3DMCore.PastableFormat = fs(fs.Count - 1)
+                                                    f("copy") = copy.Name
+                                                    grid.CurrentCell = grid(0, fs.Count - 1)
+                                                    Dim details As DataGridView = ProgramDriver.AllControls(w).OfType(Of DataGridView)().First(Function(g) g.Visible AndAlso g IsNot grid)
+                                                    For Each r As DataGridViewRow In details.Rows
+                                                        If CStr(r.Cells(0).Value) = "fm_base" Then r.Cells(1).Value = (0.35F).ToString()
+                                                    Next
+                                                    Member(Of ToolStripButton)(w, "ToolStripButton6").PerformClick()
+                                                End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            Dim ms = Main.model.Elements.MasonryMaterials.Cast(Of _3DMCore.MasonryMaterial)()
+                                            f("materials") = String.Join(",", ms.Select(Function(x) x.Name))
+                                            f("fm") = String.Join(",", ms.Select(Function(x) x.fm_base.ToString(Globalization.CultureInfo.InvariantCulture)))
+                                            f("conditions0") = Main.model.Elements.LoadConditions.Count.ToString()
+                                            Main.CondizioniDiCaricoToolStripMenuItem2.PerformClick()
+                                        End Sub),
+                New JobStep("frmLoadConditions", Sub(w) Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()),
+                New JobStep("frmAddLoadCondition", Sub(w)
+                                                       Member(Of TextBox)(w, "TextBox1").Text = "Neve"
+                                                       Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()
+                                                   End Sub),
+                New JobStep("frmLoadConditions", Sub(w)
+                                                     f("listed") = String.Join(",", Member(Of ListView)(w, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                                                     Member(Of ToolStripButton)(w, "ToolStripButton4").PerformClick()
+                                                 End Sub),
+                New JobStep("MainForm", Sub(w) f("conditions") = String.Join(",", Main.model.Elements.LoadConditions.Cast(Of _3DMCore.LoadCondition)().Select(Function(c) c.Name)))}
+    End Function
+
+    ''' <summary>
+    ''' A control or field of a window of another part (its Friend members), by name.
+    ''' </summary>
+    Private Shared Function Member(Of T)(ByVal o As Object, ByVal name As String) As T
+        Const all As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim ty As Type = o.GetType()
+        While ty IsNot Nothing
+            Dim p As PropertyInfo = ty.GetProperty(name, all)
+            If p IsNot Nothing Then Return CType(p.GetValue(o), T)
+            Dim fi As FieldInfo = ty.GetField(name, all)
+            If fi IsNot Nothing Then Return CType(fi.GetValue(o), T)
+            ty = ty.BaseType
+        End While
+        Throw New MissingMemberException(o.GetType().Name, name)
     End Function
 
     ''' <summary>
@@ -61,40 +224,15 @@ Public Class Jobs
         Main.NewToolStripMenuItem.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' The traces of the model's walls (wall 0, the plan's own, holds none the user drew).
+    ''' </summary>
     Private Shared Function Traces(ByVal m As _3DMCore.Model) As Integer
         Dim n As Integer = 0
         For Each wall As _3DMCore.Wall In m.Elements.Walls
-            n += wall.Traces.Count
+            If wall.ID <> 0 Then n += wall.Traces.Count
         Next
         Return n
-    End Function
-
-    Public Shared Function Probe(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Return {New JobStep("MainForm", Sub(w) NewModel()),
-                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
-                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
-                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
-                New JobStep("frmPlanBuilder2", Sub(w)
-                                                   Dim pb As frmPlanBuilder2 = CType(w, frmPlanBuilder2)
-                                                   pb.PL_WB_LineaDiPiantaToolStripMenuItem.PerformClick()
-                                                   Dim cc = pb.utility.CoordinateContainerControl
-                                                   f("fmt") = If(cc.GetProperties()(0) Is Nothing, "Nothing", cc.GetProperties()(0).ToString())
-                                                   f("mode") = pb.utility.modeOfUseCurrent.ToString()
-                                                   f("ctx") = pb.utility.PreFilterContext.ToString()
-                                                   Dim n As Integer = 0
-                                                   For Each t As Object In [Enum].GetValues(GetType(_3DMCore.formatType))
-                                                   Next
-                                                   f("repos") = ""
-                                                   f("bounds") = pb.Bounds.ToString() & " " & pb.ExPictureBox1.Bounds.ToString() & " " & pb.SplitContainer1.Bounds.ToString()
-                                                   DrawRectangle(pb, 500, 400)
-                                                   Dim s0 As String = ""
-                                                   For Each wall As _3DMCore.Wall In pb.model.Elements.Walls
-                                                       For Each tr As _3DMCore.Trace In wall.Traces
-                                                           s0 &= wall.ID & ":" & If(tr.Format Is Nothing, "noformat", tr.Format.ToString()) & ";"
-                                                       Next
-                                                   Next
-                                                   f("traces") = s0
-                                               End Sub)}
     End Function
 
     Private Shared Sub NewLevel(ByVal w As frmNewLevel2, ByVal z As Single)

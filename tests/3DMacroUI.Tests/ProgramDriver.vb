@@ -56,6 +56,7 @@ Public Class ProgramDriver
     Private Sub Play()
         Dim t0 As Date = Now
         Dim lastTop As Form = Nothing
+        Dim lastMove As Date = Now
         While (Now - t0).TotalSeconds < 600
             Thread.Sleep(300)
             Try
@@ -66,7 +67,7 @@ Public Class ProgramDriver
                     If frm.Visible AndAlso frm.GetType().Name <> "SplashScreen1" AndAlso frm.GetType().Name <> "frmWait" Then top = frm
                 Next
                 If top Is Nothing Then Continue While
-                If top IsNot lastTop Then Trace("top " & top.GetType().Name) : lastTop = top
+                If top IsNot lastTop Then Trace("top " & top.GetType().Name) : lastTop = top : lastMove = Now
                 Dim mf As _3DMacroUI.MainForm = _3DMacroUI.Main.frmMain
                 ' The main window waits for the user once RunIdle, at the end of its Load, has
                 ' stopped the splash.
@@ -79,6 +80,7 @@ Public Class ProgramDriver
                     Dim st As JobStep = Steps(0)
                     Steps.RemoveAt(0)
                     Trace("step " & st.Form)
+                    lastMove = Now
                     SyncLock Busy
                         Busy.Add(top)
                     End SyncLock
@@ -107,6 +109,11 @@ Public Class ProgramDriver
                     top.BeginInvoke(New Action(Sub() If Not Answer(top) AndAlso Steps.Count = 0 Then top.Close()))
                 ElseIf Not Done AndAlso Steps.Count = 0 AndAlso top Is mf AndAlso ready AndAlso Not isBusy Then
                     Quit(mf)
+                ElseIf Not Done AndAlso Steps.Count > 0 AndAlso Not isBusy AndAlso (Now - lastMove).TotalSeconds > 60 Then
+                    ' The window of the next step did not come: the job stops there.
+                    F("error") = "no " & Steps(0).Form & " came; " & top.GetType().Name & " stayed on top"
+                    Trace("error " & F("error"))
+                    Steps.Clear()
                 End If
             Catch ex As Exception
                 ' A form closing while it is looked at: the next pass sees the new state.
@@ -159,9 +166,11 @@ Public Class ProgramDriver
                 If b Is Nothing Then b = frm.Controls.Find("Button1", True).OfType(Of Button).FirstOrDefault()
                 If b IsNot Nothing Then b.PerformClick() Else frm.Close()
             Case Else
-                ' A file dialog: its file name box takes the next answer, then its accept button.
-                Dim box As Control = AllControls(frm).FirstOrDefault(Function(c) TypeOf c Is ComboBox AndAlso c.Visible)
-                If box IsNot Nothing AndAlso FileAnswers.Count > 0 AndAlso frm.GetType().FullName.Contains("FileDialog") Then
+                ' A file dialog (Mono's is a DialogForm): its file name box takes the next
+                ' answer, then its accept button.
+                Dim lbl As Control = AllControls(frm).FirstOrDefault(Function(c) TypeOf c Is Label AndAlso c.Text = "File name:")
+                Dim box As Control = If(lbl Is Nothing, Nothing, AllControls(frm).Where(Function(c) TypeOf c Is ComboBox AndAlso c.Visible AndAlso c.Parent Is lbl.Parent).OrderBy(Function(c) Math.Abs(c.Top - lbl.Top)).FirstOrDefault())
+                If box IsNot Nothing AndAlso FileAnswers.Count > 0 AndAlso frm.GetType().Name = "DialogForm" Then
                     box.Text = FileAnswers.Dequeue()
                     Dim ok As Button = CType(frm.AcceptButton, Button)
                     ok.PerformClick()
