@@ -288,7 +288,7 @@ Public Class LimitStateDefinition
                     Case LimitStateDefinition.LDType.Fixed
                         mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg023")
                     Case LimitStateDefinition.LDType.MaxRelativeDispl
-                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg024") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + "%"
+                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg024") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + "%"
                     Case LimitStateDefinition.LDType.PanelRotation
                         mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg025")
                     Case LimitStateDefinition.LDType.EndOfAnalysis
@@ -323,20 +323,20 @@ Public Class LimitStateDefinition
                         End Select
 
                     Case LimitStateDefinition.LDType.VbReduction
-                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg042") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + "%"
+                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg042") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + "%"
                     Case LimitStateDefinition.LDType.VStoreyReduction
-                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg043") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + "%"
+                        mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg043") + " " + UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + "%"
 
                     Case LimitStateDefinition.LDType.LimitStatePercentage0
-                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg044") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(0).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg044") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(0).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage1
-                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg045") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(1).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg045") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(1).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage2
-                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg046") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(2).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg046") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(2).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage3
-                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg047") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(3).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg047") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(3).Name
                     Case LimitStateDefinition.LDType.LimitStatePercentage4
-                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a))(2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg048") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(4).Name
+                        mystring += UtilBase.FormatStd(LimitDisplacementArguments(a), 2) + Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg048") + reg.LimitStateDefinitions.LimitStateDefinitionCollection(4).Name
                     Case LimitStateDefinition.LDType.OtherLimitState
                         mystring += Language.GetFromDictionary("LimitStateDefinition", "LimitStateDefinition_Msg049")
                     Case LimitStateDefinition.LDType.PanelShearYielding

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The small window frmRun shows after a solver run while the results are brought in. Each
-''' DoAfterRun call does one step and returns True once all are done: the results of the analyses
-''' run in this session are read back from their output files, then the run is checked. An
+''' DoAfterRun call does one step and returns True once all are done: the model's response is
+''' read back from the solver's output files (ModelSerializer.UpdateResponseAfterRun), then the run
+''' is checked, then a run that was not aborted brings the model to its results level. An
 ''' analysis that was to be run and did not run, or results that cannot be read, set
 ''' analysisAborted.
 ''' </summary>
@@ -30,7 +31,7 @@ Public Class frmAfterRun
         MessageLabel.Height = 26
         Bar.Dock = DockStyle.Bottom
         Bar.Height = 22
-        Bar.Maximum = 2
+        Bar.Maximum = 3
         Me.Controls.Add(MessageLabel)
         Me.Controls.Add(Bar)
     End Sub
@@ -54,7 +55,7 @@ Public Class frmAfterRun
         Select Case CurrentStep
             Case 0
                 Try
-                    _3DOutFile.ProcessAllAnalysesAfterExecution(model)
+                    model.Serializer.UpdateResponseAfterRun()
                 Catch ex As Exception
                     BaseLyr.Logger.Log(ex)
                     analysisAborted = True
@@ -65,11 +66,13 @@ Public Class frmAfterRun
                         analysisAborted = True
                     End If
                 Next
+            Case 2
+                If Not analysisAborted Then model.SetBlockResults()
         End Select
         CurrentStep += 1
         Bar.Value = Math.Min(CurrentStep, Bar.Maximum)
         Application.DoEvents()
-        Return CurrentStep >= 2
+        Return CurrentStep >= 3
     End Function
 
     ''' <summary>

@@ -40,14 +40,28 @@ Public Class frmWait
         Me.Controls.Add(Bar)
     End Sub
 
+    ''' <summary>
+    ''' Before the window's thread has created the handle only the fields are set (OnLoad shows
+    ''' them), so no other thread lays the controls out while that thread does.
+    ''' </summary>
     Private Sub RunOnFormThread(ByVal action As Action)
-        If Me.IsDisposed Then Return
-        If Me.IsHandleCreated AndAlso Me.InvokeRequired Then
+        If Me.IsDisposed OrElse Not Me.IsHandleCreated Then Return
+        If Me.InvokeRequired Then
             ' Posted, not waited for, so a caller never blocks on a window whose thread is gone.
             Me.BeginInvoke(action)
         Else
             action()
         End If
+    End Sub
+
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        Me.Text = Title
+        TitleLabel.Text = Title
+        MessageLabel.Text = Message
+        Bar.Style = If(Animated, ProgressBarStyle.Marquee, ProgressBarStyle.Continuous)
+        Bar.Maximum = ProgressMax
+        Bar.Value = Math.Max(Bar.Minimum, Math.Min(ProgressValue, Bar.Maximum))
     End Sub
 
     Public Sub SetForm(ByVal ParentForm As Form, ByVal Level As Integer, ByVal Title As String, ByVal ProgressMax As Integer, ByVal CenterInForm As Form, ByVal Animated As Boolean)

@@ -211,7 +211,10 @@ namespace Microsoft.Office.Interop.Excel
                 case bool b: cell.Value = b; break;
                 case DateTime d: cell.Value = d; break;
                 default:
-                    if (v is IConvertible) cell.Value = Convert.ToDouble(v); else cell.Value = v.ToString();
+                    if (!(v is IConvertible)) { cell.Value = v.ToString(); break; }
+                    double x = Convert.ToDouble(v);
+                    // a number Excel can't hold (NaN, infinity) is taken without error; here it shows as #NUM!
+                    if (double.IsNaN(x) || double.IsInfinity(x)) cell.Value = XLError.NumberInvalid; else cell.Value = x;
                     break;
             }
         }

@@ -69,8 +69,25 @@ Public Class JobTests
         Assert.Equal("x86", f("solver"))
         Assert.Equal("True", f("executed"))
         Assert.Equal("Completed", f("endcode"))
+        Assert.Equal("Results", f("block"))
         Assert.Equal(f("aus"), f("shown"))
         Assert.NotEqual("", f("message"))
+    End Sub
+
+    <Fact>
+    Public Sub ThePushoverResultsAreExportedToExcel()
+        Dim f As Facts = Run("ExcelExport")
+        Dim xlsx As String = f("xlsx")
+        Dim names As String = ""
+        If IO.File.Exists(xlsx) Then
+            Using z As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(xlsx), r As New IO.StreamReader(z.GetEntry("xl/workbook.xml").Open())
+                names = r.ReadToEnd()
+            End Using
+            IO.File.Delete(xlsx)
+        End If
+        Delete(f)
+        Assert.Equal("1", f("pushsets"))
+        Assert.Contains("name=""" & f("push") & """", names)
     End Sub
 
 End Class

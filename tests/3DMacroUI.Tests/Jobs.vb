@@ -65,10 +65,60 @@ Public Class Jobs
     ''' <summary>
     ''' The walls model; x86 chosen as the solver in Advanced options (the solver shipped for
     ''' Linux); the model saved; the analysis window (Run analyses) with the first analysis ticked
-    ''' and run, which runs slvr.exe on the solver stand-in; its details window (the row's details
-    ''' icon) shows its results.
+    ''' and run, which runs slvr.exe on the solver stand-in, reads its results back and sets the
+    ''' model at its results level; its details window (the row's details icon) shows its results.
     ''' </summary>
     Public Shared Function Analysis(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return Run(f, {0}, Sub(w, grid, row)
+                               Dim first As _3DMCore.AUStatic = Main.model.Elements.AUStatics(0)
+                               f("aus") = first.Name
+                               ' Closing the window clears the flags of this session's runs.
+                               f("executed") = first.ForceAnalysis.ExecutedNow.ToString()
+                               f("endcode") = first.ForceAnalysis.SolverEndCode.ToString()
+                               f("block") = Main.model.BlockLevel.ToString()
+                               GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(6, row)})
+                           End Sub).Concat(
+               {New JobStep("frmAnalysisDetails", Sub(w)
+                                                      f("shown") = Member(Of Label)(w, "Label3").Text
+                                                      f("message") = Member(Of Label)(w, "Label1").Text
+                                                      w.Close()
+                                                  End Sub),
+                New JobStep("frmRun", Sub(w) w.Close())})
+    End Function
+
+    ''' <summary>
+    ''' The vertical analysis and the first pushover (+X) run as in Analysis; Output, Pushover
+    ''' curves: the pushover's window opened from the list; Output, Export report tables to an
+    ''' .xlsx file, answering its file dialog and its question.
+    ''' </summary>
+    Public Shared Function ExcelExport(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim xlsx As String = Nothing
+        Return Run(f, {0, 6}, Sub(w, grid, row)
+                                  f("push") = Main.model.Elements.AUStatics(6).Name
+                                  xlsx = Path.ChangeExtension(f("file"), ".xlsx")
+                                  f("xlsx") = xlsx
+                                  w.Close()
+                              End Sub).Concat(
+               {New JobStep("MainForm", Sub(w) Main.CurvePushoverEStimaDellaVulnerabilitàToolStripMenuItem.PerformClick()),
+                New JobStep("frmVulnerability", Sub(w)
+                                                     Member(Of ListView)(w, "ListView1").Items(0).Selected = True
+                                                     Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()
+                                                 End Sub),
+                New JobStep("frmPOvr", Sub(w) w.Close()),
+                New JobStep("frmVulnerability", Sub(w) w.Close()),
+                New JobStep("MainForm", Sub(w)
+                                            f("pushsets") = Main.model.PostProcessor.UserPushSets.Count.ToString()
+                                            ProgramDriver.FileAnswers.Enqueue(xlsx)
+                                            Main.ExportReportTables.PerformClick()
+                                        End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' The walls model saved with x86 as its solver (Advanced options); the analysis window with
+    ''' the analyses given (indices of the pushover list) ticked and run; then ran on that window,
+    ''' its grid and the first ticked row.
+    ''' </summary>
+    Private Shared Function Run(ByVal f As Facts, ByVal ticked As Integer(), ByVal ran As Action(Of Form, DataGridView, Integer)) As IEnumerable(Of JobStep)
         Dim file As String = TempFile(f, ".tdm")
         Return Walls().Concat(
                {New JobStep("MainForm", Sub(w) Main.OpzioniAvanzateToolStripMenuItem.PerformClick()),
@@ -83,23 +133,17 @@ Public Class Jobs
                                         End Sub),
                 New JobStep("MainForm", Sub(w) Main.EseguiAnalisiToolStripMenuItem.PerformClick()),
                 New JobStep("frmRun", Sub(w)
-                                          Dim first As _3DMCore.AUStatic = Main.model.Elements.AUStatics(0)
-                                          f("aus") = first.Name
                                           Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
-                                          Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Tag Is first).Index
-                                          grid.Rows(row).Cells(0).Value = True
+                                          Dim row As Integer = -1
+                                          For Each i As Integer In ticked
+                                              Dim a As _3DMCore.AUStatic = Main.model.Elements.AUStatics(i)
+                                              Dim r As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().First(Function(x) x.Tag Is a)
+                                              r.Cells(0).Value = True
+                                              If row < 0 Then row = r.Index
+                                          Next
                                           Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()
-                                          ' Closing the window clears the flags of this session's runs.
-                                          f("executed") = first.ForceAnalysis.ExecutedNow.ToString()
-                                          f("endcode") = first.ForceAnalysis.SolverEndCode.ToString()
-                                          GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(6, row)})
-                                      End Sub),
-                New JobStep("frmAnalysisDetails", Sub(w)
-                                                      f("shown") = Member(Of Label)(w, "Label3").Text
-                                                      f("message") = Member(Of Label)(w, "Label1").Text
-                                                      w.Close()
-                                                  End Sub),
-                New JobStep("frmRun", Sub(w) w.Close())})
+                                          ran(w, grid, row)
+                                      End Sub)})
     End Function
 
     Private Shared Function TempFile(ByVal f As Facts, ByVal ext As String) As String

@@ -160,7 +160,7 @@ Public Class ProgramDriver
                 Click(frm, "closeAndRun_Btn")
             Case "frmWizard"
                 Click(frm, "Button2")
-            Case "CustomForm3", "frmMsgBox"
+            Case "CustomForm3", "frmMsgBox", "MessageBoxForm"
                 ' Yes (or OK) to every question.
                 Dim b As Button = AllControls(frm).OfType(Of Button).FirstOrDefault(Function(x) x.Visible AndAlso {"yes", "sì", "si", "ok"}.Contains(x.Text.Trim().ToLowerInvariant()))
                 If b Is Nothing Then b = frm.Controls.Find("Button1", True).OfType(Of Button).FirstOrDefault()
