@@ -421,10 +421,10 @@ Public Class UIConnection
             End If
         Else
             Dim SaveNativeFileDialog As New SaveFileDialog
-            SaveNativeFileDialog.DefaultExt = Language.GetFromDictionary("UIConnection", "UIConnection_Msg001") '"tdm"
-            SaveNativeFileDialog.Filter = Language.GetFromDictionary("UIConnection", "UIConnection_Msg002") '"3DMacro (*.tdm)|*.tdm"
+            SaveNativeFileDialog.DefaultExt = Language.GetFromDictionary("UIConnection", "UIConnection_Msg001")
+            SaveNativeFileDialog.Filter = Language.GetFromDictionary("UIConnection", "UIConnection_Msg002")
             SaveNativeFileDialog.FilterIndex = 0
-            SaveNativeFileDialog.Title = Language.GetFromDictionary("UIConnection", "UIConnection_Msg003") '"Salva il modello"
+            SaveNativeFileDialog.Title = Language.GetFromDictionary("UIConnection", "UIConnection_Msg003")
             SaveNativeFileDialog.Tag = form
             SaveNativeFileDialog.FileName = SuggestFileName
             ' FileName is a property passed ByRef, so Visual Basic writes the changed string

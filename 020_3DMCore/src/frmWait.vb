@@ -56,6 +56,11 @@ Public Class frmWait
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
+        ShowFields()
+    End Sub
+
+    ''' <summary> The title, message and bar from the fields. </summary>
+    Private Sub ShowFields()
         Me.Text = Title
         TitleLabel.Text = Title
         MessageLabel.Text = Message
@@ -73,12 +78,7 @@ Public Class frmWait
         Me.ProgressMax = If(ProgressMax > 0, ProgressMax, 100)
         Me.Animated = Animated
         RunOnFormThread(Sub()
-                            Me.Text = Me.Title
-                            TitleLabel.Text = Me.Title
-                            MessageLabel.Text = ""
-                            Bar.Style = If(Animated, ProgressBarStyle.Marquee, ProgressBarStyle.Continuous)
-                            Bar.Maximum = Me.ProgressMax
-                            Bar.Value = 0
+                            ShowFields()
                             If CenterInForm IsNot Nothing Then
                                 Me.Location = New Point(CenterInForm.Left + (CenterInForm.Width - Me.Width) \ 2, CenterInForm.Top + (CenterInForm.Height - Me.Height) \ 2)
                             End If
