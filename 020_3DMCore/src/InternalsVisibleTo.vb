@@ -2,4 +2,4 @@
 ' checks of the pushover forms) reach them through these attributes.
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("PushsetUI")>
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("ModelManagement")>
-<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("3DMacroUI")>
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("3DMacro")>

@@ -1,6 +1,6 @@
 Imports Xunit
 
-Public Class JobTests
+Partial Public Class JobTests
 
     Private Shared Function Run(ByVal job As String) As Facts
         Dim f As Facts = ProgramDriver.Run(job)

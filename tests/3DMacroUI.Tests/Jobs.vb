@@ -7,7 +7,7 @@ Imports _3DMacroUI
 ''' The jobs: the steps a user takes on the program's windows, through their own menu items,
 ''' buttons and mouse; each writes down what the tests check.
 ''' </summary>
-Public Class Jobs
+Partial Public Class Jobs
 
     Private Shared Function Main() As MainForm
         Return _3DMacroUI.Main.frmMain

@@ -27,12 +27,12 @@ Public Class ProgramDriver
     ''' </summary>
     Public Shared Function Run(ByVal jobName As String) As Facts
         Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "3DMacroUI.exe.config")}
+        Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "3DMacro.exe.config")}
         Dim d As AppDomain = AppDomain.CreateDomain("3DMacro " & jobName, Nothing, setup)
         Try
             Dim drv As ProgramDriver = CType(d.CreateInstanceAndUnwrap(GetType(ProgramDriver).Assembly.FullName, GetType(ProgramDriver).FullName), ProgramDriver)
             drv.Start(jobName)
-            d.ExecuteAssembly(Path.Combine(bin, "3DMacroUI.exe"))
+            d.ExecuteAssembly(Path.Combine(bin, "3DMacro.exe"))
             Return drv.Result()
         Finally
             AppDomain.Unload(d)
