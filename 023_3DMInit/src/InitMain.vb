@@ -55,9 +55,9 @@ Public Class InitMain
             ' icon.
             My.Computer.Registry.ClassesRoot.CreateSubKey(".tdm").SetValue("", "3DMacro.tdm", Microsoft.Win32.RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm").SetValue("", "Modello di 3DMacro", Microsoft.Win32.RegistryValueKind.String)
-            ' Only .tdm files get an open command. The "%l" argument is quoted so paths with
-            ' spaces reach the program as one argument.
-            My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\shell\open\command").SetValue("", Application.ExecutablePath & " " & Chr(34) & "%l" & Chr(34) & " ", Microsoft.Win32.RegistryValueKind.String)
+            ' Only .tdm files get an open command: the program (3DMacro.exe beside this one). The
+            ' "%l" argument is quoted so paths with spaces reach the program as one argument.
+            My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\shell\open\command").SetValue("", ApplicationDataFolder & "\3DMacro.exe" & " " & Chr(34) & "%l" & Chr(34) & " ", Microsoft.Win32.RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\DefaultIcon").SetValue("", ApplicationDataFolder & "\res\icons\3dmmodel.ico", Microsoft.Win32.RegistryValueKind.String)
 
             My.Computer.Registry.ClassesRoot.CreateSubKey(".3do").SetValue("", "3DMacro.3do", Microsoft.Win32.RegistryValueKind.String)
@@ -87,6 +87,10 @@ Public Class InitMain
             My.Computer.Registry.ClassesRoot.CreateSubKey(".3de").SetValue("", "3DMacro.3de", Microsoft.Win32.RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3de").SetValue("", "Risultati di 3DMacro", Microsoft.Win32.RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3de\DefaultIcon").SetValue("", ApplicationDataFolder & "\res\icons\3dmgray.ico", Microsoft.Win32.RegistryValueKind.String)
+
+            My.Computer.Registry.ClassesRoot.CreateSubKey(".3dn").SetValue("", "3DMacro.3dn", Microsoft.Win32.RegistryValueKind.String)
+            My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dn").SetValue("", "Risultati di 3DMacro", Microsoft.Win32.RegistryValueKind.String)
+            My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dn\DefaultIcon").SetValue("", ApplicationDataFolder & "\res\icons\3dmgray.ico", Microsoft.Win32.RegistryValueKind.String)
 
             Label1.Text = "Operazione completata."
             Me.Refresh()
