@@ -1,0 +1,13 @@
+Imports Xunit
+
+Partial Public Class JobTests
+
+    <Fact>
+    Public Sub TheMainWindowsItemsShowTheTextsTheirNamesCarry()
+        Dim f As Facts = Run("MainWindowTexts")
+        Assert.Equal("", f("empty"))
+        Assert.Equal("Apri il file log", f("log"))
+        Assert.Equal("Modi e frequenze", f("modes"))
+    End Sub
+
+End Class
