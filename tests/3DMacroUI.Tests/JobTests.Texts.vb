@@ -10,4 +10,11 @@ Partial Public Class JobTests
         Assert.Equal("Modi e frequenze", f("modes"))
     End Sub
 
+    <Fact>
+    Public Sub EveryTextureTheCodeNamesIsShippedAsAnImage()
+        Dim f As Facts = Run("ShippedTextures")
+        Assert.Equal("16", f("textures"))
+        Assert.Equal("", f("missing"))
+    End Sub
+
 End Class

@@ -24,4 +24,33 @@ Partial Public Class Jobs
                                         End Sub)}
     End Function
 
+    ''' <summary>
+    ''' The textures the regulations and the model load (ApplicationDataFolder and "res\textures\...",
+    ''' the names read from 020's sources), each opened from the path the program names with its
+    ''' backslashes read as Windows reads them: how many, and those that do not open.
+    ''' </summary>
+    Public Shared Function ShippedTextures(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w)
+                                            Dim src As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../020_3DMCore/src")
+                                            Dim names As New SortedSet(Of String)
+                                            For Each file As String In IO.Directory.GetFiles(src, "*.vb")
+                                                For Each m As Match In Regex.Matches(IO.File.ReadAllText(file), "ApplicationDataFolder *[&+] *""res\\textures\\([^""]+)""")
+                                                    names.Add(m.Groups(1).Value)
+                                                Next
+                                            Next
+                                            f("textures") = names.Count.ToString()
+                                            f("missing") = String.Join(" ", names.Where(Function(n) Not Opens((BaseLyr.BaseMain.ApplicationDataFolder & "res\textures\" & n).Replace("\", "/"))))
+                                        End Sub)}
+    End Function
+
+    Private Shared Function Opens(ByVal file As String) As Boolean
+        Try
+            Using b As New Drawing.Bitmap(file)
+                Return b.Width > 0
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
 End Class
