@@ -412,10 +412,12 @@ Partial Public Class frmSchedaTerreno
 
         Me.CPictureChoice1.Prepare("", terreno.Image, terreno.ImageW, terreno.ImageH)
 
-        ' Regulation index 4 is read as RegulationITA18 and every other index as RegulationITA08.
-        ' A regulation of any other type at that index makes CType throw InvalidCastException.
+        ' Regulation index 4 is read as RegulationITA18, the EU code as RegulationEU and every other
+        ' index as RegulationITA08.
         If Me.terreno.Model.CurrentRegulation = 4 Then
             terreno.CatSuolo = CType(Me.terreno.Model.Regulations.RegulationCollection(Me.terreno.Model.CurrentRegulation), RegulationITA18).Soil
+        ElseIf TypeOf Me.terreno.Model.Regulations.RegulationCollection(Me.terreno.Model.CurrentRegulation) Is RegulationEU Then
+            terreno.CatSuolo = CType(Me.terreno.Model.Regulations.RegulationCollection(Me.terreno.Model.CurrentRegulation), RegulationEU).Soil
         Else
             terreno.CatSuolo = CType(Me.terreno.Model.Regulations.RegulationCollection(Me.terreno.Model.CurrentRegulation), RegulationITA08).Soil
         End If

@@ -11,6 +11,16 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ASoilAndAStratigraphyAreEnteredUnderTheEUCode()
+        Dim f As Facts = Run("SoilsUnderEU")
+        Assert.Equal("EU", f("code"))
+        Assert.Equal("2", f("soils"))
+        Assert.Equal("2", f("strata"))
+        ' The geotechnical checks are for the Italian codes only: the program says so.
+        Assert.Equal("frmGEO_Msg200", f("message"))
+    End Sub
+
+    <Fact>
     Public Sub EveryTextureTheCodeNamesIsShippedAsAnImage()
         Dim f As Facts = Run("ShippedTextures")
         Assert.Equal("16", f("textures"))

@@ -43,6 +43,44 @@ Partial Public Class Jobs
                                         End Sub)}
     End Function
 
+    ''' <summary>
+    ''' A new model (under the EU code, the default in Demo) given its geotechnics (Tools); in the
+    ''' soils window the default soil copied, in the stratigraphies window the default stratigraphy
+    ''' copied, each with OK; then the geotechnical checks, with the message the program shows.
+    ''' </summary>
+    Public Shared Function SoilsUnderEU(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim copy As Action(Of Form) = Sub(w)
+                                          Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView2")
+                                          grid.CurrentCell = grid(0, 0)
+                                          Member(Of ToolStripButton)(w, "ToolStripButton11").PerformClick()
+                                          Member(Of ToolStripButton)(w, "ToolStripButton6").PerformClick()
+                                      End Sub
+        Return {New JobStep("MainForm", Sub(w)
+                                            NewModel()
+                                            f("code") = Main.model.Regulations.RegulationCollection(Main.model.CurrentRegulation).Type.ToString()
+                                            Main.AggiungiGeotecnicaToolStripMenuItem.PerformClick()
+                                            Main.Terreni.PerformClick()
+                                        End Sub),
+                New JobStep("frmDettagliTerreno", copy),
+                New JobStep("MainForm", Sub(w) Main.Stratigrafie.PerformClick()),
+                New JobStep("frmDettagliStratigrafia", copy),
+                New JobStep("MainForm", Sub(w)
+                                            Dim geo As _3DMGeoCore.ModelGeo = CType(Main.model.ThirdPartyModels.Find(_3DMCore.Model.ThirdPartyID.Geo), _3DMGeoCore.ModelGeo)
+                                            f("soils") = geo.Terreni.Count.ToString()
+                                            f("strata") = geo.Stratigrafie.Count.ToString()
+                                            ' The message of the checks, read while it is shown.
+                                            Dim t As New Timer With {.Interval = 50}
+                                            AddHandler t.Tick, Sub()
+                                                                   For Each l As Label In Application.OpenForms.Cast(Of Form).SelectMany(Function(x) ProgramDriver.AllControls(x)).OfType(Of Label)().Where(Function(x) x.Name = "TextLabel" AndAlso x.Visible)
+                                                                       f("message") = l.Text
+                                                                   Next
+                                                               End Sub
+                                            t.Start()
+                                            Main.VerificheGeotecniche.PerformClick()
+                                            t.Stop()
+                                        End Sub)}
+    End Function
+
     Private Shared Function Opens(ByVal file As String) As Boolean
         Try
             Using b As New Drawing.Bitmap(file)
