@@ -77,7 +77,7 @@ Partial Public Class Jobs
                                                                End Sub
                                             t.Start()
                                             Main.VerificheGeotecniche.PerformClick()
-                                            t.Stop()
+                                            t.Dispose()
                                         End Sub)}
     End Function
 
