@@ -3,9 +3,10 @@ Imports ThemeManagementUI
 ''' <summary>
 ''' Detail window of frmEditTemplates for frame sections. frmEditTemplates lists the working copies
 ''' held in bkSectionTemplate and docks Panel1 beside the list; the grid in Panel1 shows the plain
-''' values of the current section and writes each edited value back to it, and the list below shows
-''' the section's computed properties. An edit marks the section as needing an update, which
-''' UpdateSectionNew carries out.
+''' values of the current section, then the dimensions of its shape, and writes each edited value
+''' back to it, and the list below shows the section's computed properties in the two columns
+''' (property, value) that Section.ShowProps fills. An edit marks the section as needing an update,
+''' which UpdateSectionNew carries out.
 ''' </summary>
 Public Class frmDetailsOnFrameSections
     Inherits ThemeManagementUI.FormBase
@@ -38,6 +39,8 @@ Public Class frmDetailsOnFrameSections
         Me.ListView1.Height = 200
         Me.ListView1.View = System.Windows.Forms.View.Details
         Me.ListView1.Name = "ListView1"
+        Me.ListView1.Columns.Add("", 200)
+        Me.ListView1.Columns.Add("", 200)
         Me.Panel1.Controls.Add(Me.DataGridView1)
         Me.Panel1.Controls.Add(Me.ListView1)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
@@ -80,11 +83,25 @@ Public Class frmDetailsOnFrameSections
         If p.FormatType = formatType.FrameSection Then
             UpdateModelBlockForSections(model)
             FormatFieldGrid.Fill(DataGridView1, p)
-            ListView1.Clear()
+            ShowDimensions(CType(p, Section))
+            ' ShowProps clears the items and groups it fills, and keeps the two columns.
             CType(p, Section).ShowProps(ListView1, model.CurrentUnits)
         Else
             ShowMessage.CustomBoxMsgs("frmDetailsOnElementTemplates_unknowformat", vbCritical, "3DMacro")
         End If
+    End Sub
+
+    ''' <summary>
+    ''' One row per dimension of the section's shape (its description and value), below the plain
+    ''' values; the row's tag is the dimension's index in Section.Dimensions.
+    ''' </summary>
+    Private Sub ShowDimensions(ByVal sec As Section)
+        FormatFieldGrid.Filling = True
+        For i As Integer = 0 To sec.Shape.Dimensions.Count - 1
+            Dim r As Integer = DataGridView1.Rows.Add(sec.Shape.Dimensions.SectionShapeDimensionCollection(i).Description, sec.Dimensions(i).ToString)
+            DataGridView1.Rows(r).Tag = i
+        Next
+        FormatFieldGrid.Filling = False
     End Sub
 
     ''' <summary>
@@ -105,10 +122,29 @@ Public Class frmDetailsOnFrameSections
     Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
         ' As in frmDetailsOnMaterials: the editor's SuspendValuesReading does not stop the edits.
         If FormatFieldGrid.Filling OrElse CurrentFormat Is Nothing OrElse e.RowIndex < 0 Then Exit Sub
-        If FormatFieldGrid.Write(DataGridView1, CurrentFormat, e.RowIndex) Then
+        If WriteDimension(e.RowIndex) OrElse FormatFieldGrid.Write(DataGridView1, CurrentFormat, e.RowIndex) Then
             If Not SuspendSetNeedUpdate Then CType(CurrentFormat, Section).NeedUpdate = True
             If ParentFormEditTemplates IsNot Nothing Then ParentFormEditTemplates.Modified = True
         End If
     End Sub
+
+    ''' <summary>
+    ''' Writes a dimension row's value into the section; a text that is not a number shows the
+    ''' stored value again. False for the other rows.
+    ''' </summary>
+    Private Function WriteDimension(ByVal row As Integer) As Boolean
+        If Not TypeOf DataGridView1.Rows(row).Tag Is Integer Then Return False
+        Dim i As Integer = CInt(DataGridView1.Rows(row).Tag)
+        Dim sec As Section = CType(CurrentFormat, Section)
+        Dim v As Single
+        If Single.TryParse(CStr(DataGridView1.Rows(row).Cells(1).Value), v) Then
+            sec.Dimensions(i) = v
+            Return True
+        End If
+        FormatFieldGrid.Filling = True
+        DataGridView1.Rows(row).Cells(1).Value = sec.Dimensions(i).ToString
+        FormatFieldGrid.Filling = False
+        Return False
+    End Function
 
 End Class
