@@ -4,6 +4,8 @@ Imports ThemeManagementUI
 ''' Edits the model's load types of one kind: area and line loads (LoadSpans) or point loads
 ''' (LoadPoints). The list on the left holds the load types; the grid on the right holds the items
 ''' of the selected one (name, value, load condition) and writes an edited value back to the item.
+''' The strip above adds a load type of the window's kind by its name, and an item (name, value and
+''' one of the model's load conditions) to the selected type.
 ''' </summary>
 Public Class frmLoadType
     Inherits ThemeManagementUI.FormBase
@@ -20,6 +22,13 @@ Public Class frmLoadType
 
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents TypeName As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AddType As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ItemName As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ItemValue As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ItemCondition As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents AddItem As System.Windows.Forms.ToolStripButton
 
     Public Sub New()
         InitializeComponent()
@@ -28,6 +37,15 @@ Public Class frmLoadType
     Private Sub InitializeComponent()
         Me.ListBox1 = New System.Windows.Forms.ListBox()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.TypeName = New System.Windows.Forms.ToolStripTextBox() With {.Name = "TypeName"}
+        Me.AddType = New System.Windows.Forms.ToolStripButton("+") With {.Name = "AddType"}
+        Me.ItemName = New System.Windows.Forms.ToolStripTextBox() With {.Name = "ItemName"}
+        Me.ItemValue = New System.Windows.Forms.ToolStripTextBox() With {.Name = "ItemValue"}
+        Me.ItemCondition = New System.Windows.Forms.ToolStripComboBox() With {.Name = "ItemCondition", .DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList}
+        Me.AddItem = New System.Windows.Forms.ToolStripButton("+") With {.Name = "AddItem"}
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TypeName, Me.AddType, New System.Windows.Forms.ToolStripSeparator(), Me.ItemName, Me.ItemValue, Me.ItemCondition, Me.AddItem})
+        Me.ToolStrip1.Name = "ToolStrip1"
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         Me.ListBox1.Dock = System.Windows.Forms.DockStyle.Left
@@ -47,6 +65,7 @@ Public Class frmLoadType
         Me.ClientSize = New System.Drawing.Size(700, 400)
         Me.Controls.Add(Me.DataGridView1)
         Me.Controls.Add(Me.ListBox1)
+        Me.Controls.Add(Me.ToolStrip1)
         Me.Name = "frmLoadType"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "frmLoadType"
@@ -68,6 +87,11 @@ Public Class frmLoadType
             Next
         End If
         If ListBox1.Items.Count > 0 Then ListBox1.SelectedIndex = 0
+        ItemCondition.Items.Clear()
+        For Each c As LoadCondition In model.Elements.LoadConditions
+            ItemCondition.Items.Add(c)
+        Next
+        If ItemCondition.Items.Count > 0 Then ItemCondition.SelectedIndex = 0
         ColorManagement.ApplyThemeToControl(Me)
     End Sub
 
@@ -88,6 +112,47 @@ Public Class frmLoadType
             Next
         End If
         SuspendEvents = False
+    End Sub
+
+    ''' <summary> A new load type of the window's kind, named as typed, added to the model and selected. </summary>
+    Private Sub AddType_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddType.Click
+        If LoadType = LoadTypeEnum.Point Then
+            Dim lp As New LoadPoint(TypeName.Text, model)
+            model.Elements.LoadPoints.Add(lp)
+            ListBox1.SelectedIndex = ListBox1.Items.Add(lp)
+        Else
+            Dim ls As New LoadSpan(TypeName.Text, model)
+            model.Elements.LoadSpans.Add(ls)
+            ListBox1.SelectedIndex = ListBox1.Items.Add(ls)
+        End If
+        model.IsToUpdate = True
+    End Sub
+
+    ''' <summary>
+    ''' A new item of the selected load type: its name, its value (a text that is not a number adds
+    ''' nothing) and the chosen load condition; its combination rule follows from the condition, as
+    ''' LoadSpan.GetCondition and LoadPoint.GetCondition read it.
+    ''' </summary>
+    Private Sub AddItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddItem.Click
+        Dim v As Single
+        If Not Single.TryParse(ItemValue.Text, v) Then Exit Sub
+        Dim it As LoadItemBase
+        If TypeOf ListBox1.SelectedItem Is LoadPoint Then
+            Dim lp As LoadPoint = CType(ListBox1.SelectedItem, LoadPoint)
+            Dim lpi As New LoadPointItem(ItemName.Text, lp, v, ItemCondition.SelectedIndex)
+            lp.Items.Add(lpi)
+            it = lpi
+        ElseIf TypeOf ListBox1.SelectedItem Is LoadSpan Then
+            Dim ls As LoadSpan = CType(ListBox1.SelectedItem, LoadSpan)
+            Dim lsi As New LoadSpanItem(ItemName.Text, ls, v, ItemCondition.SelectedIndex)
+            ls.Items.Add(lsi)
+            it = lsi
+        Else
+            Exit Sub
+        End If
+        it.SetCombinationFromDestination()
+        model.IsToUpdate = True
+        ListBox1_SelectedIndexChanged(ListBox1, EventArgs.Empty)
     End Sub
 
     ''' <summary> A text that is not a number shows the stored value again. </summary>
