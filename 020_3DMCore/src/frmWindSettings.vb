@@ -5,6 +5,10 @@
 Public Class frmWindSettings
     Private model As Model
     Dim CurrentZ As Single
+    ''' <summary>
+    ''' True while Prepare fills the controls: their value changes then are no edits of the user.
+    ''' </summary>
+    Private Preparing As Boolean
 
     ''' <summary>
     ''' Loads the model's wind settings into the controls and fills the pressure table.
@@ -14,6 +18,7 @@ Public Class frmWindSettings
         ' The model must be set before any control below is assigned. Setting Checked or
         ' SelectedIndex raises handlers that read the model.
         model = m
+        Preparing = True
 
         Dim Kilometer As BaseLyr.UnitSet = model.UnitSets.FindLen("km")
         Dim Meter As BaseLyr.UnitSet = model.UnitSets.FindLen("m")
@@ -72,6 +77,7 @@ Public Class frmWindSettings
         ComboBox3.SelectedIndex = model.WindSettings.Roughness
         UnitsControl1.Assign(model.WindSettings.ShoreDistance * 100000)
         ucAS.Assign(model.WindSettings.AltS)
+        Preparing = False
 
         ' Pressures are computed before the table is filled, so every level has a value to show.
         model.WindSettings.ComputeWindPressures()
@@ -227,6 +233,7 @@ Public Class frmWindSettings
     End Sub
 
     Private Sub UnitsControl1_ValueChanged() Handles UnitsControl1.ValueChanged
+        If Preparing Then Exit Sub
         ' The stored value is the control's value divided by 100000. The load in Prepare
         ' multiplies by 100000, so the two factors must stay exact inverses or the distance drifts
         ' on every edit.
@@ -236,6 +243,7 @@ Public Class frmWindSettings
     End Sub
 
     Private Sub ucAS_ValueChanged() Handles ucAS.ValueChanged
+        If Preparing Then Exit Sub
         ' Altitude is stored as the control's value divided by 100.
         model.WindSettings.Altitude = ucAS.GetValue(0) / 100
         model.WindSettings.UpdateParameters()
