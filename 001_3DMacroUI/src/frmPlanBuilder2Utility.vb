@@ -222,7 +222,8 @@ Partial Public Class frmPlanBuilder2Utility
             Case modeOfUseEnum.SelectByClick
                 ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectByClick)
 
-            Case modeOfUseEnum.DesignRectangle, modeOfUseEnum.DesignRectMdCentered, modeOfUseEnum.DesignSolaioRect, modeOfUseEnum.DesignIfcSpace
+            Case modeOfUseEnum.DesignRectangle, modeOfUseEnum.DesignRectMdCentered, modeOfUseEnum.DesignSolaioRect, modeOfUseEnum.DesignIfcSpace,
+                 modeOfUseEnum.DesignOpening, modeOfUseEnum.DesignSolaioPoligonale, modeOfUseEnum.DesignColumn
                 DesignModeByClick()
             Case modeOfUseEnum.DesignSolaio4
                 DesignModeBy4Click()
