@@ -222,7 +222,7 @@ Partial Public Class frmPlanBuilder2Utility
             Case modeOfUseEnum.SelectByClick
                 ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.SelectByClick)
 
-            Case modeOfUseEnum.DesignRectangle, modeOfUseEnum.DesignRectMdCentered, modeOfUseEnum.DesignSolaioRect, modeOfUseEnum.DesignIfcSpace,
+            Case modeOfUseEnum.DesignRectangle, modeOfUseEnum.DesignRectMdCentered, modeOfUseEnum.DesignIfcSpace,
                  modeOfUseEnum.DesignOpening, modeOfUseEnum.DesignSolaioPoligonale, modeOfUseEnum.DesignColumn
                 DesignModeByClick()
             Case modeOfUseEnum.DesignSolaio4
@@ -245,7 +245,7 @@ Partial Public Class frmPlanBuilder2Utility
                 DesignModeByClick()
             Case modeOfUseEnum.DesignRectMultiplaFill
                 DesignRectModeByClick()
-            Case modeOfUseEnum.DesignSolaioRectMultiplaFill
+            Case modeOfUseEnum.DesignSolaioRect, modeOfUseEnum.DesignSolaioRectMultiplaFill
                 DesignSolaioRectModeByClick()
             Case modeOfUseEnum.StretchAndMoveElement
                 ModelManagement.ModelSelector.SelectByClick(m, p, _level, _pb.ViewingXMin, _pb.ViewingXMax, _pb.ViewingYMin, _pb.ViewingYMax, _pb.View.ScaleFactor, _addInSelection, _PreFilterContext, WallSelected, modeOfUseEnum.StretchAndMoveElement)

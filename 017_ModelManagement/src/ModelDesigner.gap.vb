@@ -168,6 +168,9 @@ Partial Public Class ModelDesigner
         text.SetType(textureType)
         sb.Texture = text
         cb.Add(sb, False)
+        ' Its plan outline (NodeA, NodeB), which the editor picks and draws it by, as the model's
+        ' update sets it for every floor.
+        sb.SetGeometricNodes(New Vector3F(0, 0, 1))
 
         Dim index As Integer = SimpleBodyOperations.IsFloorSuperposition(sb, level)
         If index <> -1 Then

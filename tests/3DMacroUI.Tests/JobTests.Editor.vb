@@ -11,4 +11,13 @@ Partial Public Class JobTests
         Assert.Equal("2", f("reopened"))
     End Sub
 
+    <Fact>
+    Public Sub ARectangularSlabWithItsLoadIsCopiedToTheUpperLevel()
+        Dim f As Facts = Run("Slab")
+        Delete(f)
+        Assert.Matches("^300 4 27 \S+;600 4 27 \S+$", f("plan"))
+        Assert.Equal(f("plan"), f("3d"))
+        Assert.Equal(f("plan"), f("reopened"))
+    End Sub
+
 End Class
