@@ -169,7 +169,7 @@ Partial Public Class MainForm
                     ToolStripButton9.Enabled = (UserInfo.OutOfPlaneAddOn) And (model.SomethingPresent())
                 End If
 
-                ImmettiAstaToolStripMenuItem.Enabled = False
+                ImmettiAstaToolStripMenuItem.Enabled = True
                 VerificheStaticheToolStripMenuItem.Enabled = False
 
                 ReinforcementFastInputMenuItem.Enabled = True

@@ -128,6 +128,15 @@ Partial Public Class MainForm
         If Modeller IsNot Nothing Then Modeller.CompletedTool(False)
     End Sub
 
+    ''' <summary>
+    ''' The frame format chosen in the 3D panel is the one the create tool builds with.
+    ''' </summary>
+    Private Sub CFormatInput1_ValueChanged() Handles CFormatInput1.ValueChanged
+        If Modeller IsNot Nothing AndAlso TypeOf Modeller.CurrentTool Is mdlr3dm.mToolCreateFrame Then
+            CType(Modeller.CurrentTool, mdlr3dm.mToolCreateFrame).CurrentFormat = CType(CFormatInput1.GetFormat(), FrameTemplate)
+        End If
+    End Sub
+
     Private Sub CreaCalottaSfericaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreaCalottaSfericaToolStripMenuItem.Click
     End Sub
 

@@ -20,4 +20,14 @@ Partial Public Class JobTests
         Assert.Equal(f("plan"), f("reopened"))
     End Sub
 
+    <Fact>
+    Public Sub AColumnAndABeamMadeFromTheMainWindowStandInTheModel()
+        Dim f As Facts = Run("Frames")
+        Delete(f)
+        Assert.Equal("True", f("enabled"))
+        Assert.Equal("C 0 0 0 0 0 320", f("column"))
+        Assert.Equal("C 0 0 0 0 0 320;B 0 0 320 400 0 320", f("3d"))
+        Assert.Equal(f("3d"), f("reopened"))
+    End Sub
+
 End Class

@@ -72,9 +72,7 @@ Partial Public Class Jobs
                                                    pb.AssegnaCaricoDiAreaToolStripMenuItem.PerformClick()
                                                End Sub),
                 New JobStep("frmSetLoad2", Sub(w)
-                                               Dim input As Object = Member(Of Object)(w, "CFormatInput1")
-                                               Dim items As ToolStripItemCollection = Member(Of ToolStripDropDownButton)(input, "ToolStripDropDownButton1").DropDownItems
-                                               items.Cast(Of ToolStripItem)().First(Function(i) TypeOf i.Tag Is _3DMCore.FLArea).PerformClick()
+                                               Choose(Member(Of Object)(w, "CFormatInput1"), Function(t) TypeOf t Is _3DMCore.FLArea)
                                                Member(Of ToolStripButton)(w, "ToolStripButton2").PerformClick()
                                            End Sub),
                 New JobStep("frmPlanBuilder2", Sub(w) CType(w, frmPlanBuilder2).ToolStripMenuItem51.PerformClick()),
@@ -100,6 +98,63 @@ Partial Public Class Jobs
         Next
         Return String.Join(";", l)
     End Function
+
+    ''' <summary>
+    ''' A new model; Costruisci, Immetti asta, then the 3D panel (its button): a column typed from
+    ''' (0,0,0) to (0,0,320) and completed (the modeller bar's complete button); a beam format chosen
+    ''' in the panel and a beam typed from (0,0,320) to (400,0,320) and completed; the model saved
+    ''' and opened again.
+    ''' </summary>
+    Public Shared Function Frames(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w)
+                                            f("enabled") = Main.ImmettiAstaToolStripMenuItem.Enabled.ToString()
+                                            Main.ImmettiAstaToolStripMenuItem.PerformClick()
+                                            Main.ToolStripButton69.PerformClick()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            Type3D(0, 0, 0)
+                                            Type3D(0, 0, 320)
+                                            Main.ToolStripButton13.PerformClick()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            f("column") = FrameList(Main.model)
+                                            Choose(Main.CFormatInput1, Function(t) TypeOf t Is _3DMCore.FrameTemplate AndAlso CType(t, _3DMCore.FrameTemplate).FrameType <> _3DMCore.FrameTemplate.FrameTypeEnum.Column)
+                                            Type3D(0, 0, 320)
+                                            Type3D(400, 0, 320)
+                                            Main.ToolStripButton13.PerformClick()
+                                        End Sub)}.Concat(SavedAndOpened(f, AddressOf FrameList))
+    End Function
+
+    ''' <summary>
+    ''' A point typed in the 3D panel's boxes and entered with its button.
+    ''' </summary>
+    Private Shared Sub Type3D(ByVal x As Single, ByVal y As Single, ByVal z As Single)
+        Main.TextBox4.Text = x.ToString()
+        Main.TextBox5.Text = y.ToString()
+        Main.TextBox6.Text = z.ToString()
+        Main.Button7.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The model's frames: the ends (x y z) of each and C for a column, B for another.
+    ''' </summary>
+    Private Shared Function FrameList(ByVal m As _3DMCore.Model) As String
+        Dim l As New List(Of String)
+        For Each wall As _3DMCore.Surface In m.Elements.Walls
+            For Each fr As _3DMCore.Frame In wall.Elements.Frames
+                l.Add(String.Join(" ", If(fr.Column, "C", "B"), fr.Node(0).x, fr.Node(0).y, fr.Node(0).z, fr.Node(1).x, fr.Node(1).y, fr.Node(1).z))
+            Next
+        Next
+        Return String.Join(";", l)
+    End Function
+
+    ''' <summary>
+    ''' The format of a format input (cFormatInput) chosen from its drop-down list.
+    ''' </summary>
+    Private Shared Sub Choose(ByVal input As Object, ByVal fits As Func(Of Object, Boolean))
+        Member(Of ToolStripDropDownButton)(input, "ToolStripDropDownButton1").DropDownItems.Cast(Of ToolStripItem)().First(Function(i) fits(i.Tag)).PerformClick()
+    End Sub
 
     Private Shared Function OpeningCount(ByVal m As _3DMCore.Model) As Integer
         Dim n As Integer = 0
