@@ -100,6 +100,13 @@ Partial Public Class ModelDesigner
             Case ModeOfUseEnum.DesignPiers
                 done = TryAddPiers(model, level, wall, _PreFilterContext)
             Case ModeOfUseEnum.DesignSolaioPoligonale, ModeOfUseEnum.DesignSolaioRect
+                If ModeOfUse = ModeOfUseEnum.DesignSolaioPoligonale Then
+                    ' A polygon is made by the pick that closes it on its first corner, which is
+                    ' not kept as a corner again.
+                    Dim pick As TDBPoint = If(byCoordinate, Point, _snapFounded.Point)
+                    If _nodes.Count > 3 AndAlso _nodes(_nodes.Count - 1).Point.IsCoincidentWith(_nodes(0).Point, ModelElementFinder.MinTolerance) Then _nodes.RemoveAt(_nodes.Count - 1)
+                    If _nodes.Count < 3 OrElse pick Is Nothing OrElse Not pick.IsCoincidentWith(_nodes(0).Point, ModelElementFinder.MinTolerance) Then Exit Select
+                End If
                 Dim texture As FloorTexture.TextureTypes = FloorTexture.TextureTypes.Uniform02
                 If second IsNot Nothing AndAlso (TypeOf second Is FloorTexture.TextureTypes OrElse TypeOf second Is Integer) Then texture = CType(second, FloorTexture.TextureTypes)
                 Dim body As SimpleBody = Nothing

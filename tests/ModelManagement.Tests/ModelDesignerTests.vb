@@ -51,4 +51,22 @@ Public Class ModelDesignerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PolygonalSlabIsMadeOnlyWhenItsOutlineClosesOnTheFirstCorner()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            ModelDesigner.ClearTempNodes()
+            Dim made As New List(Of Boolean)
+            For Each c As PointF In {New PointF(0, 0), New PointF(400, 0), New PointF(400, 300), New PointF(0, 300), New PointF(0, 0)}
+                made.Add(ModelDesigner.TryAddElement(m, m.Levels(0), Nothing, ModeOfUseEnum.DesignSolaioPoligonale, True, New TDBPoint(c.X, c.Y),
+                                                     PreFilterContextEnum.PlanBuild, {m.Elements.FloorTemplates(0)}))
+            Next
+            Assert.Equal({False, False, False, False, True}, made.ToArray())
+            Dim sb As SimpleBody = CType(m.Elements.Walls(0), Surface).Elements.CBodies(0).Elements(0)
+            Assert.Equal(4, sb.nNodes)
+            Assert.Equal(400.0F * 300.0F, sb.Area, 0)
+        End Using
+    End Sub
+
 End Class
