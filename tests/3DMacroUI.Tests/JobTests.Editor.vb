@@ -2,32 +2,37 @@ Imports Xunit
 
 Partial Public Class JobTests
 
+    ''' <summary>
+    ''' A job that ends by saving the model and opening it again: what the model held after the
+    ''' save (f("3d")) is what it holds after the opening.
+    ''' </summary>
+    Private Shared Function RunSaved(ByVal job As String) As Facts
+        Dim f As Facts = Run(job)
+        Delete(f)
+        Assert.Equal(f("3d"), f("reopened"))
+        Return f
+    End Function
+
     <Fact>
     Public Sub TwoOpeningsDrawnInAWallStandInTheModel()
-        Dim f As Facts = Run("Openings")
-        Delete(f)
+        Dim f As Facts = RunSaved("Openings")
         Assert.Equal("2", f("plan"))
         Assert.Equal("2", f("3d"))
-        Assert.Equal("2", f("reopened"))
     End Sub
 
     <Fact>
     Public Sub ARectangularSlabWithItsLoadIsCopiedToTheUpperLevel()
-        Dim f As Facts = Run("Slab")
-        Delete(f)
+        Dim f As Facts = RunSaved("Slab")
         Assert.Matches("^300 4 27 \S+;600 4 27 \S+$", f("plan"))
         Assert.Equal(f("plan"), f("3d"))
-        Assert.Equal(f("plan"), f("reopened"))
     End Sub
 
     <Fact>
     Public Sub AColumnAndABeamMadeFromTheMainWindowStandInTheModel()
-        Dim f As Facts = Run("Frames")
-        Delete(f)
+        Dim f As Facts = RunSaved("Frames")
         Assert.Equal("True", f("enabled"))
         Assert.Equal("C 0 0 0 0 0 320", f("column"))
         Assert.Equal("C 0 0 0 0 0 320;B 0 0 320 400 0 320", f("3d"))
-        Assert.Equal(f("3d"), f("reopened"))
     End Sub
 
 End Class

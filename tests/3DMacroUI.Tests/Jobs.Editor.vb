@@ -7,26 +7,41 @@ Imports _3DMacroUI
 Partial Public Class Jobs
 
     ''' <summary>
-    ''' A new model with one level (300 cm) and four walls round a 600 x 450 cm plan; the opening
-    ''' tool (after the near snap, which it asks for) and two clicks on the first wall for each of two
-    ''' openings; back to 3D; the model saved and opened again.
+    ''' The plan with one level (300 cm); the opening tool (after the near snap, which it asks for)
+    ''' and two clicks on the first wall for each of two openings; back to 3D; the model saved and
+    ''' opened again.
     ''' </summary>
     Public Shared Function Openings(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Return {New JobStep("MainForm", Sub(w) NewModel()),
-                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
-                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
-                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
-                New JobStep("frmPlanBuilder2", Sub(w)
-                                                   Dim pb As frmPlanBuilder2 = CType(w, frmPlanBuilder2)
-                                                   DrawRectangle(pb, 600, 450)
-                                                   pb.VicinoToolStripMenuItem.PerformClick()
-                                                   pb.PB_WB_AperturaMenuItem.PerformClick()
-                                                   For Each x As Single In {100, 200, 350, 450}
-                                                       Click(pb.ExPictureBox1, New PointF(x, 0))
-                                                   Next
-                                                   f("plan") = OpeningCount(Main.model).ToString()
-                                                   pb.TornaA3D.PerformClick()
-                                               End Sub)}.Concat(SavedAndOpened(f, Function(m) OpeningCount(m).ToString()))
+        Return Plan({300}, Sub(pb)
+                               pb.VicinoToolStripMenuItem.PerformClick()
+                               pb.PB_WB_AperturaMenuItem.PerformClick()
+                               For Each x As Single In {100, 200, 350, 450}
+                                   Click(pb.ExPictureBox1, New PointF(x, 0))
+                               Next
+                               f("plan") = OpeningCount(Main.model).ToString()
+                               pb.TornaA3D.PerformClick()
+                           End Sub).Concat(SavedAndOpened(f, Function(m) OpeningCount(m).ToString()))
+    End Function
+
+    ''' <summary>
+    ''' A new model; the plan editor with the levels given; four walls drawn round a 600 x 450 cm
+    ''' plan, then what the job does there.
+    ''' </summary>
+    Private Shared Function Plan(ByVal levels As Single(), ByVal act As Action(Of frmPlanBuilder2)) As IEnumerable(Of JobStep)
+        Dim l As New List(Of JobStep) From {New JobStep("MainForm", Sub(w) NewModel()),
+                                            New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick())}
+        For i As Integer = 0 To levels.Length - 1
+            Dim z As Single = levels(i), last As Boolean = i = levels.Length - 1
+            l.Add(New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), z)))
+            l.Add(New JobStep("frmLevels2", Sub(w)
+                                                If last Then CType(w, frmLevels2).ButtonOK.PerformClick() Else CType(w, frmLevels2).ToolStripButton1.PerformClick()
+                                            End Sub))
+        Next
+        l.Add(New JobStep("frmPlanBuilder2", Sub(w)
+                                                 DrawRectangle(CType(w, frmPlanBuilder2), 600, 450)
+                                                 act(CType(w, frmPlanBuilder2))
+                                             End Sub))
+        Return l
     End Function
 
     ''' <summary>
@@ -49,29 +64,21 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
-    ''' A new model with levels 300 and 600 cm and four walls round a 600 x 450 cm plan; the
-    ''' rectangular slab tool and its two corners; the tool ended (Termina) and the slab picked; the
-    ''' editor's area-load window with the model's area load chosen; the floors copied to the upper
-    ''' level (the copy window, for the selection); back to 3D; the model saved and opened again.
+    ''' The plan with levels 300 and 600 cm; the rectangular slab tool and its two corners; the tool
+    ''' ended (Termina) and the slab picked; the editor's area-load window with the model's area load
+    ''' chosen; the floors copied to the upper level (the copy window, for the selection); back to
+    ''' 3D; the model saved and opened again.
     ''' </summary>
     Public Shared Function Slab(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Return {New JobStep("MainForm", Sub(w) NewModel()),
-                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
-                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
-                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ToolStripButton1.PerformClick()),
-                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 600)),
-                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
-                New JobStep("frmPlanBuilder2", Sub(w)
-                                                   Dim pb As frmPlanBuilder2 = CType(w, frmPlanBuilder2)
-                                                   DrawRectangle(pb, 600, 450)
-                                                   pb.PBSolaioRettToolStripMenuItem.PerformClick()
-                                                   Click(pb.ExPictureBox1, New PointF(0, 0))
-                                                   Click(pb.ExPictureBox1, New PointF(600, 450))
-                                                   pb.TerminaToolStripMenuItem.PerformClick()
-                                                   Click(pb.ExPictureBox1, New PointF(300, 225))
-                                                   pb.AssegnaCaricoDiAreaToolStripMenuItem.PerformClick()
-                                               End Sub),
-                New JobStep("frmSetLoad2", Sub(w)
+        Return Plan({300, 600}, Sub(pb)
+                                    pb.PBSolaioRettToolStripMenuItem.PerformClick()
+                                    Click(pb.ExPictureBox1, New PointF(0, 0))
+                                    Click(pb.ExPictureBox1, New PointF(600, 450))
+                                    pb.TerminaToolStripMenuItem.PerformClick()
+                                    Click(pb.ExPictureBox1, New PointF(300, 225))
+                                    pb.AssegnaCaricoDiAreaToolStripMenuItem.PerformClick()
+                                End Sub).Concat(
+               {New JobStep("frmSetLoad2", Sub(w)
                                                Choose(Member(Of Object)(w, "CFormatInput1"), Function(t) TypeOf t Is _3DMCore.FLArea)
                                                Member(Of ToolStripButton)(w, "ToolStripButton2").PerformClick()
                                            End Sub),
@@ -83,7 +90,7 @@ Partial Public Class Jobs
                 New JobStep("frmPlanBuilder2", Sub(w)
                                                    f("plan") = Floors(Main.model)
                                                    CType(w, frmPlanBuilder2).TornaA3D.PerformClick()
-                                               End Sub)}.Concat(SavedAndOpened(f, AddressOf Floors))
+                                               End Sub)}).Concat(SavedAndOpened(f, AddressOf Floors))
     End Function
 
     ''' <summary>
