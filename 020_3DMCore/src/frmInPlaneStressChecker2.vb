@@ -638,7 +638,7 @@ Public Class frmInPlaneStressChecker2
             End If
 
             If ComboBox2.SelectedIndex = 0 Then
-                If aus.LimitStates IsNot Nothing Then
+                If aus.LimitStates IsNot Nothing AndAlso aus.LimitStates.Count > 0 Then
                     For Each als As AnalysisLimitStateStep In aus.LimitStates
                         ' The step is the capacity step when the demand step is negative,
                         ' otherwise the smaller of the two. For example, capacity 40 and demand 25
@@ -659,7 +659,7 @@ Public Class frmInPlaneStressChecker2
                 If ComboBox2.SelectedIndex > 0 Then
                     lsdStr = ComboBox2.SelectedItem.ToString
                 End If
-                If aus.LimitStates IsNot Nothing Then
+                If aus.LimitStates IsNot Nothing AndAlso aus.LimitStates.Count > 0 Then
                     For Each als As AnalysisLimitStateStep In aus.LimitStates
                         If ComboBox2.SelectedIndex > 0 Then
                             If Not als Is ComboBox2.SelectedItem Then Continue For
