@@ -1504,8 +1504,9 @@ trovato:
         Dim UpperLimitDisplacement As Single = Single.PositiveInfinity
 
         'Calcola innanzitutto la capacità di ogni Stato Limite (applicando eventualmente lo smorzamento PGA)
-        If model.Software = BaseLyr.BaseMain.SoftwareEnum.A3Muri Then
-            ' For A3Muri, the static analysis list of limit steps is rebuilt on every call.
+        If AUStatic IsNot Nothing Then
+            ' The analysis's list of limit-state steps (read by the step slider, the checks and the
+            ' geotechnics) is rebuilt on every call; a push set of no analysis has none.
             AUStatic.LimitStates = New AnalysisLimitStateStepCollection
         End If
 
@@ -1527,7 +1528,7 @@ trovato:
 
         For i = 0 To LimitStates.Count - 1
             ls = LimitStates.LimitStateCollection(i)
-            If ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered AndAlso model.Software = BaseLyr.BaseMain.SoftwareEnum.A3Muri Then
+            If ls.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered AndAlso AUStatic IsNot Nothing Then
 
                 ' Added in list order, and only for assessed states.
                 AUStatic.LimitStates.Add(New AnalysisLimitStateStep(ls, AUStatic))

@@ -2,8 +2,9 @@
 ''' The small window frmRun shows after a solver run while the results are brought in. Each
 ''' DoAfterRun call does one step and returns True once all are done: the model's response is
 ''' read back from the solver's output files (ModelSerializer.UpdateResponseAfterRun), then the run
-''' is checked, then a run that was not aborted brings the model to its results level and refills
-''' the main window's analysis chooser, as opening a saved model does. An
+''' is checked, then a run that was not aborted brings the model to its results level, makes the
+''' push sets of the analyses run now (their assessment gives each pushover its limit-state steps)
+''' and refills the main window's analysis chooser, as opening a saved model does. An
 ''' analysis that was to be run and did not run, or results that cannot be read, set
 ''' analysisAborted.
 ''' </summary>
@@ -70,6 +71,7 @@ Public Class frmAfterRun
             Case 2
                 If Not analysisAborted Then
                     model.SetBlockResults()
+                    model.PostProcessor.InitPushSets(Nothing, True, True)
                     model.Elements.RecompileAnalysisCombo()
                 End If
         End Select

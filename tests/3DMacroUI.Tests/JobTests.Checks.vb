@@ -23,4 +23,18 @@ Partial Public Class JobTests
         Assert.Equal("True", f("loaded"))
     End Sub
 
+    <Fact>
+    Public Sub TheGeotechnicalChecksOfThePushoverGiveValues()
+        Dim f As Facts = Run("GeoChecks")
+        Delete(f)
+        Assert.Equal("4", f("foundations"))
+        Assert.Contains(f("push"), f("analyses").Split(";"c))
+        ' The checks take the foundation forces at the pushover's SLV step (its demand, or its
+        ' capacity when it has none): one bearing check per foundation there. The solver stand-in
+        ' gives no reactions, so the sliding resistances are the values to be seen.
+        Dim slv As String = f("limitstates").Split(";"c).Single(Function(l) l.StartsWith("SLV:")).Substring(4)
+        Assert.Equal(Enumerable.Repeat(slv, 4), f("bearing").Split(";"c))
+        Assert.Contains(f("sliding").Split(";"c), Function(r) Single.Parse(r, Globalization.CultureInfo.InvariantCulture) > 0)
+    End Sub
+
 End Class

@@ -116,11 +116,12 @@ Partial Public Class Jobs
     ''' <summary>
     ''' The walls model saved with x86 as its solver (Advanced options); the analysis window with
     ''' the analyses given (indices of the pushover list) ticked and run; then ran on that window,
-    ''' its grid and the first ticked row.
+    ''' its grid and the first ticked row. The steps given as before are taken on the walls model
+    ''' first.
     ''' </summary>
-    Private Shared Function Run(ByVal f As Facts, ByVal ticked As Integer(), ByVal ran As Action(Of Form, DataGridView, Integer)) As IEnumerable(Of JobStep)
+    Private Shared Function Run(ByVal f As Facts, ByVal ticked As Integer(), ByVal ran As Action(Of Form, DataGridView, Integer), Optional ByVal before As IEnumerable(Of JobStep) = Nothing) As IEnumerable(Of JobStep)
         Dim file As String = TempFile(f, ".tdm")
-        Return Walls().Concat(
+        Return Walls().Concat(If(before, {})).Concat(
                {New JobStep("MainForm", Sub(w) Main.OpzioniAvanzateToolStripMenuItem.PerformClick()),
                 New JobStep("frmAdvancedOptions", Sub(w)
                                                       Member(Of RadioButton)(w, "RB_x86").Checked = True
