@@ -106,7 +106,7 @@ namespace ReportLibrary
                 {
                     if (w.Elements.Panels.Count() > 0)
                     {
-                        w.GetWallPlanExtension(ref xmin, ref ymin, ref xmax, ref ymax, ref x, ref y, ref h, ref t);
+                        w.GetWallPlanExtension(ref xmin, ref xmax, ref ymin, ref ymax, ref x, ref y, ref h, ref t);
                         if (first == true)
                         {
                             minXptmp = xmin;
@@ -118,8 +118,8 @@ namespace ReportLibrary
                         else
                         {
                             if (minXptmp > xmin) { minXptmp = xmin; }
-                            if (minYptmp < ymin) { minYptmp = ymin; }
-                            if (maxXstmp > xmax) { maxXstmp = xmax; }
+                            if (minYptmp > ymin) { minYptmp = ymin; }
+                            if (maxXstmp < xmax) { maxXstmp = xmax; }
                             if (maxYstmp < ymax) { maxYstmp = ymax; }
                         }
                     }
@@ -540,7 +540,10 @@ namespace ReportLibrary
                         // the header is still built from the unconfigured step.
                         if (Sls != null)
                         {
-                            ansdas.SetTo(Sls.POvr.AUStatic.ForceAnalysis, step, filter);
+                            // This runs on frmTab2's worker thread: the step is loaded without
+                            // moving the curve's point, an order to the UI thread (UIOrders.AddOrder)
+                            // that would wait for the UI thread, itself waiting for this thread.
+                            ansdas.SetTo(Sls.POvr.AUStatic.ForceAnalysis, step, filter, false);
                             _model.CurrentAn = ansdas;
                             if (Sls.Name != "")
                             {

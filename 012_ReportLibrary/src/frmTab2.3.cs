@@ -416,6 +416,10 @@ namespace ReportLibrary
                             _ImageCapturer.CaptureSpectraFigure();
                         }
                     }
+                    // The push-set tables (pushover results, equivalent systems, control points,
+                    // vulnerability) read the model's push sets, which only the curve windows make
+                    // (InitPushSets); the image capture above opens them, but not in Demo.
+                    _model.PostProcessor.InitPushSets(null, true);
                     FormWait.ShowFrmWait(_parentForm, false, Language.GetFromDictionary("frmTab", "frmTab_Msg2456"), 100, _parentForm, true);
                     System.Threading.Thread t = new System.Threading.Thread(() =>
                     {
