@@ -36,7 +36,10 @@ Partial Public Class JobTests
         Dim chapter As Func(Of String, List(Of String)) = Function(t) report.SkipWhile(Function(l) l <> t).Skip(1).TakeWhile(Function(l) Not titles.Contains(l)).ToList()
         Assert.Contains("Modello: " & IO.Path.GetFileNameWithoutExtension(f("file")), chapter("CAP01"))
         Assert.Contains("Numero di quote: 2", chapter("CAP01"))
-        Assert.Equal("Dimensioni in pianta (m): 7, 4.5", chapter("CAP01").FirstOrDefault(Function(l) l.StartsWith("Dimensioni")))
+        ' The plan in metres, to the centimetre the plan editor's clicks land on.
+        Dim size As String() = chapter("CAP01").First(Function(l) l.StartsWith("Dimensioni in pianta (m): ")).Split(":"c)(1).Split(","c)
+        Assert.Equal(7, Val(size(0)), 1)
+        Assert.Equal(4.5, Val(size(1)), 1)
         Assert.Contains(chapter("CAP10"), Function(l) l.StartsWith("AUStatic_Msg035+X Massa|"))
         Assert.DoesNotContain(report, Function(l) l.Contains("<$"))
         ' The output tables of the vertical analysis' step.
