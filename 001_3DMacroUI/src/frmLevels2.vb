@@ -173,8 +173,9 @@ Public Class frmLevels2
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         CompleteModifyLevels()
-        ' The form is hidden rather than closed, so the instance stays usable after it returns.
-        Me.Hide()
+        ' Closed, not hidden: under Mono a modal form only hidden leaves its owner disabled.
+        ' ShowDialog does not dispose it, so the instance stays usable after it returns.
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -182,7 +183,7 @@ Public Class frmLevels2
     ''' model.
     ''' </summary>
     Private Sub ButtonChiudi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonChiudi.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub CompleteModifyLevels()
