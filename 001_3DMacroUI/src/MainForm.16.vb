@@ -146,13 +146,14 @@ Partial Public Class MainForm
 #Region "Salvataggio automatico"
 
     ''' <summary>
-    ''' Only models loaded from an MDL source are auto-saved, to autosave.3bk in the source folder.
-    ''' For any other source, the timer is paused while the message box is open, so ticks cannot
-    ''' stack up further boxes. It is then re-enabled, so the message returns on the next tick.
+    ''' Models with a file of their own (a data file or a native .tdm file) are auto-saved, to
+    ''' autosave.3bk in the source folder. For any other source, the timer is paused while the
+    ''' message box is open, so ticks cannot stack up further boxes. It is then re-enabled, so the
+    ''' message returns on the next tick.
     ''' </summary>
     Private Sub tmrAutoSave_Tick(sender As Object, e As EventArgs) Handles tmrAutoSave.Tick
         If Not Model Is Nothing Then
-            If Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile Then
+            If Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile Then
                 Dim Path = Model.ModelSource.SourcePath + "\autosave.3bk"
                 DataFile.xSaveToFile(Model, Path, True, True)
             Else

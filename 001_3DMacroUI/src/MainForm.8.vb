@@ -318,6 +318,12 @@ Partial Public Class MainForm
         FormWait.frmWait.SetString(GetFromDictionary(name, "Load3DGFileMsg04"))
         Dim result As ppdfile.ProcessingResult = ppdfile.Process3DGWithFileName(model, CompleteFileName)
 
+        ' The cases below leave early: what was set at the start is undone first.
+        If result <> ppdfile.ProcessingResult.Processed Then
+            TreeView1.EndUpdate()
+            MainUISettings.SuspendDrawing = False
+            FormWait.HideFrmWait()
+        End If
         Select Case result
             Case ppdfile.ProcessingResult.GoFirstToOldFile
                 NewModel(False)

@@ -432,7 +432,19 @@ Partial Public Class MainForm
 
     ' debug
     Private Sub SalvaModelloPerIlDebugToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SalvaModelloPerIlDebugToolStripMenuItem.Click
-        DataFile.xSaveToFile(model, 1, "C:\Users\utente\Documents\3DMacro modelli\debug.tdb", True)
+        DataFile.xSaveToFile(model, "C:\Users\utente\Documents\3DMacro modelli\debug.tdb", True, True)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the autosave.3bk that tmrAutoSave_Tick writes in the model's folder; a model with no
+    ''' file of its own has none, and gets the autosave's message.
+    ''' </summary>
+    Private Sub RecuperaBackupToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecuperaBackupToolStripMenuItem.Click
+        If model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile Then
+            LoadNativeFile(model.ModelSource.SourcePath + "\autosave.3bk")
+        Else
+            CustomBoxMsgs("MainForm_autosave", MsgBoxStyle.Information, "3DMacro")
+        End If
     End Sub
 
     Private Sub ProcessaZoneSimsicheDM2005ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProcessaZoneSimsicheDM2005ToolStripMenuItem.Click

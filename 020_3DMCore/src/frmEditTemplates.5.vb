@@ -13,7 +13,9 @@ Partial Public Class frmEditTemplates
 
     Private Sub GridSelectionChanged()
 
-        If SuspendFormatChanged Then Exit Sub
+        ' Under Mono a grid being disposed clears its rows and raises selection change: the form
+        ' being disposed has no format to leave.
+        If SuspendFormatChanged OrElse Disposing Then Exit Sub
         If Repository IsNot Nothing Then Repository.SuspendValuesReading = False
         If RepSections IsNot Nothing Then RepSections.SuspendValuesReading = False
         If RepCAM IsNot Nothing Then RepCAM.SuspendValuesReading = False

@@ -33,7 +33,7 @@ Partial Public Class JobTests
         Dim f As Facts = Run("DebugSaveAndPpd")
         Delete(f)
         Assert.Equal("False", f("drawing"))
-        Assert.Equal("False", f("wait"))
+        Assert.Equal("0", f("wait"))
         Assert.Equal("True", f("enabled"))
     End Sub
 

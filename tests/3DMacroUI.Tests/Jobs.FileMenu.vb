@@ -113,13 +113,13 @@ Partial Public Class Jobs
                                         End Sub),
                 New JobStep("MainForm", Sub(w)
                                             f("drawing") = Main.MainUISettings.SuspendDrawing.ToString()
-                                            f("wait") = (_3DMCore.FormWait.frmWait IsNot Nothing AndAlso _3DMCore.FormWait.frmWait.Visible).ToString()
+                                            f("wait") = _3DMCore.FormWait.frmWaitSettings.Count.ToString()
                                             f("enabled") = Main.Enabled.ToString()
                                         End Sub)}
     End Function
 
     ''' <summary>
-    ''' Elements, Masonry walls: the first template copied, the copy's thickness typed as 45, OK.
+    ''' Elements, Masonry walls: the first template copied, the copy's thickness typed as 45 cm, OK.
     ''' </summary>
     Public Shared Function WallTemplate(ByVal f As Facts) As IEnumerable(Of JobStep)
         Return {New JobStep("MainForm", Sub(w) NewModel()),
@@ -131,8 +131,7 @@ Partial Public Class Jobs
                                                     Dim fs As _3DMCore.PastableFormatCollection = Member(Of _3DMCore.PastableFormatCollection)(w, "Formats")
                                                     f("copy") = fs(fs.Count - 1).Name
                                                     grid.CurrentCell = grid(0, fs.Count - 1)
-                                                    Dim uc As Control = ProgramDriver.AllControls(w).First(Function(c) c.Name = "UnitsControlThickness")
-                                                    Member(Of ToolStripTextBox)(uc, "ToolStripTextBox1").Text = "45"
+                                                    CType(ProgramDriver.AllControls(w).First(Function(c) c.Name = "UnitsControlThickness"), _3DMCore.UnitsControl).Assign(45)
                                                     Member(Of ToolStripButton)(w, "ToolStripButton6").PerformClick()
                                                 End Sub),
                 New JobStep("MainForm", Sub(w)
