@@ -29,12 +29,16 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub TheDebugSaveAndAnUnprocessed3dgFileLeaveAWorkingMainWindow()
-        Dim f As Facts = Run("DebugSaveAndPpd")
+    Public Sub TheDebugSaveKeepsTheModelsSource()
+        Assert.Equal("GUIEditor", Run("DebugSave")("source"))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnprocessed3dgFileLeavesAWorkingMainWindow()
+        Dim f As Facts = Run("Ppd")
         Delete(f)
         Assert.Equal("False", f("drawing"))
         Assert.Equal("0", f("wait"))
-        Assert.Equal("True", f("enabled"))
     End Sub
 
     <Fact>

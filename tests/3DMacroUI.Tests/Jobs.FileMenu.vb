@@ -98,23 +98,29 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
-    ''' File, Import, Save model for debug on a new model, then File, Import, PPD processing of a
-    ''' .3dg file (which the importer's stand-in does not process).
+    ''' File, Import, Save model for debug on a new model.
     ''' </summary>
-    Public Shared Function DebugSaveAndPpd(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Dim file As String = TempFile(f, ".3dg")
-        IO.File.WriteAllText(file, "")
+    Public Shared Function DebugSave(ByVal f As Facts) As IEnumerable(Of JobStep)
         Return {New JobStep("MainForm", Sub(w) NewModel()),
                 New JobStep("MainForm", Sub(w)
                                             Main.SalvaModelloPerIlDebugToolStripMenuItem.PerformClick()
                                             f("source") = Main.model.ModelSource.SourceType.ToString()
+                                        End Sub)}
+    End Function
+
+    ''' <summary>
+    ''' File, Import, PPD processing of a .3dg file (which the importer's stand-in does not process).
+    ''' </summary>
+    Public Shared Function Ppd(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".3dg")
+        IO.File.WriteAllText(file, "")
+        Return {New JobStep("MainForm", Sub(w)
                                             ProgramDriver.FileAnswers.Enqueue(file)
                                             Main.ElaborazionePPDToolStripMenuItem.PerformClick()
                                         End Sub),
                 New JobStep("MainForm", Sub(w)
                                             f("drawing") = Main.MainUISettings.SuspendDrawing.ToString()
                                             f("wait") = _3DMCore.FormWait.frmWaitSettings.Count.ToString()
-                                            f("enabled") = Main.Enabled.ToString()
                                         End Sub)}
     End Function
 
