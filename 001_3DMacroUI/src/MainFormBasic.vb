@@ -436,12 +436,14 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Opens the autosave.3bk that tmrAutoSave_Tick writes in the model's folder; a model with no
-    ''' file of its own has none, and gets the autosave's message.
+    ''' Opens the autosave.3bk that tmrAutoSave_Tick writes in the folder of a model with a file of
+    ''' its own. Where there is none, the autosave's message is shown and the model stays as it is
+    ''' (LoadNativeFile replaces it before it reads the file).
     ''' </summary>
     Private Sub RecuperaBackupToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecuperaBackupToolStripMenuItem.Click
-        If model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile Then
-            LoadNativeFile(model.ModelSource.SourcePath + "\autosave.3bk")
+        Dim Path As String = model.ModelSource.SourcePath + "\autosave.3bk"
+        If (model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile) AndAlso My.Computer.FileSystem.FileExists(Path) Then
+            LoadNativeFile(Path)
         Else
             CustomBoxMsgs("MainForm_autosave", MsgBoxStyle.Information, "3DMacro")
         End If
