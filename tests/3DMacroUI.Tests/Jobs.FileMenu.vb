@@ -90,10 +90,8 @@ Partial Public Class Jobs
                                                    Click(pb.ExPictureBox1, New PointF(500, 200))
                                                    pb.TornaA3D.PerformClick()
                                                End Sub),
-                New JobStep("MainForm", Sub(w)
-                                            f("traces1") = Traces(Main.model).ToString()
-                                            Main.RecuperaBackupToolStripMenuItem.PerformClick()
-                                        End Sub),
+                New JobStep("MainForm", Sub(w) f("traces1") = Traces(Main.model).ToString()),
+                New JobStep("MainForm", Sub(w) Main.RecuperaBackupToolStripMenuItem.PerformClick()),
                 New JobStep("MainForm", Sub(w) f("traces2") = Traces(Main.model).ToString())})
     End Function
 
