@@ -432,7 +432,21 @@ Partial Public Class MainForm
 
     ' debug
     Private Sub SalvaModelloPerIlDebugToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SalvaModelloPerIlDebugToolStripMenuItem.Click
-        DataFile.xSaveToFile(model, 1, "C:\Users\utente\Documents\3DMacro modelli\debug.tdb", True)
+        DataFile.xSaveToFile(model, "C:\Users\utente\Documents\3DMacro modelli\debug.tdb", True, True)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the autosave.3bk that tmrAutoSave_Tick writes in the folder of a model with a file of
+    ''' its own. Where there is none, the autosave's message is shown and the model stays as it is
+    ''' (LoadNativeFile replaces it before it reads the file).
+    ''' </summary>
+    Private Sub RecuperaBackupToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecuperaBackupToolStripMenuItem.Click
+        Dim Path As String = model.ModelSource.SourcePath + "\autosave.3bk"
+        If (model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile) AndAlso My.Computer.FileSystem.FileExists(Path) Then
+            LoadNativeFile(Path)
+        Else
+            CustomBoxMsgs("MainForm_autosave", MsgBoxStyle.Information, "3DMacro")
+        End If
     End Sub
 
     Private Sub ProcessaZoneSimsicheDM2005ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProcessaZoneSimsicheDM2005ToolStripMenuItem.Click
