@@ -37,6 +37,7 @@ Partial Public Class MainForm
         FileOnLoading = False
         If Not Loaded Then
             MainUISettings.RemoveFromRecentModels(CompleteFileName)
+            NewModel(False)
             FormWait.HideFrmWait()
             Exit Sub
         End If

@@ -28,8 +28,7 @@ Public Class Library
         Dim F As IO.FileStream
         Dim i As Integer
 
-        ' FileMode.Open requires the file to exist already; it is not created here.
-        F = New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Write)
+        F = New IO.FileStream(FileName, IO.FileMode.Create, IO.FileAccess.Write)
 
         'Write instruction headers
         BaseLyr.FileUtilities.BinaryWrite(F, BFILE_NAME, Name)

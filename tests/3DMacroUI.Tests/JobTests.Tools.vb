@@ -1,0 +1,20 @@
+Imports Xunit
+
+Partial Public Class JobTests
+
+    <Fact>
+    Public Sub TheLanguageIsSwitchedToEnglishAndBack()
+        Dim f As Facts = Run("Language")
+        Assert.Equal("True Section library (*.SL)|*.SL", f("en"))
+        Assert.Equal("True Libreria di sezioni (*.SL)|*.SL", f("it"))
+        Assert.Equal("4", f("traces"))
+    End Sub
+
+    <Fact>
+    Public Sub ASectionLibraryIsSavedToANewFileAndOpenedAgain()
+        Dim f As Facts = Run("Library")
+        Delete(f)
+        Assert.Equal("HEA100 21.2;IPE200 28.5", f("rows"))
+    End Sub
+
+End Class

@@ -1,0 +1,62 @@
+Imports System.Windows.Forms
+Imports _3DMacroUI
+
+Partial Public Class Jobs
+
+    ''' <summary>
+    ''' Help, Language: English on the model the start leaves; the walls model; Italian again.
+    ''' </summary>
+    Public Shared Function Language(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) Pick(Main.EnglishToolStripMenuItem)),
+                New JobStep("MainForm", Sub(w) f("en") = Picked(Main.EnglishToolStripMenuItem))}.Concat(Walls()).Concat(
+               {New JobStep("MainForm", Sub(w) Pick(Main.ItalianoToolStripMenuItem)),
+                New JobStep("MainForm", Sub(w)
+                                            f("it") = Picked(Main.ItalianoToolStripMenuItem)
+                                            f("traces") = Traces(Main.model).ToString()
+                                        End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' The language menu opened and one of its items clicked.
+    ''' </summary>
+    Private Shared Sub Pick(ByVal item As ToolStripMenuItem)
+        Main.LinguaToolStripMenuItem.ShowDropDown()
+        item.PerformClick()
+        Main.LinguaToolStripMenuItem.HideDropDown()
+    End Sub
+
+    ''' <summary>
+    ''' Whether the language menu shows the item checked, and the section library's file type.
+    ''' </summary>
+    Private Shared Function Picked(ByVal item As ToolStripMenuItem) As String
+        Main.LinguaToolStripMenuItem.ShowDropDown()
+        Main.LinguaToolStripMenuItem.HideDropDown()
+        Return item.Checked & " " & Main.model.SectionLibraryFormat.FileExtension
+    End Function
+
+    ''' <summary>
+    ''' Tools, Edit library: a section library of two sections typed in its grid and saved to a new
+    ''' file; the editor opened again and the file opened in it.
+    ''' </summary>
+    Public Shared Function Library(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".SL")
+        Return {New JobStep("MainForm", Sub(w) Main.EditaLibreriaToolStripMenuItem.PerformClick()),
+                New JobStep("frmEditLibrary", Sub(w)
+                                                  Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
+                                                  grid.Rows.Add("HEA100", "HE 100 A", 0, 21.2)
+                                                  grid.Rows.Add("IPE200", "IPE 200", 0, 28.5)
+                                                  ProgramDriver.FileAnswers.Enqueue(file)
+                                                  Member(Of ToolStripButton)(w, "ToolStripButton2").PerformClick()
+                                                  w.Close()
+                                              End Sub),
+                New JobStep("MainForm", Sub(w) Main.EditaLibreriaToolStripMenuItem.PerformClick()),
+                New JobStep("frmEditLibrary", Sub(w)
+                                                  ProgramDriver.FileAnswers.Enqueue(file)
+                                                  Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()
+                                                  Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
+                                                  f("rows") = String.Join(";", grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value & " " & r.Cells(3).Value))
+                                                  w.Close()
+                                              End Sub)}
+    End Function
+
+End Class
