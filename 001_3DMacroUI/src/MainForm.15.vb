@@ -122,6 +122,8 @@ Partial Public Class MainForm
 
     Private Sub CatturaScreenshotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CatturaScreenshotToolStripMenuItem.Click
 
+        SaveFileDialog2.ShowDialog(Me)
+
     End Sub
 
 

@@ -17,4 +17,10 @@ Partial Public Class JobTests
         Assert.Equal("HEA100 21.2;IPE200 28.5", f("rows"))
     End Sub
 
+    <Fact>
+    Public Sub TheScreenshotItemAsksForItsFile()
+        Dim f As Facts = Run("Screenshot")
+        Assert.Equal(f("file"), f("chosen"))
+    End Sub
+
 End Class

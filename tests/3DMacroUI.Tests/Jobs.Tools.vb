@@ -59,4 +59,17 @@ Partial Public Class Jobs
                                               End Sub)}
     End Function
 
+    ''' <summary>
+    ''' Tools, Take screenshot: its file dialog answered with a new .bmp file, into which the main
+    ''' window is captured (not under Mono, where user32's GetWindowDC has no entry point).
+    ''' </summary>
+    Public Shared Function Screenshot(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".bmp")
+        Return {New JobStep("MainForm", Sub(w)
+                                            ProgramDriver.FileAnswers.Enqueue(file)
+                                            Main.CatturaScreenshotToolStripMenuItem.PerformClick()
+                                            f("chosen") = Main.SaveFileDialog2.FileName
+                                        End Sub)}
+    End Function
+
 End Class
