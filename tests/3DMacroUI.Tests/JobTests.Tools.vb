@@ -23,4 +23,12 @@ Partial Public Class JobTests
         Assert.Equal(f("file"), f("chosen"))
     End Sub
 
+    <Fact>
+    Public Sub TheFibreTemplateDetailsReachTheTemplate()
+        Dim f As Facts = Run("FibreDetails")
+        Assert.Equal("False 0.182", f("ftd25"))
+        Assert.Equal("0.15 3", f("armox"))
+        Assert.Equal("DalteRen1 ReticolaPLUS 0.1 4 5 40", f("plaster"))
+    End Sub
+
 End Class

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports _3DMacroUI
 
@@ -70,6 +71,42 @@ Partial Public Class Jobs
                                             Main.CatturaScreenshotToolStripMenuItem.PerformClick()
                                             f("chosen") = Main.SaveFileDialog2.FileName
                                         End Sub)}
+    End Function
+
+    ''' <summary>
+    ''' The Armox templates editor on its template: "use suggested" off, then ftd typed above the
+    ''' certified value (the box's upper limit), then ftd and tint within their limits (N/mm2, mm).
+    ''' The fibre templates editor (hidden in Demo, which lacks its add-on: its handler is called)
+    ''' on the reinforced plaster template, its intervention RETICOLA PLUS with custom mesh and
+    ''' mortar, and values typed in the mortar and strand boxes.
+    ''' </summary>
+    Public Shared Function FibreDetails(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim rep As Func(Of _3DMCore.frmDetailsOnFiberTemplates) = Function() Main.FormatRepositories.RepFiber
+        Dim p As Func(Of _3DMCore.FibersTemplate) = Function() CType(rep().CurrentFormat, _3DMCore.FibersTemplate)
+        Dim type As Action(Of String, String) = Sub(box, text) Member(Of ToolStripTextBox)(Member(Of _3DMCore.UnitsControl)(rep(), box), "ToolStripTextBox1").Text = text
+        Return {New JobStep("MainForm", Sub(w) Main.ArmoxToolStripMenuItem.PerformClick()),
+                New JobStep("frmEditTemplates", Sub(w)
+                                                    Member(Of CheckBox)(rep(), "UseSuggestedPar_CB").Checked = False
+                                                    type("ArmUnitsControl_ftd", "2.5")
+                                                    f("ftd25") = Member(Of _3DMCore.UnitsControl)(rep(), "ArmUnitsControl_ftd").IsValid() & " " & p().ARM_ftd
+                                                    type("ArmUnitsControl_ftd", "1.5")
+                                                    type("ArmUnitsControl_tint", "30")
+                                                    f("armox") = p().ARM_ftd & " " & p().ARM_tint
+                                                    w.Close()
+                                                End Sub),
+                New JobStep("MainForm", Sub(w) GetType(MainForm).GetMethod("FibreToolStripMenuItem_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Main, {Main.FibreToolStripMenuItem, EventArgs.Empty})),
+                New JobStep("frmEditTemplates", Sub(w)
+                                                    CType(w, _3DMCore.frmEditTemplates).SwitchTo("DalteRen1")
+                                                    Member(Of ComboBox)(rep(), "ComboBoxTipoDiIntervento").SelectedIndex = 3
+                                                    Member(Of ComboBox)(rep(), "ComboBoxTipoRete").SelectedIndex = 5
+                                                    Member(Of ComboBox)(rep(), "ComboBoxTipoDiMalta").SelectedIndex = 6
+                                                    For Each t As String() In {({"ResistenzaATrazioneMalta", "1"}), ({"SpessoreMalta", "4"}), ({"NumeroTrefoli", "5"}), ({"PassoMagliaTrefoli", "40"})}
+                                                        type("FBUnitsControl" & t(0), t(1))
+                                                    Next
+                                                    Dim x As _3DMCore.FibersTemplate = p()
+                                                    f("plaster") = String.Join(" ", x.Name, x.TipoDiIntervento, x.FBNET_Malta_ftint, x.FBNET_Malta_tint, x.FBNET_Trefoli_ntref, x.FBNET_Trefoli_ptref)
+                                                    w.Close()
+                                                End Sub)}
     End Function
 
 End Class
