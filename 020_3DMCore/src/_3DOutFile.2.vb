@@ -500,7 +500,7 @@ Partial Public Module _3DOutFile
         Else
             Wall = AllWall
         End If
-        File = GetFileName(An, Wall, "PanST", SegmentStart)
+        File = GetFileName(An, Wall, "PanSt", SegmentStart)
 
         If Wall.Elements.Panels.Count = 0 Then Exit Sub
         If (SegmentStart < 0) OrElse UtilBase.FileExists(File) Then

@@ -35,7 +35,12 @@ Partial Public Class frmAUPushoverSet
             currentCOlRow = Me.DataGridView1.SelectedCells(0).ColumnIndex
         End If
         'svuoto la griglia
-        If Not DontAdd Then Me.DataGridView1.Rows.Clear()
+        If Not DontAdd Then
+            ' .NET's Clear leaves no current cell; Mono's keeps it, and then paints a row that is
+            ' gone (a new analysis typed into the new row comes here while its cell is current).
+            Me.DataGridView1.CurrentCell = Nothing
+            Me.DataGridView1.Rows.Clear()
+        End If
         ' c is the next grid row to fill and i the source index; they differ whenever an analysis
         ' is filtered out.
         Dim c As Integer = 0

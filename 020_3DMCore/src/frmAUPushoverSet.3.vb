@@ -226,15 +226,17 @@ Partial Public Class frmAUPushoverSet
                 Else
                     ' The new analysis takes the text typed into the cell as its name, and its
                     ' defaults depend on the active filter. The X and Y seismic defaults differ in
-                    ' direction and in the final constructor flag.
+                    ' direction and in the final constructor flag. The text is the cell's edited
+                    ' value: Mono raises this event while the row is still the grid's new row, whose
+                    ' Value reads empty.
                     If filter.ShowSeismicX Then
-                        mNewUSStatic = New AUStatic(model, CStr(cell.Value), AUStatic.DirectionType.PositiveX, AUStatic.ShapeType.Group2, Nothing, 0, AUAnalysisTypeEnum.SeismicOrDynamic, True)
+                        mNewUSStatic = New AUStatic(model, CStr(cell.EditedFormattedValue), AUStatic.DirectionType.PositiveX, AUStatic.ShapeType.Group2, Nothing, 0, AUAnalysisTypeEnum.SeismicOrDynamic, True)
                     ElseIf filter.ShowSeismicY Then
-                        mNewUSStatic = New AUStatic(model, CStr(cell.Value), AUStatic.DirectionType.PositiveY, AUStatic.ShapeType.Group2, Nothing, 0, AUAnalysisTypeEnum.SeismicOrDynamic, False)
+                        mNewUSStatic = New AUStatic(model, CStr(cell.EditedFormattedValue), AUStatic.DirectionType.PositiveY, AUStatic.ShapeType.Group2, Nothing, 0, AUAnalysisTypeEnum.SeismicOrDynamic, False)
                     ElseIf filter.ShowNotSeismicSLUSLE Then
-                        mNewUSStatic = New AUStatic(model, CStr(cell.Value), LoadCombination.CombinationTypeEnum.SLU)
+                        mNewUSStatic = New AUStatic(model, CStr(cell.EditedFormattedValue), LoadCombination.CombinationTypeEnum.SLU)
                     Else
-                        mNewUSStatic = New AUStatic(model, CStr(cell.Value), AUStatic.DirectionType.PositiveX, AUStatic.ShapeType.Group2, Nothing, 0, AUAnalysisTypeEnum.SeismicOrDynamic, False)
+                        mNewUSStatic = New AUStatic(model, CStr(cell.EditedFormattedValue), AUStatic.DirectionType.PositiveX, AUStatic.ShapeType.Group2, Nothing, 0, AUAnalysisTypeEnum.SeismicOrDynamic, False)
                     End If
                     ' The analysis goes into AUStaticsbk before ShowAnalyses runs, so the redraw
                     ' that follows includes it.

@@ -20,6 +20,10 @@ Partial Public Class frmAUPushoverSet
         ' Only single-row removals are synced. Removing several rows at once leaves the collection
         ' unchanged.
         If e.RowCount <> 1 Then Return
+        ' Under Mono the grid takes its new row away and adds it back whenever it binds again (a
+        ' column added, its window made, its parent's binding context changed): the last row
+        ' going is that new row, not an analysis.
+        If e.RowIndex >= DataGridView1.Rows.Count Then Return
 
         For Each aus As AUStatic In AUStaticsbk
             If aus.FromMenuText = AUStaticsbk.AUStaticCollection(AUSIndexToRemove).Name Then

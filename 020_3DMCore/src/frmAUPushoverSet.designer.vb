@@ -238,7 +238,6 @@ Partial Class frmAUPushoverSet
         '
         Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Nome, Me.Tipo, Me.IniziaDa, Me.Direzione, Me.Gruppo, Me.Distribuzione, Me.Controllo, Me.Dettagli})
         Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.RowHeadersWidth = 24
         Me.DataGridView1.Name = "DataGridView1"
         Me.Nome.Name = "Nome"

@@ -12,7 +12,11 @@
  *                              and with SaveWallsShear the same shears for each wall
  *   <ID>.<analysis>.3de/.3dn   no events: only the 8-byte terminator (steps, EOF = -1)
  *   <ID>.<modal>.Gen.0.3do and <ID>.<modal>.ModP.3do (ten Singles per mode) for the modal analysis
- * The numbers in them (a linear ramp in pseudo-time, unit masses, no events, no per-wall files)
+ *   <ID>.<analysis>.<wall>.Pans.0.3do  per step, for each panel of the wall ([Panels], Wall =) and
+ *                              each of its two diagonal springs: elongation, force and the spring
+ *                              model's parameters (3 for a Coulomb shearing material, else none)
+ *   <ID>.<analysis>.<wall>.PanSt.0.3do per step, one Int32 state per diagonal spring
+ * The numbers in them (a linear ramp in pseudo-time, unit masses, no events, no other per-wall files)
  * come from this stand-in, not from an analysis of the model. Names are written with spaces
  * turned into underscores, as the readers build them.
  *
@@ -56,6 +60,11 @@ typedef void (*cb_after_execution)(int code, const char *model_name, const char 
 
 #define MAX_TEXT 1024
 #define MAX_ANALYSES 256
+#define MAX_WALLS 256
+#define MAX_PANELS 4096
+#define MAX_MATERIALS 256
+#define SPRING_ELASTIC_TRACTION 1 /* SpringState.ElasticTraction */
+#define COULOMB_PARAMS 3          /* Spring.GetNParam of a Coulomb spring */
 
 typedef struct {
     int kind;
@@ -78,6 +87,13 @@ static struct {
     int save_walls_shear;
     int count;
     analysis_t an[MAX_ANALYSES];
+    int wall_id[MAX_WALLS];
+    int panels;
+    int panel_wall[MAX_PANELS];
+    char panel_shearing[MAX_PANELS][64];
+    int materials;
+    char material_id[MAX_MATERIALS][64];
+    char material_type[MAX_MATERIALS][64];
     int next;
     int mode;
 } data;
@@ -167,6 +183,20 @@ static void assign(const char *block, const char *item, analysis_t *a, const cha
         else if (strcmp(key, "SaveWallsShear") == 0) data.save_walls_shear = atoi(value) != 0;
         return;
     }
+    if (strcmp(item, "Add") == 0 && strcmp(block, "Walls") == 0 && strcmp(key, "ID") == 0) {
+        if (data.walls <= MAX_WALLS) data.wall_id[data.walls - 1] = atoi(value);
+        return;
+    }
+    if (strcmp(item, "Add") == 0 && strcmp(block, "Panels") == 0 && data.panels > 0) {
+        if (strcmp(key, "Wall") == 0) data.panel_wall[data.panels - 1] = atoi(value);
+        else if (strcmp(key, "Shearing") == 0) snprintf(data.panel_shearing[data.panels - 1], 64, "%s", value);
+        return;
+    }
+    if (strcmp(item, "Add") == 0 && strcmp(block, "Materials") == 0 && data.materials > 0) {
+        if (strcmp(key, "ID") == 0) snprintf(data.material_id[data.materials - 1], 64, "%s", value);
+        else if (strcmp(key, "Type") == 0) snprintf(data.material_type[data.materials - 1], 64, "%s", value);
+        return;
+    }
     if (a == NULL || strcmp(item, "Add") != 0) return;
     if (strcmp(key, "ID") == 0) snprintf(a->name, MAX_TEXT, "%s", value);
     else if (strcmp(key, "From") == 0 || strcmp(key, "State") == 0) snprintf(a->from, MAX_TEXT, "%s", value);
@@ -199,6 +229,10 @@ static int read_data_file(const char *path)
             snprintf(item, MAX_TEXT, "%s", trim(s));
             if (strcmp(item, "Add") == 0 && (strcmp(block, "Walls") == 0 || strcmp(block, "Vaults") == 0)) {
                 data.walls++;
+            } else if (strcmp(item, "Add") == 0 && strcmp(block, "Panels") == 0 && data.panels < MAX_PANELS) {
+                data.panels++;
+            } else if (strcmp(item, "Add") == 0 && strcmp(block, "Materials") == 0 && data.materials < MAX_MATERIALS) {
+                data.materials++;
             } else if (strcmp(item, "Add") == 0 && data.count < MAX_ANALYSES &&
                        (strcmp(block, "Static") == 0 || strcmp(block, "Dynamic") == 0 || strcmp(block, "Modes") == 0)) {
                 a = &data.an[data.count++];
@@ -220,16 +254,23 @@ static int read_data_file(const char *path)
     return 0;
 }
 
-static FILE *open_result(const analysis_t *a, const char *tag)
+/* The tag names a per-wall file when the wall is given: "<ID>.<analysis>.<wall>.<tag>". */
+static FILE *open_wall_result(const analysis_t *a, const int *wall, const char *tag)
 {
     char name[3 * MAX_TEXT], path[4 * MAX_TEXT], id[MAX_TEXT], an[MAX_TEXT];
     snprintf(id, MAX_TEXT, "%s", data.model_id);
     snprintf(an, MAX_TEXT, "%s", a->name);
     underscores(id);
     underscores(an);
-    snprintf(name, sizeof name, "%s.%s.%s", id, an, tag);
+    if (wall) snprintf(name, sizeof name, "%s.%s.%d.%s", id, an, *wall, tag);
+    else snprintf(name, sizeof name, "%s.%s.%s", id, an, tag);
     native_path(path, sizeof path, data.work_dir, name);
     return fopen(path, "wb");
+}
+
+static FILE *open_result(const analysis_t *a, const char *tag)
+{
+    return open_wall_result(a, NULL, tag);
 }
 
 static void put_int(FILE *f, int32_t v) { fwrite(&v, sizeof v, 1, f); }
@@ -283,6 +324,44 @@ static void write_3dj_step(FILE *f, const analysis_t *a, float t)
     }
 }
 
+static int coulomb_shearing(int panel)
+{
+    int m;
+    for (m = 0; m < data.materials; m++)
+        if (strcmp(data.material_id[m], data.panel_shearing[panel]) == 0)
+            return strcmp(data.material_type[m], "Coulomb") == 0;
+    return 0;
+}
+
+/* The diagonal springs of each wall's panels: elongation 0.1 t and force 100 t, elastic. */
+static void write_panel_springs(const analysis_t *a, int steps)
+{
+    int w, p, j, k, s;
+    for (w = 0; w < data.walls && w < MAX_WALLS; w++) {
+        FILE *f, *st;
+        for (p = 0; p < data.panels && data.panel_wall[p] != data.wall_id[w]; p++) ;
+        if (p == data.panels) continue;
+        f = open_wall_result(a, &data.wall_id[w], "Pans.0.3do");
+        st = open_wall_result(a, &data.wall_id[w], "PanSt.0.3do");
+        for (s = 0; s < steps; s++) {
+            float t = (float)(s + 1) / (float)steps;
+            for (p = 0; p < data.panels; p++) {
+                if (data.panel_wall[p] != data.wall_id[w]) continue;
+                for (j = 0; j < 2; j++) {
+                    if (f) {
+                        put_single(f, 0.1f * t);
+                        put_single(f, 100.0f * t);
+                        if (coulomb_shearing(p)) for (k = 0; k < COULOMB_PARAMS; k++) put_single(f, 0.0f);
+                    }
+                    if (st) put_int(st, SPRING_ELASTIC_TRACTION);
+                }
+            }
+        }
+        if (f) fclose(f);
+        if (st) fclose(st);
+    }
+}
+
 static void report(const char *text)
 {
     if (cb.out) cb.out(text, 0.0f);
@@ -332,6 +411,7 @@ static int run_analysis(analysis_t *a)
         } else {
             write_terminator(a, "3de", done);
             write_terminator(a, "3dn", done);
+            write_panel_springs(a, done);
         }
     }
     if (cb.after_analysis) cb.after_analysis(name, done, state, END_COMPLETED);

@@ -1,0 +1,90 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports _3DMacroUI
+
+Partial Public Class Jobs
+
+    ''' <summary>
+    ''' The vertical analysis and the first pushover (+X) run; a panel of the first wall selected;
+    ''' Output, Element response: once the window has read the run, its springs tool and the
+    ''' pointer on the panel's first diagonal spring, whose values the status bar shows.
+    ''' </summary>
+    Public Shared Function ElementResponse(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return Run(f, {0, 6}, Sub(w, grid, row) w.Close()).Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            Dim wall As _3DMCore.Surface = Main.model.Elements.Walls.WallCollection(1)
+                                            Main.model.Selector.SelectPanel(wall.Elements.Panels.PanelCollection(0), _3DMCore.ModelSelector.SelectionModeType.SingleSelection)
+                                            Main.RispostaElementoToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("frmElementResponse", Sub(w)
+                                                      Dim er As _3DMCore.frmElementResponse = CType(w, _3DMCore.frmElementResponse)
+                                                      While er.LoadingInProgress
+                                                          Application.DoEvents()
+                                                      End While
+                                                      Member(Of ToolStripButton)(er, "ToolStripButton4").PerformClick()
+                                                      Dim sr As _3DMCore.SpringReference = CType(er.SelectedElements.ERObjectCollection(0), _3DMCore.ERPanelRegion).Springs.SpringReferenceCollection(0)
+                                                      Dim s As BaseLyr.Vector2F = er.View.ToScreen((sr.p0.x + sr.p1.x) / 2, (sr.p0.y + sr.p1.y) / 2)
+                                                      Raise(Member(Of PictureBox)(er, "PictureBox1"), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, CInt(s.x), CInt(s.y), 0))
+                                                      f("step") = Member(Of _3DMCore.cAnalysisBar)(er, "CAnalysisBar1").CurrentStep.ToString()
+                                                      f("u") = Member(Of ToolStripStatusLabel)(er, "ToolStripStatusLabel2").Text
+                                                      f("f") = Member(Of ToolStripStatusLabel)(er, "ToolStripStatusLabel3").Text
+                                                      w.Close()
+                                                  End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' The walls model; Define, Analyses: two new analyses typed into the grid's new row ("Push Y",
+    ''' then its direction +Y; "Push 45" at 45°); the first one's direction set to none, which the
+    ''' window refuses with its message; the window's save button; the run window's list.
+    ''' </summary>
+    Public Shared Function NewAnalyses(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".tdm")
+        Return Walls().Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            ProgramDriver.FileAnswers.Enqueue(file)
+                                            Main.SalvaConNomeToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w) Main.AnalisiToolStripMenuItem2.PerformClick()),
+                New JobStep("frmAUPushoverSet", Sub(w)
+                                                    Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
+                                                    Dim none As String = lang3dm.Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg004")
+                                                    f("refusal") = lang3dm.Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg075")
+                                                    Dim row As Func(Of String, DataGridViewRow) = Function(n) grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(x) x.Tag IsNot Nothing AndAlso CType(x.Tag, _3DMCore.AUStatic).Name = n)
+                                                    For Each a As String() In {({"Push Y", "+Y"}), ({"Push 45", "45°"}), ({"Push Y", none})}
+                                                        If row(a(0)) Is Nothing Then Edit(grid, 0, grid.NewRowIndex, a(0))
+                                                        Edit(grid, 3, row(a(0)).Index, a(1))
+                                                    Next
+                                                    f("direction") = CStr(row("Push Y").Cells(3).Value)
+                                                    Member(Of ToolStripButton)(w, "ToolStripButton9").PerformClick()
+                                                End Sub),
+                New JobStep("CustomForm3", Sub(w)
+                                               f("message") = String.Join("|", ProgramDriver.AllControls(w).OfType(Of Label)().Select(Function(l) l.Text))
+                                               ProgramDriver.AllControls(w).OfType(Of Button)().First(Function(b) b.Visible).PerformClick()
+                                           End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            f("directions") = String.Join(",", Main.model.Elements.AUStatics.Cast(Of _3DMCore.AUStatic)().Where(Function(a) a.Name.StartsWith("Push")).Select(Function(a) a.Name & "=" & a.Direction.ToString()))
+                                            Main.EseguiAnalisiToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("frmRun", Sub(w)
+                                          f("listed") = String.Join(",", Member(Of DataGridView)(w, "DataGridView1").Rows.Cast(Of DataGridViewRow)().Select(Function(r) TryCast(r.Tag, _3DMCore.AUStatic)).Where(Function(a) a IsNot Nothing).Select(Function(a) a.Name))
+                                          w.Close()
+                                      End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' A grid cell edited as a user does: made current, its editor opened, the text typed or the
+    ''' item picked, the edit ended.
+    ''' </summary>
+    Private Shared Sub Edit(ByVal grid As DataGridView, ByVal col As Integer, ByVal row As Integer, ByVal value As String)
+        grid.CurrentCell = grid(col, row)
+        grid.BeginEdit(True)
+        If TypeOf grid.EditingControl Is ComboBox Then
+            CType(grid.EditingControl, ComboBox).SelectedItem = value
+        Else
+            grid.EditingControl.Text = value
+            grid.NotifyCurrentCellDirty(True)
+        End If
+        grid.EndEdit()
+    End Sub
+
+End Class
