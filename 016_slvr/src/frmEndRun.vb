@@ -213,6 +213,7 @@ Public Class frmEndRun
     ''' </summary>
     Private Sub ShowReport()
         Label21.Text = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg044")
+        SplitContainer2.Panel1Collapsed = False
         SplitContainer2.Panel2Collapsed = True
         Dim tot As Integer = analyses.Count
         Label9.Text = Trim(Str(tot))
@@ -258,8 +259,9 @@ Public Class frmEndRun
     Private Sub ShowAUS(AUStatic As AnItem)
 
         Label21.Text = AUStatic.name
-        ' A SplitContainer keeps at most one panel collapsed, so collapsing Panel1 brings back
-        ' Panel2.
+        ' The panel to show is set first: .NET brings back the other panel when one collapses,
+        ' Mono does not (here and below).
+        SplitContainer2.Panel2Collapsed = False
         SplitContainer2.Panel1Collapsed = True
         If AUStatic.CurrentState() = 2 OrElse AUStatic.CurrentState() = 1 Then
             Dim txt As String = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg036")
@@ -298,13 +300,16 @@ Public Class frmEndRun
             ' Collapsing Panel2 shows the "no suggestion" label in Panel1, and the reverse shows
             ' the suggestions group.
             If sug1 = SolverEndCodeSuggestionEnum.NoSuggestion And sug2 = SolverEndCodeSuggestionEnum.NoSuggestion Then
+                SplitContainer3.Panel1Collapsed = False
                 SplitContainer3.Panel2Collapsed = True
             Else
+                SplitContainer3.Panel2Collapsed = False
                 SplitContainer3.Panel1Collapsed = True
             End If
         Else
             Label19.Text = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg038")
             Label20.Text = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg039")
+            SplitContainer2.Panel1Collapsed = False
             SplitContainer2.Panel2Collapsed = True
         End If
 
@@ -317,6 +322,7 @@ Public Class frmEndRun
     Private Sub ShowAUM(AuModal As AnItem)
 
         Label21.Text = AuModal.name
+        SplitContainer2.Panel2Collapsed = False
         SplitContainer2.Panel1Collapsed = True
         If AuModal.CurrentState() = 2 Or AuModal.CurrentState() = 1 Then
             Dim txt As String = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg040")
@@ -342,13 +348,16 @@ Public Class frmEndRun
                 Label5.Visible = False
             End If
             If sug1 = SolverEndCodeSuggestionEnum.NoSuggestion And sug2 = SolverEndCodeSuggestionEnum.NoSuggestion Then
+                SplitContainer3.Panel1Collapsed = False
                 SplitContainer3.Panel2Collapsed = True
             Else
+                SplitContainer3.Panel2Collapsed = False
                 SplitContainer3.Panel1Collapsed = True
             End If
         Else
             Label19.Text = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg042")
             Label20.Text = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg043")
+            SplitContainer2.Panel1Collapsed = False
             SplitContainer2.Panel2Collapsed = True
         End If
 
@@ -434,7 +443,8 @@ Public Class frmEndRun
     ''' after Prepare has disposed the form.
     ''' </summary>
     Private Sub frmEndRun_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        Dim pArgs As String = "CloseAndRestart " & _PathFileTDM
+        ' The program reads the model path in its "@" form (SubSpacesWithAt), as slvr got it.
+        Dim pArgs As String = "CloseAndRestart " & BaseLyr.UtilBase.SubSpacesWithAt(_PathFileTDM)
         StartProcess(_PathGuiExe, System.Environment.CurrentDirectory, pArgs, False)
     End Sub
 

@@ -72,4 +72,37 @@ Public Class SlvrRunTests
         Assert.Equal(slvr.AnItem.anNotExec, analyses(0).DisplacementAnalysisState())
     End Sub
 
+    ''' <summary>
+    ''' The end-of-run window after a run in a folder with a space: its summary panel, then the
+    ''' analysis' panel (Mono does not bring back a collapsed panel by itself); closing it restarts the
+    ''' program (here a script that writes down its arguments) on the model in the "@" form.
+    ''' </summary>
+    <Fact>
+    Public Sub EndRunWindowShowsItsPanelsAndRestartsOnTheModel()
+        Dim work As String = RunSlvr(True)
+        Dim gui As String = Path.Combine(work, "gui.sh")
+        File.WriteAllText(gui, "#!/bin/sh" & vbLf & "echo ""$2"" > """ & Path.Combine(work, "args.txt") & """" & vbLf)
+        Process.Start("chmod", "+x """ & gui & """").WaitForExit()
+        Dim tdm As String = Path.Combine(work, "casa 1.tdm")
+        Dim frm As New slvr.frmEndRun
+        frm.Prepare(work, tdm, gui)
+        Dim split As Func(Of String, SplitContainer) = Function(n) CType(GetType(slvr.frmEndRun).GetProperty(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), SplitContainer)
+        Dim summary As Boolean() = {split("SplitContainer2").Panel1Collapsed, split("SplitContainer2").Panel2Collapsed}
+        Dim list As ListBox = CType(GetType(slvr.frmEndRun).GetProperty("ListBox1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), ListBox)
+        list.SelectedIndex = 1
+        Dim detail As Boolean() = {split("SplitContainer2").Panel1Collapsed, split("SplitContainer2").Panel2Collapsed}
+        frm.Show()
+        frm.Close()
+        Dim args As String = Path.Combine(work, "args.txt")
+        For i As Integer = 1 To 100
+            If File.Exists(args) AndAlso File.ReadAllText(args) <> "" Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+
+        Assert.Equal({False, True}, summary)
+        Assert.Equal("PX 1", list.SelectedItem.ToString())
+        Assert.Equal({True, False}, detail)
+        Assert.Equal(tdm.Replace(" ", "@"), File.ReadAllText(args).Trim())
+    End Sub
+
 End Class
