@@ -270,8 +270,17 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub AddElementGroupsInContextMenu(item As System.Windows.Forms.ToolStripMenuItem)
-
-
+        ' As the plan editor fills its own: a new group (its text the title of the window it opens),
+        ' then one item per group, whose Tag carries the group for the click handler.
+        item.DropDownItems.Clear()
+        Dim stripMenuItem As New System.Windows.Forms.ToolStripMenuItem() With {.Text = "Crea nuovo gruppo", .Tag = Nothing}
+        AddHandler stripMenuItem.Click, AddressOf NewElementGroupMenuItemClickHandler
+        item.DropDownItems.Add(stripMenuItem)
+        For Each group As _3DMCore.ElementGroup In model.Elements.ElementGroups
+            stripMenuItem = New System.Windows.Forms.ToolStripMenuItem() With {.Text = group.Name, .Name = group.Name.Replace(" ", ""), .Tag = group}
+            AddHandler stripMenuItem.Click, AddressOf ElementGroupMenuItemClickHandler
+            item.DropDownItems.Add(stripMenuItem)
+        Next
     End Sub
 
     Private Sub NewElementGroupMenuItemClickHandler(sender As Object, e As EventArgs)

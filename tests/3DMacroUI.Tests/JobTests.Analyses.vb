@@ -23,4 +23,16 @@ Partial Public Class JobTests
         Assert.Equal("+Y", f("direction"))
     End Sub
 
+    <Fact>
+    Public Sub TwoElementGroupsAreMadeAndTheirResponseWindowListsThem()
+        Dim f As Facts = Run("ElementGroups")
+        Delete(f)
+        ' The menu is filled as it opens: the second time it lists the first group.
+        Assert.Equal("Crea nuovo gruppo,Gruppo A", f("menu"))
+        Assert.Equal("Gruppo A 1;Gruppo B 1", f("groups"))
+        Assert.Equal(2, f("tree").Split(";"c).Length)
+        Assert.StartsWith("Gruppo A", f("tree"))
+        Assert.Contains("AUStatic_Msg035+X Massa", f("analyses"))
+    End Sub
+
 End Class

@@ -87,4 +87,48 @@ Partial Public Class Jobs
         grid.EndEdit()
     End Sub
 
+    ''' <summary>
+    ''' The vertical analysis and the first pushover (+X) run; a panel of the first wall, then one of
+    ''' the second, selected and put in a new group from the panel's context menu ("Gruppo A", "Gruppo
+    ''' B"; Demo hides the group items, so their windows are opened by their handlers); the groups
+    ''' window's list; the element groups' response window's groups and analyses.
+    ''' </summary>
+    Public Shared Function ElementGroups(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim steps As New List(Of JobStep)(Run(f, {0, 6}, Sub(w, grid, row) w.Close()))
+        For Each g As String() In {({"1", "Gruppo A"}), ({"2", "Gruppo B"})}
+            steps.Add(New JobStep("MainForm", Sub(w)
+                                                  Dim wall As _3DMCore.Surface = Main.model.Elements.Walls.WallCollection(CInt(g(0)))
+                                                  Main.model.Selector.SelectPanel(wall.Elements.Panels.PanelCollection(0), _3DMCore.ModelSelector.SelectionModeType.SingleSelection)
+                                                  Main.ShowPanelContextMenu(10, 10)
+                                                  Main.AggiungiGliElementiSelezionatiAlGruppoToolStripMenuItem2.DropDownItems(0).PerformClick()
+                                              End Sub))
+            steps.Add(New JobStep("frmNewGroup", Sub(w)
+                                                     Member(Of TextBox)(w, "TextBox1").Text = g(1)
+                                                     Member(Of Button)(w, "Button1").PerformClick()
+                                                 End Sub))
+        Next
+        Return steps.Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            f("menu") = String.Join(",", Main.AggiungiGliElementiSelezionatiAlGruppoToolStripMenuItem2.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                                            Handler(Main, "GruppiDiElementiToolStripMenuItem_Click_1")
+                                        End Sub),
+                New JobStep("frmGroups", Sub(w)
+                                             f("groups") = String.Join(";", Member(Of DataGridView)(w, "DataGridView1").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & " " & CStr(r.Cells(3).Value)))
+                                             w.Close()
+                                         End Sub),
+                New JobStep("MainForm", Sub(w) Handler(Main, "RispostaDeiGruppiDiElementiToolStripMenuItem_Click_1")),
+                New JobStep("ElementGroupResponseForm", Sub(w)
+                                                            f("tree") = String.Join(";", Member(Of TreeView)(w, "TreeViewElementGroups").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                                            f("analyses") = String.Join(";", Member(Of DataGridViewComboBoxColumn)(w, "Column1").Items.Cast(Of Object)())
+                                                            w.Close()
+                                                        End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' A menu item's click handler of the main window, for the items Demo hides.
+    ''' </summary>
+    Private Shared Sub Handler(ByVal m As MainForm, ByVal name As String)
+        GetType(MainForm).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(m, {m, EventArgs.Empty})
+    End Sub
+
 End Class
