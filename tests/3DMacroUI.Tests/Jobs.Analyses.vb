@@ -35,16 +35,13 @@ Partial Public Class Jobs
     ''' <summary>
     ''' The walls model; Define, Analyses: two new analyses typed into the grid's new row ("Push Y",
     ''' then its direction +Y; "Push 45" at 45°); the first one's direction set to none, which the
-    ''' window refuses with its message; the window's save button; the run window's list.
+    ''' window refuses with its message; the window's save button; the run window's list (the model
+    ''' saved as it asks).
     ''' </summary>
     Public Shared Function NewAnalyses(ByVal f As Facts) As IEnumerable(Of JobStep)
         Dim file As String = TempFile(f, ".tdm")
         Return Walls().Concat(
-               {New JobStep("MainForm", Sub(w)
-                                            ProgramDriver.FileAnswers.Enqueue(file)
-                                            Main.SalvaConNomeToolStripMenuItem.PerformClick()
-                                        End Sub),
-                New JobStep("MainForm", Sub(w) Main.AnalisiToolStripMenuItem2.PerformClick()),
+               {New JobStep("MainForm", Sub(w) Main.AnalisiToolStripMenuItem2.PerformClick()),
                 New JobStep("frmAUPushoverSet", Sub(w)
                                                     Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
                                                     Dim none As String = lang3dm.Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg004")
@@ -63,6 +60,8 @@ Partial Public Class Jobs
                                            End Sub),
                 New JobStep("MainForm", Sub(w)
                                             f("directions") = String.Join(",", Main.model.Elements.AUStatics.Cast(Of _3DMCore.AUStatic)().Where(Function(a) a.Name.StartsWith("Push")).Select(Function(a) a.Name & "=" & a.Direction.ToString()))
+                                            ' The run window has the model saved first.
+                                            ProgramDriver.FileAnswers.Enqueue(file)
                                             Main.EseguiAnalisiToolStripMenuItem.PerformClick()
                                         End Sub),
                 New JobStep("frmRun", Sub(w)
