@@ -71,6 +71,10 @@ Partial Public Class frmElementResponse
     End Sub
 
     Public Sub UpdateSpringsResults()
+        ' While the loading thread builds the springs and their responses, a call from the form's
+        ' own thread (PreparePanel runs as the load starts) would read them half built; the load
+        ' ends with its own call.
+        If LoadingInProgress AndAlso Not Me.InvokeRequired Then Exit Sub
         ' A negative step is reset to 0 so that it can be used as an index into Data.
         If CAnalysisBar1.CurrentStep < 0 Then CAnalysisBar1.CurrentStep = 0
         Dim UpCount As Integer = 0
