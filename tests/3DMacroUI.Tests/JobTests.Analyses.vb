@@ -26,6 +26,18 @@ Partial Public Class JobTests
     <Fact>
     Public Sub TwoElementGroupsAreMadeAndTheirResponseWindowListsThem()
         Dim f As Facts = Run("ElementGroups")
+        Dim rows As New List(Of String())
+        If IO.File.Exists(f("xlsx")) Then
+            ' The sheet's cells (strings by their index in the shared strings) by row.
+            Using z As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(f("xlsx"))
+                Dim x As XNamespace = "http://schemas.openxmlformats.org/spreadsheetml/2006/main"
+                Dim strings As String() = XDocument.Load(z.GetEntry("xl/sharedStrings.xml").Open()).Descendants(x + "si").Select(Function(e) e.Value).ToArray()
+                For Each r As XElement In XDocument.Load(z.GetEntry("xl/worksheets/sheet1.xml").Open()).Descendants(x + "row")
+                    rows.Add(r.Elements(x + "c").Select(Function(c) If(CStr(c.Attribute("t")) = "s", strings(CInt(c.Value)), c.Value)).ToArray())
+                Next
+            End Using
+            IO.File.Delete(f("xlsx"))
+        End If
         Delete(f)
         ' The menu is filled as it opens: the second time it lists the first group.
         Assert.Equal("Crea nuovo gruppo,Gruppo A", f("menu"))
@@ -33,6 +45,10 @@ Partial Public Class JobTests
         Assert.Equal(2, f("tree").Split(";"c).Length)
         Assert.StartsWith("Gruppo A", f("tree"))
         Assert.Contains("AUStatic_Msg035+X Massa", f("analyses"))
+        ' SollTaglio: under the two heading rows, one row per group at step 1, its eight values (Nx
+        ' to DriftB) numbers.
+        Assert.Equal({"Gruppo A", "Gruppo B"}, rows.Skip(2).Select(Function(r) r(2)))
+        Assert.All(rows.Skip(2), Sub(r) Assert.All(r.Skip(3).Take(8), Sub(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)))
     End Sub
 
 End Class

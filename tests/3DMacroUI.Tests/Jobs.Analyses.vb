@@ -90,7 +90,9 @@ Partial Public Class Jobs
     ''' The vertical analysis and the first pushover (+X) run; a panel of the first wall, then one of
     ''' the second, selected and put in a new group from the panel's context menu ("Gruppo A", "Gruppo
     ''' B"; Demo hides the group items, so their windows are opened by their handlers); the groups
-    ''' window's list; the element groups' response window's groups and analyses.
+    ''' window's list; the element groups' response window's groups and analyses, then its export
+    ''' (all groups ticked by its "Tutti" choice, the shear table, step 1 of the first pushover in
+    ''' its grid) to an Excel file, the thread it runs on waited for.
     ''' </summary>
     Public Shared Function ElementGroups(ByVal f As Facts) As IEnumerable(Of JobStep)
         Dim steps As New List(Of JobStep)(Run(f, {0, 6}, Sub(w, grid, row) w.Close()))
@@ -119,6 +121,19 @@ Partial Public Class Jobs
                 New JobStep("ElementGroupResponseForm", Sub(w)
                                                             f("tree") = String.Join(";", Member(Of TreeView)(w, "TreeViewElementGroups").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                                                             f("analyses") = String.Join(";", Member(Of DataGridViewComboBoxColumn)(w, "Column1").Items.Cast(Of Object)())
+                                                            Member(Of ComboBox)(w, "ComboBoxSelezionaGruppi").SelectedIndex = 1
+                                                            Member(Of TreeView)(w, "TreeViewTables").Nodes(1).Nodes(1).Checked = True
+                                                            Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
+                                                            Edit(grid, 0, grid.NewRowIndex, Main.model.Elements.AUStatics(6).Name)
+                                                            Edit(grid, 1, 0, "1")
+                                                            f("xlsx") = Path.ChangeExtension(f("file"), ".xlsx")
+                                                            ProgramDriver.FileAnswers.Enqueue(f("xlsx"))
+                                                            Member(Of Button)(w, "Button1").PerformClick()
+                                                        End Sub),
+                New JobStep("ElementGroupResponseForm", Sub(w)
+                                                            While Member(Of Threading.Thread)(w, "trd").IsAlive
+                                                                Application.DoEvents()
+                                                            End While
                                                             w.Close()
                                                         End Sub)})
     End Function
