@@ -17,8 +17,8 @@ Partial Public Class JobTests
         Dim f As Facts = Run("LoadTypes")
         Delete(f)
         Assert.Equal("2", f("rows"))
-        Assert.Matches("^Solaio:G2 2.5 [^,]+,Q 1.75 [^|]+\|Pilastro:P 12 ", f("before"))
-        Assert.Equal(f("before"), f("after"))
+        Assert.Matches("^Solaio:G2 2.5 [^,]+,Q 1.75 [^|]+\|Pilastro:P 12 ", f("3d"))
+        Assert.Equal(f("3d"), f("reopened"))
     End Sub
 
     <Fact>

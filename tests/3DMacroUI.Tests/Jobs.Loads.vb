@@ -44,7 +44,6 @@ Partial Public Class Jobs
     ''' second); the model saved and opened again.
     ''' </summary>
     Public Shared Function LoadTypes(ByVal f As Facts) As IEnumerable(Of JobStep)
-        Dim file As String = TempFile(f, ".tdm")
         Return {New JobStep("MainForm", Sub(w) NewModel()),
                 New JobStep("MainForm", Sub(w) Main.CarichiDiAreaToolStripMenuItem.PerformClick()),
                 New JobStep("frmLoadType", Sub(w)
@@ -52,18 +51,7 @@ Partial Public Class Jobs
                                                f("rows") = Member(Of DataGridView)(w, "DataGridView1").Rows.Count.ToString()
                                            End Sub),
                 New JobStep("MainForm", Sub(w) Main.CarichiDiPuntoToolStripMenuItem.PerformClick()),
-                New JobStep("frmLoadType", Sub(w) LoadType(w, "Pilastro", {"P", "12", 1})),
-                New JobStep("MainForm", Sub(w)
-                                            f("before") = Loads(Main.model)
-                                            ProgramDriver.FileAnswers.Enqueue(file)
-                                            Main.SalvaConNomeToolStripMenuItem.PerformClick()
-                                        End Sub),
-                New JobStep("MainForm", Sub(w)
-                                            NewModel()
-                                            ProgramDriver.FileAnswers.Enqueue(file)
-                                            Main.OpenToolStripMenuItem.PerformClick()
-                                        End Sub),
-                New JobStep("MainForm", Sub(w) f("after") = Loads(Main.model))}
+                New JobStep("frmLoadType", Sub(w) LoadType(w, "Pilastro", {"P", "12", 1}))}.Concat(SavedAndOpened(f, AddressOf Loads))
     End Function
 
     ''' <summary>

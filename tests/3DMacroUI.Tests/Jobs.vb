@@ -260,9 +260,8 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
-    ''' The program started under the test runner takes the runner's last argument for a model file
-    ''' and fails to open it, which leaves a model marked as changed: the new model is made without
-    ''' the question to save that one.
+    ''' A new model, made without the question to save the one that stands (the program started under
+    ''' the test runner takes the runner's last argument for a model file and fails to open it).
     ''' </summary>
     Private Shared Sub NewModel()
         Main.model.ModelModified_NeedToSave = False
