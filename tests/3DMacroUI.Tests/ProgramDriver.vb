@@ -29,14 +29,13 @@ Public Class ProgramDriver
         Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
         Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "3DMacro.exe.config")}
         Dim d As AppDomain = AppDomain.CreateDomain("3DMacro " & jobName, Nothing, setup)
-        Try
-            Dim drv As ProgramDriver = CType(d.CreateInstanceAndUnwrap(GetType(ProgramDriver).Assembly.FullName, GetType(ProgramDriver).FullName), ProgramDriver)
-            drv.Start(jobName)
-            d.ExecuteAssembly(Path.Combine(bin, "3DMacro.exe"))
-            Return drv.Result()
-        Finally
-            AppDomain.Unload(d)
-        End Try
+        ' The domain is not unloaded: Mono's unload runs the finalizers of the dialogs the program never
+        ' disposes, where its ToolStripControlHost lays out its tool strip with fonts already freed, and
+        ' the unload then times out and ends the process. Each job runs in its own process in .ci/run.
+        Dim drv As ProgramDriver = CType(d.CreateInstanceAndUnwrap(GetType(ProgramDriver).Assembly.FullName, GetType(ProgramDriver).FullName), ProgramDriver)
+        drv.Start(jobName)
+        d.ExecuteAssembly(Path.Combine(bin, "3DMacro.exe"))
+        Return drv.Result()
     End Function
 
     Public Sub Start(ByVal jobName As String)
