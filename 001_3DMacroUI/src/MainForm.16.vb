@@ -153,8 +153,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub tmrAutoSave_Tick(sender As Object, e As EventArgs) Handles tmrAutoSave.Tick
         If Not Model Is Nothing Then
-            If Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile Then
-                Dim Path = Model.ModelSource.SourcePath + "\autosave.3bk"
+            Dim Path = AutoSavePath()
+            If Path IsNot Nothing Then
                 DataFile.xSaveToFile(Model, Path, True, True)
             Else
                 tmrAutoSave.Enabled = False
@@ -163,6 +163,15 @@ Partial Public Class MainForm
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' The autosave file of a model with a file of its own (a data file or a native .tdm file);
+    ''' Nothing for any other source.
+    ''' </summary>
+    Private Function AutoSavePath() As String
+        If Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse Model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile Then Return Model.ModelSource.SourcePath + "\autosave.3bk"
+        Return Nothing
+    End Function
 
 #End Region
 

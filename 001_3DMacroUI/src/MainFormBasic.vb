@@ -441,8 +441,8 @@ Partial Public Class MainForm
     ''' (LoadNativeFile replaces it before it reads the file).
     ''' </summary>
     Private Sub RecuperaBackupToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecuperaBackupToolStripMenuItem.Click
-        Dim Path As String = model.ModelSource.SourcePath + "\autosave.3bk"
-        If (model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.DataFile OrElse model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile) AndAlso My.Computer.FileSystem.FileExists(Path) Then
+        Dim Path As String = AutoSavePath()
+        If Path IsNot Nothing AndAlso My.Computer.FileSystem.FileExists(Path) Then
             LoadNativeFile(Path)
         Else
             CustomBoxMsgs("MainForm_autosave", MsgBoxStyle.Information, "3DMacro")

@@ -111,13 +111,13 @@ Partial Public Class Jobs
         Return steps.Concat(
                {New JobStep("MainForm", Sub(w)
                                             f("menu") = String.Join(",", Main.AggiungiGliElementiSelezionatiAlGruppoToolStripMenuItem2.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
-                                            Handler(Main, "GruppiDiElementiToolStripMenuItem_Click_1")
+                                            Handler("GruppiDiElementiToolStripMenuItem_Click_1")
                                         End Sub),
                 New JobStep("frmGroups", Sub(w)
                                              f("groups") = String.Join(";", Member(Of DataGridView)(w, "DataGridView1").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & " " & CStr(r.Cells(3).Value)))
                                              w.Close()
                                          End Sub),
-                New JobStep("MainForm", Sub(w) Handler(Main, "RispostaDeiGruppiDiElementiToolStripMenuItem_Click_1")),
+                New JobStep("MainForm", Sub(w) Handler("RispostaDeiGruppiDiElementiToolStripMenuItem_Click_1")),
                 New JobStep("ElementGroupResponseForm", Sub(w)
                                                             f("tree") = String.Join(";", Member(Of TreeView)(w, "TreeViewElementGroups").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                                                             f("analyses") = String.Join(";", Member(Of DataGridViewComboBoxColumn)(w, "Column1").Items.Cast(Of Object)())
@@ -137,12 +137,5 @@ Partial Public Class Jobs
                                                             w.Close()
                                                         End Sub)})
     End Function
-
-    ''' <summary>
-    ''' A menu item's click handler of the main window, for the items Demo hides.
-    ''' </summary>
-    Private Shared Sub Handler(ByVal m As MainForm, ByVal name As String)
-        GetType(MainForm).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(m, {m, EventArgs.Empty})
-    End Sub
 
 End Class

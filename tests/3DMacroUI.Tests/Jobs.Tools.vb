@@ -94,7 +94,7 @@ Partial Public Class Jobs
                                                     f("armox") = p().ARM_ftd & " " & p().ARM_tint
                                                     w.Close()
                                                 End Sub),
-                New JobStep("MainForm", Sub(w) GetType(MainForm).GetMethod("FibreToolStripMenuItem_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Main, {Main.FibreToolStripMenuItem, EventArgs.Empty})),
+                New JobStep("MainForm", Sub(w) Handler("FibreToolStripMenuItem_Click")),
                 New JobStep("frmEditTemplates", Sub(w)
                                                     CType(w, _3DMCore.frmEditTemplates).SwitchTo("DalteRen1")
                                                     Member(Of ComboBox)(rep(), "ComboBoxTipoDiIntervento").SelectedIndex = 3
