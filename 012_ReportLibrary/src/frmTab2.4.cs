@@ -499,9 +499,11 @@ namespace ReportLibrary
             }
             EnvelopeText = EnvelopeText + "}";
 
+            // Added unchecked: checking it below raises AfterCheck (Mono raises none for an
+            // unchanged value), which puts its list in EnvelopLists.
             var tn = new TreeNode
             {
-                    Checked = true
+                    Checked = false
             };
 
             //Conferma che l'elemento selezionato non esista già

@@ -47,4 +47,13 @@ Partial Public Class JobTests
         Assert.Contains(tables, Function(l) l.Contains("""Vert"""))
     End Sub
 
+    <Fact>
+    Public Sub AnEnvelopeOfThePushoversLimitStatesIsExported()
+        Dim f As Facts = Run("EnvelopeExport")
+        Dim envelopes As List(Of String) = WordLines(f("envelopes"))
+        Delete(f)
+        Assert.Equal("Envelope_1", f("listed"))
+        Assert.Equal("Inviluppi", envelopes.FirstOrDefault())
+    End Sub
+
 End Class

@@ -17,23 +17,59 @@ Partial Public Class Jobs
         Dim tables As String = IO.Path.ChangeExtension(f("file"), ".tables.docx")
         f("report") = report
         f("tables") = tables
-        Dim tab As Func(Of Form, Control) = Function(w) ProgramDriver.AllControls(w).First(Function(c) c.GetType().Name = "frmTab2")
         Return steps.Concat(
                {New JobStep("MainForm", Sub(w) Main.TabulatiToolStripMenuItem.PerformClick()),
                 New JobStep("CustomForm", Sub(w)
-                                              Member(Of TreeView)(tab(w), "treeViewChapter").Nodes(0).Checked = True
+                                              Member(Of TreeView)(ReportTab(w), "treeViewChapter").Nodes(0).Checked = True
                                               ProgramDriver.FileAnswers.Enqueue(report)
-                                              Member(Of ToolStripMenuItem)(tab(w), "esportaRelazioneDiCalcoloToolStripMenuItem").PerformClick()
+                                              Member(Of ToolStripMenuItem)(ReportTab(w), "esportaRelazioneDiCalcoloToolStripMenuItem").PerformClick()
                                           End Sub),
                 New JobStep("CustomForm", Sub(w)
-                                              Dim analyses As ComboBox = Member(Of ComboBox)(tab(w), "ComboBox1")
+                                              Dim analyses As ComboBox = Member(Of ComboBox)(ReportTab(w), "ComboBox1")
                                               analyses.SelectedItem = Main.model.Elements.AUStatics(0)
-                                              Member(Of ToolStripButton)(tab(w), "btnAggiungi").PerformClick()
-                                              Member(Of TreeView)(tab(w), "treeViewOutput").Nodes(0).Checked = True
-                                              ProgramDriver.FileAnswers.Enqueue(tables)
-                                              Member(Of ToolStripMenuItem)(tab(w), "esportaInUnFileUnicoToolStripMenuItem").PerformClick()
+                                              Member(Of ToolStripButton)(ReportTab(w), "btnAggiungi").PerformClick()
+                                              ExportTables(ReportTab(w), 0, tables, "esportaInUnFileUnicoToolStripMenuItem")
                                           End Sub),
                 New JobStep("CustomForm", Sub(w) w.Close())})
     End Function
+
+    ''' <summary>
+    ''' The vertical and +X pushover analyses run, the pushover curves window opened and closed;
+    ''' Output, Tabulati: in the report window the +X pushover added with all its limit states, an
+    ''' envelope made of them (Aggiungi inviluppi), its tables ticked and exported to a Word file.
+    ''' </summary>
+    Public Shared Function EnvelopeExport(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim steps As IEnumerable(Of JobStep) = Run(f, {0, 6}, Sub(w, grid, row) w.Close()).Concat(Curves())
+        Dim envelopes As String = IO.Path.ChangeExtension(f("file"), ".envelopes.docx")
+        f("envelopes") = envelopes
+        Return steps.Concat(
+               {New JobStep("MainForm", Sub(w) Main.TabulatiToolStripMenuItem.PerformClick()),
+                New JobStep("CustomForm", Sub(w)
+                                              Member(Of ComboBox)(ReportTab(w), "ComboBox1").SelectedItem = Main.model.Elements.AUStatics(6)
+                                              Member(Of ComboBox)(ReportTab(w), "ComboBox2").SelectedIndex = 0
+                                              Member(Of ToolStripButton)(ReportTab(w), "btnAggiungi").PerformClick()
+                                              Member(Of ToolStripButton)(ReportTab(w), "btnAggiungiEnv").PerformClick()
+                                              f("listed") = String.Join(",", Member(Of TreeView)(ReportTab(w), "TreeViewEnvelop").Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                              ExportTables(ReportTab(w), 2, envelopes, "esportaInviluppiToolStripMenuItem")
+                                          End Sub),
+                New JobStep("CustomForm", Sub(w) w.Close())})
+    End Function
+
+    ''' <summary>
+    ''' The report window (frmTab2) inside its host window.
+    ''' </summary>
+    Private Shared Function ReportTab(ByVal w As Form) As Control
+        Return ProgramDriver.AllControls(w).First(Function(c) c.GetType().Name = "frmTab2")
+    End Function
+
+    ''' <summary>
+    ''' In the report window, root i of the output tree ticked and the export item clicked, its
+    ''' file dialog answered with the file.
+    ''' </summary>
+    Private Shared Sub ExportTables(ByVal tab As Control, ByVal root As Integer, ByVal file As String, ByVal item As String)
+        Member(Of TreeView)(tab, "treeViewOutput").Nodes(root).Checked = True
+        ProgramDriver.FileAnswers.Enqueue(file)
+        Member(Of ToolStripMenuItem)(tab, item).PerformClick()
+    End Sub
 
 End Class

@@ -99,18 +99,26 @@ Partial Public Class Jobs
                                   f("xlsx") = xlsx
                                   w.Close()
                               End Sub).Concat(
-               {New JobStep("MainForm", Sub(w) Main.CurvePushoverEStimaDellaVulnerabilitàToolStripMenuItem.PerformClick()),
+               Curves()).Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            f("pushsets") = Main.model.PostProcessor.UserPushSets.Count.ToString()
+                                            ProgramDriver.FileAnswers.Enqueue(xlsx)
+                                            Main.ExportReportTables.PerformClick()
+                                        End Sub)})
+    End Function
+
+    ''' <summary>
+    ''' Output, Pushover curves: the first pushover's window opened from the list and closed, then
+    ''' the list (the curve windows make the push sets).
+    ''' </summary>
+    Private Shared Function Curves() As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) Main.CurvePushoverEStimaDellaVulnerabilitàToolStripMenuItem.PerformClick()),
                 New JobStep("frmVulnerability", Sub(w)
                                                      Member(Of ListView)(w, "ListView1").Items(0).Selected = True
                                                      Member(Of ToolStripButton)(w, "ToolStripButton1").PerformClick()
                                                  End Sub),
                 New JobStep("frmPOvr", Sub(w) w.Close()),
-                New JobStep("frmVulnerability", Sub(w) w.Close()),
-                New JobStep("MainForm", Sub(w)
-                                            f("pushsets") = Main.model.PostProcessor.UserPushSets.Count.ToString()
-                                            ProgramDriver.FileAnswers.Enqueue(xlsx)
-                                            Main.ExportReportTables.PerformClick()
-                                        End Sub)})
+                New JobStep("frmVulnerability", Sub(w) w.Close())}
     End Function
 
     ''' <summary>
