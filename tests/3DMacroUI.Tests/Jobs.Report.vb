@@ -20,15 +20,17 @@ Partial Public Class Jobs
         Return steps.Concat(
                {New JobStep("MainForm", Sub(w) Main.TabulatiToolStripMenuItem.PerformClick()),
                 New JobStep("CustomForm", Sub(w)
-                                              Member(Of TreeView)(ReportTab(w), "treeViewChapter").Nodes(0).Checked = True
+                                              Dim tab As Control = ReportTab(w)
+                                              Member(Of TreeView)(tab, "treeViewChapter").Nodes(0).Checked = True
                                               ProgramDriver.FileAnswers.Enqueue(report)
-                                              Member(Of ToolStripMenuItem)(ReportTab(w), "esportaRelazioneDiCalcoloToolStripMenuItem").PerformClick()
+                                              Member(Of ToolStripMenuItem)(tab, "esportaRelazioneDiCalcoloToolStripMenuItem").PerformClick()
                                           End Sub),
                 New JobStep("CustomForm", Sub(w)
-                                              Dim analyses As ComboBox = Member(Of ComboBox)(ReportTab(w), "ComboBox1")
+                                              Dim tab As Control = ReportTab(w)
+                                              Dim analyses As ComboBox = Member(Of ComboBox)(tab, "ComboBox1")
                                               analyses.SelectedItem = Main.model.Elements.AUStatics(0)
-                                              Member(Of ToolStripButton)(ReportTab(w), "btnAggiungi").PerformClick()
-                                              ExportTables(ReportTab(w), 0, tables, "esportaInUnFileUnicoToolStripMenuItem")
+                                              Member(Of ToolStripButton)(tab, "btnAggiungi").PerformClick()
+                                              ExportTables(tab, 0, tables, "esportaInUnFileUnicoToolStripMenuItem")
                                           End Sub),
                 New JobStep("CustomForm", Sub(w) w.Close())})
     End Function
@@ -45,12 +47,13 @@ Partial Public Class Jobs
         Return steps.Concat(
                {New JobStep("MainForm", Sub(w) Main.TabulatiToolStripMenuItem.PerformClick()),
                 New JobStep("CustomForm", Sub(w)
-                                              Member(Of ComboBox)(ReportTab(w), "ComboBox1").SelectedItem = Main.model.Elements.AUStatics(6)
-                                              Member(Of ComboBox)(ReportTab(w), "ComboBox2").SelectedIndex = 0
-                                              Member(Of ToolStripButton)(ReportTab(w), "btnAggiungi").PerformClick()
-                                              Member(Of ToolStripButton)(ReportTab(w), "btnAggiungiEnv").PerformClick()
-                                              f("listed") = String.Join(",", Member(Of TreeView)(ReportTab(w), "TreeViewEnvelop").Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-                                              ExportTables(ReportTab(w), 2, envelopes, "esportaInviluppiToolStripMenuItem")
+                                              Dim tab As Control = ReportTab(w)
+                                              Member(Of ComboBox)(tab, "ComboBox1").SelectedItem = Main.model.Elements.AUStatics(6)
+                                              Member(Of ComboBox)(tab, "ComboBox2").SelectedIndex = 0
+                                              Member(Of ToolStripButton)(tab, "btnAggiungi").PerformClick()
+                                              Member(Of ToolStripButton)(tab, "btnAggiungiEnv").PerformClick()
+                                              f("listed") = String.Join(",", Member(Of TreeView)(tab, "TreeViewEnvelop").Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                              ExportTables(tab, 2, envelopes, "esportaInviluppiToolStripMenuItem")
                                           End Sub),
                 New JobStep("CustomForm", Sub(w) w.Close())})
     End Function
