@@ -299,9 +299,9 @@ Partial Public Class frmElementResponse
             If (HighlightedSpring.Response IsNot Nothing) AndAlso HighlightedSpring.Response.Elongation.NumOfData > CAnalysisBar1.CurrentStep Then
                 Dim Elongation As Single = HighlightedSpring.Response.Elongation.Data(CAnalysisBar1.CurrentStep)
                 Dim Strength As Single = HighlightedSpring.Response.Strength.Data(CAnalysisBar1.CurrentStep)
-                ' The fallback to force units is kept in the field, so it also applies to later
-                ' moves.
-                If DimensionUnits Is Nothing Then DimensionUnits = DimensionForce
+                ' The spring's force is read in force units, or in force per area where it is divided
+                ' by the spring's area below.
+                Dim SpringUnits As BaseLyr.DimensionalFigure = DimensionForce
                 ' For interface force diagrams the spring force is divided by the spring's
                 ' transverse area to give force per area, matching the diagram. For example, 2000
                 ' over 0.01 gives 200000 before conversion.
@@ -310,16 +310,17 @@ Partial Public Class frmElementResponse
                     With CType(HighlightedSpring.Spring.Owner, _Interface)
                         Dim SpringArea As Single = .SpringTrasvArea
                         Strength /= SpringArea
+                        SpringUnits = DimensionForcePerArea
                     End With
                 End If
                 ' The division happens before conversion, so force and area are both still in base
                 ' units.
                 Elongation = Wall.model.CurrentUnits.ConvertFromBase(Elongation, DimensionLen)
-                Strength = Wall.model.CurrentUnits.ConvertFromBase(Strength, DimensionUnits)
+                Strength = Wall.model.CurrentUnits.ConvertFromBase(Strength, SpringUnits)
                 ToolStripStatusLabel2.Text = "u = " & UtilBase.FormatStd(Elongation) & _
                             DimensionLen.UnitText(Wall.model.CurrentUnits, False, False, False, 1)
                 ToolStripStatusLabel3.Text = "f = " & UtilBase.FormatStd(Strength) & _
-                            DimensionUnits.UnitText(Wall.model.CurrentUnits, False, False, False, 1)
+                            SpringUnits.UnitText(Wall.model.CurrentUnits, False, False, False, 1)
                 ToolStripStatusLabel4.Text = Language.GetFromDictionary("frmElementResponse", "frmElementResponse_Msg032") & _
                         HighlightedSpring.Response.State.GetString(CAnalysisBar1.CurrentStep)
             Else

@@ -6,8 +6,9 @@ Partial Public Class Jobs
 
     ''' <summary>
     ''' The vertical analysis and the first pushover (+X) run; a panel of the first wall selected;
-    ''' Output, Element response: once the window has read the run, its springs tool and the
-    ''' pointer on the panel's first diagonal spring, whose values the status bar shows.
+    ''' Output, Element response: once the window has read the run, its interface-force diagram,
+    ''' its springs tool and the pointer on the panel's first diagonal spring, whose values the
+    ''' status bar shows.
     ''' </summary>
     Public Shared Function ElementResponse(ByVal f As Facts) As IEnumerable(Of JobStep)
         Return Run(f, {0, 6}, Sub(w, grid, row) w.Close()).Concat(
@@ -18,9 +19,12 @@ Partial Public Class Jobs
                                         End Sub),
                 New JobStep("frmElementResponse", Sub(w)
                                                       Dim er As _3DMCore.frmElementResponse = CType(w, _3DMCore.frmElementResponse)
-                                                      While er.LoadingInProgress
+                                                      ' The loading thread sets LoadingInProgress itself, so it may still be False here.
+                                                      While er.LoadingInProgress OrElse (er.LoadingThread IsNot Nothing AndAlso er.LoadingThread.IsAlive)
                                                           Application.DoEvents()
                                                       End While
+                                                      ' The interface-force diagram, which the window opens on, drawn again from the read run.
+                                                      Member(Of ToolStripButton)(er, "ToolStripButton15").PerformClick()
                                                       Member(Of ToolStripButton)(er, "ToolStripButton4").PerformClick()
                                                       Dim sr As _3DMCore.SpringReference = CType(er.SelectedElements.ERObjectCollection(0), _3DMCore.ERPanelRegion).Springs.SpringReferenceCollection(0)
                                                       Dim s As BaseLyr.Vector2F = er.View.ToScreen((sr.p0.x + sr.p1.x) / 2, (sr.p0.y + sr.p1.y) / 2)
