@@ -19,8 +19,9 @@ Partial Public Class Jobs
                                         End Sub),
                 New JobStep("frmElementResponse", Sub(w)
                                                       Dim er As _3DMCore.frmElementResponse = CType(w, _3DMCore.frmElementResponse)
-                                                      ' The loading thread sets LoadingInProgress itself, so it may still be False here.
-                                                      While er.LoadingInProgress OrElse (er.LoadingThread IsNot Nothing AndAlso er.LoadingThread.IsAlive)
+                                                      ' The loading thread sets LoadingInProgress itself, so that flag may still be False
+                                                      ' here: the step waits for the thread to end.
+                                                      While er.LoadingThread IsNot Nothing AndAlso er.LoadingThread.IsAlive
                                                           Application.DoEvents()
                                                       End While
                                                       ' The interface-force diagram, which the window opens on, drawn again from the read run.
