@@ -122,9 +122,9 @@ namespace TeltaZo
             get
             {
                 object value = base.EditValue;
-                // Only null falls back to the default. A locked field stores DBNull, so reading it
-                // back returns DBNull, not the default.
-                if (value == null)
+                // Null falls back to the default. A locked field stores DBNull, which also falls
+                // back to the default while a handler is attached.
+                if (value == null || (value == System.DBNull.Value && _onDefaultValue != null))
                 {
                     value = defaultValue;
                 }
