@@ -255,6 +255,7 @@ namespace TeltaZo
                                     if (button.Checked)
                                     {
                                         //Disabilito momentaneamente l'evento
+                                        bool previousLock = button._innerEventLock;
                                         button._innerEventLock = true;
                                         try
                                         {
@@ -264,7 +265,7 @@ namespace TeltaZo
                                         finally
                                         {
                                             button._changedEventSuspended = false;
-                                            button._innerEventLock = false;
+                                            button._innerEventLock = previousLock;
                                         }
                                     }
                                 }
