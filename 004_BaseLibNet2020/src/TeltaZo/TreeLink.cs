@@ -281,9 +281,9 @@ namespace TeltaZo {
 		/// <returns></returns>
 		public TreeListNode Find(object id) {
 			foreach(var node in this.nodes) {
-				// Compares by reference, so a boxed value type only matches the very same boxed
-				// instance.
-				if(node.Tag == id) return node;
+				// Compares with Equals, so a boxed value type matches an equal value of the same
+				// type.
+				if(object.Equals(node.Tag, id)) return node;
 			}
 			return null;
 		}
