@@ -13,7 +13,7 @@ namespace TeltaZo
         static extern int SHFileOperation(ref FileOperationInfo set);
 
 
-        [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Auto, Pack = 1)]
+        [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Auto)]
         private struct FileOperationInfo
         {
             public IntPtr hwnd;
@@ -202,7 +202,7 @@ namespace TeltaZo
 
             // Used when the registry has no Content Type for the extension; this result is cached
             // as well.
-            var mime = @"application/octetstream";
+            var mime = @"application/octet-stream";
             // A name without an extension gives an empty ext, which is cached like any other.
             var regKey = Registry.ClassesRoot.OpenSubKey(ext);
             if (regKey != null)
