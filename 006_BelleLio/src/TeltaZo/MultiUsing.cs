@@ -98,9 +98,8 @@ namespace TeltaZo
         double newValue = currentValue + value;
         newCurrentValue = Interlocked.CompareExchange(ref location, newValue, currentValue);
 
-        // Compared with ==, so a location holding NaN never matches itself and this loop would not
-        // end.
-        if (newCurrentValue == currentValue)
+        // Compared by bits, as CompareExchange does, so a location holding NaN still matches itself.
+        if (BitConverter.DoubleToInt64Bits(newCurrentValue) == BitConverter.DoubleToInt64Bits(currentValue))
           break;
 
         spinWait.SpinOnce();
