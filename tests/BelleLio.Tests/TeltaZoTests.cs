@@ -88,5 +88,22 @@ namespace BelleLio.Tests
             // a result that is not a number comes back as the double null
             Assert.True(Defs.IsNull(new ExpressionEvaluation("raiz(0-4)").Evaluate()));
         }
+
+        [Fact]
+        public void ParallelAddEndsOnceTheSumIsNaN()
+        {
+            double sum = 0;
+            ParallelUti.Add(ref sum, double.NaN);
+            // every later add on a location holding NaN once spun for ever
+            var add = System.Threading.Tasks.Task.Run(() => ParallelUti.Add(ref sum, 1));
+            Assert.True(add.Wait(5000));
+            Assert.True(double.IsNaN(sum));
+        }
+
+        [Fact]
+        public void AFileTypeWithNoContentTypeIsABinaryStream()
+        {
+            Assert.Equal("application/octet-stream", FileUti.GetMimeType("model.no-such-type"));
+        }
     }
 }
