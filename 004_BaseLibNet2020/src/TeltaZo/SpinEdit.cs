@@ -180,6 +180,7 @@ namespace TeltaZo
                             // Change notifications are muted while the limits are set, because
                             // setting a limit can alter the value and would otherwise fire
                             // OnChange during load.
+                            bool previousSuspend = _suspendChangedEvent;
                             _suspendChangedEvent = true;
                             if (!Common.isVuoto(d.minValue()))
                             {
@@ -189,9 +190,8 @@ namespace TeltaZo
                             {
                                 Kernel.setMaxValue(this, d.maxValue());
                             }
-                            // Resets to unmuted unconditionally, so a SuspendChangedEvent issued
-                            // before load is cleared here.
-                            _suspendChangedEvent = false;
+                            // A SuspendChangedEvent issued before load stays in force.
+                            _suspendChangedEvent = previousSuspend;
                         }
                     }
                 }
