@@ -303,7 +303,7 @@ Public Class FrameTemplate
                 Case 253
                     BinRead.GetCode(nfile) 'check resets section
 
-                    'ricerca eventuale nome_ duplicato fixed issue 22050
+                    'ricerca eventuale nome_ duplicato
                     For Each ElemPF As FrameTemplate In Model.Elements.FrameTemplates
                         If ElemPF Is Me Then Continue For
                         ' Names are compared ignoring case, so "Trave" and "TRAVE" count as

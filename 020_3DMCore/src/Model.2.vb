@@ -329,7 +329,7 @@ Partial Public Class Model
             Me.SolverType = SolverTypeEnum.x86
         End If
 
-        Me.IsSimpleMode = True 'indica se il modello è in modalità semplificata, ovvero con importazione da Foreign e elementfinder semplificati (variabile introdotta come risoluzione ticket 1390)
+        Me.IsSimpleMode = True 'indica se il modello è in modalità semplificata, ovvero con importazione da Foreign e elementfinder semplificati
         Me.AutoCuttingElement = True
         Me.tolPivot = 0.1 'cm
         Me.tolPivotSym = 0.001 'cm  

@@ -375,7 +375,7 @@ Public Class ModelKeeper
                     For Each fr As Frame In sr.Elements.Frames
                         ' Foundation beams are excluded, so a format used only by foundation beams
                         ' is reported as unused here.
-                        If Not fr.FoundationBeam AndAlso fr.Format.Copy Is format Then 'bug 472
+                        If Not fr.FoundationBeam AndAlso fr.Format.Copy Is format Then
                             Return True
                         End If
                     Next
@@ -396,7 +396,7 @@ Public Class ModelKeeper
                     ' A section referenced by a floor section counts as used at once, and
                     ' DeeperResult is set whether or not Deeper was asked for.
                     If fsc.Slab = FloorSection.SlabType.Tavelloni Then
-                        If fsc.Tave_secPutr Is Nothing = False Then 'bug 39
+                        If fsc.Tave_secPutr Is Nothing = False Then
                             If fsc.Tave_secPutr.Copy Is format Then
                                 DeeperResult = True
                                 Return True
@@ -405,7 +405,7 @@ Public Class ModelKeeper
                     End If
 
                     If fsc.Slab = FloorSection.SlabType.Voltine Then
-                        If fsc.Volt_secPutr Is Nothing = False Then 'bug 39
+                        If fsc.Volt_secPutr Is Nothing = False Then
                             If fsc.Volt_secPutr.Copy Is format Then
                                 DeeperResult = True
                                 Return True

@@ -307,10 +307,10 @@ Public Class frmInPlaneStressChecker2
             If aus.IsStaticSLUSLE AndAlso (aus.CurrentState = 2) Then
                 If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                     ' Static analyses use the last step of the force analysis.
-                    sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(aus.ForceAnalysis.nStep, aus)) ' Issue 554.02
+                    sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(aus.ForceAnalysis.nStep, aus))
                 ElseIf aus.LimitStates.Count = 0 Then
                     Dim cbox As New Windows.Forms.CheckBox
-                    sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(aus.ForceAnalysis.nStep, aus)) ' Issue 554.02
+                    sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(aus.ForceAnalysis.nStep, aus))
                 Else
                     For Each als As AnalysisLimitStateStep In aus.LimitStates
                         Dim step1 As Integer = 0
@@ -320,7 +320,7 @@ Public Class frmInPlaneStressChecker2
                         Else
                             step1 = als.nStepDemand
                         End If
-                        sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(step1, aus)) ' Issue 554.02
+                        sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(step1, aus))
                     Next
                 End If
             End If
@@ -908,12 +908,12 @@ Public Class frmInPlaneStressChecker2
         If (DataGridViewLst.SelectedRows.Count <> 0) AndAlso (DataGridViewLst.SelectedRows.Count <= 1) Then
             Dim selecteditem As InPlaneStressChecker = DirectCast(DataGridViewLst.SelectedRows.Item(0).Tag, InPlaneStressChecker)
             If selecteditem IsNot Nothing Then
-                CreatePMDominium(selecteditem, _model.Elements.AUStatics.Find(selecteditem.AnalysisName)) 'issue 554.02
+                CreatePMDominium(selecteditem, _model.Elements.AUStatics.Find(selecteditem.AnalysisName))
             End If
         End If
     End Sub
 
-    Private Sub CreatePMDominium(ch As InPlaneStressChecker, aus As AUStatic) 'issue 554.02
+    Private Sub CreatePMDominium(ch As InPlaneStressChecker, aus As AUStatic)
         Dim W As WallElement
         W = ch.Element
         ' Only interface rows get an M-N domain. For other rows the graph is left as it was.
