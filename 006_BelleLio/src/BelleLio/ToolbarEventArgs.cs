@@ -5,6 +5,6 @@ namespace BelleLio
 		/// <summary>
 		/// Static and shared across the AppDomain; holds its default until assigned.
 		/// </summary>
-		internal static ContextStack Value;
+		internal static SymmetricCipher Value;
 	}
 }

@@ -12,7 +12,7 @@ namespace TeltaZo
     {
         public Decryptor(EncryptionAlgorithm algID, string key)
         {
-            transformer = new ContextStack(algID, key);
+            transformer = new SymmetricCipher(algID, key);
         }
 
         public string Decrypt(string MainString)
@@ -23,7 +23,7 @@ namespace TeltaZo
             {
                 // Each call builds a new decryptor from the shared key context, so a call never
                 // sees transform state left from an earlier one.
-                using (var csDecrypt = new CryptoStream(msMain, transformer.dr.CreateDecryptor(), CryptoStreamMode.Read))
+                using (var csDecrypt = new CryptoStream(msMain, transformer.algorithm.CreateDecryptor(), CryptoStreamMode.Read))
                 {
                     using (var sr = new StreamReader(csDecrypt))
                     {
@@ -55,7 +55,7 @@ namespace TeltaZo
         {
             // Disposing the CryptoStream also disposes the source stream it wraps, so callers
             // cannot reuse source afterwards; target stays open.
-            var c = new CryptoStream(source, transformer.dr.CreateDecryptor(), CryptoStreamMode.Read);
+            var c = new CryptoStream(source, transformer.algorithm.CreateDecryptor(), CryptoStreamMode.Read);
             try
             {
                 c.CopyTo(target);
@@ -71,7 +71,7 @@ namespace TeltaZo
 
         #region "IDisposable Support"
 
-        private ContextStack transformer;
+        private SymmetricCipher transformer;
 
         /// <summary>
         /// Holds no resources of its own, so the using blocks in the static helpers only scope the

@@ -10,17 +10,17 @@ namespace TeltaZo
     /// </summary>
     public class Encryptor : IDisposable
     {
-        private ContextStack transformer;
+        private SymmetricCipher transformer;
 
         public Encryptor(EncryptionAlgorithm algID, string key)
         {
-            transformer = new ContextStack(algID, key);
+            transformer = new SymmetricCipher(algID, key);
         }
 
         /// <summary>Writes the encrypted source to target; target stays open.</summary>
         public void Encrypt(Stream source, Stream target)
         {
-            using (var c = new CryptoStream(target, transformer.dr.CreateEncryptor(), CryptoStreamMode.Write, true))
+            using (var c = new CryptoStream(target, transformer.algorithm.CreateEncryptor(), CryptoStreamMode.Write, true))
                 source.CopyTo(c);
         }
 

@@ -9,36 +9,36 @@ namespace BelleLio
     /// Key and IV come from the key string alone (its SHA-256 and MD5 hashes, cut to the sizes the
     /// algorithm takes), so the same key string always encrypts and decrypts alike.
     /// </summary>
-    internal class ContextStack
+    internal class SymmetricCipher
     {
-        internal readonly SymmetricAlgorithm dr;
+        internal readonly SymmetricAlgorithm algorithm;
 
-        internal ContextStack(EncryptionAlgorithm algID, string key)
+        internal SymmetricCipher(EncryptionAlgorithm algID, string key)
         {
             switch (algID)
             {
                 case EncryptionAlgorithm.Rc2:
-                    dr = RC2.Create();
+                    algorithm = RC2.Create();
                     break;
                 case EncryptionAlgorithm.Rijndael:
-                    dr = Rijndael.Create();
+                    algorithm = Rijndael.Create();
                     break;
                 case EncryptionAlgorithm.TripleDes:
-                    dr = TripleDES.Create();
+                    algorithm = TripleDES.Create();
                     break;
                 default:
-                    dr = DES.Create();
+                    algorithm = DES.Create();
                     break;
             }
             byte[] text = Encoding.UTF8.GetBytes(key ?? StringUti.Empty);
-            byte[] keyBytes = new byte[dr.KeySize / 8];
-            byte[] ivBytes = new byte[dr.BlockSize / 8];
+            byte[] keyBytes = new byte[algorithm.KeySize / 8];
+            byte[] ivBytes = new byte[algorithm.BlockSize / 8];
             using (var sha = SHA256.Create())
                 System.Array.Copy(sha.ComputeHash(text), keyBytes, keyBytes.Length);
             using (var md5 = MD5.Create())
                 System.Array.Copy(md5.ComputeHash(text), ivBytes, ivBytes.Length);
-            dr.Key = keyBytes;
-            dr.IV = ivBytes;
+            algorithm.Key = keyBytes;
+            algorithm.IV = ivBytes;
         }
     }
 }
