@@ -898,8 +898,8 @@ namespace TeltaZo
                 || (onlySameObject && source.GetType() != target.GetType()))
                 return;
 
-            var ss = Icon.Read(source.GetType(), false, onlyNamed);
-            var st = Icon.Read(target.GetType(), false, onlyNamed);
+            var ss = SerializableMembers.Read(source.GetType(), false, onlyNamed);
+            var st = SerializableMembers.Read(target.GetType(), false, onlyNamed);
 
             foreach (var kv in ss.dict)
             {

@@ -105,7 +105,7 @@ namespace TeltaZo
     /// <summary>Carica le proprietà di un oggetto</summary>
     internal static void ReadAttributes(this ISerializerReader reader, object obj)
     {
-      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
+      var im = BelleLio.SerializableMembers.Read(obj.GetType(), true, false);
 
       var props = new HashSet<string>();
 
@@ -143,10 +143,10 @@ namespace TeltaZo
     /// <summary>Carica i membri di un oggetto</summary>
     internal static void ReadMembers(this ISerializerReader reader, object obj)
     {
-      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
+      var im = BelleLio.SerializableMembers.Read(obj.GetType(), true, false);
       foreach (var ch in reader.Children)
       {
-        BelleLio.Icon.DiskAttribute dsa;
+        BelleLio.SerializableMembers.SerializableMember dsa;
         if (im.dict.TryGetValue(ch.Name, out dsa) && dsa != null)
         {
           if (!dsa.native)
@@ -239,7 +239,7 @@ namespace TeltaZo
     /// <summary>Salva le proprietà di un oggetto</summary>
     internal static void WriteAttributes(this ISerializerWriter writer, object obj, string expandProps = null)
     {
-      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
+      var im = BelleLio.SerializableMembers.Read(obj.GetType(), true, false);
 
       HashSet<string> done = new HashSet<string>();
       if (!StringUti.IsNull(expandProps))
@@ -289,7 +289,7 @@ namespace TeltaZo
 
     internal static void WriteMembers(this ISerializerWriter writer, object obj)
     {
-      var im = BelleLio.Icon.Read(obj.GetType(), true, false);
+      var im = BelleLio.SerializableMembers.Read(obj.GetType(), true, false);
 
       foreach (var dsa in im.dict.Values.Where(item => !item.native && item.attribute != null && !item.attribute.dontSave).OrderBy(item => item.field is FieldInfo ? 0 : 1))
       {

@@ -6,24 +6,24 @@ using System.Reflection;
 
 namespace BelleLio
 {
-    class Icon
+    class SerializableMembers
     {
         internal Type type;
-        internal Dictionary<string, DiskAttribute> dict = new Dictionary<string, DiskAttribute>();
+        internal Dictionary<string, SerializableMember> dict = new Dictionary<string, SerializableMember>();
 
         /// <summary>
         /// Keyed by type plus both flags, so the same type read in different modes gets separate
         /// entries.
         /// </summary>
-        private static Dictionary<Method, Icon> cache = new Dictionary<Method, Icon>();
+        private static Dictionary<CacheKey, SerializableMembers> cache = new Dictionary<CacheKey, SerializableMembers>();
         private static HashSet<Type> vSkips = AssistantHelper.Value;
         private static object threadSafe = new object();
 
-        internal static Icon Read(Type type, bool nameTable = true, bool createTable = false)
+        internal static SerializableMembers Read(Type type, bool nameTable = true, bool createTable = false)
         {
-            var method = new Method { type = type, nameTable = nameTable, createTable = createTable };
+            var key = new CacheKey { type = type, nameTable = nameTable, createTable = createTable };
             // The first lookup runs without the lock; only a miss takes the lock.
-            var data = ReflectUti.GetOrDefault(cache, method, null);
+            var data = ReflectUti.GetOrDefault(cache, key, null);
 
             // The inner check repeats the same local, so a thread that waited on the lock still
             // rebuilds and overwrites the entry another thread just stored.
@@ -36,7 +36,7 @@ namespace BelleLio
                             var ignore2 = vSkips.Add(Type.GetTypeFromHandle(PageDictionary.GetTypeHandle()));
                         }
 
-                        data = new Icon();
+                        data = new SerializableMembers();
                         var fieldNames = new HashSet<string>();
 
                         // Walks from the given type up through base types, stopping at the skip
@@ -76,7 +76,7 @@ namespace BelleLio
                                 }
 
                                 var ignore = fieldNames.Add(name);
-                                var disk = new DiskAttribute() { field = field, attribute = attribute };
+                                var member = new SerializableMember() { field = field, attribute = attribute };
 
                                 var type1 = ReflectUti.FieldType(field);
                                 // Nullable<T> is unwrapped so the native check below looks at T;
@@ -86,29 +86,28 @@ namespace BelleLio
                                     var type2 = Nullable.GetUnderlyingType(type1);
                                     if (type2 != null)
                                     {
-                                        disk.nullable = true;
+                                        member.nullable = true;
                                         type1 = type2;
                                     }
                                 }
 
-                                var data2 = disk;
-                                data2.native = (null != attribute && attribute.nativeSerializer) || Serializer.IsAttribute(type1);
+                                member.native = (null != attribute && attribute.nativeSerializer) || Serializer.IsAttribute(type1);
 
                                 // Indexer assignment, so a repeated name outside name-table mode
                                 // replaces the earlier entry instead of throwing.
-                                data.dict[name] = disk;
+                                data.dict[name] = member;
                             }
                         }
 
-                        cache[method] = data;
+                        cache[key] = data;
                     }
 
             // Reads the cache again, not the local, so the caller gets whatever entry is stored
             // last.
-            return ReflectUti.GetOrDefault(cache, method, null);
+            return ReflectUti.GetOrDefault(cache, key, null);
         }
 
-        internal class DiskAttribute
+        internal class SerializableMember
         {
             //成员
             internal MemberInfo field;
@@ -119,7 +118,7 @@ namespace BelleLio
 
             internal bool nullable;
         }
-        private struct Method
+        private struct CacheKey
         {
             internal Type type;
 
