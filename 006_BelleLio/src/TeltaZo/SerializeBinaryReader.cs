@@ -5,7 +5,7 @@ using System.Drawing;
 using System.IO;
 using System.IO.Compression;
 using System.Reflection;
-using static BelleLio.ActivatorQueue;
+using static BelleLio.BinaryFormat;
 
 namespace TeltaZo
 {
@@ -651,27 +651,27 @@ namespace TeltaZo
 
         private object ReadValue(BinaryReader reader)
         {
-            switch ((DiskSite)reader.ReadByte())
+            switch ((ValueMarker)reader.ReadByte())
             {
-                case DiskSite.BoolValue:
+                case ValueMarker.BoolValue:
                     return reader.ReadBoolean();
-                case DiskSite.IntValue:
+                case ValueMarker.IntValue:
                     return reader.ReadInt32();
-                case DiskSite.LongValue:
+                case ValueMarker.LongValue:
                     return reader.ReadInt64();
-                case DiskSite.FloatValue:
+                case ValueMarker.FloatValue:
                     return reader.ReadSingle();
-                case DiskSite.DoubleValue:
+                case ValueMarker.DoubleValue:
                     return reader.ReadDouble();
-                case DiskSite.DecimalValue:
+                case ValueMarker.DecimalValue:
                     return reader.ReadDecimal();
-                case DiskSite.StringValue:
+                case ValueMarker.StringValue:
                     return reader.ReadString();
-                case DiskSite.PointValue:
+                case ValueMarker.PointValue:
                     return new Point(reader.ReadInt32(), reader.ReadInt32());
-                case DiskSite.RectangleValue:
+                case ValueMarker.RectangleValue:
                     return new Rectangle(reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32());
-                case DiskSite.DoubleArrayValue:
+                case ValueMarker.DoubleArrayValue:
                     {
                         int num2 = reader.ReadInt32();
                         double[] array2 = new double[num2];
@@ -689,31 +689,31 @@ namespace TeltaZo
         private Node ReadNode(BinaryReader reader)
         {
             Node node = new Node();
-            BookmarkToken bookmarkToken;
-            while ((bookmarkToken = ReadToken(reader)) != BookmarkToken.EndElement)
+            NodeToken nodeToken;
+            while ((nodeToken = ReadToken(reader)) != NodeToken.EndElement)
             {
-                switch (bookmarkToken)
+                switch (nodeToken)
                 {
-                    case BookmarkToken.ElementName:
+                    case NodeToken.ElementName:
                         node.Name = stringTable[reader.ReadInt32()];
                         break;
-                    case BookmarkToken.PropertyName:
+                    case NodeToken.PropertyName:
                         {
                             NodeAttribute nodeAttribute = ReadNodeAttribute();
                             node.Attributes[nodeAttribute.Name] = nodeAttribute;
                             break;
                         }
-                    case BookmarkToken.NodeValue:
+                    case NodeToken.NodeValue:
                         node.Content = reader.ReadString();
                         break;
-                    case BookmarkToken.PropertyNode:
+                    case NodeToken.PropertyNode:
                         node.Nodes.Add(new Node
                         {
                             Name = reader.ReadString(),
                             Content = reader.ReadString()
                         });
                         break;
-                    case BookmarkToken.BeginElement:
+                    case NodeToken.BeginElement:
                         node.Nodes.Add(ReadNode(reader));
                         break;
                     default:
@@ -737,9 +737,9 @@ namespace TeltaZo
             }
         }
 
-        private static BookmarkToken ReadToken(BinaryReader reader)
+        private static NodeToken ReadToken(BinaryReader reader)
         {
-            return (BookmarkToken)reader.ReadByte();
+            return (NodeToken)reader.ReadByte();
         }
 
         private static string GetTypeName(Node node)

@@ -83,7 +83,7 @@ namespace TeltaZo {
             // leaveOpen keeps the stream usable for the gzip writer that follows.
             using (BinaryWriter header = new BinaryWriter(stream, Encoding.Unicode, true))
             {
-                header.Write(ActivatorQueue.compressStreamFlag);
+                header.Write(BinaryFormat.compressStreamFlag);
             }
             // leaveOpen keeps the target open. Disposing the gzip stream at the end of this block
             // flushes the compressed data and its trailer.
@@ -174,7 +174,7 @@ namespace TeltaZo {
             }
             // Property layout is: PropertyName token, index of the name in the string table, then
             // a typed value.
-            writer.Write((byte)ActivatorQueue.BookmarkToken.PropertyName);
+            writer.Write((byte)BinaryFormat.NodeToken.PropertyName);
             writer.Write(this.GetStringIndex(name));
             // Types WriteValue can handle are encoded directly. Everything else needs the member's
             // native serializer flag.
@@ -188,7 +188,7 @@ namespace TeltaZo {
                     if (ReflectUti.Attribute<SerializeAttribute>(mi).nativeSerializer)
                     {
                         // The natively serialized form is stored as a plain string value.
-                        writer.Write((byte)ActivatorQueue.DiskSite.StringValue);
+                        writer.Write((byte)BinaryFormat.ValueMarker.StringValue);
                         writer.Write(ReflectUti.Serialize(value));
                         return true;
                     }
@@ -207,12 +207,12 @@ namespace TeltaZo {
         }
         public void WriteContent(string content)
         {
-            writer.Write((byte)ActivatorQueue.BookmarkToken.NodeValue);
+            writer.Write((byte)BinaryFormat.NodeToken.NodeValue);
             writer.Write(content);
         }
         public void WriteContent(string name, string content)
         {
-            writer.Write((byte)ActivatorQueue.BookmarkToken.PropertyNode);
+            writer.Write((byte)BinaryFormat.NodeToken.PropertyNode);
             writer.Write(name);
             writer.Write(content);
         }
@@ -331,22 +331,22 @@ namespace TeltaZo {
         /// </summary>
         long BeginElement(string name, object value)
         {
-            this.writer.Write((byte)ActivatorQueue.BookmarkToken.BeginElement);
+            this.writer.Write((byte)BinaryFormat.NodeToken.BeginElement);
             if (!StringUti.IsNull(name))
             {
-                this.writer.Write((byte)ActivatorQueue.BookmarkToken.ElementName);
+                this.writer.Write((byte)BinaryFormat.NodeToken.ElementName);
                 this.writer.Write(this.GetStringIndex(name));
             }
             return this.buffer.Position;
         }
         void EndElement()
         {
-            this.writer.Write((byte)ActivatorQueue.BookmarkToken.EndElement);
+            this.writer.Write((byte)BinaryFormat.NodeToken.EndElement);
         }
 
         /// <summary>
         /// This returns false for types it cannot encode, leaving the decision to the caller. Each
-        /// encoded value is a one-byte DiskSite marker followed by its payload.
+        /// encoded value is a one-byte ValueMarker marker followed by its payload.
         /// </summary>
         bool WriteValue(object value)
         {
@@ -355,45 +355,45 @@ namespace TeltaZo {
             var type = value.GetType();
             if (type == typeof(bool))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.BoolValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.BoolValue);
                 this.writer.Write((bool)value);
                 return true;
             }
 
             if (type == typeof(int))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.IntValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.IntValue);
                 this.writer.Write((int)value);
                 return true;
             }
             if (type == typeof(long))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.LongValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.LongValue);
                 this.writer.Write((long)value);
                 return true;
             }
             if (type == typeof(float))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.FloatValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.FloatValue);
                 this.writer.Write((float)value);
                 return true;
             }
             if (type == typeof(double))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.DoubleValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.DoubleValue);
                 this.writer.Write((double)value);
                 return true;
             }
             if (type == typeof(decimal))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.DecimalValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.DecimalValue);
                 this.writer.Write((decimal)value);
                 return true;
             }
 
             if (type == typeof(string))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.StringValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.StringValue);
                 this.writer.Write((string)value);
                 return true;
             }
@@ -402,13 +402,13 @@ namespace TeltaZo {
             // not tell it apart from long or TimeSpan. The original Kind is not kept.
             if (type == typeof(DateTime))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.LongValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.LongValue);
                 this.writer.Write(((DateTime)value).ToUniversalTime().Ticks);
                 return true;
             }
             if (type == typeof(TimeSpan))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.LongValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.LongValue);
                 this.writer.Write(((TimeSpan)value).Ticks);
                 return true;
             }
@@ -420,7 +420,7 @@ namespace TeltaZo {
                 if (!StringUti.IsNull(str))
                 {
 
-                    this.writer.Write((byte)ActivatorQueue.DiskSite.IntValue);
+                    this.writer.Write((byte)BinaryFormat.ValueMarker.IntValue);
                     this.writer.Write(this.GetStringIndex(str));
                     return true;
                 }
@@ -429,28 +429,28 @@ namespace TeltaZo {
             // Color is stored as a 32-bit ARGB int, so the color name is not kept.
             if (type == typeof(Color))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.IntValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.IntValue);
                 this.writer.Write(((Color)value).ToArgb());
                 return true;
             }
             // This is checked only after the built-in types, so those keep their own encodings.
             if (DaltaraUti.HasInterface(type, typeof(ISerializableAsValue)))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.StringValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.StringValue);
                 this.writer.Write(((ISerializableAsValue)value).SerializableValue);
                 return true;
             }
 
             if (type == typeof(Point))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.PointValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.PointValue);
                 this.writer.Write(((Point)value).X);
                 this.writer.Write(((Point)value).Y);
                 return true;
             }
             if (type == typeof(Rectangle))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.RectangleValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.RectangleValue);
                 this.writer.Write(((Rectangle)value).X);
                 this.writer.Write(((Rectangle)value).Y);
                 this.writer.Write(((Rectangle)value).Width);
@@ -461,7 +461,7 @@ namespace TeltaZo {
             // 1 + 4 + 24 = 29 bytes.
             if (type == typeof(double[]))
             {
-                this.writer.Write((byte)ActivatorQueue.DiskSite.DoubleArrayValue);
+                this.writer.Write((byte)BinaryFormat.ValueMarker.DoubleArrayValue);
                 double[] array = (double[])value;
                 this.writer.Write(array.Length);
                 foreach (double item in array)

@@ -2,7 +2,7 @@ using System.Text;
 
 namespace BelleLio
 {
-    internal static class ActivatorQueue
+    internal static class BinaryFormat
     {
         /// <summary>
         /// This value is the first 4 bytes of every output, written outside the compression.
@@ -14,7 +14,7 @@ namespace BelleLio
         /// These values are part of the stored format. Renumbering them makes existing data
         /// unreadable.
         /// </summary>
-        internal enum BookmarkToken
+        internal enum NodeToken
         {
             BeginElement = 0,
             EndElement = 1,
@@ -27,7 +27,7 @@ namespace BelleLio
         /// These are the one-byte type markers written before each value. They are also part of the
         /// stored format.
         /// </summary>
-        internal enum DiskSite
+        internal enum ValueMarker
         {
             BoolValue = 0,
             IntValue = 1,
