@@ -102,8 +102,8 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
         Read( cd.Name, o ) ;}
 
         public       IEnumerable<SerializableChildDef>  Children { get {
-            ActionContext   actionContext   = new ActionContext();
-            actionContext.Reader = this ;
+            JSonChildDef    childDef        = new JSonChildDef();
+            childDef.Reader = this ;
             object          oldCurrent      = current;
             object          o               = current;
             FieldInfo[]     mia             = current.GetType().GetFields( BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance ) ;
@@ -119,17 +119,17 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
                             Type    type                = de.Value.GetType();
                             bool    isAttribute         = Serializer.IsAttribute( type )    ;
                             if ( isAttribute          ) { continue; }
-                            actionContext.Name      = de.Key;
-                            yield return            actionContext ;
+                            childDef.Name           = de.Key;
+                            yield return            childDef ;
                             }
                         }
                     continue;
                     }
                 if (    mi.FieldType    == typeof( DynamicJsonObject )
                 ||      mi.FieldType    == typeof( DynamicJsonArray  ) ) {
-                    actionContext.Name  = mi.Name ;
+                    childDef.Name  = mi.Name ;
                     current        = mi.GetValue( o );
-                    yield return actionContext ;
+                    yield return childDef ;
                     }
                 }
             current                 = oldCurrent      ;

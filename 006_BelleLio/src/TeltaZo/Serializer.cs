@@ -57,7 +57,7 @@ namespace TeltaZo
         return true;
       if (type == Type.GetTypeFromHandle(BelleLio.AssemblyConverter.GetTypeHandle()))
         return true;
-      return BelleLio.FormLoader.IsSupportedType(type);
+      return BelleLio.DoubleArrayConverter.IsSupportedType(type);
     }
 
     public static void ReadProperties(this ISerializable obj, ISerializerReader reader)

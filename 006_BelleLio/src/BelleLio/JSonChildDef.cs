@@ -3,9 +3,9 @@ namespace BelleLio
 	/// <summary>
 	/// Adds no members; its serialized form comes entirely from SerializableChildDef.
 	/// </summary>
-	internal class ActionContext : TeltaZo.SerializableChildDef
+	internal class JSonChildDef : TeltaZo.SerializableChildDef
 	{
-		public ActionContext()
+		public JSonChildDef()
 		{   
 		}
 	}

@@ -5,7 +5,7 @@ using TeltaZo;
 
 namespace BelleLio
 {
-  static class FormLoader
+  static class DoubleArrayConverter
   {
     public static bool IsSupportedType(System.Type type)
     {
