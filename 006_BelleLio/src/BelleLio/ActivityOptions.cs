@@ -3,11 +3,11 @@ namespace BelleLio
 	internal sealed class ActivityOptions
 	{
 		/// <summary>
-		/// Sets type and name to null and trim to false.
+		/// Sets type and name to null and ignoreCase to false.
 		/// </summary>
-		internal static void Reset(ref StubContext value)
+		internal static void Reset(ref EnumNameKey value)
 		{
-			value = default(StubContext);
+			value = default(EnumNameKey);
 		}
 	}
 }

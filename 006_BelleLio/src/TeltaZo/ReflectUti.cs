@@ -33,7 +33,7 @@ namespace TeltaZo
         /// Ottimizza ricerca attributi
         static Dictionary<Type, object> attributeCache = new Dictionary<Type, object>();
 
-        static Dictionary<StubContext, object> enumNameCache = new Dictionary<StubContext, object>();
+        static Dictionary<EnumNameKey, object> enumNameCache = new Dictionary<EnumNameKey, object>();
 
         static HashSet<string> registeredAssemblies = new HashSet<string>();
 
@@ -1412,7 +1412,7 @@ namespace TeltaZo
             if (ignoreCase)
                 text = text.ToLower();
 
-            StubContext key = new StubContext { type = type, name = text, trim = ignoreCase };
+            EnumNameKey key = new EnumNameKey { type = type, name = text, ignoreCase = ignoreCase };
 
             object o;
             lock (enumNameCache)

@@ -3,10 +3,10 @@ namespace BelleLio
 	/// <summary>
 	/// A mutable value type, so each copy changes independently of the original.
 	/// </summary>
-	internal struct StubContext
+	internal struct EnumNameKey
 	{
 		public System.Type type;
 		public string name;
-		public bool trim;
+		public bool ignoreCase;
 	}
 }
