@@ -1253,7 +1253,7 @@ namespace TeltaZo
 					{
 						var r = ri.GetField(fieldName);
 						if (fieldName.Equals("Id", StringComparison.CurrentCultureIgnoreCase))
-							DomainService.Record.SetValue(info, o, r);
+							UnboundDataInterface.Record.SetValue(info, o, r);
 						else
 						{
 							object r1 = r;
@@ -1262,11 +1262,11 @@ namespace TeltaZo
 								if (ReflectUti.FieldType(info) == typeof(Color))
 									r1 = GetValueAsColor(r1);
 								object r2 = ReflectUti.FieldType(info).IsAssignableFrom(r1.GetType()) ? MathUti.ScaleValue(r1, ReflectUti.Attribute<ScaleAttribute>(info), vScale, true) : null;
-								DomainService.Record.SetValue(info, o, r2);
+								UnboundDataInterface.Record.SetValue(info, o, r2);
 							}
 						}
 					}
-					else if (!DomainService.IsSimpleType(ReflectUti.FieldType(info)))
+					else if (!UnboundDataInterface.IsSimpleType(ReflectUti.FieldType(info)))
 					{
 						// Se c'e' un Serialize, va trattata come una sotto funzione!
 						if (ReflectUti.HasAttribute<SerializeAttribute>(info))
@@ -1286,7 +1286,7 @@ namespace TeltaZo
 				if (id == 0 || Defs.IsNull(id))
 					id = ReflectUti.GetValue<int>(obj, IDName);
 			}
-			using (DomainService Q = new DomainService(tableName, connection))
+			using (UnboundDataInterface Q = new UnboundDataInterface(tableName, connection))
 			{
 				var record = Q.GetRecord(null);
 				SaveOnDb(record, obj, dt, null, vScale, preferSerialize);
@@ -1294,7 +1294,7 @@ namespace TeltaZo
 			}
 		}
 
-		private static void SaveOnDb(DomainService.Record record, object o, DataTable dt, string Preffix, Dictionary<object, double> vScale = null, bool preferSerialize = false)
+		private static void SaveOnDb(UnboundDataInterface.Record record, object o, DataTable dt, string Preffix, Dictionary<object, double> vScale = null, bool preferSerialize = false)
 		{
 			if (o == null)
 				return;
@@ -1304,7 +1304,7 @@ namespace TeltaZo
 					var fieldName = ReflectUti.Name(info, Preffix, true, preferSerialize);
 					if (fieldName.Equals("Id", StringComparison.CurrentCultureIgnoreCase))
 						continue;
-					if (!ReflectUti.HasAttribute<NoSerializeAttribute>(info) && DomainService.IsSimpleType(ReflectUti.FieldType(info)))
+					if (!ReflectUti.HasAttribute<NoSerializeAttribute>(info) && UnboundDataInterface.IsSimpleType(ReflectUti.FieldType(info)))
 					{
 						if ((ReflectUti.HasAttribute<VisibleAttribute>(info) && !ReflectUti.Attribute<VisibleAttribute>(info).visible) || !dt.Columns.Contains(fieldName))
 							continue;
@@ -1323,7 +1323,7 @@ namespace TeltaZo
 						continue;
 					}
 					// Se c'è un Serialize, va trattata come una sotto funzione!
-					if (!DomainService.IsSimpleType(ReflectUti.FieldType(info)))
+					if (!UnboundDataInterface.IsSimpleType(ReflectUti.FieldType(info)))
 					{
 						if (ReflectUti.HasAttribute<SerializeAttribute>(info))
 							SaveOnDb(record, ReflectUti.GetValue(info, o), dt, fieldName, vScale, false);

@@ -6,14 +6,14 @@ namespace BelleLio
     /// <summary>
     /// A table wrapper whose record options type has no members.
     /// </summary>
-    internal class DomainService : TeltaZo.DataInterfaceBase<DomainService.TemplateOptions>
+    internal class UnboundDataInterface : TeltaZo.DataInterfaceBase<UnboundDataInterface.NoControl>
     {
-        public DomainService(string tableName, DbConnection connection)
+        public UnboundDataInterface(string tableName, DbConnection connection)
             : base(tableName, null, null, connection)
         {
         }
 
-        public DomainService(string tableName, string filter, DbConnection connection) 
+        public UnboundDataInterface(string tableName, string filter, DbConnection connection) 
             : base(tableName, filter, null, connection)
         {
         }
@@ -31,13 +31,13 @@ namespace BelleLio
         /// <summary>
         /// Loads the schema first, then returns an empty field map.
         /// </summary>
-        private Dictionary<string, TeltaZo.DataInterfaceBase<DomainService.TemplateOptions>.FieldInfo> BuildFields(object parent = null)
+        private Dictionary<string, TeltaZo.DataInterfaceBase<UnboundDataInterface.NoControl>.FieldInfo> BuildFields(object parent = null)
         {
             MakeSchema(parent);
-            return new Dictionary<string, TeltaZo.DataInterfaceBase<DomainService.TemplateOptions>.FieldInfo>();
+            return new Dictionary<string, TeltaZo.DataInterfaceBase<UnboundDataInterface.NoControl>.FieldInfo>();
         }
 
-        public class TemplateOptions
+        public class NoControl
         {
         }
     }
