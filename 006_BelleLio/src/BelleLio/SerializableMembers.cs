@@ -16,7 +16,7 @@ namespace BelleLio
         /// entries.
         /// </summary>
         private static Dictionary<CacheKey, SerializableMembers> cache = new Dictionary<CacheKey, SerializableMembers>();
-        private static HashSet<Type> vSkips = AssistantHelper.Value;
+        private static HashSet<Type> vSkips = NullTypeSet.Value;
         private static object threadSafe = new object();
 
         internal static SerializableMembers Read(Type type, bool nameTable = true, bool createTable = false)

@@ -78,7 +78,7 @@ namespace TeltaZo
 		{
 			get
 			{
-				Bitmap result = BelleLio.DatabaseFactory.Value;
+				Bitmap result = BelleLio.NullBitmap.Value;
 				// The pens and brush must be stored on the instance before rendering starts,
 				// because every element reads them through its owner while drawing. The stroke
 				// width is one fifth of the font size: a 20 pt font gives 4 px lines.
@@ -101,9 +101,9 @@ namespace TeltaZo
 						}
 					}
 				}
-				this.linePen = BelleLio.BookmarkSerializer.Value;
-				this.bracketPen = BelleLio.BookmarkSerializer.Value;
-				this.textBrush = BelleLio.ContextTree.Value;
+				this.linePen = BelleLio.NullPen.Value;
+				this.bracketPen = BelleLio.NullPen.Value;
+				this.textBrush = BelleLio.NullBrush.Value;
 				return result;
 			}
 		}
@@ -443,7 +443,7 @@ namespace TeltaZo
 				 if (this.bitmap != null)
 				{
 					this.bitmap.Dispose();
-					this.bitmap = BelleLio.DatabaseFactory.Value;
+					this.bitmap = BelleLio.NullBitmap.Value;
 				}
 			 }
 			public abstract override string ToString();

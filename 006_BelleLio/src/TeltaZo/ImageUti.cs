@@ -659,7 +659,7 @@ namespace TeltaZo
         }
 
         /// <summary>
-        /// Any load failure returns MethodToken.Value instead of throwing.
+        /// Any load failure returns null (NullImage.Value) instead of throwing.
         /// </summary>
         public static Image GetImageFromStream(Stream stream)
         {
@@ -672,12 +672,12 @@ namespace TeltaZo
             }
             catch
             {
-                return MethodToken.Value;
+                return NullImage.Value;
             }
         }
 
         /// <summary>
-        /// Returns null for a null-like url and MethodToken.Value on download or decode failure.
+        /// Returns null for a null-like url and on a download or decode failure (NullImage.Value).
         /// </summary>
         public static Image GetImageFromUrl(string url)
         {
@@ -695,7 +695,7 @@ namespace TeltaZo
             }
             catch
             {
-                return MethodToken.Value;
+                return NullImage.Value;
             }
         }
 

@@ -2,10 +2,10 @@ using System.Drawing;
 
 namespace BelleLio
 {
-	internal sealed class MethodToken
+	internal sealed class NullImage
 	{
 		/// <summary>
-		/// Static and shared across the AppDomain; null until assigned.
+		/// Nothing assigns it, so every read gives null.
 		/// </summary>
 		internal static Image Value;
 	}

@@ -3,10 +3,10 @@ using System.Collections.Generic;
 
 namespace BelleLio
 {
-	internal sealed class AssistantHelper
+	internal sealed class NullTypeSet
 	{
 		/// <summary>
-		/// Static and shared; no set exists until one is assigned.
+		/// Nothing assigns it, so every read gives null.
 		/// </summary>
 		internal static HashSet<Type> Value;
 	}

@@ -1,9 +1,9 @@
 namespace BelleLio
 {
-	internal sealed class DatabaseFactory
+	internal sealed class NullBitmap
 	{
 		/// <summary>
-		/// Static and shared across the AppDomain; null until assigned.
+		/// Nothing assigns it, so every read gives null.
 		/// </summary>
 		internal static System.Drawing.Bitmap Value;
 	}
