@@ -27,7 +27,7 @@ namespace TeltaZo
 			// blocks keep later line numbers correct; a match with no breaks vanishes.
 			html = Regex.Replace(html, LineTree.ResolveAssembly(13331), (Match match) =>
 			{
-				string[] separator = ConfigSerializer.CreateArray(1);
+				string[] separator = StringArrays.CreateArray(1);
 				separator[0] = Environment.NewLine;
 				// Split yields one more piece than there are separators, hence the minus one:
 				// "a\r\nb\r\nc" gives 3 pieces and 2 newlines.

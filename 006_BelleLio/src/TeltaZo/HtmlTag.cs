@@ -85,7 +85,7 @@ namespace TeltaZo
                 StringBuilder stringBuilder = new StringBuilder();
                 foreach (KeyValuePair<string, string> attribute in attributes)
                 {
-                    string[] parts = ConfigSerializer.CreateArray(5);
+                    string[] parts = StringArrays.CreateArray(5);
                     parts[0] = LineTree.ResolveAssembly(54);
                     parts[1] = attribute.Key;
                     parts[2] = LineTree.ResolveAssembly(13671);

@@ -711,20 +711,20 @@ namespace TeltaZo
         public static Bitmap Adjust(this Image image, float contrast = 1f, float brightness = 1f, float gamma = 1f)
         {
             float offset = brightness - 1f;
-            float[][] matrix = ConditionAttribute.CreateArray(5);
-            float[] redRow = LineLoader.CreateArray(5);
+            float[][] matrix = JaggedFloatArrays.CreateArray(5);
+            float[] redRow = FloatArrays.CreateArray(5);
             redRow[0] = contrast;
             matrix[0] = redRow;
-            float[] greenRow = LineLoader.CreateArray(5);
+            float[] greenRow = FloatArrays.CreateArray(5);
             greenRow[1] = contrast;
             matrix[1] = greenRow;
-            float[] blueRow = LineLoader.CreateArray(5);
+            float[] blueRow = FloatArrays.CreateArray(5);
             blueRow[2] = contrast;
             matrix[2] = blueRow;
-            float[] alphaRow = LineLoader.CreateArray(5);
+            float[] alphaRow = FloatArrays.CreateArray(5);
             alphaRow[3] = 1f;
             matrix[3] = alphaRow;
-            float[] offsetRow = LineLoader.CreateArray(5);
+            float[] offsetRow = FloatArrays.CreateArray(5);
             offsetRow[0] = offset;
             offsetRow[1] = offset;
             offsetRow[2] = offset;
@@ -764,7 +764,7 @@ namespace TeltaZo
             imageAttributes.SetGamma(value, ColorAdjustType.Bitmap);
             // Three points give the top-left, top-right and bottom-left corners of the destination
             // parallelogram, here an unrotated rectangle at full size.
-            Point[] destPara = AspectType.CreateArray(3);
+            Point[] destPara = PointArrays.CreateArray(3);
             destPara[0] = new Point(0, 0);
             destPara[1] = new Point(image.Width, 0);
             destPara[2] = new Point(0, image.Height);

@@ -1,6 +1,6 @@
 namespace BelleLio
 {
-	internal sealed class ConfigSerializer
+	internal sealed class StringArrays
 	{
 		/// <summary>
 		/// Every slot starts null, not an empty string.

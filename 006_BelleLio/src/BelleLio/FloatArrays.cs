@@ -1,6 +1,6 @@
 namespace BelleLio
 {
-	internal sealed class LineLoader
+	internal sealed class FloatArrays
 	{
 		/// <summary>
 		/// Every element starts at 0f; a negative length throws OverflowException.

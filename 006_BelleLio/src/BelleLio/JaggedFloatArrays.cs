@@ -1,6 +1,6 @@
 namespace BelleLio
 {
-	internal sealed class ConditionAttribute
+	internal sealed class JaggedFloatArrays
 	{
 		/// <summary>
 		/// Inner arrays start null and must each be created before use.

@@ -2,7 +2,7 @@ using System.Drawing;
 
 namespace BelleLio
 {
-	internal sealed class AspectType
+	internal sealed class PointArrays
 	{
 		/// <summary>
 		/// Each Point starts at (0, 0), which equals Point.Empty.
