@@ -32,8 +32,8 @@ namespace BelleLio
                         if (vSkips == null)
                         {
                             vSkips = new HashSet<Type>();
-                            var ignore1 = vSkips.Add(Type.GetTypeFromHandle(VectorEditor.GetTypeHandle()));
-                            var ignore2 = vSkips.Add(Type.GetTypeFromHandle(PageDictionary.GetTypeHandle()));
+                            var ignore1 = vSkips.Add(Type.GetTypeFromHandle(ObjectTypeHandle.GetTypeHandle()));
+                            var ignore2 = vSkips.Add(Type.GetTypeFromHandle(MarshalByRefObjectTypeHandle.GetTypeHandle()));
                         }
 
                         data = new SerializableMembers();
@@ -41,7 +41,7 @@ namespace BelleLio
 
                         // Walks from the given type up through base types, stopping at the skip
                         // set, so derived members come before base members.
-                        for (var t = type; t != null && t != Type.GetTypeFromHandle(VectorEditor.GetTypeHandle()) && !vSkips.Contains(t); t = t.BaseType)
+                        for (var t = type; t != null && t != Type.GetTypeFromHandle(ObjectTypeHandle.GetTypeHandle()) && !vSkips.Contains(t); t = t.BaseType)
                         {
                             // Members lacking a SerializeAttribute sort as order 0; OrderBy is
                             // stable, so ties keep enumeration order.

@@ -117,7 +117,7 @@ namespace TeltaZo
             AddType("CraDataSet_Db", typeof(long));
             AddType("CraDataSet_Str", typeof(string));
 
-            Type extraType = Type.GetTypeFromHandle(PluginService.GetTypeHandle());
+            Type extraType = Type.GetTypeFromHandle(BoolTypeHandle.GetTypeHandle());
 
             AddType(typeof(int).Name, typeof(int));
             AddType(typeof(long).Name, typeof(long));
@@ -1538,7 +1538,7 @@ namespace TeltaZo
             HashSet<Type> ends = new HashSet<Type>();
 
             ends.Add(typeof(object));
-            ends.Add(Type.GetTypeFromHandle(PageDictionary.GetTypeHandle()));
+            ends.Add(Type.GetTypeFromHandle(MarshalByRefObjectTypeHandle.GetTypeHandle()));
 
             var type = o1.GetType();
 
@@ -1597,7 +1597,7 @@ namespace TeltaZo
                 {
                     if (!state.saveAllNames && sa == null)
                     {
-                        if (!otype.HasInterface(Type.GetTypeFromHandle(TreeNodeType.GetTypeHandle())))
+                        if (!otype.HasInterface(Type.GetTypeFromHandle(SerializableInterfaceHandle.GetTypeHandle())))
                             return;
                     }
                 }
@@ -1691,7 +1691,7 @@ namespace TeltaZo
             if (!state.saveAllNames
                 && sa == null)
             {
-                if (!otype.HasInterface(Type.GetTypeFromHandle(TreeNodeType.GetTypeHandle())))
+                if (!otype.HasInterface(Type.GetTypeFromHandle(SerializableInterfaceHandle.GetTypeHandle())))
                     return;
             }
 

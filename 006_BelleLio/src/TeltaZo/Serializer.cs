@@ -51,11 +51,11 @@ namespace TeltaZo
         return true;
       if (type == typeof(Color))
         return true;
-      if (DaltaraUti.HasInterface(type, Type.GetTypeFromHandle(EditorConverter.GetTypeHandle())))
+      if (DaltaraUti.HasInterface(type, Type.GetTypeFromHandle(SerializableAsValueInterfaceHandle.GetTypeHandle())))
         return true;
-      if (type == Type.GetTypeFromHandle(BelleLio.MethodTable.GetTypeHandle()))
+      if (type == Type.GetTypeFromHandle(BelleLio.PointTypeHandle.GetTypeHandle()))
         return true;
-      if (type == Type.GetTypeFromHandle(BelleLio.AssemblyConverter.GetTypeHandle()))
+      if (type == Type.GetTypeFromHandle(BelleLio.RectangleTypeHandle.GetTypeHandle()))
         return true;
       return BelleLio.DoubleArrayConverter.IsSupportedType(type);
     }

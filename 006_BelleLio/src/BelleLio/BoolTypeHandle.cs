@@ -1,6 +1,6 @@
 namespace BelleLio
 {
-	internal sealed class PluginService
+	internal sealed class BoolTypeHandle
 	{
 		internal static System.RuntimeTypeHandle GetTypeHandle()
 		{

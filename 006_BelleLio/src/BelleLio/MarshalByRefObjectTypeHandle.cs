@@ -1,6 +1,6 @@
 namespace BelleLio
 {
-	internal sealed class PageDictionary
+	internal sealed class MarshalByRefObjectTypeHandle
 	{
 		/// <summary>
 		/// Returns the MarshalByRefObject handle, the same value on every call.

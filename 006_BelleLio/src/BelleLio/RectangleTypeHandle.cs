@@ -2,14 +2,14 @@ using System.Drawing;
 
 namespace BelleLio
 {
-	internal sealed class MethodTable
+	internal sealed class RectangleTypeHandle
 	{
 		/// <summary>
-		/// Returns the Point handle, the same value on every call.
+		/// Returns the Rectangle handle, the same value on every call.
 		/// </summary>
 		internal static System.RuntimeTypeHandle GetTypeHandle()
 		{
-			return typeof(Point).TypeHandle;
+			return typeof(Rectangle).TypeHandle;
 		}
 	}
 }

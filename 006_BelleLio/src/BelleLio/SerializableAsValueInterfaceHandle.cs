@@ -2,7 +2,7 @@ using TeltaZo;
 
 namespace BelleLio
 {
-	internal sealed class EditorConverter
+	internal sealed class SerializableAsValueInterfaceHandle
 	{
 		/// <summary>
 		/// Returns the ISerializableAsValue interface handle, the same on every call.

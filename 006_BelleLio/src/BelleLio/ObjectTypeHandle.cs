@@ -1,6 +1,6 @@
 namespace BelleLio
 {
-	internal sealed class VectorEditor
+	internal sealed class ObjectTypeHandle
 	{
 		/// <summary>
 		/// Returns the object handle, the root of every reference type.

@@ -2,14 +2,14 @@ using System.Drawing;
 
 namespace BelleLio
 {
-	internal sealed class AssemblyConverter
+	internal sealed class PointTypeHandle
 	{
 		/// <summary>
-		/// Returns the Rectangle handle, the same value on every call.
+		/// Returns the Point handle, the same value on every call.
 		/// </summary>
 		internal static System.RuntimeTypeHandle GetTypeHandle()
 		{
-			return typeof(Rectangle).TypeHandle;
+			return typeof(Point).TypeHandle;
 		}
 	}
 }

@@ -2,7 +2,7 @@ using TeltaZo;
 
 namespace BelleLio
 {
-	internal sealed class TreeNodeType
+	internal sealed class SerializableInterfaceHandle
 	{
 		/// <summary>
 		/// Returns the ISerializable handle from the TeltaZo namespace import.
