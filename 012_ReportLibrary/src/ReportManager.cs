@@ -535,7 +535,7 @@ namespace ReportLibrary
                         // and [2] a flag choosing between the two limit-state labels.
                         LimitState Sls = (LimitState)o[0];
                         int step = (int)o[1];
-                        AnStep ansdas = new AnStep(_model);
+                        AnStep anStep = new AnStep(_model);
                         // With no limit state, CurrentAn and FileName are left as they were, and
                         // the header is still built from the unconfigured step.
                         if (Sls != null)
@@ -543,35 +543,35 @@ namespace ReportLibrary
                             // This runs on frmTab2's worker thread: the step is loaded without
                             // moving the curve's point, an order to the UI thread (UIOrders.AddOrder)
                             // that would wait for the UI thread, itself waiting for this thread.
-                            ansdas.SetTo(Sls.POvr.AUStatic.ForceAnalysis, step, filter, false);
-                            _model.CurrentAn = ansdas;
+                            anStep.SetTo(Sls.POvr.AUStatic.ForceAnalysis, step, filter, false);
+                            _model.CurrentAn = anStep;
                             if (Sls.Name != "")
                             {
                                 if ((bool)o[2] == true)
                                 {
-                                    ansdas.SetLimitStateInfo(Language.GetFromDictionary("frmGenerateReport", "frmGenerateReport_Msg015") + Sls.Name);
+                                    anStep.SetLimitStateInfo(Language.GetFromDictionary("frmGenerateReport", "frmGenerateReport_Msg015") + Sls.Name);
                                 }
                                 else
                                 {
-                                    ansdas.SetLimitStateInfo(Language.GetFromDictionary("frmGenerateReport", "frmGenerateReport_Msg016") + Sls.Name);
+                                    anStep.SetLimitStateInfo(Language.GetFromDictionary("frmGenerateReport", "frmGenerateReport_Msg016") + Sls.Name);
                                 }
                             }
                             if (OneFileForAnStep == true)
                             {
-                                FileName = SetFileName(ansdas, FBD, FilterIndex);
+                                FileName = SetFileName(anStep, FBD, FilterIndex);
                             }
                         }
                         // "ANSTEPNAME" is removed and added again for each analysis, because Add
                         // would throw on the key left by the previous one. This needs _dict to be
                         // non-null, which only the two-argument constructor ensures.
-                        if (ansdas != null && _dict.ContainsKey("ANSTEPNAME") == false)
+                        if (anStep != null && _dict.ContainsKey("ANSTEPNAME") == false)
                         {
-                            _dict.Add("ANSTEPNAME", GetAnalysisHeader(ansdas));
+                            _dict.Add("ANSTEPNAME", GetAnalysisHeader(anStep));
                         }
-                        else if (ansdas != null)
+                        else if (anStep != null)
                         {
                             _dict.Remove("ANSTEPNAME");
-                            _dict.Add("ANSTEPNAME", GetAnalysisHeader(ansdas));
+                            _dict.Add("ANSTEPNAME", GetAnalysisHeader(anStep));
                         }
                         foreach (ReportTableEnum tab in tabsSelected)
                         {
