@@ -666,7 +666,7 @@ Public Class ReinforceDamageOperations
         ' depth is always False, so this branch runs for mesh conditioners and for regular fills.
         If (rg.IsMeshConditioner And Not depth) Or rg.IsFillRegular Then
             Dim fontDescription2 As Font = New Font("Segoe UI", 10)
-            Dim Dranstrs As SolidBrush = New SolidBrush(Color.Black)
+            Dim textBrush As SolidBrush = New SolidBrush(Color.Black)
             Dim b1 As SolidBrush = New SolidBrush(Color.White)
             Dim scale As Single = 1.0F
             Dim height As Single = fontDescription2.Height / ScaleFactor
@@ -688,7 +688,7 @@ Public Class ReinforceDamageOperations
                     ' upright at a fixed pixel size. For that reason the text coordinates are
                     ' multiplied by ScaleFactor and y is negated.
                     gr.ScaleTransform(scale * 1 / ScaleFactor, -1.0F / ScaleFactor, Drawing2D.MatrixOrder.Prepend)
-                    gr.DrawString(rg.OverridingFeatures.Material.Name, fontDescription2, Dranstrs, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
+                    gr.DrawString(rg.OverridingFeatures.Material.Name, fontDescription2, textBrush, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
                     ' The saved transform is restored before the frame and icon are drawn, because
                     ' those use model coordinates.
                     gr.Transform = transf
@@ -699,7 +699,7 @@ Public Class ReinforceDamageOperations
                 End If
                 If rg.OverridingFeatures.OverrideThickness Then
                     gr.ScaleTransform(scale * 1 / ScaleFactor, -1.0F / ScaleFactor, Drawing2D.MatrixOrder.Prepend)
-                    gr.DrawString(UtilBase.FormatStd(rg.OverridingFeatures.Thickness) & " cm", fontDescription2, Dranstrs, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
+                    gr.DrawString(UtilBase.FormatStd(rg.OverridingFeatures.Thickness) & " cm", fontDescription2, textBrush, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
                     gr.Transform = transf
                     gr.DrawRectangle(PENCONTOUR, rg.UpLeft().x + intersp, position, height2, height)
                     gr.DrawImage(My.Resources.Resources.sm_thickness1, rg.UpLeft().x + intersp, position, height2, height)
@@ -708,7 +708,7 @@ Public Class ReinforceDamageOperations
                 End If
                 If rg.OverridingFeatures.OverrideCAM Then
                     gr.ScaleTransform(scale * 1 / ScaleFactor, -1.0F / ScaleFactor, Drawing2D.MatrixOrder.Prepend)
-                    gr.DrawString(rg.OverridingFeatures.CAM.Name, fontDescription2, Dranstrs, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
+                    gr.DrawString(rg.OverridingFeatures.CAM.Name, fontDescription2, textBrush, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
                     gr.Transform = transf
                     gr.DrawRectangle(PENCONTOUR, rg.UpLeft().x + intersp, position, height2, height)
                     gr.DrawImage(My.Resources.Resources.sm_cam1, rg.UpLeft().x + intersp, position, height2, height)
@@ -717,7 +717,7 @@ Public Class ReinforceDamageOperations
                 End If
                 If rg.OverridingFeatures.OverrideFibers Then
                     gr.ScaleTransform(scale * 1 / ScaleFactor, -1.0F / ScaleFactor, Drawing2D.MatrixOrder.Prepend)
-                    gr.DrawString(rg.OverridingFeatures.Fibers.Name, fontDescription2, Dranstrs, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
+                    gr.DrawString(rg.OverridingFeatures.Fibers.Name, fontDescription2, textBrush, scale * ScaleFactor * (rg.UpLeft.x + intersp + height2), -ScaleFactor * (position + height / 2), sf)
                     gr.Transform = transf
                     gr.DrawRectangle(PENCONTOUR, rg.UpLeft().x + intersp, position, height2, height)
                     Select Case rg.OverridingFeatures.Fibers.ReinforceType

@@ -568,8 +568,8 @@ Public NotInheritable Class TraceOperations
         Dim font As Font = New Font("Segoe UI", 14, FontStyle.Bold, GraphicsUnit.Pixel, 0)
         Dim stringsize1 As SizeF = gr.MeasureString(strid, font, 500, BaseMain.sfCenter)
         ' The disc radius is twice the larger side of the measured label.
-        Dim esourad As Single = UtilBase.Max(stringsize1.Width, stringsize1.Height) * 2
-        gr.FillEllipse(brushid, CSng(0.5 * (pt1.x + pt2.x) - esourad), CSng(0.5 * (pt1.y + pt2.y) - esourad), 2 * esourad, 2 * esourad)
+        Dim discRadius As Single = UtilBase.Max(stringsize1.Width, stringsize1.Height) * 2
+        gr.FillEllipse(brushid, CSng(0.5 * (pt1.x + pt2.x) - discRadius), CSng(0.5 * (pt1.y + pt2.y) - discRadius), 2 * discRadius, 2 * discRadius)
 
         Dim sav As Drawing2D.Matrix = gr.Transform.Clone
         ' Prepending scale (1/s, -1/s) undoes the zoom and the y flip of the view, so text is
