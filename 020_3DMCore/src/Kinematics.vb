@@ -771,9 +771,9 @@ Public Class Kinematics
             ' Accelerazione spettrale
             If z > 0 Then
                 If model.OutOfPlaneNTC18 <> Model.OutOfPlaneNTC18Enum.A And T > period Then
-                    Dim pippo As Single
-                    pippo = Reg.SpectralValue(T, lsd, False)
-                    Total = Math.Max(Total, pippo)
+                    Dim spectralAcceleration As Single
+                    spectralAcceleration = Reg.SpectralValue(T, lsd, False)
+                    Total = Math.Max(Total, spectralAcceleration)
                 End If
             Else
                 Dim ff As Single
@@ -916,9 +916,9 @@ Public Class Kinematics
         ' Accelerazione spettrale
         If z > 0 Then
             If model.OutOfPlaneNTC18 <> Model.OutOfPlaneNTC18Enum.A And T > tmp Then
-                Dim pippo As Single
-                pippo = Reg.SpectralValue(T, lsd, False)
-                Total = Math.Max(Total, pippo)
+                Dim spectralAcceleration As Single
+                spectralAcceleration = Reg.SpectralValue(T, lsd, False)
+                Total = Math.Max(Total, spectralAcceleration)
             End If
         Else
             Dim ff As Single
@@ -984,9 +984,9 @@ Public Class Kinematics
         ' Accelerazione spettrale
         If z > 0 Then
             If model.OutOfPlaneNTC18 <> Model.OutOfPlaneNTC18Enum.A And T > tmp Then
-                Dim pippo As Single
-                pippo = Reg.SpectralValue(T, lsd, False)
-                Total = Math.Max(Total, pippo)
+                Dim spectralAcceleration As Single
+                spectralAcceleration = Reg.SpectralValue(T, lsd, False)
+                Total = Math.Max(Total, spectralAcceleration)
             End If
         Else
             Dim ff As Single
@@ -1933,9 +1933,9 @@ Public Class Kinematics
             ' Accelerazione spettrale
             If z > 0 Then
                 If model.OutOfPlaneNTC18 <> Model.OutOfPlaneNTC18Enum.A And T > period Then
-                    Dim pippo As Single
-                    pippo = Reg.SpectralValue(T, lsd, False)
-                    Total = Math.Max(Total, pippo)
+                    Dim spectralAcceleration As Single
+                    spectralAcceleration = Reg.SpectralValue(T, lsd, False)
+                    Total = Math.Max(Total, spectralAcceleration)
                 End If
             Else
                 Dim ff As Single

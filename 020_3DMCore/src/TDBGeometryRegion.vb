@@ -2171,11 +2171,11 @@ Public Class TDBGeometryRegion
         For Each r As TDBGeometryRegion In Trace.Regions
             If Not r Is Me AndAlso r.IsFillRegular Then
                 For j As Integer = 0 To Points.Count - 1
-                    If Points(j).IsInRectangle(r) = False Then GoTo pippo
+                    If Points(j).IsInRectangle(r) = False Then GoTo nextRegion
                 Next
                 Return r
             End If
-pippo:
+nextRegion:
         Next
 
         Return Nothing
