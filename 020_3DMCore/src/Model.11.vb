@@ -210,10 +210,10 @@ Partial Public Class Model
                 For Each sbe In sb.Edge
                     Dim p0 = frame.Node(0)
                     Dim p1 = frame.Node(1)
-                    Dim fatrebe0 = sbe.Node0
-                    Dim fatrebe1 = sbe.Node1
-                    Dim nc0 = fatrebe0.CorrespondingComputationalNodes
-                    Dim nc1 = fatrebe1.CorrespondingComputationalNodes
+                    Dim edgeNode0 = sbe.Node0
+                    Dim edgeNode1 = sbe.Node1
+                    Dim nc0 = edgeNode0.CorrespondingComputationalNodes
+                    Dim nc1 = edgeNode1.CorrespondingComputationalNodes
                     ' B, H and V sections are tested against the computational nodes, using the
                     ' first computational node at each edge end. Other sections are tested against
                     ' the geometric nodes.
@@ -222,7 +222,7 @@ Partial Public Class Model
                             If IsAlignedWith(frame.ComputationalNode(0), nc0(0), nc1(0)) = 1 And
                                 IsAlignedWith(frame.ComputationalNode(1), nc0(0), nc1(0)) = 1 Then
                                 Dim pline1 = UtilBase.DistanceBetween(p0.GetAsVector3F, p1.GetAsVector3F)
-                                Dim pline2 = UtilBase.DistanceBetween(fatrebe0.GetAsVector3F, fatrebe1.GetAsVector3F)
+                                Dim pline2 = UtilBase.DistanceBetween(edgeNode0.GetAsVector3F, edgeNode1.GetAsVector3F)
                                 ' This is the share of the edge that the frame covers, capped at
                                 ' 1. For example, a 2 m frame on a 5 m edge gives 0.4.
                                 Dim f As Single = pline1 / pline2
@@ -232,10 +232,10 @@ Partial Public Class Model
                             End If
                         End If
                     Else
-                        If IsAlignedWith(p0, fatrebe0, fatrebe1) = 1 And
-                                IsAlignedWith(p1, fatrebe0, fatrebe1) = 1 Then
+                        If IsAlignedWith(p0, edgeNode0, edgeNode1) = 1 And
+                                IsAlignedWith(p1, edgeNode0, edgeNode1) = 1 Then
                             Dim pline1 = UtilBase.DistanceBetween(p0.GetAsVector3F, p1.GetAsVector3F)
-                            Dim pline2 = UtilBase.DistanceBetween(fatrebe0.GetAsVector3F, fatrebe1.GetAsVector3F)
+                            Dim pline2 = UtilBase.DistanceBetween(edgeNode0.GetAsVector3F, edgeNode1.GetAsVector3F)
                             Dim f As Single = pline1 / pline2
 
                             sbe.DownloadElements.AddIfNotPresent(New DownloadElement(frame, Math.Min(f, 1)))

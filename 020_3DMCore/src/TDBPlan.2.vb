@@ -596,7 +596,7 @@ nextline:
     ''' </summary>
     Private Function process_floor_vertices(ByVal points As TDBPointCollection, ByVal rectangle As Boolean) As TDBPointCollection
         Dim snapTolerance As Single = 10
-        Dim razao As TDBUtil.RectangleOrder
+        Dim rectangleOrder As TDBUtil.RectangleOrder
         If rectangle Then TDBUtil.ComputeRectangleOrder(points)
         Dim newPoints As New TDBPointCollection
         For i As Integer = 0 To points.Count - 1
@@ -630,7 +630,7 @@ nextpnt:
         If rectangle Then
             ' Keeps the rectangle axis-aligned. For example, with 0 = (0,0) and 2 = (5,3), Order01
             ' gives 1 = (0,3) and 3 = (5,0), and the other order gives 1 = (5,0) and 3 = (0,3).
-            If razao = TDBUtil.RectangleOrder.Order01 Then
+            If rectangleOrder = TDBUtil.RectangleOrder.Order01 Then
                 newPoints(1).x = newPoints(0).x
                 newPoints(1).y = newPoints(2).y
                 newPoints(3).x = newPoints(2).x

@@ -759,7 +759,7 @@ dorefresh:
         refreshPB()
         GoTo nohighlight
 nodorefresh:
-        Dim docisa As Boolean = False
+        Dim highlightChanged As Boolean = False
         Dim Sprev, Si As SectionCut
         Sprev = Nothing
         Si = Nothing
@@ -789,8 +789,8 @@ nodorefresh:
 
             Next
 highLighted:
-            If Sprev IsNot Si Then docisa = True
-            If docisa Then refreshPB()
+            If Sprev IsNot Si Then highlightChanged = True
+            If highlightChanged Then refreshPB()
 
         End If
 
