@@ -524,25 +524,22 @@ namespace lang3dm
 
                 if (xmlNode != null && xmlNode.ChildNodes.Count > 0)
                 {
-                    foreach (object obj in xmlNode.ChildNodes)
+                    foreach (XmlNode xmlNode2 in xmlNode.ChildNodes)
                     {
-                        XmlNode xmlNode2 = (XmlNode)obj;
                         // Nodes without children are skipped at every level, so empty sections
                         // never appear in the cache.
                         if (xmlNode2 != null && xmlNode2.ChildNodes.Count > 0)
                         {
                             SortedList<string, SortedList<string, SortedList<string, string>>> sortedList = new SortedList<string, SortedList<string, SortedList<string, string>>>();
-                            foreach (object obj2 in xmlNode2.ChildNodes)
+                            foreach (XmlNode xmlNode3 in xmlNode2.ChildNodes)
                             {
-                                XmlNode xmlNode3 = (XmlNode)obj2;
                                 // When a module or control name repeats, only the first occurrence
                                 // is kept.
                                 if (xmlNode3 != null && xmlNode3.ChildNodes.Count > 0 && !sortedList.ContainsKey(xmlNode3.Name))
                                 {
                                     SortedList<string, SortedList<string, string>> sortedList2 = new SortedList<string, SortedList<string, string>>();
-                                    foreach (object obj3 in xmlNode3.ChildNodes)
+                                    foreach (XmlNode xmlNode4 in xmlNode3.ChildNodes)
                                     {
-                                        XmlNode xmlNode4 = (XmlNode)obj3;
                                         if (xmlNode4 != null && xmlNode4.ChildNodes.Count > 0 && !sortedList2.ContainsKey(xmlNode4.Name))
                                         {
                                             SortedList<string, string> sortedList3 = new SortedList<string, string>();
