@@ -186,14 +186,14 @@ Public Class kBlock
                     ' Without force positions, loads are shown as icons in fixed columns
                     ' rather than at the block. P uses x = 150, Fz 300, and Fx, R, Rb 400,
                     ' each at the height of its load.
-                    gr.DrawImageUnscaled(vForce, CInt(150), CInt(zG))
+                    gr.DrawImageUnscaled(vForce, 150, CInt(zG))
 
                     Dim maxWidth As Single = gr.MeasureString("P" & _
                                                            Trim(Str(i)) & " = " & _
                                                            UtilBase.FormatUnits(P, _
                                             DimensionalFiguresLibrary.dfForce, _
                                             k.model.CurrentUnits), _
-                                            k.Font, CInt(10000), sfLeftDown).Width
+                                            k.Font, 10000, sfLeftDown).Width
                     ' A negative SheetWidth means no limit. Otherwise the label is drawn only
                     ' if it ends within half the sheet. Example: SheetWidth 800, icon 20 wide:
                     ' the text must be under 230 wide (150 + 20 + 230 = 400).
@@ -230,9 +230,9 @@ Public Class kBlock
                 If Not ShowForcePosition And (Phase = DrawPhase.DrawAll Or Phase = DrawPhase.OnlyForces) Then
 
                     Dim vForce As Image = My.Resources.kin_vforce
-                    gr.DrawImageUnscaled(vForce, CInt(300), CInt(zG))
+                    gr.DrawImageUnscaled(vForce, 300, CInt(zG))
 
-                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, CInt(10000), sfLeftDown).Width
+                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, 10000, sfLeftDown).Width
                     If SheetWidth < 0 Or SheetWidth / 2.0 > 300 + vForce.Width + maxWidth Then
                         PutText(gr, pText, k.Font, Brushes.Black, CInt(300 + vForce.Width), _
                                         zG, sfLeftDown)
@@ -266,9 +266,9 @@ Public Class kBlock
                 If Not ShowForcePosition Then
 
                     Dim vForce As Image = My.Resources.kin_hforce
-                    gr.DrawImageUnscaled(vForce, CInt(400), CInt(zG))
+                    gr.DrawImageUnscaled(vForce, 400, CInt(zG))
 
-                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, CInt(10000), sfLeftDown).Width
+                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, 10000, sfLeftDown).Width
                     If SheetWidth < 0 Or SheetWidth / 2.0 > 400 + vForce.Width + maxWidth Then
                         PutText(gr, pText, k.Font, Brushes.Black, CInt(400 + vForce.Width), _
                                         zG, sfLeftDown)
@@ -316,9 +316,9 @@ Public Class kBlock
                 If Not ShowForcePosition Then
 
                     Dim vForce As Image = My.Resources.kin_hforce
-                    gr.DrawImageUnscaled(vForce, CInt(400), CInt(UpperLeft.y))
+                    gr.DrawImageUnscaled(vForce, 400, CInt(UpperLeft.y))
 
-                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, CInt(10000), sfLeftDown).Width
+                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, 10000, sfLeftDown).Width
                     If SheetWidth < 0 Or SheetWidth / 2.0 > 400 + vForce.Width + maxWidth Then
                         PutText(gr, pText, k.Font, Brushes.Black, CInt(400 + vForce.Width), _
                                         UpperLeft.y, sfLeftDown)
@@ -351,9 +351,9 @@ Public Class kBlock
                 If Not ShowForcePosition Then
 
                     Dim vForce As Image = My.Resources.kin_hforce
-                    gr.DrawImageUnscaled(vForce, CInt(400), CInt(LowerLeft.y))
+                    gr.DrawImageUnscaled(vForce, 400, CInt(LowerLeft.y))
 
-                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, CInt(10000), sfLeftDown).Width
+                    Dim maxWidth As Single = gr.MeasureString(pText, k.Font, 10000, sfLeftDown).Width
                     If SheetWidth < 0 Or SheetWidth / 2.0 > 400 + vForce.Width + maxWidth Then
                         PutText(gr, pText, k.Font, Brushes.Black, CInt(400 + vForce.Width), _
                                         LowerLeft.y, sfLeftDown)
@@ -434,7 +434,7 @@ Public Class kBlock
                         gr.DrawImageUnscaled(vForce, CInt(.x - 10 - vForce.Width), _
                                  CInt(.y - vForce.Height * 0.5F))
 
-                        maxW = gr.MeasureString(pText, k.Font, CInt(10000), sfRightCenter).Width
+                        maxW = gr.MeasureString(pText, k.Font, 10000, sfRightCenter).Width
 
                         ' The text is right-aligned to end at .x - 10 - icon width, so its
                         ' left end is that minus maxW. It is drawn only if half the sheet
