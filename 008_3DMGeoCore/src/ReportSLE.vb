@@ -240,7 +240,7 @@ Public Class ReportSLE
     Public Sub New(ByVal name_ As String, ByVal m As _3DMCore.Model, ByVal modelgeo_ As ModelGeo)
         MyBase.New(m)
         Name = name_
-        FormatType = 999
+        FormatType = _3DMCore.formatType.ThirdParty
         modelgeo = modelgeo_
     End Sub
 

@@ -105,7 +105,7 @@ Public Class ReportSLUgeoB
         MyBase.New(m)
         Me.Name = name_
         ' FormatType 999 is the only format value this class sets.
-        Me.FormatType = 999
+        Me.FormatType = _3DMCore.formatType.ThirdParty
     End Sub
 
 #Region "procedure per la memorizzazione delle informazioni nel database"

@@ -106,7 +106,7 @@ Public Class Terreno
     Public Sub New(name_ As String, ByVal m As _3DMCore.Model, ByVal modelGeo_ As ModelGeo)
         MyBase.New(m)
         Name = name_
-        FormatType = 999
+        FormatType = _3DMCore.formatType.ThirdParty
         modelGeo = modelGeo_
         If m Is Nothing Then
             CatSuolo = _3DMCore.RegulationITA08.SoilType.A
