@@ -2685,25 +2685,25 @@ nextlevel:
 
         ' q0–q1 is accepted in the same direction as the line. When one end coincides with a line
         ' end, the other point need only lie on the opposite head.
-        Dim zzz As Boolean = p0.IsCoincidentWith(q0, tol)
-        Dim ooo As Boolean = p1.IsCoincidentWith(q1, tol)
-        If zzz And ooo Then
+        Dim p0Coincides As Boolean = p0.IsCoincidentWith(q0, tol)
+        Dim p1Coincides As Boolean = p1.IsCoincidentWith(q1, tol)
+        If p0Coincides And p1Coincides Then
             Return True
-        ElseIf zzz Then
+        ElseIf p0Coincides Then
             Return IsInOffset(q1, 1)
-        ElseIf ooo Then
+        ElseIf p1Coincides Then
             Return IsInOffset(q0, 0)
 
         End If
         ' The reversed direction is tested the same way. With no coincident end, the two points
         ' must lie on opposite heads.
-        zzz = p0.IsCoincidentWith(q1, tol)
-        ooo = p1.IsCoincidentWith(q0, tol)
-        If zzz And ooo Then
+        p0Coincides = p0.IsCoincidentWith(q1, tol)
+        p1Coincides = p1.IsCoincidentWith(q0, tol)
+        If p0Coincides And p1Coincides Then
             Return True
-        ElseIf zzz Then
+        ElseIf p0Coincides Then
             Return IsInOffset(q0, 1)
-        ElseIf ooo Then
+        ElseIf p1Coincides Then
             Return IsInOffset(q1, 0)
         ElseIf IsInOffset(q1, 1) AndAlso IsInOffset(q0, 0) Then
             Return True

@@ -202,14 +202,14 @@ Partial Public Class frmSectionBuilder
     End Sub
 
     Private Sub OpenFileDialog2_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog2.FileOk
-        Dim zzz As New DXF_IO
+        Dim dxfReader As New DXF_IO
         ' FileOpenIn returns 1 on success. On an exception, FileClose is not reached and the view
         ' is not re-zoomed.
-        If zzz.FileOpenIn(1, OpenFileDialog2.FileName) = 1 Then
+        If dxfReader.FileOpenIn(1, OpenFileDialog2.FileName) = 1 Then
             Try
-                zzz.FindEntities()
-                zzz.DoScanSB(Me)
-                zzz.FileClose()
+                dxfReader.FindEntities()
+                dxfReader.DoScanSB(Me)
+                dxfReader.FileClose()
             Catch ex As Exception
                 Logger.Log(ex)
                 ShowMsg(GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg007"), vbCritical, GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg008"))
