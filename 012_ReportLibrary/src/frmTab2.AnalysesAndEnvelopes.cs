@@ -825,7 +825,7 @@ namespace ReportLibrary
         private void treeView_AfterCheck(object sender, TreeViewEventArgs e)
         {
             if (_suspendEvents) return;
-            ((FooViewModel)e.Node.Tag).IsChecked = e.Node.Checked;
+            ((ReportTreeNode)e.Node.Tag).IsChecked = e.Node.Checked;
             AfterCheck(e);
         }
 
@@ -894,14 +894,14 @@ namespace ReportLibrary
         private void treeViewInput_AfterCheck(object sender, TreeViewEventArgs e)
         {
             if (_suspendEvents) return;
-            ((FooViewModel)e.Node.Tag).IsChecked = e.Node.Checked;
+            ((ReportTreeNode)e.Node.Tag).IsChecked = e.Node.Checked;
             AfterCheck(e);
         }
 
         private void treeViewOutput_AfterCheck(object sender, TreeViewEventArgs e)
         {
             if (_suspendEvents) return;
-            ((FooViewModel)e.Node.Tag).IsChecked = e.Node.Checked;
+            ((ReportTreeNode)e.Node.Tag).IsChecked = e.Node.Checked;
             AfterCheck(e);
         }
 

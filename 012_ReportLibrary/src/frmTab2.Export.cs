@@ -14,9 +14,9 @@ namespace ReportLibrary
 {
     public partial class frmTab2 : UserControl
     {
-        private void AddNodeToTreeView(ref FooViewModel _root, TreeView _treeview)
+        private void AddNodeToTreeView(ref ReportTreeNode _root, TreeView _treeview)
         {
-            foreach (FooViewModel Children in _root.Children)
+            foreach (ReportTreeNode Children in _root.Children)
             {
                 _treeview.Nodes.Add(Children.Name);
                 _treeview.Nodes[_treeview.Nodes.Count - 1].Tag = Children;
@@ -29,9 +29,9 @@ namespace ReportLibrary
             }
         }
 
-        private void AddSubNodeToTreeView(FooViewModel _root, TreeNode _treenode)
+        private void AddSubNodeToTreeView(ReportTreeNode _root, TreeNode _treenode)
         {
-            foreach (FooViewModel Children in _root.Children)
+            foreach (ReportTreeNode Children in _root.Children)
             {
                 // Disabled children and their whole subtree are left out below the top level.
                 // Top-level children are always added.
@@ -161,7 +161,7 @@ namespace ReportLibrary
             }
         }
 
-        private void EsportaTabulati(FooViewModel root, string filename, ReportTableEnum ReportTableType, bool OneFileForAnStep = false, int filterindex = 2)
+        private void EsportaTabulati(ReportTreeNode root, string filename, ReportTableEnum ReportTableType, bool OneFileForAnStep = false, int filterindex = 2)
         {
 
             List<ReportTableEnum> tabsSelected = new List<ReportTableEnum>();
@@ -223,11 +223,11 @@ namespace ReportLibrary
             tabsSelected = null;
         }
 
-        private void GetTabs(List<FooViewModel> Children, ref List<ReportTableEnum> tabsSelected, ref List<ReportTableEnum> tabsNotSelected)
+        private void GetTabs(List<ReportTreeNode> Children, ref List<ReportTableEnum> tabsSelected, ref List<ReportTableEnum> tabsNotSelected)
         {
             for (int i = 0; i < Children.Count; i++)
             {
-                FooViewModel fVM = Children[i];
+                ReportTreeNode fVM = Children[i];
                 if (fVM.IsEnabled && fVM.ReportTable != ReportTableEnum.None)
                 {
                     if (fVM.IsChecked == true)
@@ -247,12 +247,12 @@ namespace ReportLibrary
             }
         }
 
-        private void GetTabsInputAndOutput(FooViewModel root, ref List<ReportTableEnum> tabsSelected, ref List<ReportTableEnum> tabsNotSelected, ReportTableEnum ReportTableType)
+        private void GetTabsInputAndOutput(ReportTreeNode root, ref List<ReportTableEnum> tabsSelected, ref List<ReportTableEnum> tabsNotSelected, ReportTableEnum ReportTableType)
         {
-            List<FooViewModel> Children = root.Children;
+            List<ReportTreeNode> Children = root.Children;
             for (int i = 0; i < Children.Count; i++)
             {
-                FooViewModel fVM = Children[i];
+                ReportTreeNode fVM = Children[i];
                 if (fVM.IsEnabled && fVM.ReportTable != ReportTableEnum.None)
                 {
                     if (fVM.IsChecked == true)

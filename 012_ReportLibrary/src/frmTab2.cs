@@ -143,13 +143,13 @@ namespace ReportLibrary
         /// Roots of the tree models built by InitTreeView. The geotechnical roots only matter when
         /// GeoAddOn is true.
         /// </summary>
-        private FooViewModel rootChapter;
-        private FooViewModel rootInput;
-        private FooViewModel rootOutput;
-        private FooViewModel rootOutOfPlaneChecks;
-        private FooViewModel rootChapterGeo;
-        private FooViewModel rootTabGeo;
-        private FooViewModel rootEnvelop;
+        private ReportTreeNode rootChapter;
+        private ReportTreeNode rootInput;
+        private ReportTreeNode rootOutput;
+        private ReportTreeNode rootOutOfPlaneChecks;
+        private ReportTreeNode rootChapterGeo;
+        private ReportTreeNode rootTabGeo;
+        private ReportTreeNode rootEnvelop;
 
         /// <summary>
         /// Set to this in the constructor, because ApplyThemeToControl takes its control by ref and

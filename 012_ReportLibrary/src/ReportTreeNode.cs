@@ -4,12 +4,12 @@ using System.Collections.Generic;
 
 namespace ReportLibrary
 {
-    public class FooViewModel
+    public class ReportTreeNode
     {
         /// <summary>
         /// A root node: a caption over the nodes added to Children, standing for no table.
         /// </summary>
-        public FooViewModel(string name, bool isRootNode) : this(ReportTableEnum.None, isRootNode, name, false)
+        public ReportTreeNode(string name, bool isRootNode) : this(ReportTableEnum.None, isRootNode, name, false)
         {
         }
 
@@ -17,7 +17,7 @@ namespace ReportLibrary
         /// A node for reportTable. isRootNode tells whether it is offered: a node given false is
         /// left out of the tree with everything under it and out of the chosen tables.
         /// </summary>
-        public FooViewModel(ReportTableEnum reportTable, bool isRootNode, string name, bool isChecked)
+        public ReportTreeNode(ReportTableEnum reportTable, bool isRootNode, string name, bool isChecked)
         {
             ReportTable = reportTable;
             IsEnabled = isRootNode;
@@ -35,16 +35,16 @@ namespace ReportLibrary
 
         public bool IsInitiallySelected { get; set; }
 
-        public List<FooViewModel> Children { get; } = new List<FooViewModel>();
+        public List<ReportTreeNode> Children { get; } = new List<ReportTreeNode>();
 
-        private FooViewModel parent;
+        private ReportTreeNode parent;
 
         /// <summary>
         /// Links every node under this one to its parent, once the tree is built.
         /// </summary>
         public void Initialize()
         {
-            foreach (FooViewModel child in Children)
+            foreach (ReportTreeNode child in Children)
             {
                 child.parent = this;
                 child.Initialize();
