@@ -40,10 +40,10 @@ namespace ReportLibrary
                     // before it become rows.
                     for (int j = 0; j < analysisList.Count() - 1; j++)
                     {
-                        object[] foo = analysisList[j];
-                        var ls = (LimitState)foo[0];
-                        int st = (int)foo[1];
-                        bool cap = (bool)foo[2];
+                        object[] limitStateEntry = analysisList[j];
+                        var ls = (LimitState)limitStateEntry[0];
+                        int st = (int)limitStateEntry[1];
+                        bool cap = (bool)limitStateEntry[2];
                         // Column order must match what ReadEnvelopesCSV parses: text, analysis
                         // name, step, limit state name, capacity flag, checked, envelope name. A
                         // semicolon inside any of these names would shift the columns on reading.
@@ -103,9 +103,9 @@ namespace ReportLibrary
 
                                 for (int j = 0; j < analysisList.Count() - 1; j++)
                                 {
-                                    object[] foo = analysisList[j];
-                                    var ls = (LimitState)foo[0];
-                                    int st = (int)foo[1];
+                                    object[] limitStateEntry = analysisList[j];
+                                    var ls = (LimitState)limitStateEntry[0];
+                                    int st = (int)limitStateEntry[1];
                                     TreeNode tn = new TreeNode
                                     {
                                         Text = ls.POvr.AUStatic.Name + " (" + st.ToString() + ")",
@@ -171,9 +171,9 @@ namespace ReportLibrary
 
                     for (int j = 0; j < analysisList.Count() - 1; j++)
                     {
-                        object[] foo = analysisList[j];
-                        var ls = (LimitState)foo[0];
-                        int st = (int)foo[1];
+                        object[] limitStateEntry = analysisList[j];
+                        var ls = (LimitState)limitStateEntry[0];
+                        int st = (int)limitStateEntry[1];
                         TreeNode tn = new TreeNode
                         {
                             Text = ls.POvr.AUStatic.Name + " (" + st.ToString() + ")",
@@ -314,8 +314,8 @@ namespace ReportLibrary
                 {
                     foreach (TreeNode it in item.Nodes)
                     {
-                        object[] foo = (object[])it.Tag;
-                        it.Checked = ((LimitState)foo[0]).LSD.Name == fs.Text;
+                        object[] limitStateEntry = (object[])it.Tag;
+                        it.Checked = ((LimitState)limitStateEntry[0]).LSD.Name == fs.Text;
                     }
                 }
             }
@@ -534,9 +534,9 @@ namespace ReportLibrary
                 for (int i = 0; i < envelopeList.Count() - 1; i++)
                 {
 
-                    object[] foo = (object[])envelopeList[i];
-                    var ls = (LimitState)foo[0];
-                    int index = (int)foo[1];
+                    object[] limitStateEntry = (object[])envelopeList[i];
+                    var ls = (LimitState)limitStateEntry[0];
+                    int index = (int)limitStateEntry[1];
                     TreeNode node = new TreeNode();
                     node.Text = ls.POvr.AUStatic.Name + " (" + index + ")";
                     node.Checked = true;
@@ -716,22 +716,22 @@ namespace ReportLibrary
                     {
                         // Analysis parent nodes have no Tag and only their children update the
                         // flags; any tagged node is cast to a descriptor.
-                        object[] foo = (object[])node.Tag;
-                        var ls = (LimitState)foo[0];
+                        object[] limitStateEntry = (object[])node.Tag;
+                        var ls = (LimitState)limitStateEntry[0];
                         switch (ls.IncludeInReport)
                         {
                             case LimitState.IncludeInReportEnum.Both:
-                                if ((bool)foo[2])
+                                if ((bool)limitStateEntry[2])
                                     ls.IncludeInReport = LimitState.IncludeInReportEnum.Dem;
                                 else
                                     ls.IncludeInReport = LimitState.IncludeInReportEnum.Cap;
                                 break;
                             case LimitState.IncludeInReportEnum.Cap:
-                                if ((bool)foo[2])
+                                if ((bool)limitStateEntry[2])
                                     ls.IncludeInReport = LimitState.IncludeInReportEnum.None;
                                 break;
                             case LimitState.IncludeInReportEnum.Dem:
-                                if (!(bool)foo[2])
+                                if (!(bool)limitStateEntry[2])
                                     ls.IncludeInReport = LimitState.IncludeInReportEnum.None;
                                 break;
                         }
@@ -839,9 +839,9 @@ namespace ReportLibrary
             if (_suspendEvents) return;
             if (e.Node.Tag != null)
             {
-                object[] foo = (object[])e.Node.Tag;
-                var ls = (LimitState)foo[0];
-                SetLSIncludeInReport(ls, e.Node.Checked, (bool)foo[2]);
+                object[] limitStateEntry = (object[])e.Node.Tag;
+                var ls = (LimitState)limitStateEntry[0];
+                SetLSIncludeInReport(ls, e.Node.Checked, (bool)limitStateEntry[2]);
             }
             AfterCheck(e);
         }
