@@ -130,10 +130,12 @@ namespace _3DMacroStarter
             if (!Utility.HasAdministratorPrivileges())
             {
                 Utility_ErrorEvent("In order to install 3DMacro is required administration privilages!");
+                return;
             }
             if (!InitLog())
             {
                 Utility_ErrorEvent("Error in InitLog: " + _lastError);
+                return;
             }
 
             InitControls();
@@ -735,7 +737,7 @@ namespace _3DMacroStarter
                     process.StartInfo.CreateNoWindow = true;
                     process.StartInfo.UseShellExecute = false;
                     Log("FileName = " + InstallProgram + ", arguments = " + InstallCommand + ", setup = " + setupDestinationPath, false);
-                    process.StartInfo.Arguments = $"/C {InstallCommand}";
+                    process.StartInfo.Arguments = InstallCommand;
                     try
                     {
                         process.Start();
@@ -1009,6 +1011,7 @@ namespace _3DMacroStarter
         private void _3dmacroInitTxtWrite(string content)
         {
             string path = System.IO.Path.GetTempPath() + "3dmacro\\" + "3DMacroInit.txt";
+            Directory.CreateDirectory(Path.GetDirectoryName(path));
             File.Delete(path);
             using (StreamWriter sw = new StreamWriter(path))
             {
@@ -1067,7 +1070,7 @@ namespace _3DMacroStarter
                         process.StartInfo.CreateNoWindow = true;
                         process.StartInfo.UseShellExecute = false;
                         Log(uninstallString, false);
-                        process.StartInfo.Arguments = $"/C {uninstallString}";
+                        process.StartInfo.Arguments = uninstallString;
                         try
                         {
                             process.Start();
