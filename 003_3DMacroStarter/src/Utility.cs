@@ -518,13 +518,13 @@ namespace _3DMacroStarter
             {
                 int current_version = 0;
                 int current_index = -1;
-                // Rank = major*10000 + minor*100; the third part and beyond are multiplied by 0
-                // and ignored. For example, "2020.2.1" ranks as 20200200, so it ties with
-                // "2020.2.0", and the first one found is kept.
+                // Rank = major*10000 + minor*100 + build; the fourth part and beyond are multiplied
+                // by 0 and ignored. For example, "2020.2.1" ranks as 20200201, above "2020.2.0";
+                // on a tie the first one found is kept.
                 for (int i = 0; i < versionsString.Count(); i++)
                 {
                     //seleziono quello più alto
-                    string[] values = versionsString[i].Split('.');
+                    string[] values = (versionsString[i] ?? string.Empty).Split('.');
                     int version = 0;
                     for (int j = 0; j < values.Count(); j++)
                     {
@@ -539,6 +539,10 @@ namespace _3DMacroStarter
                         else if (j == 1)
                         {
                             base_scheme = 100;
+                        }
+                        else if (j == 2)
+                        {
+                            base_scheme = 1;
                         }
                         version += (current_value * base_scheme);
                     }
