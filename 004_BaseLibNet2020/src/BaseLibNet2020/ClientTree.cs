@@ -17,8 +17,7 @@ namespace BaseLibNet2020
     public override string GetLocalizedString(BarString id)
     {
       // Ids are rebased against an offset so the cases count from zero. Ids that are not listed,
-      // including 1 and 6, fall to the default and return an empty string instead of the base
-      // text.
+      // including 1 and 6, fall to the default and return the base text.
       switch ((int)id - QueueInfo.NavigateCondition(11052))
       {
         case 0: return PartitionType.NavigateCondition(8827);
@@ -38,7 +37,7 @@ namespace BaseLibNet2020
         case 4: return PartitionType.NavigateCondition(9424);
         case 7: return PartitionType.NavigateCondition(9489);
         case 8: return PartitionType.NavigateCondition(9785);
-        default: return "";
+        default: return base.GetLocalizedString(id);
       }
     }
   }
