@@ -119,7 +119,7 @@ namespace BaseLibNet2020
                 il.Emit(OpCodes.Ldarg_S, (byte)extraIndex);
             il.Emit((!field.IsFamilyOrAssembly) ? OpCodes.Call : OpCodes.Callvirt, method);
             il.Emit(OpCodes.Ret);
-            handler = dynamicMethod.CreateDelegate(ownerType);
+            handler = dynamicMethod.CreateDelegate(field.FieldType);
           }
           // The fields are static, so the delegate is stored with a null target object.
           field.SetValue(null, handler);
