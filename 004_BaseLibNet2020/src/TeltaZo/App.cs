@@ -126,7 +126,7 @@ namespace TeltaZo
             {
                 if (!AddinHelper.NavigateCondition(strParams))
                     strParams = WindowInfo.NavigateCondition(strParams, PartitionType.NavigateCondition(874));
-                strParams = WindowInfo.NavigateCondition(strParams, FormList.NavigateCondition()[i]);
+                strParams = WindowInfo.NavigateCondition(strParams, QuoteArg(FormList.NavigateCondition()[i]));
             }
 
             // faccio partire il processo come Administrator
@@ -142,6 +142,24 @@ namespace TeltaZo
             Process process = DeploymentProvider.NavigateCondition(info);
             PaneTree.NavigateCondition();
             return QueueInfo.NavigateCondition(3148) != 0;
+        }
+
+        private static string QuoteArg(string arg)
+        {
+            if (arg.Length > 0 && arg.IndexOfAny(new[] { ' ', '\t', '"' }) < 0)
+                return arg;
+            var sb = new System.Text.StringBuilder("\"");
+            int backslashes = 0;
+            foreach (char c in arg)
+            {
+                if (c == '\\') { backslashes++; continue; }
+                if (c == '"') sb.Append('\\', backslashes * 2 + 1);
+                else sb.Append('\\', backslashes);
+                backslashes = 0;
+                sb.Append(c);
+            }
+            sb.Append('\\', backslashes * 2);
+            return sb.Append('"').ToString();
         }
 
         public static bool isAdministrator
