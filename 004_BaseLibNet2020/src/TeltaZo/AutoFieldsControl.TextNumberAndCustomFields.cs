@@ -183,11 +183,11 @@ public partial class AutoFieldsControl : PanelControl, ISupportInitialize
             }
             if (nodeInitialized.maxLength > 0)
                 item.Properties.MaxLength = nodeInitialized.maxLength;
-            // Enabled and ReadOnly from the attribute are assigned after the setter check, so they
-            // overwrite the read-only and disabled state set above for properties without a
-            // setter.
+            // ReadOnly from the attribute is combined with the setter check, so a property without
+            // a setter stays read-only; Enabled follows the attribute, so the button of a button
+            // editor can still be pressed.
             item.Enabled = nodeInitialized.enabled;
-            item.Properties.ReadOnly = nodeInitialized.readOnly;
+            item.Properties.ReadOnly = nodeInitialized.readOnly || (pi != null && !pi.CanWrite);
             item.EditValueChanging += this.NavigateCondition;
             item.EditValueChanged += NavigateTemplate;
             item.KeyDown += this.NavigateCondition;
