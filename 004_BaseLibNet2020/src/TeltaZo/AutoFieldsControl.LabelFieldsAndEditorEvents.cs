@@ -370,7 +370,7 @@ namespace TeltaZo
 			};
 			// The separator is a 2-pixel-high label with its line switched on and empty text, so
 			// only the drawn line shows.
-			LabelControl line = new LabelControl() { Text = string.Empty, AutoSizeMode = LabelAutoSizeMode.None, Height = 2, LineLocation = LineLocation.Right, LineOrientation = LabelLineOrientation.Vertical, LineVisible = true };
+			LabelControl line = new LabelControl() { Text = string.Empty, AutoSizeMode = LabelAutoSizeMode.None, Height = 2, LineLocation = LineLocation.Center, LineOrientation = LabelLineOrientation.Horizontal, LineVisible = true };
 			up.oe = line;
 			up.od = definition.index;
 			up.valuesEnabled = definition.labelSize;
@@ -502,6 +502,7 @@ namespace TeltaZo
 				TimeSpan ts = DateTime.Now - hs;
 				if (ts.TotalMilliseconds > hr.Interval)
 				{
+					hr.Enabled = false;
 					DaltaraUti.HandleImeEnter(this);
 				}
 			}
