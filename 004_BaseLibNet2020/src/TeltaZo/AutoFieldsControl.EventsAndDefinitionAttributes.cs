@@ -342,10 +342,9 @@ namespace TeltaZo
             public ClassDefinitionAttribute Clone()
             {
                 var r = new ClassDefinitionAttribute();
-                // The copy is limited to instance members declared on this class, public and
-                // private. That takes in this class's own _beginRow but not members declared on
-                // the base attribute.
-                BaseLibNet2020.Attr.Copy(this, r, BindingFlags.DeclaredOnly | BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance);
+                // The copy takes instance members, public and private, including those inherited
+                // from the base attribute as well as this class's own _beginRow.
+                BaseLibNet2020.Attr.Copy(this, r, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance);
                 return r;
             }
         }
