@@ -192,10 +192,9 @@ namespace TeltaZo
             public override void SetValue(object component, object value)
             {
                 if (component == null) return;
-                // The same non-inverting flag (false) is passed as in GetValue, so a value is
-                // scaled the same way on write as on read; edits that depend on the two directions
-                // differing will not round-trip here.
-                ReflectUti.DescriptorSetValue(_info, component, ReflectUti.ScaleValue(value, ReflectUti.Attribute<ScaleAttribute>(_info), _owner.vScale, false));
+                // The inverting flag (true) is passed, unlike GetValue, so a value is unscaled on
+                // write and round-trips with what is read.
+                ReflectUti.DescriptorSetValue(_info, component, ReflectUti.ScaleValue(value, ReflectUti.Attribute<ScaleAttribute>(_info), _owner.vScale, true));
                 // Raised after every write so bound controls reread all members, since one edit
                 // may change others shown through the same object.
                 _owner.FireListChanged(ListChangedType.PropertyDescriptorChanged);
