@@ -358,15 +358,14 @@ namespace TeltaZo
                             
                         Type objType2 = ReflectUti.GetReflectType(ReflectUti.GetMemberValueType(member));
                             
-                        // One recursion per row gives each row index its own numbered group in
+                        // One recursion per group gives each group index its own numbered group in
                         // childs; the index travels down as captureToken and ends up in
                         // expandSection.
                         int ind = 0;
 
-                        // The number of groups follows the row count of _list rather than maxexp,
-                        // so expandGrupsCount and the measured maximum only decide whether
-                        // expansion happens at all.
-                        foreach (var obj in _list)
+                        // The number of groups follows maxexp, that is expandGrupsCount or the
+                        // measured maximum nested list length.
+                        for (int g = 0; g < maxexp; g++)
                         {
                             FindPlugin(t, objType2, t.childs, names, ind++);
                         }
@@ -589,7 +588,7 @@ namespace TeltaZo
         public MemberInfo FindMember(string name)
         {
             // The lookup covers top-level descriptors only; child nodes are never searched.
-            PcitureTree t = ptree.FirstOrDefault(j => StringUti.Equ(j.NodeList, name, false));
+            PcitureTree t = ptree.FirstOrDefault(j => StringUti.Equ(j.FullName, name, false));
             if (t == null) return null;
             return t.property;
         }
