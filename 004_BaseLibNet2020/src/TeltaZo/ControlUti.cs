@@ -207,7 +207,7 @@ namespace TeltaZo
 
                 if (node.Controls.Count > 0)
                 {
-                    foreach (Control child in node.GetControls(Except, visibleOnly))
+                    foreach (Control child in GetControls(node.Controls, Except, visibleOnly))
                     {
                         yield return child;
                     }
@@ -329,7 +329,7 @@ namespace TeltaZo
                         if (field.FieldType.ImplementsInterface(typeof(IComponent)))
                         {
                             IComponent component = field.GetValue(node) as IComponent;
-                            if (component.Site == null)
+                            if (component != null && component.Site == null)
                             {
                                 component.Delocalize(exceptions, false, ref names, prefix);
                             }
