@@ -935,6 +935,11 @@ namespace TeltaZo.Controls
           foreach (object target in targets)
             SetValue(fi, target, editor.EditValue.ToInt(0));
         }
+        else if (vt == typeof(long))
+        {
+          foreach (object target in targets)
+            SetValue(fi, target, Convert.ToInt64(value));
+        }
         else if (vt == typeof(double))
         {
           foreach (object target in targets)
@@ -1149,7 +1154,7 @@ namespace TeltaZo.Controls
           }
           else if (targetType == typeof(Measure))
           {
-            double measureValue = ((Measure)common).Value;
+            double measureValue = ((Measure)fi.GetMemberValue(targets[0])).Value;
             if (scale.HasValue)
               measureValue *= scale.Value;
             if (!digits.HasValue)
