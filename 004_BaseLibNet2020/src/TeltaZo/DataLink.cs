@@ -55,7 +55,7 @@ namespace TeltaZo
                             // Each pass resolves one member of the path against the current
                             // object. A field is tried before a property, and the consumed segment
                             // is dropped.
-                            while (MenuItemService.NavigateCondition(values) > QueueInfo.NavigateCondition(9116))
+                            while (mo != null && MenuItemService.NavigateCondition(values) > QueueInfo.NavigateCondition(9116))
                             {
                                 var v = DockingPaneOptions.NavigateCondition(BaseLibNet2020.Menu.NavigateTemplate(mo), BookmarkEventArgs.NavigateCondition(values, QueueInfo.NavigateCondition(9100)));
                                 if (MemoryOptions.NavigateCondition(v, StreamDesigner.optionsHeader))
