@@ -12,6 +12,7 @@ using DevExpress.XtraEditors.Repository;
 using DevExpress.XtraVerticalGrid;
 using System;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Windows.Forms;
 
@@ -157,9 +158,9 @@ namespace TeltaZo
             // Only exact types match: long, float, short or a nullable value are rejected by the
             // final branch. A null Value throws at GetType before any branch is tried.
             if (op.Value.GetType() == typeof(int) || op.Value.GetType() == typeof(double) || op.Value.GetType() == typeof(decimal)) {
-                // Convert.ToString uses the current culture, so a double or decimal may come out
-                // with a comma as the decimal separator.
-                ret = Convert.ToString(op.Value);
+                // The invariant culture keeps a period as the decimal separator whatever the UI
+                // culture is.
+                ret = Convert.ToString(op.Value, CultureInfo.InvariantCulture);
             } else if (op.Value.GetType() == typeof(string)) {
                 // Embedded single quotes are doubled so the value stays one SQL string literal,
                 // e.g. O'Brien becomes 'O''Brien'.
@@ -186,33 +187,32 @@ namespace TeltaZo
                     }
 
                 case FunctionOperatorType.LocalDateTimeYesterday: {
-                        DateTime dt = DateTime.Now;
-                        // The time of day is kept, so this is exactly 24 hours before now, not the
-                        // start of yesterday.
+                        DateTime dt = DateTime.Today;
+                        // Starting from today at midnight gives the start of yesterday.
                         ret = FilterToWhere(dt.AddDays(-1));
                         break;
                     }
 
                 case FunctionOperatorType.LocalDateTimeThisWeek: {
-                        DateTime dt = DateTime.Now;
+                        DateTime dt = DateTime.Today;
                         // DayOfWeek counts from Sunday as 0, so on a Wednesday this steps back 3
-                        // days to Sunday, keeping the current time of day.
+                        // days to Sunday at midnight.
                         ret = FilterToWhere(dt.AddDays(0 - (int)DateTime.Now.DayOfWeek));
                         break;
                     }
 
                 case FunctionOperatorType.LocalDateTimeNextMonth: {
-                        DateTime dt = DateTime.Now;
+                        DateTime dt = DateTime.Today;
                         dt = dt.AddMonths(1);
-                        // Adds one month and then subtracts the original day minus one, e.g. 31
-                        // Jan becomes 28 Feb then minus 30 days, landing in January rather than on
-                        // the first of the next month.
-                        ret = FilterToWhere(dt.AddDays(-(DateTime.Now.Day - 1)));
+                        // Adds one month and then subtracts that date's day minus one, e.g. 31
+                        // Jan becomes 28 Feb then minus 27 days, landing on the first of the next
+                        // month.
+                        ret = FilterToWhere(dt.AddDays(-(dt.Day - 1)));
                         break;
                     }
 
                 case FunctionOperatorType.LocalDateTimeLastWeek: {
-                        DateTime dt = DateTime.Now;
+                        DateTime dt = DateTime.Today;
                         // One week further back than the Sunday of this week, e.g. Wednesday goes
                         // back 10 days.
                         ret = FilterToWhere(dt.AddDays(-7 - (int)DateTime.Now.DayOfWeek));
@@ -220,10 +220,10 @@ namespace TeltaZo
                     }
 
                 case FunctionOperatorType.LocalDateTimeNextYear: {
-                        DateTime dt = DateTime.Now;
-                        // Subtracting DayOfYear lands on the last day of the previous year, so
-                        // adding one year gives 31 December of the current year.
-                        dt = dt.AddDays(-DateTime.Now.DayOfYear);
+                        DateTime dt = DateTime.Today;
+                        // Subtracting DayOfYear minus one lands on 1 January of this year, so
+                        // adding one year gives 1 January of the next year.
+                        dt = dt.AddDays(1 - dt.DayOfYear);
                         ret = FilterToWhere(dt.AddYears(1));
                         break;
                     }
@@ -311,10 +311,13 @@ namespace TeltaZo
                         memoryStream.Position = 0;
                         try {
                             bv.BeginUpdate();
-                            bv.RestoreLayoutFromStream(memoryStream);
-                            // If the restore throws, EndUpdate is skipped and the update count
-                            // stays raised.
-                            bv.EndUpdate();
+                            try {
+                                bv.RestoreLayoutFromStream(memoryStream);
+                            } finally {
+                                // If the restore throws, EndUpdate still runs so the update count
+                                // is lowered again.
+                                bv.EndUpdate();
+                            }
                         } catch  {
                         }
                     } finally {
@@ -365,8 +368,11 @@ namespace TeltaZo
                         memoryStream.Position = 0;
                         try {
                             bv.BeginUpdate();
-                            bv.RestoreLayoutFromStream(memoryStream);
-                            bv.EndUpdate();
+                            try {
+                                bv.RestoreLayoutFromStream(memoryStream);
+                            } finally {
+                                bv.EndUpdate();
+                            }
                         } catch  {
                         }
                     } finally {
