@@ -303,7 +303,7 @@ namespace TeltaZo
 				// Fits the cached drawing extent into the panel with a margin of one twentieth of
 				// the smaller side, centred at 0.5, 0.5. For a 400 by 300 panel the margin is 15
 				// pixels.
-				return (Transform3d)((last == null ? new Transform2d() : last.FitTransform(new DRect(0, 0, panel.Width, panel.Height), Math.Min(panel.Width, panel.Height) / 20, true, 0.5, 0.5)) * transform);
+				return rotateTransf * (Transform3d)((last == null ? new Transform2d() : last.FitTransform(new DRect(0, 0, panel.Width, panel.Height), Math.Min(panel.Width, panel.Height) / 20, true, 0.5, 0.5)) * transform);
 			}
 		}
 		DRect	last 
@@ -366,8 +366,8 @@ namespace TeltaZo
 					// the fit transform applied below and from rotateTransf inside
 					// RecordingPlotGL.
 					plot.transf = canRotate ? new Transform3d() : Transform3d.ViewPoint(viewPoint) * (Transform3d)transform * plot.transf * (Transform3d)Transform2d.Translation(
-						fastMove ? 0 : mouseDelta.X,
-						fastMove ? 0 : -mouseDelta.Y);
+						(fastMove || pressedButton != MouseButtons.Right) ? 0 : mouseDelta.X,
+						(fastMove || pressedButton != MouseButtons.Right) ? 0 : -mouseDelta.Y);
 					DrawArgs args = new DrawArgs() {owner=this, width=panel.Width, height=panel.Height, plot = plot};
 					
 					if (canRotate)
