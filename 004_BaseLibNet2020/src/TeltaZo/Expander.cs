@@ -28,6 +28,7 @@ namespace TeltaZo
     private BarCaption barCaption;
     private ExpanderButton expandButton;
     private PanelControl topPanel;
+    private bool _open = true;
 
     /// <summary>
     /// Panel that hosts the child controls
@@ -48,8 +49,8 @@ namespace TeltaZo
  
       DoubleBuffered = true;
       BorderStyle = BorderStyle.Fixed3D;
-      // ToggleButton runs while _headerHeight is still 0, so this relies on the inner panel being
-      // visible here; otherwise the height would collapse to 0.
+      // ToggleButton runs while _headerHeight is still 0, so this relies on Open starting as
+      // true; otherwise the height would collapse to 0.
       ToggleButton();
       // The header height is whatever the inner panel does not take, i.e. the caption bar plus
       // borders. It is measured after the border style is set.
@@ -122,14 +123,15 @@ namespace TeltaZo
     {
       get
       {
-          // In Windows Forms, Visible is also false while any parent is hidden, so Open follows
-          // that as well.
-          return innerPanel.Visible;
+          // In Windows Forms, Visible is also false while any parent is hidden, so Open keeps
+          // its own value instead.
+          return _open;
       }
       set
       {
           // Visibility must change first because ToggleButton reads Open to pick the image and the
           // height.
+          _open = value;
           innerPanel.Visible = value;
         // Toggle the button and then resize the form
         ToggleButton();
