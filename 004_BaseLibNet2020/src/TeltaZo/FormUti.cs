@@ -38,9 +38,8 @@ namespace TeltaZo
         static public void Centrate(this System.Windows.Forms.Control control, bool x = true, bool y = true)
         {
             System.Windows.Forms.Control parentControl = control.ParentCenter();
-            System.Drawing.Size size = parentControl.ControlsSize();
-            // Uses the children's extent, not the parent's client size, so the result depends on
-            // where the siblings sit.
+            System.Drawing.Size size = parentControl.ClientSize;
+            // Uses the parent's client size, so the result does not depend on where the siblings sit.
             if (x) control.Left = (size.Width - control.Width) / 2;
             if (y) control.Top = (size.Height - control.Height) / 2;
         }
