@@ -133,10 +133,14 @@ namespace TeltaZo.Forms
                             DialogResult = DialogResult.Cancel;
                         }
                     }
-                    // DialogResult ends up holding whatever CustomOnClick returns.
+                    // A value other than None returned by CustomOnClick replaces DialogResult.
                     // DialogResult.None keeps the modal dialog open, and any other value closes
                     // it.
-                    DialogResult = dialogControl.CustomOnClick(index);
+                    DialogResult result = dialogControl.CustomOnClick(index);
+                    if (result != DialogResult.None)
+                    {
+                        DialogResult = result;
+                    }
                 };
                 buttons.Add(button);
                 buttonsPanel.Controls.Add(button);
@@ -305,6 +309,7 @@ namespace TeltaZo.Forms
                         int right = buttonsPanel.Width - 6;
                         // The list is walked in reverse so that, placing from the right edge
                         // leftward, the buttons keep their left-to-right order.
+                        list = new List<SimpleButton>(list);
                         list.Reverse();
                         foreach (SimpleButton button in list)
                         {
@@ -437,7 +442,7 @@ namespace TeltaZo.Forms
             // 
             // cancelButton
             // 
-            cancelButton.DialogResult = DialogResult.Cancel;
+            cancelButton.DialogResult = DialogResult.None;
             cancelButton.Location = new Point(96, 6);
             cancelButton.Name = "cancelButton";
             cancelButton.Size = new Size(90, 35);
