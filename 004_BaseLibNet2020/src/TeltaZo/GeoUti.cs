@@ -68,7 +68,7 @@ namespace TeltaZo
 
                 // The address is percent-escaped so that spaces, '&' and '#' cannot break the
                 // query string.
-                var url = "http://maps.google.com/maps/api/geocode/json?key=" + APIKEY + "&address=" + Uri.EscapeDataString(address) + "&sensor=false&language=en";
+                var url = "https://maps.google.com/maps/api/geocode/json?key=" + APIKEY + "&address=" + Uri.EscapeDataString(address) + "&sensor=false&language=en";
                 String htmlString;
                 using (var client = new WebClient())
                 {
@@ -287,10 +287,11 @@ namespace TeltaZo
             {
                 return Image.FromStream(ms);
             }
-            finally
+            catch
             {
                 if (ms != null)
                     ms.Dispose();
+                throw;
             }
         }
     }
