@@ -642,7 +642,7 @@ namespace TeltaZo {
                     }
                 }
             }
-            if (!BaseLibNet2020.AddinHelper.NavigateCondition(selectDefinition.emptyString)) {
+            if (!BaseLibNet2020.AddinHelper.NavigateCondition(selectDefinition.emptyString) && !comboBox.Items.OfType<ImageComboBoxItem>().Any(existing => existing.Value is DBNull)) {
                 ImageComboBoxItem emptyItem = BaseLibNet2020.PackageSet.NavigateCondition();
                 BaseLibNet2020.BitmapSerializer.NavigateCondition(emptyItem, BaseLibNet2020.StubLoader.NavigateCondition(selectDefinition.emptyString, BaseLibNet2020.QueueInfo.NavigateCondition(2868) != 0, BaseLibNet2020.QueueInfo.NavigateCondition(2872) != 0, BaseLibNet2020.RegistryTree.optionsHeader));
                 // The empty entry carries DBNull.Value, so choosing it clears the cell, and it is
