@@ -44,9 +44,9 @@ namespace TeltaZo
             this.BorderStyle = BorderStyles.NoBorder;
             this.BorderStylePage = BorderStyles.NoBorder;
 
-            // Reached only when IsRuntime returns false, which the DesignMode check above does not
-            // already exclude.
-            if (!DesignerHelper.IsRuntime(this))
+            // Reached only when IsRuntime returns true, which the DesignMode check above does not
+            // already guarantee.
+            if (DesignerHelper.IsRuntime(this))
             {
                 this.LookAndFeel.Style = LookAndFeelStyle.Flat;
                 this.LookAndFeel.UseDefaultLookAndFeel = false;
