@@ -23,13 +23,13 @@ namespace TeltaZo
         }
 
         /// <summary>
-        /// Hides the base Padding: the value set here is only stored, and the base padding is
-        /// derived from it in setMargin.
+        /// Hides the base Padding: the value set here is stored, and the base padding is derived
+        /// from it again in setMargin.
         /// </summary>
         public new Padding Padding
         {
             get { return _padding; }
-            set { _padding = value; }
+            set { _padding = value; setMargin(); }
         }
 
         /// <summary>
