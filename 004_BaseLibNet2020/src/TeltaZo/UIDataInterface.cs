@@ -252,6 +252,7 @@ namespace TeltaZo
             // The unit lists are rebuilt on every bind, so a bind picks up labels and spins added
             // since the last one.
             UnitLabels.Clear();
+            List<UnitSpin> previousSpins = new List<UnitSpin>(UnitSpins);
             UnitSpins.Clear();
             foreach (Control cur in ControlUti.EnumControls<Control>(par, true))
             {
@@ -286,13 +287,15 @@ namespace TeltaZo
                 SpinEdit spinEdit = cur as SpinEdit;
                 if (spinEdit != null)
                 {
-                    // The range is kept as found at binding time. ShowUnits scales from these
-                    // values on every call, so repeated calls never compound the factor.
+                    // The range is kept as found when the spin is first bound. ShowUnits scales
+                    // from these values on every call, so repeated calls and rebinds never
+                    // compound the factor.
+                    UnitSpin previous = previousSpins.Find(s => s.control == spinEdit);
                     UnitSpins.Add(new UnitSpin
                     {
                         control = spinEdit,
-                        MinValue = (double)spinEdit.Properties.MinValue,
-                        MaxValue = (double)spinEdit.Properties.MaxValue
+                        MinValue = previous != null ? previous.MinValue : (double)spinEdit.Properties.MinValue,
+                        MaxValue = previous != null ? previous.MaxValue : (double)spinEdit.Properties.MaxValue
                     });
                 }
             }
@@ -353,6 +356,7 @@ namespace TeltaZo
             if (LastControl == null)
                 return;
 
+            IRWDataField reported = LastControl;
             Notifying = true;
             try
             {
@@ -373,7 +377,8 @@ namespace TeltaZo
             }
             // Clearing the pending field means a leave, tick or edit that follows finds nothing to
             // report, so one change is reported once.
-            LastControl = null;
+            if (LastControl == reported)
+                LastControl = null;
         }
     }
 
@@ -476,6 +481,7 @@ namespace TeltaZo
         private static CursorWait Waiter;
         private static EventHandler IdleHandler;
         private static ApplicationWaitCursor Filter;
+        private static bool Hooked;
 
         private ApplicationWaitCursor() {
         }
@@ -500,15 +506,17 @@ namespace TeltaZo
                 // Idle and the message filter are hooked only on the switch from off to on, and
                 // unhooked only on the switch back. Setting a cursor twice therefore never
                 // registers them twice.
-                if (value != null && !Waiter.Enabled)
+                if (value != null && !Hooked)
                 {
                     Application.Idle += IdleHandler;
                     Application.AddMessageFilter(Filter);
+                    Hooked = true;
                 }
-                else if (value == null && Waiter.Enabled)
+                else if (value == null && Hooked)
                 {
                     Application.Idle -= IdleHandler;
                     Application.RemoveMessageFilter(Filter);
+                    Hooked = false;
                 }
                 Waiter.Cursor = value;
                 Waiter.Enabled = value != null;
