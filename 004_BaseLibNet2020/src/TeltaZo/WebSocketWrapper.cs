@@ -17,6 +17,8 @@ namespace TeltaZo
 
 		private readonly Uri uri;
 
+		private readonly Dictionary<string, string> requestHeaders;
+
 		private readonly CancellationToken cancellationToken;
 
 		private bool disposing;
@@ -77,6 +79,7 @@ namespace TeltaZo
 			{
 				enumerator.Dispose ();
 			}
+			requestHeaders = headers;
 		}
 
 		public static WebSocketWrapper Create (string uri)
@@ -171,10 +174,10 @@ namespace TeltaZo
 		}
 
 		/// <summary>
-		/// Being async void, exceptions thrown here are not seen by SendMessage, and the lock is
-		/// released once the first await yields.
+		/// Runs synchronously, so exceptions thrown here reach SendMessage, and the lock is
+		/// held until every frame is sent.
 		/// </summary>
-		private async void SendMessageAsync (string message)
+		private void SendMessageAsync (string message)
 		{
 			if (ws == null || ws.State != WebSocketState.Open)
 			{
@@ -198,7 +201,7 @@ namespace TeltaZo
 					}
 					try
 					{
-						await ws.SendAsync (new ArraySegment<byte> (array, offset, count), WebSocketMessageType.Text, endOfMessage, cancellationToken);
+						ws.SendAsync (new ArraySegment<byte> (array, offset, count), WebSocketMessageType.Text, endOfMessage, cancellationToken).GetAwaiter ().GetResult ();
 						sent = true;
 						break;
 					}
@@ -237,9 +240,9 @@ namespace TeltaZo
 			}
 		}
 
-		private async void SendBytesAsync (byte[] bytes)
+		private void SendBytesAsync (byte[] bytes)
 		{
-			if (ws.State != WebSocketState.Open)
+			if (ws == null || ws.State != WebSocketState.Open)
 			{
 				throw new InvalidOperationException ("Connection is not open.");
 			}
@@ -247,7 +250,7 @@ namespace TeltaZo
 			while (bytes.Length > offset)
 			{
 				int count = Math.Min (bytes.Length - offset, 1024);
-				await ws.SendAsync (new ArraySegment<byte> (bytes, offset, count), WebSocketMessageType.Binary, offset + count == bytes.Length, cancellationToken);
+				ws.SendAsync (new ArraySegment<byte> (bytes, offset, count), WebSocketMessageType.Binary, offset + count == bytes.Length, cancellationToken).GetAwaiter ().GetResult ();
 				offset += count;
 			}
 		}
@@ -255,6 +258,7 @@ namespace TeltaZo
 		private async void StartListen ()
 		{
 			byte[] buffer = new byte[1024];
+			char[] chars = new char[Encoding.UTF8.GetMaxCharCount (buffer.Length)];
 			try
 			{
 				try
@@ -263,6 +267,7 @@ namespace TeltaZo
 					while (ws != null && ws.State == WebSocketState.Open && !closed)
 					{
 						StringBuilder stringBuilder = new StringBuilder ();
+						Decoder decoder = Encoding.UTF8.GetDecoder ();
 						WebSocketReceiveResult result;
 						do
 						{
@@ -285,10 +290,10 @@ namespace TeltaZo
 							}
 							else
 							{
-								// Each part is decoded on its own, so a multi-byte UTF-8 character
-								// split across parts decodes incorrectly.
-								string text = Encoding.UTF8.GetString (buffer, 0, result.Count);
-								stringBuilder.Append (text);
+								// The decoder keeps the bytes of a multi-byte UTF-8 character
+								// split across parts until the next part arrives.
+								int charCount = decoder.GetChars (buffer, 0, result.Count, chars, 0);
+								stringBuilder.Append (chars, 0, charCount);
 							}
 						}
 						while (!result.EndOfMessage);
@@ -310,7 +315,14 @@ namespace TeltaZo
 				// change) triggers a reconnect, which builds a fresh socket and listens again.
 				if (!disposing)
 				{
-					Reconnect ();
+					try
+					{
+						Reconnect ();
+					}
+					catch
+					{
+						// A failed reconnect leaves the wrapper disconnected.
+					}
 				}
 			}
 		}
@@ -373,9 +385,17 @@ namespace TeltaZo
 		{
 			// A ClientWebSocket cannot be connected a second time, so a new instance is needed.
 			ws.Dispose ();
-			// The new socket gets default options, so the keep-alive interval and custom headers
-			// set in the constructors do not carry over.
+			// The new socket gets the same keep-alive interval and custom headers as set in the
+			// constructors.
 			ws = new ClientWebSocket ();
+			ws.Options.KeepAliveInterval = TimeSpan.FromSeconds (20);
+			if (requestHeaders != null)
+			{
+				foreach (KeyValuePair<string, string> header in requestHeaders)
+				{
+					ws.Options.SetRequestHeader (header.Key, header.Value);
+				}
+			}
 			Connect ();
 		}
 
