@@ -32,7 +32,7 @@ namespace TeltaZo
                      int i3)
         {
             int i, l;
-            List<ILink> vLink1 = vLink;
+            List<ILink> vLink1 = new List<ILink>(vLink);
             List<int> path1 = FindPath(vNode, vLink1, i1, i2);
             // A one-node path means i1 equals i2, which also ends the search.
             if (path1 == null || path1.Count < 2)
@@ -52,7 +52,7 @@ namespace TeltaZo
                 return;
             if (path3.Count == 0)
                 return;
-            vLink1 = vLink;
+            vLink1 = new List<ILink>(vLink);
             for (l = vLink1.Count - 1;l >= 0;l--)
             {
                 ILink r = vLink1[l];
