@@ -42,6 +42,7 @@ namespace TeltaZo
 		{
 			using (new Lock(instances)) {
 				disposed = false;
+				expiring = false;
 				if (!instances.Contains(this)) instances.Add(this);
 			}
 		}
