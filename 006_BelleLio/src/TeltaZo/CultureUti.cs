@@ -51,18 +51,19 @@ namespace TeltaZo
 
         /// <summary>
         /// Only the first two chars are used, so "it-IT" and "it" share one cached culture. The
-        /// second check inside the lock stops two threads from both creating the entry.
+        /// lock covers both the check and the read, so two threads never both create the entry.
         /// </summary>
         public static CultureInfo GetFromTwoIso(string ciCode)
         {
             // Null input throws NullReferenceException here, not this exception.
             if (ciCode.Length < 2) throw new Exception("malformed ci sent: " + ciCode + " invariantCulture used.");
             ciCode = ciCode.Substring(0, 2);
-            if (!cultureCache.ContainsKey(ciCode))
-                lock (cultureCache)
-                    if (!cultureCache.ContainsKey(ciCode)) cultureCache[ciCode] = CultureInfo.CreateSpecificCulture(ciCode);
+            lock (cultureCache)
+            {
+                if (!cultureCache.ContainsKey(ciCode)) cultureCache[ciCode] = CultureInfo.CreateSpecificCulture(ciCode);
 
-            return cultureCache[ciCode];
+                return cultureCache[ciCode];
+            }
         }
 
 
@@ -77,8 +78,8 @@ namespace TeltaZo
 
         /// <summary>
         /// Walks public instance fields and properties recursively and keys each string property by
-        /// its dotted path. Example: field Menu with property Save gives "Menu.Save". An object
-        /// graph with cycles has no stop here.
+        /// its dotted path. Example: field Menu with property Save gives "Menu.Save". Indexers and
+        /// properties returning their own owner are skipped; longer cycles have no stop here.
         /// </summary>
         private static void RegisterProperties(object owner, string prefix = null)
         {
@@ -95,7 +96,11 @@ namespace TeltaZo
                 }
                 else
                 {
-                    if (pi.PropertyType.IsClass) RegisterProperties(pi.GetValue(owner, null), prefix + pi.Name + ".");
+                    if (pi.PropertyType.IsClass && pi.GetIndexParameters().Length == 0)
+                    {
+                        object v = pi.GetValue(owner, null);
+                        if (!ReferenceEquals(v, owner)) RegisterProperties(v, prefix + pi.Name + ".");
+                    }
                 }
             }
         }
@@ -419,9 +424,9 @@ namespace TeltaZo
 
         public static string DelocalizeSingle(string text)
         {
-            // Drops the first char and every '^' and '#' to get the key. Example: "^Menu.Save#"
-            // becomes "enu.Save" if passed whole, and "Menu.Save" when passed the
-            // "xMenu.Save"-style slice from Delocalize.
+            // Drops the first char (the '^') and every '^' and '#' to get the key. Example:
+            // "^Menu.Save#" passed whole and the "^Menu.Save" slice from Delocalize both give
+            // "Menu.Save".
             string t = text.Substring(1).Replace("^", "").Replace("#", "");
             // Lookup order is registered properties first, then registeredStrings, then
             // DynStrings, then a static property by type name; the first non-null hit wins.
@@ -450,7 +455,7 @@ namespace TeltaZo
             if (i < 0) return text;
             Type m = ReflectUti.FindType(text.Substring(1, i - 1));
             if (m == null) return text;
-            string n = text.Substring(i + 1);
+            string n = text.Substring(i + 1).Replace("#", "");
             PropertyInfo p = m.GetProperty(n, BindingFlags.Public | BindingFlags.Static);
             if (p == null) return text;
             object o = p.GetValue(null, null); // static
@@ -523,10 +528,10 @@ namespace TeltaZo
                     }
 
                 if (i > b) sb.Append(text.Substring(b, i - b));
-                // The slice starts at '^' + 1 and stops before '#', then DelocalizeSingle drops
-                // one more leading char, so "^ab#" is looked up as "b".
-                sb.Append(DelocalizeSingle(text.Substring(i + 1, j - i - 1)));
-                b = j + 2;
+                // The slice starts at '^' and stops before '#', then DelocalizeSingle drops
+                // the '^', so "^ab#" is looked up as "ab".
+                sb.Append(DelocalizeSingle(text.Substring(i, j - i)));
+                b = Math.Min(j + 2, text.Length);
             }
 
             if (b >= 0) sb.Append(text.Substring(b));
