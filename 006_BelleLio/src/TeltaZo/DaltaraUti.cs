@@ -38,6 +38,7 @@ namespace TeltaZo
                 s_ret += s + "\r\n";
             }	//end read until EOF
 
+            sr.Close();
             return s_ret;
         }
 
@@ -74,6 +75,7 @@ namespace TeltaZo
                 ret.Add(varName, varValue);
             }	//end read until EOF
 
+            sr.Close();
             return ret;
         }
         #endregion
@@ -90,11 +92,11 @@ namespace TeltaZo
                 return false;
 
             double dummy;
-            if (!double.TryParse(sz_Codice, System.Globalization.NumberStyles.Integer,
+            if (!double.TryParse(sz_Codice, System.Globalization.NumberStyles.None,
                 System.Globalization.NumberFormatInfo.InvariantInfo, out dummy))
                 return false;
 
-            // A leading '-' passes the Integer number style, so negative values are turned away
+            // Only plain digits pass the number style above, and negative values are turned away
             // here before the digits are read one by one.
             if (dummy < 0)
                 return false;
@@ -139,8 +141,8 @@ namespace TeltaZo
             // letters.
             String CFSTRING = sCFiscale.ToUpper();
 
-            string modello_cf = "^[a-z]{6}[0-9lmnpqrstuv]{2}[abcdehlmprst]{1}[0-9lmnpqrstuv]{2}"
-                    + "[a-z]{1}[0-9lmnpqrstuv]{3}[a-z]$";
+            string modello_cf = "^[A-Z]{6}[0-9LMNPQRSTUV]{2}[ABCDEHLMPRST]{1}[0-9LMNPQRSTUV]{2}"
+                    + "[A-Z]{1}[0-9LMNPQRSTUV]{3}[A-Z]$";
 
             // The shape must pass before any indexing, because the check-digit step reads indexes
             // 0 to 15 directly.
@@ -163,17 +165,17 @@ namespace TeltaZo
 
             for (int i = 1, n = 13; i <= n; i += 2)
             {
-                // Characters at odd indexes 1 to 13 are mapped through the odds and evens tables
-                // and then into digit positions.
-                iSum += evenOdd.IndexOf(evens[odds.IndexOf(CFSTRING[i])]);
+                // Characters at odd indexes 1 to 13 count as their digit value or their position
+                // in the evens table.
+                iSum += Char.IsDigit(CFSTRING[i]) ? evenOdd.IndexOf(CFSTRING[i]) : evens.IndexOf(CFSTRING[i]);
             }
 
             // Prendo i caratteri di posizione 0, 2, 4, 6, 8, 10, 12, 14
             for (int i = 0, n = 14; i <= n; i += 2)
             {
-                // Characters at even indexes 0 to 14 are mapped through the same tables and then
-                // into positions in Caratteri.
-                iSum += Caratteri.IndexOf(evens[odds.IndexOf(CFSTRING[i])]);
+                // Characters at even indexes 0 to 14 (digits taken as the letter at the same
+                // position in evens) count as their position in the odds table.
+                iSum += odds.IndexOf(Char.IsDigit(CFSTRING[i]) ? evens[evenOdd.IndexOf(CFSTRING[i])] : CFSTRING[i]);
             }
 
             // Se il modulo doppio 26 del totale calcolato mi dà il codice fiscale allora il CF è valido
@@ -287,9 +289,9 @@ namespace TeltaZo
             {
                 sRet += "fra " + ((int)(dt.Date - DateTime.Today).TotalDays).ToString() + " giorni";
             }
-            else if (DateTime.Today < dt.Date)
+            else if (dt.Date < DateTime.Today)
             {
-                sRet += ((int)(dt.Date - DateTime.Today).TotalDays).ToString() + " gg. fa";
+                sRet += ((int)(DateTime.Today - dt.Date).TotalDays).ToString() + " gg. fa";
             }
             else
             {
