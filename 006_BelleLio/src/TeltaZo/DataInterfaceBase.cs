@@ -228,7 +228,7 @@ namespace TeltaZo
 						// key is placed first, ahead of the comma-led lists.
 						if (mustQuery)
 							sCommand = "INSERT INTO " + SqlUti.SurroundField(mParent.tableName, mParent.cnn) +
-													"(" + sCols.Substring(1) + ") VALUES (" + sVals.Substring(1) + ") RETURNING ";
+													"(" + sCols.Substring(1) + ") VALUES (" + sVals.Substring(1) + ") RETURNING " + sIdentityName;
 						else
 							sCommand = "INSERT INTO " + SqlUti.SurroundField(mParent.tableName, mParent.cnn) +
 													"(" + sIdentityName + sCols + ") VALUES (" + Id + sVals + ")";
@@ -1151,7 +1151,7 @@ namespace TeltaZo
 		{
 			// A record built from no object still loads control values here, and the private Save
 			// then runs again with the caller's scale table.
-			Record r = GetRecord((Object)null, false);
+			Record r = GetRecord((Object)null, vScale, false);
 			try
 			{
 				Save(r, vField, vScale, forceSave);
@@ -1169,7 +1169,7 @@ namespace TeltaZo
 		//--------------------------------------------------------------------------------------------
 		int Insert(Dictionary<string, FieldInfo> vField, Dictionary<Object, double> vScale, bool forceSave = false)
 		{
-			Record r = GetRecord((Object)null, false);
+			Record r = GetRecord((Object)null, vScale, false);
 			try
 			{
 				Save(r, vField, vScale, forceSave);
