@@ -415,9 +415,9 @@ namespace TeltaZo
                     n++; return new OperatorSymbol(c.ToString(), 10, 2); // binary operation
                 case '-':
                     n++;
-                    // Unary minus becomes "inv" at precedence 12, above "*" and "/", so "-2*3"
+                    // Unary minus becomes "~" at precedence 12, above "*" and "/", so "-2*3"
                     // groups as (-2)*3.
-                    if (bIsUnary) return new ActionSymbol("inv", 12, 1); // force unary operation
+                    if (bIsUnary) return new ActionSymbol("~", 12, 1); // force unary operation
                     return new OperatorSymbol(c.ToString(), 10, 2); // binary operation
                 case '*':
                 case '/': n++; return new OperatorSymbol(c.ToString(), 11, 2); // binary operation
@@ -442,7 +442,7 @@ namespace TeltaZo
                     // Steps over the closing "]"; an unclosed bracket reads to the end, and n then
                     // moves one past the length.
                     n++;
-                    return new FieldSymbol(text);
+                    return new FieldSymbol(fieldsToLower ? text.ToLower() : text);
             }
             if (char.IsLetter(c))
             {
@@ -486,6 +486,8 @@ namespace TeltaZo
             if (rw is SeparatorSymbol)
             {
                 // After a separator the next "-" is unary, as in "max(1,-2)".
+                while (s.Count > 0 && !(s.Peek() is OpenParenthesisSymbol))
+                    vExpression.Add(s.Pop());
                 bIsUnary = true; return;
             }
             if (rw is NumberSymbol || rw is FieldSymbol)
