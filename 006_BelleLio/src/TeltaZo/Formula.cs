@@ -797,9 +797,9 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						// The width counts only the upper script, so a lower script wider than the
-						// upper one extends past the bitmap edge.
-						int num = this.baseElement.Rendered.Width + this.upper.Rendered.Width;
+						// The width counts the wider of the two scripts, so both fit beside the
+						// base.
+						int num = this.baseElement.Rendered.Width + Math.Max(this.upper.Rendered.Width, this.lower.Rendered.Width);
 						int num1 = Math.Max(this.baseElement.Rendered.Height / 2, this.upper.Rendered.Height);
 						int num2 = Math.Max(this.baseElement.Rendered.Height / 2, this.lower.Rendered.Height);
 						int num3 = num1 - this.baseElement.Rendered.Height / 2;
