@@ -217,7 +217,7 @@ namespace TeltaZo
 				if (found)
 				{
 					autoClosing = true;
-					position = end;
+					position = end + terminator.Length - 1;
 					result = new HtmlLiteral
 					{
 						_html = html.Substring(start, end - start + 2)
@@ -249,6 +249,10 @@ namespace TeltaZo
 				bool isRawContentTag = name == LineTree.ResolveAssembly(13443);
 				if (isRawContentTag)
 				{
+					while (html[position] != '>')
+					{
+						this.ParseAttribute(html, ref position, htmlTag);
+					}
 					string closing = LineTree.ResolveAssembly(13456);
 					int end = html.IndexOf(closing, position + 1);
 					bool found = end > 0;
@@ -256,11 +260,11 @@ namespace TeltaZo
 					{
 						htmlTag.children.Add(new HtmlLiteral
 						{
-							_html = html.Substring(position, end - position)
+							_html = html.Substring(position + 1, end - position - 1)
 						});
-						// Position ends just past the closing marker, so the body is kept verbatim
-						// as one literal and never parsed.
-						position = end + closing.Length;
+						// Position ends just before the closing marker, so the body is kept verbatim
+						// as one literal and never parsed, and the marker then closes the tag.
+						position = end - 1;
 					}
 					result = htmlTag;
 				}
