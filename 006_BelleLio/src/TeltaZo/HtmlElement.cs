@@ -20,7 +20,7 @@ namespace TeltaZo
 
 		IEnumerator IEnumerable.GetEnumerator()
 		{
-			yield break;
+			return GetEnumerator();
 		}
 
 		/// <summary>
