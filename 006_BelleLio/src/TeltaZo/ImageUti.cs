@@ -80,7 +80,7 @@ namespace TeltaZo
         public static Color ColorMultiply(Color color, float Multiply)
         {
             float brightness = color.GetBrightness() + (Multiply - 1f);
-            return ColorFromAhsb(color.GetHue(), color.GetSaturation(), brightness * Multiply);
+            return Color.FromArgb(color.A, ColorFromAhsb(color.GetHue(), color.GetSaturation(), brightness * Multiply));
         }
 
         public static double Distance(this Color color1, Color color2)
@@ -501,6 +501,14 @@ namespace TeltaZo
             {
                 // FitMin and Max use the exact requested canvas and centre the scaled image; Max
                 // is centred horizontally only.
+                if (Defs.IsNull(width))
+                {
+                    width = newWidth;
+                }
+                if (Defs.IsNull(height))
+                {
+                    height = newHeight;
+                }
                 Bitmap bitmap = new Bitmap(fitMin || maxMode ? width : newWidth, (fitMin || maxMode) ? height : newHeight, PixelFormat.Format32bppArgb);
                 using (Graphics graphics = Graphics.FromImage(bitmap))
                 {
