@@ -105,25 +105,25 @@ namespace TeltaZo
 
 		public static int ToInteger(this double Value)
 		{
-			// The 0.01 nudges a rounded value such as 2.9999999 upward, so the cast truncates to 3
+			// The 0.01 nudges a rounded value such as 2.9999999 away from zero, so the cast truncates to 3
 			// and not 2. Values beyond the int range do not fit.
-			return (int)(Math.Round(Value) + 0.01);
+			return (int)(Math.Round(Value) + (Value < 0 ? -0.01 : 0.01));
 		}
 
         public static int ToInteger(this decimal Value)
         {
-            return (int)(Math.Round(Value) + 0.01m);
+            return (int)(Math.Round(Value) + (Value < 0 ? -0.01m : 0.01m));
         }
 
         public static long ToLong(this double Value)
         {
-			return (long)(Math.Round(Value) + 0.01);
+			return (long)(Math.Round(Value) + (Value < 0 ? -0.01 : 0.01));
 		}
 
 
         public static long ToLong(this decimal Value)
         {
-            return (long)(Math.Round(Value) + 0.01m);
+            return (long)(Math.Round(Value) + (Value < 0 ? -0.01m : 0.01m));
         }
 
         public static double ToDouble(this decimal value) { return (double)value; }
@@ -135,10 +135,10 @@ namespace TeltaZo
         /// </summary>
         public static double Floor (this double Value) { return Math.Floor(Value + 1e-8); }
 		/// <summary>
-		/// Computed through double, so precision beyond double is lost. The trailing 1e-8 means the
-		/// result can be slightly above the integer.
+		/// Computed through double, so precision beyond double is lost. The 1e-8 absorbs
+		/// representation error before flooring.
 		/// </summary>
-		public static decimal Floor (this decimal Value) { return (decimal)(Math.Floor((double)Value + 1e-8) + 1e-8); }
+		public static decimal Floor (this decimal Value) { return (decimal)Math.Floor((double)Value + 1e-8); }
 
 		/// <summary>
 		/// Written as Floor(v - 1e-8) + 1 so that an exact integer stays itself: 3.0 gives 3, and
@@ -566,7 +566,7 @@ namespace TeltaZo
             return _R;
         }
 
-        public static int CeilingInt (double value) { return (int)(Math.Ceiling(value) + 0.1); }
+        public static int CeilingInt (double value) { return (int)Math.Ceiling(value); }
         public static int FloorInt(double value) { return (int)Math.Floor(value); }
 
         public static int SignificantFigures(this double value, int significant = 3)
