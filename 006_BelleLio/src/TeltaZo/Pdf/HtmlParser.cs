@@ -334,20 +334,20 @@ namespace TeltaZo.Pdf
 							// After a "<br>" tag, a newline inside an open tag ends that tag
 							// instead of raising an error. A "<p>" tag switches back to strict
 							// mode.
-							if (sl == "<br>")
+							if (sl == "<br")
 							{
 								xml = true;
 							}
-							else if (sl == "<p>")
+							else if (sl == "<p")
 							{
 								xml = false;
 							}
-							// Style and script are injected straight after the head tag, and only
+							// Style and script are injected just ahead of the head tag, and only
 							// when includeCss is set. The html property always sets it; nested
 							// parses never do.
 							if (includeCss)
 							{
-								if (sl == "<head>")
+								if (sl == "<head")
 								{
 									if (!StringUti.IsNull(css))
 									{
@@ -540,7 +540,7 @@ namespace TeltaZo.Pdf
 					switch (vParams.Count)
 					{
 						case 2:
-							return Round(double.Parse(vParams[0], CultureUti.ciUSA), int.Parse(vParams[1]));
+							return RoundCulture(double.Parse(vParams[0], CultureUti.ciUSA), int.Parse(vParams[1]));
 						case 3:
 							double
 								esc = vScale != null ? MathUti.ScaleValue(vParams[1], vScale) : 1;
@@ -1195,7 +1195,14 @@ namespace TeltaZo.Pdf
 					doc = new XmlDocument();
 				// With no resolver, loading the fragment never fetches external DTDs or entities.
 				doc.XmlResolver = null;
-				doc.LoadXml(m.Value);
+				try
+				{
+					doc.LoadXml(m.Value);
+				}
+				catch (XmlException)
+				{
+					continue;
+				}
 				XmlNode
 					def = null,
 					node = null;
@@ -1372,6 +1379,10 @@ namespace TeltaZo.Pdf
 				return String.Empty;
 			}
 
+			if (cycleHeight == 0)
+			{
+				cycleHeight = te.rows.Count;
+			}
 			StringBuilder
 				sb = new StringBuilder();
 			sb.Append("<TABLE");
@@ -1762,6 +1773,13 @@ namespace TeltaZo.Pdf
 			}
 			foreach (TableLine k in lines)
 			{
+				if (k is GroupLine)
+				{
+					foreach (var v in loopList.Values)
+					{
+						v.first = null;
+					}
+				}
 				if (k is DataLine k2)
 				{
 					foreach (Cell rca in k2.cells)
