@@ -198,7 +198,7 @@ namespace TeltaZo
             {
                 return 0.0;
             }
-            return (Result.GetFieldType(iField) == typeof(decimal)) ? Result.GetDouble(iField) : ((Result.GetFieldType(iField) == typeof(float)) ? ((double)Result.GetFloat(iField)) : Result.GetDouble(iField));
+            return (Result.GetFieldType(iField) == typeof(decimal)) ? ((double)Result.GetDecimal(iField)) : ((Result.GetFieldType(iField) == typeof(float)) ? ((double)Result.GetFloat(iField)) : Result.GetDouble(iField));
         }
 
         public DateTime GetDateTime(string sField)
