@@ -681,7 +681,7 @@ namespace TeltaZo
 		public static string GetPagingSql2(string TableName, string SortField, int RowStart, int RowCount, string Where)
 		{
 			string where2 = "RowNumber BETWEEN " + RowStart.ToString() + " AND " + (RowStart + RowCount - 1).ToString();
-			return "SELECT tblx.* FROM (Select ROW_NUMBER() OVER (ORDER BY " + SortField + ") as RowNumber, * from [" + TableName + "]" + (!Where.IsNull() ? " Where " + Where : string.Empty) + ") as tblx Where " + TableName + "." + where2;
+			return "SELECT tblx.* FROM (Select ROW_NUMBER() OVER (ORDER BY " + SortField + ") as RowNumber, * from [" + TableName + "]" + (!Where.IsNull() ? " Where " + Where : string.Empty) + ") as tblx Where tblx." + where2;
 		}
 
 ////////////////////
@@ -698,7 +698,7 @@ namespace TeltaZo
 			Sql += Group;
 			Sql += ")";
 			Sql += "select * from Rows ";
-			Sql += "where Row between " + RowStart.ToString() + " and " + RowCount.ToString();
+			Sql += "where Row between " + RowStart.ToString() + " and " + (RowStart + RowCount - 1).ToString();
 
 			return Sql;
 		}
@@ -1425,7 +1425,7 @@ namespace TeltaZo
 		{
 			string name = "";
 			if (connection is SqlConnection)
-				name = "WITH(INDEX(0))" + columnName;
+				name = "@" + columnName;
 			return name;
 		}
 
@@ -2183,10 +2183,10 @@ namespace TeltaZo
 				sql = @"DELETE FROM ASPStateTempSessions WHERE DATEDIFF(HOUR, Created, GETDATE()) >= 2 OR SessionItemShort = 0xFF;";
 				connection.ExecuteCommand(sql, TimeSpan.FromMinutes(120));
 
-				sql = @"DBCC SHRINKDATABASE(Northwind, 10)";
+				sql = @"DBCC SHRINKDATABASE(0, 10)";
 				connection.ExecuteCommand(sql, TimeSpan.FromMinutes(120));
 
-				sql = @"USE StateStore DBCC REINDEX";
+				sql = @"DBCC DBREINDEX ('dbo.ASPStateTempSessions')";
 				connection.ExecuteCommand(sql, TimeSpan.FromMinutes(120));
 			}
 		}
@@ -2271,7 +2271,7 @@ namespace TeltaZo
 
 			public override string ToSql(DateTime value, DbConnection connection)
 			{
-				return "Convert(datetime, " + value.ToString("yyyyMMdd HH:mm:ss.fff") + ", 102)";
+				return "Convert(datetime, '" + value.ToString("yyyyMMdd HH:mm:ss.fff") + "', 102)";
 			}
 
 			public override IEnumerable<string> Tables(DbConnection connection)
