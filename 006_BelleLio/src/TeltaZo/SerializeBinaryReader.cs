@@ -329,7 +329,6 @@ namespace TeltaZo
             }
             if (o is ISerializableAsValue serializableAsValue && CurrentNode.Attributes.ContainsKey("value"))
             {
-                o = ReflectUti.Create(type);
                 serializableAsValue.SerializableValue = (CurrentNode.Attributes["value"].Value as string);
             }
             else if (o is ISerializable serializable)
