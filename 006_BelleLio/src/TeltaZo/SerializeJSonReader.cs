@@ -3,6 +3,7 @@ using           System;
 using           System.Collections;
 using           System.Collections.Generic;
 using           System.Drawing;
+using           System.Globalization;
 using           System.Reflection;
 using           System.Text;
 using           System.Xml;
@@ -142,11 +143,9 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
         if ( StringUti.IsNull( s ) ) { current = oldCurrent; return null; }
         Type    type    = ReflectUti.FindType( s ) ;        if ( type == null ) { current = oldCurrent; return null; }
         object  result  = ReflectUti.Create( type ) ;
-        if ( result is ISerializeBeforeRead  ) {  ( (ISerializeBeforeRead )result ).OnBeforeRead(); }
         current    = oldCurrent;
         Read( name, result );
         Serializer.RaiseAfterLoad( this, result );
-        if ( result is ISerializeAfterRead   )  ( (ISerializeAfterRead  )result ).OnAfterRead() ;
         current             = oldCurrent    ;
         return result       ;
         }
@@ -167,9 +166,10 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
         DynamicJsonArray    da  = current as DynamicJsonArray ;
         if ( da == null ) { return; }
         object  oldCurrent  = current   ;
-        Type    t           = list.GetType().GenericTypeArguments == null || list.GetType().GenericTypeArguments.Length == 0 ? null : list.GetType().GenericTypeArguments[ 0 ];
+        Type    elementType = list.GetType().GenericTypeArguments == null || list.GetType().GenericTypeArguments.Length == 0 ? null : list.GetType().GenericTypeArguments[ 0 ];
         foreach( var item in da ) {
             current = item ;
+            Type    t       = elementType;
             if ( GetMemberString( current, sType ) != null ) { t = ReflectUti.FindType( GetMemberString( current, sType ) ); }
             if ( t == null ) { current = oldCurrent; return; }
             object  o   = ReflectUti.Create( t );
@@ -289,11 +289,13 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
         int     openBraces  = 0;
         bool    isValue         = false;
         char    quote           = '\0';
+        bool    escaped         = false;
         foreach( char c in json ) {
             if ( quote != 0 ) {
-                if ( c == quote ) {
-                    quote = '\0';
-                    sb.Append( c )  ;       }   }
+                sb.Append( c )  ;
+                if      ( escaped    ) { escaped = false; }
+                else if ( c == '\\'  ) { escaped = true;  }
+                else if ( c == quote ) { quote = '\0';    }   }
             else {
                 switch( c ) {
                     
@@ -316,6 +318,11 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
                         sb.Append( c );     }
                     openBraces  --     ;
                     continue    ;
+
+                case '"':
+                case '\'':
+                    if ( isValue ) { quote = c; }
+                    break      ;
 
                 case ',':
                     if ( isValue ) {
@@ -369,6 +376,16 @@ public partial class SerializeJSonReader : ISerializerReader, IDisposable {
                     case  "\\\"":   sb.Append( '\"' )    ;  break;
                     case  "\\'":    sb.Append( '\'' )    ;  break;
                     case  "\\\\":   sb.Append( '\\' )    ;  break;
+                    case  "\\/":    sb.Append( '/' )     ;  break;
+                    case  "\\u":
+                        int     code;
+                        if ( i + 6 <= s.Length && int.TryParse( s.Substring( i + 2, 4 ), NumberStyles.HexNumber, CultureInfo.InvariantCulture, out code ) ) {
+                            sb.Append( (char)code );
+                            i   += 4;   }
+                        else {
+                            sb.Append( escape );    }
+                        break;
+                    default:        sb.Append( escape )  ;  break;
                     }
                 ++ i;
                 continue    ;   }
