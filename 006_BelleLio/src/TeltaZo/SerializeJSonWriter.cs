@@ -338,6 +338,10 @@ namespace TeltaZo
                 bool first = true;
                 foreach (var entry in ilist)
                 {
+                    // Null entries are dropped, as in a named list, so the array can be shorter
+                    // than the list.
+                    if (entry == null)
+                        continue;
                     if (!first)
                     {
                         sb.Append(",\n");
@@ -349,6 +353,9 @@ namespace TeltaZo
 
                 return sb.ToString();
             }
+
+            if (Serializer.IsAttribute(o.GetType()))
+                return Json.Encode(o.ToString());
 
             // The root is written unnamed, so its members fill the top-level block directly.
             using (var sw = new SerializeJSonWriter())
@@ -379,28 +386,28 @@ namespace TeltaZo
 				switch (c)
 				{
 					case '\t':
-						str = @"\\t";
+						str = @"\t";
 						break;
 					case '\n':
-						str = @"\\n";
+						str = @"\n";
 						break;
 					case '\r':
-						str = @"\\r";
+						str = @"\r";
 						break;
 					case '\f':
-						str = @"\\f";
+						str = @"\f";
 						break;
 					case '\b':
-						str = @"\\b";
+						str = @"\b";
 						break;
 					case '"':
-						str = @"\\""";
+						str = @"\""";
 						break;
 					case '\'':
-						str = @"\\'";
+						str = @"\'";
 						break;
 					case '\\':
-						str = @"\\\\";
+						str = @"\\";
 						break;
 					default:
 						str = null;
