@@ -110,6 +110,16 @@ namespace TeltaZo
                             o = current.InnerText;
                         }
                         else
+                            if (type == typeof(int))
+                        {
+                            o = StringUti.ToInt(current.InnerText, 0);
+                        }
+                        else
+                            if (type == typeof(double))
+                        {
+                            o = StringUti.ToDoubleUSA(current.InnerText, 0);
+                        }
+                        else
                         {
                             //igual a string ...
                             //trata de leer los atributos directamente en el campo.
