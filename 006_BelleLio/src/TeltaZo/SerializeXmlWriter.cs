@@ -127,6 +127,18 @@ namespace TeltaZo
                 writer.WriteEndElement();
             }
         }
+        private static Type ListElementType(Type type)
+        {
+            if (type.IsArray)
+                return type.GetElementType();
+            if (type.GetGenericArguments().Length > 0)
+                return type.GetGenericArguments()[0];
+            foreach (Type i in type.GetInterfaces())
+                if (i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IList<>))
+                    return i.GetGenericArguments()[0];
+            return null;
+        }
+
         void WriteList(IList array, bool saveType)
         {
             SerializeListAttribute sla = saCurrent as SerializeListAttribute;
@@ -140,9 +152,10 @@ namespace TeltaZo
                 return;
 
             Type type = array.GetType();
+            Type elementType = ListElementType(type);
             // Element types that count as simple values are written as one Value attribute per
             // row. Every other element gets a full nested element.
-            if ((type.IsArray ? type.GetElementType() : type.GetGenericArguments()[0]).IsAttribute())
+            if (elementType != null && elementType.IsAttribute())
             {
                 foreach (var o in array)
                 {
