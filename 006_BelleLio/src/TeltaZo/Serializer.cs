@@ -280,8 +280,6 @@ namespace TeltaZo
             {
               writer.WriteAttribute(unk.name, unk.value);
             }
-
-            isoUnk.unknowns = null;
           }
         }
       }
