@@ -33,6 +33,7 @@ namespace TeltaZo
                 // the entry alone and share the owner's state.
                 if (!Transaction.transactions.ContainsKey(connection))
                 {
+                    this.transaction = connection.BeginTransaction();
                     this.global_lock = true;
                     Transaction.transactions[connection] = this;
                     real = this;
@@ -45,9 +46,9 @@ namespace TeltaZo
 
         public void Dispose()
         {
-            // Disposing without committing marks the owner's root flag false; once false it stays
-            // false for the rest of the owner's life.
-            real.root = commited == false && real.root;
+            // Disposing without committing marks the owner's root flag true; once true it stays
+            // true for the rest of the owner's life.
+            real.root = commited == false || real.root;
 
             // Only the owner removes the registry entry and finishes the database transaction, so
             // disposing a nested instance leaves the shared one open.
@@ -69,11 +70,12 @@ namespace TeltaZo
                     }
                     catch
                     {
+                        throw;
                     }
                     finally
                     {
-                        // Cleared even when commit or dispose throws, and those exceptions are
-                        // swallowed, so a failed commit is silent here.
+                        // Cleared even when commit or dispose throws; those exceptions are
+                        // passed on to the caller.
                         transaction = null;
                     }
                 }
