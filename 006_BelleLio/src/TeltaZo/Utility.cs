@@ -780,6 +780,11 @@ namespace TeltaZo {
 			SetMutexName(name);
 			mutex = new Mutex(false, name);
 			bool isLock = mutex.WaitOne(timeout);
+			if (!isLock) {
+				mutex.Close();
+				mutex = null;
+				throw new TimeoutException("Unable to acquire mutex.");
+			}
 		}
 
 		public Lock(object o) : this(o, TimeSpan.FromSeconds(60.0)) {
@@ -805,8 +810,13 @@ namespace TeltaZo {
 					lockedObj = null;
 				}
 				if (mutex != null) {
-					mutex.Close();
-					mutex = null;
+					try {
+						mutex.ReleaseMutex();
+					}
+					finally {
+						mutex.Close();
+						mutex = null;
+					}
 				}
 			}
 			catch {
@@ -843,7 +853,8 @@ namespace TeltaZo {
 
 				TraceStack(Environment.StackTrace);
 
-				while (o != null) {
+				HashSet<object> visited = new HashSet<object>();
+				while (o != null && visited.Add(o)) {
 					// The chain ends without a cycle when an object has no recorded owner or its
 					// owner is not waiting.
 					if (!lockedObjs.TryGetValue(o, out LockOwner owner))
