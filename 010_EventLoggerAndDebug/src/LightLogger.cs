@@ -48,9 +48,10 @@ namespace EventLoggerAndDebug
         private static void Init()
         {
             // Directory.CreateDirectory does nothing if the folder already exists; a bare file
-            // name gives an empty directory here, which makes it throw.
+            // name gives an empty directory here, so no folder is created for it.
             string dir = Path.GetDirectoryName(_pathLogTextFile);
-            Directory.CreateDirectory(dir);
+            if (!String.IsNullOrEmpty(dir))
+                Directory.CreateDirectory(dir);
             // The StreamWriter constructor overwrites any existing file at this path, so each
             // CreateInstance starts a fresh log and earlier entries are lost.
             using (System.IO.StreamWriter file = new System.IO.StreamWriter(_pathLogTextFile))
@@ -201,9 +202,9 @@ namespace EventLoggerAndDebug
             }
             catch
             {
-                // Retries the same call on any failure with no limit, so a persistent error such
-                // as a locked file or an unwritable folder recurses until the stack overflows.
-                Logger.Log(descr, level);
+                // On any failure, such as a locked file or an unwritable folder, the entry is sent
+                // to the debug output instead of the file.
+                Debug.WriteLine(GetDebugLevel(level) + " | " + descr);
 
             }
         }
@@ -271,9 +272,9 @@ namespace EventLoggerAndDebug
             }
             catch
             {
-                // Same unbounded retry as the string overload: any exception thrown while writing
-                // leads straight back into this method with identical arguments.
-                Logger.Log(ex, descr, level);
+                // As in the string overload, any exception thrown while writing sends the entry
+                // to the debug output instead of the file.
+                Debug.WriteLine(GetDebugLevel(level) + " | " + ex.Message + " " + descr);
 
             }
         }
