@@ -299,10 +299,10 @@ namespace ReportLibrary
             // columns: zone, roughness, distance, altitude, exposure.
             Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 5);
             AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab258"), 1);//La costruzione si trova ubicata in un -Dato- del territorio italiano per il quale - Dato - definita in Normativa Tecnica
+            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab262"), 1);//Data la categoria di rugosità dedotta
             AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab259"), 1);//Distanza dal mare
             AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab260"), 1);//Altitudine
             AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab261"), 1);//Scelta la categoria di esposizione
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab262"), 1);//Data la categoria di rugosità dedotta
 
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
@@ -404,12 +404,12 @@ namespace ReportLibrary
             AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab271"), 1);//è dedotto dall'equazione (Enum.21)
 
             // Base velocity and reference velocity both use velocity units, while qb is shown as
-            // force per length in the current units.
+            // force per surface in the current units.
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfForcePerLen, UnitsNm);
+            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
 
             // Vb0, Tr and alpha_r are site settings; Vb and qb are read from zVals, the values
             // already computed for the reference height.
@@ -438,8 +438,8 @@ namespace ReportLibrary
 
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfLen, UnitsNm);
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            // Wind pressure is shown as force per surface, unlike qb in the kinetic-pressure
-            // table, which uses force per length.
+            // Wind pressure is shown as force per surface, like qb in the kinetic-pressure
+            // table.
             AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
 
             // All three values come from zVals, so they refer to its current reference height
