@@ -89,10 +89,10 @@ namespace ReportLibrary
                                         SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentYBendingExternal(i), 1, 1, 2, "");
                                         SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentZBendingExternal(i), 1, 1, 2, "");
                                         SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentXTorsionalExternal(i), 1, 1, 2, "");
-                                        // The axial force is read at index 0, unlike the other
-                                        // quantities, which are read at the node index i. Both
-                                        // rows of a beam therefore show the same N value.
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceXAxialExternal(0), 1, 1, 2, "");
+                                        // The axial force is read at the node index i, like the
+                                        // other quantities, so each row of a beam shows the N
+                                        // value of its own node.
+                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceXAxialExternal(i), 1, 1, 2, "");
                                         SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceYShearingExternal(i), 1, 1, 2, "");
                                         SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceZShearingExternal(i), 1, 1, 2, "");
                                         SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentMomentYBendingExternal(i), 1, 1, 2, "");
