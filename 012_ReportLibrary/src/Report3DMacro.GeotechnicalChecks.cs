@@ -40,10 +40,11 @@ namespace ReportLibrary
             AddMainColumn(ref table, ref Headers, ref PrecisionDefault, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg993"));
             AddMainColumn(ref table, ref Headers, ref PrecisionDefault, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg994"));
 
-            // The AddColumn calls match the main headers by position. Only columns 2, 7 and 8
+            // The AddColumn calls match the main headers by position. Only columns 2, 8 and 9
             // carry force-per-surface units in N and mm; the others have no unit.
             AddColumn(ref table, ref Headers, ref PrecisionDefault, "", ref MainHeaders);
             AddColumn(ref table, ref Headers, ref PrecisionDefault, "", ref  MainHeaders, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+            AddColumn(ref table, ref Headers, ref PrecisionDefault, "", ref MainHeaders);
             AddColumn(ref table, ref Headers, ref PrecisionDefault, "", ref MainHeaders);
             AddColumn(ref table, ref Headers, ref PrecisionDefault, "", ref MainHeaders);
             AddColumn(ref table, ref Headers, ref PrecisionDefault, "", ref MainHeaders);
