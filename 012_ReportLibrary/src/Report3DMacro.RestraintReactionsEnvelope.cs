@@ -46,9 +46,9 @@ namespace ReportLibrary
                 DataTable dTab = new DataTable(9);
                 OutParameterFilter filter = new OutParameterFilter();
                 filter.SetAll();
-                // The last envelope entry is never applied, because the loop stops at Count - 1;
-                // each pass sets the model to one limit state and result case, then refreshes
-                // dTab.
+                // The last entry of EnvelopeList is the envelope's label, not a limit state, so
+                // the loop stops at Count - 1; each pass sets the model to one limit state and
+                // result case, then refreshes dTab.
                 for (int i = 0; i < EnvelopeList.Count - 1; i++)
                 {
                     object[] row1 = EnvelopeList[i];
@@ -154,9 +154,9 @@ namespace ReportLibrary
                         WriteFill(ref t, SetProgressiveMessagges(1806));
                         foreach (Frame oFrame in _model.Elements.Walls[0].Elements.Frames)
                         {
-                            // && binds tighter than ||, so this reads as (Column && AfferenceWalls
-                            // == null) || AfferenceWalls.Count == 0.
-                            if (oFrame.Column && oFrame.GeometryFrame.AfferenceWalls == null || oFrame.GeometryFrame.AfferenceWalls.Count == 0)
+                            // This reads as Column && (AfferenceWalls == null ||
+                            // AfferenceWalls.Count == 0).
+                            if (oFrame.Column && (oFrame.GeometryFrame.AfferenceWalls == null || oFrame.GeometryFrame.AfferenceWalls.Count == 0))
                             {
                                 if (oFrame.NodeRestrained[0] || oFrame.NodeRestrained[1])
                                 {
