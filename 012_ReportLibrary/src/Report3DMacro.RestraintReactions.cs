@@ -121,6 +121,12 @@ namespace ReportLibrary
 							foreach (object restraintItem in ((Surface)wall).Elements.Restraints)
 							{
 								Restraint restraint = (Restraint)restraintItem;
+								forceX = 0f;
+								forceY = 0f;
+								forceZ = 0f;
+								momentX = 0f;
+								momentY = 0f;
+								momentZ = 0f;
 								if (restraint.RestraintType == Restraint.ResType.Line)
 								{
 									// Midpoint of the restraint edge (factor 0.5). It is the
@@ -170,6 +176,14 @@ namespace ReportLibrary
 												// components by the interface's own reference
 												// system.
 												globalForce.Assign(interfaceEdge.Interf.GetReferenceSystem().ConvertDispToGlobal(localForce));
+												// The running values already added for this restraint
+												// are taken out before the updated ones are added.
+												wallFx -= forceX;
+												wallFy -= forceY;
+												wallFz -= forceZ;
+												wallMx -= momentX + forceZ * (y - midPoint.y);
+												wallMy -= momentY - forceZ * (x - midPoint.x);
+												wallMz -= momentZ;
 												forceX = globalForce.x;
 												forceY = globalForce.y;
 												forceZ = globalForce.z;
@@ -436,10 +450,10 @@ namespace ReportLibrary
 											wallFx += forceX;
 											wallFy += forceY;
 											wallFz += forceZ;
-											// No lever-arm transport is applied, because this
-											// collection's reference point is the origin.
-											wallMx += momentX;
-											wallMy += momentY;
+											// The vertical force is transported from the column
+											// node to this collection's reference point, the origin.
+											wallMx += momentX + forceZ * (y - ((WallElement)freeColumn).ComputationalNode[0].y);
+											wallMy += momentY - forceZ * (x - ((WallElement)freeColumn).ComputationalNode[0].x);
 											wallMz += momentZ;
 											contributions++;
 										}
@@ -455,8 +469,8 @@ namespace ReportLibrary
 											wallFx += forceX;
 											wallFy += forceY;
 											wallFz += forceZ;
-											wallMx += momentX;
-											wallMy += momentY;
+											wallMx += momentX + forceZ * (y - ((WallElement)freeColumn).ComputationalNode[1].y);
+											wallMy += momentY - forceZ * (x - ((WallElement)freeColumn).ComputationalNode[1].x);
 											wallMz += momentZ;
 											contributions++;
 										}
