@@ -429,7 +429,7 @@ namespace ReportLibrary
                     if (!mit.diag_linear)
                     {
                         this.SetRow(ref t, ref arrays, ref col, mit.tau0, 1, 1, 2, "");
-                        this.SetRow(ref t, ref arrays, ref col, mit.sliding_mu, 1, 1, 2, "");
+                        this.SetRow(ref t, ref arrays, ref col, mit.mu, 1, 1, 2, "");
                         this.SetRow(ref t, ref arrays, ref col, mit.gamma_u, 1, 1, 2, "");
                         this.SetRow(ref t, ref arrays, ref col, mit.b, 1, 1, 2, "");
                     }
@@ -446,7 +446,7 @@ namespace ReportLibrary
                     if (mit.sliding_enabled)
                     {
                         this.SetRow(ref t, ref arrays, ref col, mit.sliding_c, 1, 1, 2, "");
-                        this.SetRow(ref t, ref arrays, ref col, mit.mu, 1, 1, 2, "");
+                        this.SetRow(ref t, ref arrays, ref col, mit.sliding_mu, 1, 1, 2, "");
                     }
                     else
                     {
@@ -461,7 +461,7 @@ namespace ReportLibrary
                         if (mit.sliding_enabled)
                         {
                             this.SetRow(ref t, ref arrays, ref col, mit.sliding_c, 1, 1, 2, "");
-                            this.SetRow(ref t, ref arrays, ref col, mit.mu, 1, 1, 2, "");
+                            this.SetRow(ref t, ref arrays, ref col, mit.sliding_mu, 1, 1, 2, "");
                         }
                         else
                         {
