@@ -1079,6 +1079,21 @@ namespace ReportLibrary
 						{
 							int iPrs;
 							int loadCount = found.PointLoad.Count();
+							int firstLoad = -1;
+							int loadRows = 0;
+
+							for (iPrs = 0; iPrs < loadCount; iPrs++)
+							{
+								if (found.PointLoad[iPrs] != null)
+								{
+									if (firstLoad < 0)
+									{
+										firstLoad = iPrs;
+									}
+
+									loadRows++;
+								}
+							}
 
 							for (iPrs = 0; iPrs < loadCount; iPrs++)
 							{
@@ -1095,29 +1110,28 @@ namespace ReportLibrary
 										k = found.GetLen();
 									}
 
-									if (iPrs == 0)
+									if (iPrs == firstLoad)
 									{
-										// The shared columns of the first row span
-										// PointLoad.Count() rows. That count includes null slots.
-										// Later rows put "@" in the seven columns covered by these
-										// spans.
-										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Id, found.PointLoad.Count());
+										// The shared columns of the first written row span one
+										// row per non-null slot. Later rows put "@" in the seven
+										// columns covered by these spans.
+										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Id, loadRows);
 
 										if (found.Format != null)
 										{
-											this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Format.Name, found.PointLoad.Count());
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Format.Name, loadRows);
 										}
 										else
 										{
-											this.SetRow(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(725), found.PointLoad.Count());
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(725), loadRows);
 										}
 
-										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.ComputationalNode[0].Id, found.PointLoad.Count());
-										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.ComputationalNode[1].Id, found.PointLoad.Count());
-										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.GetLen(), found.PointLoad.Count(), 1, 2);
+										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.ComputationalNode[0].Id, loadRows);
+										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.ComputationalNode[1].Id, loadRows);
+										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.GetLen(), loadRows, 1, 2);
 
 										int l;
-										int lastDimension = ((CollectionBase)found.Format.Section.Shape.Dimensions).Count - 1;
+										int lastDimension = (found.Format != null) ? ((CollectionBase)found.Format.Section.Shape.Dimensions).Count - 1 : -1;
 
 										// The loop stops at the first shape dimension whose
 										// description matches this message text. Its index is then
@@ -1130,17 +1144,24 @@ namespace ReportLibrary
 											}
 										}
 
-										this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Format.Section.Dimensions[l], found.PointLoad.Count(), 1, 2);
-
-										if (loadV == null)
+										if (found.Format != null)
 										{
-											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", found.PointLoad.Count());
-											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", found.PointLoad.Count());
-											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", found.PointLoad.Count());
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Format.Section.Dimensions[l], loadRows, 1, 2);
 										}
 										else
 										{
-											this.SetRow(ref tfoundation, ref cells, ref cellIndex, loadV.Name, found.PointLoad.Count());
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", loadRows);
+										}
+
+										if (loadV == null)
+										{
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", loadRows);
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", loadRows);
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-", loadRows);
+										}
+										else
+										{
+											this.SetRow(ref tfoundation, ref cells, ref cellIndex, loadV.Name, loadRows);
 											this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.PointLoad[iPrs].Position * k, 1, 1, 2);
 											this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.PointLoad[iPrs].ZValue, 1, 1, 2);
 										}
@@ -1191,7 +1212,7 @@ namespace ReportLibrary
 							this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.GetLen(), 1, 1, 2);
 
 							int kPrs;
-							int lastDim = ((CollectionBase)found.Format.Section.Shape.Dimensions).Count - 1;
+							int lastDim = (found.Format != null) ? ((CollectionBase)found.Format.Section.Shape.Dimensions).Count - 1 : -1;
 
 							for (kPrs = 0; kPrs <= lastDim; kPrs++)
 							{
@@ -1201,7 +1222,15 @@ namespace ReportLibrary
 								}
 							}
 
-							this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Format.Section.Dimensions[kPrs], 1, 1, 2);
+							if (found.Format != null)
+							{
+								this.SetRow(ref tfoundation, ref cells, ref cellIndex, found.Format.Section.Dimensions[kPrs], 1, 1, 2);
+							}
+							else
+							{
+								this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-");
+							}
+
 							this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-");
 							this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-");
 							this.SetRow(ref tfoundation, ref cells, ref cellIndex, "-");
