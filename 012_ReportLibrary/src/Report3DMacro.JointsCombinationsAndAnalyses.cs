@@ -165,6 +165,11 @@ namespace ReportLibrary
                         // expects at least three.
                         switch (austatic2.LoadCombination.Items.Count)
                         {
+                            case 0:
+                                this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
+                                this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
+                                break;
                             case 1:
                                 this.SetRow(ref table2, ref text, ref num, austatic2.LoadCombination.Items[0].Coefficient, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                 this.SetRow(ref table2, ref text, ref num, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
