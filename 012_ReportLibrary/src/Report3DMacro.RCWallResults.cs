@@ -586,8 +586,8 @@ namespace ReportLibrary
                 double VshearMAx, VshearMin, NcompMAx;
                 float OnPlaneBehaviour;
                 // eps has four entries, indexed by iRow and iRow + 2, and by 1 - iRow and 3 -
-                // iRow. It is never filled in this method, so both values taken from it come out
-                // as zero. The index arithmetic only stays in range when iRow is 0 or 1.
+                // iRow. It is filled for each panel from GetNormalForceEdgePerTab. The index
+                // arithmetic only stays in range when iRow is 0 or 1.
                 float[] eps = new float[(3 + 1)];
 
                 foreach (Surface surface in (System.Collections.CollectionBase)_model.Elements.Walls)
@@ -600,8 +600,8 @@ namespace ReportLibrary
                         {
                             if (panel.Format.FormatType == formatType.RCWall)
                             {
-                                // The result of this call is discarded.
-                                GetNormalForceEdgePerTab(panel);
+                                // The result of this call gives the per-edge normal forces.
+                                eps = GetNormalForceEdgePerTab(panel);
 
                                 // GetGeometry supplies dx and dy, which are used as divisors
                                 // below, so a panel with zero dx or dy would give an infinite or
