@@ -57,7 +57,10 @@ namespace ReportLibrary
                         LimitState ls = ps.LimitStates.GetHigherOrder(reg);
                         SetRow(ref nTable, ref b, ref y, ps.Name, 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         SetRow(ref nTable, ref b, ref y, ls.BilinearVbmax, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                        SetRow(ref nTable, ref b, ref y, ps.Bilinear.Fy, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                        if (!(ps.Bilinear == null))
+                            SetRow(ref nTable, ref b, ref y, ps.Bilinear.Fy, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                        else
+                            SetRow(ref nTable, ref b, ref y, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                         // The relational symbols are written as HTML entities so the report
                         // renders them as text. For example, a ForceRatio of 2.5 prints as "2.5
                         // &lt; 3".
@@ -143,7 +146,10 @@ namespace ReportLibrary
                                     SetRow(ref nTable, ref b, ref y, ls.BilinearVbmax, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
                                     // Fy comes from the push set's bilinear system, not from the
                                     // limit state, so both groups show the same value.
-                                    SetRow(ref nTable, ref b, ref y, ps.Bilinear.Fy, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                    if (!(ps.Bilinear == null))
+                                        SetRow(ref nTable, ref b, ref y, ps.Bilinear.Fy, 1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
+                                    else
+                                        SetRow(ref nTable, ref b, ref y, "-", 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                     if (ls.ForceRatio < nMinForceRatio)
                                         SetRow(ref nTable, ref b, ref y, ls.ForceRatio.ToString() + " &lt; " + nMinForceRatio.ToString(), 1, 1, Alignment.Center, VerticalAlignment.Middle);
                                     else if (ls.ForceRatio > nMinForceRatio)
