@@ -493,11 +493,11 @@ namespace ReportLibrary
         {
             ReportManager _ReportManager = new ReportManager(_model, GeoAddOn);
             string suffisso = ".docx";
-            // FilterIndex maps to an extension: 1 gives .docx, 2 gives .doc, 3 gives .pdf. The
+            // FilterIndex maps to an extension: 1 and 2 give .docx, 3 gives .pdf. The
             // suffix is only used to build per-chapter file names below.
             if (FilterIndex == 2)
             {
-                suffisso = ".doc";
+                suffisso = ".docx";
             }
             else if (FilterIndex == 3)
             {
