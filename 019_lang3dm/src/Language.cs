@@ -556,12 +556,14 @@ namespace lang3dm
                                                 }
                                                 else
                                                 {
-                                                    // The flag is read from the English entry for the
-                                                    // same path, whatever the current language is. A
+                                                    // The flag is read from the current language's
+                                                    // entry for the same path. A
                                                     // value of "0" keeps the current language's text.
                                                     XmlNode xmlNode6 = xmldoc.SelectSingleNode(string.Concat(new string[]
                                                     {
-                                                        "/Root/Dictionary[@Language='en']/",
+                                                        "/Root/Dictionary[@Language='",
+                                                        dict.Language,
+                                                        "']/",
                                                         xmlNode2.Name,
                                                         "/",
                                                         xmlNode3.Name,
