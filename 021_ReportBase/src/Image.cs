@@ -90,6 +90,7 @@ namespace ReportBase
             {
                 e.Save(stream);
                 stream.Flush();
+                stream.Position = 0;
                 using (var bitmap = new Bitmap(stream))
                 {
                     LoadFromImage(bitmap);
