@@ -130,12 +130,14 @@ namespace ReportBase
             internal int count => end - start;
             internal void Remove()
             {
-                paragraph.RemoveText(start, count, false, true);
+                // A paragraph left empty by a content tag stays, since the content goes into it or
+                // after it; one left empty by If, Else, EndIf, Switch, Case or EndSwitch is dropped.
+                paragraph.RemoveText(start, count, false, !contentTags.Contains(tag));
             }
             internal void Run()
             {
-                // Variable tags are replaced in place by ReplaceText, so their text must stay
-                // until then; every other tag is cut out first.
+                // Variable tags are replaced in place once their value is known, so their text
+                // must stay until then; every other tag is cut out first.
                 if (this.tag != "Variable")
                     Remove();
                 try
@@ -164,7 +166,10 @@ namespace ReportBase
                                 // text.
                                 if (value == null && !report.debug) value = string.Empty;
                                 if (value == null) throw new Exception("Variable '" + method + "' not found");
-                                paragraph.ReplaceText(paragraph.Text.Substring(start, count), value);
+                                // The value goes in before the tag's text is cut, so it takes
+                                // the tag's formatting.
+                                paragraph.InsertText(start, value, false, null);
+                                paragraph.RemoveText(start + value.Length, count, false, false);
                                 break;
                             }
 
@@ -221,6 +226,7 @@ namespace ReportBase
                     report.AddError(paragraph, start, ex.Message);
                 }
             }
+            private static readonly string[] contentTags = { "Table", "Tables", "Image", "Images", "Paragraph", "Paragraphs" };
             private static readonly Regex regex = new Regex(@"^([a-zA-Z]+)\:([a-zA-Z0-9]+)$");
             internal ReportBase report;
             internal Xceed.Document.NET.Paragraph paragraph;
@@ -264,9 +270,17 @@ namespace ReportBase
                 OnProgress(paragraphIndex);
                 this.OnProgress((double)++paragraphIndex / list.Count);
                 bool beforeRemoving = removing;
-                // Tags run from last to first so removing one does not shift the offsets of those
-                // still to run.
-                foreach (var tag in GetTags(p).Reverse()) tag.Run();
+                // Tags run in text order; the offsets of each tag are moved by the change that the
+                // tags before it made to the text before it (a title or legend goes at the end).
+                int shift = 0;
+                foreach (var tag in GetTags(p).ToList())
+                {
+                    tag.start += shift;
+                    tag.end += shift;
+                    string rest = p.Text.Substring(tag.end);
+                    tag.Run();
+                    shift += p.Text.IndexOf(rest, tag.start, StringComparison.Ordinal) - tag.end;
+                }
                 // A paragraph is dropped if it began inside a removed section or if one of its
                 // tags started removal; the paragraph that ends a section is also dropped since
                 // beforeRemoving was true.
