@@ -202,7 +202,7 @@ namespace ReportBase
                     if ( i > 0 ) Hide( xr.Cells[ i * ( _columns.Count + 1 ) - 1 ], j + headersCount + ( i * tableBodyCount ), i * ( _columns.Count + 1 ) );
                     if ( r != null ) r?.Render( table, j + headersCount, i * ( _columns.Count + 1 ) );
                     else
-                    {   for ( int xc = 0; xc < _columns.Count; xc++ ) Hide( xr.Cells[ i * ( _columns.Count + 1 ) + xc ], j + headersCount + ( i * tableBodyCount ), i * ( _columns.Count + 1 ) + xc );
+                    {   for ( int xc = 0; xc < _columns.Count; xc++ ) Hide( xr.Cells[ i * ( _columns.Count + 1 ) + xc ], j + headersCount + ( i * tableBodyCount ), i * ( _columns.Count + 1 ) + xc + 1 );
                     }
                 }
             }
