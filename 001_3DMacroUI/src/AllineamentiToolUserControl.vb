@@ -160,6 +160,7 @@ Public Class AllineamentiToolUserControl
         Me.EditAllineamenti.Visible = True
         ToolStripLabel7.Text = PlanLinePlumbingText
         ToolStripAllineamentiTrave.Visible = True
+        ToolStripAllineamentiTrave.Enabled = True
         ToolStripAllineamentiPilastro.Visible = False
         ToolStripAllineamentiSolaio.Visible = False
         ToolStripAllineamentiTrave.Dock = DockStyle.Fill
@@ -178,6 +179,7 @@ Public Class AllineamentiToolUserControl
         ' ShowEditAllineamenti call below then hides the whole panel if no row is left visible,
         ' overriding the Visible = True set above.
         ToolStripAllineamentiTrave.Visible = (_utility.PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.WallEditing)
+        ToolStripAllineamentiTrave.Enabled = True
         ToolStripAllineamentiPilastro.Visible = False
         ToolStripAllineamentiSolaio.Visible = False
         Call Me.ShowEditAllineamenti(ToolStripAllineamentiTrave.Visible, ToolStripAllineamentiPilastro.Visible, ToolStripAllineamentiSolaio.Visible)
