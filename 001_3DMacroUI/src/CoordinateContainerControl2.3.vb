@@ -118,6 +118,7 @@ Partial Public Class CoordinateContainerControl2
             ElseIf utility.modeOfUseCurrent = ModeOfUseEnum.LayoutCameraSetting Or utility.modeOfUseCurrent = ModeOfUseEnum.ColorTempLayout Then
 
                 EditAllineamenti.Visible = True
+                TableLayoutPanel1.RowStyles(1).Height = PlumbingPanelHeigth
                 ToolStripLabel5.Text = Language.GetFromDictionary("SimpleBody", "SimpleBody_Msg040")
 
                 SetControlsForTexture("Floor")
