@@ -211,10 +211,11 @@ Public Class ElementGroupResponseForm
                     Dim tb As TableEnum = idx
                     tables.Add(tb)
                 End If
-                ' Recursion only goes into nodes that are fully checked.
-                If node.Nodes.Count > 0 Then
-                    CheckTreeNodeTable(tables, node)
-                End If
+            End If
+            ' Recursion goes into every node with children, so checked tables under a partly
+            ' checked node are still found.
+            If node.Nodes.Count > 0 Then
+                CheckTreeNodeTable(tables, node)
             End If
         Next
 
@@ -229,6 +230,9 @@ Public Class ElementGroupResponseForm
                 Dim combo1 As DataGridViewComboBoxCell = DataGridView1.Rows(currentpos.Y).Cells(1)
 
                 Dim idx As Integer = combo0.Items.IndexOf(combo0.Value)
+                If idx < 0 Then
+                    Exit Sub
+                End If
                 Dim numSteps As Integer = -100
                 Dim allstepstr As String
                 Dim anal As Analysis = analyses(idx)
