@@ -110,6 +110,9 @@ Public Class EnvelopeFrameForm
                     isAnalysisInEnvelope = True
 
                     _3DOutFile.GetFramesForcesEnvelope(e, m.Elements.Walls.WallCollection(0), nstep)
+                    If f.FrameResponse Is Nothing AndAlso f.GeometryFrame IsNot Nothing AndAlso f.GeometryFrame.AfferenceWalls.Count > 0 Then
+                        _3DOutFile.GetFramesForcesEnvelope(e, f.GeometryFrame.AfferenceWalls.WallCollection(0), nstep)
+                    End If
 
                     'Find max
                     max_fx_i.x = BaseLyr.UtilBase.Max(max_fx_i.x, Math.Abs(f.FrameResponse.ExternalForces(0).xAxial.Data(0)))
