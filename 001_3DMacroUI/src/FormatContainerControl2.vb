@@ -332,11 +332,13 @@ item_trovato:
 
     ''' <summary>
     ''' active = True turns selection of that element kind off in the model; False turns it back on.
-    ''' An OnlyThis equal to the enum's zero value is treated as not given. This reads utility._frm,
-    ''' so utility must be set.
+    ''' An OnlyThis equal to the enum's zero value is treated as not given. utility._frm is updated
+    ''' only when utility is set.
     ''' </summary>
     Public Sub SetSelectionFilter(active As Boolean, Optional OnlyThis As _3DMCore.formatType = Nothing)
-        utility._frm.UpdateSelectFilterStatus(active)
+        If utility IsNot Nothing Then
+            utility._frm.UpdateSelectFilterStatus(active)
+        End If
         If OnlyThis <> Nothing Then
             Select Case OnlyThis
                 ' Panels and RC walls share the same plan-line selection switch.
@@ -357,6 +359,9 @@ item_trovato:
     End Sub
 
     Private Sub ClearDescriptors()
+        For i_ As Integer = Panel1.Controls.Count - 1 To 0 Step -1
+            Panel1.Controls(i_).Dispose()
+        Next
         Panel1.Controls.Clear()
         Position = 0
     End Sub
@@ -435,77 +440,77 @@ item_trovato:
     ''' </summary>
     Private Sub PannelliToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PannelliToolStripMenuItem.Click
         SetItem(PannelliToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub AsteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AsteToolStripMenuItem.Click
         SetItem(AsteToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub PilastriToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PilastriToolStripMenuItem.Click
         SetItem(PilastriToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub SolaiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SolaiToolStripMenuItem.Click
         SetItem(SolaiToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub VincoliToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VincoliToolStripMenuItem.Click
         SetItem(VincoliToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub NLinkToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NLinkToolStripMenuItem.Click
         SetItem(NLinkToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub ElasticolineareToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ElasticolineareToolStripMenuItem.Click
         SetItem(ElasticolineareToolStripMenuItem, MaterialiToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub AcciaioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AcciaioToolStripMenuItem.Click
         SetItem(AcciaioToolStripMenuItem, MaterialiToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub CalcestruzzoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CalcestruzzoToolStripMenuItem.Click
         SetItem(CalcestruzzoToolStripMenuItem, MaterialiToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub MuraturaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MuraturaToolStripMenuItem.Click
         SetItem(MuraturaToolStripMenuItem, MaterialiToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub PerAstaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PerAstaToolStripMenuItem.Click
         SetItem(PerAstaToolStripMenuItem, SezioniToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub PerSolaioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PerSolaioToolStripMenuItem.Click
         SetItem(PerSolaioToolStripMenuItem, SezioniToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub DiLineaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DiLineaToolStripMenuItem.Click
         SetItem(DiLineaToolStripMenuItem, CarichiDiLineaToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub DiAreaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DiAreaToolStripMenuItem.Click
         SetItem(DiAreaToolStripMenuItem, CarichiDiLineaToolStripMenuItem)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
         SetItem(ToolStripMenuItem1)
-        utility.ShowOnly(CurrentType)
+        ShowOnly()
     End Sub
 
     ''' <summary>
@@ -517,7 +522,7 @@ item_trovato:
         Call _myUserInfo.CheckVersion
         If _myUserInfo.MixedStructuresAddOn Then
             SetItem(ToolStripMenuItem2)
-            utility.ShowOnly(CurrentType)
+            ShowOnly()
         Else
             ThemeManagementUI.ShowMessage.CustomBoxMsgs("FormatContainerControl_notdisponibrcwall", MsgBoxStyle.Exclamation, "3DMacro")
         End If
