@@ -43,16 +43,16 @@ Public Class frmCornerDetails2
         If ii.QualitySliding > 1 Then ii.QualitySliding = 1
         If ii.QualitySliding < 0 Then ii.QualitySliding = 0
 
-        ' Int truncates, so 0.999 shows as 99, not 100.
-        TrackBar1.Value = Int(ii.QualityTraction * 100)
-        TrackBar2.Value = Int(ii.QualityCompression * 100)
-        TrackBar3.Value = Int(ii.QualitySliding * 100)
+        ' Values are rounded to the nearest step, so 0.999 shows as 100.
+        TrackBar1.Value = CInt(Math.Round(ii.QualityTraction * 100))
+        TrackBar2.Value = CInt(Math.Round(ii.QualityCompression * 100))
+        TrackBar3.Value = CInt(Math.Round(ii.QualitySliding * 100))
 
         Advanced = IntersectionInfo.isAdvanced
 
         DataGridView1.Rows.Clear()
         If Advanced Then
-            StartAdvanced()
+            StartAdvanced(True)
         Else
             ' This clears the per-line settings as soon as the dialog opens, so it holds even if
             ' the dialog is later cancelled.
@@ -85,7 +85,7 @@ Public Class frmCornerDetails2
         Label2.Text = Language.GetFromDictionary("frmCornerDetails", "Label2", "Text", "Controls")
         Label3.Text = Language.GetFromDictionary("frmCornerDetails", "Label3", "Text", "Controls")
         Label4.Text = Language.GetFromDictionary("frmCornerDetails", "Label4", "Text", "Controls")
-        Label5.Text = Language.GetFromDictionary("frmCornerDetails", "Label4", "Text", "Controls")
+        Label5.Text = Language.GetFromDictionary("frmCornerDetails", "Label5", "Text", "Controls")
         LinkLabel1.Text = Language.GetFromDictionary("frmCornerDetails", "LinkLabel1", "Text", "Controls")
         RadioButton4.Text = Language.GetFromDictionary("frmCornerDetails", "RadioButton4", "Text", "Controls")
         RadioButton5.Text = Language.GetFromDictionary("frmCornerDetails", "RadioButton5", "Text", "Controls")
@@ -127,7 +127,7 @@ Public Class frmCornerDetails2
 
             If .Ammors = TDBIntersectionInfo.AmmorsEnum.Custom Then
                 ' Each stored quality is compared with slider/100, so a value off the 0.01 grid
-                ' reads as changed even if untouched. For example, 0.755 shows as 75 and is saved
+                ' reads as changed even if untouched. For example, 0.754 shows as 75 and is saved
                 ' as 0.75.
                 If .QualityTraction <> (TrackBar1.Value / 100) Then IsModified = True
                 .QualityTraction = TrackBar1.Value / 100
@@ -218,6 +218,7 @@ Public Class frmCornerDetails2
         Dim RefPoint As TDBPoint = IntersectionInfo.Point
 
         DataGridView1.Rows.Clear()
+        PlanControlCorner1.Advancedints.Clear()
 
         For Each wallItem As Wall In IntersectionInfo.model.Elements.Walls
             If wallItem.Id > 0 Then
