@@ -96,6 +96,11 @@ Public Class GlobalMessageFilter
                                 ' wParam of WM_KEYDOWN holds only the virtual-key code, so these
                                 ' KeyEventArgs carry no modifier bits.
                                 CType(BaseMain.PreFilteringForm, frmPlanBuilder2).utility.KeyDown(Nothing, New KeyEventArgs(CType(m.WParam, Integer)))
+                                If m.WParam = Keys.Escape AndAlso (BaseMain.frmMain IsNot Nothing) AndAlso (frmMain.FormsReponseUI IsNot Nothing) AndAlso (frmMain.FormsReponseUI.frmElementResponse IsNot Nothing) Then
+                                    If Not frmMain.FormsReponseUI.frmElementResponse.IsDisposed AndAlso frmMain.FormsReponseUI.frmElementResponse.Visible Then
+                                        frmMain.FormsReponseUI.frmElementResponse.UnselectAllAndSelectionMode()
+                                    End If
+                                End If
                                 ' The key is only copied to utility. Returning False lets the
                                 ' focused control still receive it.
                                 Return False
