@@ -53,6 +53,7 @@ Module Main
 
         If ThisSoftware = SoftwareEnum.s3DMacro Then
             ' The splash is shown only for s3DMacro, which Main sets just before calling this.
+            StopSplash = False
             tr = New Thread(AddressOf ShowSplashScreen)
             tr.Start()
         End If
@@ -110,6 +111,8 @@ Module Main
         ' StopSplash is True here when a licence message or the activation dialog closed the
         ' first splash, so a new splash thread covers the rest of start-up.
         If StopSplash = True Then
+            tr.Join()
+            StopSplash = False
             tr = New Thread(AddressOf ShowSplashScreen)
             tr.Start()
         End If
@@ -259,6 +262,8 @@ Module Main
             If DLLCaller.GetSolverVersion("") = "n/d" Then
                 StopSplash = True
                 SolverDllNotFound = True
+                tr.Join()
+                StopSplash = False
                 tr = New Thread(AddressOf ShowSplashScreen)
                 tr.Start()
             Else
@@ -380,10 +385,9 @@ Module Main
         Dim fSplash As New _3DMCore.SplashScreen1
         fSplash.SetVersioncode(versionCode)
         fSplash.Show()
-        StopSplash = False
         ' Runs on its own thread and pumps the splash until another thread sets StopSplash.
-        ' The flag is cleared on entry, so the True that stopped an earlier splash does not
-        ' end this one at once.
+        ' The starter clears the flag before starting this thread, so the True that stopped
+        ' an earlier splash does not end this one at once.
         While Not StopSplash
             Call DoEventsCaller()
         End While
@@ -437,8 +441,8 @@ CheckAss:
 
 
     Private Function CheckRegistryKey(FileExtension As String) As Boolean
+        Dim SubKey As RegistryKey = Nothing
         Try
-            Dim SubKey As RegistryKey
             ' A type counts as registered only when its chain is complete. For example, ".tdm"
             ' must point to "3DMacro.tdm", which needs a non-empty description and a
             ' DefaultIcon naming an existing file. The open command is not checked.
@@ -448,10 +452,12 @@ CheckAss:
             ' A missing default value compares as empty, so the check fails here rather than
             ' throwing.
             If val <> "3DMacro" & FileExtension Then Return False
+            SubKey.Close()
             SubKey = My.Computer.Registry.ClassesRoot.OpenSubKey("3DMacro" & FileExtension, False)
             If SubKey Is Nothing Then Return False
             val = SubKey.GetValue("")
             If Len(val) = 0 Then Return False
+            SubKey.Close()
             SubKey = My.Computer.Registry.ClassesRoot.OpenSubKey("3DMacro" & FileExtension & "\DefaultIcon", False)
             If SubKey Is Nothing Then Return False
             val = SubKey.GetValue("")
@@ -462,6 +468,8 @@ CheckAss:
             ' Any registry error counts as not registered, which leads to re-association.
             Logger.Log(ex, "", DebugLevel.Level2, False)
             Return False
+        Finally
+            If SubKey IsNot Nothing Then SubKey.Close()
         End Try
     End Function
 
@@ -475,128 +483,156 @@ CheckAss:
             ' CreateSubKey opens existing keys and SetValue overwrites them. The first failure
             ' skips all later registrations, and keys already written stay.
             key.SetValue("", "3DMacro.tdm", RegistryValueKind.String)
+            key.Close()
 
             'tdm  description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm")
             key.SetValue("", "Modello di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             'tdm Command to execute 
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\shell\open\command")
             ' "%l" is quoted so that a path with spaces reaches GetCommandLineArgs as one
             ' argument. Only .tdm gets an open command; the other eight types get just a
             ' description and an icon.
-            Dim executable As String = Application.ExecutablePath & " " & """" & "%l" & """" & " "
+            Dim executable As String = """" & Application.ExecutablePath & """" & " " & """" & "%l" & """" & " "
             key.SetValue("", executable, RegistryValueKind.String)
+            key.Close()
             'tdm icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\DefaultIcon")
             Dim myicon As String = ApplicationDataFolder & "\res\icons\3dmmodel.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
             'Extension for .3do file
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3do")
             key.SetValue("", "3DMacro.3do", RegistryValueKind.String)
+            key.Close()
 
             '3do description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3do")
             key.SetValue("", "Risultati di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3do icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3do\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
             'Extension for .3dp file (post-processor input file)
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3dp")
             key.SetValue("", "3DMacro.3dp", RegistryValueKind.String)
+            key.Close()
 
             '3dp description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dp")
             key.SetValue("", "Informazioni per il post-processor di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3dp icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dp\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
             'Extension for .3dg file
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3dg")
             key.SetValue("", "3DMacro.3dg", RegistryValueKind.String)
+            key.Close()
 
             '3dg description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dg")
             key.SetValue("", "Elementi generati di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3dg icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dg\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
             'Extension for .3dj file
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3dj")
             key.SetValue("", "3DMacro.3dj", RegistryValueKind.String)
+            key.Close()
 
             '3dj description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dj")
             key.SetValue("", "Risultati di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3dj icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dj\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
             'Extension for .3bk file
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3bk")
             key.SetValue("", "3DMacro.3bk", RegistryValueKind.String)
+            key.Close()
 
             '3bk description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3bk")
             key.SetValue("", "Copia di backup del modello di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3bk icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3bk\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
 
             'Extension for .3dl file (tabella di verifica lesioni)
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3dl")
             key.SetValue("", "3DMacro.3dl", RegistryValueKind.String)
+            key.Close()
 
             '3dl description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dl")
             key.SetValue("", "Risultati di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3dl icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dl\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
 
             'Extension for .3de file (script di esecuzione di operazioni in batch)
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3de")
             key.SetValue("", "3DMacro.3de", RegistryValueKind.String)
+            key.Close()
 
             '3de description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3de")
             key.SetValue("", "Risultati di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3de icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3de\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
             'Extension for .3dn file (elementi generati da macro esterna)
             key = My.Computer.Registry.ClassesRoot.CreateSubKey(".3dn")
             key.SetValue("", "3DMacro.3dn", RegistryValueKind.String)
+            key.Close()
 
             '3dn description
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dn")
             key.SetValue("", "Risultati di 3DMacro", RegistryValueKind.String)
+            key.Close()
 
             '3dn icon to use
             key = My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.3dn\DefaultIcon")
             myicon = ApplicationDataFolder & "\res\icons\3dmgray.ico"
             key.SetValue("", myicon, RegistryValueKind.String)
+            key.Close()
 
         Catch ex As Exception
             MsgBox(GetFromDictionary("Messages", "InitMain_Msg", "Text", "Messages"), MsgBoxStyle.Exclamation, "3DMacro")
@@ -661,7 +697,7 @@ CheckAss:
                 End If
             Catch
             Finally
-                key.Dispose()
+                currentkey.Dispose()
             End Try
         End If
         Return changed
@@ -676,6 +712,7 @@ CheckAss:
             ' process runs this check again and handles it then.
             If CheckCompatibilityFlags(Registry.CurrentUser) OrElse CheckCompatibilityFlags(Registry.LocalMachine) Then
                 Application.Restart()
+                Environment.Exit(0)
             End If
         End If
     End Sub
