@@ -35,7 +35,7 @@ Partial Public Class MainForm
                 Me.TabControl1.TabPages(1).Enabled = False
                 StepSlider2.ToolStripDropDownButton1.Text = Language.GetFromDictionary(Name, "UpdateModelBlockControlsMsg01")
                 StepSlider2.ToolStripDropDownButton1.Image = My.Resources.an_initial
-                Me.TabControl1.TabPages(0).Select()
+                Me.TabControl1.SelectTab(0)
 
                 RispostaElementoToolStripMenuItem.Enabled = False
                 ToolStripButton63.Enabled = False
@@ -220,6 +220,7 @@ Partial Public Class MainForm
 
     Private Sub ParametriDToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ParametriDToolStripMenuItem.Click
         ' The field is replaced by a new instance on every click, and the dialog is modal.
+        If Not frmOutputParameters Is Nothing Then frmOutputParameters.Dispose()
         frmOutputParameters = New frmOutputParameters
         frmOutputParameters.Prepare(model)
         frmOutputParameters.ShowDialog()
