@@ -46,12 +46,24 @@ Partial Public Class MainForm
         Dim piano As AUStatic
         If UserInfo.VersionCode = VersionCodeEnum.NoReport Or UserInfo.VersionCode = VersionCodeEnum.StartUpNoReport Then
             MsgBox(Language.GetFromDictionary(Me.Name, "OpenReportMsg01"), MsgBoxStyle.Information, "3DMacro")
+            If Not Model.ThirdPartyModels Is Nothing Then
+                For Each tpm As ThirdPartyModel In Model.ThirdPartyModels
+                    If tpm.GetID = 1 Then tpm.AssignDraw3D(True)
+                Next
+            End If
+            If ViewAxisState Then Model.ViewOptions.ShowAxes = True
             Model.FromReport = False
             Exit Sub
         End If
 
         If UserInfo.SerialNo = "000253" Then
             MsgBox(Language.GetFromDictionary(Me.Name, "OpenReportMsg01"), MsgBoxStyle.Information, "3DMacro")
+            If Not Model.ThirdPartyModels Is Nothing Then
+                For Each tpm As ThirdPartyModel In Model.ThirdPartyModels
+                    If tpm.GetID = 1 Then tpm.AssignDraw3D(True)
+                Next
+            End If
+            If ViewAxisState Then Model.ViewOptions.ShowAxes = True
             Model.FromReport = False
             Exit Sub
         End If
@@ -93,6 +105,8 @@ Partial Public Class MainForm
         ' ShowDialog blocks until the report window closes. The restore steps below run only
         ' afterwards.
         mdi.ShowDialog()
+        mdi.Dispose()
+        frm.Dispose()
 
 
         PreFilteringContext = PreFilterContextEnum.generale
@@ -240,13 +254,14 @@ Partial Public Class MainForm
                 drTo.SetResolution(96, 96)
                 frmNodiCheckerDetails.DrawToBitmap(drTo, New Rectangle(Point.Empty, drTo.Size))
                 drTo.Save(ReportTempFolder & bFileName, ImageFormat.Bmp)
+                drTo.Dispose()
                 frmNodiCheckerDetails.Dispose()
                 Me.Model.NodeCheckEnvelopeDetailsBMPFiles.Add(bFileName)
                 i += 1
 
             End If
         Next
-        FormWait.IgnoreFrmWait = Not IgnoreFormWait
+        FormWait.IgnoreFrmWait = False
     End Sub
 
 #End Region
