@@ -176,14 +176,13 @@ Partial Public Class MainForm
         End If
     End Sub
     ''' <summary>
-    ''' Any exception from ShowDialog reopens the same dialog, recursively, until it returns without
-    ''' throwing.
+    ''' Any exception from ShowDialog is logged and the dialog is not reopened.
     ''' </summary>
     Private Sub ShowDialoger(frmPush As _3DMCore.frmAUPushoverSet)
         Try
             frmPush.ShowDialog()
         Catch ex As Exception
-            ShowDialoger(frmPush)
+            Logger.Log(ex)
         End Try
     End Sub
 
@@ -481,13 +480,13 @@ Partial Public Class MainForm
 
             Dim myWebClient As New WebClient()
             Dim myStringWebResource As Byte() = myWebClient.DownloadData(myUri)
-            ' Retries every 2 seconds while the server returns an empty body, with no limit on
-            ' attempts. Any exception ends the attempt and returns False.
-            While myStringWebResource.Count = 0
+            ' Retries once after 2 seconds when the server returns an empty body. Any exception
+            ' ends the attempt and returns False.
+            If myStringWebResource.Count = 0 Then
                 Thread.Sleep(2000)
 
                 myStringWebResource = myWebClient.DownloadData(myUri)
-            End While
+            End If
 
             ' FileMode.Create overwrites the copy left by an earlier check.
             Dim myFile As FileStream = System.IO.File.Open(filename, FileMode.Create)
