@@ -98,7 +98,6 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        TreeView1.Nodes.Add("")
         ToolStripLabel6.Text = LM.GetFromDictionary("MainForm", "MainForm_Msg075") 'MODELLO FILTRATO IN CORSO - Attendere...
         SplitContainerTree.Panel1Collapsed = True
 
