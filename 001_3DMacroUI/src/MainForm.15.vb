@@ -241,6 +241,9 @@ Partial Public Class MainForm
 
     Private Sub Solo3DPToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Solo3DPToolStripMenuItem.Click
 
+        ' If the user cancels the save prompt, the current model stays loaded.
+        If AskToSave() = False Then Exit Sub
+
         With OpenFileDialog3
             .Title = Language.GetFromDictionary("MainForm", "MainForm_Msg007")
             .Filter = Language.GetFromDictionary("MainForm", "MainForm_Msg008") & "|*.3dp"
