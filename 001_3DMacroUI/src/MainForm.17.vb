@@ -448,36 +448,39 @@ Partial Public Class MainForm
             ' File number 2 is fixed, so no other code may hold file number 2 open while this
             ' runs. It is reopened and closed for every region.
             FileOpen(2, ApplicationDataFolder & "res\geo\istat_" & reg(i) & ".dat", OpenMode.Binary)
-            ' every line is a record, every comma separated element is a field 
-            Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(ApplicationDataFolder & "src\geo\istat_" & reg(i) & ".txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
-                MyReader.TextFieldType = Microsoft.VisualBasic.FileIO.FieldType.Delimited
-                MyReader.SetDelimiters(vbTab)
+            Try
+                ' every line is a record, every comma separated element is a field 
+                Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(ApplicationDataFolder & "src\geo\istat_" & reg(i) & ".txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
+                    MyReader.TextFieldType = Microsoft.VisualBasic.FileIO.FieldType.Delimited
+                    MyReader.SetDelimiters(vbTab)
 
-                Dim CurrentRecord As String()
-                ' loop through all fields in the file. 
+                    Dim CurrentRecord As String()
+                    ' loop through all fields in the file. 
 
-                While Not MyReader.EndOfData
-                    CurrentRecord = MyReader.ReadFields()
-                    ' Column 2 is the name and columns 0 and 1 are the two numbers. A non-numeric
-                    ' field becomes 0 through Val, and CInt rounds halves to even. Example: a row
-                    ' "12<tab>34<tab>Name" writes 4, "Name", 12, 34.
-                    Dim i1 As String = CurrentRecord(2)
-                    Dim i2 As Integer = CInt(Val(CurrentRecord(0)))
-                    Dim i3 As Integer = CInt(Val(CurrentRecord(1)))
-                    ' The character count is written as an Integer ahead of the name, because in a
-                    ' Binary file FilePut writes the string without a length descriptor. A reader
-                    ' needs the count to know where the name ends.
-                    FilePut(2, Len(i1), -1)
-                    FilePut(2, i1, -1, False)
-                    FilePut(2, i2, -1)
-                    FilePut(2, i3, -1)
-                End While
-            End Using
+                    While Not MyReader.EndOfData
+                        CurrentRecord = MyReader.ReadFields()
+                        ' Column 2 is the name and columns 0 and 1 are the two numbers. A non-numeric
+                        ' field becomes 0 through Val, and CInt rounds halves to even. Example: a row
+                        ' "12<tab>34<tab>Name" writes 4, "Name", 12, 34.
+                        Dim i1 As String = CurrentRecord(2)
+                        Dim i2 As Integer = CInt(Val(CurrentRecord(0)))
+                        Dim i3 As Integer = CInt(Val(CurrentRecord(1)))
+                        ' The character count is written as an Integer ahead of the name, because in a
+                        ' Binary file FilePut writes the string without a length descriptor. A reader
+                        ' needs the count to know where the name ends.
+                        FilePut(2, Len(i1), -1)
+                        FilePut(2, i1, -1, False)
+                        FilePut(2, i2, -1)
+                        FilePut(2, i3, -1)
+                    End While
+                End Using
 
-            ' A zero Integer written where the next length would be marks the end of the records
-            ' for that region.
-            FilePut(2, 0, -1)
-            FileClose(2)
+                ' A zero Integer written where the next length would be marks the end of the records
+                ' for that region.
+                FilePut(2, 0, -1)
+            Finally
+                FileClose(2)
+            End Try
         Next
         ' Shown once, after all 20 regions have been converted.
         ShowMessage.CustomBoxMsgs("MainForm_end", MsgBoxStyle.OkOnly, "3DMacro")
