@@ -102,7 +102,7 @@ Partial Public Class MainForm
                 ' The time axis has one entry per response sample, with sample i at i *
                 ' AUD_DT. With AUD_DT = 0.01 the values run 0, 0.01, 0.02 and so on.
                 Dim x As New BaseLyr.NumericList(accList.NumOfData, False)
-                For i As Integer = 0 To x.NumOfData - 1
+                For i As Integer = 0 To accList.NumOfData - 1
                     x.Add(i * t)
                 Next
 
