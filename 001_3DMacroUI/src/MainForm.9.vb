@@ -382,6 +382,9 @@ Partial Public Class MainForm
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Cursor = Cursors.Default
+        If e.Error IsNot Nothing Then
+            ShowMessage.ShowMsg(e.Error.Message, vbCritical, "3DMacro")
+        End If
     End Sub
 
     Private Sub ClickOnUnits(sender As Object, e As EventArgs)
