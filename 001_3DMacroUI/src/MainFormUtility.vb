@@ -291,8 +291,9 @@ Public Class MainFormUtility
         If model.BlockLevel = _3DMCore.Model.BlockLevels.None Then
             Call ShowMessage.ShowMsg("No analysis available.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "3DMacro")
         End If
-        If model.PostProcessor.UserPushSets Is Nothing Or model.PostProcessor.UserPushSets.Count = 0 Then
+        If model.PostProcessor.UserPushSets Is Nothing OrElse model.PostProcessor.UserPushSets.Count = 0 Then
             Call ShowMessage.ShowMsg("No seismic analysis available.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "3DMacro")
+            Return
         End If
 
         Dim Excel As Object
@@ -577,7 +578,7 @@ Public Class MainFormUtility
                     bookSheet.Tab.ThemeColor = Microsoft.Office.Interop.Excel.XlThemeColor.xlThemeColorAccent6
                     ChartCB.Tab.ThemeColor = Microsoft.Office.Interop.Excel.XlThemeColor.xlThemeColorAccent6
                 End If
-                i = 1
+                i += 1
             End If
         Next
 
@@ -649,7 +650,7 @@ Public Class MainFormUtility
                 ShowMessage.ShowMsg("Attenzione: a partire dalla release 4.7.0 3DMacro ha recepito le indicazioni delle nuove NTC18 sulle verifche a taglio delle aste in ca. " &
                                     "Pertanto le verifiche precedentemente salvate saranno eliminate e dovranno essere rieseguite.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "3DMacro", False)
                 For Each frame As _3DMCore.Frame In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.Frames
-                    frame.Checkers.Clear()
+                    If Not frame.Checkers Is Nothing Then frame.Checkers.Clear()
                     frame.EnvelopeCheckers.Clear()
                 Next
             End If
@@ -669,14 +670,15 @@ Public Class MainFormUtility
                 Return True
             Catch ex As Exception
                 BaseLyr.Logger.Log(ex)
-                ' Falls back to a fixed x86 Program Files path. This branch returns False even
-                ' when the second start succeeds.
+                ' Falls back to a fixed x86 Program Files path. This branch returns True when
+                ' the second start succeeds.
                 Try
                     Dim FilePath As String = "C:\Program Files (x86)\DrareVik\DrareVik Manager\"
                     Dim processStartInfo As New ProcessStartInfo(FilePath & "DrareVikManager.exe")
                     processStartInfo.Verb = "runas"
                     processStartInfo.WorkingDirectory = FilePath
                     Process.Start(processStartInfo)
+                    Return True
                 Catch ex2 As Exception
                     ex = ex2
                     ShowMessage.ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg031"), MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "3DMacro", False)
