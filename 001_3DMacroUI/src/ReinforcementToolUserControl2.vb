@@ -222,7 +222,10 @@ Public Class ReinforcementToolUserControl2
             End If
         Else
             ' An unchecked box stores a thickness of 0 in oFeats.Thickness.
+            Dim prevSuspend As Boolean = suspendevent
+            suspendevent = True
             UnitsControl1.Assign(0, True, 6)
+            suspendevent = prevSuspend
         End If
 
         oFeats.Thickness = UnitsControl1.GetValue(0)
@@ -239,7 +242,7 @@ Public Class ReinforcementToolUserControl2
             oFeats.DontOverride(PanelOverridingFeatures.FeatureBitCode.Material)
         Else
             ' A rejected material puts the input back to oFeats.Material and skips the refresh.
-            If Not Override(Material_CFormatInput.GetFormat, AllFormatTypeCFI.GetFormat) Then
+            If Not Override(Material_CFormatInput.GetFormat, TryCast(AllFormatTypeCFI.GetFormat, FibersTemplate)) Then
                 Material_CFormatInput.SetFormat(oFeats.Material, False)
                 Return
             End If
@@ -255,7 +258,7 @@ Public Class ReinforcementToolUserControl2
         If suspendevent OrElse CType(ParentForm, frmPlanBuilder2).suspendEvent Then Return
         ' An invalid value skips the check and leaves oFeats.Thickness as it was, but the area is
         ' still refreshed.
-        If UnitsControl1.IsValid AndAlso Not Override(UnitsControl1.GetValue(0), AllFormatTypeCFI.GetFormat) Then
+        If UnitsControl1.IsValid AndAlso Not Override(UnitsControl1.GetValue(0), TryCast(AllFormatTypeCFI.GetFormat, FibersTemplate)) Then
             UnitsControl1.Assign(oFeats.Thickness, True, 6)
             Exit Sub
         Else
