@@ -47,6 +47,7 @@ Public Class ResponseToFileOperations
         Dim vamed, nmed, Nedge As Single
         Dim Vumax As Single
         Dim MD As Boolean
+        Dim spEdge As InterfaceEdge = Nothing
         Dim wallface As Wall
         Dim Vy As New Vector3F(1, 0, 0)
         Dim Vx As New Vector3F(0, 1, 0)
@@ -103,6 +104,7 @@ lMD1:
                     For Each Sp As InterfaceEdge In p.Interfaces
                         If Sp.IsIncludedInEdge(p.ComputationalNode(iEdge), p.ComputationalNode(ie)) = True Then
                             Dim resp As InterfaceResponse = p.model.Response.WallResponses(wallface.ModelIndex).InterfaceResponses(Sp.Interf.WallIndex)
+                            spEdge = Sp
                             ''''da qua in poi eseguo scrittura e calcolo delle varie grandezze
                             If Sp.Interf.Element(0) Is p Then
                                 iSide = 0
@@ -142,11 +144,10 @@ lMD1:
                             Dim L0 = L * p.GetThickness
 
                             Dim pmu = CType(p.Format, MasonryWallTemplate).MasonryMaterial
-                            ' Sliding capacity is (c + mu * mean normal stress) * num. vamed
-                            ' is the running total over the interfaces handled so far on this
-                            ' edge, divided by the interface area L0. For example, c=0.1,
-                            ' mu=0.4, vamed=50, L0=100 gives 0.3*num.
-                            Vumax = (pmu.sliding_c + pmu.sliding_mu * vamed / L0) * num
+                            ' Sliding capacity is (c + mu * mean normal stress) * num. Vdx
+                            ' is the force on this interface, divided by the interface area
+                            ' L0. For example, c=0.1, mu=0.4, Vdx=50, L0=100 gives 0.3*num.
+                            Vumax = (pmu.sliding_c + pmu.sliding_mu * Vdx / L0) * num
                             If MD Then
                                 file.Write(nstep.ToString + ";")
                                 file.Write(p.Id.ToString + ";")
@@ -215,9 +216,9 @@ lMD1:
                             file.Write(Vumax.ToString + ";")
 
                             ''scorrimento delle molle
-                            p.Interfaces(0).Interf.SpringSliding0(0).CurrentElongation()
-                            If p.Interfaces(0).Interf.SpringSliding0.Count > 0 Then VE0 += p.Interfaces(0).Interf.SpringSliding0(0).CurrentElongation
-                            If p.Interfaces(0).Interf.SpringSliding1.Count > 0 Then VE0 += p.Interfaces(0).Interf.SpringSliding1(0).CurrentElongation
+                            If spEdge.Interf.SpringSliding0.Count > 0 Then spEdge.Interf.SpringSliding0(0).CurrentElongation()
+                            If spEdge.Interf.SpringSliding0.Count > 0 Then VE0 += spEdge.Interf.SpringSliding0(0).CurrentElongation
+                            If spEdge.Interf.SpringSliding1.Count > 0 Then VE0 += spEdge.Interf.SpringSliding1(0).CurrentElongation
                             file.Write(VE0.ToString + ";")
                         Else
                             file.Write("N.A." + ";")
