@@ -71,15 +71,20 @@ Public Class frmDXFImport2
         PrepareControlsForImport(False)
         dxf = New DXF_IO
         FileName = FileName_
+        Dim opened As Boolean = False
         Try
             ' If the file cannot be opened, no message is shown and the layer list stays empty.
-            If dxf.FileOpenIn(1, FileName) Then
+            opened = dxf.FileOpenIn(1, FileName)
+            If opened Then
                 dxf.FindEntities()
                 dxf.DoScanForLayers()
                 dxf.FileClose()
             End If
         Catch ex As Exception
             Logger.Log(ex, "", DebugLevel.Error, False)
+            If opened Then
+                dxf.FileClose()
+            End If
             ShowMessage.CustomBoxMsgs("frmDXFImport_readfileerr", MsgBoxStyle.Exclamation, "3DMacro")
             ' Returning here leaves the layer list empty, so a later import stops at the "no layer
             ' selected" check.
@@ -111,6 +116,7 @@ Public Class frmDXFImport2
             PrepareControlsForImport(False)
             Return
         End If
+        dxf.LayersToImport.Clear()
         For Each item As String In CheckedListBox1.CheckedItems
             dxf.LayersToImport.Add(item)
         Next
@@ -134,6 +140,7 @@ Public Class frmDXFImport2
                 dxf.FileClose()
             Catch ex As Exception
                 Logger.Log(ex, "", DebugLevel.Error, False)
+                dxf.FileClose()
                 ShowMessage.CustomBoxMsgs("frmDXFImport_readfileerr", MsgBoxStyle.Exclamation, "3DMacro")
                 PrepareControlsForImport(False)
                 Return
