@@ -142,16 +142,20 @@ Public Class frmFrameAttach2
         ' cannot show; the advanced view is then opened.
         Dim CheckBoxSimple As Boolean = False
 
-        ' Only type 3 ticks the simple box. Types 1 and 2 leave it unticked, because suspendEvents
-        ' stops AdvancedChanged from setting it to Indeterminate while the radios are loaded.
+        ' Type 3 ticks the simple box and types 1 and 2 set it to Indeterminate here, because
+        ' suspendEvents stops AdvancedChanged from doing so while the radios are loaded.
         If f.AttachTypeNode0 = 3 Then
             CheckBox0Simple.Checked = True
+        ElseIf f.AttachTypeNode0 = 1 OrElse f.AttachTypeNode0 = 2 Then
+            CheckBox0Simple.CheckState = CheckState.Indeterminate
         Else
             CheckBox0Simple.Checked = False
         End If
         If f.AttachTypeNode1 = 3 Then
             CheckBox1Simple.Checked = True
             RadioP1Both.Checked = True
+        ElseIf f.AttachTypeNode1 = 1 OrElse f.AttachTypeNode1 = 2 Then
+            CheckBox1Simple.CheckState = CheckState.Indeterminate
         Else
             CheckBox1Simple.Checked = False
         End If
@@ -825,25 +829,25 @@ Public Class frmFrameAttach2
 
             If Not SplitContainer1.Panel1Collapsed Then
 
-                If CheckBox0Simple.Checked Then
-                    If CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
+                If CheckBox0Simple.CheckState = CheckState.Checked Then
+                    If CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
                         RadioP0InPlane.Checked = True
                     Else
                         RadioP0Both.Checked = True
                     End If
 
-                Else
+                ElseIf CheckBox0Simple.CheckState = CheckState.Unchecked Then
                     RadioP0None.Checked = True
                 End If
 
-                If CheckBox1Simple.Checked Then
-                    If CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
+                If CheckBox1Simple.CheckState = CheckState.Checked Then
+                    If CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
                         RadioP1InPlane.Checked = True
                     Else
                         RadioP1Both.Checked = True
                     End If
 
-                Else
+                ElseIf CheckBox1Simple.CheckState = CheckState.Unchecked Then
                     RadioP1None.Checked = True
                 End If
             End If
