@@ -317,7 +317,7 @@ c:
 
                 fr.GetGlobalPoint(p1, p2)
 
-                If LevelsHead.Count > 0 Then
+                If LevelsHead.Count > 0 AndAlso ComboBox3.SelectedIndex >= 0 Then
                     ' LevelsHead holds one level per ComboBox3 item, added in the same order, so
                     ' the selected index of ComboBox3 picks the matching head level.
                     p2.z = LevelsHead(ComboBox3.SelectedIndex)
@@ -530,7 +530,7 @@ c:
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         If ComboBox2.SelectedIndex < ComboBox2.Items.Count - 1 Then
             ComboBox2.SelectedIndex += 1
-        Else
+        ElseIf ComboBox2.Items.Count > 0 Then
             ComboBox2.SelectedIndex = 0
         End If
         Apply()
