@@ -129,7 +129,7 @@ Public Class frmGuideLineOffset2
         End If
         ' Val reads non-numeric text as 0, so it is rejected. A fractional count is rounded when
         ' passed as Integer, so 2.7 becomes 3 copies.
-        If Val(Me.TextBox1.Text) <= 0 Or Val(Me.TextBox1.Text) > 100 Then
+        If Math.Round(Val(Me.TextBox1.Text)) <= 0 Or Val(Me.TextBox1.Text) > 100 Then
             ShowMessage.CustomBoxMsgs("frmGuideLineOffset_invalinumcopy", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
@@ -148,7 +148,7 @@ Public Class frmGuideLineOffset2
             ShowMessage.CustomBoxMsgs("frmGuideLineOffset_invaliddist", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
-        If Val(Me.TextBox1.Text) <= 0 Or Val(Me.TextBox1.Text) > 100 Then
+        If Math.Round(Val(Me.TextBox1.Text)) <= 0 Or Val(Me.TextBox1.Text) > 100 Then
             ShowMessage.CustomBoxMsgs("frmGuideLineOffset_invalinumcopy", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
@@ -195,6 +195,7 @@ Public Class frmGuideLineOffset2
                 Trace.Selected = True
                 Return
             End If
+            If IsTrace = True Then Return
             ' Picks the newest guideline, the last index, from the collection that matches the
             ' global prefilter context. If the context is neither value, Guideline keeps the
             ' current line.
