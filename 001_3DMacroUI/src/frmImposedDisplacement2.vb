@@ -114,14 +114,13 @@ Public Class frmImposedDisplacement2
                     UnitsControl3.Enabled = False
                 End If
 
-                ' CheckBox4 is assigned twice, so the node B test decides its final state. Because
-                ' CheckBox4 drives CheckBox2 and CheckBox3, a region with only node A set ends
-                ' with all six fields disabled.
+                ' When node B is absent only CheckBox3 is cleared, so a region with only node A
+                ' set keeps node A assigned while the node B fields stay disabled.
                 If SelectedRegion.PointLoad(1) IsNot Nothing Then
                     CheckBox4.Checked = True
                     ComboBox1.SelectedItem = SelectedRegion.PointLoad(1).LoadCondition
                 Else
-                    CheckBox4.Checked = False
+                    CheckBox3.Checked = False
                     UnitsControl4.Enabled = False
                     UnitsControl5.Enabled = False
                     UnitsControl6.Enabled = False
@@ -157,7 +156,7 @@ Public Class frmImposedDisplacement2
                     UnitsControl4.Enabled = False
                     UnitsControl5.Enabled = False
                     UnitsControl6.Enabled = False
-                    ComboBox1.SelectedItem = SelectedRegion.PointLoad(0).LoadCondition
+                    If SelectedRegion.PointLoad(0) IsNot Nothing Then ComboBox1.SelectedItem = SelectedRegion.PointLoad(0).LoadCondition
                 End If
 
             Else
@@ -220,10 +219,10 @@ Public Class frmImposedDisplacement2
             ' Negative y scale makes world y point up on screen.
             e.Graphics.ScaleTransform(scale, -scale)
             ' The offset centres the region in the box. Because of the flip, y is shifted by
-            ' -ymax. The \ operator is integer division, so the centring offset is whole world
-            ' units.
-            e.Graphics.TranslateTransform(-xmin + (PictureBox1.ClientSize.Width / scale - wid) \ 2, _
-                  -ymax - (PictureBox1.ClientSize.Height / scale - hgt) \ 2)
+            ' -ymax. The centring offset keeps its fractional part, so small regions are centred
+            ' too.
+            e.Graphics.TranslateTransform(-xmin + (PictureBox1.ClientSize.Width / scale - wid) / 2, _
+                  -ymax - (PictureBox1.ClientSize.Height / scale - hgt) / 2)
 
             'Perimetro geometrico della regione
 
