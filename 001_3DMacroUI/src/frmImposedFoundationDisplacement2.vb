@@ -23,7 +23,7 @@ Public Class frmImposedFoundationDisplacement2
     ''' </summary>
     Private SuspendValueChanged As Boolean
     ''' <summary>
-    ''' Wall-based x of the first line's start; suggested group positions are shown relative to it.
+    ''' Wall-based x of the first line's start.
     ''' </summary>
     Dim x0 As Single
     Dim scale As Single
@@ -79,9 +79,9 @@ Public Class frmImposedFoundationDisplacement2
         Wall = utility_.WallSelected
         Restraints = restraints_
         model = Wall.model
-        x0 = Restraints.LineFoundationCollection(0).p0.x
         UtilUI2.SetModelInUnitsColumns(model, Me)
         If Not Restraints Is Nothing AndAlso Not Restraints.Count = 0 Then
+            x0 = Restraints.LineFoundationCollection(0).p0.x
             Dim model_ As _3DMCore.Model
             Dim l As _3DMCore.LineFoundation
             If Not Restraints.LineFoundationCollection(0).model Is Nothing Then
@@ -360,15 +360,15 @@ Public Class frmImposedFoundationDisplacement2
 
         SetScale()
 
-        ' Each line's loads are cleared before it is validated. A rejection returns with earlier
-        ' lines already rewritten and this line emptied.
+        ' Each line is validated before its loads are cleared. A rejection returns with earlier
+        ' lines already rewritten and this line untouched.
         For Each l As _3DMCore.LineFoundation In Restraints
-            If Not l.PointLoad Is Nothing Then
-                l.PointLoad.Clear()
-            End If
             If Not Me.ValidateGroup(l) Then
 
                 Return False
+            End If
+            If Not l.PointLoad Is Nothing Then
+                l.PointLoad.Clear()
             End If
             Dim LoadCondition As _3DMCore.LoadCondition = CType(Me.ComboBox2.SelectedItem, _3DMCore.LoadCondition)
             Me.TrySortDatagridview(Me.DataGridView2)
@@ -465,7 +465,7 @@ ErrorNode:
                 Dim IdList As New List(Of Integer)
                 Dim index As Integer = Me.DataGridView2.Rows.Add
                 IdList.Add(r.Id)
-                Me.DataGridView2.Item(1, index).Value = pnt.x - Me.x0
+                Me.DataGridView2.Item(1, index).Value = pnt.x - r.Wall.WBOrigin.x
                 Me.DataGridView2.Item(2, index).Value = False
                 Me.DataGridView2.Rows(index).DefaultCellStyle.BackColor = Color.AliceBlue
                 Me.DataGridView2.Rows.Item(index).Tag = IdList
@@ -645,15 +645,16 @@ ErrorNode:
 
                         Next
                         Dim index As Integer = Me.DataGridView2.Rows.Add
+                        Dim newRow As DataGridViewRow = Me.DataGridView2.Rows(index)
                         Me.DataGridView2.Item(1, index).Value = (wbpoint.x - r.p0.x) / coeff
                         Me.TrySortDatagridview(Me.DataGridView2)
 
                         'Interpolate points
                         For Each row As DataGridViewRow In Me.DataGridView2.Rows
-                            ' Every untagged data row, including rows edited by the user, gets a
-                            ' value interpolated from its neighbours. Its Tag is set to "", which
-                            ' marks it for DeleteSugestionForOne.
-                            If row.Tag Is Nothing AndAlso row.Index < Me.DataGridView2.Rows.Count - 1 Then
+                            ' Only the row just added gets a value interpolated from its
+                            ' neighbours; rows edited by the user keep theirs. Its Tag is set to
+                            ' "", which marks it for DeleteSugestionForOne.
+                            If row Is newRow AndAlso row.Tag Is Nothing AndAlso row.Index < Me.DataGridView2.Rows.Count - 1 Then
                                 Me.DataGridView2.Item(0, row.Index).Value = Me.InterpoledValueForOne(row.Index, FromPrepare)
                                 row.Tag = ""
                                 row.DefaultCellStyle.BackColor = Color.AliceBlue
