@@ -190,6 +190,7 @@ Public Class frmLevels2
         ' The previous base height is passed so the model can shift by the difference.
         If Me.oldBaseLevel <> model.BaseLevel Then
             ModelOperations.ModifyHeightOfBaseLevel(model, Me.oldBaseLevel)
+            Me.oldBaseLevel = model.BaseLevel
         End If
 
         Dim lv As TDBFloorLevel
@@ -197,6 +198,9 @@ Public Class frmLevels2
             ' oldLevel is Nothing only for levels added in this dialog.
             If lv.oldLevel Is Nothing Then
                 ModelManagement.LevelOperations.AddLevel(model, lv, lv.meshDivide)
+                For Each ml As TDBFloorLevel In model.Levels
+                    If ml.Level = lv.Level Then lv.oldLevel = ml
+                Next
             Else
                 ModelManagement.ModelOperations.ModifyHeightOfLevel(model, lv.oldLevel, lv)
                 ' False after any deletion in this session, because that deletion already
@@ -239,11 +243,8 @@ Public Class frmLevels2
         Dim editedLevel As TDBFloorLevel
         If ListViewModelLevels.SelectedItems.Count > 0 Then
             editedLevel = ListViewModelLevels.SelectedItems(0).Tag
-            ' Row 0 is the base level and is edited by passing Nothing. Its height is read from
-            ' the model again first, so the comparison on confirm starts from the value before
-            ' this edit.
+            ' Row 0 is the base level and is edited by passing Nothing.
             If ListViewModelLevels.SelectedIndices(0) = 0 Then
-                Me.oldBaseLevel = model.BaseLevel
                 f.Prepare(Nothing, model, modelLevelCurrent)
             Else
                 Dim Level = editedLevel.Level
