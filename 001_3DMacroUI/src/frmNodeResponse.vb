@@ -47,6 +47,7 @@ Public Class frmNodeResponse
         For i As Integer = 0 To DataGridView2.Rows.Count - 1
             If DataGridView2.Rows(i).Cells(0).Value = True Then
                 Dim taula As AUStatic = model.Elements.AUStatics.AUStaticCollection(model.Elements.AUStatics.FindByName(CStr(DataGridView2.Rows(i).Cells(1).Value)))
+                asp = New AnStep(m)
                 asp.SetTo(taula, 1, fl, True)
                 NodeResponse.AnStep.Add(asp)
             End If
