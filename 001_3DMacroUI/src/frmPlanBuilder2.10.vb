@@ -108,7 +108,7 @@ Partial Public Class frmPlanBuilder2
             utility.WallSelected = model.Elements.Walls.WallCollection(index - 1)
         End If
 
-        GuideLineOperations.UpdateIntersectingWalls(w)
+        GuideLineOperations.UpdateIntersectingWalls(utility.WallSelected)
         GFrameOperations.ToDrawWB(utility.WallSelected)
         utility.SetColorCriterion(ColorCriterion, False)
         If model.ShowComputationalModel Then utility.UpdateSingleWall()
@@ -449,9 +449,9 @@ fine:
             Exit Sub
         End If
 
-        ' Settlements are edited for one foundation or one group at a time. Selecting more than
-        ' one foundation is rejected.
-        If GetListOfElementsSelected(GetType(LineFoundation), False, False).Count > 1 Then
+        ' Settlements are edited for one foundation or one group at a time. Selecting no
+        ' foundation or more than one foundation is rejected.
+        If GetListOfElementsSelected(GetType(LineFoundation), False, False).Count <> 1 Then
             ShowMsg(Language.GetFromDictionary("frmWallBuilder", "frmWallBuilder_Msg120") & " " & ElementsSelected.Count & _
                     Language.GetFromDictionary("frmWallBuilder", "frmWallBuilder_Msg121"), MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
