@@ -107,8 +107,15 @@ Partial Public Class frmPlanBuilder2
                     frmStratigrafia.ShowDialog()
 
                     If frmStratigrafia.ok = True Then
-                        For Each Traccia As WallElement In lista
+                        For Each Traccia As LineFoundation In lista
                             Traccia.Trace.UpdateCustomPlanesPolygons(True)
+                            If Traccia.LineFondationMaster IsNot Nothing Then
+                                For Each member As LineFoundation In LineFoundationOperations.GetAllFoundationByGroup(Traccia.LineFondationMaster)
+                                    If member IsNot Traccia Then
+                                        member.Trace.UpdateCustomPlanesPolygons(True)
+                                    End If
+                                Next
+                            End If
                         Next
                     End If
                 End If
