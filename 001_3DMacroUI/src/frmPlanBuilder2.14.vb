@@ -428,7 +428,7 @@ Partial Public Class frmPlanBuilder2
 
     Public Sub AskToUnlockModel()
         ' Only an explicit Yes unlocks the model. Any other answer leaves it as it is.
-        If ShowMessage.CustomBoxMsgs("MainForm_sblocco1", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "3DMacro") = MsgBoxResult.Yes Then
+        If ShowMessage.CustomBoxMsgs("MainForm_sblocco1", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "3DMacro") = MsgBoxResult.Yes Then
             FormWait.ShowFrmWait(Me, True, "3DMacro", 100, Nothing, False)
             FormWait.frmWait.SetString(Language.GetFromDictionary("MainForm", "AskToUnlockModelMsg01"), 0, -1)
             ' Messages are pumped so the wait form is painted before the unlock call blocks the UI
