@@ -72,8 +72,8 @@ Partial Public Class frmPlanBuilder2
 
         InPrimoPianoToolStripMenuItem.ImageScaling = ToolStripItemImageScaling.None
         InPrimoPianoToolStripMenuItem.ImageTransparentColor = Color.Magenta
-        ' Checked is the inverse of RefLinesOnTop.
-        InPrimoPianoToolStripMenuItem.Checked = Not model.RefLinesOnTop
+        ' Checked mirrors RefLinesOnTop.
+        InPrimoPianoToolStripMenuItem.Checked = model.RefLinesOnTop
 
 
         UpdateViewFilterButtons()
