@@ -266,6 +266,7 @@ Partial Public Class frmPlanBuilder2
         ' The new value is the inverse of the first selected trace's value, and it is applied to
         ' every selected trace. A mixed selection therefore becomes uniform: if the first trace is
         ' restrained, all become unrestrained.
+        If ModelManagement.ModelSelector.GetSelectedTraces().Count = 0 Then Return
         Dim oldVal As Boolean = ModelManagement.ModelSelector.GetSelectedTraces(0).OutOfPlaneRestraint
 
         For Each tr As Trace In ModelManagement.ModelSelector.GetSelectedTraces()
@@ -436,7 +437,7 @@ Partial Public Class frmPlanBuilder2
 
     Private Sub InPrimoPianoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InPrimoPianoToolStripMenuItem.Click
         model.RefLinesOnTop = Not model.RefLinesOnTop
-        InPrimoPianoToolStripMenuItem.Checked = Not model.RefLinesOnTop
+        InPrimoPianoToolStripMenuItem.Checked = model.RefLinesOnTop
 
         Refresh()
 
