@@ -97,57 +97,68 @@ Partial Public Class frmPlanBuilder2Utility
             If model.ShowLineeDiPianta = False Then
                 image = My.Resources.dontshowlineedipianta
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowPilastri = False Then
                 image = My.Resources.dontshowpilastri
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowFondazioni = False Then
                 image = My.Resources.dontshowfoundation
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowGuideLines = False Then
                 image = My.Resources.dontshowlineeguida
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowSolai = False Then
                 image = My.Resources.dontshowsolai
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowTravi = False Then
                 image = My.Resources.dontshowtravi
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowAmmorsamenti = False Then
                 image = My.Resources.dontshowcorner
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowOpening = False Then
                 image = My.Resources.dontshowopening
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowCatene = False Then
                 image = My.Resources.dontshowrod
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
 
             If model.ShowMaschi = False Then
                 image = My.Resources.dontshowmaschi2
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
             If model.ShowFasce = False Then
                 image = My.Resources.dontshowfasce2
                 gr.DrawImage(image, New Rectangle(j * image.Width, 0, image.Width, image.Height))
+                image.Dispose()
                 j += 1
             End If
         End If
