@@ -409,7 +409,7 @@ Partial Public Class frmPlanBuilder2Utility
             Case ModeOfUseEnum.DesignOpening
                 If _PreFilterContext = PreFilterContextEnum.Wall Then
                     If ModelDesigner.Nodes.Count = 2 Then
-                        Dim frmSetOpe As New frmSetOpening2
+                        Using frmSetOpe As New frmSetOpening2
                         Dim cv1 As List(Of Trace)
                         Dim cv2 As List(Of Trace)
                         cv1 = FindTraceAtPoint(_frm.model, ModelDesigner.Nodes(0).Point, _level, _PreFilterContext)
@@ -468,6 +468,7 @@ Partial Public Class frmPlanBuilder2Utility
                             ModelDesigner.Nodes(1).Point.y = pNew1.y
                             allOK = True
                         End If
+                        End Using
                     Else
                         allOK = True
                     End If
