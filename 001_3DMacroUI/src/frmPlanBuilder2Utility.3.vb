@@ -83,6 +83,8 @@ Partial Public Class frmPlanBuilder2Utility
                 If _PreFilterContext = CurrentLevel Then
                     ' Zero offsets are passed for all four sides.
                     wall.GetWallPlanExtension(minimumX, maximumX, minimumY, maximumY, 0.0F, 0.0F, 0.0F, 0.0F)
+                    view.Extension.Include(minimumX, minimumY)
+                    view.Extension.Include(maximumX, maximumY)
                 ElseIf _PreFilterContext = PBCurrentSurface Then
                     If wall.Id = WallSelected.Id Then
                         Dim ext As TDBExtension = DirectCast(wall, Surface).GetExtension()
@@ -93,11 +95,11 @@ Partial Public Class frmPlanBuilder2Utility
                             minimumY = ext.Minimum.y
                             maximumX = ext.Maximum.x
                             maximumY = ext.Maximum.y
+                            view.Extension.Include(minimumX, minimumY)
+                            view.Extension.Include(maximumX, maximumY)
                         End If
                     End If
                 End If
-                view.Extension.Include(minimumX, minimumY)
-                view.Extension.Include(maximumX, maximumY)
             Else
                 For Each Frame As _3DMCore.Frame In wall.Elements.Frames
                     If _PreFilterContext = CurrentLevel Then
