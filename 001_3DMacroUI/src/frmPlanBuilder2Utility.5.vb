@@ -11,10 +11,12 @@ Partial Public Class frmPlanBuilder2Utility
   ''' <summary>
   ''' Asks the user to confirm editing the given lines and returns False if either warning is
   ''' cancelled. The first check warns about a remesh; the second warns about lines with
-  ''' corresponding traces. Both the dontshowagain flag and res are fields, so they persist between
-  ''' calls.
+  ''' corresponding traces. The dontshowagain flag and res are fields; each phase first reloads the
+  ''' flag from its own model setting and resets res to Ok.
   ''' </summary>
   Private Function CheckTraceForEditing(traces As List(Of Object)) As Boolean
+    dontshowagain = Not _frm.model.ShowLinesInWallEditingWarnings
+    res = myMsgBoxResult.Ok
     If traces.Count = 1 Then
       If traces(0).VariousFormat Then
         If Not dontshowagain Then
@@ -44,7 +46,7 @@ Partial Public Class frmPlanBuilder2Utility
     Next
     ' Reload the flag from the model and reset res to Ok, so only an answer given in this second
     ' phase can cancel.
-    dontshowagain = Not _frm.model.ShowLinesInWallEditingWarnings
+    dontshowagain = Not _frm.model.ShowCorrespondingLinesEditingWarnings
     res = myMsgBoxResult.Ok
     If traces.Count = 1 Then
       If Not dontshowagain Then
@@ -65,12 +67,14 @@ Partial Public Class frmPlanBuilder2Utility
           Exit For
         End If
       Next
-      If count > 0 Then
-        res = customShowMsg("TDBPlan_remesh4", dontshowagain, _frm, Language.GetString("continue"), "Annulla", My.Resources.pb_editcorrespondingline, "")
-        _frm.model.ShowCorrespondingLinesEditingWarnings = Not dontshowagain
-      ElseIf count > 1 Then
+      If count > 1 Then
         If Not dontshowagain Then
           res = customShowMsg("TDBPlan_remesh5", dontshowagain, _frm, Language.GetString("continue"), "Annulla", My.Resources.pb_editcorrespondingline, "")
+          _frm.model.ShowCorrespondingLinesEditingWarnings = Not dontshowagain
+        End If
+      ElseIf count > 0 Then
+        If Not dontshowagain Then
+          res = customShowMsg("TDBPlan_remesh4", dontshowagain, _frm, Language.GetString("continue"), "Annulla", My.Resources.pb_editcorrespondingline, "")
           _frm.model.ShowCorrespondingLinesEditingWarnings = Not dontshowagain
         End If
       End If
@@ -189,14 +193,14 @@ Partial Public Class frmPlanBuilder2Utility
         ' Column templates are applied only where the frame check reports a column, and other
         ' frame templates only where it does not.
         If CType(CurrentFormat.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Column Then
-          If ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Count > 0 AndAlso ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Last.Column Then
+          If ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Count > 0 AndAlso ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0).Column Then
             ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0))
             GFrameOperations.ApplyTemplate(CurrentFormat.Format)
             ModelManagement.ModelSelector.ElementsSelected.Clear()
             SetColorCriterion(ColorCriteria.Format)
           End If
         Else
-          If ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Count > 0 AndAlso Not ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Last.Column Then
+          If ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).Count > 0 AndAlso Not ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0).Column Then
             ModelManagement.ModelSelector.ElementsSelected.Add(ModelManagement.ModelSelector.ElementsSelectable.OfType(Of TDBGeometryFrame).ElementAtOrDefault(0))
             GFrameOperations.ApplyTemplate(CurrentFormat.Format)
             ModelManagement.ModelSelector.ElementsSelected.Clear()
@@ -318,6 +322,7 @@ Partial Public Class frmPlanBuilder2Utility
         Next
         ColorCriterion_ = c
     End Select
+    br.Dispose()
     _frm.ColorCriterion = ColorCriterion_
     _frm.Refresh()
   End Sub
