@@ -346,10 +346,9 @@ Partial Public Class frmPlanBuilder2Utility
                     rDummy.OverridingFeatures = New PanelOverridingFeatures(r.OverridingFeatures)
                     rDummy.OverridingFeatures.Fibers = _sott
                     rDummy.OverridingFeatures.OverrideFibers = True
-                    ' A failed check returns from the whole handler, not just this region.
-                    ' Selected regions after this one keep their old fibers, and the form is
-                    ' not refreshed.
-                    If Not RegionOperations.CheckMasonryMaterialDalteRen(rDummy, False, False) Then Exit Sub
+                    ' A failed check skips only this region. The other selected regions are
+                    ' still processed, and the form is refreshed at the end.
+                    If Not RegionOperations.CheckMasonryMaterialDalteRen(rDummy, False, False) Then Continue For
                 End If
                 r.OverridingFeatures.OverrideFibers = True
                 r.OverridingFeatures.Fibers = _sott
