@@ -114,7 +114,7 @@ Partial Public Class frmPlanBuilder2Utility
     End Sub
     Public Sub AddSelectedPanelToGroup(ByRef g As ElementGroup)
         For Each p As Panel In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
-            Dim oldgroup As ElementGroup
+            Dim oldgroup As ElementGroup = Nothing
             ' The panel is detached from its current group before being added, so it never sits in
             ' two groups at once.
             PanelOperations.BelowToGroup(oldgroup, p)
@@ -129,6 +129,7 @@ Partial Public Class frmPlanBuilder2Utility
                 & p.Id.ToString & " al " & g.Name & _
                 ", per violazione della rettangolarità del maschio.", MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
                 g.RemoveFromGroup(p)
+                If oldgroup IsNot Nothing Then _frm.model.Elements.AddElementToGroup(oldgroup, p)
                 ' Once a failed add leaves every group empty, the model goes back to blocking all
                 ' levels.
                 If AllGroupEmpty() Then
@@ -140,6 +141,7 @@ Partial Public Class frmPlanBuilder2Utility
                 & p.Id.ToString & " al " & g.Name & _
                 ", perché non appartiene allo stesso livello del maschio.", MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
                 g.RemoveFromGroup(p)
+                If oldgroup IsNot Nothing Then _frm.model.Elements.AddElementToGroup(oldgroup, p)
                 If AllGroupEmpty() Then
                     _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.Generated
                     _frm.SetModelBlockMode(True)
@@ -181,8 +183,9 @@ Partial Public Class frmPlanBuilder2Utility
 
     Public Sub ClickOnGroupNone(ByVal sender As Object, ByVal e As System.EventArgs)
         For Each p As Panel In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
-            Dim g As ElementGroup
+            Dim g As ElementGroup = Nothing
             PanelOperations.BelowToGroup(g, p)
+            If g Is Nothing Then Continue For
             ' Unlike the add path, p is passed here while it is still in the group.
             If _3DMCore.ElementGroup.IsRectangol(g, 0.1F, p) = False Then
                 ShowMessage.ShowMsg("Impossibile eliminare il pannello " _
