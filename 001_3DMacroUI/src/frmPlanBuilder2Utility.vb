@@ -179,14 +179,13 @@ Partial Public Class frmPlanBuilder2Utility
             ' line alignment at (0, Height) puts it bottom-left.
             If _frm IsNot Nothing AndAlso _frm.UserInfo.VersionCode = VersionManagement.VersionCodeEnum.Academy Then
                 Dim s As String = lang3dm.Language.GetFromDictionary("ModelDrawer", "AcademyLicense")
-                Dim sf As New StringFormat
-                sf.Alignment = StringAlignment.Far
-                Dim f As New Font("Segoe UI", 20, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                Dim b As New SolidBrush(If(PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.Structure, Color.Gray, Color.DarkGray))
-                gr.DrawString(s, f, b, New PointF(_pb.Width, 0), sf)
-                sf.Alignment = StringAlignment.Near
-                sf.LineAlignment = StringAlignment.Far
-                gr.DrawString(s, f, b, New PointF(0, _pb.Height), sf)
+                Using sf As New StringFormat, f As New Font("Segoe UI", 20, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte)), b As New SolidBrush(If(PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.Structure, Color.Gray, Color.DarkGray))
+                    sf.Alignment = StringAlignment.Far
+                    gr.DrawString(s, f, b, New PointF(_pb.Width, 0), sf)
+                    sf.Alignment = StringAlignment.Near
+                    sf.LineAlignment = StringAlignment.Far
+                    gr.DrawString(s, f, b, New PointF(0, _pb.Height), sf)
+                End Using
             End If
 
             ' The view transform is restored so later drawing on gr is back in model coordinates.
@@ -298,7 +297,9 @@ Partial Public Class frmPlanBuilder2Utility
                         _frmWN.WallChanged(WallSelected)
                     Else
                         _frmWN.frmPlanBuilder.utility.WallSelected = wallselected_old
-                        _frmWN.frmPlanBuilder.utility.WallSelected.Selected = True
+                        If wallselected_old IsNot Nothing Then
+                            _frmWN.frmPlanBuilder.utility.WallSelected.Selected = True
+                        End If
                     End If
                 End If
             Case modeOfUseEnum.copyObject
