@@ -99,8 +99,10 @@ Public Class frmPointLoadDirection2
         If RadioButton1.Checked Then
             GroupBox1.Enabled = True
             GroupBox2.Enabled = False
-            ' In-plane mode drops the out-of-plane component.
+            ' In-plane mode drops the out-of-plane component; X is set to 1 when X and Y are
+            ' both zero, to keep the vector non-zero.
             UnitsControl3.Assign(0, True, 6)
+            If UnitsControl1.GetValue(0) = 0 AndAlso UnitsControl2.GetValue(0) = 0 Then UnitsControl1.Assign(1, True, 6)
             UnitsControl1.Focus()
         Else
             If RadioButton2.Checked Then
