@@ -110,7 +110,10 @@ EndInternalVar:
     Private SuspendCheckBox As Boolean
 
     Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
-        If CFormatInput1.CurrentVarious Then Me.Dispose()
+        If CFormatInput1.CurrentVarious Then
+            Me.Dispose()
+            Exit Sub
+        End If
         Select Case LoadType
             Case LoadTypeEnum.Area
                 For Each obj2 In Floors
