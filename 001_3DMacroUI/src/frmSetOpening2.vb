@@ -158,7 +158,7 @@ Public Class frmSetOpening2
 
     Public Function GetHtop() As Single
         ' Top = H + elevation, e.g. H = 1.4 and e = 0.9 give 2.3.
-        Return UnitsControl2.GetValue(0) + UnitsControl3.GetValue(0)
+        Return UnitsControl2.GetValue(0) + GetHbot()
     End Function
 
     Public Function GetDist() As Single
