@@ -77,6 +77,7 @@ Partial Class frmSimpleGrid2
         'NumericUpDown2
         '
         resources.ApplyResources(Me.NumericUpDown2, "NumericUpDown2")
+        Me.NumericUpDown2.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.NumericUpDown2.Name = "NumericUpDown2"
         Me.NumericUpDown2.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
