@@ -75,16 +75,14 @@ Public Class frmSimpleGrid2
             g = New _3DMCore.TDBGuideLine(model, True, offset, "", False, False)
             g.GlobalLine = CheckBox1.Checked
             g.PlanLevel = currentLevel
-            If g.GlobalLine = True Then
-                ' On a plan the line also goes into the X list; elsewhere it is tied to the
-                ' current wall.
-                If _preFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.Plan Then
-                    model.Elements.PBGuidelines.Add(g, False)
-                    model.XGuideLines.Add(g, False)
-                Else
-                    g.Wall = _currentWall
-                    model.Elements.WBGuidelines.Add(g, False)
-                End If
+            ' On a plan the line also goes into the X list; elsewhere it is tied to the
+            ' current wall.
+            If _preFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.Plan Then
+                model.Elements.PBGuidelines.Add(g, False)
+                model.XGuideLines.Add(g, False)
+            Else
+                g.Wall = _currentWall
+                model.Elements.WBGuidelines.Add(g, False)
             End If
             offset += rowSpacing
         Next
