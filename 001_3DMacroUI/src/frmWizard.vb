@@ -187,13 +187,13 @@ Public Class frmWizard
         Case 2
             currentModel.DefaultModel()
             Dim ris As String = ""
-            ' Repeats the save until xSaveModel returns a non-empty string, so the final step
-            ' cannot complete without a save.
-            While ris = ""
-                ris = currentModel.UI.xSaveModel(Me.MainForm, False, "")
-            End While
+            ' The wizard stays on the final step while xSaveModel returns an empty string, so the
+            ' final step cannot complete without a save.
+            ris = currentModel.UI.xSaveModel(Me.MainForm, False, "")
+            If ris = "" Then Exit Sub
 
             Me.Dispose()
+            Exit Sub
 
         End Select
 
@@ -354,5 +354,16 @@ Public Class frmWizard
 
     Private Sub CheckBox2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
         Me.MainForm.MainUISettings.IgnoreResults = Me.CheckBox2.Checked
+    End Sub
+
+    Private Sub frmWizard_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Me.StandardFont IsNot Nothing Then
+            Me.StandardFont.Dispose()
+            Me.StandardFont = Nothing
+        End If
+        If Me.BoldFont IsNot Nothing Then
+            Me.BoldFont.Dispose()
+            Me.BoldFont = Nothing
+        End If
     End Sub
 End Class
