@@ -23,6 +23,7 @@ Partial Public Class frmGEO
                         If myreport.IsNotError Then
                             Dim frm As New frmDettaglioVerificaGeoA(myreport)
                             frm.ShowDialog(Me)
+                            frm.Dispose()
                             Return
                         Else
 
@@ -142,6 +143,7 @@ Partial Public Class frmGEO
                                             ' follows the Select.
                                             Dim frm As New frmDettaglioVerificaGeoA(myreport)
                                             frm.ShowDialog(Me)
+                                            frm.Dispose()
                                             Return
 
                                         ' For any other method, no message is shown and no window
@@ -177,6 +179,7 @@ Partial Public Class frmGEO
                         If myreport.IsNotError Then
                             Dim frm As New frmDettaglioVerificaGeoB(myreport)
                             frm.ShowDialog(Me)
+                            frm.Dispose()
                             Return
                         Else
 
@@ -228,6 +231,7 @@ Partial Public Class frmGEO
                         If myreport.IsNotError Then
                             Dim frm As New frmDettaglioVerificaSLE(modelGeo, myreport)
                             frm.ShowDialog(Me)
+                            frm.Dispose()
                             Return
                         Else
                             Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg177")
@@ -294,6 +298,7 @@ Partial Public Class frmGEO
                         ' was not executed, because IsNotError is not tested here.
                         Dim frm As New frmTensioniGEO(modelGeo, myreport.NomeFondazione, myreport.IdCombinazione, myreport.Nsd, myreport.B, myreport.L, myreport.D, myreport.B * 30, myreport.B * 20)
                         frm.ShowDialog(Me)
+                        frm.Dispose()
                     Else
                         Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg188")
                         ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
@@ -315,6 +320,7 @@ Partial Public Class frmGEO
                         Dim myreport As ReportSLUgeoB = CType(Me.ListViewScorrimento.SelectedItems(0).Tag, ReportSLUgeoB)
                         Dim frm As New frmTensioniGEO(modelGeo, myreport.NomeFondazione, myreport.IdCombinazione, myreport.Nsd, myreport.B, myreport.L, myreport.D, myreport.B * 30, myreport.B * 20)
                         frm.ShowDialog(Me)
+                        frm.Dispose()
                     Else
                         Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg191")
                         ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
@@ -335,6 +341,7 @@ Partial Public Class frmGEO
                         Dim myreport As ReportSLE = CType(Me.ListViewCedimenti.SelectedItems(0).Tag, ReportSLE)
                         Dim frm As New frmTensioniGEO(modelGeo, myreport.NomeFondazione, myreport.IdCombinazione, myreport.Nsd, myreport.B, myreport.L, myreport.D, myreport.B * 30, myreport.B * 20)
                         frm.ShowDialog(Me)
+                        frm.Dispose()
                     Else
                         Dim msg As String = Language.GetFromDictionary("frmGEO", "frmGEO_Msg194")
                         ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro")
