@@ -79,6 +79,7 @@ Public Module Main
                 ' With no foundation data selected, the user is warned and no dialog opens.
                 If data.Length = 0 Then
                     Global.ThemeManagementUI.ShowMessage.ShowMsg(Language.GetFromDictionary("Main", "Main_Msg008"), 48, "3DMacro", False, False, -1)
+                    frmAssegna.Dispose()
                     Exit Sub
                 End If
 
@@ -88,6 +89,7 @@ Public Module Main
                 Application.DoEvents()
                 frmAssegna.Prepare(model, CType(modelGeo_, ModelGeo), data)
                 frmAssegna.ShowDialog()
+                frmAssegna.Dispose()
 
             Case ModelGeo.MenuItemID.RimuoviDallaFondazione
 
@@ -110,12 +112,13 @@ Public Module Main
                 model.RidisegnaTutto()
                 ' A failed Prepare exits before the filter context is set, so nothing needs
                 ' resetting.
-                If Not CBool(frm_GEO.Prepare(model, layer)) Then Exit Sub
+                If Not CBool(frm_GEO.Prepare(model, layer)) Then frm_GEO.Dispose() : Exit Sub
                 ' The pre-filtering context covers only the dialog's lifetime and is reset as soon
                 ' as ShowDialog returns.
                 BaseMain.SetPreFilteringContext(BaseMain.PreFilterContextEnum.ConsegnaACQ, New _3DMGeoUIMessageFilter, frm_GEO)
                 frm_GEO.ShowDialog(model.UIForm)
                 BaseMain.ResetPreFilteringContext()
+                frm_GEO.Dispose()
 
             Case Else
 
