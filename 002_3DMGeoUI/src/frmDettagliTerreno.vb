@@ -139,8 +139,12 @@ Public Class frmDettagliTerreno
                     If TypeOf (tpd) Is DatiFondazione Then
                         Dim fon As DatiFondazione = CType(tpd, DatiFondazione)
                         ' Foundations with no profile assigned are skipped.
-                        If fon.Stratigrafia IsNot Nothing AndAlso fon.Stratigrafia.Name = Formats.PastableFormatCollection(index).Name Then
-                            Return True
+                        If fon.Stratigrafia IsNot Nothing Then
+                            For Each fst As Strato In fon.Stratigrafia.Strati
+                                If fst.Terreno.Name = Formats.PastableFormatCollection(index).Name Then
+                                    Return True
+                                End If
+                            Next
                         End If
                     End If
                 Next
