@@ -17,6 +17,7 @@ Public Class frmDettaglioVerificaGeoB
         ' prepare reads rB, so rB must be assigned first. It also sets each control's dimension
         ' and unit set, so it has to run before any Assign below.
         Me.prepare()
+        InitDictionary()
 
         Me.LabelIdFondazione.Text = rB.NomeFondazione
         Me.ucB.Assign(rB.B, True, -2)
@@ -72,7 +73,6 @@ Public Class frmDettaglioVerificaGeoB
         ' The gauge works in percent of Fs, so Fs 1.25 is sent as 125. With the designer settings
         ' Red = 100 and Max = 400, Fs 1 sits on the red mark and Fs 4 at full scale.
         Me.CGauge1.GoToValue(rB.Fs * 100)
-        InitDictionary()
         ' The theme is applied last so that it reaches every control after the texts and values
         ' have been set.
         ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
