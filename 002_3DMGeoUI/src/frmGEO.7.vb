@@ -88,9 +88,10 @@ Partial Public Class frmGEO
     End Sub
 
     Private Sub ToolStripButton7_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton7.Click
-        Dim modalita As frmOpzioniGeo = New frmOpzioniGeo(modelGeo)
-        ' ShowDialog blocks until the options dialog closes.
-        modalita.ShowDialog()
+        Using modalita As frmOpzioniGeo = New frmOpzioniGeo(modelGeo)
+            ' ShowDialog blocks until the options dialog closes.
+            modalita.ShowDialog()
+        End Using
 
     End Sub
 
