@@ -83,11 +83,21 @@ Public Class frmOpzioniGeo
         CheckBoxCD_SLE.Checked = modelGeoTemp.CD_SLE
         CheckBoxCND_SLE.Checked = modelGeoTemp.CND_SLE
         CheckBoxCD_CND_SLE.Checked = modelGeoTemp.CD_CND_SLE
+        cbCedCD.Enabled = (CheckBoxCD_SLE.Checked And notlocked)
+        Label1.Enabled = (CheckBoxCD_SLE.Checked And notlocked)
+        GroupBox4.Enabled = CheckBoxCD_SLE.Checked
+        cbCedCND.Enabled = (CheckBoxCND_SLE.Checked And notlocked)
+        Label2.Enabled = (CheckBoxCND_SLE.Checked And notlocked)
+        GroupBox2.Enabled = CheckBoxCND_SLE.Checked
 
         cbCedCD.SelectedIndex = modelGeoTemp.CalcoloCedCD
         cbCedCND.SelectedIndex = modelGeoTemp.CalcoloCedCND
 
-        ucTempoCD.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.Positive, Nothing, 1.0, "", Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg001"), Nothing, Nothing, Nothing, Nothing, False)
+        If modelGeoTemp.CalcoloCedCD = ModelGeo.CalcoloCedCDEnum.BurlandBurbidge Then
+            ucTempoCD.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.LargerOrEqual, 3.0, 1.0, "", Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg001"), Nothing, Nothing, Nothing, Nothing, False)
+        Else
+            ucTempoCD.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.Positive, Nothing, 1.0, "", Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg001"), Nothing, Nothing, Nothing, Nothing, False)
+        End If
         ucTempoCD.Assign(modelGeoTemp.TempoCD, True, 6)
 
         ucSizeMesh.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfLen, UnitsControl.ValidationType.Positive, Nothing, 1.0, "", "", Nothing, Nothing, Nothing, Nothing, False)
@@ -303,6 +313,7 @@ Public Class frmOpzioniGeo
                 ' to 3 in the copy. Schmertmann accepts any positive value.
                 ucTempoCD.Prepare(modelGeoTemp.model, DimensionalFiguresLibrary.dfPure, UnitsControl.ValidationType.LargerOrEqual, 3.0, 1.0, Language.GetFromDictionary("frmOpzioniGeo", "frmOpzioniGeo_Msg008"), "", Nothing, Nothing, Nothing, Nothing, False)
                 If modelGeoTemp.TempoCD < 3 Then modelGeoTemp.TempoCD = 3
+                ucTempoCD.Assign(modelGeoTemp.TempoCD, True, 6)
         End Select
 
     End Sub
