@@ -99,7 +99,7 @@ Public Class frmOpzioniGeoSismiche
         Me.CheckBoxProfonditaPianoPosaSeismic.Text = Language.GetFromDictionary(Me.Name, Me.CheckBoxProfonditaPianoPosaSeismic.Name, "Text", "Controls")
         Me.CheckBoxPunzonamentoNonSeismic.Text = Language.GetFromDictionary(Me.Name, Me.CheckBoxPunzonamentoNonSeismic.Name, "Text", "Controls")
         Me.CheckBoxPunzonamentoSeismic.Text = Language.GetFromDictionary(Me.Name, Me.CheckBoxPunzonamentoSeismic.Name, "Text", "Controls")
-        Me.CheckBoxRiduciDimensioniNonSeismic.Text = Language.GetFromDictionary(Me.Name, Me.CheckBoxRiduciDimensioniSeismic.Name, "Text", "Controls")
+        Me.CheckBoxRiduciDimensioniNonSeismic.Text = Language.GetFromDictionary(Me.Name, Me.CheckBoxRiduciDimensioniNonSeismic.Name, "Text", "Controls")
         Me.CheckBoxRiduciDimensioniSeismic.Text = Language.GetFromDictionary(Me.Name, Me.CheckBoxRiduciDimensioniSeismic.Name, "Text", "Controls")
         Me.GroupBox1.Text = Language.GetFromDictionary(Me.Name, Me.GroupBox1.Name, "Text", "Controls")
         Me.GroupBox5.Text = Language.GetFromDictionary(Me.Name, Me.GroupBox5.Name, "Text", "Controls")
