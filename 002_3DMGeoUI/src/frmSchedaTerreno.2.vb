@@ -37,9 +37,9 @@ Partial Public Class frmSchedaTerreno
             Next
         End If
 
-        ' This call runs whether or not the custom theme is enabled, so ApplyThemeToControl always
+        ' This call runs only when the custom theme is not enabled, so ApplyThemeToControl always
         ' reaches the form at least once.
-        ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
+        If Not ThemeManagementUI.ColorManagement.ApplyCustomTheme Then ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
 
 
     End Sub
