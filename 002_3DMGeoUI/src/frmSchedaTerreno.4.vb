@@ -433,6 +433,7 @@ Partial Public Class frmSchedaTerreno
 
         Dim dlg As New frmParametriGeneraliTerreno(terreno)
         dlg.ShowDialog(Me)
+        dlg.Dispose()
         ' The labels are refreshed whatever the dialog returns.
         Me.ImpostaUI(Me)
 
@@ -446,6 +447,7 @@ Partial Public Class frmSchedaTerreno
 
         Dim dlg As New frmParametri_CD_SLU_Terreno(terreno)
         dlg.ShowDialog(Me)
+        dlg.Dispose()
         Me.ImpostaUI(Me)
 
     End Sub
@@ -456,6 +458,7 @@ Partial Public Class frmSchedaTerreno
 
         Dim dlg As New frmParametri_CND_SLU_Terreno(terreno)
         dlg.ShowDialog(Me)
+        dlg.Dispose()
         Me.ImpostaUI(Me)
 
     End Sub
@@ -466,6 +469,7 @@ Partial Public Class frmSchedaTerreno
 
         Dim dlg As New frmParametri_CD_SLE_Terreno(terreno)
         dlg.ShowDialog(Me)
+        dlg.Dispose()
         Me.ImpostaUI(Me)
 
     End Sub
@@ -476,6 +480,7 @@ Partial Public Class frmSchedaTerreno
 
         Dim dlg As New frmParametri_CND_SLE_Terreno(terreno)
         dlg.ShowDialog(Me)
+        dlg.Dispose()
         Me.ImpostaUI(Me)
 
     End Sub
@@ -495,6 +500,7 @@ Partial Public Class frmSchedaTerreno
         ' closes.
         sel.PrepareTexture(Me.terreno.Model, Me.ComboBox36, user, terreno.AllowAdvanced)
         sel.ShowDialog(Me)
+        sel.Dispose()
         Dim selidx As Integer = Me.ComboBox36.SelectedIndex
         Dim sel_obj As Object = Me.ComboBox36.SelectedItem
         ' Index 0 means no user texture, and the layer keeps its current image.
@@ -524,6 +530,7 @@ Partial Public Class frmSchedaTerreno
         ' labels are not rebuilt here.
         dlg.Prepare(Me.terreno.Model, Me.cbTipoTerreno)
         dlg.ShowDialog(Me)
+        dlg.Dispose()
         Me.CPictureChoice1.Prepare(Me.terreno.Name, terreno.Image, terreno.ImageW, terreno.ImageH)
 
     End Sub
