@@ -307,9 +307,9 @@ Partial Class frmSchedaTerreno
         Me.TableLayoutPanel1.ColumnCount = 2
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 71.42857!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 28.57143!))
-        Me.TableLayoutPanel1.Controls.Add(Me.LabelCoesione, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.LabelCoesione, 1, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.RichLabelAngoloAttrito, 0, 1)
-        Me.TableLayoutPanel1.Controls.Add(Me.LabelAngoloAttrito, 0, 1)
+        Me.TableLayoutPanel1.Controls.Add(Me.LabelAngoloAttrito, 1, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.RichLabelCoesioneDrenata, 0, 0)
         Me.TableLayoutPanel1.Cursor = System.Windows.Forms.Cursors.Arrow
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(PesoSpecificoEfficace_case, 55)
