@@ -112,7 +112,7 @@ Public Class frmTensioniGEO
                 ' to H.
                 x = -Bext / 2 + Bext * i / (Wdis - 1)
                 z = (H - D) / (Hdis - 1) * j
-                sigma = modelgeo.IncrementoTensione(q, L, B, x, y, z) * 100 'Calcolo lo sforzo adimensionale e lo trasformo in percentuale
+                sigma = modelgeo.IncrementoTensione(q, L, B / Scale, x / Scale, y, z / Scale) * 100 'Calcolo lo sforzo adimensionale e lo trasformo in percentuale
                 maxsigma = System.Math.Max(maxsigma, sigma)
                 minsigma = System.Math.Min(minsigma, sigma)
                 map.data(i, j) = sigma
