@@ -11,6 +11,7 @@ Public Class frmTipologiaTerreno
     Dim ComboBox As ComboBox
     Dim TypologyAvailable As Boolean
     Dim NoneAvailable As Boolean
+    Dim AdvancedTexture As Boolean
     Dim CurrentSelectedIndex As Integer = 0
 
     Sub Prepare(ByVal model As Model, ByVal cb As ComboBox)
@@ -77,6 +78,7 @@ Public Class frmTipologiaTerreno
 
         TypologyAvailable = FromTypology
         NoneAvailable = False
+        AdvancedTexture = AdvancedMode
 
         ' This extra first entry lines pictures up one-to-one with combo indices.
         If FromTypology = True Then CPictureChoiceContainer1.Add(Language.GetFromDictionary("frmTipologiaTerreno", "frmTipologiaTerreno_Msg017"), Language.GetFromDictionary("frmTipologiaTerreno", "frmTipologiaTerreno_Msg017"), Nothing, 1, 1)
@@ -113,7 +115,7 @@ Public Class frmTipologiaTerreno
     End Sub
 
     Private Sub CPictureChoiceContainer1_UserOk() Handles CPictureChoiceContainer1.UserOk
-        If TypologyAvailable = True Or NoneAvailable = True Then
+        If TypologyAvailable = True Or NoneAvailable = True Or AdvancedTexture = True Then
             ComboBox.SelectedIndex = CurrentSelectedIndex - 1
         Else
             ComboBox.SelectedIndex = CurrentSelectedIndex
