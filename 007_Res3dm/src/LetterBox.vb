@@ -88,6 +88,8 @@ Public Class LetterBox
 
         Next
 
+        format.Dispose()
+
     End Sub
 
     Public Sub New()
