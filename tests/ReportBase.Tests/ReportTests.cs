@@ -71,6 +71,22 @@ namespace ReportBase.Tests
         }
 
         [Fact]
+        public void TagsSharingAParagraphRunInTextOrder()
+        {
+            var report = new ModelReport(Template("Model: <$Variable:Name$> (<$Variable:Name$>)",
+                "<$IfNot:true$><$Image:Plan$><$EndIf$>", "<$If:true$><$Table:Levels$><$EndIf$>", "End"));
+            string text = SaveAndRead(report, out var doc);
+            using (doc)
+            {
+                Assert.StartsWith("Model: Small house (Small house)", text);
+                Assert.Empty(doc.MainDocumentPart.Document.Body.Descendants<W.Drawing>());
+                Assert.Equal(6, doc.MainDocumentPart.Document.Body.Descendants<W.TableCell>().Count());
+                Assert.DoesNotContain("<$", text);
+                Assert.EndsWith("End", text);
+            }
+        }
+
+        [Fact]
         public void MissingTableIsReportedInDebugAndParsingGoesOn()
         {
             var report = new ModelReport(Template("<$Table:Walls$>", "<$Variable:Name$>")) { debugOn = true };
