@@ -243,6 +243,9 @@ Public Class GBoxGroup
             gr.DrawString(Me.Title, Me.Parent.BoldFont, Me.StringColor, Me.Parent.SideMargin + 0.5 * Me.Parent.ItemW, y + 0.5 * H2, Me.Parent.sfTitleCenter)  '*** Del 0.5 Height
         End If
 
+        myBrush.Dispose()
+        mySecondBrush.Dispose()
+
         ''''only for computing height
         Return y + H2
 
