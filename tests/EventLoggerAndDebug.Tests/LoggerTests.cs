@@ -39,6 +39,30 @@ namespace EventLoggerAndDebug.Tests
         }
 
         [Fact]
+        public void LogGoesOnWhenTheLogFileIsLocked()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".txt");
+            try
+            {
+                Logger.CreateInstance(file);
+                using (new FileStream(file, FileMode.Open, FileAccess.Read, FileShare.None))
+                {
+                    Logger.Log("while locked", DebugLevel.NORMAL);
+                    Logger.Log(new InvalidOperationException("boom"), "while locked", DebugLevel.NORMAL);
+                }
+                Logger.Log("after", DebugLevel.NORMAL);
+                string text = File.ReadAllText(file);
+                Assert.DoesNotContain("while locked", text);
+                Assert.Contains("after", text);
+            }
+            finally
+            {
+                Logger.PathLogTextFile = null;
+                File.Delete(file);
+            }
+        }
+
+        [Fact]
         public void LogWritesNothingWithoutALogFile()
         {
             string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".txt");
