@@ -2193,7 +2193,7 @@ namespace TeltaZo
                     continue;
 
 
-                return list.GetType().GetGenericArguments()[0];
+                return select.GetGenericArguments()[0];
             }
             return null;
         }
