@@ -448,18 +448,10 @@ namespace TeltaZo
             }
             object o = this.CreateInstance(type);
 
-            var ie1 = o as ISerializeBeforeRead;
-            if (o is ISerializeBeforeRead)
-                ie1.OnBeforeRead();
-
             current = saved;
 
             this.Read(Name, o);
             Serializer.RaiseAfterLoad(this, o);
-
-            var ie = o as ISerializeAfterRead;
-            if (o is ISerializeAfterRead)
-                ie.OnAfterRead();
 
             current = saved;
             return o;
