@@ -506,7 +506,7 @@ namespace TeltaZo
 			if (oField.GetType() == typeof(Int64))
 				return (int)(Int64)oField;
 			if (oField.GetType() == typeof(double))
-				return (int)((double)oField + 0.1);
+				return (int)((double)oField + ((double)oField < 0 ? -0.1 : 0.1));
 			if (oField.GetType() == typeof(decimal))
 				return (int)(decimal)oField;
 			if (oField.GetType() == typeof(Byte))
@@ -529,7 +529,7 @@ namespace TeltaZo
 			if (oField.GetType() == typeof(Int64))
 				return (Int64)oField;
 			if (oField.GetType() == typeof(double))
-				return (Int64)((double)oField + 0.1);
+				return (Int64)((double)oField + ((double)oField < 0 ? -0.1 : 0.1));
 			if (oField.GetType() == typeof(decimal))
 				return (Int64)(decimal)oField;
 			if (oField.GetType() == typeof(Byte))
