@@ -660,7 +660,7 @@ namespace TeltaZo
 		[Obsolete("Use dt.ToSql(Connection) insted")]
 		public static string ToSql(this DateTime Value)
 		{
-			return "Convert(datetime, " + Value.ToString("yyyyMMdd HH:mm:ss.fff") + ", 102)";
+			return "Convert(datetime, '" + Value.ToString("yyyyMMdd HH:mm:ss.fff") + "', 102)";
 		}
 
 		public static string ToSql(this DateTime value, DbConnection connection)
