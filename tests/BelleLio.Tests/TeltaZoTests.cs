@@ -74,6 +74,24 @@ namespace BelleLio.Tests
             Assert.Equal("wall A", read.child.label);
         }
 
+        public class Children : System.Collections.Generic.List<Child> { }
+
+        public class Wall
+        {
+            [SerializeList("children")] public Children children = new Children();
+        }
+
+        [Fact]
+        public void XmlRoundTripKeepsAListClassOfItsOwn()
+        {
+            var wall = new Wall();
+            wall.children.Add(new Child { label = "A" });
+            wall.children.Add(new Child { label = "B" });
+            var read = SerializeXmlReader.ReadFromString<Wall>(SerializeXmlWriter.WriteToString("wall", wall), "wall");
+            Assert.Equal(2, read.children.Count);
+            Assert.Equal("B", read.children[1].label);
+        }
+
         [Fact]
         public void FormulaEvaluatesWithFieldsAndReportsMissingOnes()
         {
@@ -87,6 +105,21 @@ namespace BelleLio.Tests
 
             // a result that is not a number comes back as the double null
             Assert.True(Defs.IsNull(new ExpressionEvaluation("raiz(0-4)").Evaluate()));
+        }
+
+        [Fact]
+        public void FormulaKeepsAUnaryMinusAndAnOperatorInAFunctionArgument()
+        {
+            Assert.Equal(-6, new ExpressionEvaluation("-2*3").Evaluate(), 9);
+            Assert.Equal(3, new ExpressionEvaluation("max(1+2,0)").Evaluate(), 9);
+        }
+
+        [Fact]
+        public void ToIntegerGivesAWholeNegativeAngleBackAsItIs()
+        {
+            // Report3DMacro.ElementTables writes MathUti.ToInteger(ang) before the degree sign
+            Assert.Equal(-30, MathUti.ToInteger(-30.0));
+            Assert.Equal(-3, MathUti.ToInteger(-2.7));
         }
 
         [Fact]
