@@ -154,6 +154,27 @@ namespace ReportLibrary.Tests
             File.Delete(file);
         }
 
+        // The load combination table of the input report (Report3DMacro.GetTables, the ANALISI
+        // tag of input.docx) is made for a rare-SLE analysis added before any load condition is
+        // put in its combination.
+        [Fact]
+        public void NonSeismicAnalysisWhoseCombinationHasNoConditionYetIsTabled()
+        {
+            using (var f = new Form())
+            {
+                Model m = null;
+                Answering(() => m = SmallModel(f));
+                var a = new AUStatic(m, "Vento", LoadCombination.CombinationTypeEnum.SLERara);
+                a.LoadCombination = new LoadCombination(LoadCombination.CombinationTypeEnum.SLERara);
+                m.Elements.AUStatics.Add(a);
+                Type report = typeof(frmTab2).Assembly.GetType("ReportLibrary.Report3DMacro");
+                string template = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "res", "report2", "it", "input.docx");
+                object r = Activator.CreateInstance(report, m, template, new Dictionary<string, object>(), new List<ReportTableEnum> { ReportTableEnum.LoadCombinations }, false, null, -1, false);
+                var tables = ((IEnumerable<ReportBase.Table>)report.GetMethod("GetTables").Invoke(r, null)).ToList();
+                Assert.Single(tables);
+            }
+        }
+
         [Fact]
         public void ReportFolderThatCannotBeWrittenIsReportedAndNothingIsWritten()
         {
