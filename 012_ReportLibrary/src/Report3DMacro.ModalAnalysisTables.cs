@@ -285,13 +285,13 @@ namespace ReportLibrary
             this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab343"), 1);
 
             // Columns one, four and five carry dimensions: velocity for the two speeds and force
-            // per length for the pressure. The return period and the coefficient stay
+            // per surface for the pressure. The return period and the coefficient stay
             // dimensionless.
             this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfVelocity, this.UnitsNm, null);
             this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
             this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
             this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfVelocity, this.UnitsNm, null);
-            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfForcePerLen, this.UnitsNm, null);
+            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNm, null);
 
 
             // The row is written in the same order as the headers: the base speed, the return
