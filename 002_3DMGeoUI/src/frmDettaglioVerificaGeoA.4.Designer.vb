@@ -50,6 +50,7 @@ Partial Class frmDettaglioVerificaGeoA
         InitializeComponent()
         rA = rA_
         prepare()
+        InitDictionary()
         LabelIdFondazione.Text = rA.NomeFondazione
         ucB.Assign(rA.B, True, -2)
         ucL.Assign(rA.L, True, -2)
@@ -210,7 +211,6 @@ Partial Class frmDettaglioVerificaGeoA
             LabelVerifica.ForeColor = System.Drawing.Color.Red
         End If
         CGauge1.GoToValue(rA.Fs * 100.0F)
-        InitDictionary()
         ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
     End Sub
 End Class
