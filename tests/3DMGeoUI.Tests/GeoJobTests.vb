@@ -155,4 +155,23 @@ Public Class GeoJobTests
         End Using
     End Sub
 
+    ' The stress window (FrmGeo.6 opens it with H = 30 B and Bext = 20 B) draws its map in pixels:
+    ' each cell must hold the stress increase at its point in centimetres, as the click readout
+    ' gives it. Cell (i, j) lies at x = -Bext/2 + Bext i/(W-1) and z = (H-D) j/(N-1) cm.
+    <Fact>
+    Public Sub TheStressMapHoldsTheStressIncreaseAtEachPointOfTheSoil()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim g As ModelGeo = CType(Main.CreateModel(m, True), ModelGeo)
+            Using ft As New frmTensioniGEO(g, "F.1", "1", 50000, 100, 500, 100, 3000, 2000)
+                Dim w As Integer = ft.map.data.GetLength(0), n As Integer = ft.map.data.GetLength(1)
+                For Each c In {New Integer() {w \ 2, n \ 20}, New Integer() {w \ 3, n \ 10}}
+                    Dim x As Single = -1000.0F + 2000.0F * c(0) / (w - 1), z As Single = 3000.0F * c(1) / (n - 1)
+                    Assert.Equal(g.IncrementoTensione(50000 / 100 / 500, 500, 100, x, 0, z) * 100, ft.map.data(c(0), c(1)), 3)
+                Next
+            End Using
+        End Using
+    End Sub
+
 End Class
