@@ -174,4 +174,24 @@ Public Class GeoJobTests
         End Using
     End Sub
 
+    ' Under Burland and Burbidge the drained settlement time is at least 3: a time typed below it
+    ' in the options of a model that already uses the method is refused, and OK keeps the old one.
+    <Fact>
+    Public Sub ADrainedTimeBelowThreeIsRefusedUnderBurlandAndBurbidge()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim g As ModelGeo = CType(Main.CreateModel(m, True), ModelGeo)
+            g.CalcoloCedCD = ModelGeo.CalcoloCedCDEnum.BurlandBurbidge
+            g.CD_SLE = True
+            g.TempoCD = 30
+            Dim fo As frmOpzioniGeo = CType(Main.OpenOptions(g), frmOpzioniGeo)
+            Use(fo, Sub()
+                        Ctl(Of ToolStripTextBox)(Ctl(Of UnitsControl)(fo, "ucTempoCD"), "ToolStripTextBox1").Text = "2"
+                        Ctl(Of Button)(fo, "ButtonAccetta").PerformClick()
+                    End Sub)
+            Assert.Equal(30.0F, g.TempoCD)
+        End Using
+    End Sub
+
 End Class
