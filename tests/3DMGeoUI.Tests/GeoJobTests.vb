@@ -194,4 +194,21 @@ Public Class GeoJobTests
         End Using
     End Sub
 
+    ' The sliding check window of a failed check shows the report's condition and safety
+    ' coefficients and the acting shear greater than the resisting one.
+    <Fact>
+    Public Sub TheWindowOfAFailedSlidingCheckShowsItsConditionAndTheGreaterSign()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim r As New ReportSLUgeoB("", m) With {.NomeFondazione = "F.1", .Condizione = "Drenata", .CoeffSic = "A2+M2+R2",
+                                                  .B = 100, .L = 500, .Nsd = 50000, .Vsd = 30000, .Vrd = 15000, .FsGauge = 0.5F, .Fs = 0.5F}
+            Using fd As New frmDettaglioVerificaGeoB(r)
+                Assert.EndsWith("Drenata", Ctl(Of Label)(fd, "LabelCondizione").Text)
+                Assert.EndsWith("A2+M2+R2", Ctl(Of Label)(fd, "LabelCombinazione").Text)
+                Assert.Equal(">", Ctl(Of Label)(fd, "LabelMinore").Text)
+            End Using
+        End Using
+    End Sub
+
 End Class
