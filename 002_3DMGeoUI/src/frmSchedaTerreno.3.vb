@@ -385,6 +385,7 @@ Partial Public Class frmSchedaTerreno
             ' The dialog is modal and owned by this form, so this form receives no input until it
             ' closes.
             f.ShowDialog(Me)
+            f.Dispose()
         End If
     End Sub
 
