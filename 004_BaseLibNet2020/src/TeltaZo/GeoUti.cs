@@ -109,7 +109,7 @@ namespace TeltaZo
             try{
                 // Invariant formatting keeps '.' as the decimal separator. A comma-decimal culture
                 // would otherwise corrupt the "lat,lng" pair.
-                var url = "http://maps.google.com/maps/api/geocode/json?key=" + APIKEY + "&latlng=" + latitude.ToStringInvariant() + "," + longitude.ToStringInvariant();
+                var url = "https://maps.google.com/maps/api/geocode/json?key=" + APIKEY + "&latlng=" + latitude.ToStringInvariant() + "," + longitude.ToStringInvariant();
                 String htmlString;
                 using (var client = new WebClient())
                 {
