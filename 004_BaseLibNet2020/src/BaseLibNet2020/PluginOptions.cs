@@ -23,9 +23,9 @@ namespace BaseLibNet2020
 				return PartitionType.NavigateCondition(17447);
 			case (NavBarStringId)3:
 				return PartitionType.NavigateCondition(17502);
-			// Any other id gets an empty string, not the vendor default.
+			// Any other id gets the vendor default.
 			default:
-				return "";
+				return base.GetLocalizedString(id);
 			}
 		}
 	}
