@@ -51,4 +51,10 @@ Partial Public Class JobTests
         Assert.All(rows.Skip(2), Sub(r) Assert.All(r.Skip(3).Take(8), Sub(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)))
     End Sub
 
+    <Fact>
+    Public Sub TheGroupResponsesStepCellOpensBeforeAnAnalysisIsChosen()
+        Dim f As Facts = Run("GroupResponseStepFirst")
+        Assert.Equal("True", f("editing"))
+    End Sub
+
 End Class

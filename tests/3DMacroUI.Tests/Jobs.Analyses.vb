@@ -143,4 +143,18 @@ Partial Public Class Jobs
                                                         End Sub)})
     End Function
 
+    ''' <summary>
+    ''' Output, Element groups' response on the model the start makes: the step cell of the grid's
+    ''' new row clicked before an analysis is chosen in that row.
+    ''' </summary>
+    Public Shared Function GroupResponseStepFirst(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) Handler("RispostaDeiGruppiDiElementiToolStripMenuItem_Click_1")),
+                New JobStep("ElementGroupResponseForm", Sub(w)
+                                                            Dim grid As DataGridView = Member(Of DataGridView)(w, "DataGridView1")
+                                                            grid.CurrentCell = grid(1, grid.NewRowIndex)
+                                                            f("editing") = grid.BeginEdit(True).ToString()
+                                                            w.Close()
+                                                        End Sub)}
+    End Function
+
 End Class
