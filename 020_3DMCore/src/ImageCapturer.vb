@@ -467,7 +467,7 @@ Public Class ImageCapturer
             Next
             Call SetStatusNode(Node.StatusNodeEnum.None)
             model.UI.ViewAllWalls()
-            FormWait.IgnoreFrmWait = Not IgnoreFormWait
+            FormWait.IgnoreFrmWait = False
 
         Catch ex As Exception
             BaseLyr.Logger.Log(ex, "", BaseLyr.DebugLevel.Error, False)
