@@ -56,8 +56,8 @@ Public Class InitMain
             My.Computer.Registry.ClassesRoot.CreateSubKey(".tdm").SetValue("", "3DMacro.tdm", Microsoft.Win32.RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm").SetValue("", "Modello di 3DMacro", Microsoft.Win32.RegistryValueKind.String)
             ' Only .tdm files get an open command: the program (3DMacro.exe beside this one). The
-            ' "%l" argument is quoted so paths with spaces reach the program as one argument.
-            My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\shell\open\command").SetValue("", ApplicationDataFolder & "\3DMacro.exe" & " " & Chr(34) & "%l" & Chr(34) & " ", Microsoft.Win32.RegistryValueKind.String)
+            ' program and the "%l" argument are quoted so paths with spaces stay one argument each.
+            My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\shell\open\command").SetValue("", Chr(34) & ApplicationDataFolder & "\3DMacro.exe" & Chr(34) & " " & Chr(34) & "%l" & Chr(34) & " ", Microsoft.Win32.RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey("3DMacro.tdm\DefaultIcon").SetValue("", ApplicationDataFolder & "\res\icons\3dmmodel.ico", Microsoft.Win32.RegistryValueKind.String)
 
             My.Computer.Registry.ClassesRoot.CreateSubKey(".3do").SetValue("", "3DMacro.3do", Microsoft.Win32.RegistryValueKind.String)
