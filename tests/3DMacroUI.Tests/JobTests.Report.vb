@@ -43,7 +43,7 @@ Partial Public Class JobTests
         Assert.Contains(chapter("CAP10"), Function(l) l.StartsWith("AUStatic_Msg035+X Massa|"))
         Assert.DoesNotContain(report, Function(l) l.Contains("<$"))
         ' The output tables of the vertical analysis' step.
-        Assert.Equal("Tabulati di output", tables.FirstOrDefault())
+        Assert.Equal("Tabulati di output", tables.FirstOrDefault(Function(l) l <> ""))
         Assert.Contains(tables, Function(l) l.Contains("""Vert"""))
     End Sub
 
