@@ -601,7 +601,7 @@ Partial Public Class MainForm
     End Sub
 
     Public Sub AskToUnlockModel(Optional ByVal allResponsePath As Boolean = False)
-        If ShowMessage.CustomBoxMsgs("MainForm_sblocco1", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "3DMacro") = MsgBoxResult.Yes Then
+        If ShowMessage.CustomBoxMsgs("MainForm_sblocco1", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "3DMacro") = MsgBoxResult.Yes Then
             FormWait.ShowFrmWait(Me, True, "3DMacro", 100, Nothing, False)
             FormWait.frmWait.SetString(Language.GetFromDictionary("MainForm", "AskToUnlockModelMsg01"), 0, -1)
             ' Pending messages are processed so the wait form and its text are drawn before
