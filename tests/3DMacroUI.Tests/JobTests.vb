@@ -42,6 +42,12 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ALevelAddedBeforeAUnitsSwitchIsAddedOnce()
+        Dim f As Facts = Run("LevelsUnits")
+        Assert.Equal("300", f("levels"))
+    End Sub
+
+    <Fact>
     Public Sub ADxfFilesLinesAreImportedIntoThePlanEditor()
         Dim f As Facts = Run("DxfImport")
         Delete(f)

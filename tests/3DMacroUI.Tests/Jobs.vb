@@ -63,6 +63,25 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' A new model; in the plan editor's levels window one level (300 cm) added, the window's units
+    ''' switched (its units button, the first unit it offers), OK; the levels the model then holds.
+    ''' </summary>
+    Public Shared Function LevelsUnits(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
+                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
+                New JobStep("frmLevels2", Sub(w)
+                                              Dim units As ToolStripDropDownButton = Member(Of ToolStripDropDownButton)(CType(w, frmLevels2).UnitControlUnitàDiMisura, "ToolStripDropDownButton1")
+                                              units.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Tag IsNot Nothing).PerformClick()
+                                              CType(w, frmLevels2).ButtonOK.PerformClick()
+                                          End Sub),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   f("levels") = String.Join(",", Main.model.Levels.Cast(Of _3DMCore.TDBFloorLevel)().Select(Function(l) l.Level))
+                                                   CType(w, frmPlanBuilder2).TornaA3D.PerformClick()
+                                               End Sub)}
+    End Function
+
+    ''' <summary>
     ''' The walls model; x86 chosen as the solver in Advanced options (the solver shipped for
     ''' Linux); the model saved; the analysis window (Run analyses) with the first analysis ticked
     ''' and run, which runs slvr.exe on the solver stand-in, reads its results back and sets the
