@@ -21,6 +21,12 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ASimpleGridOfPlanLinesGetsItsRowsAndColumns()
+        Dim f As Facts = Run("SimpleGrid")
+        Assert.Equal("6", f("added"))
+    End Sub
+
+    <Fact>
     Public Sub ARectangularSlabWithItsLoadIsCopiedToTheUpperLevel()
         Dim f As Facts = RunSaved("Slab")
         Assert.Matches("^300 4 27 \S+;600 4 27 \S+$", f("plan"))

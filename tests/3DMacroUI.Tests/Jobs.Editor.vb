@@ -24,6 +24,35 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The plan with one level (300 cm); the simple grid window (500 x 400 cm, 2 columns and 2
+    ''' rows) with its global-lines box cleared, OK; the guide lines it added.
+    ''' </summary>
+    Public Shared Function SimpleGrid(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim before As Integer = 0
+        Return Plan({300}, Sub(pb)
+                               before = GuideLines(Main.model)
+                               pb.CreaGrigliaSempliceToolStripMenuItem.PerformClick()
+                           End Sub).Concat(
+               {New JobStep("frmSimpleGrid2", Sub(w)
+                                                  Dim g As frmSimpleGrid2 = CType(w, frmSimpleGrid2)
+                                                  g.UnitsControl1.Assign(500)
+                                                  g.UnitsControl2.Assign(400)
+                                                  g.NumericUpDown1.Value = 2
+                                                  g.NumericUpDown2.Value = 2
+                                                  g.CheckBox1.Checked = False
+                                                  g.Button1.PerformClick()
+                                              End Sub),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   f("added") = (GuideLines(Main.model) - before).ToString()
+                                                   CType(w, frmPlanBuilder2).TornaA3D.PerformClick()
+                                               End Sub)})
+    End Function
+
+    Private Shared Function GuideLines(ByVal m As _3DMCore.Model) As Integer
+        Return m.Elements.PBGuidelines.Count + m.Elements.WBGuidelines.Count
+    End Function
+
+    ''' <summary>
     ''' A new model; the plan editor with the levels given; four walls drawn round a 600 x 450 cm
     ''' plan, then what the job does there.
     ''' </summary>
