@@ -44,19 +44,7 @@ Partial Public Class MainForm
             Next
         End If
         Dim piano As AUStatic
-        If UserInfo.VersionCode = VersionCodeEnum.NoReport Or UserInfo.VersionCode = VersionCodeEnum.StartUpNoReport Then
-            MsgBox(Language.GetFromDictionary(Me.Name, "OpenReportMsg01"), MsgBoxStyle.Information, "3DMacro")
-            If Not Model.ThirdPartyModels Is Nothing Then
-                For Each tpm As ThirdPartyModel In Model.ThirdPartyModels
-                    If tpm.GetID = 1 Then tpm.AssignDraw3D(True)
-                Next
-            End If
-            If ViewAxisState Then Model.ViewOptions.ShowAxes = True
-            Model.FromReport = False
-            Exit Sub
-        End If
-
-        If UserInfo.SerialNo = "000253" Then
+        If UserInfo.VersionCode = VersionCodeEnum.NoReport Or UserInfo.VersionCode = VersionCodeEnum.StartUpNoReport Or UserInfo.SerialNo = "000253" Then
             MsgBox(Language.GetFromDictionary(Me.Name, "OpenReportMsg01"), MsgBoxStyle.Information, "3DMacro")
             If Not Model.ThirdPartyModels Is Nothing Then
                 For Each tpm As ThirdPartyModel In Model.ThirdPartyModels
