@@ -75,6 +75,11 @@ Public Class cGauge
         base = Me.Width / 4
         ' Overwrites any CenterX or CenterY set earlier.
         center = New PointF(Me.Width * 0.5, Me.Height * 0.5)
+        ' A zero width gives no font size; the fonts and the dial wait for the next resize.
+        If Me.Width <= 0 Then Return
+        If ValueFont IsNot Nothing Then ValueFont.Dispose()
+        If BigValueFont IsNot Nothing Then BigValueFont.Dispose()
+        If TickFont IsNot Nothing Then TickFont.Dispose()
         ValueFont = New Font("Segoe UI", Me.Width * 0.08, FontStyle.Bold, GraphicsUnit.Pixel, 0)
         BigValueFont = New Font("Segoe UI", Me.Width * 0.15, FontStyle.Bold, GraphicsUnit.Pixel, 0)
         TickFont = New Font("Segoe UI", Me.Width * 0.05, FontStyle.Regular, GraphicsUnit.Pixel, 0)
@@ -174,7 +179,7 @@ Public Class cGauge
         End Set
     End Property
     <System.ComponentModel.Category("Aspetto"), _
-      System.ComponentModel.DefaultValue("%")> _
+      System.ComponentModel.DefaultValue(CType(Nothing, String))> _
     Public Property PostFix() As String
         Get
             Return PostFix_
@@ -327,6 +332,9 @@ Public Class cGauge
     ''' drawn. The result stays in BackBitmap for later screen paints as well.
     ''' </summary>
     Public Sub CreateBackground(Optional ByVal NoBackGround As Boolean = False)
+        If BackBitmap IsNot Nothing Then BackBitmap.Dispose()
+        BackBitmap = Nothing
+        If ClientRectangle.Width <= 0 OrElse ClientRectangle.Height <= 0 Then Return
         BackBitmap = New Bitmap(ClientRectangle.Width, ClientRectangle.Height)
         Dim newGraphics As Graphics = Graphics.FromImage(BackBitmap)
         If (Not NoBackGround) Then
@@ -378,10 +386,10 @@ Public Class cGauge
 
             Dim i As Single
             If (angleMax > angleMin) Then
-                ' The loop steps through Single angles, and the bound is stretched by 10% of the
-                ' sweep so rounding cannot drop the last tick. The defaults give 8 steps of 26.25°
+                ' The loop steps through Single angles, and the bound is stretched by half a step
+                ' so rounding cannot drop the last tick. The defaults give 8 steps of 26.25°
                 ' with labels 0, 50 … 400.
-                For i = angleMin To Me.angleMax + 0.1 * (Me.angleMax - Me.angleMin) Step (Me.angleMax - Me.angleMin) / (Me.n_ticks - 1)
+                For i = angleMin To Me.angleMax + 0.5 * (Me.angleMax - Me.angleMin) / (Me.n_ticks - 1) Step (Me.angleMax - Me.angleMin) / (Me.n_ticks - 1)
                     center1 = New PointF(Me.center.X + Me.Radius * Math.Sin(i), Me.center.Y - Me.Radius * Math.Cos(i))
                     center2 = New PointF(Me.center.X + 0.9 * Me.Radius * Math.Sin(i), Me.center.Y - 0.9 * Me.Radius * Math.Cos(i))
                     Dim center3 As PointF = New PointF(Me.center.X + 0.8 * Me.Radius * Math.Sin(i), Me.center.Y - 0.8 * Me.Radius * Math.Cos(i))
@@ -414,8 +422,8 @@ Public Class cGauge
             baseBoxPoints(3) = New PointF(center.X - 0.5 * Me.base - Math.Sin(baseAngle) * Me.Radius * 1.1, center.Y + Me.Radius * 1.1)
             newGraphics.FillPolygon(Brushes.Gray, baseBoxPoints)
             newGraphics.DrawPolygon(penBase, baseBoxPoints)
-            newGraphics.TranslateTransform(center.X, center.Y)
             newGraphics.DrawLine(penBase, center.X - Radius, ClientRectangle.Height, center.X + Radius, ClientRectangle.Height)
+            newGraphics.TranslateTransform(center.X, center.Y)
         End If
         If Not (Compact) Then
             Dim s As New StringFormat()
@@ -425,6 +433,7 @@ Public Class cGauge
             ' Drawn in the frame translated to the center above, 0.4 R above the pivot.
             newGraphics.DrawString(BackgroundString, ValueFont, Brushes.White, 0, -Radius * 0.4, s)
         End If
+        newGraphics.Dispose()
     End Sub
 
     ''' <summary>
