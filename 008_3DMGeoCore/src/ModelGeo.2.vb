@@ -279,6 +279,7 @@ Partial Public Class ModelGeo
                         yy = ((-Df + el1.Hsup) + 0.01 * (el1.Hinf - el1.Hsup)) * dimm
                         g.FillRectangle(el1.Terreno.ObjectBrush, 0, yy + hClampPoint, width, hh)
                     Next
+                    g.Dispose()
 
                     ' The last argument is True unless Df·dimm equals the bitmap height.
                     trace.AddCustomPlane(bitmap, bitmap.Height, bitmap.Width, bitmap.Height, 0.5 * (1 - Df * dimm / bitmap.Height) <> 0)
@@ -351,8 +352,8 @@ Partial Public Class ModelGeo
                         t.CD_SLU = False
                     End If
                     ' The loop stops after the first counted layer whose Hinf exceeds
-                    ' Hsignificativa, not Hsignificativa + D.
-                    If el1.Hinf > Hsignificativa Then Exit For
+                    ' Hsignificativa + D.
+                    If el1.Hinf > Hsignificativa + D Then Exit For
                 End If
             Next
 
