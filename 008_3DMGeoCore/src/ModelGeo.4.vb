@@ -20,8 +20,8 @@ Partial Public Class ModelGeo
 
         ' Example: Vb = 3, Vl = 4 gives V = 5.
         V = (Vb ^ 2 + Vl ^ 2) ^ 0.5
-        ' Vl = 0 gives 0, whatever Vb is.
-        If Vl <> 0 Then theta = CSng(Math.Atan(Vb / Vl)) Else theta = 0
+        ' Vl = 0 gives 90 degrees when Vb is non-zero, and 0 when both are zero.
+        If Vl <> 0 Then theta = CSng(Math.Atan(Vb / Vl)) Else theta = If(Vb <> 0, CSng(Math.PI / 2), 0F)
         rA.Theta0 = theta
         If N <> 0 Then theta0 = CSng(Math.Atan(V / N)) Else theta0 = 0
         rA.Theta = theta0
@@ -459,7 +459,7 @@ Partial Public Class ModelGeo
 
     Public Function NqFunction(phi As Single) As Single
         If phi = 0 Then
-            Return 0
+            Return 1
         Else
             Return CSng(Math.Tan(Math.PI / 4 + phi / 2) ^ 2 * Math.Exp(Math.PI * Math.Tan(phi)))
         End If
@@ -613,8 +613,8 @@ Partial Public Class ModelGeo
             m = mFunction(B, L, theta0)
             If c > 0 And phi > 0 Then
                 Dim temp As Single
-                temp = CSng(N + B * L * c * Math.Tan(phi))
-                ' Once V reaches N + B*L*c*tan(phi), the factor is 0 rather than a negative base
+                temp = CSng(N + B * L * c / Math.Tan(phi))
+                ' Once V reaches N + B*L*c*cot(phi), the factor is 0 rather than a negative base
                 ' raised to m.
                 If V / temp < 1 Then
                     Iq = CSng((1 - V / temp) ^ m)
