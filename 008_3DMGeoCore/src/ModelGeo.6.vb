@@ -634,10 +634,11 @@ Partial Public Class ModelGeo
                     Exit Function
                 End If
 
-                rEE = Strato.Hinf
+                rEE = Strato.Hinf - D
                 ' The layer top is clipped to the foundation level D, so a layer crossing D counts
                 ' only its part below D, and Dz records that clipped thickness.
-                rH = Math.Max(Strato.Hsup, D)
+                ' Both depths are measured from the footing base.
+                rH = Math.Max(Strato.Hsup, D) - D
 
                 Dim Spessore_strato As Single
                 Spessore_strato = rEE - rH
