@@ -428,7 +428,7 @@ Partial Class ModelGeo
                 Yl = Y - y1
                 If Xi * Yi * Xj * Yj * Xk * Yk * Xl * Yl < 0 Then Error 100
                 If Xi * Yi <> 0 Then incT += IncrementoTensioneSpigolo(q, Yi, Xi, Z)
-                If Xj * Yj <> 0 Then incT += 2.0F * IncrementoTensioneSpigolo(q, Yj, Xj, Z)
+                If Xj * Yj <> 0 Then incT += IncrementoTensioneSpigolo(q, Yj, Xj, Z)
                 If Xk * Yk <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yk, Xk, Z)
                 If Xl * Yl <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yl, Xl, Z)
             ElseIf Math.Abs(X) <= B / 2 Then
@@ -457,7 +457,7 @@ Partial Class ModelGeo
                 Yl = Y - Y4
                 If Xi * Yi * Xj * Yj * Xk * Yk * Xl * Yl < 0 Then Error 100
                 If Xi * Yi <> 0 Then incT += IncrementoTensioneSpigolo(q, Yi, Xi, Z)
-                If Xj * Yj <> 0 Then incT += 2.0F * IncrementoTensioneSpigolo(q, Yj, Xj, Z)
+                If Xj * Yj <> 0 Then incT += IncrementoTensioneSpigolo(q, Yj, Xj, Z)
                 If Xk * Yk <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yk, Xk, Z)
                 If Xl * Yl <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yl, Xl, Z)
             Else
@@ -476,7 +476,7 @@ Partial Class ModelGeo
                 Yl = Y4 - Y
                 If Xi * Yi * Xj * Yj * Xk * Yk * Xl * Yl < 0 Then Error 100
                 If Xi * Yi <> 0 Then incT += IncrementoTensioneSpigolo(q, Yi, Xi, Z)
-                If Xj * Yj <> 0 Then incT += 2.0F * IncrementoTensioneSpigolo(q, Yj, Xj, Z)
+                If Xj * Yj <> 0 Then incT += IncrementoTensioneSpigolo(q, Yj, Xj, Z)
                 If Xk * Yk <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yk, Xk, Z)
                 If Xl * Yl <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yl, Xl, Z)
             ElseIf Math.Abs(X) <= B / 2 Then
@@ -505,7 +505,7 @@ Partial Class ModelGeo
                 Yl = Y3 - Y
                 If Xi * Yi * Xj * Yj * Xk * Yk * Xl * Yl < 0 Then Error 100
                 If Xi * Yi <> 0 Then incT += IncrementoTensioneSpigolo(q, Yi, Xi, Z)
-                If Xj * Yj <> 0 Then incT += 2.0F * IncrementoTensioneSpigolo(q, Yj, Xj, Z)
+                If Xj * Yj <> 0 Then incT += IncrementoTensioneSpigolo(q, Yj, Xj, Z)
                 If Xk * Yk <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yk, Xk, Z)
                 If Xl * Yl <> 0 Then incT -= IncrementoTensioneSpigolo(q, Yl, Xl, Z)
             Else
@@ -576,10 +576,10 @@ Partial Class ModelGeo
         'correzione temporale cedimenti
         'C2=1+0.2Log(time/0.1)
         Dim C2 As Single
-        ' Log is the natural logarithm, and Time*10 equals Time/0.1. For example, Time = 0.1 gives
-        ' C2 = 1, and Time = 1 gives about 1.46. Time must be positive, because 0 makes Log return
+        ' Log10 is the base-10 logarithm, and Time*10 equals Time/0.1. For example, Time = 0.1 gives
+        ' C2 = 1, and Time = 1 gives 1.2. Time must be positive, because 0 makes Log10 return
         ' negative infinity.
-        C2 = 1 + 0.2 * Log(Time * 10)
+        C2 = 1 + 0.2 * Log10(Time * 10)
         rE.C2 = C2
 
         'Izmax
@@ -751,7 +751,7 @@ Partial Class ModelGeo
             'correzione SPT sotto la falda
             If Stratigrafia.FaldaCD = True AndAlso strato.Terreno.BB_Sabbia = True And strato.Hsup >= Stratigrafia.ProfonditaFaldaCD Then
                 'sabbie fini sotto falda
-                N_(n) = 15 + 0.5F * (strato.Terreno.Nspt - 15.0F)
+                N_(n) = Min(strato.Terreno.Nspt, 15 + 0.5F * (strato.Terreno.Nspt - 15.0F))
                 rE.BBc(n) = 1
             ElseIf Stratigrafia.FaldaCD = True AndAlso strato.Terreno.BB_Ghiaia And strato.Hsup >= Stratigrafia.ProfonditaFaldaCD Then
                 N_(n) = strato.Terreno.Nspt * 1.25F
