@@ -467,6 +467,7 @@ Public Class ReportSLE
 
         Dim retart As Byte
         Dim count As Integer
+        Dim bbcLeft As Integer = 0
         ' The byte returned by the base reader is the first tag of this class that the loop
         ' handles.
         retart = MyBase.inSerialize(nfile) ' ad inizio perchè anche il modelgeo deve essere letto (contiene le )
@@ -559,9 +560,18 @@ Public Class ReportSLE
                     Eu(modelgeo.Ind) = BaseLyr.BinRead.GetSingle(nfile)
 
                 Case BFILE_BBC_COUNT
-                    count = BaseLyr.BinRead.GetInteger(nfile)
-                    ReDim BBc(count - 1)
-                    modelgeo.Ind = -1
+                    ' BBc count and element records share one tag value. The records that
+                    ' follow a count, up to that count, are its elements.
+                    If bbcLeft > 0 Then
+                        modelgeo.Ind += 1
+                        BBc(modelgeo.Ind) = BaseLyr.BinRead.GetInteger(nfile)
+                        bbcLeft -= 1
+                    Else
+                        count = BaseLyr.BinRead.GetInteger(nfile)
+                        ReDim BBc(count - 1)
+                        modelgeo.Ind = -1
+                        bbcLeft = count
+                    End If
                 Case BFILE_R0_COUNT
                     count = BaseLyr.BinRead.GetInteger(nfile)
                     ReDim R0(count - 1)
