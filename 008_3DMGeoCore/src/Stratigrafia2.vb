@@ -165,10 +165,11 @@ Public Class Stratigrafia
         Do
 
             Select Case b
-                ' Loaded layers are added after whatever Strati already holds; the list is not
-                ' cleared first.
+                ' Loaded layers replace whatever Strati already holds, such as the default layer
+                ' added by the constructor.
                 Case BFILE_STRATI
                     Dim nStrati As Integer = BinRead.GetInteger(nfile)
+                    Strati = New StratoCollection
                     For i As Integer = 1 To nStrati
                         Dim Strato_ As New Strato("", Model, ModelGeo)
                         Strato_.inSerialize(nfile)
