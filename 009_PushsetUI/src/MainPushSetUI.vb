@@ -145,9 +145,9 @@ Public Module MainPushSetUI
 					frmPOvr18.CaptureGraphs("")
 					' Pending window messages are processed before the form is disposed.
 					Application.DoEvents()
-					frmPOvr18.Dispose()
 				End If
 			End If
+			frmPOvr18.Dispose()
 		Else
 			Dim frmPOvr As New frmPOvr
 			If (frmPOvr.Prepare(model, UIForm, FormsVulnerability, FormatRepositories)) Then
@@ -160,9 +160,9 @@ Public Module MainPushSetUI
 				If frmPOvr.InitPushsets(Nothing, False, False) Then
 					frmPOvr.CaptureGraphs("")
 					Application.DoEvents()
-					frmPOvr.Dispose()
 				End If
 			End If
+			frmPOvr.Dispose()
 		End If
 	End Sub
 
