@@ -409,6 +409,7 @@ Partial Public Class frmEventLog
             child = New frmLimitStateDisp
             child.Prepare(als.LimitState.LSD, model)
             child.ShowDialog(Me)
+            child.Dispose()
 
             als.LimitState.CustomizedCapacity = False
             For Each userPushSet In CType(model.PostProcessor, ModelPostProcessor).UserPushSets
@@ -451,6 +452,7 @@ Partial Public Class frmEventLog
         child = New frmLimitStateDisp
         child.Prepare(ls.LSD, model)
         child.ShowDialog(Me)
+        child.Dispose()
 
         Dim userPushSet As PushSet
         For Each userPushSet In CType(model.PostProcessor, ModelPostProcessor).UserPushSets
