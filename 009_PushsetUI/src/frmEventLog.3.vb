@@ -158,6 +158,8 @@ Partial Public Class frmEventLog
         ToolStripButton22.Checked = True
         ToolStripButton23.Checked = True
         ToolStripButton27.Checked = True
+        ToolStripButton28.Checked = True
+        ToolStripButton26.Checked = True
         SuspendRefreshEvents2 = False
         RefreshEvents()
     End Sub
