@@ -298,14 +298,13 @@ Partial Public Class frmEventLog
             Next
         End If
 
-        ' Force analysis events come first. Displacement analysis events are shifted by the force
-        ' step count, so both share one step axis.
+        ' The push keeps one event list for both analyses: the displacement events were shifted
+        ' by the force step count when loaded, so both share one step axis and are listed once.
         If aus.ForceAnalysis IsNot Nothing Then
             show_evts(aus.ForceAnalysis)
             start_step = aus.ForceAnalysis.nStep
         End If
         If aus.DisplacementAnalysis IsNot Nothing Then
-            show_evts(aus.DisplacementAnalysis, start_step)
             ' Example: force nStep = 10 and displacement nStep = 40 put the displacement events at
             ' steps 10 to 50, start_step becomes 51, and the step selector runs from 1 to 50.
             start_step += aus.DisplacementAnalysis.nStep + 1
@@ -330,6 +329,8 @@ Partial Public Class frmEventLog
 
     Private Sub show_evts(ByVal an As StaticAnalysis, Optional ByVal delta_step As Integer = 0)
         Dim lvi As ListViewItem
+        ' Events are recorded on the push only, so an analysis outside a push has none to list.
+        If an.ParentPush Is Nothing Then Exit Sub
         For Each er As EventRecord In an.ParentPush.Events.Events
             ' Only events at the sequencer's current step that pass the active filters are listed.
             ' delta_step moves displacement steps past the force analysis steps.
@@ -447,7 +448,7 @@ Partial Public Class frmEventLog
         Dim index_cp As Integer = 0
         ' "Push" is kept as the curve name when there is no control point to select.
         Dim name_cp As String = "Push"
-        If (aus IsNot Nothing AndAlso aus.PushSet IsNot Nothing AndAlso Not aus.ModelPoints Is Nothing AndAlso aus.ModelPoints.Count > 0) Then
+        If (aus IsNot Nothing AndAlso aus.PushSet IsNot Nothing AndAlso Not aus.PushSet.ModelPoints Is Nothing AndAlso aus.PushSet.ModelPoints.Count > 0) Then
             Dim pp As PushSet = aus.PushSet
             ' The push set control point gives the default index. Without one, the last model
             ' point is used.
@@ -507,7 +508,6 @@ Partial Public Class frmEventLog
         CGraph1.AddPO(ControlPointComboB.SelectedItem.ToString, aus, ControlPointComboB.SelectedIndex, index_pss, "WorkPath" + If(model.CurrentWorkPath <> "", " - [" & model.CurrentWorkPath.Replace("_", "") & "]", " - [00]"))
 
         cGraph1.ShowLegend = False
-        CGraph1.AddPO(ControlPointComboB.SelectedItem.ToString, aus, ControlPointComboB.SelectedIndex, index_pss, "")
         UpdateControlsForAnalysis()
         CGraph1.Refresh()
         ShowEvents(aus)
