@@ -552,7 +552,9 @@ Next2:
 
       ' The percentage is turned into a fraction: the default "100" gives 1.0 and "75" gives 0.75.
       ' Text that Val cannot read as a number gives 0.
-      Dim m As Single = Val(InputBox(language.GetFromDictionary("frmPOvr", "frmPOvr_Msg015") & ls.Name & " (%)", "3DMacro", "100")) / 100
+      Dim answer As String = InputBox(language.GetFromDictionary("frmPOvr", "frmPOvr_Msg015") & ls.Name & " (%)", "3DMacro", "100")
+      If answer = "" Then Continue For
+      Dim m As Single = Val(answer) / 100
 
 
       CurrentPushSet.AddLimitState(ls, m, False)
