@@ -76,6 +76,9 @@ Partial Public Class frmPOvr
                     End If
 
                 Next
+                myPen.Dispose()
+                tPen.Dispose()
+                myBrush.Dispose()
             End If
         Else
             ' Other combo selections show no shape.
@@ -206,6 +209,7 @@ Partial Public Class frmPOvr
         Dim frmModel As New frmModelSettings
         frmModel.Prepare(model, False)
         frmModel.ShowDialog(Me)
+        frmModel.Dispose()
         ' The label is refreshed because the dialog may change the current regulation.
         ToolStripLabel2.Text = Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg096") & model.Regulations.RegulationCollection(model.CurrentRegulation).ShortName
     End Sub
