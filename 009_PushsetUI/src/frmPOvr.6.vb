@@ -136,15 +136,15 @@ Partial Public Class frmPOvr
     End Sub
     Public Sub SetGamma(gamma As Single, effective_mass As Single)
 
-        ' The user flag and user values are stored before Gamma and MassEffective are overwritten.
-        ' Both the requested values and the applied values then match the caller's input.
-        CurrentPushSet.UserMassAndGamma = True
-        CurrentPushSet.UserGammaValue = gamma
-        CurrentPushSet.UserMassValue = effective_mass
-        CurrentPushSet.Gamma = gamma
-        CurrentPushSet.MassEffective = effective_mass
-
         If CurrentPushSet IsNot Nothing Then
+            ' The user flag and user values are stored before Gamma and MassEffective are overwritten.
+            ' Both the requested values and the applied values then match the caller's input.
+            CurrentPushSet.UserMassAndGamma = True
+            CurrentPushSet.UserGammaValue = gamma
+            CurrentPushSet.UserMassValue = effective_mass
+            CurrentPushSet.Gamma = gamma
+            CurrentPushSet.MassEffective = effective_mass
+
             NTUShape = True
             ' Evaluation events are suspended while the combo box and unit controls are changed.
             ' This lets the assessment run only once, at the end, instead of on every control
