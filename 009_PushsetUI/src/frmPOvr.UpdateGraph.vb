@@ -189,11 +189,12 @@ Partial Public Class frmPOvr18
                     Dim i As Integer = 0
                     Dim ThisCapacityIndex As Integer = 0
                     ' The value stored here sets each capacity marker's vertical offset of
-                    ' -(ThisCapacityIndex * 20) below. It is not reset between limit states, so it
-                    ' never decreases: it only grows each time a state's LimitDisplacement equals
-                    ' that of an earlier state in the collection. For example, a count of 2 gives
+                    ' -(ThisCapacityIndex * 20) below. It is reset for each limit state and counts
+                    ' the earlier states in the collection whose LimitDisplacement equals this
+                    ' state's. For example, a count of 2 gives
                     ' an offset of -40.
                     For indexDa = 0 To CurrentPushSet.LimitStates.Count - 1
+                        ThisCapacityIndex = 0
                         For indexA = 0 To indexDa - 1
                             If CurrentPushSet.LimitStates.LimitStateCollection(indexDa).LimitDisplacement = CurrentPushSet.LimitStates.LimitStateCollection(indexA).LimitDisplacement Then
                                 ThisCapacityIndex += 1
@@ -316,7 +317,8 @@ Partial Public Class frmPOvr18
             CGraph4.AddLine("Linear", 0, 0, ls.deMax, ls.BilinearVbmax / Weigth, cGraph.cGraphColor.Brown, 2, 1, 1, False, False, "", 0, 0, -2)
             CGraph4.AddLine("Fy", 0, CurrentPushSet.Bilinear.Fy / Weigth, CurrentPushSet.Bilinear.uy, CurrentPushSet.Bilinear.Fy / Weigth, cGraph.cGraphColor.Brown, 2, 1, 1, True, False, "", 0, 0, -2)
             ' The font is set before the labels below are added.
-            CGraph4.FontCustom = New System.Drawing.Font("Segoe UI", 10, Drawing.FontStyle.Bold, GraphicsUnit.Point, 0)
+            Static QstarFont As New System.Drawing.Font("Segoe UI", 10, Drawing.FontStyle.Bold, GraphicsUnit.Point, 0)
+            CGraph4.FontCustom = QstarFont
             ' The labels follow the radio button, using Vb,d and Fy for shear and Cb,d and Cb,y
             ' for the coefficient.
             CGraph4.AddText("Cb,d", If(Vb_RB.Checked, "Vb,d", "Cb,d"), 0, ls.BilinearVbmax / Weigth, -5, 2, 0, BaseMain.sfRightCenter)
