@@ -173,6 +173,7 @@ Partial Public Class frmPOvr18
     Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
         ' The list is rebuilt on every opening so it matches the current limit states.
         LimitStateToolStripMenuItem.Items.Clear()
+        If CurrentPushSet.LimitStates Is Nothing Then Exit Sub
         Dim ls As LimitState
         For Each ls In CurrentPushSet.LimitStates
             LimitStateToolStripMenuItem.Items.Add(ls.Name)
