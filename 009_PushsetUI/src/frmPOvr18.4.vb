@@ -187,6 +187,9 @@ Partial Public Class frmPOvr18
                         xLast = Me.CurrentPushSet.ModelPoints(CurrIndex).Phi / XMax
                     End If
                 Next
+                GreenPen.Dispose()
+                GrayPen.Dispose()
+                GreenBrush.Dispose()
             End If
         Else
             e.Graphics.Clear(System.Drawing.Color.DarkGray)
