@@ -100,7 +100,8 @@ Public Class frmWeight
 		If Me.Visible AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex = 3 AndAlso Not DataGridView1.Rows(e.RowIndex).Tag Is Nothing Then
 			Dim m As AUStatic = DataGridView1.Rows(e.RowIndex).Tag
 			Dim r As Integer = e.RowIndex
-			m.Weight = Val(DataGridView1.Item(3, r).Value)
+			' The column shows weights with "." (FormatStd); a typed decimal comma is read as one.
+			m.Weight = Val(Replace(Convert.ToString(DataGridView1.Item(3, r).Value), ",", "."))
 		End If
 	End Sub
 
