@@ -102,6 +102,8 @@ Public Module Algebra
                 Return 0
             End If
         Next
+        ' write the exponent mark in upper case
+        expr = Replace(expr, "e", "E")
         ' remove + that follows E
         subs = Mid(expr, 1, 1)
         ' "1.5E+3" becomes "1.5E3" (either case of E) before the minus step, so the exponent sign
@@ -140,7 +142,11 @@ Public Module Algebra
                 Else
                     na = InStrRev(expr, "(", ch - 1) ' find open bracket 
                     x = evaluate_chunk(Mid(expr, na + 1, ch - na - 1)) ' calc expr. 
-                    expr = Left(expr, na - 1) & Trim(Str(x)) & Mid(expr, ch + 1)
+                    If x < 0 And na > 1 AndAlso Mid(expr, na - 1, 1) = "-" Then
+                        expr = Left(expr, na - 2) & Trim(Str(-x)) & Mid(expr, ch + 1)
+                    Else
+                        expr = Left(expr, na - 1) & Trim(Str(x)) & Mid(expr, ch + 1)
+                    End If
                 End If
             Loop
         Catch ex As Exception
@@ -157,7 +163,8 @@ Public Module Algebra
     ' powers first, then multiplications and divisions, then additions
 
     Private Function evaluate_chunk(ByVal expr As String) As Single
-        Dim L, R, P1, P2 As Integer
+        Dim L, R As Single
+        Dim P1, P2 As Integer
         Dim px, x As Single
         Dim ch As Integer
 
@@ -190,7 +197,7 @@ Public Module Algebra
                 FindOperands(expr, ch2, L, R, P1, P2)
                 x = L / R
             End If
-            expr = Left(expr, P1 - 1) & Trim(Str(x)) & Mid(expr, P2 + 1)
+            expr = Left(expr, P1 - 1) & Replace(Trim(Str(x)), "E+", "E") & Mid(expr, P2 + 1)
         Loop
 
         ' Subtractions arrive as "+-", so only "+" is searched. Example: "5+-3" has L = 5 and R =
