@@ -42,6 +42,7 @@ Public Module BinRead
 
         If b < 0 Then
             ShowMessage.ShowMsg(Language.GetFromDictionary("BinRead", "BinRead_Msg001"), MsgBoxStyle.Critical, "3DMacro", False, False, -1)
+            Throw New InvalidDataException()
         End If
 
         Return CByte(b)
@@ -146,7 +147,7 @@ Public Module BinRead
         Dim Result As String = ""
 
         If LenIsByte = True Then
-            StrLen = CByte(br.ReadByte)
+            StrLen = br.ReadByte
         Else
             StrLen = GetInteger(br)
         End If
