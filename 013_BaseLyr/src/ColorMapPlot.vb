@@ -60,17 +60,21 @@ Public Class ColorMapPlot
         Dim vertical As Boolean = x1legend - x0legend > y1legend - y0legend
         Dim sb As New SolidBrush(TickColor)
         Dim p As New Pen(TickColor)
+        Dim backBrush As New SolidBrush(BackColor)
+        Dim borderPen As New Pen(BorderColor)
         Dim sfcAutoTick As Single
         If vertical Then
             ' Each tick is two stubs, one from each edge, leaving a gap of TickSpacerRatio times
             ' the bar height. With ratio 0.5 and height 20, each stub is (20-10)/2 = 5 long.
             sfcAutoTick = TickSpacerRatio * (y1legend - y0legend)
-            gr.FillRectangle(New SolidBrush(BackColor), x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
+            gr.FillRectangle(backBrush, x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
             dx = (x1legend - x0legend) / nlegend
             For i = 0 To nlegend - 1
                 ' Band i shows the value at its own start, Min + i*(Max-Min)/nlegend. The band at
                 ' Max itself is never drawn.
-                gr.FillRectangle(ColorScale.Brush(ColorScale.Min + i * (ColorScale.Max - ColorScale.Min) / nlegend), x0legend + dx * i, y0legend, dx, y1legend - y0legend)
+                Using bandBrush As SolidBrush = ColorScale.Brush(ColorScale.Min + i * (ColorScale.Max - ColorScale.Min) / nlegend)
+                    gr.FillRectangle(bandBrush, x0legend + dx * i, y0legend, dx, y1legend - y0legend)
+                End Using
             Next
             ' AutoTick returns 0 when fewer than one tick fits, and then labels are skipped. A
             ' zero Step would never end the loop.
@@ -90,15 +94,17 @@ Public Class ColorMapPlot
                     d += j
                 Next
             End If
-            gr.DrawRectangle(New Pen(BorderColor), x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
+            gr.DrawRectangle(borderPen, x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
         Else
             sfcAutoTick = TickSpacerRatio * (x1legend - x0legend)
-            gr.FillRectangle(New SolidBrush(BackColor), x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
+            gr.FillRectangle(backBrush, x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
             dy = (y1legend - y0legend) / nlegend
             For i = 0 To nlegend - 1
                 ' (nlegend-1-i) reverses the order so Min is at the bottom and the highest band is
                 ' at the top.
-                gr.FillRectangle(ColorScale.Brush(ColorScale.Min + (nlegend - 1 - i) * (ColorScale.Max - ColorScale.Min) / nlegend), x0legend, y0legend + dy * i, x1legend - x0legend, dy)
+                Using bandBrush As SolidBrush = ColorScale.Brush(ColorScale.Min + (nlegend - 1 - i) * (ColorScale.Max - ColorScale.Min) / nlegend)
+                    gr.FillRectangle(bandBrush, x0legend, y0legend + dy * i, x1legend - x0legend, dy)
+                End Using
             Next
             If tickLegend > 0 Then
                 ' Labels start at the bottom edge and move up, because screen Y grows downward.
@@ -114,8 +120,12 @@ Public Class ColorMapPlot
                     Y -= j
                 Next
             End If
-            gr.DrawRectangle(New Pen(BorderColor), x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
+            gr.DrawRectangle(borderPen, x0legend - InnerMargin, y0legend - InnerMargin, x1legend - x0legend + 2 * InnerMargin, y1legend - y0legend + 2 * InnerMargin)
         End If
+        sb.Dispose()
+        p.Dispose()
+        backBrush.Dispose()
+        borderPen.Dispose()
     End Sub
     '------------------------------------------------------------------------------------------------------------------------
     ' SUGGERISCE UN TICK DEL COLORBAR
