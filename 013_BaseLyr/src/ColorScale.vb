@@ -81,9 +81,9 @@ Public Class ColorScale
             Case ColorScaleStrategy.MultiLinear
                 Dim n As Integer
                 ' n picks the sub-scale. The index inside that sub-scale is i modulo the sub-scale
-                ' size.
+                ' size, capped at the sub-scale's last step.
                 n = Int(i / Me.ColorResolution * Me.SimpleScales.Length)
-                Return Me.SimpleScales(n).iColor(i Mod (Me.ColorResolution / Me.SimpleScales.Length))
+                Return Me.SimpleScales(n).iColor(Math.Min(i Mod (Me.ColorResolution / Me.SimpleScales.Length), Me.SimpleScales(n).ColorResolution - 1))
             Case Else
                 Return Color.Black
         End Select
