@@ -27,6 +27,10 @@ Public Class ConvergingLine
         p0 = New Vector2F(p0_)
         p1 = New Vector2F(p1_)
         tk = tk_
+        p0a = New Vector2F()
+        p1a = New Vector2F()
+        p0b = New Vector2F()
+        p1b = New Vector2F()
         ' The endpoint nearer the node is treated as the node end. On equal distances p1 is taken
         ' as the node end.
         If UtilBase.DistanceBetween(node, p0) < UtilBase.DistanceBetween(node, p1) Then
