@@ -77,7 +77,7 @@ Public Module DimensionalFiguresLibrary
         dfMass.AddSynonym("Kg", "Newton", "Metro", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg001"))
         dfMass.AddSynonym("Ton", "ChiloNewton", "Metro", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg002"))
         dfMassPerLen.AddSynonym("Kg/m", "Newton", "Metro", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg003"))
-        dfMassPerLen.AddSynonym("Ton/m", "Newton", "Metro", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg004"))
+        dfMassPerLen.AddSynonym("Ton/m", "ChiloNewton", "Metro", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg004"))
         dfTension.AddSynonym("MPa", "Newton", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg005"), Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg006"))
         dfForcePerSurface.AddSynonym("MPa", "Newton", Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg007"), Language.GetFromDictionary("DimensionalFiguresLibrary", "DimensionalFiguresLibrary_Msg008"))
 
