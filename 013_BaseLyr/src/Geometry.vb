@@ -808,7 +808,7 @@ Public Class Vector2FCollection
             If Me.Vector2FCollection(0).x = Me.Vector2FCollection(3).x Then Return False
         Else
             ' Lato 0/1 orizzontale il lato 1/2 verticale
-            If Me.Vector2FCollection(0).x = Me.Vector2FCollection(1).x Then Return False
+            If Me.Vector2FCollection(0).y <> Me.Vector2FCollection(1).y Then Return False
 
             If Me.Vector2FCollection(2).y <> Me.Vector2FCollection(3).y Then Return False
             If Me.Vector2FCollection(2).x = Me.Vector2FCollection(3).x Then Return False
