@@ -46,15 +46,17 @@ Public Class HTMLtoDOCX
 
             Dim System1 As String = My.Computer.FileSystem.CombinePath(System.Windows.Forms.Application.StartupPath, "DocxMaker.exe")
 
+            Dim oldStamp As DateTime = IO.File.GetLastWriteTimeUtc(targetFile)
+
             Using DocxMaker As System.Diagnostics.Process = New System.Diagnostics.Process
                 DocxMaker.StartInfo = New System.Diagnostics.ProcessStartInfo(System1)
                 DocxMaker.Start()
-                ' Blocks until DocxMaker exits. Success is judged only by targetFile existing
-                ' afterwards, so a file already at that path counts as success.
+                ' Blocks until DocxMaker exits. Success is judged by targetFile existing
+                ' afterwards with a write time different from the one it had before.
                 DocxMaker.WaitForExit()
             End Using
 
-            If Not IO.File.Exists(targetFile) Then
+            If Not IO.File.Exists(targetFile) OrElse IO.File.GetLastWriteTimeUtc(targetFile) = oldStamp Then
                 res = SaveOpenXml_alternative(WdSaveFormat.wdFormatXMLDocument, HtmlSourceFilePath, targetFile, UserName, SerialNo)
                 ' The confirmation and open prompt here cover only the Word path; DocxMaker
                 ' receives ShowEndMsg as code 50.
@@ -63,10 +65,13 @@ Public Class HTMLtoDOCX
                 End If
                 If OpenDocx Then
                     ' ** Apertura documento salvato in .DOCX **
-                    Using ProcessDoc As System.Diagnostics.Process = New System.Diagnostics.Process
-                        ProcessDoc.StartInfo = New System.Diagnostics.ProcessStartInfo(targetFile)
-                        ProcessDoc.Start()
-                    End Using
+                    Try
+                        Using ProcessDoc As System.Diagnostics.Process = New System.Diagnostics.Process
+                            ProcessDoc.StartInfo = New System.Diagnostics.ProcessStartInfo(targetFile)
+                            ProcessDoc.Start()
+                        End Using
+                    Catch
+                    End Try
                 End If
             End If
 
@@ -89,13 +94,14 @@ Public Class HTMLtoDOCX
     End Sub
 
     Private Function SaveOpenXml_alternative(ByVal fileFormat As WdSaveFormat, ByVal HtmlSourceFilePath As String, ByVal targetFile As String, ByVal UserName As String, ByVal SerialNo As String) As Boolean
+        Dim app As Word.Application = Nothing
 
         Try
 
             ' Word runs hidden. A blank document is added first, then the HTML is opened as a
             ' separate document, which is the one edited and saved.
-            Dim app As New Word.Application()
-            Dim doc As New Word.Document()
+            app = New Word.Application()
+            Dim doc As Word.Document = Nothing
             Dim miss As Object = System.Reflection.Missing.Value
             doc = app.Documents.Add(miss, miss, miss, miss)
             app.Visible = False
@@ -141,6 +147,12 @@ Public Class HTMLtoDOCX
             Return True
 
         Catch ex As Exception
+            If app IsNot Nothing Then
+                Try
+                    app.Quit(WdSaveOptions.wdDoNotSaveChanges, System.Reflection.Missing.Value, System.Reflection.Missing.Value)
+                Catch
+                End Try
+            End If
             ' The extension in the message is ".PDF" only for wdFormatPDF; any other format is
             ' reported as ".DOCX".
             Dim format As String = ".DOCX"

@@ -16,6 +16,7 @@ using W = DocumentFormat.OpenXml.Wordprocessing;
 namespace Microsoft.Office.Interop.Word
 {
     public enum WdSaveFormat { wdFormatDocument = 0, wdFormatPDF = 17, wdFormatXMLDocument = 12 }
+    public enum WdSaveOptions { wdDoNotSaveChanges = 0 }
     public enum WdHeaderFooterIndex { wdHeaderFooterPrimary = 1, wdHeaderFooterFirstPage = 2, wdHeaderFooterEvenPages = 3 }
     public enum WdFieldType { wdFieldPage = 33 }
     public enum WdParagraphAlignment { wdAlignParagraphLeft = 0, wdAlignParagraphCenter = 1, wdAlignParagraphRight = 2 }
