@@ -159,6 +159,16 @@ Public Class OutputPlotSeries
         xvalp = 0
         yvalp = 0
 
+        ' These reset the fields themselves, so the corrected multiplier persists into later
+        ' calls.
+        If (Single.IsNaN(XMult) Or Single.IsInfinity(XMult)) Then
+            XMult = 1
+        End If
+
+        If (Single.IsNaN(YMult) Or Single.IsInfinity(YMult)) Then
+            YMult = 1
+        End If
+
         ' A non-simple Line series uses only its first two points. When they share X or Y, it is
         ' drawn as one guide line through LineGraphOptions, and the method returns without markers
         ' or shadow.
@@ -291,6 +301,13 @@ Public Class OutputPlotSeries
                 If XData.HasInvalidRange AndAlso Graph.DrawInvalid Then
                     Dim mx = XData.NextEntry
                     If YData.NumOfData < mx Then mx = YData.NumOfData
+                    nPoints = XData.GetLastValid + 1
+                    xvalp = XData.Data(Math.Max(nPoints - 1, 0)) * XMult
+                    yvalp = YData.Data(Math.Max(nPoints - 1, 0)) * YMult
+                    If Math.Max(nPoints - 1, 0) <= didx Then
+                        DeltaXp = DeltaX
+                        DeltaYp = DeltaY
+                    End If
                     For i = nPoints To mx - 1
                         xval = XData.Data(i) * XMult
                         yval = YData.Data(i) * YMult
@@ -315,16 +332,6 @@ Public Class OutputPlotSeries
                 End If
             End If
 
-            ' These reset the fields themselves, so the corrected multiplier persists into later
-            ' calls.
-            If (Single.IsNaN(XMult) Or Single.IsInfinity(XMult)) Then
-                XMult = 1
-            End If
-
-            If (Single.IsNaN(YMult) Or Single.IsInfinity(YMult)) Then
-                YMult = 1
-            End If
-
             If ValuePoints Then
                 ' Markers stop at the last valid X entry.
                 nPoints = XData.GetLastValid + 1
@@ -340,6 +347,12 @@ Public Class OutputPlotSeries
                 Next i
             End If
         End If
+
+        mainPen.Dispose()
+        pen2.Dispose()
+        If shpen IsNot Nothing Then shpen.Dispose()
+        If penDummy IsNot Nothing Then penDummy.Dispose()
+        If br IsNot Nothing Then br.Dispose()
     End Sub
 
     Private Sub draw_core(g As Graphics, Area As PlotArea, Pen As Pen, delta_index As Integer, Optional IgnoreFill As Boolean = False,
