@@ -103,7 +103,7 @@ Public Class OutputPlotSeriesCollection
 			Dim mny As Single = 0.0!
 			Dim first As Boolean = True
 			For Each BL In List
-				If BL.IgnoreMinMax = False AndAlso BL.YData IsNot Nothing And BL.YData IsNot Nothing Then
+				If BL.IgnoreMinMax = False AndAlso BL.XData IsNot Nothing And BL.YData IsNot Nothing Then
 					If BL.Type = OutputPlotSeries.SeriesTypeEnum.Line And Not BL.LineGraphOptions.SimpleLine Then
 						If Not IgnoreExtra Then
 							Dim tk As Single = BL.GetTk(area, BL.DeltaY, False)
@@ -170,7 +170,7 @@ Public Class OutputPlotSeriesCollection
 			Dim mxy As Single = 0.0!
 			Dim first As Boolean = True
 			For Each BL In List
-				If BL.IgnoreMinMax = False AndAlso BL.YData IsNot Nothing And BL.YData IsNot Nothing Then
+				If BL.IgnoreMinMax = False AndAlso BL.XData IsNot Nothing And BL.YData IsNot Nothing Then
 					If BL.Type = OutputPlotSeries.SeriesTypeEnum.Line And Not BL.LineGraphOptions.SimpleLine Then
 						If Not IgnoreExtra Then
 							Dim tk As Single = BL.GetTk(area, BL.DeltaY, False)
