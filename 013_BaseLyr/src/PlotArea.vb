@@ -50,6 +50,8 @@ Public Class PlotArea
 		Dim TitleBrush As New SolidBrush(Color.Black)
 		' The title sits two font heights above the top edge of the plot.
 		g.DrawString(Title, TitleFont, TitleBrush, VX(0.5 * (XAxis.min + XAxis.max)), VY(YAxis.max) - 2 * TitleFont.Height, sfCenter)
+		TitleFont.Dispose()
+		TitleBrush.Dispose()
 		' Fill and axes are skipped when a bound is infinite or has a magnitude of 1e10 or
 		' more. The title above is still drawn.
 		If Not (Single.IsInfinity(XAxis.min) Or Single.IsInfinity(XAxis.min) Or
@@ -82,10 +84,13 @@ Public Class PlotArea
 		g.FillRectangle(UndelineBrush, VX(XAxis.min) - 400, VY(YAxis.max) - 400, VX(XAxis.max) - VX(XAxis.min) + 800, 400)
 		g.FillRectangle(UndelineBrush, VX(XAxis.max), VY(YAxis.max), 400, VY(YAxis.min) - VY(YAxis.max))
 		g.FillRectangle(UndelineBrush, VX(XAxis.min) - 400, VY(YAxis.max), 400, VY(YAxis.min) - VY(YAxis.max))
+		UndelineBrush.Dispose()
 		If ShowTitle Then
 			Dim TitleFont As New Font("arial", 10, FontStyle.Bold)
 			Dim TitleBrush As New SolidBrush(Color.Black)
 			g.DrawString(Title, TitleFont, TitleBrush, VX(0.5 * (XAxis.min + XAxis.max)), VY(YAxis.max) - TitleFont.Height, sfCenter)
+			TitleFont.Dispose()
+			TitleBrush.Dispose()
 		End If
 		XAxis.Draw(g, True)
 		YAxis.Draw(g, True)
@@ -117,7 +122,7 @@ Public Class PlotArea
 
 	Public Function RY(rry As Single, Optional YAxis_ As PlotAxis = Nothing) As Single
 		If YAxis_ Is Nothing Then YAxis_ = YAxis
-		Return ((PictureBox.Height - rry - YShift) * YAxis_.ScaleWidth() / YAxis_.Width()) + YAxis_.min
+		Return ((PictureBox.ClientSize.Height - rry - YShift) * YAxis_.ScaleWidth() / YAxis_.Width()) + YAxis_.min
 	End Function
 
 	''' <summary>
@@ -160,7 +165,7 @@ Public Class PlotArea
 	''' Returns False when the segment lies wholly outside. Ends are expected in ascending pixel
 	''' order (ymin upper); reversed ends fall through to False.
 	''' </summary>
-	Public Function ClipVerticalLine(x As Single, ByRef ymin As Single, ByRef ymax As Single, ByRef clippedMin As Boolean, clippedMax As Boolean, Optional DontCheckX As Boolean = False) As Boolean
+	Public Function ClipVerticalLine(x As Single, ByRef ymin As Single, ByRef ymax As Single, ByRef clippedMin As Boolean, ByRef clippedMax As Boolean, Optional DontCheckX As Boolean = False) As Boolean
 		clippedMin = False
 		clippedMax = False
 		If Not DontCheckX Then If Not ClipScreenX(x) Then Return False
