@@ -98,6 +98,11 @@ Public Class PlotAxis
 				g.DrawLine(BlackLine, area.VX(min), area.VY(area.YAxis.min), area.VX(max), area.VY(area.YAxis.min))
 				g.DrawLine(BlackLine, area.VX(min), area.VY(area.YAxis.max), area.VX(max), area.VY(area.YAxis.max))
 			End If
+			AxisFont.Dispose()
+			BlackLine.Dispose()
+			PenAxis.Dispose()
+			PenGrid.Dispose()
+			NumberBrush.Dispose()
 			Exit Sub
 		End If
 
@@ -106,9 +111,10 @@ Public Class PlotAxis
 		Dim gois As Integer
 		' Labels are scaled by this exponent. Its suffix is appended to the axis label below.
 		If NoExponent Then gois = 0 Else gois = UtilBase.Exponent(max)
-		Dim d As Single = 0
-		' Ticks run from 0 outward in both directions, so labels always fall on multiples of
-		' tick whatever min is.
+		Dim k As Double = Math.Max(0.0, Math.Ceiling(CDbl(min) / tick))
+		Dim d As Single = CSng(k * tick)
+		' Ticks run outward from 0 in both directions, starting at the first multiple of tick
+		' in range, so labels always fall on multiples of tick whatever min is.
 		While d <= max
 			If d >= min Then
 				numb = UtilBase.Format(d, 3, gois, False, False, True)
@@ -127,11 +133,13 @@ Public Class PlotAxis
 					g.DrawString(numb, AxisFont, NumberBrush, area.VX(area.XAxis.min) - markd, area.VY(d), sfRight)
 				End If
 			End If
-			d += tick
+			k += 1
+			d = CSng(k * tick)
 		End While
 		' With DeactivedNegative, values below zero get no ticks, grid or labels.
 		If Not area.DeactivedNegative Then
-			d = 0
+			k = Math.Min(0.0, Math.Floor(CDbl(max) / tick))
+			d = CSng(k * tick)
 			While d >= min
 				If d <= max Then
 					numb = UtilBase.Format(d, 3, gois, False, False, True)
@@ -149,7 +157,8 @@ Public Class PlotAxis
 						g.DrawString(numb, AxisFont, NumberBrush, area.VX(area.XAxis.min) - markd, area.VY(d), sfRight)
 					End If
 				End If
-				d -= tick
+				k -= 1
+				d = CSng(k * tick)
 			End While
 		End If
 
@@ -179,7 +188,13 @@ Public Class PlotAxis
 			' of 80.
 			g.DrawString(Label & UtilBase.StringExp(gois), AxisFont, NumberBrush, -area.VY(((min + max) * 0.5)), area.VX(area.XAxis.min) - Math.Min(8 * markd, x0 * 0.8), sfCenter)
 			g.Transform = ourMatrix
+			ourMatrix.Dispose()
 		End If
+		AxisFont.Dispose()
+		BlackLine.Dispose()
+		PenAxis.Dispose()
+		PenGrid.Dispose()
+		NumberBrush.Dispose()
 	End Sub
 
 	Public Function Width() As Single
