@@ -9,8 +9,11 @@ Namespace ScreenCapture
 
 			GDI32.SelectObject(hdcDest, hBitmap)
 			GDI32.BitBlt(hdcDest, 0, 0, GDI32.GetDeviceCaps(hdcSrc, 8), GDI32.GetDeviceCaps(hdcSrc, 10), hdcSrc, 0, 0, &HCC0020)
-			SaveImageAs(hBitmap, fileName, imageFormat)
-			Cleanup(hBitmap, hdcSrc, hdcDest)
+			Try
+				SaveImageAs(hBitmap, fileName, imageFormat)
+			Finally
+				Cleanup(hBitmap, hdcSrc, hdcDest)
+			End Try
 
 		End Sub
 
@@ -22,8 +25,11 @@ Namespace ScreenCapture
 
 			GDI32.SelectObject(hdcDest, hBitmap)
 			GDI32.BitBlt(hdcDest, 0, 0, frm.Width, frm.Height, hdcSrc, 0, 0, &HCC0020)
-			SaveImageAs(hBitmap, fileName, imageFormat)
-			Cleanup(hBitmap, hdcSrc, hdcDest)
+			Try
+				SaveImageAs(hBitmap, fileName, imageFormat)
+			Finally
+				Cleanup(hBitmap, hdcSrc, hdcDest)
+			End Try
 
 		End Sub
 
@@ -35,8 +41,11 @@ Namespace ScreenCapture
 
 			GDI32.SelectObject(hdcDest, hBitmap)
 			GDI32.BitBlt(hdcDest, 0, 0, pb.Width, pb.Height, hdcSrc, 0, 0, &HCC0020)
-			SaveImageAs(hBitmap, fileName, imageFormat)
-			Cleanup(hBitmap, hdcSrc, hdcDest)
+			Try
+				SaveImageAs(hBitmap, fileName, imageFormat)
+			Finally
+				Cleanup(hBitmap, hdcSrc, hdcDest)
+			End Try
 
 		End Sub
 
@@ -50,8 +59,11 @@ Namespace ScreenCapture
 
 		Private Sub SaveImageAs(ByVal hBitmap As Integer, ByVal fileName As String, ByVal imageFormat As System.Drawing.Imaging.ImageFormat)
 
-			Dim b As New System.Drawing.Bitmap(Drawing.Image.FromHbitmap(New IntPtr(hBitmap)), Drawing.Image.FromHbitmap(New IntPtr(hBitmap)).Width, Drawing.Image.FromHbitmap(New IntPtr(hBitmap)).Height)
-			b.Save(fileName, imageFormat)
+			Using img As Drawing.Image = Drawing.Image.FromHbitmap(New IntPtr(hBitmap))
+				Using b As New System.Drawing.Bitmap(img, img.Width, img.Height)
+					b.Save(fileName, imageFormat)
+				End Using
+			End Using
 
 		End Sub
 	End Class
