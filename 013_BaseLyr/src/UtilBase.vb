@@ -812,7 +812,7 @@ Public Module UtilBase
     Public Function RandomCode(ByVal nchars As Integer) As String
         Dim i As Integer
         Dim s As String
-        s = 0
+        s = ""
         For i = 1 To nchars
             s = s & RandomCode()
         Next i
@@ -825,13 +825,13 @@ Public Module UtilBase
         Dim alfa1 = Asc("a")
         Dim alfa2 = Asc("z")
         Dim num1 = Asc("0")
-        Dim nums = (Asc("9") - num1) + (alfa2 - alfa1)
+        Dim nums = (Asc("9") - num1 + 1) + (alfa2 - alfa1 + 1)
 
         Dim r As Integer = Int(Rnd() * nums)
         If alfa1 + r <= alfa2 Then
             risp = Chr(alfa1 + r)
         Else
-            risp = Chr(num1 + r - (alfa2 - alfa1))
+            risp = Chr(num1 + r - (alfa2 - alfa1 + 1))
         End If
         Return risp
     End Function
@@ -1355,7 +1355,7 @@ Public Module UtilBase
 
         Dim temp1 As Decimal = Math.Sin(lat1) * Math.Sin(lat2)
         Dim temp2 As Decimal = Math.Cos(lat1) * Math.Cos(lat2) * Math.Cos(Math.Abs(lon1 - lon2))
-        Dim temp3 As Decimal = Math.Acos(temp1 + temp2)
+        Dim temp3 As Decimal = Math.Acos(Math.Min(1D, Math.Max(-1D, temp1 + temp2)))
         Return _Rad * temp3
 
     End Function
@@ -1434,10 +1434,10 @@ Public Module UtilBase
         Dim d As Single = UtilBase.DistanceBetween(q.x, q.y, 0, h, k, 0)
         Dim dx As Single = p2.x - p1.x
         Dim dy As Single = p2.y - p1.y
-        Dim v As Single = -dy
+        Dim v As Single = dy
         Dim px As Single = q.x - h
         Dim py As Single = q.y - k
-        If Math.Sign(px) = Math.Sign(v) Then Return d Else Return -d
+        If px * v - py * dx >= 0 Then Return d Else Return -d
 
     End Function
 
@@ -1816,7 +1816,7 @@ Public Module UtilBase
                 result = CInt((Math.Abs(cz) + Math.Abs(cy) + Math.Abs(cx)) * scale ^ 2)
             Catch ex As OverflowException
                 If scale >= 1.0E+20 Then
-                    result = CInt(scale)
+                    result = Integer.MaxValue
                     Exit Do
                 End If
                 scale = scale * 1000.0
@@ -1937,7 +1937,7 @@ Public Module UtilBase
                             Case cLp0 + cP1
                                 Return LinesSuperpositionCode.ToBeReplaced01
                             Case cLp1 + cP0
-                                Return LinesSuperpositionCode.ToBeReplaced01
+                                Return LinesSuperpositionCode.ToBeReplaced10
                             Case cLp1 + cP1
                                 Return LinesSuperpositionCode.ToBeReplaced00
                             Case cLp0 + cLp1
@@ -2096,13 +2096,18 @@ Public Module UtilBase
             If Math.Abs(s1.x - s2.x) <= tol Then
                 If Math.Abs(p1.x - s1.x) <= tol Then
                     x = p1.x
-                    If p1.y <= s1.y + tol And p1.y >= s2.y - tol Then
+                    If p1.y <= Max(s1.y, s2.y) + tol And p1.y >= Min(s1.y, s2.y) - tol Then
                         y = p1.y
                         Undefined = True
                         Return New Vector2F(x, y, 0, False).Summed(p1_)
                     End If
-                    If p2.y <= s1.y + tol And p2.y >= s2.y - tol Then
+                    If p2.y <= Max(s1.y, s2.y) + tol And p2.y >= Min(s1.y, s2.y) - tol Then
                         y = p2.y
+                        Undefined = True
+                        Return New Vector2F(x, y, 0, False).Summed(p1_)
+                    End If
+                    If s1.y <= Max(p1.y, p2.y) + tol And s1.y >= Min(p1.y, p2.y) - tol Then
+                        y = s1.y
                         Undefined = True
                         Return New Vector2F(x, y, 0, False).Summed(p1_)
                     End If
@@ -2138,6 +2143,7 @@ Public Module UtilBase
                 Return New Vector2F(x, y, 0, False).Summed(p1_)
             ElseIf p2.x <= s1.x + tol And p2.x >= s2.x - tol Then
                 x = p2.x
+                y = p2.y
                 Undefined = True
                 Return New Vector2F(x, y, 0, False).Summed(p1_)
             End If
@@ -2827,7 +2833,7 @@ Public Module UtilBase
             jprev = n - 1
             For j As Integer = 0 To i - 2
                 pt = Intersection(points.Vector2FCollection(i), points.Vector2FCollection(iprev), points.Vector2FCollection(j), points.Vector2FCollection(jprev), undef, 0.001)
-                If Not undef AndAlso Not pt Is Nothing AndAlso Not (pt.IsCoincidentWith(points.Vector2FCollection(i), 2) Or pt.IsCoincidentWith(points.Vector2FCollection(i), 2) Or pt.IsCoincidentWith(points.Vector2FCollection(i), 2) Or pt.IsCoincidentWith(points.Vector2FCollection(i), 2)) Then
+                If Not undef AndAlso Not pt Is Nothing AndAlso Not (pt.IsCoincidentWith(points.Vector2FCollection(i), 2) Or pt.IsCoincidentWith(points.Vector2FCollection(iprev), 2) Or pt.IsCoincidentWith(points.Vector2FCollection(j), 2) Or pt.IsCoincidentWith(points.Vector2FCollection(jprev), 2)) Then
                     Return True
                 End If
                 jprev = j
@@ -3813,10 +3819,13 @@ Public Module UtilBase
         Dim InfoFile As String
         InfoFile = BitmapFile & ".jnfo"
         FileOpen(1, InfoFile, OpenMode.Binary, OpenAccess.Read)
-        FileGet(1, W)
-        FileGet(1, H)
-        FileGet(1, ZoomFactor)
-        FileClose(1)
+        Try
+            FileGet(1, W)
+            FileGet(1, H)
+            FileGet(1, ZoomFactor)
+        Finally
+            FileClose(1)
+        End Try
     End Sub
 
 #End Region
