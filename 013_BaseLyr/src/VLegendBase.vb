@@ -98,13 +98,13 @@ Public Class VLegendBase
         If OnlySize = False Then
             Select Case Alignment
                 Case Alignment.UpRight
-                    Draw(gr, ptX - wt * NColumns - 2 * margin, ptY, margin, Alignment.UpLeft)
+                    Return Draw(gr, ptX - wt * NColumns - 2 * margin, ptY, margin, Alignment.UpLeft)
                 Case Alignment.DownLeft
                     Dim s As SizeF = Draw(gr, Alignment:=Alignment.UpLeft, OnlySize:=True)
-                    Draw(gr, ptX, ptY - s.Height - 2 * margin, margin, Alignment.UpLeft)
+                    Return Draw(gr, ptX, ptY - s.Height - 2 * margin, margin, Alignment.UpLeft)
                 Case Alignment.DownRight
                     Dim s As SizeF = Draw(gr, Alignment:=Alignment.UpLeft, OnlySize:=True)
-                    Draw(gr, ptX - wt * NColumns - 2 * margin, ptY - s.Height - 2 * margin, margin, Alignment.UpLeft)
+                    Return Draw(gr, ptX - wt * NColumns - 2 * margin, ptY - s.Height - 2 * margin, margin, Alignment.UpLeft)
                 Case Alignment.UpLeft
                     ' Rows still advance, so layout goes on even when nothing is painted.
                     If Not (Single.IsNaN(x) Or Single.IsNaN(y)) Then ' single.NaN in case a the constructor of photo only size is needed
@@ -291,8 +291,11 @@ Public Class VLegendBase
     Public Function DrawOnBitmap(ByVal FileName As String, Optional type As Integer = -1, Optional ForReport As Boolean = False) As Size
         ' The first pass draws on a throwaway 50x50 bitmap only to measure the legend, because
         ' text widths need a Graphics.
-        Dim gr As Graphics = Graphics.FromImage(New Bitmap(50, 50, Imaging.PixelFormat.Format24bppRgb))
+        Dim measureBmp As New Bitmap(50, 50, Imaging.PixelFormat.Format24bppRgb)
+        Dim gr As Graphics = Graphics.FromImage(measureBmp)
         Dim s As Size = Draw(gr, ForReport:=ForReport, type:=type)
+        gr.Dispose()
+        measureBmp.Dispose()
         ' The extra 2 pixels per column and in height leave room for the half of the 2-pixel
         ' border pen that falls outside the right and bottom edges.
         Dim bmp As New Bitmap(s.Width + NColumns * 2, s.Height + 2, Imaging.PixelFormat.Format24bppRgb)
@@ -302,6 +305,8 @@ Public Class VLegendBase
         ' The resolution is fixed at 96 DPI so the saved file does not depend on the screen DPI.
         bmp.SetResolution(96, 96)
         bmp.Save(FileName, Imaging.ImageFormat.Bmp)
+        gr.Dispose()
+        bmp.Dispose()
 
         Return s
     End Function
@@ -327,9 +332,10 @@ Public Class VLegendBase
     Public Sub DisponeInRow(Optional OptimalNum As Integer = 5)
 
         If Items.Count < OptimalNum Then
-            NColumns = Items.Count
+            NColumns = Math.Max(1, Items.Count)
+        Else
+            NColumns = OptimalNum
         End If
-        NColumns = OptimalNum
     End Sub
 
     Private Function ShowLegendItem(it As VLegendBaseItem) As Boolean
@@ -547,6 +553,12 @@ Public Class LineGraphOptions
                 gr.DrawLine(BorderPen, x, Min(y0, y1), x + ShaderThickness / 2, Min(y0, y1) + h1)
             Else
                 gr.DrawLine(BorderPen, x - ShaderThickness / 2, Min(y0, y1) + h1, x + ShaderThickness / 2, Min(y0, y1) + h1)
+            End If
+            If DnArrow Then
+                gr.DrawLine(BorderPen, x - ShaderThickness / 2, Max(y0, y1) - h2, x, Max(y0, y1))
+                gr.DrawLine(BorderPen, x, Max(y0, y1), x + ShaderThickness / 2, Max(y0, y1) - h2)
+            Else
+                gr.DrawLine(BorderPen, x - ShaderThickness / 2, Max(y0, y1) - h2, x + ShaderThickness / 2, Max(y0, y1) - h2)
             End If
         End If
     End Sub
