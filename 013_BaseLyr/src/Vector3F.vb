@@ -271,7 +271,7 @@ Public Class Vector3F
     Public Function Angle(ByVal v As Vector3F) As Single
         ' A zero-length vector on either side gives 0/0, and Acos then returns NaN. Otherwise the
         ' result lies between 0 and π.
-        Return Math.Acos(ScalarProduct(v) / (Abs() * v.Abs))
+        Return Math.Acos(Math.Max(-1.0F, Math.Min(1.0F, ScalarProduct(v) / (Abs() * v.Abs))))
     End Function
 
     ''' <summary>
@@ -784,9 +784,10 @@ Public Class Vector3F
         dstnorm.Subtr(pn, p0)   'calcola un vettore perpendicolare al centro del vettore dst
         cross12.CrossProduct(dst, dstnorm)
         ' (dst × dstnorm) × dst equals |dst|² times the part of dstnorm perpendicular to dst. The
-        ' offset added to p0 is therefore not of unit length, and if pn lies on the line p0–px the
-        ' result is p0.
+        ' offset is therefore divided by |dst|² before it is added to p0, and if pn lies on the line
+        ' p0–px the result is p0.
         cross13_2.CrossProduct(cross12, dst)
+        If dst.Abs2 > 0 Then cross13_2.Assign(cross13_2, dst.Abs2)
         Sum(p0, cross13_2)
     End Sub
 
