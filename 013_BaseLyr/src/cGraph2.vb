@@ -450,6 +450,7 @@ Partial Public Class cGraph2
 
             'CREO DEI NUOVI ARRAY CON I PUNTI CORRETTI DEL GRAFICO RISPETTO AL VERO GRAFICO CHE VIENE VISUALIZZATO
             FileOpen(indiceFoglio, FileName, OpenMode.Output)
+            Try
 
             For g = 0 To Me.ZedGraphControl1.GraphPane.CurveList.Count - 1
                 x = New List(Of Single)
@@ -488,7 +489,9 @@ Partial Public Class cGraph2
                 ' Print writes without ending the line, so the row is ended here after all curves.
                 PrintLine(indiceFoglio, " ")
             Next
-            FileClose(indiceFoglio)
+            Finally
+                FileClose(indiceFoglio)
+            End Try
 
             If ShowMsg(Language.GetFromDictionary("cGraph", "cGraph_Msg005") + FileName + Language.GetFromDictionary("cGraph", "cGraph_Msg006"), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then
                 System.Diagnostics.Process.Start(FileName)
@@ -512,16 +515,18 @@ Partial Public Class cGraph2
             GC.WaitForPendingFinalizers()
 
             ' The bitmap has the control's pixel size and no alpha channel.
-            Dim bm = New Bitmap(Me.ZedGraphControl1.Width, Me.ZedGraphControl1.Height, Drawing.Imaging.PixelFormat.Format24bppRgb)
+            Using bm = New Bitmap(Me.ZedGraphControl1.Width, Me.ZedGraphControl1.Height, Drawing.Imaging.PixelFormat.Format24bppRgb)
 
-            Dim g = Drawing.Graphics.FromImage(bm)
+            Using g = Drawing.Graphics.FromImage(bm)
 
             Me.ZedGraphControl1.GraphPane.Draw(g)
+            End Using
 
             bm.SetResolution(96, 96)
 
             ' The data is always written in BMP format, whatever the extension of FileName.
             bm.Save(FileName, Drawing.Imaging.ImageFormat.Bmp)
+            End Using
 
         Catch ex As Exception
             Logger.Log(ex, "", DebugLevel.CRITICAL, False)
