@@ -92,7 +92,7 @@ Public Class cGraphMarker
             Try
                 Select Case Shape
                     Case ShapeEnum.Circle
-                        gr.FillEllipse(Brush, x - radius_, y - radius_ + DeltaY, 2 * radius_, 2 * radius_)
+                        gr.FillEllipse(Brush, x - radius_, y - radius_, 2 * radius_, 2 * radius_)
                         gr.DrawEllipse(Pen, x - radius_, y - radius_, 2 * radius_, 2 * radius_)
                     Case ShapeEnum.Square
                         gr.FillRectangle(Brush, x - radius_, y - radius_, 2 * radius_, 2 * radius_)
