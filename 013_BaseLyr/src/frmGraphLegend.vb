@@ -59,9 +59,10 @@ Public Class frmGraphLegend
     Private Sub frmGraphLegend_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' A half-transparent gray rectangle of the legend's size, offset 5 pixels, is drawn before
         ' the legend so it appears behind it.
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(100, Color.Gray)), 5, 5, Legend.Location.Width, Legend.Location.Height)
-
         If Legend IsNot Nothing Then
+            Using shadowBrush As New SolidBrush(Color.FromArgb(100, Color.Gray))
+                e.Graphics.FillRectangle(shadowBrush, 5, 5, Legend.Location.Width, Legend.Location.Height)
+            End Using
             Legend.Draw(e.Graphics, 0, 0, 0, VLegendBase.Alignment.UpLeft, False, False, -1)
         End If
     End Sub
