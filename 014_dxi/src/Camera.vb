@@ -207,7 +207,7 @@ Public Class Camera
 
     Public Sub MoveForward(distance As Single)
         Dim v As New Vector3F(ViewDir)
-        v.Multiply(-distance)
+        v.Multiply(distance)
         Position.Sum(v)
     End Sub
 
@@ -404,7 +404,7 @@ Public Class Camera
         If (Not NoMoving) And MovingCamera Then TargetCamera.SetZY() : Exit Sub
         Position.Equal(New Vector3F(-1, 0, 0))
         ViewDir.Equal(New Vector3F(1, 0, 0))
-        RightVector.Equal(New Vector3F(1, 0, 0))
+        RightVector.Equal(New Vector3F(0, 0, 1))
         UpVector.Equal(New Vector3F(0, 1, 0))
         PreRender()
     End Sub
