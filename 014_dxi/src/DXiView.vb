@@ -368,7 +368,11 @@ Public Class DXiView
             Do
                 Try
                     device = New Device(0, DeviceType.Software, renderWindowHandle, CreateFlags.MixedVertexProcessing, present)
-                    If ShowMessage.CustomBoxMsgs("DXView_err1", MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkCancel, "3DMacro") = MsgBoxResult.Retry Then Continue Do
+                    If ShowMessage.CustomBoxMsgs("DXView_err1", MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkCancel, "3DMacro") = MsgBoxResult.Retry Then
+                        device.Dispose()
+                        device = Nothing
+                        Continue Do
+                    End If
                 Catch ex As Exception
                     ' Catch non-DX Exceptions here
                     Logger.Log(ex, "", DebugLevel.Error, False)
@@ -978,9 +982,9 @@ Public Class DXiView
         For i = 0 To nLines - 1 Step 1
             p0 = New Vector3F(data(i).X, data(i).Y, data(i).Z)
             p1 = New Vector3F(data(i + 1).X, data(i + 1).Y, data(i + 1).Z)
-            ' MaterialIndex is used as an array index here, so it must lie in
-            ' 0..NumOfMaterials - 1. The Nothing color becomes 0 on every vertex.
-            drawCylinder(p0, p1, radius, resolution, Nothing, materials(MaterialIndex))
+            ' MaterialIndex is used as an array index here, so apart from None (a zeroed
+            ' material) it must lie in 0..NumOfMaterials - 1. The Nothing color becomes 0 on every vertex.
+            drawCylinder(p0, p1, radius, resolution, Nothing, If(MaterialIndex = MaterialEnum.None, Nothing, materials(MaterialIndex)))
         Next
     End Sub
 
@@ -1408,7 +1412,10 @@ Public Class DXiView
         FromStream = SurfaceLoader.SaveToStream(ImageFileFormat.Bmp, Surface, New Rectangle(LocationX, LocationY, 1, 1))
         LoadingBm = New Bitmap(FromStream)
         FromStream.Dispose()
-        Return LoadingBm.GetPixel(0, 0)
+        Surface.Dispose()
+        Dim pixel As Color = LoadingBm.GetPixel(0, 0)
+        LoadingBm.Dispose()
+        Return pixel
     End Function
 
     Public textures As TextureWithScale()
@@ -1503,6 +1510,10 @@ Public Class DXiView
             g.DrawLine(pen4, i, 0, i, 100)
             g.DrawLine(pen3, 0, i, 100, i)
         End Using
+        pen1.Dispose()
+        pen2.Dispose()
+        pen3.Dispose()
+        pen4.Dispose()
         Return ris
     End Function
     Public Sub DeviceIsLost()
