@@ -141,9 +141,9 @@ Public Class MouseModeManager
 
     Public PrevMouseMode As MouseModeType
     Overridable Sub ActivateModelling3DBuilding()
-        ' Remembered so RipristinaMouseMode can return to it. Calling this twice in a row stores
-        ' building mode itself.
-        PrevMouseMode = MouseMode
+        ' Remembered so RipristinaMouseMode can return to it. Calling this twice in a row keeps
+        ' the mode from before the first call.
+        If MouseMode <> MouseModeType.Modelling3DBuilding Then PrevMouseMode = MouseMode
         MouseMode = MouseModeType.Modelling3DBuilding
 
         PictureBox.Cursor = Cursors.Hand
@@ -205,6 +205,7 @@ Public Class MouseModeManager
     Public OnFlyPanBaseX As Single
     Public OnFlyPanBaseY As Single
     Sub OnFlyPan(ByVal x As Single, ByVal y As Single)
+        Dim AlreadyPanning As Boolean = (MouseModeOnFly = MouseModeOnFlyType.Pan)
         MouseModeOnFly = MouseModeOnFlyType.Pan
 
         ' OnFlyPan runs again on every move during a pan. Skipping the hand cursor keeps OnFlyNone
@@ -212,7 +213,7 @@ Public Class MouseModeManager
         If PictureBox.Cursor Is ThemeManagementUI.CustomCursors.CursorHand Then Else OnFlyPrevCursor = PictureBox.Cursor
 
         If ToolStripLabel Is Nothing Then
-        Else
+        ElseIf Not AlreadyPanning Then
             OnFlyPrevStatusString = ToolStripLabel.Text
 
         End If
@@ -541,9 +542,12 @@ Public Class MouseModeManager
                         ' zoom cursor.
                         PictureBox.Cursor = ThemeManagementUI.CustomCursors.CursorRotateOutPlanH
                 End Select
+            Case MouseModeType.ZoomPoint
+                PictureBox.Cursor = Cursors.Cross
+            Case MouseModeType.ElementSelect, MouseModeType.Modelling3DSelection
+                PictureBox.Cursor = Cursors.Hand
             Case Else
-                ' Every other mode resets the cursor to the arrow on each mouse move. This
-                ' replaces the Hand or Cross cursor set when the mode was activated.
+                ' Every other mode resets the cursor to the arrow on each mouse move.
                 PictureBox.Cursor = Cursors.Arrow
         End Select
     End Sub
