@@ -157,6 +157,10 @@ Public Class frmModeller
                     ' and typed 2.5 give b = 0.25. b is not clamped, so a value beyond the ray's
                     ' ends gives b outside 0 to 1.
                     b = (x - s_x0) / (e_x0 - s_x0)
+                    x0 = x
+                    y0 = s_y0 + b * (e_y0 - s_y0)
+                    z0 = s_z0 + b * (e_z0 - s_z0)
+                    Exit Sub
                 Else
                     ' The ray keeps a constant x here, so no b exists. The point at depth 0.5 is
                     ' taken and its x is replaced by the typed value.
@@ -168,6 +172,10 @@ Public Class frmModeller
                 Dim y As Single = Val(TextBox2.Text)
                 If s_y0 <> e_y0 Then
                     b = (y - s_y0) / (e_y0 - s_y0)
+                    x0 = s_x0 + b * (e_x0 - s_x0)
+                    y0 = y
+                    z0 = s_z0 + b * (e_z0 - s_z0)
+                    Exit Sub
                 Else
                     modeller.DxView.Unproject(XMouse, YMouse, b, x0, y0, z0)
                     y0 = y
@@ -177,6 +185,10 @@ Public Class frmModeller
                 Dim z As Single = Val(TextBox3.Text)
                 If s_z0 <> e_z0 Then
                     b = (z - s_z0) / (e_z0 - s_z0)
+                    x0 = s_x0 + b * (e_x0 - s_x0)
+                    y0 = s_y0 + b * (e_y0 - s_y0)
+                    z0 = z
+                    Exit Sub
                 Else
                     modeller.DxView.Unproject(XMouse, YMouse, b, x0, y0, z0)
                     z0 = z
