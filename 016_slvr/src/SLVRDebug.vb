@@ -5,5 +5,6 @@ Public Module SLVRDebug
         }
         ' Blocks the caller until the solver window is closed.
         frmS.ShowDialog()
+        frmS.Dispose()
     End Sub
 End Module
