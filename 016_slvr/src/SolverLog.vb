@@ -24,11 +24,11 @@ Public Class SolverLog
     Public Sub Serialize(ByVal filename As String)
         ' The writer creates or overwrites the file. Each record writes its type, then its
         ' parameter count, then one line per parameter.
-        Dim fs As New StreamWriter(filename)
-        For Each srlr As SolverLogRecord In Records
-            srlr.Serialize(fs)
-        Next
-        fs.Close()
+        Using fs As New StreamWriter(filename)
+            For Each srlr As SolverLogRecord In Records
+                srlr.Serialize(fs)
+            Next
+        End Using
     End Sub
 
 End Class
