@@ -225,7 +225,7 @@ Public Class frmEndRun
         For Each una In analyses
             suggestion1 = SolverEndCodeSuggestionEnum.NoSuggestion
             suggestion2 = SolverEndCodeSuggestionEnum.NoSuggestion
-            EndCodeMessage(CType(una.DisplacementAnalysisEndCode, SolverEndCodeEnum), False, suggestion1)
+            EndCodeMessage(CType(una.DisplacementAnalysisEndCode, SolverEndCodeEnum), False, suggestion2)
             EndCodeMessage(CType(una.ForceAnalysisEndCode, SolverEndCodeEnum), False, suggestion1)
             If suggestion1 = SolverEndCodeSuggestionEnum.ModifyAnalysisOptions Or suggestion2 = SolverEndCodeSuggestionEnum.ModifyAnalysisOptions Then
                 numOptions = numOptions + 1
