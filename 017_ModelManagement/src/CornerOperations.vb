@@ -89,6 +89,10 @@ Public Class CornerOperations
                     gr.DrawPolygon(pen2, pts2)
                     ' The mark is placed at pts1(0), so ForePoints1 needs at least one point.
                     If IntInfo.AutoCorner Then gr.DrawString("ϴ", f, Drawing.Brushes.Gold, pts1(0))
+                    pen.Dispose()
+                    pen2.Dispose()
+                    mySolidBrush.Dispose()
+                    f.Dispose()
                     Exit Sub
                 Else
                     If IntInfo.Selected Then
@@ -108,6 +112,14 @@ Public Class CornerOperations
             gr.DrawPolygon(pen2, pts1)
             gr.DrawPolygon(pen2, pts2)
             If IntInfo.AutoCorner Then gr.DrawString("ϴ", f, Drawing.Brushes.Red, pts1(0))
+            pen.Dispose()
+            pen2.Dispose()
+            mySolidBrush.Dispose()
+            f.Dispose()
+            If Sprite Then
+                brushpb1.Dispose()
+                brushpb2.Dispose()
+            End If
         End If
 
     End Sub
