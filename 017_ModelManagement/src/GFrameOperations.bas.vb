@@ -257,6 +257,7 @@ Public Class GFrameOperations
                                     End If
                                 End If
                                 gr.FillPolygon(objbrush, Pts.ToArray)
+                                If colorCritera = TDB.ColorCriteria.Load Then objbrush.Dispose()
                                 gr.DrawPolygon(TranspPen, Pts.ToArray)
 
                                 'Disegno gli assi
@@ -313,6 +314,9 @@ Public Class GFrameOperations
 
             Next
         Next
+        Pen.Dispose()
+        TranspPen.Dispose()
+        HighlightPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -795,6 +799,7 @@ Public Class GFrameOperations
         Dim p1 As Vector3F = New Vector3F()
         gf.GetGlobalPoint(p0, p1)
         gr.DrawLine(TranspPen, p0.x, p0.y, p1.x, p1.y)
+        TranspPen.Dispose()
 
         If gf.Selected AndAlso Not gf.Arrow Is Nothing Then
             gf.Arrow.SetDirection(New TDBPoint(p1), New TDBPoint(p0))
@@ -2094,7 +2099,7 @@ skip:
         ' ScaleFactor and y is negated to match the ScaleTransform.
         gr.ScaleTransform(1.0 / ScaleFactor, -1.0 / ScaleFactor, Drawing2D.MatrixOrder.Prepend)
 
-        Dim siz As SizeF = gr.MeasureString(stringa, font, New PointF(ScaleFactor * linestart, ScaleFactor * y0), BaseMain.sfLeftDown)
+        Dim siz As SizeF = gr.MeasureString(stringa, font12, New PointF(ScaleFactor * linestart, ScaleFactor * y0), BaseMain.sfLeftDown)
 
         ' Four white copies offset by ±1 pixel form a halo behind the black text.
         gr.DrawString(stringa, font12, Brushes.White, ScaleFactor * linestart + 1, -ScaleFactor * y0 + 1, BaseMain.sfLeftDown)
@@ -2107,6 +2112,9 @@ skip:
         ' into model units.
         gr.Transform = matrix
         gr.DrawLine(Pen, x0 - diamm / 2, y0, linestart + siz.Width / ScaleFactor, y0)
+        font.Dispose()
+        font12.Dispose()
+        Pen.Dispose()
 
     End Sub
 #End Region
@@ -2221,6 +2229,8 @@ skip:
                     If t.UpLevel.Level = uplev.Level AndAlso
                         Not (p.IsCoincidentSpeedy(t.cs1.Point, 0.1) Or p.IsCoincidentSpeedy(t.cs2.Point, 0.1)) AndAlso
                         UtilBase.IsAlignedWith(p.Point, t.cs1.Point.Point, t.cs2.Point.Point, 1.0) = 1 Then
+                        tr.Clear()
+                        ins.Clear()
                         tr.Add(t)
                         ins.Add(p)
                         TraceOperations.CutFoundedTrace(model, tr, ins, silent)
@@ -2550,6 +2560,9 @@ skip:
         dy = (p1.y - p0.y) * R / dp0p1
         DrawRelease(gr, ReleasePen, gf.ReleaseNode0, p0, R, dx, dy, H)
         DrawRelease(gr, ReleasePen, gf.ReleaseNode1, p1, R, -dx, -dy, H)
+        BrushCircleAttach.Dispose()
+        BrushRectAttach.Dispose()
+        ReleasePen.Dispose()
     End Sub
 
     Public Shared Sub DrawRelease(ByVal gr As Graphics, ByVal FrameReleasePen As Pen, ByVal ReleaseNode As Integer, ByVal p As TDBPoint, ByVal R As Single, ByVal dx As Single, ByVal dy As Single, ByVal H As Single)
@@ -2558,7 +2571,9 @@ skip:
         If ReleaseNode > 0 Then
             If (ReleaseNode And 2) <> 0 Then
                 gr.FillEllipse(Brushes.White, p.x - R / 2 + dx, p.y - R + dy - H, R, (2 * R))
-                gr.DrawEllipse(New Pen(Color.DarkGray, 4), p.x - R / 2 + dx, p.y - R + dy - H, R, (2 * R))
+                Using DarkGrayPen As New Pen(Color.DarkGray, 4)
+                    gr.DrawEllipse(DarkGrayPen, p.x - R / 2 + dx, p.y - R + dy - H, R, (2 * R))
+                End Using
             End If
 
             If (ReleaseNode And 4) <> 0 Then
@@ -2572,7 +2587,9 @@ skip:
                 If (ReleaseNode And 2) = 0 AndAlso (ReleaseNode And 4) = 0 Then
                     gr.FillRectangle(Brushes.White, p.x - R + dx, p.y - R + dy - H, 2 * R, 2 * R)
                 End If
-                gr.DrawRectangle(New Pen(Color.DimGray, 4), p.x - R + dx, p.y - R + dy - H, 2 * R, 2 * R)
+                Using DimGrayPen As New Pen(Color.DimGray, 4)
+                    gr.DrawRectangle(DimGrayPen, p.x - R + dx, p.y - R + dy - H, 2 * R, 2 * R)
+                End Using
             End If
         End If
     End Sub
@@ -2608,10 +2625,11 @@ skip:
                         gf.SetGlobalPoint(p0, p1)
                         ' IsToDraw is raised for the call so that UpdateMeshGframe's IsToDraw
                         ' gate, applied outside PreFilteringContext 0, does not skip the rebuild.
-                        ' It is lowered again afterwards.
+                        ' It is restored afterwards.
+                        Dim wasToDraw As Boolean = gf.IsToDraw
                         gf.IsToDraw = True
                         UpdateMeshGframe(gf)
-                        gf.IsToDraw = False
+                        gf.IsToDraw = wasToDraw
                     Else
                         ShowMessage.ShowMsg("Attenzione: la modifica delle quote sta cercando di far coincidere i nodi d'estremità di un'asta. L'operazione verrà ignorata.", MsgBoxStyle.Critical, "3Dmacro")
                     End If
