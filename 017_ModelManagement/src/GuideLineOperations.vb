@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
+Imports System.Linq
 
 Imports _3DMCore
 Imports BaseLyr
@@ -160,7 +161,7 @@ Partial Public Class GuideLineOperations
             ' -1/ScaleFactor lets text draw upright in device units. That is why positions
             ' below are multiplied by ScaleFactor and y is negated. The saved transform is
             ' restored afterwards.
-            Dim oldTr As Drawing2D.Matrix = gr.Transform.Clone
+            Dim oldTr As Drawing2D.Matrix = gr.Transform
             gr.ScaleTransform(1 / ScaleFactor, -1 / ScaleFactor, MatrixOrder.Prepend)
 
             Dim Ptxdw As Single
@@ -193,6 +194,7 @@ Partial Public Class GuideLineOperations
                 End If
             End If
             gr.Transform = oldTr
+            oldTr.Dispose()
         End If
     End Sub
 
@@ -333,16 +335,16 @@ Partial Public Class GuideLineOperations
     End Sub
 
     Public Shared Sub DeleteSelectedElements(ByVal model As Model)
-        For Each gl As TDBGuideLine In model.Elements.PBGuidelines
+        For Each gl As TDBGuideLine In model.Elements.PBGuidelines.Cast(Of TDBGuideLine)().ToList()
             If gl.Selected Then model.Elements.PBGuidelines.RemoveObject(gl)
         Next
-        For Each gl As TDBGuideLine In model.Elements.WBGuidelines
+        For Each gl As TDBGuideLine In model.Elements.WBGuidelines.Cast(Of TDBGuideLine)().ToList()
             If gl.Selected Then model.Elements.WBGuidelines.RemoveObject(gl)
         Next
-        For Each gl As TDBGuideLine In model.XGuideLines
+        For Each gl As TDBGuideLine In model.XGuideLines.Cast(Of TDBGuideLine)().ToList()
             If gl.Selected Then model.XGuideLines.RemoveObject(gl)
         Next
-        For Each gl As TDBGuideLine In model.YGuideLines
+        For Each gl As TDBGuideLine In model.YGuideLines.Cast(Of TDBGuideLine)().ToList()
             If gl.Selected Then model.YGuideLines.RemoveObject(gl)
         Next
     End Sub
