@@ -94,7 +94,7 @@ Public Class LevelOperations
             GuideLineNormalPen.Brush = Brushes.Gray
         End If
         gr.DrawLine(GuideLineNormalPen, points(0), points(1))
-        Dim oldMatrix As Drawing2D.Matrix = gr.Transform.Clone()
+        Dim oldMatrix As Drawing2D.Matrix = gr.Transform
         ' Prepending a scale of (1/ScaleFactor, -1/ScaleFactor) draws the label at fixed screen
         ' size and upright under the flipped world y axis. The text position is multiplied back to
         ' match: with ScaleFactor 2 and Level 3 the string goes to y = -6, which lands at y = 3 in
@@ -109,6 +109,7 @@ Public Class LevelOperations
         ' Restores the saved transform so that later drawing on the same Graphics is not left
         ' scaled and flipped.
         gr.Transform = oldMatrix
+        oldMatrix.Dispose()
     End Sub
 
 
@@ -128,7 +129,7 @@ Public Class LevelOperations
         GuideLineNormalPen.DashStyle = Drawing2D.DashStyle.Dash
         GuideLineNormalPen.Brush = Brushes.Gray
         gr.DrawLine(GuideLineNormalPen, points(0), points(1))
-        Dim oldMatrix As Drawing2D.Matrix = gr.Transform.Clone()
+        Dim oldMatrix As Drawing2D.Matrix = gr.Transform
         gr.ScaleTransform(1 / ScaleFactor, -1 / ScaleFactor, Drawing2D.MatrixOrder.Prepend)
 
         Dim Comm As String = " | Livello Base"
@@ -137,6 +138,7 @@ Public Class LevelOperations
                     IDFont, GuideLineNormalPen.Brush, _
                     ScaleFactor * xTextDlg, -ScaleFactor * level, sfLeftDown)
         gr.Transform = oldMatrix
+        oldMatrix.Dispose()
     End Sub
 
     Public Shared Function LevelUp(ByRef collection As TDBFloorLevelCollection, ByRef level As TDBFloorLevel) As TDBFloorLevel
