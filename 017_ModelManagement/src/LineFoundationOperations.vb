@@ -65,9 +65,13 @@ Public Class LineFoundationOperations
                 GetPointsInPB(trace.Foundation, pts) 'calcolo la polilinea perimetrale di tracciamento della pianta della fondazione
 
                 'scrittura
+                Dim owned As New List(Of IDisposable)
                 Dim pen As New Pen(Brushes.Black, 4 / ScaleFactor)
                 Dim penSil As New Pen(Brushes.Black, 1 / ScaleFactor)
                 Dim penHigh As New Pen(Brushes.Yellow, 3 / ScaleFactor)
+                owned.Add(pen)
+                owned.Add(penSil)
+                owned.Add(penHigh)
                 ' Dividing the reference widths by the scale keeps the on-screen width fixed while
                 ' zooming. Example: reference 2 at ScaleFactor 4 gives 0.5 model units. These pens
                 ' belong to the trace and keep the new width after this call.
@@ -75,7 +79,7 @@ Public Class LineFoundationOperations
                 trace.hpen.Width = trace.hpenReferenceWidth / ScaleFactor
                 trace.penSlaveLevel.Width = trace.penSlaveLevelReferenceWidth / ScaleFactor
 
-                Dim foundBrush As Brush = New SolidBrush(Color.FromArgb(255, 153, 0, 0))
+                Dim foundBrush As Brush = Track(New SolidBrush(Color.FromArgb(255, 153, 0, 0)), owned)
                 ' In the section view the fill is always light gray, and selection or highlight is
                 ' not shown.
                 If DrawLevelEnum = DrawLevelEnum.down Then
@@ -90,13 +94,13 @@ Public Class LineFoundationOperations
                         ' share one pattern. Ids above 10 fall back to 2. Example: master Id 4
                         ' casts to HatchStyle value 4. The checks below can still replace this
                         ' brush.
-                        foundBrush = New HatchBrush(CType(h, HatchStyle), Color.DarkBlue, Color.FromArgb(255, 153, 0, 0))
+                        foundBrush = Track(New HatchBrush(CType(h, HatchStyle), Color.DarkBlue, Color.FromArgb(255, 153, 0, 0)), owned)
                     End If
                     ' Precedence is selection (purple), then highlight (yellow), then the format
                     ' brush when colorCriteria is 1. Only when none of these applies does the
                     ' hatch or the default dark red remain.
                     If trace.Foundation.Selected Then
-                        foundBrush = New System.Drawing.SolidBrush(Color.Purple)
+                        foundBrush = Track(New System.Drawing.SolidBrush(Color.Purple), owned)
                     ElseIf highlight Then
                         foundBrush = Brushes.Yellow
                     Else 'normal
@@ -112,6 +116,10 @@ Public Class LineFoundationOperations
                 ' The end edges are left to the fill. This relies on exactly four points.
                 gr.DrawLine(penSil, pts(0), pts(1))
                 gr.DrawLine(penSil, pts(2), pts(3))
+
+                For Each d As IDisposable In owned
+                    d.Dispose()
+                Next
             End If
         End If
     End Sub
@@ -131,14 +139,18 @@ Public Class LineFoundationOperations
             GetPointsInWB(trace.Foundation, pts) 'calcolo la polilinea perimetrale di tracciamento della pianta della fondazione
 
             'scrittura
+            Dim owned As New List(Of IDisposable)
             Dim pen As New Pen(Brushes.Black, 4 / ScaleFactor)
             Dim penSil As New Pen(Brushes.Black, 1 / ScaleFactor)
             Dim penHigh As New Pen(Brushes.Yellow, 3 / ScaleFactor)
+            owned.Add(pen)
+            owned.Add(penSil)
+            owned.Add(penHigh)
             trace.pen.Width = trace.penReferenceWidth / ScaleFactor
             trace.hpen.Width = trace.hpenReferenceWidth / ScaleFactor
             trace.penSlaveLevel.Width = trace.penSlaveLevelReferenceWidth / ScaleFactor
 
-            Dim foundBrush As Brush = New SolidBrush(Color.FromArgb(255, 153, 0, 0))
+            Dim foundBrush As Brush = Track(New SolidBrush(Color.FromArgb(255, 153, 0, 0)), owned)
 
             Dim h As Integer = 0
             If Not trace.Foundation.LineFondationMaster Is Nothing Then
@@ -146,10 +158,10 @@ Public Class LineFoundationOperations
                 If h > 10 Then
                     h = 2
                 End If
-                foundBrush = New HatchBrush(CType(h, HatchStyle), Color.DarkBlue, Color.FromArgb(255, 153, 0, 0))
+                foundBrush = Track(New HatchBrush(CType(h, HatchStyle), Color.DarkBlue, Color.FromArgb(255, 153, 0, 0)), owned)
             End If
             If trace.Foundation.Selected Then
-                foundBrush = New System.Drawing.SolidBrush(Color.Purple)
+                foundBrush = Track(New System.Drawing.SolidBrush(Color.Purple), owned)
             ElseIf highlight Then
                 foundBrush = Brushes.Yellow
             Else 'normal
@@ -166,8 +178,17 @@ Public Class LineFoundationOperations
             'ora disegno la pressione
             DrawDispFoundation(gr, trace)
 
+            For Each d As IDisposable In owned
+                d.Dispose()
+            Next
+
         End If
     End Sub
+
+    Private Shared Function Track(Of T As IDisposable)(ByVal obj As T, ByVal owned As List(Of IDisposable)) As T
+        owned.Add(obj)
+        Return obj
+    End Function
 
     Private Shared Sub DrawDispFoundation(ByVal gr As Graphics, ByVal trace As Trace)
         ' Any exception while drawing the load diagram is swallowed. The foundation already filled
@@ -242,7 +263,7 @@ Public Class LineFoundationOperations
                         transl1 = transl0.Summed(pTDB.Point)
                         transl1.y *= h
                     End If
-                    p(i) = transl1.GetAsPointF
+                    p(Math.Min(i, p.Length - 1)) = transl1.GetAsPointF
 
                     'calcolo le frecce
                     Dim b As New SolidBrush(Color.FromArgb(100, Color.Black))
@@ -252,6 +273,7 @@ Public Class LineFoundationOperations
                     If pTDB.x <> 0 Or pTDB.y <> 0 Then
                         UtilDrawing.DrawArrow(gr, transl0, transl1, 0.3, -0.3, -0.1, b, Nothing)
                     End If
+                    b.Dispose()
                 End If
             Next i
 
@@ -467,6 +489,7 @@ Public Class LineFoundationOperations
         End If
 
         Dim newfound As LineFoundation
+        Dim createdFounds As New List(Of LineFoundation)
         Dim FoundationsMasterDELETED As New List(Of LineFoundation)
         Dim FoundationsMasterNOTDELETED As New List(Of LineFoundation)
 
@@ -497,6 +520,7 @@ Public Class LineFoundationOperations
                                                 ' one.
                                                 DirectCast(DirectCast(fondGroup, WallElement).Trace.Foundation, Element).TreeNode.Remove()
                                                 newfound = DirectCast(DirectCast(fondGroup, WallElement).Trace.wall, Surface).AddLineFoundation(DirectCast(fondGroup, WallElement).Trace, template, Nothing, Nothing, Nothing)
+                                                If newfound IsNot Nothing Then createdFounds.Add(newfound)
                                             Next
                                             FoundationsMasterDELETED.Add(trace.Foundation.LineFondationMaster)
                                         Else
@@ -506,6 +530,7 @@ Public Class LineFoundationOperations
                                 Else
                                     If trace.Foundation IsNot Nothing Then DirectCast(trace.Foundation, Element).TreeNode.Remove()
                                     newfound = DirectCast(trace.wall, Surface).AddLineFoundation(trace, template, Nothing, Nothing, Nothing)
+                                    If newfound IsNot Nothing Then createdFounds.Add(newfound)
                                 End If
                             End If
                         End If
@@ -516,10 +541,12 @@ Public Class LineFoundationOperations
             End If
         Next
 
-        ' Only the foundation created last goes to the undo list. Nothing is added when
+        ' Every foundation created goes to the undo list. Nothing is added when
         ' ExcludeUndo is set or when nothing was created.
-        If Not ExcludeUndo AndAlso newfound IsNot Nothing Then
-            UndoAndRedoOperations.UndoAddedObj.Add(newfound)
+        If Not ExcludeUndo Then
+            For Each nf As LineFoundation In createdFounds
+                UndoAndRedoOperations.UndoAddedObj.Add(nf)
+            Next
         End If
     End Sub
 
@@ -574,6 +601,7 @@ Public Class LineFoundationOperations
 
             If newfound IsNot Nothing Then
                 UndoAndRedoOperations.UndoAddedObj.Add(newfound)
+                newfound = Nothing
             End If
         Next
     End Sub
@@ -808,7 +836,7 @@ Public Class LineFoundationOperations
                         End If
                         ' Copies normal and thickness onto the returned node, which changes that
                         ' node.
-                        If p.Node(k).Normal IsNot Nothing Then
+                        If p.Node(k).Normal IsNot Nothing AndAlso c IsNot Nothing Then
                             c.Normal = p.Node(k).Normal
                             c.thickness = p.Node(k).thickness
                         End If
