@@ -277,6 +277,7 @@ Public Class MeshLinkLineOperations
             Return False
         End If
 
+        _elementSelectable = panelSelectables
         Return True
     End Function
 
@@ -406,6 +407,7 @@ Public Class MeshLinkLineOperations
             Return False
         End If
 
+        _elementSelectable = bodiesSelectables
         Return True
     End Function
 
