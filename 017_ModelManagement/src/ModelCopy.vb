@@ -201,7 +201,7 @@ Public Class ModelCopy
 
         ' Regions are added only while the new trace has none, so a trace that already has regions
         ' gets no duplicates.
-        If newTraccia.Regions.Count <= 0 Then
+        If newTraccia IsNot Nothing AndAlso newTraccia.Regions.Count <= 0 Then
             For j = 0 To tr.Regions.count - 1
                 Dim r As TDBGeometryRegion = tr.Regions.WBRegionCollection(j)
                 'AGGIUNGO le aperture e l' R.C.
