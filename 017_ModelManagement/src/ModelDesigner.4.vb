@@ -274,9 +274,9 @@ Partial Public Class ModelDesigner
                 tr = SameTrsWithoutHosting.First
             Else
                 If SameTrs.Count = 0 And Trs.Count = 0 Then
-                    ' With no traces at the points, the trace spans the x and y of the first two
-                    ' clicks only.
-                    tr = w.AddTrace(points(0).x, points(1).x, points(0).y, points(1).y, fllow, uplevel, False)
+                    ' With no traces at the points, the trace spans the bounding box of all four
+                    ' clicks.
+                    tr = w.AddTrace(xmin, xmax, ymin, ymax, fllow, uplevel, False)
                     tr.Index = lastIndex 'indice passato nel caso di muro esistente
                 ElseIf SameTrs.Count > 0 Or Trs.Count > 0 Then 'se c'è una traccia in corrispondena del nuovo muro
                     'modifica 06/05/2020
