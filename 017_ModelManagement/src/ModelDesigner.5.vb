@@ -114,8 +114,8 @@ Partial Public Class ModelDesigner
     Public Shared Function TryAddCorner(ByVal model As Model, _PreFilterContext As BaseMain.PreFilterContextEnum, Optional verbose As Boolean = True, Optional Auto As Boolean = False, Optional ExcludeUndo As Boolean = False) As Boolean
         Dim found_elems As List(Of Trace)
 
-        ' Only the first picked node is used. Every path returns False, including after a
-        ' corner has been added.
+        ' Only the first picked node is used. It returns True only when a corner has been
+        ' added.
         If _PreFilterContext = BaseMain.PreFilterContextEnum.PlanPreFilterContext AndAlso _nodes.Count > 0 Then
             If Not Auto Then
                 ' found_elems is assigned only when Auto is False, and it is read only in the
@@ -166,6 +166,8 @@ Partial Public Class ModelDesigner
                         trc.wall.IsToUpdate = True
                     Next
                 End If
+                _nodes.Clear()
+                Return True
             Else
                 If verbose Then Logger.Log("Impossibile aggiungere il corner nel punto selezionato perchè già esistente.", DebugLevel.Warning)
             End If
