@@ -406,7 +406,7 @@ Public NotInheritable Class ModelDrawer
                             ' drawn line.
                             pts(0) = New PointF(midPoint1.x, midPoint1.y)
                             pts(1) = New PointF(midPoint2.x, midPoint2.y)
-                            penAssi.Width = 1
+                            penAssi.Width = 1 / ScaleFactor
                     End Select
                     ' Stored in reverse so the polygon runs first point, second point, offset
                     ' second, offset first without crossing itself.
@@ -467,9 +467,12 @@ Public NotInheritable Class ModelDrawer
 
         gr.DrawPolygon(line1, pts)
         ' The label sits at the cursor end with two decimals (3.14159 shows as 3.14) and is drawn
-        ' with y mirrored. x and y are Integer parameters, so the position is rounded to whole
-        ' model units.
-        DrawFlippedText(gr, testoMisura, Brushes.Black, pts(1).X, pts(1).Y, String.Format("{0:0.00}", dist), 0, 1, ScaleFactor)
+        ' with y mirrored. x and y are Integer parameters, so the graphics are moved to the cursor
+        ' first and the label is drawn at 0,0 to keep the fractional position.
+        Dim labelState As Drawing2D.GraphicsState = gr.Save()
+        gr.TranslateTransform(pts(1).X, pts(1).Y)
+        DrawFlippedText(gr, testoMisura, Brushes.Black, 0, 0, String.Format("{0:0.00}", dist), 0, 1, ScaleFactor)
+        gr.Restore(labelState)
 
         pts = Nothing
         testoMisura = Nothing
@@ -1073,6 +1076,8 @@ Public NotInheritable Class ModelDrawer
                 pointEdit(index).Y = editHotPoint(index).Y + dy
             Next
 
+        Else
+            pointEdit = editHotPoint.ToArray()
         End If
         gr.DrawPolygon(line1, pointEdit)
 
@@ -1596,7 +1601,7 @@ Public NotInheritable Class ModelDrawer
 
     ''' <summary>
     ''' level is an elevation. FindLevel turns it into an index, and an index out of range draws
-    ''' nothing. In the wall view, wall must not be Nothing.
+    ''' nothing. In the wall view, a missing wall draws nothing.
     ''' </summary>
     Private Shared Sub DrawReferenceLines(gr As Graphics,
                                           model As _3DMCore.Model,
@@ -1634,7 +1639,7 @@ Public NotInheritable Class ModelDrawer
 
             Case BaseMain.PreFilterContextEnum.WallBuild
 
-                If wall.ReferenceLines Is Nothing Then
+                If wall Is Nothing OrElse wall.ReferenceLines Is Nothing Then
 
                     Exit Sub
                 End If
