@@ -126,7 +126,7 @@ STOP_CYCLE:
         ' computational nodes to panel computational nodes set above.
         ArretraNodiCFrames(model)
 
-        FormWait.frmWait.SetString("Elaborazione dei solai", 3, 4)
+        FormWait.frmWait.SetString("Elaborazione dei solai", 3, 6)
 
         SimpleBodyOperations.UpdateFloorAmmorsAndCNodes(model, True, True, FormWait.frmWait, True)
 
