@@ -292,9 +292,7 @@ Partial Public Class ModelMesher
                             If TraceOperations.isTraceAtPoint(EvenReg.Trace, nodofix, PreFilterContextEnum.MapIsDrawnOnSnapModel1) Then
                                 ' For a frame node on the trace, the vertical line spans the trace
                                 ' from pt1.y to pt2.y, not the widened wall bounds.
-                                Cminy = EvenReg.Trace.pt1.y
-                                Cmaxy = EvenReg.Trace.pt2.y
-                                Dim newmeshline As New TDBMeshDividerLine(Nothing, nodofix.x, Cminy, nodofix.x, Cmaxy)
+                                Dim newmeshline As New TDBMeshDividerLine(Nothing, nodofix.x, EvenReg.Trace.pt1.y, nodofix.x, EvenReg.Trace.pt2.y)
                                 SetNodiTemp(newmeshline)
                                 ' wallsId is read by the same index j as GframesNodes, so it must
                                 ' be at least as long. The vertical line is skipped when the node
@@ -314,10 +312,8 @@ Partial Public Class ModelMesher
                         If exit0 Then
 
                             If TraceOperations.isTraceAtPoint(EvenReg.Trace, nodofix, PreFilterContextEnum.MapIsDrawnOnSnapModel1) Then
-                                Cminx = EvenReg.Trace.pt1.x
-                                Cmaxx = EvenReg.Trace.pt2.x
                                 'verifico se posso inserire la linea di suddivisione
-                                Dim newmeshline As New TDBMeshDividerLine(Nothing, Cminx, nodofix.y, Cmaxx, nodofix.y)
+                                Dim newmeshline As New TDBMeshDividerLine(Nothing, EvenReg.Trace.pt1.x, nodofix.y, EvenReg.Trace.pt2.x, nodofix.y)
                                 SetNodiTemp(newmeshline)
                                 ProLinesH.Add(newmeshline)
                             End If
@@ -461,6 +457,7 @@ Partial Public Class ModelMesher
                 Dim _frmwait As frmWait = FormWait.frmWait
                 _frmwait.SetString("Individuazione dei maschi e delle fasce: wall " & wall.Id.ToString, i, model.Elements.Walls.Count)
             End If
+            i += 1
             ' Only non-custom groups are removed, and only for walls with AutomaticGroups set.
             ' Custom groups always survive.
             If deleteExist Then
@@ -562,6 +559,7 @@ Partial Public Class ModelMesher
                 Dim _frmwait As frmWait = FormWait.frmWait
                 _frmwait.SetString("Individuazione delle fasce: wall " & wall.Id.ToString, i, model.Elements.Walls.Count)
             End If
+            i += 1
             For j = model.Elements.ElementGroups.Count - 1 To 0 Step -1
                 Dim EG As ElementGroup
                 EG = model.Elements.ElementGroups.ElementGroupCollection(j)
