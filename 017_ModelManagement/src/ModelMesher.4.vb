@@ -313,7 +313,12 @@ Jump1:
                             ' same node.
                             If nodi.IndexOf(_n0) = nodi.IndexOf(n0) Then
                                 Dim MeshConditioner As TDBGeometryRegion = GetMeshConditioner(meshConditioners, n0, n1, n2, n3, 0.01)
-                                AddPanelsAndBodies(_fill.Trace.wall, _fill, Nothing, n0, n1, n2, n3, maxPanelLen, True, True, rs, Discretizza, origFill)
+                                Dim p0, p1, p2, p3 As Vector3F
+                                ModelOperations.FindIntersectionRayAndPlane(Phi, New Ray(n0, normal), p0)
+                                ModelOperations.FindIntersectionRayAndPlane(Phi, New Ray(n1, normal), p1)
+                                ModelOperations.FindIntersectionRayAndPlane(Phi, New Ray(n2, normal), p2)
+                                ModelOperations.FindIntersectionRayAndPlane(Phi, New Ray(n3, normal), p3)
+                                AddPanelsAndBodies(_fill.Trace.wall, _fill, MeshConditioner, p0, p1, p2, p3, maxPanelLen, True, True, rs, Discretizza, origFill)
                                 GoTo trovato
                             Else
                                 n0 = FindNode(nodi, verticali, n0, LocationEnum.bottom, Nothing, Overlaying, Overlayed)
