@@ -185,9 +185,9 @@ Partial Public Class ModelMesher
 
                 'provvedo a spezzare il tratto originale 
                 For i As Integer = 0 To TrattiIntermedi.Count - 2
-                    ' Pieces keep Gamma and IsLimit but lose any opening or mesh conditioner
+                    ' Pieces keep Gamma, IsLimit and any opening or mesh conditioner
                     ' reference.
-                    Dim tr_sp As New tratto(TrattiIntermedi(i), TrattiIntermedi(i + 1), t.Gamma, t.IsLimit, False, Nothing, False, Nothing)
+                    Dim tr_sp As New tratto(TrattiIntermedi(i), TrattiIntermedi(i + 1), t.Gamma, t.IsLimit, t.IsOpening, t.Opening, t.IsMeshConditioner, t.MeshConditioner)
                     AddTratto(TrattiParalleli, tr_sp)
                 Next
             End If
