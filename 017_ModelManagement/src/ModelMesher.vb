@@ -514,7 +514,7 @@ NextNodeFound:
             For Each F In W.Elements.LineFoundations
 
                 Dim nodNull(F.nNodes - 1) As Node
-                F.ComputationalNode = New Node(F.nNodes) {}
+                F.ComputationalNode = New Node(F.nNodes - 1) {}
 
                 For i As Integer = 0 To F.nNodes - 1
                     F.ComputationalNode(i) = LineFoundationOperations.getComputationalNode(F, F.Node(i))
