@@ -213,7 +213,7 @@ Public Class ModelOperations
             ' Between means pointing from n1 toward n2 and no farther from n1 than n2 is. m is the
             ' straight distance from n1, not the projected one.
             If coseno_di_teta > 0 AndAlso m <= m0 Then
-                np = n1.SummedWith(n2.Subtracted(n1).Multiply(m * coseno_di_teta))
+                np = n1.SummedWith(n2.Subtracted(n1).Multiply(m * coseno_di_teta / m0))
                 Return 1
             End If
             Return -1
@@ -287,7 +287,7 @@ Public Class ModelOperations
 
     Public Shared Function IsPointInPlane(plan As Vector4F, p As Vector3F, Optional ByVal tol As Single = 2) As Boolean
 
-        Return UtilBase.IsPointInPlane(plan, p, 2)
+        Return UtilBase.IsPointInPlane(plan, p, tol)
     End Function
 
     ''' <summary>
