@@ -250,12 +250,14 @@ Public Class ModelSelector
                 Next
             End If
 
-            ' This loop needs wl, so edit-context calls that reach here expect a selected wall.
-            For Each rLine As TDBReferenceLine In wl.ReferenceLines
-                If ReferenceLineOperations.FindElementsSelectable(model, rLine, p, element, ScaleFactor) Then
-                    _elementsSelectable.Add(element)
-                End If
-            Next
+            ' This loop needs wl, so it is skipped when no wall is selected.
+            If wl IsNot Nothing Then
+                For Each rLine As TDBReferenceLine In wl.ReferenceLines
+                    If ReferenceLineOperations.FindElementsSelectable(model, rLine, p, element, ScaleFactor) Then
+                        _elementsSelectable.Add(element)
+                    End If
+                Next
+            End If
         End If
         Return _elementsSelectable.Count > 0
     End Function
@@ -1101,7 +1103,12 @@ Public Class ModelSelector
         Dim TDBr As New List(Of Object)
         TDBr = GetListOfElementsSelected(GetType(_3DMCore.TDBGeometryFrame), False, False)
         For Each fr In TDBr
-            If CType(fr, _3DMCore.TDBGeometryFrame).Column Then colcol.Add(fr)
+            If CType(fr, _3DMCore.TDBGeometryFrame).Column Then
+                colcol.Add(fr)
+                If ListOfColumn IsNot Nothing Then
+                    ListOfColumn.Add(CType(fr, _3DMCore.TDBGeometryFrame))
+                End If
+            End If
         Next
         Return colcol
     End Function
