@@ -181,6 +181,7 @@ Public Class PanelOperations
 
         gr.FillPolygon(mybrush, ptsWB)
         gr.DrawPolygon(myPen, ptsWB)
+        If mybrush IsNot Brushes.Yellow Then mybrush.Dispose()
 
         Dim ptsV2F As New Vector2FCollection
         For Each pts As PointF In ptsWB
@@ -265,7 +266,7 @@ Public Class PanelOperations
     ''' panel. A group that is Nothing or empty accepts any panel.
     ''' </summary>
     Public Shared Function CheckLevelGroup(group As ElementGroup, _p As Panel) As Boolean
-        If Not group.Panels Is Nothing AndAlso group.Panels.Count > 0 Then
+        If Not group Is Nothing AndAlso Not group.Panels Is Nothing AndAlso group.Panels.Count > 0 Then
 
             If CType(group.Panels.First, Panel).Region.Trace.UpLevel IsNot _p.Region.Trace.UpLevel Then
                 Return False
@@ -393,7 +394,7 @@ Public Class PanelOperations
     Public Function SomePanelsNoRectangol(ByRef m As Model) As Boolean
         For Each w As Wall In m.Elements.Walls
             If w.Elements Is Nothing OrElse w.Elements.Panels Is Nothing OrElse w.Elements.Panels.Count = 0 Then
-                Return False
+                Continue For
             End If
             For Each p As Panel In w.Elements.Panels
                 If p.IsNoRect = True Then
