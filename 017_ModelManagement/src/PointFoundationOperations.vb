@@ -96,6 +96,11 @@ Public Class PointFoundationOperations
         ' the width of the section.
         gr.DrawRectangle(penFoundation1, list(3).X, list(3).Y, b1, f)
 
+        penFoundation.Dispose()
+        penFoundation1.Dispose()
+        penHighlight.Dispose()
+        highlightBrush.Dispose()
+
 
     End Sub
 
@@ -276,9 +281,11 @@ Public Class PointFoundationOperations
     ''' </summary>
     ''' <param name="_GFrame">pilastro a cui rimuovere la pointfoundation qualora il parametro sia comunicato</param>
     Public Shared Sub Remove(Optional ByVal _GFrame As _3DMCore.TDBGeometryFrame = Nothing)
-        For i As Integer = 0 To ModelSelector.ElementsSelected.Count - 1
-            If TypeOf ModelSelector.ElementsSelected(i) Is _3DMCore.TDBGeometryFrame Then
-                Dim GFrame As TDBGeometryFrame = ModelSelector.ElementsSelected(i)
+        Dim count As Integer = If(_GFrame Is Nothing, ModelSelector.ElementsSelected.Count, 1)
+        For i As Integer = 0 To count - 1
+            Dim el As Object = If(_GFrame Is Nothing, CObj(ModelSelector.ElementsSelected(i)), CObj(_GFrame))
+            If TypeOf el Is _3DMCore.TDBGeometryFrame Then
+                Dim GFrame As TDBGeometryFrame = DirectCast(el, TDBGeometryFrame)
                 If GFrame.Column Then
                     ' Only columns that carry a foundation template are processed.
                     If Not GFrame.PointFoundation Is Nothing Then
@@ -324,12 +331,16 @@ Public Class PointFoundationOperations
     End Sub
 
     Public Shared Function FindRestrainedGframe(ByVal model As _3DMCore.Model, ByVal n As _3DMCore.Node) As TDBGeometryFrame
-        For Each gframe As TDBGeometryFrame In model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
-            ' Either end of the frame may match, and the first match is returned.
-            If gframe.V0.IsCoincidentWith(n.GetAsVector3F, 0.01) _
-                OrElse gframe.V1.IsCoincidentWith(n.GetAsVector3F, 0.01) Then
-                Return gframe
-            End If
+        For Each wall As _3DMCore.Wall In model.Elements.Walls
+            For Each trace As _3DMCore.Trace In wall.Traces
+                For Each gframe As TDBGeometryFrame In trace.GFrames
+                    ' Either end of the frame may match, and the first match is returned.
+                    If gframe.V0.IsCoincidentWith(n.GetAsVector3F, 0.01) _
+                        OrElse gframe.V1.IsCoincidentWith(n.GetAsVector3F, 0.01) Then
+                        Return gframe
+                    End If
+                Next
+            Next
         Next
         Return Nothing
     End Function
