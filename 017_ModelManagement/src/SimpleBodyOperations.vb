@@ -403,18 +403,18 @@ Public Class SimpleBodyOperations
                         brushFill = CType(sb.Format, PastableFormat).ObjectBrush
                     Case TDB.ColorCriteria.Load
                         If sb.Load Is Nothing Then
-                            brushFill = New SolidBrush(Color.Gray)
+                            brushFill = Brushes.Gray
                         Else
                             brushFill = CType(sb.Load, PastableFormat).ObjectBrush
                         End If
                     Case Else
                         If CType(sb, WallElement).ErrorState > 0 Then
-                            brushFill = New SolidBrush(Color.Red)
+                            brushFill = Brushes.Red
                             ' As a side effect, drawing a body in error flags its compound body
                             ' for update.
                             sb.CBody.IsToUpdate = True
                         Else
-                            brushFill = New SolidBrush(Color.LightGreen)
+                            brushFill = Brushes.LightGreen
                         End If
                 End Select
             End If
@@ -447,6 +447,7 @@ Public Class SimpleBodyOperations
                 vrot.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(45))
                 DrawArrow(gr, sb, penInfoSbodyBorder, vrot)
             End If
+            penInfoSbodyBorder.Dispose()
 
             If model.ShowFloorID Then
                 DrawFloorId(gr, sb, ScaleFactor)
@@ -477,6 +478,8 @@ Public Class SimpleBodyOperations
                 gr.DrawPolygon(penSelected, ptsPb)
             End If
         End If
+        penBorderSelected.Dispose()
+        penSelected.Dispose()
 
     End Sub
 #End Region
@@ -499,6 +502,8 @@ Public Class SimpleBodyOperations
             gCentre = sb.G.GetAsPointF
         Else
             gr.Transform = TempTrasformation
+            TempTrasformation.Dispose()
+            idFont.Dispose()
             Return
         End If
 
@@ -512,6 +517,8 @@ Public Class SimpleBodyOperations
         gr.DrawString(strID, idFont, Brushes.Black, ScaleFactor * gCentre.X, (-ScaleFactor) * gCentre.Y, BaseMain.sfCenter)
 
         gr.Transform = TempTrasformation
+        TempTrasformation.Dispose()
+        idFont.Dispose()
     End Sub
 #End Region
 
@@ -899,12 +906,12 @@ Public Class SimpleBodyOperations
     Public Shared Function CanBeGroupedWith(ByVal s As SimpleBody, ByVal r As SimpleBody) As Boolean
         Dim tollbreak As Single = 0.01 '1 cm di tolleranza
         'Check primo sbody con secondo
-        For Each p As TDBPoint In s.InputPoints
+        For Each p As Vector2F In s.InputPoints
             For ins As Integer = 0 To r.InputPoints.Count - 2
-                If UtilBase.DistanceBetween(p.Point, r.InputPoints(ins)) <= tollbreak Then Return True
-                If p.Point.IsOn(r.InputPoints(ins), r.InputPoints(ins + 1), 0.00001F) Then Return True
+                If UtilBase.DistanceBetween(p, r.InputPoints(ins)) <= tollbreak Then Return True
+                If p.IsOn(r.InputPoints(ins), r.InputPoints(ins + 1), 0.00001F) Then Return True
             Next
-            If p.Point.IsOn(r.InputPoints(0), r.InputPoints(r.InputPoints.Count - 1), tollbreak) Then Return True
+            If p.IsOn(r.InputPoints(0), r.InputPoints(r.InputPoints.Count - 1), tollbreak) Then Return True
         Next
 
         'Check secondo sbody con primo
