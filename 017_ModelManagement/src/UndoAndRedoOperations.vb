@@ -167,7 +167,7 @@ Public Class UndoAndRedoOperations
         End If
         If TypeOf (obj) Is TDBGeometryFrame Then
             Dim f As TDBGeometryFrame = CType(obj, TDBGeometryFrame)
-            Dim goatrace(7) As Object
+            Dim goatrace(8) As Object
             Dim modeUsed As ModeOfUseEnum = ModeOfUseEnum.DesignBeam
             Dim f1 = f.model.Levels.TDBFloorLevelCollection(f.model.Levels.FindLevel(f.Level, False))
             If f.Column Then modeUsed = ModeOfUseEnum.DesignColumn
@@ -200,6 +200,7 @@ Public Class UndoAndRedoOperations
             goatrace(5) = f.Format
             goatrace(6) = f.Plumbing
             goatrace(7) = modeUsed
+            goatrace(8) = f1
             UndoAddedObj.Add(goatrace)
             Exit Sub
         End If
@@ -307,9 +308,9 @@ Public Class UndoAndRedoOperations
                 If TypeOf o(4) Is TDBFloorLevel Then
                     ModelDesigner.TryAddGFrame(model, CType(o(4), TDBFloorLevel), CType(o(5), PastableFormat), CType(o(6), TDBDrawingTool.PlumbingType), CType(o(7), ModeOfUseEnum), -1, True, Nothing)
                 Else
-                    ' The level is found from the first stored end height, and both heights are
+                    ' The level is the one recorded with the beam, and both heights are
                     ' passed on so the beam keeps its lowered ends.
-                    ModelDesigner.TryAddGFrame(model, model.Levels.TDBFloorLevelCollection(model.Levels.FindLevel(o(4)(0), False)), CType(o(5), PastableFormat), CType(o(6), TDBDrawingTool.PlumbingType), CType(o(7), ModeOfUseEnum), -1, True, CType(o(4), Single()))
+                    ModelDesigner.TryAddGFrame(model, CType(o(8), TDBFloorLevel), CType(o(5), PastableFormat), CType(o(6), TDBDrawingTool.PlumbingType), CType(o(7), ModeOfUseEnum), -1, True, CType(o(4), Single()))
                 End If
             ElseIf prefilterContext = BaseMain.PreFilterContextEnum.Pareti Then
                 ' Slot 4 is not read in this context; the frame takes its ends from the two
