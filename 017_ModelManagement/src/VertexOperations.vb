@@ -67,6 +67,7 @@ Public Class VertexOperations
         ' its third edge drawn.
         gr.FillPolygon(BrushVert, ptsWin)
         gr.DrawPolygon(BrushPen, ptsWin)
+        If Not (vertex.Selected OrElse vertex.Highlighted) Then BrushVert.Dispose()
     End Sub
 
     ''' <summary>
