@@ -44,6 +44,7 @@ Public Class WallOperations
         Dim x As Single = CSng(P0.x - (profilesize.Width / 2 * (1 + ref.DirX.x)))
         Dim y As Single = CSng(P0.y - (profilesize.Height / 2 * (1 + ref.DirX.y)))
         ModelDrawer.DrawFlippedText(gr, IDFontS, Drawing.Brushes.Red, x, y, st, False, True, ScaleFactor)
+        pn.Dispose()
 
     End Sub
     Public Shared Sub DrawWallIds(gr As Drawing.Graphics, wall As Wall, ScaleFactor As Single)
@@ -159,6 +160,7 @@ Public Class WallOperations
 
         End If
         gr.Transform = Mat
+        fnt.Dispose()
     End Sub
     Public Shared Sub SetAllWallIsToUpdate(model As Model, Optional update As Boolean = True)
         For Each w As Wall In model.Elements.Walls
@@ -252,6 +254,8 @@ Public Class WallOperations
                 End If
             End If
         Next
+        cB.Dispose()
+        cP.Dispose()
     End Sub
     Public Shared Function find_trace_intersection(Traces As TraceCollection, w As Wall) As TDBPoint
         For Each t1 As Trace In Traces
