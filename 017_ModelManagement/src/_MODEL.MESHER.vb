@@ -218,11 +218,11 @@ Partial Public Class ModelMesher
                         indFascia += 1
                         Dim fascia As New ElementGroup(wall.model, wall.ToString() & " - " & levelDownFascia.ToString & " - Fascia " & indFascia.ToString, wall.model.Elements.ElementGroups.Count, wall.model.Tree.Groups)
                         fascia.TypeGroup = ElementGroup.TypeGroupEnum.FasciaMuraria
-                        ' The band runs from MinYDown up to the opening's top edge.
+                        ' The band runs from MinYDown up to the opening's bottom edge.
                         fascia.Points.Add(New TDBPoint(minXApertura, MinYDown, 0, False))
                         fascia.Points.Add(New TDBPoint(maxXApertura, MinYDown, 0, False))
-                        fascia.Points.Add(New TDBPoint(maxXApertura, maxYApertura, 0, False))
-                        fascia.Points.Add(New TDBPoint(minXApertura, maxYApertura, 0, False))
+                        fascia.Points.Add(New TDBPoint(maxXApertura, minYApertura, 0, False))
+                        fascia.Points.Add(New TDBPoint(minXApertura, minYApertura, 0, False))
 
 
                         If fascia.IsGroupSuperposition = False Then
@@ -719,7 +719,7 @@ Partial Public Class ModelMesher
         Dim height As Single = 0
 
         ' The base is the horizontal edge; when neither n1-n2 nor n2-n3 is horizontal, the n1-n3
-        ' edge and its vertical difference are used.
+        ' edge is used with the vertical distance of n2 from n1.
         If n2.y = n1.y Then
             baseLength = n2.Subtracted(n1).Abs()
             height = Math.Abs(n3.y - n2.y)
@@ -728,7 +728,7 @@ Partial Public Class ModelMesher
             height = Math.Abs(n1.y - n2.y)
         Else
             baseLength = n3.Subtracted(n1).Abs()
-            height = Math.Abs(n1.y - n3.y)
+            height = Math.Abs(n2.y - n1.y)
         End If
 
         ' At least one division, so the step is defined even when the ratio rounds to zero.
