@@ -270,7 +270,7 @@ Public Class ColorManagement
                 If TypeOf ctrl.Parent Is TableLayoutPanel Then
                     ctrl.ForeColor = If(ctrl.Font.Bold, Theme.Foreground(), Theme.AltForeground())
                 Else
-                    If ctrl.Parent IsNot Nothing AndAlso TypeOf ctrl.Parent.Parent Is TableLayoutPanel Then
+                    If ctrl.Parent IsNot Nothing AndAlso (TypeOf ctrl.Parent.Parent Is TableLayoutPanel OrElse (ctrl.Parent.Parent IsNot Nothing AndAlso TypeOf ctrl.Parent.Parent.Parent Is TableLayoutPanel)) Then
                         ctrl.ForeColor = If(ctrl.Font.Bold, Theme.Foreground(), Theme.AltForeground())
                         If ctrl.Parent.Parent IsNot Nothing AndAlso TypeOf ctrl.Parent.Parent.Parent Is TableLayoutPanel Then
                             ctrl.ForeColor = If(ctrl.Font.Bold, Theme.Foreground(), Theme.AltForeground())
