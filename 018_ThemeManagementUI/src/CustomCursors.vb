@@ -118,11 +118,13 @@ Public Module CustomCursors
 		Dim bmpTarget As Bitmap = New Bitmap(CInt(bmp.Width * ScaleFactor), CInt(bmp.Height * ScaleFactor))
 		Dim g As Graphics = Graphics.FromImage(bmpTarget)
 		g.DrawImage(bmp, 0, 0, bmpTarget.Width, bmpTarget.Height)
+		g.Dispose()
 		bmp = bmpTarget
 		If Not bmp2 Is Nothing Then
 			Dim bmp2Target As Bitmap = New Bitmap(CInt(bmp2.Width * ScaleFactor), CInt(bmp2.Height * ScaleFactor))
 			g = Graphics.FromImage(bmp2Target)
 			g.DrawImage(bmp2, 0, 0, bmp2Target.Width + 1, bmp2Target.Height + 1)
+			g.Dispose()
 			bmp2 = bmp2Target
 		End If
 		Dim tmp As New IconInfo
@@ -186,7 +188,6 @@ Public Module CustomCursors
 		Dim iconHandle As System.IntPtr
 		Try
 			iconHandle = CreateIconIndirect(ptr)
-			DestroyIcon(ptr)
 			' CreateIconIndirect keeps its own copies of the bitmaps, so these GDI handles can go
 			' right after the call.
 			DeleteObject(tmp.hbmMask)
@@ -194,6 +195,8 @@ Public Module CustomCursors
 		Catch ex As Exception When TypeOf ex Is EntryPointNotFoundException OrElse TypeOf ex Is DllNotFoundException
 			' Where user32 has no CreateIconIndirect (Mono), the system cursor stands in.
 			Return Cursors.Default
+		Finally
+			System.Runtime.InteropServices.Marshal.FreeHGlobal(ptr)
 		End Try
 		Return (New System.Windows.Forms.Cursor(iconHandle))
 	End Function
@@ -299,12 +302,15 @@ Public Module CustomCursors
 		bmp = New Bitmap(dx + CInt(size.Height) + 2 + CInt(size.Width) + 2, dy + CInt(size.Height) + 2)
 		Using g As Graphics = Graphics.FromImage(bmp)
 			g.Clear(bkColor)
-			g.FillRectangle(New SolidBrush(Color), dx, dy, size.Height, size.Height)
+			Using br As New SolidBrush(Color)
+				g.FillRectangle(br, dx, dy, size.Height, size.Height)
+			End Using
 			g.DrawRectangle(Pens.Black, dx, dy, size.Height, size.Height)
 			g.FillRectangle(Brushes.Beige, dx + size.Height + 2, dy, size.Width, size.Height)
 			g.DrawString(Text, fnt, Brushes.Black, dx + size.Height + 2, dy)
 			g.DrawRectangle(Pens.Black, dx + size.Height + 2, dy, size.Width, size.Height)
 		End Using
+		fnt.Dispose()
 		Return bmp
 	End Function
 	''' <summary>
