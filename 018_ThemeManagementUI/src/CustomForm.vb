@@ -175,8 +175,8 @@ Public Class CustomForm : Inherits FormBase
         Dim sizeX As Integer = screenX - Width
         Dim sizeY As Integer = screenY - Height
 
-        ' Bounds origin is ignored. For a 1920x1080 screen and a 652x487 form this gives (634,
+        ' The Bounds origin is added. For a 1920x1080 screen at (0, 0) and a 652x487 form this gives (634,
         ' 296), since CInt rounds 296.5 to even.
-        Location = New Drawing.Point(CInt(sizeX / 2), CInt(sizeY / 2))
+        Location = New Drawing.Point(Screen.FromControl(Me).Bounds.X + CInt(sizeX / 2), Screen.FromControl(Me).Bounds.Y + CInt(sizeY / 2))
     End Sub
 End Class
