@@ -11,9 +11,13 @@ Public Class CustomLabel
 			If Me.Enabled Then
 				' Text is drawn into the client rectangle, so the TextAlign setting has no effect
 				' here.
-				G.DrawString(Text, Font, New SolidBrush(currentTheme.Foreground), ClientRectangle)
+				Using B As New SolidBrush(currentTheme.Foreground)
+					G.DrawString(Text, Font, B, ClientRectangle)
+				End Using
 			Else
-				G.DrawString(Text, Font, New SolidBrush(currentTheme.DisabledForecolor), ClientRectangle)
+				Using B As New SolidBrush(currentTheme.DisabledForecolor)
+					G.DrawString(Text, Font, B, ClientRectangle)
+				End Using
 			End If
 		Else
 			MyBase.OnPaint(e)
