@@ -266,12 +266,12 @@ Partial Public Class CustomProgressBar
 #Region "Override Methods"
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        Dim rect As Rectangle = e.ClipRectangle
+        Dim rect As Rectangle = Me.ClientRectangle
 
         ' The themed track is drawn first, so the gradient fill sits on top of it.
         If (ProgressBarRenderer.IsSupported) Then
             ' Render the original control to avoid drawing issues
-            ProgressBarRenderer.DrawHorizontalBar(e.Graphics, e.ClipRectangle)
+            ProgressBarRenderer.DrawHorizontalBar(e.Graphics, Me.ClientRectangle)
         Else
             e.Graphics.DrawRectangle(Pens.Gray, 0, 0, Me.Width, Me.Height)
         End If
@@ -284,7 +284,7 @@ Partial Public Class CustomProgressBar
 
             ' The Green and Red end colours are replaced by the interpolation blend. An angle of 0
             ' runs the gradient horizontally.
-            Using r As LinearGradientBrush = New LinearGradientBrush(e.ClipRectangle, Color.Green, Color.Red, 0F)
+            Using r As LinearGradientBrush = New LinearGradientBrush(Me.ClientRectangle, Color.Green, Color.Red, 0F)
                 Dim lb As ColorBlend = New ColorBlend()
                 lb.Colors = New Color() {Color1, Color2, Color3}
                 lb.Positions = New Single() {Position1, Position2, Position3}
@@ -292,7 +292,7 @@ Partial Public Class CustomProgressBar
                 e.Graphics.FillRectangle(r, 2, 2, rect.Width, rect.Height)
             End Using
 
-            Using r As LinearGradientBrush = New LinearGradientBrush(e.ClipRectangle, Color.FromArgb(147, 255, 255, 255), Color.FromArgb(0, 255, 255, 255), LinearGradientMode.Vertical)
+            Using r As LinearGradientBrush = New LinearGradientBrush(Me.ClientRectangle, Color.FromArgb(147, 255, 255, 255), Color.FromArgb(0, 255, 255, 255), LinearGradientMode.Vertical)
                 Dim lb2 As ColorBlend = New ColorBlend()
                 lb2.Colors = New Color() {Color.FromArgb(40, 255, 255, 255), Color.FromArgb(147, 255, 255, 255), Color.FromArgb(40, 255, 255, 255), Color.FromArgb(0, 255, 255, 255)}
                 lb2.Positions = New Single() {0.0F, 0.12F, 0.39F, 1.0F}
