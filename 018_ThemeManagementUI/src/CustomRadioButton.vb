@@ -13,26 +13,32 @@ Public Class CustomRadioButton
 			' 15 px.
 			Dim rectsize As Integer = CInt(ClientRectangle.Height - 9)
 			Dim EllipseRect As New RectangleF(0, 0, rectsize, rectsize)
-			g.FillEllipse(New SolidBrush(Color.White), EllipseRect)
-			g.DrawEllipse(New Pen(SystemBrushes.Control), EllipseRect)
+			g.FillEllipse(Brushes.White, EllipseRect)
+			g.DrawEllipse(SystemPens.Control, EllipseRect)
 			Dim DrawRect As New Rectangle(0, 0, rectsize, rectsize)
-			g.DrawArc(New Pen(Color.White), DrawRect, -45, 180)
+			g.DrawArc(Pens.White, DrawRect, -45, 180)
 			DrawRect.Inflate(-1, -1)
 			If Me.Checked Then
 				' The check dot is inset 3 px per side, so a 15 px circle gets a 9 px dot.
 				EllipseRect.Inflate(-3, -3)
 				If Enabled Then
-					g.FillEllipse(New SolidBrush(Color.Black), EllipseRect)
+					g.FillEllipse(Brushes.Black, EllipseRect)
 				Else
-					g.FillEllipse(New SolidBrush(currentTheme.DisabledForecolor), EllipseRect)
+					Using dotBrush As New SolidBrush(currentTheme.DisabledForecolor)
+						g.FillEllipse(dotBrush, EllipseRect)
+					End Using
 				End If
 
 			End If
 			If Enabled Then
 				' The text starts 5 px right of the circle.
-				g.DrawString(Me.Text, Me.Font, New SolidBrush(currentTheme.Foreground), rectsize + 5, -2)
+				Using textBrush As New SolidBrush(currentTheme.Foreground)
+					g.DrawString(Me.Text, Me.Font, textBrush, rectsize + 5, -2)
+				End Using
 			Else
-				g.DrawString(Me.Text, Me.Font, New SolidBrush(currentTheme.DisabledForecolor), rectsize + 5, -2)
+				Using textBrush As New SolidBrush(currentTheme.DisabledForecolor)
+					g.DrawString(Me.Text, Me.Font, textBrush, rectsize + 5, -2)
+				End Using
 			End If
 		Else
 			MyBase.OnPaint(e)
