@@ -23,6 +23,7 @@ Public Class CustomToolStripRenderer
     Dim colDimension As Integer = 15
     Dim colBarDimension As Integer = 10
     Dim colMargin As Integer = 10
+    Shared ReadOnly ImageCheck As Image = My.Resources.ok_20
     ''' <summary>
     ''' MyBase.New must run first, because ColorTable returns the table passed here. Every pen and
     ''' brush below is rebuilt from it, so the field initializers above are replaced before any
@@ -79,12 +80,14 @@ Public Class CustomToolStripRenderer
             If oItemMenu IsNot Nothing AndAlso oItemMenu.Checked Then
                 BrushCurrent = BrushImageChecked
                 ' A checked item with no image is given the check resource so the image margin
-                ' shows a mark. This sets the item's Image, and this method never removes it when
+                ' shows a mark. This sets the item's Image, and this method removes it again when
                 ' the item is unchecked.
                 If oItemMenu.Image Is Nothing Then
                     oItemMenu.ImageTransparentColor = Color.Empty
-                    oItemMenu.Image = My.Resources.ok_20
+                    oItemMenu.Image = ImageCheck
                 End If
+            ElseIf oItemMenu IsNot Nothing AndAlso oItemMenu.Image Is ImageCheck Then
+                oItemMenu.Image = Nothing
             End If
             If e.Item.Selected Then
                 e.Item.ForeColor = ColorTitle
@@ -120,17 +123,23 @@ Public Class CustomToolStripRenderer
             ' Bold items are drawn as title rows. This fill comes after the selected or checked
             ' drawing and covers it.
             If e.Item.Font.Bold Then
-                e.Graphics.FillRectangle(New SolidBrush(ColorMenuBackTitle), 1, 0, e.Item.Width - 2, e.Item.Height)
+                Using oBrushTitle As New SolidBrush(ColorMenuBackTitle)
+                    e.Graphics.FillRectangle(oBrushTitle, 1, 0, e.Item.Width - 2, e.Item.Height)
+                End Using
             End If
             ' TypeOf already fails for Nothing. The swatch is a colDimension square inset
             ' colMargin from the right edge and centered vertically. For example, width 200 and
             ' height 24 give x = 200 - 10 - 15 = 175 and y = (24 - 15) \ 2 = 4.
             If e.Item.Tag IsNot Nothing AndAlso TypeOf e.Item.Tag Is PastableFormatBase Then
-                e.Graphics.FillRectangle(New SolidBrush(CType(e.Item.Tag, PastableFormatBase).my_color), e.Item.Width - colMargin - colDimension, (e.Item.Height - colDimension) \ 2, colDimension, colDimension)
+                Using oBrushPaste As New SolidBrush(CType(e.Item.Tag, PastableFormatBase).my_color)
+                    e.Graphics.FillRectangle(oBrushPaste, e.Item.Width - colMargin - colDimension, (e.Item.Height - colDimension) \ 2, colDimension, colDimension)
+                End Using
                 e.Graphics.DrawRectangle(PenNormal, e.Item.Width - colMargin - colDimension, (e.Item.Height - colDimension) \ 2, colDimension, colDimension)
             End If
             If e.Item.Tag IsNot Nothing AndAlso TypeOf e.Item.Tag Is ElementBase Then
-                e.Graphics.FillRectangle(New SolidBrush(CType(e.Item.Tag, ElementBase).my_color), e.Item.Width - colMargin - colDimension, (e.Item.Height - colDimension) \ 2, colDimension, colDimension)
+                Using oBrushElement As New SolidBrush(CType(e.Item.Tag, ElementBase).my_color)
+                    e.Graphics.FillRectangle(oBrushElement, e.Item.Width - colMargin - colDimension, (e.Item.Height - colDimension) \ 2, colDimension, colDimension)
+                End Using
                 e.Graphics.DrawRectangle(PenNormal, e.Item.Width - colMargin - colDimension, (e.Item.Height - colDimension) \ 2, colDimension, colDimension)
             End If
             ' Undo items can show the selected look from their own flag, even when e.Item.Selected
