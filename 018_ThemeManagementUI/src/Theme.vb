@@ -107,7 +107,7 @@ Public Class Theme
     End Sub
 
     Public Sub SetBackground(col As Color)
-        _altBackground = col
+        _background = col
     End Sub
 
     Public Sub SetAltBackground(col As Color)
