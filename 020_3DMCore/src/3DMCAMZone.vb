@@ -51,11 +51,11 @@ Public Class CAMZone
         Dim b As Single = CAM.HStep
 
         ' Leftover length after whole steps. Example: dx = 10, VStep = 3 gives (3.333 - 3) * 3 =
-        ' 1, halved to 0.5 on each side. The Integer locals round this before halving. A zero step
-        ' yields a non-finite value whose conversion to Integer throws.
-        Dim DeltaX As Integer = (dx / a - Int(dx / a)) * a   ' This is to have the strips centered in the wall
-        Dim DeltaY As Integer = (dy / b - Int(dy / b)) * b
-        ' The Integer locals shadow the fields, so Me. is needed to store the results.
+        ' 1, halved to 0.5 on each side. The Single locals keep the fraction before halving. A zero step
+        ' yields a non-finite value.
+        Dim DeltaX As Single = (dx / a - Int(dx / a)) * a   ' This is to have the strips centered in the wall
+        Dim DeltaY As Single = (dy / b - Int(dy / b)) * b
+        ' The locals shadow the fields, so Me. is needed to store the results.
         Me.DeltaX = DeltaX / 2
         Me.DeltaY = DeltaY / 2
     End Sub
