@@ -232,8 +232,8 @@ Public Class SectionShapeRevT
         Dim yp As Single = bw / 2
         Dim xp As Single = (b - hw) / 2 / hf
         ' Web, fillet and slab terms about the vertical symmetry axis, doubled for the two halves.
-        ' With the defaults, 2 × (21875 + 10208.3 + 90000) ≈ 244,167.
-        Return 2 * (hw ^ 2 / 8 * (h - bw) + hf * (b - hw) ^ 2 / 12 + b ^ 2 / 8 * bw)
+        ' With the defaults, 2 × (21875 + 16041.7 + 90000) ≈ 255,833.
+        Return 2 * (hw ^ 2 / 8 * (h - bw) + hf * (b - hw) / 4 * (hw / 2 + (b - hw) / 6) + b ^ 2 / 8 * bw)
     End Function
 
     Public Overrides Sub UpdateDictionaryRebarSets(s As Section)
@@ -297,15 +297,15 @@ Public Class SectionShapeRevT
             Dim pFnr As Vector2F = UtilBase.IntersectionEx(v_per, New Vector2F(v_per.x + b / 2 - hw / 2, v_per.y + hf), New Vector2F(-hw / 2 + c_alto_dx, 0), New Vector2F(-hw / 2 + c_alto_dx, 1))
             Dim pFnl2 As Vector2F = UtilBase.IntersectionEx(v_per2, New Vector2F(v_per2.x - b / 2 + hw / 2, v_per2.y + hf), New Vector2F(b / 2 - c_alto_sx, 0), New Vector2F(b / 2 - c_alto_sx, 1))
             Dim pFnr2 As Vector2F = UtilBase.IntersectionEx(v_per2, New Vector2F(v_per2.x - b / 2 + hw / 2, v_per2.y + hf), New Vector2F(hw / 2 - c_laterali, 0), New Vector2F(hw / 2 - c_laterali, 1))
-            ' Only in debug mode, or for a user flagged OneOfUs, are missing intersections
-            ' replaced by the origin. Otherwise a Nothing point reaches the rebar constructors
-            ' below unchanged.
+            ' Missing intersections are replaced by the origin. Only in debug mode, or for a user
+            ' flagged OneOfUs, is a warning shown as well.
             If (BaseMain.ExecutionMode = BaseMain.ExecutionModeType.Debug Or model.UserInfo.OneOfUs) Then
-                If (pFnl Is Nothing) Then pFnl = New Vector2F(0, 0) : ShowMessage.ShowMsg("Attenzione: l'utente potrebbe aver fatto degenerare una sezione a t rovescia in rettangolare. Questo potrebbe causare l'impossibilità di riaprire il file.", MsgBoxStyle.Critical, "3DMacro - Debug", False)
-                If (pFnr Is Nothing) Then pFnr = New Vector2F(0, 0)
-                If (pFnl2 Is Nothing) Then pFnl2 = New Vector2F(0, 0)
-                If (pFnr2 Is Nothing) Then pFnr2 = New Vector2F(0, 0)
+                If (pFnl Is Nothing) Then ShowMessage.ShowMsg("Attenzione: l'utente potrebbe aver fatto degenerare una sezione a t rovescia in rettangolare. Questo potrebbe causare l'impossibilità di riaprire il file.", MsgBoxStyle.Critical, "3DMacro - Debug", False)
             End If
+            If (pFnl Is Nothing) Then pFnl = New Vector2F(0, 0)
+            If (pFnr Is Nothing) Then pFnr = New Vector2F(0, 0)
+            If (pFnl2 Is Nothing) Then pFnl2 = New Vector2F(0, 0)
+            If (pFnr2 Is Nothing) Then pFnr2 = New Vector2F(0, 0)
 
             ' The order of these eight lines and two stirrup sets is fixed. RefreshRebarSets
             ' addresses them by index 0–7 and 0–1, and UpdateDictionaryRebarSets relabels them in
