@@ -14,6 +14,7 @@ Public Class AUDynamicCollection
         End Get
         Set(ByVal Value As AUDynamic)
             List(index) = Value
+            Value.Index = index
         End Set
     End Property
 
