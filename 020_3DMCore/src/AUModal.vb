@@ -428,7 +428,7 @@ Public Class AUModal
 
             Next
 
-            For Each lo As LoadCombinationItem In LoadCombination.Items
+            For Each lo As LoadCombinationItem In comb.Items
                 i = model.Finder.FindLoadConditionIndex(lo.Condition)
                 AddLoadConditionToCombo(ForceLoad, i, lo.Coefficient)
             Next
@@ -533,6 +533,7 @@ Public Class AUModal
                                 Case ElementType.Panel
 
                                     pa0 = elem
+                                    i1ok = -1
                                     If i1ok < 0 Then
                                         ' Looks for a panel edge between the lowest floor-edge z
                                         ' minus defaultdh and the highest plus defaultdh, with
@@ -785,13 +786,13 @@ Public Class AUModal
         FileUtilities.BinaryWrite(nfile, BFILE_EXPLICITMASSESCOEFFICIENT, ExplicitMassesCoefficient)
 
 
-        If LoadCombination IsNot Nothing Then
-            FileUtilities.BinaryWrite(nfile, BFILE_LOADCOMBINATION_TYPE, CInt(LoadCombination.CombinationType))
-            For ia = 0 To LoadCombination.Items.Count - 1
-                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_COND, model.Finder.FindLoadConditionIndex(LoadCombination.Items(ia).Condition))
-                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_MULT, LoadCombination.Items(ia).Coefficient)
-                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_ECCENTRICITY, LoadCombination.Items(ia).EnableEccentricity)
-                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_USEPSI, LoadCombination.Items(ia).UsePsi)
+        If CustomLoadCombination IsNot Nothing Then
+            FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_TYPE, CInt(CustomLoadCombination.CombinationType))
+            For ia = 0 To CustomLoadCombination.Items.Count - 1
+                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_COND, model.Finder.FindLoadConditionIndex(CustomLoadCombination.Items(ia).Condition))
+                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_MULT, CustomLoadCombination.Items(ia).Coefficient)
+                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_ECCENTRICITY, CustomLoadCombination.Items(ia).EnableEccentricity)
+                FileUtilities.BinaryWrite(nfile, BFILE_CUSTOMLOADCOMBINATION_ITEM_USEPSI, CustomLoadCombination.Items(ia).UsePsi)
             Next
         End If
 
