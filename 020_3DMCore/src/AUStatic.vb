@@ -1490,9 +1490,9 @@ Public Class AUStatic
         If AUAnalysisType <> Analysis.AUAnalysisTypeEnum.Displacement Then
 
             For Each cb In model.Elements.Walls.WallCollection(0).Elements.CBodies
-                ' Sums are reset per floor, not per simple body.
-                init_eccentricity_data()
                 For Each sb In cb.Elements
+                    ' Sums are reset per simple body.
+                    init_eccentricity_data()
                     ' ccd marks the first load this simple body adds; eccentricity indices are
                     ' counted from it.
                     ccd = Combo.Loads.Count
@@ -2101,7 +2101,7 @@ Public Class AUStatic
         ExecutionState = AUExecutionStateType.NoneIsMissing
         If Not Initial Is Nothing Then
             ct0 += 1 'Initial must be executed
-            If Initial.ForceAnalysis.CurrentState = 0 Then
+            If Initial.ForceAnalysis Is Nothing OrElse Initial.ForceAnalysis.CurrentState = 0 Then
                 ct += 1
                 ExecutionState += 1
             End If
@@ -2384,6 +2384,7 @@ Public Class AUStatic
         FirstLimitAllPiersRotation = Nothing
         FirstLimitAllPiersShearStrength = Nothing
         FirstLimitAllPiersShearDeformation = Nothing
+        FirstLimitAllPiersRotationAndShearDeformation = Nothing
 
         Dim i3 As Integer = 23
         If Not Events Is Nothing Then
@@ -2703,7 +2704,7 @@ Public Class AUStatic
             If EccM1X = 0 Then
                 EccBeta0X = 0
                 EccAlpha0X = 0
-            ElseIf EccRsgX = 0 Or EccM1sgX = 0 Then
+            ElseIf EccRsgX = 0 Then
                 EccBeta0X = 0
                 EccAlpha0X = EccR / EccM1X
             Else
@@ -2720,7 +2721,7 @@ Public Class AUStatic
             If EccM1Y = 0 Then
                 EccBeta0Y = 0
                 EccAlpha0Y = 0
-            ElseIf EccRsgY = 0 Or EccM1sgY = 0 Then
+            ElseIf EccRsgY = 0 Then
                 EccBeta0Y = 0
                 EccAlpha0Y = EccR / EccM1Y
             Else
@@ -3018,15 +3019,15 @@ Public Class AUStatic
             Case DirectionType.OnXPos30Deg : str = "1,1,0"
             Case DirectionType.OnXPos45Deg : str = "1,1,0"
             Case DirectionType.OnXPos60Deg : str = "1,1,0"
-            Case DirectionType.OnXPos120Deg : str = "1,1,0"
+            Case DirectionType.OnXPos120Deg : str = "-1,1,0"
             Case DirectionType.OnXPos135Deg : str = "-1,1,0"
-            Case DirectionType.OnXPos150Deg : str = "1,1,0"
-            Case DirectionType.OnXPos210Deg : str = "1,1,0"
+            Case DirectionType.OnXPos150Deg : str = "-1,1,0"
+            Case DirectionType.OnXPos210Deg : str = "-1,-1,0"
             Case DirectionType.OnXPos225Deg : str = "-1,-1,0"
-            Case DirectionType.OnXPos240Deg : str = "1,1,0"
-            Case DirectionType.OnXPos300Deg : str = "1,1,0"
+            Case DirectionType.OnXPos240Deg : str = "-1,-1,0"
+            Case DirectionType.OnXPos300Deg : str = "1,-1,0"
             Case DirectionType.OnXPos315Deg : str = "1,-1,0"
-            Case DirectionType.OnXPos330Deg : str = "1,1,0"
+            Case DirectionType.OnXPos330Deg : str = "1,-1,0"
             ' Commas are replaced so x and y use a dot as decimal separator whatever the culture.
             Case DirectionType.Custom : str = Replace(DirectionVector.x.ToString, ",", ".") & "," & Replace(DirectionVector.y.ToString, ",", ".") & "," & DirectionVector.z.ToString
             Case DirectionType.NegativeZ : str = "0,0,-1"
@@ -3069,7 +3070,7 @@ Public Class AUStatic
     ''' Needs modal details, a user spectrum (LimitStateSpectra not -1) and more than one mode.
     ''' </summary>
     Public Function IsMultimodal() As Boolean
-        If ShapeDetails = ShapeDetailsGroup1.Modal AndAlso Not LimitStateSpectra = -1 AndAlso Not SingleMode Then Return True
+        If (Shape = ShapeType.Group1 Or Shape = ShapeType.Group1PositiveE Or Shape = ShapeType.Group1NegativeE) AndAlso ShapeDetails = ShapeDetailsGroup1.Modal AndAlso Not LimitStateSpectra = -1 AndAlso Not SingleMode Then Return True
         Return False
     End Function
 
