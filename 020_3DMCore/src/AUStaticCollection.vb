@@ -19,6 +19,7 @@ Public Class AUStaticCollection
         If Me.Find(AUStatic) < 0 Then
             Me.Add(AUStatic)
         End If
+        Return AUStatic
     End Function
     'This property Is Default, i.e may be Omitted in code.
     'For example, Object(i) instead of object.Item(i)
@@ -205,9 +206,8 @@ Public Class AUStaticCollection
     Public Function IsStarterForSome_old(p As AUStatic) As Boolean
         If p.ForceAnalysis Is Nothing Then Return False
         For Each a As AUStatic In Me.List
-            If a.ForceAnalysis Is Nothing Then
-                Return False
-            ElseIf a.ForceAnalysis.ICAnalysis IsNot Nothing _
+            If a.ForceAnalysis IsNot Nothing _
+                AndAlso a.ForceAnalysis.ICAnalysis IsNot Nothing _
                 AndAlso a.ForceAnalysis.ICAnalysis.Name = p.ForceAnalysis.Name Then
                 Return True
             ElseIf Not a.Initial Is Nothing Then 'DM23106
