@@ -221,6 +221,8 @@ Public Class AnStep
             Else
                 AUStaticStep = stp
             End If
+        Else
+            AUStaticStep = stp
         End If
 
         _3DOutFile.GetSLAnalysisResultsFrom3DOut(model, An, Nothing, PB, AnSegment, AnRelativeStep, Filter, False, 0, True)
