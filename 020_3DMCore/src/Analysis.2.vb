@@ -297,6 +297,10 @@ Public Class Analysis
         End If
         ' Group responses are indexed by the group's ModelIndex. GroupResponses is emptied by
         ' UpdateGroupResponses and on load.
+        If GroupResponses Is Nothing Then
+            Me.ShowVoidStatus(lst)
+            Exit Sub
+        End If
         GroupResponses(gr.ModelIndex).ShowStatus(n, lst)
     End Sub
     ''' <summary>
@@ -312,9 +316,10 @@ Public Class Analysis
         ' writes and GetICName returns.
         If n = "0" Then
             ICAnalysis = Nothing
-            ICType = ICTypeEnum.Analysis
+            ICType = ICTypeEnum.None
         Else
             ICAnalysis = model.Finder.FindAnalysis(n)
+            ICType = ICTypeEnum.Analysis
         End If
     End Sub
     Public Function GetICName() As String
