@@ -55,12 +55,13 @@ Public Class AnalysisLimitStateStep
     ''' capacity-only step.
     ''' </summary>
     Public Overrides Function ToString() As String
+        Dim name As String = If(Me.LimitState Is Nothing, Me.nStepDemand.ToString(), Me.LimitState.Name)
         If StepType = AnalysisLimitStateStepType.Both Then
-            Return Me.LimitState.Name
+            Return name
         ElseIf StepType = AnalysisLimitStateStepType.Demand Then
-            Return Me.LimitState.Name & " (" & Language.GetFromDictionary("AnalysisLimitStateStep", "demand") & ")"
+            Return name & " (" & Language.GetFromDictionary("AnalysisLimitStateStep", "demand") & ")"
         ElseIf StepType = AnalysisLimitStateStepType.Capacity Then
-            Return Me.LimitState.Name & " (" & Language.GetFromDictionary("AnalysisLimitStateStep", "capacity") & ")"
+            Return name & " (" & Language.GetFromDictionary("AnalysisLimitStateStep", "capacity") & ")"
         End If
     End Function
 
