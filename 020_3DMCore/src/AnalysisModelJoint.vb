@@ -203,14 +203,16 @@ Public Class AnalysisModelJoint
     ''' <param name="other"></param>
     ''' <remarks></remarks>
     Public Sub New(ByVal other As AnalysisModelJoint)
-        ' Enabled is always reset to True. VirtualList, WallGroup, BelongsTo, Excluded and
-        ' IsUserDefined are not carried over and keep their defaults.
+        ' Enabled is always reset to True. BelongsTo, Excluded and IsUserDefined are not carried
+        ' over and keep their defaults.
         ID = other.ID
         Enabled = True
         [Virtual] = other.[Virtual]
         Element = other.Element
         NodeIndex = other.NodeIndex
         CBAggregate = other.CBAggregate
+        VirtualList = other.VirtualList
+        WallGroup = other.WallGroup
         ' This is a new Vector3F instance, so the copy does not hold the same Direction object as
         ' the original.
         Direction = New BaseLyr.Vector3F(other.Direction)
@@ -610,10 +612,12 @@ Public Class AnalysisModelJointCollection
 
         Clear()
         For Each md As AnalysisModelJoint In ret
-            ' Re-adding drops joints with no Element, which includes virtual joints built from a
-            ' CBAggregate or a wall. It also runs each joint through Add's filter again.
+            ' Joints with an Element go through Add's filter again; joints with no Element, which
+            ' includes virtual joints built from a CBAggregate or a wall, are stored as they are.
             If md.Element IsNot Nothing Then
                 Add(md)
+            Else
+                List.Add(md)
             End If
         Next
     End Sub
