@@ -984,7 +984,7 @@ Public Module ApplicationSettings
         Dim strLanguage As String
         Try
             strLanguage = My.Settings.PreferredLanguage
-            strLanguage = "it"
+            If String.IsNullOrEmpty(strLanguage) Then strLanguage = "it"
 
             CheckUpdatesAtStartup = My.Settings.CheckUpdatesAtStartup
             ShowWizardAtStartup = My.Settings.ShowWizardAtStartup
