@@ -268,7 +268,7 @@ Public Class BarSection
                 ' sqrt(400/pi)/10 = 1.128.
                 GetRadius = Math.Sqrt(Dimension0 * Dimension1 / Math.PI) / 10.0
             Case BarSectionTypeEnum.Area
-                GetRadius = Math.Sqrt(Area / Math.PI) / 10.0
+                GetRadius = Math.Sqrt(Area / Math.PI)
         End Select
     End Function
 
