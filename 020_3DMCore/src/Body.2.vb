@@ -150,9 +150,9 @@ Public Class BodyResponse
         Next
         'body forces
         For i As Integer = 0 To 5
-            ' The same six ugdl lists are listed a second time here, each with its own label for
+            ' The six fgdl lists are listed here, each with its own label for
             ' the freedom.
-            If Not (ugdl(i) Is Nothing) Then
+            If Not (fgdl(i) Is Nothing) Then
                 Select Case i
                     Case 0
                         lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg012"), 7)
@@ -167,7 +167,7 @@ Public Class BodyResponse
                     Case 5
                         lst.Items.Add(GetFromDictionary("BodyResponse", "BodyResponse_Msg017"), 7)
                 End Select
-                lst.Items(lst.Items.Count - 1).SubItems.Add(Trim(Str(ugdl(i).Data(n))))
+                lst.Items(lst.Items.Count - 1).SubItems.Add(Trim(Str(fgdl(i).Data(n))))
                 lst.Items(lst.Items.Count - 1).BackColor = back
                 lst.Items(lst.Items.Count - 1).ForeColor = ford
             End If
