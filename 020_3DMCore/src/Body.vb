@@ -706,6 +706,7 @@ Public Class Body
     ''' absent, the result is 0. The Y and Z versions follow the same rules.
     ''' </summary>
     Function CurrentXDeformation(ByVal i As Integer) As Single
+        If model.CurrentAn Is Nothing Then Return 0
         If model.CurrentAn.AnType = BaseMain.AnalysisTypeEnum.Modal Then
             Return 0
         ElseIf model.CurrentAn.AnType = BaseMain.AnalysisTypeEnum.IL Then
@@ -739,6 +740,7 @@ Public Class Body
     End Function 'CurrentXDeformation
 
     Function CurrentYDeformation(ByVal i As Integer) As Single
+        If model.CurrentAn Is Nothing Then Return 0
         If model.CurrentAn.AnType = BaseMain.AnalysisTypeEnum.Modal Then
             Return 0
         ElseIf model.CurrentAn.AnType = BaseMain.AnalysisTypeEnum.IL Then
@@ -772,6 +774,7 @@ Public Class Body
     End Function 'CurrentYDeformation
 
     Function CurrentZDeformation(ByVal i As Integer) As Single
+        If model.CurrentAn Is Nothing Then Return 0
         If model.CurrentAn.AnType = BaseMain.AnalysisTypeEnum.Modal Then
             Return 0
         ElseIf model.CurrentAn.AnType = BaseMain.AnalysisTypeEnum.IL Then
@@ -2088,7 +2091,7 @@ Public Class Body
             baseinf = UtilModel.DistanceBetween(nbindsup(0), nbindsup(nbindsup.Count - 1))
         End If
         For i As Integer = 0 To nbindsup.Count - 2
-            If UtilModel.DistanceBetween(nbindsup(i), nbindsup(i + 1)) > bindinf Then baseinf = UtilModel.DistanceBetween(nbindsup(i), nbindsup(i + 1))
+            If UtilModel.DistanceBetween(nbindsup(i), nbindsup(i + 1)) > baseinf Then baseinf = UtilModel.DistanceBetween(nbindsup(i), nbindsup(i + 1))
         Next
         If nbindinf.Count < 2 Then
             bindinf = 0
@@ -2096,7 +2099,7 @@ Public Class Body
             bindinf = UtilModel.DistanceBetween(nbindinf(0), nbindinf(nbindinf.Count - 1))
         End If
         For i As Integer = 0 To nbindinf.Count - 2
-            If UtilModel.DistanceBetween(nbindinf(i), nbindinf(i + 1)) > baseinf Then bindinf = UtilModel.DistanceBetween(nbindinf(i), nbindinf(i + 1))
+            If UtilModel.DistanceBetween(nbindinf(i), nbindinf(i + 1)) > bindinf Then bindinf = UtilModel.DistanceBetween(nbindinf(i), nbindinf(i + 1))
         Next
 
         barea = 0
