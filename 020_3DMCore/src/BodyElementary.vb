@@ -153,7 +153,7 @@ Public Class BodyElementary
 		Dim c As Single = 0.5 * CornerEdgeLen(cprv(i))
 		Dim d As Single = BaseLyr.UtilBase.DistanceBetween(CornerEdgeMidPoint(cnxt(i)), CornerEdgeMidPoint(cprv(i)))
 		Dim p As Single = 0.5 * (a + b + c + d)
-		Return Math.Sqrt(p * (p - a) * (p - b) * (p - c) * (p - d))
+		Return Math.Sqrt((p - a) * (p - b) * (p - c) * (p - d))
 	End Function
 	''' <summary>
 	''' Heron's formula on the triangle formed by corner edge i and the centroid G, so G must be
@@ -280,7 +280,7 @@ Public Class BodyElementary
 		If ce < nCornerNodes - 1 Then
 			LastEdgeInCornerEdge = CornerIndex(ce + 1) - 1
 		Else
-			LastEdgeInCornerEdge = nNodes - 1
+			LastEdgeInCornerEdge = CornerIndex(0) + nNodes - 1
 		End If
 	End Function
 
