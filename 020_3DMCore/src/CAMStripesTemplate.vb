@@ -438,6 +438,11 @@ Public Class CAMStripesTemplate
             gr.FillEllipse(Brushes.White, wpp / 3 - 3.0! / 2.0!, hpp / 3 - 3.0! / 2.0!, 3, 3)
         End If
 
+        penCAMLines.Dispose()
+        penCAMLines2.Dispose()
+        fCAMDimensionFontLib.Dispose()
+        CAM_HATCH_BRUSH.Dispose()
+
 
 
     End Sub
