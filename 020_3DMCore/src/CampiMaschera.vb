@@ -384,7 +384,7 @@ Public Class ReinforcementEditingControl
 
     Protected Overloads Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
-        CType(dataGridViewControl.Columns(dataGridViewCell.ColumnIndex), ReinforcementColumn).CurrentValue = ToolStrip1.Text
+        CType(dataGridViewControl.Columns(dataGridViewCell.ColumnIndex), ReinforcementColumn).CurrentValue = ToolStripTextBox1.Text
         ' Repaints the grid after validation so painted cells show the committed text.
         dataGridViewControl.Refresh()
     End Sub
