@@ -363,14 +363,13 @@ Public Class Checker
             Return False
         Else
             For i = 0 To Section.StirrupSets.Count - 1
-                If Section.StirrupSets(i).Diameter(i) < fi Then
+                If Section.StirrupSets(i).Diameter(0) < fi Then
                     check = False
                     If TreeNode IsNot Nothing Then TreeNode.ImageIndex = GetImageIndex()
                     Return False
-                Else
-                    Return True
                 End If
             Next
+            Return True
         End If
     End Function
     Public Overrides Function ToString() As String
