@@ -159,12 +159,16 @@ Public Class ColorMapItem
             End If
             If RestraintValue.id > -1 Then
                 For Each r As Restraint In we.Elements.Restraints
-                    SetMinMax(GetValue(r, An, k), s)
+                    For k = 0 To nStep - 1
+                        SetMinMax(GetValue(r, An, k), s)
+                    Next
                 Next
             End If
             If SpringValue.id > -1 Then
                 For Each spr In we.Elements.Springs
-                    SetMinMax(GetValue(spr, An, k), s)
+                    For k = 0 To nStep - 1
+                        SetMinMax(GetValue(spr, An, k), s)
+                    Next
                 Next
             End If
         Next
