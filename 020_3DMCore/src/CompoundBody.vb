@@ -354,7 +354,7 @@ Public Class CompoundBody
     Public Sub CompoundValues(Optional ByRef dontshowagain As Boolean = False)
         Dim sb As SimpleBody
         Dim p As Vector3F
-        Dim Int As Integer
+        Dim Int As Single
 
 		Area = 0 : Volume = 0
 		For Each sb In Elements
@@ -371,7 +371,7 @@ Public Class CompoundBody
             If Not Single.IsInfinity(sb.ComputationalArea) AndAlso Not Single.IsNaN(sb.ComputationalArea) Then
                 sb.GetComputationalArea()
                 ComputationalArea += sb.ComputationalArea
-                ' Int is an Integer, so each sum is rounded to a whole number. It is the divisor
+                ' Int holds the running sum of area times thickness. It is the divisor
                 ' for ComputationalG at 362.
                 Int += sb.ComputationalArea * sb.GetThickness
             End If
@@ -496,7 +496,7 @@ Public Class CompoundBody
 
 			'Calcola gli spostamenti nella locale
 			ux = dgl(0) - fy * sz - fx * CTz - fx * CTy
-			uy = dgl(1) - fy * CTz + fx * sz + fy * CTx
+			uy = dgl(1) - fy * CTz + fx * sz - fy * CTx
 			uz = dgl(2) + fy * sx - fx * sy
 
 			If Me.Wall.ModelIndex = 0 Then
