@@ -232,6 +232,7 @@ Public Class ConcreteMaterial
             End Select
             itemCode = BinRead.GetCode(nfile)
         Loop
+        Return itemCode
 
     End Function
 
