@@ -9,7 +9,7 @@ Imports lang3dm.Language
 ''' </summary>
 Public Class CornerAdvancedQuality
 
-    Public Angle As Single  'radianti
+    Public Angle As Single  'gradi
 
     Public Ammors As Boolean
 
@@ -77,8 +77,9 @@ Public Class CornerAdvancedQualityCollection
         alfaQuery = TDBAdvancedIntersection.ComputeAngle(New Vector2F(pl.Node1.x - center.x, pl.Node1.y - center.y, 0, False))
 
         For Each advanced As CornerAdvancedQuality In Me.List
-            ' Angles are compared by plain absolute difference.
-            alfadiff = Abs(advanced.Angle - alfaQuery)
+            ' Angles (degrees, from ComputeAngle) are compared by their shortest angular distance,
+            ' accounting for wrap-around.
+            alfadiff = CSng(Abs(IEEERemainder(advanced.Angle - alfaQuery, 360)))
             ' The first entry is always taken, so diff is set before it is compared. The strict <
             ' keeps the earliest entry when two differences are equal.
             If adv Is Nothing OrElse alfadiff < diff Then
