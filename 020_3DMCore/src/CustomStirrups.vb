@@ -172,7 +172,7 @@ Public Class StirrupCustomReinforcement
         Dim s As Section = Nothing
         If Not GeometryFrame Is Nothing Then
             If Not GeometryFrame.Mesh Is Nothing Then
-                If GeometryFrame.Mesh.Count > 0 Then
+                If GeometryFrame.Mesh.Count > 0 AndAlso Not GeometryFrame.Mesh.TDBMeshFrameCollection(0).Frame Is Nothing Then
                     s = GeometryFrame.Mesh.TDBMeshFrameCollection(0).Frame.GetSection()
                 End If
             End If
