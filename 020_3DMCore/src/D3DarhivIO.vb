@@ -240,7 +240,7 @@ Public Class SectionShapeStirrupSet
                 If StirrupNrH > 2 Then     'disegna gli elementi orizzontali
                     Dim Distance As Single = (p0.y - p1.y) / (StirrupNrH - 1)
                     For i As Integer = 1 To StirrupNrH - 2
-                        gr.DrawLine(pen, p1.x, p1.y + Distance * i, p2.x, p2.y + Distance * i)
+                        gr.DrawLine(pen, p1.x, p2.y + Distance * i, p2.x, p2.y + Distance * i)
                     Next
                 End If
             Case SetTypeEnum.Circular
@@ -556,7 +556,7 @@ Public Class SpringResponsePMM
                 Case ThisSpringResponseParameterId.EpsilonPlastic
                     EpsilonPlastic = New NumericList("EpsilonPlastic", 0, 0, nStep)
                 Case ThisSpringResponseParameterId.M3
-                    M3 = New NumericList("M2", 0, 0, nStep)
+                    M3 = New NumericList("M3", 0, 0, nStep)
                 Case ThisSpringResponseParameterId.M2
                     M2 = New NumericList("M2", 0, 0, nStep)
                 Case ThisSpringResponseParameterId.N
