@@ -393,8 +393,8 @@ Public Class DXF_IO
         Dim closed As Boolean = False
 
         Nodes.Clear()
-        ' Indices 0 to 4 give room for five vertices. Slots the polyline does not fill stay 0
-        ' and are passed to AddQuad as they are.
+        ' Indices 0 to 4 give room for five vertices, and the arrays grow for more. Slots the
+        ' polyline does not fill stay 0 and are passed to AddQuad as they are.
         Dim x(4) As Single, y(4) As Single
 
         Dim i As Integer = 0 ' contatore elementi letti
@@ -403,6 +403,10 @@ Public Class DXF_IO
             ReadCouple(cod, arg)
             Select Case cod
                 Case 10
+                    If i > UBound(x) Then
+                        ReDim Preserve x(i)
+                        ReDim Preserve y(i)
+                    End If
                     x(i) = UtilBase.ValSnap(arg, CoordinateSnapping)
                 Case 20
                     y(i) = UtilBase.ValSnap(arg, CoordinateSnapping)
