@@ -230,7 +230,7 @@ Partial Public Module DataFile
                         ' The behaviour of the first simple body decides the size. If it is rigid,
                         ' Dim counts the nodes of the whole compound body; otherwise only the
                         ' nodes of that first simple body.
-                        If currcbody.Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
+                        If currcbody.Elements.SimpleBodyCollection(0).Format Is Nothing OrElse currcbody.Elements.SimpleBodyCollection(0).Format.StructuralBehaviour = FloorTemplate.StructuralType.Rigid Then
                             FileUtilities.DataFileAssign(nfile, "Dim", ConvertToString(currcbody.TotalComputationalNodes()))
                             ndim = currcbody.TotalComputationalNodes()
                         Else
@@ -284,7 +284,7 @@ Partial Public Module DataFile
                         If currwall.ModelIndex = 0 Then
                             ' A ModelIndex 0 compound body whose behaviour is neither Rigid nor
                             ' Plate gets no Wall entry.
-                            Select Case currsbody.Format.StructuralBehaviour
+                            Select Case If(currsbody.Format Is Nothing, FloorTemplate.StructuralType.Rigid, currsbody.Format.StructuralBehaviour)
                                 Case FloorTemplate.StructuralType.Rigid
                                     FileUtilities.DataFileAssign(nfile, "Wall", "Diaphragm")
                                 Case FloorTemplate.StructuralType.Plate
