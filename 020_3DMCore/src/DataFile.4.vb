@@ -12,6 +12,7 @@ Partial Public Module DataFile
         'Scrive l'intestazione: ID, Attach, inizio e divide
         Dim coincident As Boolean = False
         Dim format_beh As Integer
+        Dim fmt = If(f.Format, model.Elements.DefaultFrameTemplate)
         ' This compares references, not ids. When both computational nodes are the same object,
         ' the frame is written with Divide 1 and two fixed joint ids instead of its nodes.
         If f.ComputationalNode(0) Is f.ComputationalNode(1) Then coincident = True
@@ -91,7 +92,7 @@ Partial Public Module DataFile
         If format_beh = 2 And w.ModelIndex = 0 And Not f.Modeler3D Then
             'modello 3d e formato 2d senza muro
         ElseIf format_beh = 3 And w.ModelIndex > 0 _
-               AndAlso Not f.Format.FrameType = FrameTemplate.FrameTypeEnum.Beam3D Then
+               AndAlso Not fmt.FrameType = FrameTemplate.FrameTypeEnum.Beam3D Then
             'modello 2d e formato 3d e il formato non è travatura 
             ShowMessage.CustomBoxMsgs("DataFile_3dnoglobalframe", MsgBoxStyle.Exclamation, "3DMacro", w.Id)
         End If
@@ -103,16 +104,16 @@ Partial Public Module DataFile
         Else
             ' Examples: with FixedLp, CustomPlasticLen 0.4 and GammaE 2 give Lp 0.2. With
             ' FixedLpFactor, a factor of 0.5, a max height of 0.6 and GammaE 1 give Lp 0.3.
-            Select Case f.Format.PlasticRotationCriterion
+            Select Case fmt.PlasticRotationCriterion
                 Case FrameTemplate.PlasticRotationCriteria.FixedLp 'fixed value
-                    FileUtilities.DataFileAssign(nfile, "Lp", ConvertToString(f.Format.CustomPlasticLen / f.Format.GammaE), False, False)
+                    FileUtilities.DataFileAssign(nfile, "Lp", ConvertToString(fmt.CustomPlasticLen / fmt.GammaE), False, False)
                 Case FrameTemplate.PlasticRotationCriteria.FixedLpFactor 'fixed value factor
-                    FileUtilities.DataFileAssign(nfile, "Lp", ConvertToString(f.Format.CustomPlasticLenFactor * f.Format.GetSection.GetMaxH / f.Format.GammaE), False, False)
+                    FileUtilities.DataFileAssign(nfile, "Lp", ConvertToString(fmt.CustomPlasticLenFactor * fmt.GetSection.GetMaxH / fmt.GammaE), False, False)
                 ' Under Regulation, Lp is written only for non-RC sections. For RC sections the
                 ' key is left out.
                 Case FrameTemplate.PlasticRotationCriteria.Regulation
                     If Not f.GetSection.IsRC Then
-                        FileUtilities.DataFileAssign(nfile, "Lp", ConvertToString(f.Format.GetSection.GetMaxH), False, False)
+                        FileUtilities.DataFileAssign(nfile, "Lp", ConvertToString(fmt.GetSection.GetMaxH), False, False)
                     End If
             End Select
         End If
@@ -125,8 +126,8 @@ Partial Public Module DataFile
 
         If Not f.FoundationBeam Then
             ' The plastic hinge positioning enum is written as its integer value.
-            FileUtilities.DataFileAssign(nfile, "PHP", Convert.ToInt32(f.Format.PlasticHingePositioning).ToString, False, False)
-            FileUtilities.DataFileAssign(nfile, "IgnoreInteraction", If(f.Format.IgnoreInteraction, "1", "0"), False, False)
+            FileUtilities.DataFileAssign(nfile, "PHP", Convert.ToInt32(fmt.PlasticHingePositioning).ToString, False, False)
+            FileUtilities.DataFileAssign(nfile, "IgnoreInteraction", If(fmt.IgnoreInteraction, "1", "0"), False, False)
         End If
         FileUtilities.DataFileBracketClose(nfile)
 
