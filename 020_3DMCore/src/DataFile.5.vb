@@ -33,7 +33,8 @@ Partial Public Module DataFile
             If Not (s.ForceAnalysis.ToBeExecuted OrElse model.Elements.AUStatics.IsStarterForSomeToBeExecuted(s) OrElse model.Elements.AUModal.LoadFromAUS Is s) Then Continue For
 
             If s.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic Then
-                If s.ForceLoad IsNot Nothing Then write_load_combo1(s.ForceLoad, nfile, ExportWalls)
+                If s.ForceLoad IsNot Nothing Then
+                write_load_combo1(s.ForceLoad, nfile, ExportWalls)
                 DataFileBracketOpen(nfile, "Add")
                 DataFileAssign(nfile, "ID", s.ForceLoad.Name & "_wall", False, False)
                 DataFileAssign(nfile, "LoadType", "Force", False, False)
@@ -61,6 +62,7 @@ Partial Public Module DataFile
                     DataFileBracketOpen(nfile, "Reshape")
                     DataFileAssign(nfile, "Style", "H", False, False)
                     DataFileBracketClose(nfile)
+                End If
                 End If
             Else
                 If s.ForceLoad IsNot Nothing Then
@@ -334,7 +336,8 @@ Partial Public Module DataFile
                     For Each f As Frame In wfs
                         ' Only frames whose behaviour is below 3 get masses here.
                         If f.GetBehaviour < 3 Then
-                            mass = f.GetWeight
+                            ' Frame.GetWeight is already a mass, as Section.Mass divides by g; only the coefficient applies.
+                            mass = f.GetWeight * coeffMass
                             dir = f.GetReferenceSystem.DirZ
                             For Each cb As CompoundBody In GetCB(f.model, f.GetComputationalGCentre)
                                 DataFileBracketOpen(nfile, "AddMassElement")
