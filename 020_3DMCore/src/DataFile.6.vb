@@ -259,7 +259,7 @@ Partial Public Module DataFile
                     ElseIf ExportWalls.Contains(loadmine.Element.Wall) Then
                         write_elemload = True
                     End If
-                    If loadmine.Element.Wall.IncludeInCalculation Then
+                    If write_elemload AndAlso loadmine.Element.Wall.IncludeInCalculation Then
                         write_elemload = True
                     Else
                         write_elemload = False
@@ -430,7 +430,7 @@ Partial Public Module DataFile
                     ElseIf ExportWalls.Contains(loadmine.Element.Wall) Then
                         write_elemload = True
                     End If
-                    If loadmine.Element.Wall.IncludeInCalculation Then
+                    If write_elemload AndAlso loadmine.Element.Wall.IncludeInCalculation Then
                         write_elemload = True
                     Else
                         write_elemload = False
