@@ -42,7 +42,7 @@ Partial Public Module DataFile
           Else
             If ExportWalls.Contains(le.Element.Wall) Then ToBeCalculated = True
           End If
-          If le.Element.Wall.IncludeInCalculation Then
+          If ToBeCalculated AndAlso le.Element.Wall.IncludeInCalculation Then
             ToBeCalculated = True
           Else
             ToBeCalculated = False
@@ -535,7 +535,7 @@ Partial Public Module DataFile
             DataFileAssign(nfile, "DirX_J", ConvertToString(mpj.Direction.x), False, False)
             DataFileAssign(nfile, "DirY_J", ConvertToString(mpj.Direction.y), False, False)
             DataFileAssign(nfile, "DirZ_J", ConvertToString(mpj.Direction.z), False, False)
-            Dim cbaggid As Integer
+            Dim cbaggid As Integer = 0
             If mpj.Element.Type = ElementType.CompoundBody Then
               If CType(mpj.Element, CompoundBody).CBAggregate IsNot Nothing Then
                 ' An aggregate holding a single body gets group 0, like a body with no aggregate.
