@@ -336,7 +336,8 @@ Partial Public Module DataFile
                     For Each f As Frame In wfs
                         ' Only frames whose behaviour is below 3 get masses here.
                         If f.GetBehaviour < 3 Then
-                            ' Frame.GetWeight is already a mass, as Section.Mass divides by g; only the coefficient applies.
+                            ' Frame.GetWeight is already a mass, since Section.Mass divides by g, so
+                            ' only the coefficient is applied here.
                             mass = f.GetWeight * coeffMass
                             dir = f.GetReferenceSystem.DirZ
                             For Each cb As CompoundBody In GetCB(f.model, f.GetComputationalGCentre)

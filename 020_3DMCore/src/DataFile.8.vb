@@ -141,7 +141,7 @@ Partial Public Module DataFile
                 Else
                     If ExportWalls.Contains(f.SimpleBody.CBody.Wall) Then bExport = True
                 End If
-                If bExport Then
+                If bExport AndAlso f.SimpleBody IsNot Nothing Then
                     'stream
                     DataFileBracketOpen(nfile, "Add")
 
@@ -395,6 +395,7 @@ Public Class FormsCheckers
             PreFilteringContext = PreFilterContextEnum.Undefined
             PreFilteringForm = Me.UIForm
         End If
+        mochild.Dispose()
 
 
     End Sub
