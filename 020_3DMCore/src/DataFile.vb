@@ -135,6 +135,7 @@ Partial Public Module DataFile
     Public Sub SaveToFileGroups(ByVal model As Model, ByVal FileName As String)
 
         Dim nFile As FileStream = FileUtilities.BDataFileOpenWrite(FileName)
+        If nFile Is Nothing Then Return
 
         model.Serializer.SerializeGroups(nFile)
 
