@@ -475,6 +475,8 @@ Partial Public Module DataFile
                             gNum = tmpModelPoint.Element.Wall.Id + compoundBodiesAggregateCount
                         End If
 
+                    Else
+                        gNum = 0
                     End If
                     DataFileAssign(nfile, "Group", ConvertToString(gNum))
 
