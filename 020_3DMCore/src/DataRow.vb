@@ -66,6 +66,7 @@ Public Class DataTable
         Set(ByVal Value As Single)
             If r > Rows.Count Then
                 ThemeManagementUI.ShowMessage.ShowMsg(lang3dm.Language.GetFromDictionary("DataTable", "DataTable_Msg002"), vbExclamation, "3DMacro", False, False, -1)
+                Exit Property
             ElseIf r = Rows.Count Then
                 Add()
             End If
