@@ -605,11 +605,11 @@ Public Class TDBLateralLoad
 
 
     ''' <summary>
-    ''' When Linear is True the multiplier is always 1. Otherwise UtilBase.LinearY computes it
+    ''' When Linear is False the multiplier is always 1. Otherwise UtilBase.LinearY computes it
     ''' from the (Z1,Mult1) and (Z2,Mult2) pairs.
     ''' </summary>
     Public Function GetZMultiplier(ByVal z As Single) As Single
-        If Linear = True Then Return 1
+        If Linear = False Then Return 1
         Return UtilBase.LinearY(Z1, Mult1, Z2, Mult2, z)
     End Function
 
@@ -621,9 +621,9 @@ Public Class TDBLateralLoad
 
         If Not Me.Linear = other.Linear Then Return False
 
-        ' The Z/Mult pairs matter only when Linear is False, matching GetZMultiplier. Likewise
+        ' The Z/Mult pairs matter only when Linear is True, matching GetZMultiplier. Likewise
         ' the interval bounds are compared only when OnlyInterval is True.
-        If Not Me.Linear Then
+        If Me.Linear Then
             If Not Me.Z1 = other.Z1 Then Return False
             If Not Me.Z2 = other.Z2 Then Return False
             If Not Me.Mult1 = other.Mult1 Then Return False
