@@ -206,9 +206,9 @@ Public Class Diagram
         Dim i As Integer
 
         For i = 0 To n - 2
-            ' Strict > here, unlike the 2D Draw and IsPointIn, so segments with a zero end take
-            ' the triangle branch.
-            If (Data.Data(i) * Data.Data(i + 1) > 0.0F) Then
+            ' Uses >= as the 2D Draw and IsPointIn do, so segments with a zero end take the quad
+            ' branch.
+            If (Data.Data(i) * Data.Data(i + 1) >= 0.0F) Then
                 Dim area(3) As CustomVertex.PositionColored
 
                 ' Vertices go base, offset, base, offset rather than around the outline, which
@@ -337,7 +337,7 @@ Public Class Diagram
     Public Sub DrawSegment(gr As Graphics, ByVal xi As Single)
         If Abscissa Is Nothing Then Exit Sub
 
-        Dim p As New Pen(Color.Black)
+        Using p As New Pen(Color.Black)
 
         Dim i As Integer = Abscissa.Find(xi)
         ' i must be between 1 and NumOfData - 1 so that both stations i - 1 and i exist.
@@ -358,6 +358,7 @@ Public Class Diagram
         opi.AssignToMidPoint(op0, op1, (xi - x0) / (x1 - x0))
 
         gr.DrawLine(p, pi.x, pi.y, opi.x, opi.y)
+        End Using
 
     End Sub
 
@@ -372,12 +373,12 @@ Public Class Diagram
             G.Sum(t)
         Next
         ' The summed areas were measured on offsets stretched by Scale. Dividing gives the area in
-        ' data units: a drawn area of 10 at Scale 2 gives Area 5. If Area is zero, 1/Area on the
-        ' next line is infinite.
+        ' data units: a drawn area of 10 at Scale 2 gives Area 5. If Area is zero, the division
+        ' below is infinite.
         Area /= Scale
 
 
-        GCentre = New Vector2F(G.MultipliedBy(1 / Area))
+        GCentre = New Vector2F(G.MultipliedBy(1 / (Area * Scale)))
 
     End Sub
     Public Function Volume() As Single
@@ -385,7 +386,7 @@ Public Class Diagram
             Dim vol As Single = 0.0F
             Dim sX0, sX1, areaX As Single
             Dim x1stof As Single = Abscissa.Data(0)
-            Dim xlastof As Single = x1stof
+            Dim xlastof As Single = 1.0F - Abscissa.Data(Abscissa.Data.Count - 1)
 
             ' Each station gets a tributary width of half the gap to each neighbour. Widths are in
             ' abscissa units and are multiplied by Length(). For abscissas 0, 0.5, 1 the middle
@@ -422,6 +423,18 @@ Public Class Diagram
         Dim p2 As New Vector2F(Points(i + 1).x, Points(i + 1).y, 0.0!, False)
         Dim p3 As New Vector2F(Points(i).x, Points(i).y, 0.0!, False)
 
+        If Data.Data(i) * Data.Data(i + 1) < 0.0F Then
+            Dim fraz As Single = Math.Abs(Data.Data(i)) / (Math.Abs(Data.Data(i)) + Math.Abs(Data.Data(i + 1)))
+            Dim c As New Vector2F(p3.x * (1.0F - fraz) + p2.x * fraz, p3.y * (1.0F - fraz) + p2.y * fraz, 0.0!, False)
+            Dim gA As Vector2F = g_triangolo(p0, p3, c)
+            Dim gB As Vector2F = g_triangolo(p1, p2, c)
+            Dim aA As Single = CSng(0.5 * Math.Abs((p3.x - p0.x) * (c.y - p0.y) - (c.x - p0.x) * (p3.y - p0.y)))
+            Dim aB As Single = CSng(0.5 * Math.Abs((p2.x - p1.x) * (c.y - p1.y) - (c.x - p1.x) * (p2.y - p1.y)))
+            area = aA + aB
+            If area = 0.0F Then Return gA
+            Return New Vector2F((aA * gA.x + aB * gB.x) / area, (aA * gA.y + aB * gB.y) / area, 0.0F, False)
+        End If
+
         Return g_trapezio(p0, p1, p2, p3, area)
     End Function
 
@@ -454,6 +467,7 @@ Public Class Diagram
         Dim a2 As Single = CSng(Math.Sqrt(s2 * (s2 - d13) * (s2 - d34) * (s2 - d14)))
 
         area = a1 + a2
+        If area = 0.0F Then Return g1
 
         Dim x As Single = (a1 * g1.x + a2 * g2.x) / area
         Dim y As Single = (a1 * g1.y + a2 * g2.y) / area
