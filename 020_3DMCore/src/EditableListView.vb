@@ -147,7 +147,11 @@ Inherits UserControl
     End Sub
 
     Public Sub Clear()
+        While Panel1.Controls.Count > 0
+            Panel1.Controls(0).Dispose()
+        End While
         Panel1.Controls.Clear()
+        LastGroup = Nothing
         CommandLinks1.Prepare()
     End Sub
 
