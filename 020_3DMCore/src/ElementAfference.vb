@@ -174,6 +174,7 @@ Public Class ElementAfference
                         itm.SubItems.Add(CStr(i + 1))
                         itm.SubItems.Add(CStr(ref.gdl))
                         itm.SubItems.Add(UtilBase.FormatStd(ref.alpha / model.GdlAlphaMax(ref.gdl - 1)))
+                        itm.Tag = elem
                     Next
                 End If
             Next
