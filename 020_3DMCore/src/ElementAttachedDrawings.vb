@@ -735,7 +735,7 @@ Public Class ElementAttachedDrawings
         Dim f As Integer = AdditionalFaces.Count
         Select Case scheme
             Case ConnectionSchemeEnum.Old
-                For l1 = 0 To Polygon(p1).nLines - 1
+                For l1 = 0 To AdditionalFaces.PolygonCollection(p1).nLines - 1
                     l2 = l1 + 1
                     '-----vertici-----
                     px(0) = AdditionalFaces.PolygonCollection(p1).LineVertices(l1).Position.X : py(0) = AdditionalFaces.PolygonCollection(p1).LineVertices(l1).Position.Y : pz(0) = AdditionalFaces.PolygonCollection(p1).LineVertices(l1).Position.Z
@@ -791,7 +791,7 @@ Public Class ElementAttachedDrawings
 
             Case ConnectionSchemeEnum.Floor, ConnectionSchemeEnum.Restraint
                 Dim D As BaseLyr.Vector3F
-                Dim nf As Integer = Polygon(p1).NNodes
+                Dim nf As Integer = AdditionalFaces.PolygonCollection(p1).NNodes
                 Dim ln1 As Integer, ln2 As Integer
                 For ln1 = 0 To nf - 1
                     If ln1 = nf - 1 Then ln2 = 0 Else ln2 = ln1 + 1
