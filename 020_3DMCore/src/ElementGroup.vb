@@ -436,7 +436,9 @@ salta:
     Public Sub Add(n As Node)
 
         ' Nodes go through AddIfNotPresent, so the same node is not stored twice in Nodes.
+        Dim countBefore As Integer = Nodes.Count
         Nodes.AddIfNotPresent(n, 1, False)
+        If Nodes.Count = countBefore Then Exit Sub
         If Not MainTreeNodes Is Nothing Then MainTreeNodes.AddToTree(n)
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.AddToTree(n)
 
@@ -680,6 +682,7 @@ salta:
 
         End Try
         Panels.Remove(index)
+        RemoveFromGroup = True
     End Function
     Public Function RemoveFromGroup(b As Body) As Boolean
 
@@ -691,6 +694,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodePanels Is Nothing Then MainTreeNodes.TreeNodePanels.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodePanels.Nodes(index).Remove()
         Bodies.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(b As SimpleBody) As Boolean
@@ -703,6 +707,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodePanels Is Nothing Then MainTreeNodes.TreeNodePanels.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodePanels.Nodes(index).Remove()
         SimpleBodies.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(b As CompoundBody) As Boolean
@@ -715,6 +720,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodePanels Is Nothing Then MainTreeNodes.TreeNodePanels.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodePanels.Nodes(index).Remove()
         CompoundBodies.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(f As Frame) As Boolean
@@ -727,6 +733,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeFrames Is Nothing Then MainTreeNodes.TreeNodeFrames.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing AndAlso Not OtherTreeNodes.TreeNodeFrames Is Nothing Then OtherTreeNodes.TreeNodeFrames.Nodes(index).Remove()
         Frames.Remove(index)
+        RemoveFromGroup = True
     End Function
     Public Function RemoveFromGroup(r As Restraint) As Boolean
 
@@ -738,6 +745,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeRestraints Is Nothing Then MainTreeNodes.TreeNodeRestraints.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeRestraints.Nodes(index).Remove()
         Restraints.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(gr As LineFoundation) As Boolean
@@ -750,6 +758,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeRestraints Is Nothing Then MainTreeNodes.TreeNodeRestraints.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeRestraints.Nodes(index).Remove()
         GRestraints.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(nl As NLink) As Boolean
@@ -762,6 +771,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeNLinks Is Nothing Then MainTreeNodes.TreeNodeNLinks.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeNLinks.Nodes(index).Remove()
         NLinks.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(n As _Interface) As Boolean
@@ -774,6 +784,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeInterfaces Is Nothing Then MainTreeNodes.TreeNodeInterfaces.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeInterfaces.Nodes(index).Remove()
         Interfaces.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(n As Node) As Boolean
@@ -786,6 +797,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeNodes Is Nothing Then MainTreeNodes.TreeNodeNodes.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeNodes.Nodes(index).Remove()
         Nodes.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(pil As Pilaster) As Boolean
@@ -798,6 +810,7 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodePilasters Is Nothing Then MainTreeNodes.TreeNodePilasters.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodePilasters.Nodes(index).Remove()
         Pilasters.Remove(index)
+        RemoveFromGroup = True
 
     End Function
     Public Function RemoveFromGroup(w As Surface) As Boolean
@@ -810,6 +823,17 @@ salta:
         If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeGroups Is Nothing Then MainTreeNodes.TreeNodeGroups.Nodes(index).Remove()
         If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeGroups.Nodes(index).Remove()
         Walls.Remove(index)
+        RemoveFromGroup = True
+
+    End Function
+    Private Function RemoveSubGroup(gr As ElementGroup) As Boolean
+
+        Dim index As Integer = Me.FindGroup(gr)
+        If index < 0 Then Return False
+        If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeGroups Is Nothing Then MainTreeNodes.TreeNodeGroups.Nodes(index).Remove()
+        If Not OtherTreeNodes Is Nothing AndAlso Not OtherTreeNodes.TreeNodeGroups Is Nothing Then OtherTreeNodes.TreeNodeGroups.Nodes(index).Remove()
+        Groups.Remove(index)
+        Return True
 
     End Function
     ''' <summary>
@@ -829,7 +853,7 @@ salta:
             Case ElementType.GRestraint : Me.RemoveFromGroup(e.GetAsGRestraint)
             Case ElementType.NLink : Me.RemoveFromGroup(e.GetAsNLink)
             Case ElementType.Node : Me.RemoveFromGroup(e.GetAsNode)
-            Case ElementType.ElementGroup : Me.RemoveFromGroup(e.GetAsGroup)
+            Case ElementType.ElementGroup : Me.RemoveSubGroup(e.GetAsGroup)
             Case ElementType.Wall : Me.RemoveFromGroup(e.GetAsWall)
             Case ElementType.Pilaster : Me.RemoveFromGroup(e.GetAsPilaster)
 
@@ -2095,6 +2119,7 @@ termina:
             Dim pen As Pen
             pen = New Pen(group.my_color, 4)
             If group.Selected Then
+                pen.Dispose()
                 pen = New Pen(Brushes.Yellow, 4)
             End If
 
@@ -2104,12 +2129,15 @@ termina:
                 gr.DrawLine(pen, PointFArray(i), PointFArray(i + 1))
             Next
             gr.DrawLine(pen, PointFArray(0), PointFArray(3))
+            pen.Dispose()
             Dim v2fc = New Vector2FCollection
             For Each p As PointF In PointFArray
                 v2fc.Add(p.X, p.Y)
             Next
             If showId Then
-                DrawGroupId(gr, group.GetIdFromName(True), UtilBase.GCentre(v2fc).x, UtilBase.GCentre(v2fc).y, New SolidBrush(group.my_color), BaseLyr.sfCenter, ScaleFactor)
+                Using idBrush As New SolidBrush(group.my_color)
+                    DrawGroupId(gr, group.GetIdFromName(True), UtilBase.GCentre(v2fc).x, UtilBase.GCentre(v2fc).y, idBrush, BaseLyr.sfCenter, ScaleFactor)
+                End Using
             End If
         End If
     End Sub
@@ -2138,10 +2166,14 @@ termina:
 
 
         gr.FillEllipse(Brushes.White, ScaleFactor * xx, -ScaleFactor * yy, width, height)
-        gr.DrawEllipse(New Pen(Brush, 3), ScaleFactor * xx, -ScaleFactor * yy, width, height)
+        Using ellipsePen As New Pen(Brush, 3)
+            gr.DrawEllipse(ellipsePen, ScaleFactor * xx, -ScaleFactor * yy, width, height)
+        End Using
         gr.DrawString(txt, myFont, Brushes.Black, ScaleFactor * x, -ScaleFactor * y, allign)
+        myFont.Dispose()
 
         gr.Transform = old
+        old.Dispose()
 
     End Sub
     ''' <summary>
@@ -2158,6 +2190,7 @@ termina:
             If insertpref Then pOut = "M"
             Try
                 ' 8 is the length of "Maschio" plus the one separator character after it.
+                If Name.IndexOf("Maschio") < 0 Then Throw New ArgumentException(Name)
                 temp = pOut & Name.Remove(0, Name.IndexOf("Maschio") + 8)
             Catch ex As Exception
                 BaseLyr.Logger.Log("Errore nell'identificazione dell'id del maschio: " & Name, DebugLevel.Error, False)
@@ -2585,7 +2618,7 @@ termina:
         Dim gPts As New List(Of Vector2F)
         Dim gMidPts As New List(Of Vector2F)
         For Each group As ElementGroup In model.Elements.ElementGroups
-            If group.BelongsToWall(GetWallParent) Then 'solo se appartengono allo stesso muro
+            If group IsNot Me AndAlso group.BelongsToWall(GetWallParent) Then 'solo se appartengono allo stesso muro
                 gPts.Clear()
                 gMidPts.Clear()
                 For Each p As TDBPoint In group.Points
