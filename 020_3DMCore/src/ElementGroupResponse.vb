@@ -432,7 +432,7 @@ Public Class ElementGroupResponseScheme
         For Each rp In ResponseParameters
             ' Direction is compared with a tolerance of 0.1. The tag carries both the group and
             ' the parameter for the tree's handlers.
-            If dir Is Nothing Or rp.Direction.IsEqual(dir, 0.1F) Then
+            If dir Is Nothing OrElse rp.Direction.IsEqual(dir, 0.1F) Then
                 With tn.Nodes.Add(rp.Name)
                     .ImageIndex = 7
                     .SelectedImageIndex = 7
