@@ -242,13 +242,16 @@ Public Class ElementGroupTree
         For Each f As Frame In Me.ElementGroup.Frames
             AddToTree(f)
         Next
+        For Each p As Pilaster In Me.ElementGroup.Pilasters
+            AddToTree(p)
+        Next
         For Each i As _Interface In Me.ElementGroup.Interfaces
             AddToTree(i)
         Next
         For Each r As Restraint In Me.ElementGroup.Restraints
             AddToTree(r)
         Next
-        For Each gr As Restraint In Me.ElementGroup.GRestraints
+        For Each gr As LineFoundation In Me.ElementGroup.GRestraints
             AddToTree(gr)
         Next
         For Each p As NLink In Me.ElementGroup.NLinks
