@@ -61,10 +61,10 @@ Public Class ElementOnCE
                 Len = DistanceBetween(elem.GetAsBody.Elementary.BodyElementaryCollection(subelem).Node(node1), elem.GetAsBody.Elementary.BodyElementaryCollection(subelem).Node(node2))
                 For i = 0 To elem.GetAsBody.Elementary.BodyElementaryCollection(SubElement).nNodes - 1
                     If i <> node1 And i <> node2 Then
-                        If elem.Node(i).z > zmax Then
+                        If elem.GetAsBody.Elementary.BodyElementaryCollection(subelem).Node(i).z > zmax Then
                             Position = CEPositionType.Up
                             Exit Sub
-                        ElseIf elem.Node(i).z < zmin Then
+                        ElseIf elem.GetAsBody.Elementary.BodyElementaryCollection(subelem).Node(i).z < zmin Then
                             Position = CEPositionType.Down
                             Exit Sub
                         End If
