@@ -369,16 +369,18 @@ Public Class EventOperations
 									p = Pier.Panels.PanelCollection(k)
 									If p.XMin = SectionXMax OrElse (SectionXMax < SectionXmin AndAlso p.XMax = SectionXmin AndAlso p.XMin <= SectionXMax) Then
 
+										Dim PanelSpringState As Integer = 0
 										Select Case p.SpringsDiagonal(0).CurrentState()
 											Case SpringState.ElasticCompression, SpringState.Unloaded, SpringState.ElasticTraction, SpringState.CoulombElastic
-												MaxSpringState = Math.Max(MaxSpringState, 0)
+												PanelSpringState = 0
 											Case SpringState.SlipCompression, SpringState.PlasticCompression, SpringState.PlasticTraction, SpringState.SlipTraction, SpringState.CoulombPlastic1, SpringState.CoulombPlastic2
-												MaxSpringState = Math.Max(MaxSpringState, 1)
+												PanelSpringState = 1
 											Case Else
-												MaxSpringState = Math.Max(MaxSpringState, 2)
+												PanelSpringState = 2
 										End Select
+										MaxSpringState = Math.Max(MaxSpringState, PanelSpringState)
 
-										If MaxSpringState > 0 Then
+										If PanelSpringState > 0 Then
 											SectionXmin = UtilBase.Max(SectionXmin, p.XMax)
 											If Single.IsPositiveInfinity(SectionYmin) Then
 												SectionYmin = p.YMax
