@@ -38,11 +38,13 @@ Public Class EventsComparer
         'Se è sati impostati i marcatori jolly per troncare l'analisi non si entra nella politica di ordinabilità, 
         'tornando che l'elemento con marcatore è il minore risulta che 
         If lvx.Tag Is Nothing Then
+            If lvy.Tag Is Nothing Then Return 0
             Return -1
         ElseIf lvy.Tag Is Nothing Then
             Return 1
         Else
             If Not lvx.Tag Is Nothing AndAlso TypeOf lvx.Tag Is LimitState Then
+                If TypeOf lvy.Tag Is LimitState Then Return 0
                 Return 1
             End If
             If Not lvy.Tag Is Nothing AndAlso TypeOf lvy.Tag Is LimitState Then
@@ -57,13 +59,14 @@ Public Class EventsComparer
             If lvs2 Is Nothing And Not lvs1 Is Nothing Then Return 1
             If lvs2 Is Nothing And lvs1 Is Nothing Then Return 0
 
-            ' The first definition in the list that matches either step decides the order, so
-            ' equal definitions give -1. If the model is Nothing or neither definition is
+            ' The first definition in the list that matches either step decides the order, and
+            ' equal definitions give 0. If the model is Nothing or neither definition is
             ' found, the result is 0.
             Dim mM As Model = lvs1.LimitState.LSD.model
             If Not mM Is Nothing Then
                 For i = 0 To mM.Regulations.RegulationCollection(mM.CurrentRegulation).LimitStateDefinitions.Count - 1
                     If mM.Regulations.RegulationCollection(mM.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(i) Is lvs1.LimitState.LSD Then
+                        If lvs1.LimitState.LSD Is lvs2.LimitState.LSD Then Return 0
                         Return -1
                     ElseIf mM.Regulations.RegulationCollection(mM.CurrentRegulation).LimitStateDefinitions.LimitStateDefinitionCollection(i) Is lvs2.LimitState.LSD Then
                         Return 1
