@@ -271,7 +271,7 @@ Public Class ExPictureBox
                                 Obj.AddTempSnapPoints(newdirl)
                                 'in this case this is an imprecise case, may be improved.
                                 Dim NewLineNormal = New TDBDirectionLine(newdirl)
-                                Obj.DirectionLines.Add(New TDBDirectionLine(NewLineNormal), False)
+                                Obj.DirectionLines.Add(NewLineNormal, False)
                                 Obj.AddTempSnapPoints(NewLineNormal)
                             End If
                         End If
@@ -358,7 +358,7 @@ ClickOnButtonMangiaPunto:
                             If Obj.HighlightedSnapPoint IsNot Nothing AndAlso Obj.HighlightedSnapPoint.Type = TDBSnapPoint.SnapPointTypes.RefVertex Then
                                 Obj.SelectedPoints.Toggle(Obj.HighlightedSnapPoint)
                                 If e.Button = MouseButtons.Right Then
-                                    If Not Obj.HighlightedSnapPoint.Selected Then Obj.SnapPoints.Toggle(Obj.HighlightedSnapPoint)
+                                    If Not Obj.HighlightedSnapPoint.Selected Then Obj.SelectedPoints.Toggle(Obj.HighlightedSnapPoint)
                                 End If
                             End If
                         End If
