@@ -199,13 +199,13 @@ Public Class FLArea
                                 End If
                             End If
                         End If
-                    ' Quasi-permanent: Own, PermanentStructural and PermanentNonStructuralCD take
+                    ' Quasi-permanent: permanent specs take
                     ' 1. Every other item, untyped ones included, takes Psi2.
                     Case LoadCombination.CombinationTypeEnum.SLEQuasiPermanente
                         If AreaItem.Type Is Nothing Then
                             gamma = Psi2
                         Else
-                            If AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.Own Or AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.PermanentStructural Or AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.PermanentNonStructuralCD Then
+                            If AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.Own Or AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.PermanentStructural Or AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.PermanentNonStructuralCD Or AreaItem.Type.Spec = LoadItemType.ItemSpecEnum.PermanentNonStructural Then
                                 gamma = 1.0
                             Else
                                 gamma = Psi2
