@@ -255,7 +255,7 @@ Public Class FLAreaItem
         For i = 0 To model.Regulations.Count - 1
             RegulationChangeTypes(i) = PF.RegulationChangeTypes(i)
         Next
-        Type = PF.Type
+        Type_ = PF.Type
     End Sub
 
     ''' <summary>
