@@ -91,6 +91,7 @@ Public Class FUElastoPlastic
             End Select
             itemCode = BinRead.GetCode(nfile)
         Loop
+        Return itemCode
     End Function
 
 End Class
