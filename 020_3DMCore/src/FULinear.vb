@@ -50,6 +50,7 @@ Public Class FULinear
         Else
             Error 200
         End If
+        Return itemCode
     End Function
 
 End Class
