@@ -104,11 +104,25 @@ Public Class FiberMaterial
     End Sub
 
     ''' <summary>
-    ''' PF must be a SteelMaterial, or CType throws InvalidCastException. Gamma goes through its
+    ''' PF must be a FiberMaterial or a SteelMaterial, or CType throws InvalidCastException. Gamma goes through its
     ''' setter, so a non-positive source value shows a message and the current value is kept.
     ''' </summary>
     Public Overrides Sub CopyFrom(ByVal PF As PastableFormat)
         MyBase.CopyFrom(PF)
+        If TypeOf PF Is FiberMaterial Then
+            Dim FM As FiberMaterial = CType(PF, FiberMaterial)
+            NewMaterial = FM.NewMaterial
+            Gamma = FM.Gamma
+            KnowledgeLevel = FM.KnowledgeLevel
+            ConfidenceFactor = FM.ConfidenceFactor
+            fyk = FM.fyk
+            fy = FM.fy
+            epsu = FM.epsu
+            Regulation = FM.Regulation
+            SteelType = FM.SteelType
+            AxialBending = FM.AxialBending
+            Exit Sub
+        End If
         NewMaterial = CType(PF, SteelMaterial).NewMaterial
         Gamma = CType(PF, SteelMaterial).Gamma
         KnowledgeLevel = CType(PF, SteelMaterial).KnowledgeLevel
