@@ -1022,7 +1022,7 @@ Public Class FibersTemplate
                 Case BFILE_N
                     n = BinRead.GetSingle(nfile)
                 Case BFILE_UWRAPPING
-                    UWrapping = If(BinRead.GetSingle(nfile) = 0, False, True)
+                    UWrapping = BinRead.GetBoolean(nfile)
                 Case BFILE_VRD_F2
                     Vrd_f2 = BinRead.GetSingle(nfile)
                 Case BFILE_VRD_F3
@@ -1446,6 +1446,7 @@ Public Class FibersTemplate
             gr.DrawPolygon(pen, fc)
             ' The sheet branch returns here, so the step dimension lines below are drawn only for
             ' strips.
+            DisposeAll(textFont, brick, carbon, vetro, forWidt, forHeig, myPen1, myPenFiber1)
             Exit Sub
         Else ' è una strip
             gr.FillPolygon(Brushes.SlateGray, New Point() {
@@ -1536,6 +1537,7 @@ Public Class FibersTemplate
         FiberDimensionLineV.SetPoints(-pw / 3 - 2, -h + 7, pw / 3 - 2, -h + 7)
         FiberDimensionLineV.Draw(gr, pen_dim, 0, 0)
         gr.DrawString(UtilBase.FormatStd(step_v, 2, False, False) & " cm", textFont, Brushes.Black, 0, -h + 5, BaseMain.sfCenter)
+        DisposeAll(textFont, brick, carbon, vetro, forWidt, forHeig, myPen1, myPenFiber1)
 
     End Sub
     'texture to be sent in the CAM section
@@ -1581,7 +1583,13 @@ Public Class FibersTemplate
             gr.FillRectangle(forWidt, -w + pw / 20, -7 * ph / 18 + 2, 1.5F * pw / 50, ph / 9)
             gr.FillRectangle(brick, w, h, pw / 2, ph)
         End If
+        DisposeAll(brick, forWidt)
 
+    End Sub
+    Private Shared Sub DisposeAll(ParamArray items() As IDisposable)
+        For Each d As IDisposable In items
+            If d IsNot Nothing Then d.Dispose()
+        Next
     End Sub
     ''' <summary>
     ''' The parameter shadows the FiberType field, so the name returned is for the argument and not
