@@ -261,18 +261,18 @@ Public Class FloorLoad
         If NWallType = 151 Then
             Element = Nothing
             Elementary = Nothing
-            If NBody < 0 Then
-                ShowMsg(Language.GetFromDictionary("FloorLoad", "FloorLoad_Msg001"), MsgBoxStyle.Exclamation, _
-                        Language.GetFromDictionary("FloorLoad", "FloorLoad_Msg002") & Str(model.Elements.Walls.WallCollection(NWall).Elements.CBodies.CompoundBodyCollection(NCodeType).Id))
-                ' A negative body index falls back to the first simple body of that compound body.
-                NBody = 0
-            End If
             ' When the compound body index or the body index is out of range, the warning is shown
             ' and the load is left with both SimpleBody and Element set to Nothing.
             If NCodeType >= model.Elements.Walls.WallCollection(NWall).Elements.CBodies.Count Then
                 ShowMsg(Language.GetFromDictionary("FloorLoad", "FloorLoad_Msg003"), MsgBoxStyle.Exclamation, "3DMacro")
                 SimpleBody = Nothing
                 Exit Sub
+            End If
+            If NBody < 0 Then
+                ShowMsg(Language.GetFromDictionary("FloorLoad", "FloorLoad_Msg001"), MsgBoxStyle.Exclamation, _
+                        Language.GetFromDictionary("FloorLoad", "FloorLoad_Msg002") & Str(model.Elements.Walls.WallCollection(NWall).Elements.CBodies.CompoundBodyCollection(NCodeType).Id))
+                ' A negative body index falls back to the first simple body of that compound body.
+                NBody = 0
             End If
             If NBody >= model.Elements.Walls.WallCollection(NWall).Elements.CBodies.CompoundBodyCollection(NCodeType).Elements.Count Then
                 ShowMsg(Language.GetFromDictionary("FloorLoad", "FloorLoad_Msg004"), MsgBoxStyle.Exclamation, _
@@ -453,6 +453,7 @@ Public Class FloorLoadCollection
         For j = 0 To n - 1
             load = New FloorLoad(OwnerCombo, OwnerCombo.model)
             load.inSerialize(nfile)
+            If load.SimpleBody Is Nothing AndAlso load.Element Is Nothing Then Continue For
             Me.Add(load)
             ' The tree node is named after the wall body when the load has no simple body, and
             ' after the simple body otherwise.
