@@ -87,7 +87,7 @@ Public Class FloorTemplate
     ''' Gives a string info about the floor template, formatted taking into account of the unit of measure of the model
     ''' </summary>
     Public Overrides Function GetSummary() As String
-        Return lang3dm.Language.GetFromDictionary("FloorTemplate", "FloorTemplate_Msg002") & Section.Name & lang3dm.Language.GetFromDictionary("FloorTemplate", "FloorTemplate_Msg003") & UnitsCore.DimensionalValue(OwnWeight, DimensionalFiguresLibrary.dfForcePerSurface, Model.CurrentUnits)
+        Return lang3dm.Language.GetFromDictionary("FloorTemplate", "FloorTemplate_Msg002") & Section.Name & lang3dm.Language.GetFromDictionary("FloorTemplate", "FloorTemplate_Msg003") & UnitsCore.DimensionalValue(GetOwnWeight(), DimensionalFiguresLibrary.dfForcePerSurface, Model.CurrentUnits)
     End Function
 
     ''' <summary>
