@@ -274,10 +274,11 @@ Public Class FloorTexture
     '''Copia letteralmente il level s al level corrente.
     '''</summary>
     Sub CopyFrom(ByVal s As FloorTexture)
-        ' CustomEdgeQuota is not copied, so the target keeps its own shares. Element, Elementary
+        ' CustomEdgeQuota gets its own copy of the shares. Element, Elementary
         ' and Parent become shared references, while Direction gets its own instance, so Rotate on
         ' one leaves the other alone.
         Me.Color = s.Color
+        Me.CustomEdgeQuota = CType(s.CustomEdgeQuota.Clone(), Single())
         Me.Direction = New Vector3F(s.Direction)
         Me.Element = s.Element
         Me.Elementary = s.Elementary
