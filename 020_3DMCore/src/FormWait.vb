@@ -1,4 +1,5 @@
 Imports System.Threading
+Imports System.Collections.Generic
 
 ''' <summary>
 ''' State shared between the caller's thread and the wait-form thread. One frmWait is reused for
@@ -10,6 +11,7 @@ Public Module FormWait
 	Public FormWaitThread As Thread
 	Public MyParentForm As Form
 	Public PrevParentForm As Form
+	Private ParentFormStack As New Stack(Of Form)
 	Public StopFrmWait As Boolean
 	Public App As Boolean
 	Public suspendHide As Boolean = False
@@ -18,10 +20,11 @@ Public Module FormWait
 		' Nothing is shown when IgnoreFrmWait is set or when running on Mac.
 		If Not (IgnoreFrmWait OrElse BaseLyr.BaseMain.Mac) Then
 			App = Application_
-			' Nested call: the visible form is reused with the new title, and only one previous
-			' parent form is remembered.
+			' Nested call: the visible form is reused with the new title, and earlier parent
+			' forms are kept on a stack.
 			If frmWaitSettings.Count > 0 Then
 				' parent form stack
+				ParentFormStack.Push(PrevParentForm)
 				PrevParentForm = MyParentForm
 				MyParentForm = ParentForm_
 				MyParentForm.Enabled = False
@@ -35,7 +38,11 @@ Public Module FormWait
 				' First call: the form is created and shown on its own thread, which pumps
 				' messages until StopFrmWait is set.
 				FormWaitThread = New Thread(AddressOf form_wait)
+				StopFrmWait = False
 				FormWaitThread.Start(New Object() {frmWaitSettings.Count, Title, ProgressMax, Animated})
+				While frmWaitSettings.Count = 0 AndAlso FormWaitThread.IsAlive
+					Application.DoEvents()
+				End While
 			End If
 			While frmWait Is Nothing
 				Application.DoEvents()
@@ -61,7 +68,7 @@ Public Module FormWait
 			If MyParentForm IsNot Nothing Then
 				MyParentForm.Enabled = True
 				MyParentForm = PrevParentForm
-				PrevParentForm = Nothing
+				PrevParentForm = If(ParentFormStack.Count > 0, ParentFormStack.Pop(), Nothing)
 			End If
 		Else
 			' Last level: this signals the wait thread's loop to end and re-enables both parents
@@ -91,7 +98,6 @@ Public Module FormWait
 		End If
 		frmWait.SetForm(MyParentForm, frmWaitSettings.Count, Title, ProgressMax, Nothing, animated)
 		frmWaitSettings.Add(New frmWaitSettings(frmWait))
-		StopFrmWait = False
 		Try
 			ivk_show_form_wait()
 			While Not StopFrmWait
