@@ -75,8 +75,8 @@ Public Class FoundationTemplate
         SoilType = SoilTypeEnum.LinearElastic
         SoilK = 0.05
 
-        ' Section stays Nothing when the model has no frame sections yet. Serialize reads
-        ' Section.Index and so needs one set.
+        ' Section stays Nothing when the model has no frame sections yet. Serialize writes
+        ' Section.Index only when one is set.
         If Model.Elements.FrameSections.Count = 0 Then
             Section = Nothing
         Else
@@ -101,9 +101,9 @@ Public Class FoundationTemplate
             If FoundationShape = FoundationShapeEnum.Line Then
                 ' Str always formats SoilK with a period as the decimal separator, whatever the
                 ' culture.
-                Return Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg002") & GetSection.Name & Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg003") & Trim(Str(SoilK)) & " kN/cm3"
+                Return Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg002") & If(GetSection() Is Nothing, "", GetSection().Name) & Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg003") & Trim(Str(SoilK)) & " kN/cm3"
             Else
-                Return Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg004") & GetSection.Name & Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg005") & Trim(Str(SoilK)) & " kN/cm3"
+                Return Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg004") & If(GetSection() Is Nothing, "", GetSection().Name) & Language.GetFromDictionary("FoundationTemplate", "FoundationTemplate_Msg005") & Trim(Str(SoilK)) & " kN/cm3"
             End If
         Else
             If FoundationShape = FoundationShapeEnum.Line Then
@@ -126,7 +126,7 @@ Public Class FoundationTemplate
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_FOUNDATIONSHAPE, FoundationShape)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SOILTYPE, SoilType)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SOILK, SoilK)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SECTIONARCHIVE, Section.Index)
+        If Section IsNot Nothing Then BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SECTIONARCHIVE, Section.Index)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SUBFOUNDATIONEXTRAWIDTH, SubFoundationExtraWidth)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SUBFOUNDATIONWIDTH, SubFoundationWidth)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SUBFOUNDATIONLENGTH, SubFoundationLength)
