@@ -231,9 +231,8 @@ Partial Public Class Frame
             DataFileAssign(buffer, "Section", strSec, False)
             DataFileAssign(buffer, "Asc", 1.0F)
             DataFileBracketClose(buffer)
-            ' Exit Function leaves the result at its default False, even though the block has
-            ' already been written.
-            Exit Function
+            ' The single block covers the whole frame, so the function succeeds here.
+            Return True
         End If
 
         'Abscissa of mesh frame in Frame reference (0 - L)
