@@ -62,8 +62,6 @@ Partial Public Class Frame
             SectionPointZmax(s) = New BaseLyr.Vector3F()
             SectionPointZmin(s) = New BaseLyr.Vector3F()
         Next
-        Dim D0 As New Vector3F(Node(0).GetAsVector3F(), Node(1).GetAsVector3F())
-        D0.Normalize()
 
 
         Dim xRot(3) As Single
@@ -93,6 +91,8 @@ Partial Public Class Frame
             DGN(0) = Me.Node(0)
             DGN(1) = Me.Node(1)
         End If
+        Dim D0 As New Vector3F(Node(0).GetAsVector3F(), Node(1).GetAsVector3F())
+        D0.Normalize()
 
 
         ' pSegi gets one start point per segment plus the closing end point, so it needs at most
