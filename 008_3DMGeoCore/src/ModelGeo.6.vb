@@ -781,8 +781,9 @@ Partial Public Class ModelGeo
         Dim nStrato As Integer = -1
 
         For Each Strato As Strato In Stratigrafia.Strati
-            rH = Math.Max(Strato.Hsup, D) 'quota superiore dello strato, è il maggior valore tra quella dello strato e la quota di imposta
-            rEE = Strato.Hinf   'quota inferiore dello strato
+            ' Both depths are measured from the footing base, as in CedimentoEdometrico.
+            rH = Math.Max(Strato.Hsup, D) - D 'quota superiore dello strato, è il maggior valore tra quella dello strato e la quota di imposta
+            rEE = Strato.Hinf - D   'quota inferiore dello strato
 
             Dim R0 As Single
             Dim Rc As Single
@@ -793,7 +794,7 @@ Partial Public Class ModelGeo
             Rc = Strato.Terreno.PSCedConsolidamento
 
             ' rH < rEE drops layers wholly above D and also those ending exactly at D, since rH =
-            ' D = rEE there.
+            ' rEE = 0 there.
             If rH < rEE Then 'esclude dal calcolo gli strati sopra la quota di imposta
 
                 ' Same rule as the oedometric method: a zero Eed below the foundation returns 0
