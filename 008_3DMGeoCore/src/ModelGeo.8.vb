@@ -180,8 +180,8 @@ Partial Public Class ModelGeo
         Dim m1 As Single = 0.3
         Dim m2 As Single = 0.2
         ' Times below 3 are clamped so the log term is never negative; Time = 30 gives 1.3 + 0.2 *
-        ' ln 10 ≈ 1.76.
-        C3 = 1 + m1 + (m2 * Math.Log(Math.Max(Time, 3) / 3))
+        ' log10 10 = 1.5.
+        C3 = 1 + m1 + (m2 * Math.Log10(Math.Max(Time, 3) / 3))
         rE.C3 = C3
         ' Net pressure is q minus two thirds of the vertical stress at foundation level.
         Cedimento = C1 * C2 * C3 * ((q - ((2 / 3) * _q)) * ((B / 100) ^ 0.7) * Ic)
