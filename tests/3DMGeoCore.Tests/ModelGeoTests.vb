@@ -79,4 +79,18 @@ Public Class ModelGeoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DrainedBearingCapacityWithoutFrictionKeepsTheOverburden()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            Dim g As New ModelGeo(m, True)
+            Dim t As Terreno = g.Terreni(0)
+            Dim r As ReportSLUgeoA = Nothing
+            ' phi 0: Nq = 1, Nc = pi + 2 and Ng = 0, so the same load as the undrained formula.
+            Dim qlim As Single = Carico(g, True, 0.005F, 0, 200, 100, r)
+            Assert.Equal(1.0F, r.Nq)
+            Assert.Equal(0.005 * (Math.PI + 2) + t.Gamma * 100, qlim, 5)
+        End Using
+    End Sub
+
 End Class
