@@ -93,4 +93,43 @@ Public Class ModelGeoTests
         End Using
     End Sub
 
+    ' A stratigraphy of g whose layer i of soil s(i) runs from top(i) to top(i + 1) (cm).
+    Private Shared Function Profilo(g As ModelGeo, top As Single(), s As Terreno()) As Stratigrafia
+        Dim p As New Stratigrafia("S", g.model, g)
+        p.Strati.Clear()
+        For i As Integer = 0 To s.Length - 1
+            p.Strati.Add(New Strato("", g.model, g) With {.Terreno = s(i), .Hsup = top(i), .Hinf = top(i + 1)})
+        Next
+        Return p
+    End Function
+
+    ' Under a footing 1 m deep the soil counts from the footing base: the homogenised soil of the
+    ' bearing check is taken from D to D + Hsignificativa, and the settlements are those of a
+    ' footing at ground level on the same soil below the base.
+    <Fact>
+    Public Sub TheSoilBelowAFootingCountsFromItsBase()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            Dim g As New ModelGeo(m, True)
+            Dim t1 As Terreno = g.Terreni(0)
+            Dim t2 As New Terreno("T2", m, g) With {.Phi = 20}
+            Dim t3 As New Terreno("T3", m, g) With {.Phi = 10}
+            t1.Phi = 30
+            ' 1.5 m at 20 degrees and 0.5 m at 10 degrees between 1 and 3 m.
+            Assert.Equal(17.5, g.TerrenoVerificaSLU(Profilo(g, {0, 100, 250, 400}, {t1, t2, t3}), 100, 200).Phi, 4)
+
+            t1.Eed = 0.5F : t1.PSCedIniziale = 0.4F : t1.PSCedConsolidamento = 0.6F
+            Dim deep As Stratigrafia = Profilo(g, {0, 1000}, {t1})
+            Dim flat As Stratigrafia = Profilo(g, {0, 900}, {t1})
+            Dim w1 As Single = g.CedimentoEdometrico(200, 500, 100, 50000, 0, deep, 0, 0, New ReportSLE("", m, g))
+            Dim w0 As Single = g.CedimentoEdometrico(200, 500, 0, 50000, 0, flat, 0, 0, New ReportSLE("", m, g))
+            Assert.True(w0 > 0)
+            Assert.Equal(1.0, w1 / w0, 4)
+            w1 = g.CedimentoPadfieldSharrock(200, 500, 100, 50000, 0, deep, 0, 0, New ReportSLE("", m, g))
+            w0 = g.CedimentoPadfieldSharrock(200, 500, 0, 50000, 0, flat, 0, 0, New ReportSLE("", m, g))
+            Assert.True(w0 > 0)
+            Assert.Equal(1.0, w1 / w0, 4)
+        End Using
+    End Sub
+
 End Class
