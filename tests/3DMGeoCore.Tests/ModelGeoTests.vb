@@ -132,4 +132,23 @@ Public Class ModelGeoTests
         End Using
     End Sub
 
+    ' The time factors of the settlements grow by 0.2 per log cycle (base 10) of the time in
+    ' years: Schmertmann from 0.1 years, Burland and Burbidge from 3 years.
+    <Fact>
+    Public Sub TheSettlementTimeFactorsGrowPerTenfoldTime()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            Dim g As New ModelGeo(m, True)
+            Dim t As Terreno = g.Terreni(0)
+            t.E = 1 : t.Nspt = 10
+            Dim s As Stratigrafia = Profilo(g, {0, 1000}, {t})
+            Dim r As New ReportSLE("", m, g)
+            g.CedimentoSchmertmann(s, 200, 500, 100, 50000, 1, r)
+            Assert.Equal(1.2, r.C2, 5)
+            r = New ReportSLE("", m, g)
+            g.CedimentoBurlandBurbidge(s, 200, 500, 100, 50000, 30, r)
+            Assert.Equal(1.5, r.C3, 5)
+        End Using
+    End Sub
+
 End Class
