@@ -40,12 +40,9 @@ Public Class frmEventsLogMini
         ListView1.Items.Clear()
         If aus Is Nothing Then Exit Sub
         ToolStripLabel1.Text = aus.Name
-        Dim start_step As Integer = 0
-        If aus.ForceAnalysis IsNot Nothing Then
-            AddEvents(aus.ForceAnalysis, 0)
-            start_step = aus.ForceAnalysis.nStep
-        End If
-        If aus.DisplacementAnalysis IsNot Nothing Then AddEvents(aus.DisplacementAnalysis, start_step)
+        ' The push keeps one event list for both analyses, the displacement steps already
+        ' following on the force ones, so it is listed once.
+        If aus.ForceAnalysis IsNot Nothing Then AddEvents(aus.ForceAnalysis, 0)
         For Each c As ColumnHeader In ListView1.Columns
             c.Width = -2
         Next
