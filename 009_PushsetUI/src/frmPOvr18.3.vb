@@ -193,9 +193,11 @@ Partial Public Class frmPOvr18
         For Each ic As ListViewItem In lwLimitStateDefinitions.SelectedItems
             ld = ic.Tag
             Dim fraction As Single
-            ' Val reads the leading number and gives 0 for an empty or cancelled input. For
-            ' example, "80" gives a fraction of 0.8.
-            fraction = Val(InputBox(Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg015") & ld.Name & " (%)", "3DMacro", "100")) / 100
+            ' Val reads the leading number: "80" gives a fraction of 0.8. An empty or cancelled
+            ' input adds no limit state.
+            Dim answer As String = InputBox(Language.GetFromDictionary("frmPOvr", "frmPOvr_Msg015") & ld.Name & " (%)", "3DMacro", "100")
+            If answer = "" Then Continue For
+            fraction = Val(answer) / 100
             CurrentPushSet.AddLimitState(ld, fraction, False)
         Next
         NTULimitStates = True
