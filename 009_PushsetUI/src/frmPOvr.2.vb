@@ -531,6 +531,7 @@ Next2:
   Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
 
     LimitStateToolStripMenuItem.Items.Clear()
+    If CurrentPushSet.LimitStates Is Nothing Then Exit Sub
     For Each l As LimitState In CurrentPushSet.LimitStates
       LimitStateToolStripMenuItem.Items.Add(l.Name)
     Next
