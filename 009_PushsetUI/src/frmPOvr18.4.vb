@@ -307,6 +307,7 @@ Partial Public Class frmPOvr18
         ' Only a confirmed dialog refreshes the estimate; the regulation label is refreshed either
         ' way.
         If Not fms.UserCancel Then UpdateEstimation()
+        fms.Dispose()
         Me.CurrentCodeToolSL.Text = Language.GetFromDictionary("frmVulnerability", "ToolStripStatusLabel3", "Text", "Controls") & " " & Me.model.Regulations(Me.model.CurrentRegulation).ShortName
     End Sub
 
