@@ -93,4 +93,44 @@ Public Class PushsetJobTests
         frm.Dispose()
     End Sub
 
+    ' A model of the vulnerability program with one pushover analysis (force then displacement
+    ' part, 10 and 5 steps) that has been run; its events are loaded on one step axis, the
+    ' displacement ones after the force steps (as _3DOutFile reads them).
+    Private Shared Function RunPush(m As Model) As AUStatic
+        m.Elements = New ModelElementManager(m)
+        Dim aus As New AUStatic(m, "Push")
+        aus.SetType(Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
+        aus.ForceAnalysis = New StaticAnalysis("__f__Push", m) With {.ParentPush = aus, .nStep = 10}
+        aus.DisplacementAnalysis = New StaticAnalysis("__d__Push", m) With {.ParentPush = aus, .nStep = 5}
+        aus.CurrentState = Analysis.anExec
+        m.Elements.AUStatics.Add(aus)
+        Return aus
+    End Function
+
+    ' The event log lists, at each step, the events of that step once: not again 10 steps later.
+    <Fact>
+    Public Sub TheEventLogListsEachEventOfAPushAtItsOwnStepOnce()
+        Start()
+        Dim m As New Model(New Form)
+        Dim aus As AUStatic = RunPush(m)
+        aus.Events.Events.Add(New EventRecord(3, EventRecord.EventTypeEnum.General_Lability, Nothing, 0))
+        aus.Events.Events.Add(New EventRecord(12, EventRecord.EventTypeEnum.General_Lability, Nothing, 0))
+        Dim frm As New frmEventLog
+        Assert.True(frm.Prepare(m, New FormsVulnerability(Nothing, m, Nothing), aus))
+        Dim listed = Function(stp As Integer)
+                         Ctl(Of cEventSequencer)(frm, "CEventSequencer1").GetCAnalysisBar1.CurrentStep = stp
+                         frm.RefreshEvents()
+                         Return Ctl(Of ListView)(frm, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Tag).OfType(Of EventRecord).Select(Function(e) e.Step_).ToArray()
+                     End Function
+        Assert.Equal({3}, listed(3))
+        Assert.Equal({12}, listed(12))
+        Assert.Empty(listed(13))
+        frm.Dispose()
+        ' The small log lists them once too, each at its step counted from 1.
+        Dim mini As New frmEventsLogMini
+        mini.Prepare(m, Nothing, aus, Nothing)
+        Assert.Equal({"4", "13"}, Ctl(Of ListView)(mini, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+        mini.Dispose()
+    End Sub
+
 End Class
