@@ -133,4 +133,30 @@ Public Class PushsetJobTests
         mini.Dispose()
     End Sub
 
+    ' A weight typed in the weights window with a decimal comma is read as the number meant, and
+    ' one written with a point (as the window shows weights) too, whatever the culture.
+    <Fact>
+    Public Sub AWeightTypedWithADecimalCommaOrPointIsTheNumberMeant()
+        Start()
+        Dim m As New Model(New Form)
+        Dim aus As AUStatic = RunPush(m)
+        Dim frm As New frmWeight
+        frm.Prepare(m)
+        frm.Show()
+        Dim cell As DataGridViewCell = Ctl(Of DataGridView)(frm, "DataGridView1").Item(3, 0)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            For Each c As String In {"en-US", "it-IT"}
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(c)
+                cell.Value = "12,5"
+                Assert.Equal(12.5F, aus.Weight)
+                cell.Value = "1234.5"
+                Assert.Equal(1234.5F, aus.Weight)
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        frm.Dispose()
+    End Sub
+
 End Class
