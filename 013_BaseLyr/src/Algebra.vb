@@ -143,9 +143,9 @@ Public Module Algebra
                     na = InStrRev(expr, "(", ch - 1) ' find open bracket 
                     x = evaluate_chunk(Mid(expr, na + 1, ch - na - 1)) ' calc expr. 
                     If x < 0 And na > 1 AndAlso Mid(expr, na - 1, 1) = "-" Then
-                        expr = Left(expr, na - 2) & Trim(Str(-x)) & Mid(expr, ch + 1)
+                        expr = Left(expr, na - 2) & Replace(Trim(Str(-x)), "E+", "E") & Mid(expr, ch + 1)
                     Else
-                        expr = Left(expr, na - 1) & Trim(Str(x)) & Mid(expr, ch + 1)
+                        expr = Left(expr, na - 1) & Replace(Trim(Str(x)), "E+", "E") & Mid(expr, ch + 1)
                     End If
                 End If
             Loop
@@ -177,7 +177,7 @@ Public Module Algebra
             If ch = 0 Then Exit Do ' no more powers
             FindOperands(expr, ch, L, R, P1, P2)
             x = L ^ R ' do calc by separating operands 
-            expr = Left(expr, P1 - 1) & Trim(Str(x)) & Mid(expr, P2 + 1) ' put answer back in main input 
+            expr = Left(expr, P1 - 1) & Replace(Trim(Str(x)), "E+", "E") & Mid(expr, P2 + 1) ' put answer back in main input 
 
         Loop ' looks for another power
 
