@@ -48,7 +48,9 @@ Public Class ColorMapPlot
         dy = (y1 - y0) / nY
         For i = 0 To nX - 1
             For j = 0 To nY - 1
-                gr.FillRectangle(ColorScale.Brush(data(i, j)), x0 + dx * i, y0 + dy * j, dx, dy)
+                Using cellBrush As SolidBrush = ColorScale.Brush(data(i, j))
+                    gr.FillRectangle(cellBrush, x0 + dx * i, y0 + dy * j, dx, dy)
+                End Using
             Next
         Next
     End Sub
