@@ -531,8 +531,10 @@ Public Class cGraph
             For i As Integer = 0 To Texts.Count - 1
                 Dim t As cGraphText = Texts(i)
                 Dim sf As StringFormat = If(t.StringFormat, BaseMain.sfLeftCenter)
-                g.DrawString(t.Text, f, GetBrush(CType(t.BrushIndex, cGraphColor), True),
-                             Area.VX(t.PositionX) + t.PositionXNoScale, Area.VY(t.PositionY) - t.PositionYNoScale, sf)
+                Using textBrush As Brush = GetBrush(CType(t.BrushIndex, cGraphColor), True)
+                    g.DrawString(t.Text, f, textBrush,
+                                 Area.VX(t.PositionX) + t.PositionXNoScale, Area.VY(t.PositionY) - t.PositionYNoScale, sf)
+                End Using
             Next
             If ShowCurrentPoint AndAlso CurrentIndex >= 0 Then
                 Dim px As Single = Area.VX(XCurrent), py As Single = Area.VY(YCurrent)
