@@ -270,7 +270,7 @@ Public Class ModelOperations
 
         If d < Toll AndAlso d > -Toll Then
             If coseno_di_teta > 0 AndAlso m <= m0 Then
-                np = n1.Summed(n2.Subtracted(n1).MultiplyBy(m * coseno_di_teta))
+                np = n1.Summed(n2.Subtracted(n1).MultiplyBy(m * coseno_di_teta / m0))
                 Return 1
             End If
             Return -1
