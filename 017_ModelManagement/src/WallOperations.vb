@@ -161,6 +161,7 @@ Public Class WallOperations
         End If
         gr.Transform = Mat
         fnt.Dispose()
+        pn.Dispose()
     End Sub
     Public Shared Sub SetAllWallIsToUpdate(model As Model, Optional update As Boolean = True)
         For Each w As Wall In model.Elements.Walls
