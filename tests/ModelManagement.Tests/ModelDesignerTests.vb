@@ -69,4 +69,21 @@ Public Class ModelDesignerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AColumnWhereTwoWallsCrossSplitsEachWallOnce()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            ' Each wall has a second line, so cutting its first one leaves it in the model.
+            Assert.True(DrawLine(m, New TDBPoint(0, 0), New TDBPoint(400, 0)))
+            Assert.True(DrawLine(m, New TDBPoint(400, 0), New TDBPoint(700, 0)))
+            Assert.True(DrawLine(m, New TDBPoint(200, -200), New TDBPoint(200, 200)))
+            Assert.True(DrawLine(m, New TDBPoint(200, 200), New TDBPoint(200, 500)))
+            Assert.Equal(3, m.Elements.Walls.Count)
+            Assert.True(GFrameOperations.CheckElementCrossing(m, New TDBPoint(200, 0), m.BaseLevel, m.Levels(0), True))
+            Assert.Equal(3, m.Elements.Walls(1).Traces.Count)
+            Assert.Equal(3, m.Elements.Walls(2).Traces.Count)
+        End Using
+    End Sub
+
 End Class
