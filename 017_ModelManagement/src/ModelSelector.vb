@@ -170,9 +170,9 @@ Public Class ModelSelector
 
                 For Each wall As Wall In model.Elements.Walls
                     For Each plo As TDBPointLoad In wall.PointLoads
-                        ' WallSelected must be set here. A load is hittable only when the selected
-                        ' wall Contains its GlobalPoint.
-                        If WallSelected.Contains(plo.GlobalPoint) AndAlso PointLoadOperations.FindElementsSelectable(plo, p, element, ScaleFactor) Then
+                        ' A load is hittable only when a wall is selected and Contains its
+                        ' GlobalPoint.
+                        If WallSelected IsNot Nothing AndAlso WallSelected.Contains(plo.GlobalPoint) AndAlso PointLoadOperations.FindElementsSelectable(plo, p, element, ScaleFactor) Then
                             _elementsSelectable.Add(element)
                             Return True
                         End If
