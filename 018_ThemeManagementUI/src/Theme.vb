@@ -111,7 +111,7 @@ Public Class Theme
     End Sub
 
     Public Sub SetAltBackground(col As Color)
-        _background = col
+        _altBackground = col
     End Sub
 
     Public Sub SetBackgroundBox(col As Color)
