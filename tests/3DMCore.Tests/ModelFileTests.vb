@@ -67,4 +67,24 @@ Public Class ModelFileTests
         End Using
     End Sub
 
+    ' An inverted T frame section with the shape's defaults (b 120, h 120, bw 50, hw 50, hf 25): each
+    ' fillet triangle's first moment about the vertical axis has the lever arm hw/2 + (b - hw)/6, so
+    ' the plastic modulus is 2 x (21875 + 16041.7 + 90000). A slab as wide as the web makes the fillet
+    ' slopes vertical; the rebar lines are still rebuilt, as the opening of a saved file does
+    ' (Section.inSerialize, then Shape.UpdateRebarSets).
+    <Fact>
+    Public Sub InvertedTSectionHasItsPlasticModulusAndRebuildsWithSlabAsWideAsWeb()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim s As New Section("T rovescia", m)
+            s.SetShape(m.Elements.SectionShapes.Cast(Of SectionShape).OfType(Of SectionShapeRevT).Single())
+            Assert.Equal(255833.3F, s.Shape.PlasticYPos(s), 0)
+
+            s.Dimensions(0) = s.Dimensions(3)
+            s.Shape.UpdateRebarSets(s, True)
+            Assert.Equal(8, s.RebarSets.Count)
+        End Using
+    End Sub
+
 End Class
