@@ -108,4 +108,15 @@ Public Class AnalysisJobTests
         Assert.Empty(Messages)
     End Sub
 
+    ' The direction the data file gives the solver ("Dir") for pushovers at an angle: the signs of the
+    ' angle's quadrant, as for 135, 225 and 315 degrees.
+    <Fact>
+    Public Sub AngledPushoverDirectionPointsIntoItsQuadrant()
+        Dim push As AUStatic = m.Elements.AUStatics.Cast(Of AUStatic).First(Function(a) a.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
+        For Each d In {(AUStatic.DirectionType.OnXPos120Deg, "-1,1,0"), (AUStatic.DirectionType.OnXPos210Deg, "-1,-1,0"), (AUStatic.DirectionType.OnXPos300Deg, "1,-1,0")}
+            push.SetDirection(d.Item1)
+            Assert.Equal(d.Item2, push.GetDirectionComponentsAsString())
+        Next
+    End Sub
+
 End Class
