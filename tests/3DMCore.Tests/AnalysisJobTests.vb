@@ -119,4 +119,15 @@ Public Class AnalysisJobTests
         Next
     End Sub
 
+    ' A time-history analysis as the dynamic form makes it with no initial condition ("0"), then edited
+    ' to start from another one: the name of its initial condition, which the form and the data file read.
+    <Fact>
+    Public Sub DynamicAnalysisGivesTheNameOfItsInitialCondition()
+        m.Elements.AddDynamicAn("D0", "0", 0, 0.01, 0, 0, 10, 0, 0, 1000, 100, 1, 1)
+        Dim d As DynamicAnalysis = m.Elements.AddDynamicAn("D1", "0", 0, 0.01, 0, 0, 10, 0, 0, 1000, 100, 1, 1)
+        Assert.Equal("0", d.GetICName())
+        d.Sett("D1", "D0", 0, 0.01, 0, 0, 10, 0, 0, 1000, 100, 1, 1)
+        Assert.Equal("D0", d.GetICName())
+    End Sub
+
 End Class
