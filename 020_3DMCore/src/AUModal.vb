@@ -961,7 +961,7 @@ Public Class AUModal
 
             ct0 = 1
 
-            If Initial.ForceAnalysis.CurrentState = AnalysisState.Empty Then
+            If Initial.ForceAnalysis Is Nothing OrElse Initial.ForceAnalysis.CurrentState = AnalysisState.Empty Then
                 ct += 1 : ExecutionState = ExecutionState + AUExecutionStateType.InitialIsMissing
             End If
         End If
