@@ -218,7 +218,9 @@ Public Class CustomToolStripRenderer
             ' above the bottom margin: height 30 and Margin.Bottom 2 give y = 30 - 10 - 2 - 1 =
             ' 17.
             If (Not e.ToolStrip.Tag Is Nothing) Then
-                e.Graphics.FillRectangle(New SolidBrush(CType(e.ToolStrip.Tag, PastableFormatBase).my_color), 0, e.Item.Height - colBarDimension - e.Item.Margin.Bottom - 1, e.Item.Width - 1, colBarDimension)
+                Using oBrushBar As New SolidBrush(CType(e.ToolStrip.Tag, PastableFormatBase).my_color)
+                    e.Graphics.FillRectangle(oBrushBar, 0, e.Item.Height - colBarDimension - e.Item.Margin.Bottom - 1, e.Item.Width - 1, colBarDimension)
+                End Using
                 e.Graphics.DrawRectangle(PenNormal, 0, e.Item.Height - colBarDimension - e.Item.Margin.Bottom - 1, e.Item.Width - 1, colBarDimension)
             End If
         Catch ex As Exception
