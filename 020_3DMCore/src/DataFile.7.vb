@@ -141,7 +141,7 @@ Partial Public Module DataFile
           Else
             If ExportWalls.Contains(le.Element.Wall) Then ToBeCalculated = True
           End If
-          If le.Element.Wall.IncludeInCalculation Then
+          If ToBeCalculated AndAlso le.Element.Wall.IncludeInCalculation Then
             ToBeCalculated = True
           Else
             ToBeCalculated = False
@@ -214,7 +214,7 @@ Partial Public Module DataFile
           Else
             If ExportWalls.Contains(le.Element.Wall) Then ToBeCalculated = True
           End If
-          If le.Element.Wall.IncludeInCalculation Then
+          If ToBeCalculated AndAlso le.Element.Wall.IncludeInCalculation Then
             ToBeCalculated = True
           Else
             ToBeCalculated = False
@@ -341,7 +341,7 @@ Partial Public Module DataFile
           Else
             If ExportWalls.Contains(le.Element.Wall) Then ToBeCalculated = True
           End If
-          If le.Element.Wall.IncludeInCalculation Then
+          If ToBeCalculated AndAlso le.Element.Wall.IncludeInCalculation Then
             ToBeCalculated = True
           Else
             ToBeCalculated = False
