@@ -82,6 +82,7 @@ Public Class DataTable
         Set(v As Single)
             If r > Rows.Count Then
                 ThemeManagementUI.ShowMessage.ShowMsg(lang3dm.Language.GetFromDictionary("DataTable", "DataTable_Msg003"), vbExclamation, "3DMacro", False, False, -1)
+                Exit Property
             ElseIf r = Rows.Count Then
                 Add()
             End If
