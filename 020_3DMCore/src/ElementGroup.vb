@@ -755,8 +755,8 @@ salta:
             RemoveFromGroup = False
             Exit Function
         End If
-        If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeRestraints Is Nothing Then MainTreeNodes.TreeNodeRestraints.Nodes(index).Remove()
-        If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeRestraints.Nodes(index).Remove()
+        If Not MainTreeNodes Is Nothing AndAlso Not MainTreeNodes.TreeNodeGRestraints Is Nothing Then MainTreeNodes.TreeNodeGRestraints.Nodes(index).Remove()
+        If Not OtherTreeNodes Is Nothing Then OtherTreeNodes.TreeNodeGRestraints.Nodes(index).Remove()
         GRestraints.Remove(index)
         RemoveFromGroup = True
 
