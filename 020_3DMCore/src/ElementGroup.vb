@@ -2199,6 +2199,7 @@ termina:
             Try
                 If insertpref Then pOut = "F"
                 ' 7 is the length of "Fascia" plus the one separator character after it.
+                If Name.IndexOf("Fascia") < 0 Then Throw New ArgumentException(Name)
                 temp = pOut & Name.Remove(0, Name.IndexOf("Fascia") + 7)
             Catch ex As Exception
                 BaseLyr.Logger.Log("Errore nell'identificazione dell'id della fascia: " & Name, DebugLevel.Error, False)
