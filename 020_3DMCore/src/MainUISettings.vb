@@ -939,7 +939,7 @@ Public Class MainUISettings
             Dim result As String
             result = My.Settings.PreferredLanguage
 
-            result = "it"
+            If String.IsNullOrEmpty(result) Then result = "it"
             CheckUpdatesAtStartup = My.Settings.CheckUpdatesAtStartup
             ShowWizardAtStartup = My.Settings.ShowWizardAtStartup
             ShowUpdateInfoAtStartup = My.Settings.ShowUpdateInfoAtStartup

@@ -3417,7 +3417,7 @@ Fine:
         If Me.StirrupSets.SectionShapeStirrupSetCollection(0).StirrupStep > minsteps Then Return False
 
         For i As Integer = 0 To Me.StirrupSets.Count - 1
-            If Me.StirrupSets.SectionShapeStirrupSetCollection(i).Diameter(i) < mindiamStirrup Then Return False
+            If Me.StirrupSets.SectionShapeStirrupSetCollection(i).Diameter(0) < mindiamStirrup Then Return False
         Next
         Return True
     End Function
