@@ -327,21 +327,20 @@ Partial Public Class frmEventLog
         End If
     End Sub
 
-    Private Sub show_evts(ByVal an As StaticAnalysis, Optional ByVal delta_step As Integer = 0)
+    Private Sub show_evts(ByVal an As StaticAnalysis)
         Dim lvi As ListViewItem
         ' Events are recorded on the push only, so an analysis outside a push has none to list.
         If an.ParentPush Is Nothing Then Exit Sub
         For Each er As EventRecord In an.ParentPush.Events.Events
             ' Only events at the sequencer's current step that pass the active filters are listed.
-            ' delta_step moves displacement steps past the force analysis steps.
-            If (er.Step_ + delta_step = CEventSequencer1.GetCAnalysisBar1.CurrentStep AndAlso FilterEvent(er)) Then
-                Dim n As Integer = er.Step_ + delta_step
+            If (er.Step_ = CEventSequencer1.GetCAnalysisBar1.CurrentStep AndAlso FilterEvent(er)) Then
+                Dim n As Integer = er.Step_
                 lvi = New ListViewItem("evt", er.GetEventImageIndex)
                 Dim pushset As PushSet = model.PostProcessor.UserPushSets.Find(an.ParentPush) 'pushset della static analysis 
                 ' -1 means no push set was found, and the Cb column then shows "--".
                 Dim cb As Single = -1
                 If pushset IsNot Nothing Then
-                    cb = pushset.GetCb(er.Step_ + delta_step)
+                    cb = pushset.GetCb(er.Step_)
                 End If
                 ListView1.Items.Add(lvi)
                 lvi.Text = er.GetTypeString 'esempio type: distance,spo:step

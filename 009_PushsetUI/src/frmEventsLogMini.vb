@@ -42,17 +42,17 @@ Public Class frmEventsLogMini
         ToolStripLabel1.Text = aus.Name
         ' The push keeps one event list for both analyses, the displacement steps already
         ' following on the force ones, so it is listed once.
-        If aus.ForceAnalysis IsNot Nothing Then AddEvents(aus.ForceAnalysis, 0)
+        If aus.ForceAnalysis IsNot Nothing Then AddEvents(aus.ForceAnalysis)
         For Each c As ColumnHeader In ListView1.Columns
             c.Width = -2
         Next
     End Sub
 
-    Private Sub AddEvents(ByVal an As StaticAnalysis, ByVal delta_step As Integer)
+    Private Sub AddEvents(ByVal an As StaticAnalysis)
         If an.ParentPush Is Nothing OrElse an.ParentPush.Events Is Nothing Then Exit Sub
         For Each er As EventRecord In an.ParentPush.Events.Events
             ' Steps are shown 1-based, as in the full log.
-            Dim lvi As ListViewItem = ListView1.Items.Add((er.Step_ + delta_step + 1).ToString)
+            Dim lvi As ListViewItem = ListView1.Items.Add((er.Step_ + 1).ToString)
             lvi.SubItems.Add(er.GetTypeString)
             If er.Element Is Nothing Then
                 lvi.SubItems.Add("-")
