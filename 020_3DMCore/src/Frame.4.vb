@@ -158,7 +158,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                 FoundationBeam_0 = True
             Else
                 If Format.FrameType <> FrameTemplate.FrameTypeEnum.Column And
-                    (Math.Abs(Node0.z - Node1.z) <= Math.Abs(Node0.x - Node1.x)) + Math.Abs(Node0.y - Node1.y) Then
+                    (Math.Abs(Node0.z - Node1.z) <= Math.Abs(Node0.x - Node1.x) + Math.Abs(Node0.y - Node1.y)) Then
                     FoundationBeam_0 = True
                 End If
             End If
@@ -424,6 +424,10 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
             p += 1
         End While
         'Plane v=0, Points 0... nregions-1
+        If AttachedDrawings IsNot Nothing Then
+            y0temp.Assign(0, Math.Cos(phizii(0)), Math.Sin(phizii(0))).ConvertDispTo(x, y, z).Normalize()
+            z0temp.Assign(0, Math.Sin(phiyii(0)), Math.Cos(phiyii(0))).ConvertDispTo(x, y, z).Normalize()
+        End If
         r = 0
         While r <= nRegions - 1
 
@@ -667,6 +671,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
 
             If ShowComputationalModel Then
 
+                nPlanePoints = 4
                 v = 0
                 While v <= nPlanePoints - 1
                     Select Case v
@@ -689,8 +694,8 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                     'scegliere
                     NormalTemp1.Assign(pii(nPoints - 1))
 
-                    NormalTemp1.Sum(y0temp.MultipliedBy(ymax))
-                    NormalTemp1.Sum(z0temp.MultipliedBy(zmax))
+                    NormalTemp1.Sum(y1temp.MultipliedBy(ymax))
+                    NormalTemp1.Sum(z1temp.MultipliedBy(zmax))
                     ypolzero(v) = NormalTemp1.x
                     zpolzero(v) = NormalTemp1.y
                     xpolzero(v) = NormalTemp1.z
@@ -722,8 +727,8 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                         'scegliere
                         NormalTemp1.Assign(pii(nPoints - 1))
 
-                        NormalTemp1.Sum(y0temp.MultipliedBy(ymax))
-                        NormalTemp1.Sum(z0temp.MultipliedBy(zmax))
+                        NormalTemp1.Sum(y1temp.MultipliedBy(ymax))
+                        NormalTemp1.Sum(z1temp.MultipliedBy(zmax))
                         NormalTemp1.z = NormalTemp1.z - deltaZBottom
 
                         ' Points are stored in reverse here, while the start cap at 483 stores
@@ -789,8 +794,8 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                         NormalTemp1.Assign(pii(nPoints - 1))
 
 
-                        NormalTemp1.Sum(y0temp.MultipliedBy(ymax))
-                        NormalTemp1.Sum(z0temp.MultipliedBy(zmax))
+                        NormalTemp1.Sum(y1temp.MultipliedBy(ymax))
+                        NormalTemp1.Sum(z1temp.MultipliedBy(zmax))
                         NormalTemp1.z = NormalTemp1.z - deltaZBottom
 
                         If Not ctx Then
