@@ -588,9 +588,8 @@ FineAree:
             'Carico distribuito lungo il paramento
             If Load Is Nothing = False Then
 
-                ' The value is the combined LoadName, so it also lists the point-loaded nodes, not
-                ' only Load.Name.
-                lst.AddItem(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg118"), LoadName, False)
+                ' The value is Load.Name only. The point-loaded nodes are listed in their own rows.
+                lst.AddItem(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg118"), Load.Name, False)
 
             Else
 
