@@ -57,7 +57,7 @@ Partial Public Class Frame
     Public Function CurrentMomentYBendingExternal(ByVal i As Integer) As Single
         If model.CurrentAn Is Nothing = True Then Return 0
         If model.CurrentAn.AnType = AnalysisType.None Then Return 0
-        If model.CurrentAn Is Nothing = True Then Return 0
+        If model.Response Is Nothing Then Return 0
         If model.CurrentAn.An Is Nothing = True Then Return 0
         If model.Response.WallResponses(Me.Wall.ModelIndex).FrameResponses(Me.WallIndex).ExternalForces(i) Is Nothing Then Return 0
 
@@ -78,7 +78,7 @@ Partial Public Class Frame
     Public Function CurrentMomentZBendingExternal(ByVal i As Integer) As Single
         If model.CurrentAn Is Nothing = True Then Return 0
         If model.CurrentAn.AnType = AnalysisType.None Then Return 0
-        If model.CurrentAn Is Nothing = True Then Return 0
+        If model.CurrentAn.An Is Nothing = True Then Return 0
         If model.Response Is Nothing Then Return 0
         If model.Response.WallResponses(Me.Wall.ModelIndex).FrameResponses(Me.WallIndex).ExternalForces(i) Is Nothing Then Return 0
 
@@ -247,7 +247,7 @@ Partial Public Class Frame
                     nInternalVertices = 0
                     DefaultShape = True
                 End If
-                If MySection.Vertices.Count < 2 Then
+                If MySection.Vertices Is Nothing OrElse MySection.Vertices.Count < 2 Then
                     nRegions = 1
                     nVertices = 4
                     nInternalVertices = 0
@@ -344,7 +344,7 @@ Partial Public Class Frame
         Do While x >= Divide_eff / 2 + seg * Divide_eff
             seg += 1
         Loop
-        xp = x - Divide_eff / 2 - seg * Divide_eff
+        xp = x - Divide_eff / 2 - (seg - 1) * Divide_eff
     End Sub
 
 #Region "sforzi interni da diagrammi" '30-06-2011 Funzioni che determinano il diagramma di taglio e momento lungo la trave
