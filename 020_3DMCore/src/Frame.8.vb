@@ -645,10 +645,10 @@ Next_Nodo:
         Dim ng As Integer
         ' A wall with ModelIndex 0 is never tested, so the result is False.
         If Not Wall.ModelIndex = 0 Then
-            nEq = 0
-            nMi = 0
-            ng = 0
             For Each fa As Panel In Wall.Elements.Panels
+                nEq = 0
+                nMi = 0
+                ng = 0
                 For code = 0 To 3
                     ' A panel corner counts as level with the node when it is within 1 in height.
                     If Math.Abs(fa.ComputationalNode(code).z - z) < 1 Then
