@@ -155,7 +155,7 @@ Partial Public Class Frame
     Public Function GetSectionNode() As Section
         Select Case PropertySource()
             Case PropertySourceType.Element
-                Return Me.Format.SectionNode
+                Return Nothing
             Case PropertySourceType.Format
                 If Me.FoundationBeam Then
                     Return Nothing
