@@ -295,7 +295,7 @@ Partial Public Class Frame
                 ' interaction one more segment is added for the two half segments. Example: Len =
                 ' 6, Divide_eff = 2 gives 3 segments, or 4 with interaction.
                 nSegment = Int(Len / Divide_eff)
-                If Format.Interaction Then nSegment += 1
+                If Format IsNot Nothing AndAlso Format.Interaction Then nSegment += 1
             Else
                 Divide(divMax)
             End If
@@ -644,7 +644,7 @@ Partial Public Class Frame
             ' Flex springs take their extent from the segment layout, so they follow the half end
             ' segments when interaction is on.
             x2 = SegEnd(index)
-            x1 = x2 - SegLen(index)
+            x1 = x2 - SegLen(index) / Len
         End If
 
         ' The points are stored as distances along the frame: fractions times Len.
