@@ -469,9 +469,8 @@ Public Class FrameCheckNodo
 
 
     Private Shared Sub RunVerificaNodo(ByVal Model As Model, ByVal Nodo As Node, ByVal aus As AUStatic, ByVal _step As Integer, ByVal LimitState As String, ByVal onlyselected As Boolean, ByVal DirIndex As Generic.List(Of Integer))
-        ' Bbeam is not reset per direction. Each direction uses the narrowest beam among its own
-        ' frames and those of the directions processed before it. With no beam it stays
-        ' Single.MaxValue.
+        ' Bbeam is reset per direction, so each direction uses the narrowest beam among its own
+        ' frames. With no beam it stays Single.MaxValue.
         Dim Bbeam As Single = Single.MaxValue
 
         'se richiesto, analizzo solo
@@ -485,6 +484,7 @@ Public Class FrameCheckNodo
                 Continue For
             End If
             'larghezza minima delle travi
+            Bbeam = Single.MaxValue
             For Each f As Frame In Nodo.listaFramesInDir(i)
                 If Not f.Column Then
                     Bbeam = Min(Bbeam, f.GetSection.GetB)
@@ -706,9 +706,9 @@ Public Class FrameCheckNodo
                 c.Sigma_jc = 0
             End If
 
-            ' SafetyRatio(False) ignores ptf, so the step search here uses the unreinforced ratio.
-            If sr_min > c.SafetyRatio(False) Then
-                sr_min = c.SafetyRatio(False)
+            ' SafetyRatio(True) includes ptf, so the step search here uses the reinforced ratio.
+            If sr_min > c.SafetyRatio(True) Then
+                sr_min = c.SafetyRatio(True)
                 c.StepMin = step0
                 ' Costruisci il nuovo check
                 ch_best = New FrameCheckNodo(c)
@@ -723,7 +723,7 @@ Public Class FrameCheckNodo
 
         Next
 
-        If ch_best IsNot Nothing AndAlso c.SafetyRatio(False) > 1 Then c = ch_best ' copy from best one until now
+        If ch_best IsNot Nothing AndAlso c.SafetyRatio(True) > 1 Then c = ch_best ' copy from best one until now
 
 
         'definizione dei checkNodo
@@ -816,7 +816,7 @@ Public Class FrameCheckNodo
                     hjc_curr = CType(s.Shape.ShearDimension(s, SectionShape.ShearDimensionEnum.dd, 2), Single)
                     hc_curr = CType(s.Shape.ShearDimension(s, SectionShape.ShearDimensionEnum.hw, 2), Single)
                     bc_curr = CType(s.Shape.ShearDimension(s, SectionShape.ShearDimensionEnum.bw, 2), Single)
-                    bj_curr = Min(Max(CType(s.Get_bw(2), Single), Bbeam), Min(s.Get_bw(2), Bbeam) + s.Get_hw(3) / 2)
+                    bj_curr = Min(Max(CType(s.Get_bw(2), Single), Bbeam), Min(s.Get_bw(2), Bbeam) + s.Get_hw(2) / 2)
                     If Not fr.model.GlobalNodeCheckWay Then lb2poss += s.GetPlasticMoment3Pos
                 End If
 
