@@ -848,9 +848,9 @@ Public Class FrameResponse
         If CType(Owner, Frame).GetInteraction() = True Then
             Dim seglen As Single = CType(Owner, Frame).SegLen(i)
             Call AddShear2Parameters(V, i)
-            ' Here the left-side value is V minus q times the segment length. With the same
-            ' numbers, V = 10, q = 2 and SegLen = 3, the value is 4.
-            Call AddShear2leftParameters(V - q * seglen, i + 1)
+            ' Here the left-side value is V plus q times the segment length. With the same
+            ' numbers, V = 10, q = 2 and SegLen = 3, the value is 16.
+            Call AddShear2leftParameters(V + q * seglen, i + 1)
         Else
             Call AddShear2Parameters(V, i)
         End If
