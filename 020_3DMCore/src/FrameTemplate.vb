@@ -103,7 +103,7 @@ Public Class FrameTemplate
             Dim txt2 As String = Language.GetFromDictionary("FrameTemplate", "FrameTemplate_Msg004")
         End If
 
-        res = Language.GetFromDictionary("FrameTemplate", "FrameTemplate_Msg005") & Me.GetSection.Name & "; " & Me.GetFrameTypeString()
+        res = Language.GetFromDictionary("FrameTemplate", "FrameTemplate_Msg005") & If(Me.GetSection Is Nothing, "", Me.GetSection.Name) & "; " & Me.GetFrameTypeString()
 
         Return res
     End Function
@@ -212,7 +212,9 @@ Public Class FrameTemplate
 
         ' The section is stored by its position in FrameSections, not by name. Reordering the
         ' sections changes which one a saved template points to.
-        Call BinaryWrite(nfile, BFILE_SECTIONARCHIVE, Section.Index)
+        If Not Section Is Nothing Then
+            Call BinaryWrite(nfile, BFILE_SECTIONARCHIVE, Section.Index)
+        End If
         ' The node section is optional. When it is absent no tag is written, and the reader keeps
         ' the value set by the constructor.
         If Not SectionNode Is Nothing Then
