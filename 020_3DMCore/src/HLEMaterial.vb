@@ -26,7 +26,7 @@ Public Class HLEMaterial
         w = 0.000007
         ni = 0.2
         ' Shear modulus from the isotropic relation G = E / (2(1 + ni)); with the defaults, 800 /
-        ' 2.4 ≈ 333.33. It is only derived here, so changing E or ni later leaves G as it was.
+        ' 2.4 ≈ 333.33. It is derived here and again on load; other changes to E or ni leave G as it was.
         G = E / (2 * (1 + ni))
     End Sub
 #End Region
@@ -68,12 +68,14 @@ Public Class HLEMaterial
             End Select
             i2 = BinRead.GetCode(nfile)
         Loop
+        G = E / (2 * (1 + ni))
     End Function
 
     Public Overrides Sub CopyFrom(ByVal PF As PastableFormat)
         MyBase.CopyFrom(PF)
         ni = CType(PF, HLEMaterial).ni
-        AxialBending = CType(PF, HLEMaterial).AxialBending
+        G = CType(PF, HLEMaterial).G
+        GenerateMaterials()
     End Sub
 
     Public Overrides Function SuitableForComposite() As Boolean
