@@ -354,8 +354,8 @@ Public Class InteractionDominium
     Dim a, b As Single
     ' lines is a state: 0 before the reachable range, 1 inside it, 2 once it has been left. Points
     ' before the range move i1 forward, and the first point after it ends the scan. Unreachable
-    ' points are stored as 0. The last NList entry is never evaluated here.
-    For i = 0 To nn - 2
+    ' points are stored as 0.
+    For i = 0 To nn - 1
       myN = NList.Data(i)
       ComputeCoefficients(myN, sign, WhichMFixed, MFixed, a, b)
       If WhichMFixed = MomentEnum.M2 Then
@@ -366,7 +366,7 @@ Public Class InteractionDominium
           ElseIf lines = 2 Then
           End If
         Else
-          If lines = 0 Then
+          If lines = 0 And i < nn - 1 Then
             i1 = i + 1
           ElseIf lines = 1 Then
             lines = 2
@@ -383,7 +383,7 @@ Public Class InteractionDominium
           ElseIf lines = 2 Then
           End If
         Else
-          If lines = 0 Then
+          If lines = 0 And i < nn - 1 Then
             i1 = i + 1
           ElseIf lines = 1 Then
             lines = 2
