@@ -435,6 +435,7 @@ Public Class Kinematics
         FF = FreeFile()
         FileOpen(FF, FileName, OpenMode.Input)
 
+        Try
         Do While EOF(FF) = False
 
             Input(FF, tmpString)
@@ -475,8 +476,10 @@ Public Class Kinematics
             End If
         Loop
 
+        Finally
         ' Chiude il file
         FileClose(FF)
+        End Try
 
         KinsCollocation()
 
@@ -576,8 +579,8 @@ Public Class Kinematics
 
         ' sezione H
         For i = 0 To kBlocks.Count - 1
-            ' PointLoadX enters this section with a minus sign, while ComputeMv adds it.
-            Print(FF, Str(kBlocks(i).H - kBlocks(i).PointLoadX) + " ")
+            ' PointLoadX enters this section with a plus sign, as in ComputeMv.
+            Print(FF, Str(kBlocks(i).H + kBlocks(i).PointLoadX) + " ")
         Next i
         PrintLine(FF, " ")
 
@@ -655,7 +658,7 @@ Public Class Kinematics
 
     ''' <summary>
     ''' Multi-mode absolute acceleration at height z, where z is measured from the first node.
-    ''' Returns 0 when there is no modal analysis. Modi must not be empty, since Modi.Last is read.
+    ''' Returns 0 when there is no modal analysis or Modi is still empty after being rebuilt.
     ''' Overwrites Kin.Gamma and Kin.T1 with the values of the dominant mode, and leaves
     ''' model.CurrentAn pointing at the last mode used.
     ''' </summary>
@@ -666,7 +669,8 @@ Public Class Kinematics
 
         Dim Total As Single, Alocal As Single
         Total = 0.0
-        If model.Elements.AUModal IsNot Nothing Then
+        If Modi.Count = 0 Then InitModi()
+        If model.Elements.AUModal IsNot Nothing AndAlso Modi.Count > 0 Then
 
             ' From here on z is an absolute height, so the z > 0 test further down refers to the
             ' absolute level.
@@ -1848,7 +1852,8 @@ Public Class Kinematics
 
         Dim Total As Single, Alocal As Single
         Total = 0.0
-        If model.Elements.AUModal IsNot Nothing Then
+        If Modi.Count = 0 Then InitModi()
+        If model.Elements.AUModal IsNot Nothing AndAlso Modi.Count > 0 Then
 
             z = z + kNodes(0).z
 
