@@ -174,6 +174,7 @@ Public Class KinematicsManager
             PointLoadY = 0
             H = 0
             CounterThrust = 0
+            Eccentricity = 0
             '..........................
             collFe.Clear()
             For Each tr In coll
@@ -267,6 +268,7 @@ Public Class KinematicsManager
                                 ' 2 at each end.
                                 If Qj <= Kinematics.kNodes(i).z + 2 And Qj >= Kinematics.kNodes(i - 1).z - 2 Then
                                     FloorLoad = 0
+                                    m = 0
                                     fm.UpdateAmmorsCoefficient()
                                     If Not fm.Floor.Load Is Nothing Then
                                         If Not fm.Floor.SimpleBody Is Nothing Then
@@ -363,10 +365,12 @@ Public Class KinematicsManager
                             If pl.p0.y >= Kinematics.kNodes(i - 1).z + Shift And pl.p0.y < Kinematics.kNodes(i).z + Shift Then
                                 '....................................................................
                                 Dim Value As Single = 0
-                                For Each aur As LoadCombinationItem In aus.LoadCombination.Items
-                                    Dim indexOfTrue As Integer = model.Finder.FindLoadConditionIndex(aur.Condition)
-                                    Value += CType(pl.Format, LoadPoint).GetCondition(indexOfTrue, aus.LoadCombination.CombinationType, aus.LoadCombination.MainCondition, aur.Favourable) * aur.Coefficient
-                                Next
+                                If Not aus Is Nothing Then
+                                    For Each aur As LoadCombinationItem In aus.LoadCombination.Items
+                                        Dim indexOfTrue As Integer = model.Finder.FindLoadConditionIndex(aur.Condition)
+                                        Value += CType(pl.Format, LoadPoint).GetCondition(indexOfTrue, aus.LoadCombination.CombinationType, aus.LoadCombination.MainCondition, aur.Favourable) * aur.Coefficient
+                                    Next
+                                End If
                                 ' The horizontal component comes from Dir.z and is flipped for
                                 ' Left. The vertical component is -Dir.y.
                                 Dim PX As Single = Value * pl.Dir.z
@@ -391,7 +395,7 @@ Public Class KinematicsManager
                                     Dim e As Single = mb - x
                                     '.................................
                                     'Caso triangolare assimetrico rovesciato
-                                    Dim a1 As Single = 2 * (2 * d - e) / Lu ^ 2
+                                    Dim a1 As Single = 2 * (2 * e - d) / Lu ^ 2
                                     Dim b1 As Single = 2 / Lu - a1
                                     Dim y1 As Single = UtilBase.LinearY(ma, a1, mb, b1, m0)
                                     Dim y2 As Single = UtilBase.LinearY(ma, a1, mb, b1, m1)
