@@ -537,6 +537,7 @@ Public Class KinCollection
             Case SortingCriteria.RSLD
                 '****************** sorted by RSLD: first kin has min RSLD, search kin with min RSLV **********************
                 MinRSLD = 0
+                MinRSLV = 0
                 Dim d As Single = List(0).GetRSLV(model)
                 Dim d1 As Single
                 For i As Integer = 1 To List.Count - 1
@@ -551,6 +552,7 @@ Public Class KinCollection
             Case SortingCriteria.RSLVlinear, SortingCriteria.RSLVnonlinear
                 '************************** sorted by RSLV: first kin has min RSLV, search kin with min RSLD ******************************
                 MinRSLV = 0
+                MinRSLD = 0
                 Dim d As Single = List(0).RSLD
                 Dim d1 As Single
                 For i As Integer = 1 To List.Count - 1
