@@ -469,7 +469,7 @@ Public Class LimitStateDefinition
                 Case BFILE_TD : TD = BinRead.GetSingle(nfile)
                 ' The value is read and discarded only to keep the stream aligned.
                 Case BFILE_COEFFICIENT : BinRead.GetSingle(nfile)
-                Case BFILE_AUTO : Auto = BinRead.GetSingle(nfile) <> 0
+                Case BFILE_AUTO : Auto = BinRead.GetBoolean(nfile)
                 ' ld keeps the last criterion index read, so LDENABLE and LDARGUMENT must follow
                 ' their LDCRITERION, as Serialize writes them.
                 Case BFILE_LDCRITERION : ld = BinRead.GetInteger(nfile)
@@ -528,9 +528,9 @@ Public Class LimitStateDefinition
         ' block.
         BinRead.GetCode(nfile)
 
-        If ld = LimitStateDefinition.LDType.FrameLimitShear AndAlso Auto AndAlso Me.model.BuildingStructure <> Model.BuildingStructureType.Masonry AndAlso
+        If Auto AndAlso Me.model.BuildingStructure <> Model.BuildingStructureType.Masonry AndAlso
             Me.model.Regulations.RegulationCollection(Me.model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 AndAlso
-            Name = "SLC" Then LimitDisplacementCriteria(ld) = True
+            Name = "SLC" Then LimitDisplacementCriteria(LimitStateDefinition.LDType.FrameLimitShear) = True
 
 
     End Sub
