@@ -12,6 +12,9 @@ Public Class LimitStateDefinitionCollection
             ShowMessage.MessageBox(Language.GetFromDictionary("LimitStateDefinitionCollection", "LimitStateDefinitionCollection_Msg001"), "3DMacro", MessageBoxButtons.OK)
         Else
             List.RemoveAt(index)
+            For i As Integer = index To List.Count - 1
+                CType(List.Item(i), LimitStateDefinition).Index = i
+            Next i
         End If
     End Sub
     Public Default ReadOnly Property Item(ByVal index As Integer) As LimitStateDefinition
