@@ -435,6 +435,7 @@ Public Class LineFoundation
                 For k = 0 To 1
                     For i = 0 To nRegions - 1
                         npoint = s.Regions.SectionRegionCollection(i).Points.Count
+                        ReDim Preserve xx(0 To Math.Max(3, npoint - 1)), yy(0 To Math.Max(3, npoint - 1)), zz(0 To Math.Max(3, npoint - 1))
                         For j = 0 To npoint - 1
 
                             dx = s.Regions.SectionRegionCollection(i).Points.Vector2FCollection(j).x + DeltaPlumbing
@@ -461,6 +462,7 @@ Public Class LineFoundation
                         Count += 1
                     Next
                 Next
+                ReDim xx(0 To 3), yy(0 To 3), zz(0 To 3)
 
             End If
 
