@@ -31,9 +31,9 @@ Public Module Localization
 		If TypeOf ctl Is MenuStrip Then
 			' Special case for Menustrips
 			Dim ms As MenuStrip = CType(ctl, MenuStrip)
-			' Every top-level item must be a ToolStripMenuItem; any other item type fails the
-			' loop's cast.
-			For Each tsmi As ToolStripMenuItem In ms.Items
+			' Every top-level item is walked as a ToolStripItem, whatever its concrete item
+			' type.
+			For Each tsmi As ToolStripItem In ms.Items
 				ApplyLocalizationToToolStripItem(tsmi, component_resource_manager, culture_info)
 			Next
 		Else
