@@ -65,6 +65,8 @@ Public Class LocationData
         RegionName = other.RegionName
         RegionFile = other.RegionFile
         Town = other.Town
+        TownIndex = other.TownIndex
+        OldTownIndex = other.OldTownIndex
         Address = other.Address
         Zip = other.Zip
         MinorIslandIndex = other.MinorIslandIndex
@@ -444,7 +446,7 @@ Public Class LocationData
 
             ' Passing 1 selects the web query path. Any exception, whether from the network or
             ' from parsing, is logged and yields Nothing.
-            UpdateFromAddr = GetGeoCoords(sFullAddress.ToString(), 1)
+            UpdateFromAddr = GetGeoCoords(Uri.EscapeDataString(sFullAddress.ToString()), 1)
 
         Catch ex As Exception
 
@@ -506,26 +508,25 @@ Public Class LocationData
             Next
             f = Replace(Replace(f, "sll=", ""), "ll=", "")
         Else
-            ' The text after "center=" is read as "lat%2Clon&". Points become commas before
-            ' Convert.ToSingle, which parses with the current culture. For example, "41.9%2C12.5&"
-            ' gives "41,9" and "12,5".
+            ' The text after "center=" is read as "lat%2Clon&", and each number is parsed with the
+            ' invariant culture. For example, "41.9%2C12.5&" gives 41.9 and 12.5.
             inStringArray = Regex.Split(GetHTML("https://www.google.it/maps?output=xml&key=abcdefg&q=" & inString, 1), "center=", RegexOptions.Multiline)
 
-            ' Without "center=" the result is 0,0 rather than Nothing, so UpdateCoords still
-            ' returns True.
+            ' Without "center=" the result is Nothing, so UpdateCoords returns False.
             If inStringArray.Count > 1 Then
 
                 Dim pp As Integer = InStr(inStringArray(1), "%2C")
                 Dim pp2 As Integer = InStr(inStringArray(1), "&")
 
-                latdeg = Convert.ToSingle(Replace(Mid(inStringArray(1), 1, pp - 1), ".", ","))
-                longdeg = Convert.ToSingle(Replace(Mid(inStringArray(1), pp + 3, (pp2) - (pp + 3)), ".", ","))
+                latdeg = Convert.ToSingle(Mid(inStringArray(1), 1, pp - 1), System.Globalization.CultureInfo.InvariantCulture)
+                longdeg = Convert.ToSingle(Mid(inStringArray(1), pp + 3, (pp2) - (pp + 3)), System.Globalization.CultureInfo.InvariantCulture)
 
             Else
 
                 f = "0,0"
                 latdeg = 0
                 longdeg = 0
+                Return Nothing
 
             End If
 
@@ -541,11 +542,17 @@ Public Class LocationData
         Dim w As System.Net.WebResponse = DirectCast(System.Net.WebRequest.Create(sURL), System.Net.HttpWebRequest).
                 GetResponse
 
-        Dim stream As IO.Stream = w.GetResponseStream
-        Dim sHtml As String = New IO.StreamReader(stream).ReadToEnd
-
-        stream.Close()
-        w.Close()
+        Dim sHtml As String = ""
+        Try
+            Dim stream As IO.Stream = w.GetResponseStream
+            Try
+                sHtml = New IO.StreamReader(stream).ReadToEnd
+            Finally
+                stream.Close()
+            End Try
+        Finally
+            w.Close()
+        End Try
 
         ' A value of 0 HTML-encodes the page and any other value decodes it. GetGeoCoords passes
         ' 1.
