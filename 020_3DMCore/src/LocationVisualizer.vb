@@ -64,6 +64,7 @@ Public Class LocationVisualizer
         editor.Prepare(model, LocationData, REG)
         ' ShowDialog is modal, so the labels are refreshed only once the editor has closed.
         editor.ShowDialog()
+        editor.Dispose()
 
         ShowLocation()
     End Sub
