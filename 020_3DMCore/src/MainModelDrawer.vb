@@ -204,7 +204,7 @@ Public Class MainModelDrawer
                     ' HiddenWallsAreTransparent.
                     If (k = 0 And (w.Show Or hidden)) Or (k = 1 And Not w.Show) Then
                         If Not hidden Or k > 0 Then
-                            If (DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings) Or (DrawingMode = MainModelDrawer.DrawingModeType.RenderContours) AndAlso Me.model.ViewOptions.DrawPanels Then
+                            If ((DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings) Or (DrawingMode = MainModelDrawer.DrawingModeType.RenderContours)) AndAlso Me.model.ViewOptions.DrawPanels Then
                                 For Each p As Panel In w.Elements.Panels
                                     If p.Format Is Nothing OrElse p.Format.Show Then
                                         If Me.model.Levels.ToBeShowed(DirectCast(p, StructuralElement)) Then
@@ -237,7 +237,7 @@ Public Class MainModelDrawer
                                     End If
                                 Next p
                             End If
-                            If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings AndAlso Me.model.ViewOptions.DrawPanels Then
+                            If (DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings) AndAlso Me.model.ViewOptions.DrawPanels Then
                                 For Each p As Panel In w.Elements.Panels
                                     If p.Format Is Nothing OrElse p.Format.Show Then
                                         If Me.model.Levels.ToBeShowed(DirectCast(p, StructuralElement)) Then
@@ -261,7 +261,7 @@ Public Class MainModelDrawer
                                     End If
                                 Next q
                             End If
-                            If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings AndAlso Me.model.ViewOptions.DrawQuads Then
+                            If (DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings) AndAlso Me.model.ViewOptions.DrawQuads Then
                                 For Each q As Quad In w.Elements.Quads
                                     If Me.model.Levels.ToBeShowed(DirectCast(q, StructuralElement)) Then
                                         For Each d As VectorialDrawingMapped In q.MappedDrawings
@@ -275,14 +275,14 @@ Public Class MainModelDrawer
 
                         'Disegno dei vertici
                         If Not hidden Or k > 0 Then
-                            If DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings Or DrawingMode = MainModelDrawer.DrawingModeType.RenderContours AndAlso Me.model.ViewOptions.DrawVertexes Then
+                            If (DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings Or DrawingMode = MainModelDrawer.DrawingModeType.RenderContours) AndAlso Me.model.ViewOptions.DrawVertexes Then
                                 For Each nv In w.Elements.Vertexes
                                     If Me.model.Levels.ToBeShowed(DirectCast(nv, StructuralElement)) Then
                                         nv.AttachedDrawings.Draw(DXView, DrawingMode)
                                     End If
                                 Next nv
                             End If
-                            If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings AndAlso Me.model.ViewOptions.DrawVertexes Then
+                            If (DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings) AndAlso Me.model.ViewOptions.DrawVertexes Then
                                 For Each nv In w.Elements.Vertexes
                                     If Me.model.Levels.ToBeShowed(DirectCast(nv, StructuralElement)) Then
                                         For Each d As VectorialDrawingMapped In nv.MappedDrawings
@@ -365,9 +365,9 @@ Public Class MainModelDrawer
                                         If Not ok1 Then ok1 = nF.IsInAWallToShow()
                                         ' Identity Select; only the count of shown walls is used.
                                         Dim nn1 = (From x In Me.model.Elements.Walls Where x.show).Select(Function(x) x)
-                                        If nn1.Count > 1 AndAlso Not ok1 Then ok1 = (nF.GeometryFrame.AfferenceWalls.Count = 0)
+                                        If nn1.Count > 1 AndAlso Not ok1 AndAlso nF.GeometryFrame IsNot Nothing Then ok1 = (nF.GeometryFrame.AfferenceWalls.Count = 0)
                                     End If
-                                    If Not hidden Or (hidden And ok1) AndAlso model.Levels.ToBeShowed(DirectCast(nF, StructuralElement)) Then
+                                    If (Not hidden Or (hidden And ok1)) AndAlso model.Levels.ToBeShowed(DirectCast(nF, StructuralElement)) Then
                                         If nF.FoundationBeam Then
                                             If nF.FoundationFormat Is Nothing Then
                                                 ' This runs inside Draw, so each redraw that reaches
@@ -491,14 +491,14 @@ Public Class MainModelDrawer
 
 
                         'Disegno dei vertici
-                        If DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings Or DrawingMode = MainModelDrawer.DrawingModeType.RenderContours AndAlso Me.model.ViewOptions.DrawVertexes Then
+                        If (DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings Or DrawingMode = MainModelDrawer.DrawingModeType.RenderContours) AndAlso Me.model.ViewOptions.DrawVertexes Then
                             For Each nv In V.Elements.Vertexes
                                 If Me.model.Levels.ToBeShowed(DirectCast(nv, StructuralElement)) Then
                                     nv.AttachedDrawings.Draw(DXView, DrawingMode)
                                 End If
                             Next nv
                         End If
-                        If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings AndAlso Me.model.ViewOptions.DrawVertexes Then
+                        If (DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings) AndAlso Me.model.ViewOptions.DrawVertexes Then
                             For Each nv In V.Elements.Vertexes
                                 If Me.model.Levels.ToBeShowed(DirectCast(nv, StructuralElement)) Then
                                     For Each d As VectorialDrawingMapped In nv.MappedDrawings
@@ -508,7 +508,7 @@ Public Class MainModelDrawer
                             Next nv
                         End If
 
-                        If DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings Or DrawingMode = MainModelDrawer.DrawingModeType.RenderContours AndAlso Me.model.ViewOptions.DrawFrames Then
+                        If (DrawingMode = MainModelDrawer.DrawingModeType.RenderFillings Or DrawingMode = MainModelDrawer.DrawingModeType.RenderContours) AndAlso Me.model.ViewOptions.DrawFrames Then
                             For Each nF In V.Elements.Frames
                                 If Me.model.Levels.ToBeShowed(DirectCast(nF, StructuralElement)) Then
                                     If nF.FoundationBeam Then
@@ -653,7 +653,7 @@ Public Class MainModelDrawer
                         ' band is submitted in both vertex orders.
                         Dim vFace(3), vX1(3) As Microsoft.DirectX.Direct3D.CustomVertex.PositionNormalTextured
                         If Not fr.Load Is Nothing Then ' Verifica se esiste il carico
-                            If fr.GeometryFrame.SomeAfferenceWallToShow OrElse fr.GeometryFrame.Show Then
+                            If fr.GeometryFrame Is Nothing OrElse fr.GeometryFrame.SomeAfferenceWallToShow OrElse fr.GeometryFrame.Show Then
                                 Dim val = Me.model.ViewOptions.LoadAnalysis.GetCombinedSpanLoad(fr.Load) * LoadMult
                                 ' Band and arrows use geometric nodes in the geometric model and
                                 ' computational nodes otherwise. The band rises val above each end
@@ -706,6 +706,7 @@ Public Class MainModelDrawer
             ' Any exception ends the frame where it happened. It is logged at low level and never
             ' reaches the caller.
             BaseLyr.Logger.Log(ex, "", DebugLevel.Low)
+            DXView.EnableOverallAlpha = False
         End Try
 
     End Sub
@@ -1205,17 +1206,17 @@ Public Class MainModelDrawer
         If rt > 100000 Then
             rt = 100000
             Me.XMin = 0.5 * (Me.XMin + Me.XMax - rt)
-            XMax = 0.5 * (Me.XMin + Me.XMax + rt)
+            XMax = Me.XMin + rt
         End If
         If dp > 100000 Then
             dp = 100000
             Me.YMin = 0.5 * (Me.YMin + Me.YMax - dp)
-            YMax = 0.5 * (Me.YMin + Me.YMax + dp)
+            YMax = Me.YMin + dp
         End If
         If al > 100000 Then
             al = 100000
             Me.ZMin = 0.5 * (Me.ZMin + Me.ZMax - al)
-            ZMax = 0.5 * (Me.ZMin + Me.ZMax + al)
+            ZMax = Me.ZMin + al
         End If
 
         ' Corners are created once and then updated in place, so references held to BoundingBox
@@ -1700,7 +1701,7 @@ Public Class MainModelDrawer
                 y(1) = Me.YMin - dd - dy
                 y(2) = Me.YMin - dy
                 y(3) = Me.YMin - dy
-                Me.Ground(3).Update(x, y, z, Me.XMax - Me.XMin + 2 * dy, dy, New Vector3F(0, 0, 1), Me.model.UI.DXView.textures(texterrain), DXiView.MaterialEnum.Color1, Nothing, False, False, Nothing, False, 100, True, True)
+                Me.Ground(3).Update(x, y, z, Me.XMax - Me.XMin + 2 * dy, dd, New Vector3F(0, 0, 1), Me.model.UI.DXView.textures(texterrain), DXiView.MaterialEnum.Color1, Nothing, False, False, Nothing, False, 100, True, True)
                 x(0) = Me.XMin - dy
                 x(1) = Me.XMax + dy
                 x(2) = Me.XMax + dy
@@ -1709,7 +1710,7 @@ Public Class MainModelDrawer
                 y(1) = Me.YMax + dy
                 y(2) = Me.YMax + dd + dy
                 y(3) = Me.YMax + dd + dy
-                Me.Ground(4).Update(x, y, z, Me.XMax - Me.XMin + 2 * dy, dy, New Vector3F(0, 0, 1), Me.model.UI.DXView.textures(texterrain), DXiView.MaterialEnum.Color1, Nothing, False, False, Nothing, False, 100, True, True)
+                Me.Ground(4).Update(x, y, z, Me.XMax - Me.XMin + 2 * dy, dd, New Vector3F(0, 0, 1), Me.model.UI.DXView.textures(texterrain), DXiView.MaterialEnum.Color1, Nothing, False, False, Nothing, False, 100, True, True)
                 x(0) = Me.XMin - dy
                 x(1) = Me.XMin - dy
                 x(2) = Me.XMin - dy
