@@ -2024,7 +2024,7 @@ Public Class MasonryMaterial
         End If
 
         'resistenza a trazione e flessione
-        tmp_fmt_intcalc = CC_fm_CoeffBeta * fmt + CC_ftu_CoeffDelta * (Fibers.FBNET_Malta_ftint * Fibers.FBNET_Malta_tint / Thickness + Fibers.FBNET_Maglia_EAr * etau_fin / (Fibers.FBNET_Maglia_Pr * Thickness))
+        tmp_fmt_intcalc = CC_fmt_CoeffBeta * fmt + CC_ftu_CoeffDelta * (Fibers.FBNET_Malta_ftint * Fibers.FBNET_Malta_tint / Thickness + Fibers.FBNET_Maglia_EAr * etau_fin / (Fibers.FBNET_Maglia_Pr * Thickness))
         If Fibers.IsLimited_fmt Then
             tmp_fmt_intcalc = Math.Min(tmp_fmt_intcalc, (1.0F + Fibers.Limited_fmt / 100.0F) * fmt)
         End If
