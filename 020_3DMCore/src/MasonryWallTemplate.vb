@@ -68,7 +68,9 @@ Public Class MasonryWallTemplate
         End If
         ' The material is stored by its position in the model's masonry material list, so that
         ' list must be loaded first and keep the same order.
-        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_MATERIAL, MasonryMaterial.Index)
+        If MasonryMaterial IsNot Nothing Then
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_MATERIAL, MasonryMaterial.Index)
+        End If
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_ISOPORELEMNTINDEX, BradetixElementIndex)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DOUBLEHEAD, DoubleHead)
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SINGLEHEAD, SingleHead)
