@@ -191,10 +191,11 @@ Partial Public Class Model
         ComputeNodeOffset()
         ' The form is never shown here; it is only used to run its preparation and update logic
         ' against this model.
-        Dim x As New frmOutputParameters
-        x.Prepare(Me)
-        x.DefaultOperations()
-        x.UpdateElementGroupResponses()
+        Using x As New frmOutputParameters
+            x.Prepare(Me)
+            x.DefaultOperations()
+            x.UpdateElementGroupResponses()
+        End Using
         ComputeWindLoads()
 
     End Sub
