@@ -286,7 +286,7 @@ Partial Public Class Model
             Return Selector.Selection.GetAsWall
         ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).FoundationBeam Then
             Return CType(Selector.Selection, Frame).Wall
-        ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).GeometryFrame.AfferenceWalls.Count > 0 Then
+        ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing AndAlso CType(Selector.Selection, Frame).GeometryFrame.AfferenceWalls.Count > 0 Then
             Return CType(Selector.Selection, Frame).GeometryFrame.AfferenceWalls(0)
         ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing Then
             ' A frame with no afference wall gets a wall object with index -1, carrying only the
