@@ -356,7 +356,17 @@ Partial Public Class Model
                 Case MsgBoxResult.Yes
                     CheckAnalysesLastState = 2
                 Case MsgBoxResult.No
-                    a.CurrentState = 2
+                    For Each a In Elements.Analyses
+                        If a.CheckLastState() Then a.CurrentState = 2
+                    Next
+                    For Each a In Elements.AUStatics
+                        If (CType(a, AUStatic).ForceAnalysis IsNot Nothing) Then
+                            If (CType(a, AUStatic).ForceAnalysis.CheckLastState()) Then CType(a, AUStatic).ForceAnalysis.CurrentState = 2
+                        End If
+                        If (CType(a, AUStatic).DisplacementAnalysis IsNot Nothing) Then
+                            If (CType(a, AUStatic).DisplacementAnalysis.CheckLastState()) Then CType(a, AUStatic).DisplacementAnalysis.CurrentState = 2
+                        End If
+                    Next
                     CheckAnalysesLastState = 3
                 Case MsgBoxResult.Cancel
                     CheckAnalysesLastState = 0
