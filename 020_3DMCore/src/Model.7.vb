@@ -190,7 +190,7 @@ Partial Public Class Model
     ' the offset. For example, DeltaA 15, DeltaB -15, DeltaEx1A 10, DeltaEx1B -10 and ToAdd 3 give
     ' deltaExtModel = 20/30*3 = 2. These increments are used only when GeometryFillet is set.
     If (ProjectOn = ProjectOnType.FaceA Or ProjectOn = ProjectOnType.FaceB) And Not ToAdd = 0 Then
-      If tr Is Nothing Then
+      If tr Is Nothing OrElse tr.DeltaA = tr.DeltaB Then
 
       Else
         Dim deltaex11, deltaex22 As Single
@@ -341,7 +341,7 @@ Partial Public Class Model
     Dim pm As TDBPoint
     Dim dl, dh As Single
 
-    If tr Is Nothing OrElse (tr.DeltaA = 0 And tr.DeltaB = 0) Then
+    If tr Is Nothing OrElse tr.DeltaA = tr.DeltaB Then
       dl = dist
       dh = dist
     Else
@@ -355,6 +355,7 @@ Partial Public Class Model
     pm = New TDBPoint(n.x, n.y, 0, False)
 
 
+    If tr Is Nothing Then Return n
     Dim TraceLenght As Single = DistanceBetween(tr.cs1.Point.Point, tr.cs2.Point.Point)
     Dim Delta As Single = (pm.x - tr.cs1.Point.x) * tan.x + (pm.y - tr.cs1.Point.y) * tan.y
 
@@ -549,7 +550,9 @@ Partial Public Class Model
     End If
 
     ' GoOn is read even when the dialog was not shown, so its initial value decides that case.
-    If Not fr.GoOn Then Return False
+    Dim GoOn As Boolean = fr.GoOn
+    fr.Dispose()
+    If Not GoOn Then Return False
 
     If Not CheckMixStruLight() Then Return False
 
