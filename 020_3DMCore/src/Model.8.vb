@@ -210,7 +210,7 @@ Partial Public Class Model
                         tr.Marked = True
 
                         For j = i + 1 To w.Traces.Count - 1
-                            If tr.CorrespondsTo(w.Traces(j)) Then
+                            If Not w.Traces(j).Marked AndAlso tr.CorrespondsTo(w.Traces(j)) Then
                                 st.AddTrace(w.Traces(j))
                                 w.Traces(j).Marked = True
                                 w.Traces(j).Strip = st
@@ -511,7 +511,7 @@ Partial Public Class Model
                             st.UserID = BaseID & Trim(Str(Strip_ID))
                             Strip_ID += 1
 
-                        Else
+                        ElseIf Not GroupNumberedBefore(i) Then
 
                             st.UserID = BaseID & Trim(Str(Strip_ID))
                             Strip_ID += 1
@@ -532,6 +532,16 @@ Partial Public Class Model
 
     End Sub
 
+
+    Private Function GroupNumberedBefore(ByVal index As Integer) As Boolean
+
+        For k As Integer = 0 To index - 1
+            If Strips(k).GroupID = Strips(index).GroupID Then Return True
+        Next
+
+        Return False
+
+    End Function
 
     Public Sub ProcessKinematicsCheckers()
 
