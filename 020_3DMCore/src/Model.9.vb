@@ -476,10 +476,10 @@ goTONxtCombination:
             For ifr = ws.Elements.Frames.Count - 1 To 0 Step -1
                 Dim fr As Frame = ws.Elements.Frames.FrameCollection(ifr)
 
-                ' The first frame with Modeler3D set ends the whole test with True, and the
-                ' remaining checks are skipped.
+                ' A frame with Modeler3D set is skipped, and the test goes on with the next
+                ' frame.
                 If fr.Modeler3D Then
-                    Return True
+                    Continue For
                 End If
 
                 info = fr.TestG
@@ -521,8 +521,9 @@ goTONxtCombination:
 
         For fri = Elements.Walls.WallCollection(0).Elements.Frames.Count - 1 To 0 Step -1
             Dim fr As Frame = Elements.Walls.WallCollection(0).Elements.Frames.FrameCollection(fri)
-            ' Frames of wall 0 with behaviour 2 are reported and may be removed.
-            If fr.GetBehaviour = 2 Then
+            ' Frames of wall 0 with behaviour 2 are reported and may be removed, except those of
+            ' the 3D modeler, which may carry a 2D format there.
+            If fr.GetBehaviour = 2 AndAlso Not fr.Modeler3D Then
                 warnmessage = Language.GetFromDictionary("Model", "Model_Msg189") & fr.ElementName(False) & "."
                 Me.AddWarning(warnmessage)
                 If dialogs Then
@@ -553,7 +554,7 @@ goTONxtCombination:
                         gframe = tr.GFrames.TDBGeometryFrameCollection(i)
                         ' A geometry frame with an empty mesh may be removed after confirmation.
                         If gframe.Mesh.Count = 0 Then
-                            If ThemeManagementUI.ShowMessage.CustomBoxMsgs("MainForm_nomeshframe", MsgBoxStyle.YesNo, "3DMacro - Debug") = MsgBoxResult.Yes Then
+                            If dialogs AndAlso ThemeManagementUI.ShowMessage.CustomBoxMsgs("MainForm_nomeshframe", MsgBoxStyle.YesNo, "3DMacro - Debug") = MsgBoxResult.Yes Then
                                 Logger.Log("Model>FramesTest>Warn3: remove GFrame (" & i.ToString & ", " & gframe.ToString & ") in wall(" & s.Id.ToString & ") trace (" & tr.Index.ToString & ")", DebugLevel.OnlyLogFile _
                         , True)
                                 tr.GFrames.RemoveAt(i)
@@ -572,7 +573,7 @@ goTONxtCombination:
                                 ' Otherwise the message lists the ids of the frames that are
                                 ' present.
                                 If n = gframe.Mesh.Count Then
-                                    If ThemeManagementUI.ShowMessage.ShowMsg(Language.GetFromDictionary("Model", "Model_Msg192") & a & Language.GetFromDictionary("Model", "Model_Msg193"), MsgBoxStyle.YesNo, "3DMacro - Debug") = MsgBoxResult.Yes Then
+                                    If dialogs AndAlso ThemeManagementUI.ShowMessage.ShowMsg(Language.GetFromDictionary("Model", "Model_Msg192") & a & Language.GetFromDictionary("Model", "Model_Msg193"), MsgBoxStyle.YesNo, "3DMacro - Debug") = MsgBoxResult.Yes Then
                                         Logger.Log("Model>FramesTest>Warn4: remove GFrame (" & i.ToString & ", " & gframe.ToString & ") in wall(" & s.Id.ToString & ") trace (" & tr.Index.ToString & ")", DebugLevel.OnlyLogFile _
                                         , True)
                                         tr.GFrames.RemoveAt(i)
@@ -582,7 +583,7 @@ goTONxtCombination:
                                     For Each X As TDBMeshFrame In gframe.Mesh
                                         If X.Frame IsNot Nothing Then t = t & Trim(Str(X.Frame.Id)) & " "
                                     Next
-                                    If ThemeManagementUI.ShowMessage.ShowMsg(Trim(Str(n)) & Language.GetFromDictionary("Model", "Model_Msg194") & a & Language.GetFromDictionary("Model", "Model_Msg195") & t & "." & Language.GetFromDictionary("Model", "Model_Msg196"), MsgBoxStyle.YesNo, "3DMacro - Debug") = MsgBoxResult.Yes Then
+                                    If dialogs AndAlso ThemeManagementUI.ShowMessage.ShowMsg(Trim(Str(n)) & Language.GetFromDictionary("Model", "Model_Msg194") & a & Language.GetFromDictionary("Model", "Model_Msg195") & t & "." & Language.GetFromDictionary("Model", "Model_Msg196"), MsgBoxStyle.YesNo, "3DMacro - Debug") = MsgBoxResult.Yes Then
                                         Logger.Log("Model>FramesTest>Warn5: remove GFrame (" & i.ToString & ", " & gframe.ToString & ") in wall(" & s.Id.ToString & ") trace (" & tr.Index.ToString & ")", DebugLevel.OnlyLogFile _
                                         , True)
                                         tr.GFrames.RemoveAt(i)
