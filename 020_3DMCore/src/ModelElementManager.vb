@@ -869,7 +869,7 @@ Public Class ModelElementManager
     ''' </summary>
     Public Sub RemoveLoadCombo(ByVal lc As LoadCombo)
         lc.TreeNode.Remove()
-        Me.model.StringListLoadCombo.Remove(lc.ModelIndex)
+        Me.model.StringListLoadCombo.Remove(lc.ModelIndex + Me.model.StringListLoadCombo.Count - Me.LoadCombos.Count)
         Dim i As Integer
         For i = lc.ModelIndex + 1 To Me.LoadCombos.Count - 1
             Me.LoadCombos(i).ModelIndex = i - 1
@@ -1117,6 +1117,9 @@ Public Class ModelElementManager
                     Dim masonrybase As MasonryMaterial
                     If fe.SpecificMaterialCC Is Nothing Then masonrybase = fe.GetMasonryMaterial() Else masonrybase = fe.SpecificMaterialCC
                     If masonrybase.Bending Is Nothing OrElse Not masonrybase.Bending.Generated Then masonrybase.GenerateMaterials()
+                ElseIf fe.Format.FormatType = _3DMCore.formatType.RCWall Then
+                    Dim cm As ConcreteMaterial = fe.GetConcreteMaterial()
+                    If cm.Bending Is Nothing OrElse Not cm.Bending.Generated Then cm.GenerateMaterials()
                 End If
             Next
         Next
@@ -1521,10 +1524,11 @@ Public Class ModelElementManager
                             Exit Function
                         End If
                     End If
+                Else
+                    masonryBase = mwt.MasonryMaterial
                 End If
-                ' This is reached when no override branch returned. masonryBase is set to the
-                ' template material here, replacing any overriding material picked above.
-                masonryBase = mwt.MasonryMaterial
+                ' This is reached when no override branch returned. masonryBase holds the
+                ' overriding material picked above, or the template material.
                 masonryBase.SetComputationalValues()
                 preview_MasonryMaterial = masonryBase
 
@@ -1761,6 +1765,7 @@ Public Class ModelElementManager
             FULinears.Add(New FULinear(Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg026"), model, False, "", ""))
             Dim mes As String = Language.GetFromDictionary("ModelElementManager", "ModelElementManager_Msg027") & FULinears(0).Name
             ThemeManagementUI.ShowMessage.ShowMsg(mes, MsgBoxStyle.Information, "3DMacro", False)
+            Return CType(FULinears(0), FULaw)
         End If
     End Function
 
