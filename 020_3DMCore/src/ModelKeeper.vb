@@ -32,7 +32,7 @@ Public Class ModelKeeper
 
         If ShowMsg Then
             'Chiede la tolleranza
-            tol = InputBox(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg007"), "3DMacro", Trim(Str(tol)))
+            If Not Single.TryParse(InputBox(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg007"), "3DMacro", Trim(Str(tol))), tol) Then Exit Function
             res = ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg008") & Chr(13) & _
                 Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg009") & Trim(Str(tol)) & " cm," & Chr(13) & _
                 Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg010") & Trim(Str(tol / Me.curModel.Finder.TDBTolerance)) & _
@@ -78,7 +78,7 @@ Public Class ModelKeeper
                         ' Cancel only asks whether to stop. Answering Yes leaves the merges
                         ' already made in place, and the closing message is not shown.
                         If res = MsgBoxResult.Cancel Then
-                            If ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg016"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then Exit Function
+                            If ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg016"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then Return ct
                         End If
                     End If
                 Next
@@ -114,7 +114,7 @@ Public Class ModelKeeper
                     ct = ct + 1
                 End If
                 If res = MsgBoxResult.Cancel Then
-                    If ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg019"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then Exit Function
+                    If ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg019"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then Exit For
                 End If
             End If
         Next
@@ -157,7 +157,7 @@ Public Class ModelKeeper
                     ct = ct + 1
                 End If
                 If res = MsgBoxResult.Cancel Then
-                    If ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg019"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then Exit Function
+                    If ShowMessage.ShowMsg(Language.GetFromDictionary("ModelKeeper", "ModelKeeper_Msg019"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "3DMacro", False, False, -1) = MsgBoxResult.Yes Then Exit For
                 End If
             End If
         Next
@@ -446,7 +446,7 @@ Public Class ModelKeeper
                 Next
                 ' Drops the trailing separator, so "T1, T2, " becomes "T1, T2". DeeperString is
                 ' ByRef and appended to, so any text the caller passed in is kept in front.
-                If DeeperString <> "" Then DeeperString = Microsoft.VisualBasic.Left(DeeperString, Len(DeeperString) - 2)
+                If tt Then DeeperString = Microsoft.VisualBasic.Left(DeeperString, Len(DeeperString) - 2)
                 ' FrameSection returns from here. Every other case falls through to the final
                 ' Return False when nothing matched.
                 Return tt
@@ -535,7 +535,9 @@ Public Class ModelKeeper
                 'HLEMaterial
                 For Each frm As FrameTemplate In Me.curModel.Elements.FrameTemplates
                     If frm.Section.Material.Copy Is format Then Return True
-                    If frm.Section.MaterialReinforcement.Copy Is format Then Return True
+                    If frm.Section.MaterialReinforcement IsNot Nothing Then
+                        If frm.Section.MaterialReinforcement.Copy Is format Then Return True
+                    End If
                 Next
                 For Each fs As FloorSection In curModel.Elements.FloorSections
                     If fs.Tavo_matTavo IsNot Nothing Then
