@@ -146,10 +146,11 @@ Public Class ModelNumberer
 
         'UpdateFramesId
         model.currFramesId = New List(Of Integer)
-        ' Frame ids are read only from the first wall. The model must hold at least one wall, or
-        ' the indexing fails.
-        For Each frame As Frame In model.Elements.Walls.WallCollection(0).Elements.Frames
-            model.currFramesId.Add(frame.Id)
+        ' Frame ids are read from every wall.
+        For Each wall As Wall In model.Elements.Walls
+            For Each frame As Frame In wall.Elements.Frames
+                model.currFramesId.Add(frame.Id)
+            Next
         Next
         model.rifFramesId = New List(Of Integer)
         max = 100
