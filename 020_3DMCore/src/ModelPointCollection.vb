@@ -53,11 +53,11 @@ Public Class ModelPointCollection
    ''' </summary>
    Function GetMinimumH() As ModelPoint
       ' Return the lower starting with unmarked elements
-      Dim mp As ModelPoint : Dim hmin As Integer = 10000
+      Dim mp As ModelPoint : Dim hmin As Double = 10000
       For Each mp0 As ModelPoint In List
 
          If mp0.Marked = False Then
-            If mp0.H < hmin Then hmin = CType(mp0.H, Integer) : mp = mp0
+            If mp0.H < hmin Then hmin = CType(mp0.H, Double) : mp = mp0
          End If
 
       Next
