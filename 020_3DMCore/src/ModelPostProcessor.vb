@@ -195,6 +195,7 @@ Public Class ModelPostProcessor
         psetC.Add(New ModelPoint(H_mp, M_mp))
 
         FileOpen(1, filename, OpenMode.Input)
+        Try
 
         'cdisp iniziale
         Call ReadColumns(1, d0)
@@ -207,7 +208,9 @@ Public Class ModelPostProcessor
             psetC.Vb.Add((d(ColCb) - d0(ColCb)) * G)
             psetC.Displ(0).Add(Math.Abs(d(ColCP) - d0(ColCP)))
         Loop
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
 
         psetC.nTracks = 1
@@ -261,6 +264,7 @@ Public Class ModelPostProcessor
 
 
         FileOpen(1, filename, OpenMode.Input)
+        Try
 
         'cdisp iniziale
         Call ReadColumns(1, tem2)
@@ -281,7 +285,9 @@ Public Class ModelPostProcessor
                 psetC.Displ(i - 1).Add(Math.Abs(tem1(i) - tem2(i)))
             Next
         Loop
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
 
         psetC.nTracks = lt
@@ -730,9 +736,9 @@ Public Class ModelPostProcessor
             i += 1
         Loop
         ' The last token has no blank after it, so it is read here. At this point p1 sits on the
-        ' blank that precedes it.
-        If Len(str) > p1 Then
-            bf = CDbl(Val(Mid(str, p1 + 1)))
+        ' blank that precedes it, or on 1 when the line holds a single value.
+        If Len(str) >= p1 Then
+            bf = CDbl(Val(Mid(str, p1)))
             buffer(i) = bf
             i += 1
         End If
@@ -763,7 +769,7 @@ Public Class ModelPostProcessor
             End If
             ' A blank is kept only when the next character is not also a blank. This leaves
             ' exactly one separator between values.
-            If ch <> " " OrElse Mid(temp, i + 1, 1) <> " " Then
+            If ch <> " " OrElse (Mid(temp, i + 1, 1) <> " " AndAlso Mid(temp, i + 1, 1) <> vbTab) Then
                 a = a + ch
             End If
         Next i
