@@ -258,14 +258,16 @@ Public Class ModelResponse
 
                         Dim ifce As Integer = ifc_.Interf.ElementEdge(sis)
 
-                        NT = NT + th.GetTRestraint(r, ifc_, sis)
+                        Dim dNT As Single = th.GetTRestraint(r, ifc_, sis)
+                        NT = NT + dNT
 
                         Dim dfi As Point
-                        N = N + th.GetNM(r, ifce, p, ForceN, sis, dfi)
+                        Dim dN As Single = th.GetNM(r, ifce, p, ForceN, sis, dfi)
+                        N = N + dN
                         ForceNT = ForceNT + ForceN
                         ff.Assign(dfi)
-                        ff.Multiply(ForceNT)
-                        f.Assign(NT, N, MT)
+                        ff.Multiply(ForceN)
+                        f.Assign(dNT, dN, MT)
                         ifc.Assign(ifc_.Interf.GetReferenceSystem.ConvertDispToGlobal(f))
                         fx = ifc.x
                         fy = ifc.y
@@ -344,8 +346,8 @@ Public Class ModelResponse
                         WFx = WFx + fx
                         WFy = WFy + fy
                         WFz = WFz + fz
-                        WMx = WMx + (mx + fz * (yw - f.ComputationalNode(1).y))
-                        WMy = WMy + (my - fz * (xw - f.ComputationalNode(1).x))
+                        WMx = WMx + (mx + fz * (yw - f.ComputationalNode(0).y))
+                        WMy = WMy + (my - fz * (xw - f.ComputationalNode(0).x))
                         WMz = WMz + mz
                         cnt += 1
 
