@@ -226,7 +226,7 @@ Public Class TympanumGroup
             If is1 = 1 Then
                 _add = True
             ElseIf is1 = 2 Then
-                If ty.p0.x < p1.x Then p0.Assign(ty.p2.Point) Else p1.Assign(ty.p2.Point)
+                If ty.p2.x < p0.x Then p0.Assign(ty.p2.Point) Else p1.Assign(ty.p2.Point)
                 _add = True
             End If
             Return _add '06022019
