@@ -325,6 +325,7 @@ Public Class MouseModeManager3DM
     End Function
 
     Public Overrides Function GetModellerForm() As System.Windows.Forms.Form
+        If loc Is Nothing Then Return Nothing
         Return loc.modellerForm
     End Function
 
