@@ -239,9 +239,9 @@ Public Class NLink
         UtilModel.AssignVector(xs, Node(1), Node(0)).Normalize()
 
         ' On wall 0 the general formula combines xs with global X, which gives no usable direction
-        ' when xs lies along X. Within 0.001 of X, global Y is used instead.
+        ' when xs lies along X. Within 0.001 of X or of -X, global Y is used instead.
         If Wall.ModelIndex = 0 Then 'Caso speciale. Se nodo1-nodo0 parallelo all'asse X
-            If xs.IsEqual(dX, 0.001) Then
+            If xs.IsEqual(dX, 0.001) OrElse xs.IsEqual(New Vector3F(-1, 0, 0), 0.001) Then
                 ys = New Vector3F(0, 1, 0) '  allora ys=[0,1,0]
             Else
                 ys = UtilBase.RightHandTriad(UtilBase.RightHandTriad(xs, dX), xs) ' altrimenti
