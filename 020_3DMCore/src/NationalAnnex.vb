@@ -475,6 +475,7 @@ Public Class NationalAnnex
 						tx.BackColor = Drawing.Color.Maroon
 					' Custom keeps whatever value is already in the box.
 					Case ZonesEnum.Custom
+						tx.ReadOnly = False
 						tx.BackColor = Drawing.Color.White
 				End Select
 		End Select
