@@ -812,7 +812,7 @@ Public Class Node
             End If
         End If
         If Me.EvoNodeFloorType = Node.EvoNodeFloorTypeEnum.Floor Then
-            str &= "F:" + "C" + Trim(Str(Me.EvoNodeFloorsCorner.Count)) + " E" + Trim(Str(Me.EvoNodeFloorsMesh.Count)) + ")"
+            str &= "F:" + "C" + Trim(Str(Me.EvoNodeFloorsCorner.Count)) + " E" + Trim(Str(Me.EvoNodeFloorsMesh.Count))
         Else
             str &= Language.GetFromDictionary("Node", "Node_Msg013")
         End If
