@@ -164,7 +164,9 @@ Public Class OOPStressChecker
         For Each s As Strip In other.Strips
             Strips.Add(s)
         Next
+        aus = other.aus
         Level = other.Level
+        SectionCutID = other.SectionCutID
         BlockID = other.BlockID
         Thickness = other.Thickness
         Length = other.Length
