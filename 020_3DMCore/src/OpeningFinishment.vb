@@ -91,6 +91,7 @@ Public Class OpeningFinishment
         ' the other.
         gframes = other.gframes
         Arch = other.Arch
+        ArchIndexInTrace = other.ArchIndexInTrace
     End Sub
 
     ''' <summary>
@@ -142,7 +143,7 @@ Public Class OpeningFinishment
 
         ' This is saved as an index into PastableFormatCollection, which inSerialize uses to
         ' look the template up again.
-        BinaryWrite(nfile, BFILE_FRAMEFORMAT, FrameFormat.Index)
+        If FrameFormat IsNot Nothing Then BinaryWrite(nfile, BFILE_FRAMEFORMAT, FrameFormat.Index)
 
         If gframes IsNot Nothing AndAlso gframes.Count > 0 Then
             For Each gf As TDBGeometryFrame In gframes
