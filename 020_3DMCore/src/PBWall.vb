@@ -68,8 +68,8 @@ Public Class PBWall
     Private Function GetColorFromId() As Drawing.Color
         Dim c As Drawing.Color
         ' IDs cycle through six colours: 1 red, 2 blue, 3 green, 4 yellow, 5 magenta, 6 brown, 7
-        ' red again.
-        Select Case (ID - 1) Mod 6
+        ' red again. ID 0, which no code changes, gets brown as 6 does.
+        Select Case (ID + 5) Mod 6
             Case 0
                 c = Drawing.Color.Red
             Case 1
