@@ -829,7 +829,7 @@ Public Class Panel
         lst.AddGroup(Language.GetFromDictionary("Panel", "Panel_Msg002"), tit)
         lst.AddItem("ID", Str(Id))
         lst.AddItem(Language.GetFromDictionary("Panel", "Panel_Msg003"), Str(Wall.Id))
-        If Trace.OutOfPlaneRestraint Then
+        If Not Trace Is Nothing AndAlso Trace.OutOfPlaneRestraint Then
             lst.AddItem(Language.GetFromDictionary("Panel", "Panel_Msg004"), "", True)
         Else
             lst.AddItem(Language.GetFromDictionary("Panel", "Panel_Msg005"), "", True)
@@ -1000,7 +1000,7 @@ Public Class Panel
         End If
         ' Wind counts as a load source only when the trace is exposed and wind is enabled in
         ' the model settings.
-        If CBool(Trace.WindExposition) And model.WindSettings.Enabled Then
+        If Not Trace Is Nothing AndAlso CBool(Trace.WindExposition) And model.WindSettings.Enabled Then
             If mstr = "" Then
                 mstr = Language.GetFromDictionary("Panel", "Panel_Msg051")
             Else
@@ -1009,7 +1009,7 @@ Public Class Panel
         End If
         If mstr = "" Then mstr = Language.GetFromDictionary("Panel", "Panel_Msg053")
         lst.AddGroup(Language.GetFromDictionary("Panel", "Panel_Msg054"), mstr)
-        If CInt(Trace.WindExposition) <> 0 Then
+        If Not Trace Is Nothing AndAlso CInt(Trace.WindExposition) <> 0 Then
 
             If model.WindSettings.Enabled Then
                 lst.AddItem(Language.GetFromDictionary("Panel", "Panel_Msg055"), Language.GetFromDictionary("Panel", "Panel_Msg056"))
@@ -2142,11 +2142,15 @@ Public Class Panel
                         za(3) = za(3) - TranslationOfTheSecondFrameOnThePanel
                         xb(3) = NodeB(3).x + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.x
                         yb(3) = NodeB(3).y + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.y
+                        xb(0) = NodeB(0).x + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.x
+                        yb(0) = NodeB(0).y + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.y
+                        zb(0) = NodeB(0).z
                         xb(2) = NodeB(2).x + (0 + TranslationCorrectionOnDepth3) * FramePolygonsTranslation.x
                         yb(2) = NodeB(2).y + (0 + TranslationCorrectionOnDepth3) * FramePolygonsTranslation.y
                         zb(2) = NodeB(2).z - TranslationOfTheSecondFrameOnThePanel
                         xb(1) = NodeB(1).x + (0 + TranslationCorrectionOnDepth3) * FramePolygonsTranslation.x
                         yb(1) = NodeB(1).y + (0 + TranslationCorrectionOnDepth3) * FramePolygonsTranslation.y
+                        zb(1) = NodeB(1).z
                         zb(3) = NodeB(3).z - TranslationOfTheSecondFrameOnThePanel
                     Else
 
@@ -2170,8 +2174,8 @@ Public Class Panel
                         Next j
                         xb(2) = xb(3) + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.x
                         yb(2) = yb(3) + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.y
-                        xb(1) = xb(2) + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.x
-                        yb(1) = yb(2) + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.y
+                        xb(1) = xb(0) + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.x
+                        yb(1) = yb(0) + (TranslationCorrectionOnDepth + TranslationCorrectionOnDepth6) * FramePolygonsTranslation.y
                         zb(2) = zb(2) - TranslationOfTheSecondFrameOnThePanel
                         zb(3) = zb(3) - TranslationOfTheSecondFrameOnThePanel
                     End If
@@ -3225,7 +3229,8 @@ esci:
 
         If Math.Abs(LP.z) > tol Then Return 0
         For i = 0 To nNodes - 1
-            If (Math.Abs(LP.x - Node(i).x) < tol) And (Math.Abs(LP.y - Node(i).y) < tol) Then
+            Dim LN As New Vector3F(ConvertFromGlobal(Node(i).GetAsVector3F))
+            If (Math.Abs(LP.x - LN.x) < tol) And (Math.Abs(LP.y - LN.y) < tol) Then
                 Index = i
                 Return 3
             End If
