@@ -230,7 +230,10 @@ Public Class PanelHistory
             aux.Data(1) = 1
         Else
             For i As Integer = 0 To 1
-                aux.Add(ForceDiagonal(DiagonalIndex).Data(n))
+                aux.Add(ForceDiagonal(DiagonalIndex).SafeGet(n, ko))
+                If ko = True Then
+                    Return Nothing
+                End If
             Next
         End If
         Return aux
