@@ -40,8 +40,8 @@ Public Class PanelOverridingFeatures
 		SetZero()
 	End Sub
 	Sub New(ByVal m As Model, ByVal oth As PanelOverridingFeatures)
-		model = m
 		CopyFrom(oth)
+		model = m
 	End Sub
 	Sub New(ByVal other As PanelOverridingFeatures)
 		CopyFrom(other)
