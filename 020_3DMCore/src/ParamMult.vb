@@ -70,7 +70,11 @@ Public Class ParamMult
         itm.SubItems.Add(FormatStd(Multiplier))
         If Not An Is Nothing Then
             Dim val As NumericList = GetValue(An.An)
-            itm.SubItems.Add(CStr(val.Data(An.AnRelativeStep)))
+            If val Is Nothing Then
+                itm.SubItems.Add("-")
+            Else
+                itm.SubItems.Add(CStr(val.Data(An.AnRelativeStep)))
+            End If
         End If
     End Sub
 
