@@ -143,6 +143,8 @@ Public Class PastableFormat
         Me.ObjectPenRW = PF.ObjectPenRW
         Me.ObjectBrush = PF.ObjectBrush
         Me.ObjectBrushAlt = PF.ObjectBrushAlt
+        Me.ObjectBrushAlt2 = PF.ObjectBrushAlt2
+        Me.ObjectBrushAlt3 = PF.ObjectBrushAlt3
         Me.Stage = PF.Stage
         Me.IsToUpdate = PF.IsToUpdate
     End Sub
