@@ -488,8 +488,8 @@ Public Class PlanControl
     End Sub
 
     Public Sub ColorSchemeUpdated_and_SelectLastColorScheme()
-        ' With exactly one scheme, the current one is left unchanged.
-        If Not ColorSchemes Is Nothing AndAlso ColorSchemes.Count > 1 Then
+        ' With exactly one scheme, that scheme becomes the current one.
+        If Not ColorSchemes Is Nothing AndAlso ColorSchemes.Count > 0 Then
             CurrentColorScheme = ColorSchemes(ColorSchemes.Count - 1)
 
         End If
