@@ -200,7 +200,11 @@ Optional ByVal PanAllowed_ As Boolean = True, Optional ByVal HideVoidLines_ As B
                         ' Scheme colours replace the translucent defaults only when the trace has
                         ' no Format.
                         If tr.Format Is Nothing Then
+                            Dim oldBrush As SolidBrush = FoundationBrush
+                            Dim oldPen As Pen = FoundationPen
                             AdoptForFoundation(tr.Foundation, FoundationBrush, FoundationPen)
+                            If oldBrush IsNot FoundationBrush Then oldBrush.Dispose()
+                            If oldPen IsNot FoundationPen Then oldPen.Dispose()
                         End If
 
                         ' The list starts empty, as GetPointsInPB_LF requires, and the corner
@@ -209,6 +213,8 @@ Optional ByVal PanAllowed_ As Boolean = True, Optional ByVal HideVoidLines_ As B
                         gr.FillPolygon(FoundationBrush, Pts.ToArray)
                         gr.DrawLine(FoundationPen, Pts(0), Pts(1))
                         gr.DrawLine(FoundationPen, Pts(2), Pts(3))
+                        FoundationBrush.Dispose()
+                        FoundationPen.Dispose()
                     End If
                 Next
             End If
@@ -242,6 +248,7 @@ Optional ByVal PanAllowed_ As Boolean = True, Optional ByVal HideVoidLines_ As B
             gr.FillEllipse(Brushes.White, ScaleFactor * x, -ScaleFactor * y, ScaleFactor * wt, ScaleFactor * hg)
             gr.DrawString(s, lblFont, Brushes.Black, ScaleFactor * pc.X, -ScaleFactor * pc.Y, sfCenter)
         End If
+        lblFont.Dispose()
     End Sub
 
     ''' <summary>
