@@ -87,6 +87,7 @@ Public Class PlanControlUtility
         Catch ex As Exception
             Logger.Log(ex)
             ThemeManagementUI.ShowMessage.ShowMsg(lang3dm.Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder_Msg158"), MsgBoxStyle.OkOnly, "3DMacro")
+            Return Nothing
         End Try
         ' Prepare receives a fresh collection holding the same lines, not the caller's collection.
         Dim pls1 As New TDBPlanLineCollection
@@ -149,7 +150,7 @@ Public Class PlanControlUtility
             If plan.SelectedLines(0).Trace.Strip.GroupID > 0 Then
                 For Each pl As TDBPlan In PC.Plans
                     For Each lin As TDBPlanLine In pl.Lines
-                        If lin.Trace.Strip.GroupID = plan.SelectedLines(0).Trace.Strip.GroupID AndAlso Not lin.Trace.Foundation Is Nothing AndAlso Not ListFromOnePlanLine.Contains(lin) Then
+                        If Not lin.Trace.Strip Is Nothing AndAlso lin.Trace.Strip.GroupID = plan.SelectedLines(0).Trace.Strip.GroupID AndAlso Not lin.Trace.Foundation Is Nothing AndAlso Not ListFromOnePlanLine.Contains(lin) Then
                             ListFromOnePlanLine.Add(lin)
                         End If
                     Next
@@ -532,13 +533,15 @@ Public Class PlanControlUtility
                 Next
             Next
 
-            ' Uses the same index for plans and levels, so plan i must belong to level i. The same
-            ' holds in FindLineAbove, which compares the plan index with Model.Levels.Count - 1.
-            For i As Integer = 0 To PC.Plans.Count - 1
+            ' Reference lines of each level go to the plan found for that level's height. Levels
+            ' without a plan are skipped.
+            For i As Integer = 0 To Model.Levels.Count - 1
                 If Model.Levels.TDBFloorLevelCollection(i).ReferenceLines Is Nothing Then Continue For
+                Dim rlPlan As TDBPlan = PC.Plans.FindLevel(Model.Levels.TDBFloorLevelCollection(i).Level)
+                If rlPlan Is Nothing Then Continue For
                 For Each rl As TDBReferenceLine In Model.Levels.TDBFloorLevelCollection(i).ReferenceLines
-                    rl.Parent = PC.Plans.TDBPlanCollection(i)
-                    PC.Plans.TDBPlanCollection(i).RefLines.Add(rl)
+                    rl.Parent = rlPlan
+                    rlPlan.RefLines.Add(rl)
                 Next
             Next
 
@@ -887,7 +890,7 @@ Public Class PlanControlUtility
                 st = PC.GetPlanLineText(l)
 
                 l.Adopt(Brushes.White)
-                Dim t As Matrix = gr.Transform.Clone
+                Dim t As Matrix = gr.Transform
                 ' Undoes the view scale and the Y flip, so the text is drawn upright at pixel
                 ' size. Plan coordinates are therefore multiplied by scale_factor and Y is negated
                 ' below.
@@ -911,11 +914,14 @@ Public Class PlanControlUtility
                 Dim ry As Single = pp.Y + f.Size / 2
                 Dim rw As Single = Convert.ToSingle(st.Length) * f.Size / 4 * 3
                 Dim rh As Single = f.Size
-                gr.FillEllipse(bc, scale_factor * rx, -scale_factor * ry, scale_factor * rw, scale_factor * rh)
+                gr.FillEllipse(bc, rx, -ry, rw, rh)
 
                 gr.DrawString(st, f, Brushes.Black, scale_factor * 1 / 2 * (1 / 2 * (l.OffsetPoint0a.x + l.OffsetPoint0b.x) + 1 / 2 * (l.OffsetPoint1a.x + l.OffsetPoint1b.x)), -scale_factor * 1 / 2 * (1 / 2 * (l.OffsetPoint0a.y + l.OffsetPoint0b.y) + 1 / 2 * (l.OffsetPoint1a.y + l.OffsetPoint1b.y)), BaseLyr.BaseMain.sfCenter)
                 ' Restores the transform so later drawing is not affected by the label scaling.
                 gr.Transform = t
+                t.Dispose()
+                f.Dispose()
+                bc.Dispose()
             End If
         End If
 
@@ -1086,7 +1092,7 @@ Public Class PlanControlUtility
 
         If PC.Plans Is Nothing Then Exit Function
         Dim n As Integer = PC.Plans.FindLevelIndex(l.ParentPlan)
-        If n = Model.Levels.Count - 1 Then Return Nothing
+        If n = PC.Plans.Count - 1 Then Return Nothing
 
         Return DirectCast(PC.Plans.TDBPlanCollection(n + 1).Lines.FindFromPoints(l.p0, l.p1, 0.1), TDBPlanLine)
 
