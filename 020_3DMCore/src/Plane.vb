@@ -258,9 +258,21 @@ Public Class Plane
 		dir_y.Subtr(v1)
 
 		' Decompongo la diagonale lungo le due direzioni
+		' Uses the pair of components with the largest determinant, so vertical planes work too.
 		Dim det As Single = Det2(dir_x.x, dir_y.x, dir_x.y, dir_y.y)
-		Dim kx As Single = Det2(di.x, dir_y.x, di.y, dir_y.y) / det
-		Dim ky As Single = Det2(dir_x.x, di.x, dir_x.y, di.y) / det
+		Dim detYZ As Single = Det2(dir_x.y, dir_y.y, dir_x.z, dir_y.z)
+		Dim detZX As Single = Det2(dir_x.z, dir_y.z, dir_x.x, dir_y.x)
+		Dim kx, ky As Single
+		If System.Math.Abs(det) >= System.Math.Abs(detYZ) AndAlso System.Math.Abs(det) >= System.Math.Abs(detZX) Then
+			kx = Det2(di.x, dir_y.x, di.y, dir_y.y) / det
+			ky = Det2(dir_x.x, di.x, dir_x.y, di.y) / det
+		ElseIf System.Math.Abs(detYZ) >= System.Math.Abs(detZX) Then
+			kx = Det2(di.y, dir_y.y, di.z, dir_y.z) / detYZ
+			ky = Det2(dir_x.y, di.y, dir_x.z, di.z) / detYZ
+		Else
+			kx = Det2(di.z, dir_y.z, di.x, dir_y.x) / detZX
+			ky = Det2(dir_x.z, di.z, dir_x.x, di.x) / detZX
+		End If
 
 		dir_x.Multiply(kx) : dir_y.Multiply(ky)
 		v1.Equal(p1) : v3.Equal(p2)
@@ -315,9 +327,8 @@ Public Class Plane
 		' det4 is zero when punt lies in the span of the two edge directions; the Error statement
 		' then raises run-time error 200.
 		If det4 = 0 Then Error 200
-		kp = Me.Det3(dir_p23.x, dir_21.x, -dir_norm.x, _
-		 dir_p23.y, dir_21.y, -dir_norm.y, dir_p23.z, dir_21.z, -dir_norm.z) _
-			/ det4
+		kp = det4 / Me.Det3(dir_p23.x, dir_21.x, -dir_norm.x, _
+		 dir_p23.y, dir_21.y, -dir_norm.y, dir_p23.z, dir_21.z, -dir_norm.z)
 
 		xp = Me.Point1.x + kp * dir_norm.x + CSng(punt.x)
 		yp = Me.Point1.y + kp * dir_norm.y + CSng(punt.y)
@@ -387,8 +398,8 @@ Public Class Plane
 		pp2.x += kx
 		pp4.y += ky
 
-		r2.Assign(CurrentReferenceSystem.ConvertDispToGlobal(pp2))
-		r4.Assign(CurrentReferenceSystem.ConvertDispToGlobal(pp4))
+		r2.Assign(CurrentReferenceSystem.ConvertToGlobal(pp2))
+		r4.Assign(CurrentReferenceSystem.ConvertToGlobal(pp4))
 
 		Return True
 	End Function
@@ -563,14 +574,19 @@ Public Class PlaneGrid
 
 			Dim Pen As New System.Drawing.Pen(PColor, 1.0)
 
-			For coord = i0 To eMax(0) Step di
-			Next
-			For coord = i0 To eMin(0) Step -di
-			Next
-			For coord = j0 To eMax(1) Step dj
-			Next
-			For coord = j0 To eMin(1) Step -dj
-			Next
+			If di <> 0 Then
+				For coord = i0 To eMax(0) Step di
+				Next
+				For coord = i0 To eMin(0) Step -di
+				Next
+			End If
+			If dj <> 0 Then
+				For coord = j0 To eMax(1) Step dj
+				Next
+				For coord = j0 To eMin(1) Step -dj
+				Next
+			End If
+			Pen.Dispose()
 
 		End If
 	End Sub
