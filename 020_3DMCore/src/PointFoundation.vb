@@ -122,7 +122,7 @@ Public Class PointFoundation
             End If
             ' Sub-footing templates replace the size derived from the column with the template's
             ' length and width.
-            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement Then
+            If Format IsNot Nothing AndAlso Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement Then
                 sizeY = Format.SubFoundationLength
                 sizeX = Format.SubFoundationWidth
             End If
@@ -134,7 +134,7 @@ Public Class PointFoundation
             Dim TextureS As dxi.TextureWithScale = Nothing
             ' With a sub-footing, the upper block takes the section material's texture and a
             ' soil-textured block is added below. Otherwise the footing itself is drawn in soil.
-            If Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement Then
+            If Format IsNot Nothing AndAlso Format.FoundationType = FoundationTemplate.FoundationTypeEnum.FoundationElement Then
                 Select Case GetSectionMaterialType()
                     Case SectionMaterial.SectionMaterialType.Concrete
                         TextureS = model.UI.DXView.textures(DXiView.TextureEnum.Concrete)
