@@ -200,9 +200,10 @@ Public Class PointLoad
         Dim condLoad As Single
         Dim coeff As Single
         Dim res As Single = 0
-        ' Any exception is logged as critical and the partial sum so far is returned, so a failure
-        ' looks like a smaller value rather than an error. This covers a failed cast, error 200
-        ' and a Format of Nothing (which gives 0).
+        ' Any exception is logged as critical and then raised again, so a failure is never returned
+        ' as a smaller value. This covers a failed cast and error 200. A Format of Nothing has no
+        ' items and gives 0.
+        If Format Is Nothing Then Return 0
         Try
             ' This replaces the instance's model with the frame's model, so later Serialize and
             ' inSerialize calls resolve indices against that model.
@@ -370,7 +371,7 @@ Public Class PointLoad
                             End If
                         Case Else
                             ' An unhandled combination type raises error 200, which the Catch
-                            ' turns into a logged, partial result.
+                            ' logs and raises again.
                             Error 200
                     End Select
                     ' With UsePsi False the raw item values are summed, so the gamma factors are
@@ -384,6 +385,7 @@ Public Class PointLoad
             Next
         Catch ex As Exception
             Logger.Log(ex, "", DebugLevel.Critical, True)
+            Throw
         End Try
         Return res
     End Function
