@@ -364,7 +364,6 @@ Public Class Polygon
             'The variable SourceElement references all the time the source element of the polygon (it is Nothing
             'for traces).
 
-            ColorFillings = Color.Red.ToArgb()
             ' The CAM template wins over the fibers template when both are given with their
             ' override flags. When neither applies, both fields are cleared.
             If OverrideCam AndAlso CAMTempl IsNot Nothing Then
