@@ -1063,6 +1063,7 @@ azzer:
     Public Sub ExportMATLAB(listw As ListView, FileName As String)
 
         FileOpen(1, FileName, OpenMode.Output)
+        Try
         Dim j, i, ncp As Integer
         ncp = ModelPoints.Count
         Dim marker_size As Integer = 4
@@ -1118,9 +1119,9 @@ azzer:
 
 
         For k = 0 To ncp - 1
-            ' A Nothing storey list is written as a column of zeros, so the matrix keeps one
+            ' A missing or Nothing storey list is written as a column of zeros, so the matrix keeps one
             ' column per point.
-            If Not VStorey(k) Is Nothing Then
+            If k < VStorey.Length AndAlso Not VStorey(k) Is Nothing Then
                 PrintLine(1, "LevelForce(:," & Trim(Str(k + 1)) & ")=[")
                 For i = 0 To nData - 1
                     PrintLine(1, Str(VStorey(k).Data(i)))
@@ -1275,7 +1276,9 @@ azzer:
             PrintLine(1, Language.GetFromDictionary("PushSet", "PushSet_Msg065"))
             PrintLine(1, "grid on")
         End If
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
     End Sub
 
 
@@ -3009,7 +3012,7 @@ recupero:
             ' marked TrimmedCurve.
             If ncdm > _reduced.Displ.GetLastValid Then
                 ncdm = UtilBase.Max(_reduced.Displ.GetLastValid, 0)
-                ls.LimitDisplacement = _reduced.Displ.Data(su)
+                ls.LimitDisplacement = _reduced.Displ.Data(ncdm)
                 ls.CapacityEffectiveCriteria = LimitStateDefinition.LDType.TrimmedCurve
             End If
 
@@ -3472,9 +3475,9 @@ recupero:
         'extrapolate
         If dsTr.Min() > TargetDisplacement Then
             ' Targets outside the range are scaled from the smallest or largest ag and Tr.
-            Return ScaleSpectrumParameter(ls.LSD, pgas.Min, Trs.Min(), TargetDisplacement, Tr)
+            Return ScaleSpectrumParameter(ls.LSD, pgas.Min, Trs.Min(), TargetDisplacement, Tr, dsTr.Min())
         ElseIf dsTr.Max < TargetDisplacement Then
-            Return ScaleSpectrumParameter(ls.LSD, pgas.Max, Trs.Max(), TargetDisplacement, Tr)
+            Return ScaleSpectrumParameter(ls.LSD, pgas.Max, Trs.Max(), TargetDisplacement, Tr, dsTr.Max)
         End If
 
         'intermediate case
