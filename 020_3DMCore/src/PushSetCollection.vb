@@ -55,7 +55,7 @@ Public Class PushSetCollection
         For i As Integer = 0 To List.Count - 1
             If List(i).Name = name Then Return i
         Next
-        Return 0
+        Return -1
     End Function
 
 End Class
