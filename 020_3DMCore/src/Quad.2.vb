@@ -42,7 +42,7 @@ Public Class QuadResponse
     Inherits ElementResponseWithSprings
     Public ugdl(6) As NumericList
     Public fgdl(6) As NumericList
-    Public fdiag(0) As NumericList
+    Public fdiag(1) As NumericList
     Public JointResponses As JointResponseCollection
     Public dUgdl1, dUgdl2 As NumericList ' per l'analisi di instabilità locali
     Public dFgdl1, dFgdl2 As NumericList ' per l'analisi di instabilità locali
@@ -107,7 +107,7 @@ Public Class QuadResponse
         End If
         ' Gradi di libertà generalizzati
         lst.Groups.Add(lang3dm.Language.GetFromDictionary("QuadResponse", "QuadResponse_Msg010"), lang3dm.Language.GetFromDictionary("QuadResponse", "QuadResponse_Msg011"))
-        For igrv = 0 To 6
+        For igrv = 0 To 3
             If ugdl(igrv) IsNot Nothing Then
                 Select Case igrv
                     Case 0
