@@ -343,6 +343,7 @@ Public Class Quad
 
         ExplicitMass = Source.ExplicitMass
         SelfMass = 0.0
+        Normal = New Vector3F(Source.Normal)
 
         B = Source.B
         H = Source.H
@@ -993,7 +994,7 @@ Public Class Quad
         If model.CurrentAn.An Is Nothing Then
             CurrentSpringStatus = SpringState.Unloaded
             Exit Function
-        ElseIf model.Response.WallResponses Is Nothing Then
+        ElseIf model.Response Is Nothing OrElse model.Response.WallResponses Is Nothing Then
             CurrentSpringStatus = SpringState.Unloaded
             Exit Function
         ElseIf model.Response.WallResponses(Wall.ModelIndex) Is Nothing Then
@@ -1137,7 +1138,7 @@ Public Class Quad
     ''' </summary>
     Public Overrides Sub UpdatePolygons(Optional ByVal Undeformed As Boolean = False)
         Dim i As Integer
-        Dim B, H As Single
+        Dim B As Single = Me.B, H As Single = Me.H
 
         Dim Node_X(3), Node_Y(3), Node_Z(3) As Single
 
@@ -1667,14 +1668,14 @@ fine_tFrame:
                     newCoorY_1_B(2) = NodeB(2).y - (small_up_B + x_dif_2_B) * v_asseX.y
                     newCoorZ_1_B(2) = NodeB(2).z - small_down_B
                 Else
-                    newCoorX_1_B(0) = NodeB(1).x - (small_up_B + x_dif_2_A) * v_asseX.x
-                    newCoorY_1_B(0) = NodeB(1).y - (small_up_B + x_dif_2_A) * v_asseX.y
-                    newCoorX_1_B(3) = NodeB(2).x - (small_up_B + x_dif_2_A) * v_asseX.x
-                    newCoorY_1_B(3) = NodeB(2).y - (small_up_B + x_dif_2_A) * v_asseX.y
-                    newCoorX_1_B(1) = NodeB(1).x + (0.0 + x_dif_1_A) * v_asseX.x
-                    newCoorY_1_B(1) = NodeB(1).y + (0.0 + x_dif_1_A) * v_asseX.y
-                    newCoorX_1_B(2) = NodeB(2).x + (0.0 + x_dif_1_A) * v_asseX.x
-                    newCoorY_1_B(2) = NodeB(2).y + (0.0 + x_dif_1_A) * v_asseX.y
+                    newCoorX_1_B(0) = NodeB(1).x - (small_up_B + x_dif_2_B) * v_asseX.x
+                    newCoorY_1_B(0) = NodeB(1).y - (small_up_B + x_dif_2_B) * v_asseX.y
+                    newCoorX_1_B(3) = NodeB(2).x - (small_up_B + x_dif_2_B) * v_asseX.x
+                    newCoorY_1_B(3) = NodeB(2).y - (small_up_B + x_dif_2_B) * v_asseX.y
+                    newCoorX_1_B(1) = NodeB(1).x + (0.0 + x_dif_1_B) * v_asseX.x
+                    newCoorY_1_B(1) = NodeB(1).y + (0.0 + x_dif_1_B) * v_asseX.y
+                    newCoorX_1_B(2) = NodeB(2).x + (0.0 + x_dif_1_B) * v_asseX.x
+                    newCoorY_1_B(2) = NodeB(2).y + (0.0 + x_dif_1_B) * v_asseX.y
                     newCoorZ_1_B(0) = NodeB(1).z
                     newCoorZ_1_B(1) = NodeB(0).z
                     newCoorZ_1_B(2) = NodeB(3).z - small_down_B
@@ -2409,7 +2410,8 @@ fine_tFrame:
         End If
         Dim i As Integer
         For i = 0 To nNodes - 1
-            If Math.Abs(p1.x - Node(i).x) < tol And Math.Abs(p1.y - Node(i).y) < tol Then
+            Dim pn As Vector3F = ConvertFromGlobal(Node(i).GetAsVector3F)
+            If Math.Abs(p1.x - pn.x) < tol And Math.Abs(p1.y - pn.y) < tol Then
                 Index = i
                 IsInternalToMe = 3
                 Exit Function
