@@ -313,7 +313,7 @@ Public Class Regulation
             Dim p0 As PointF
             Dim p1 As PointF
             If T < lsd.RegSpectrumData(0).X Then Return lsd.RegSpectrumData(0).Y
-            If T > lsd.RegSpectrumData(lsd.RegSpectrumData.Count - 1).X Then Return lsd.RegSpectrumData(lsd.RegSpectrumData.Count - 1).Y
+            If T >= lsd.RegSpectrumData(lsd.RegSpectrumData.Count - 1).X Then Return lsd.RegSpectrumData(lsd.RegSpectrumData.Count - 1).Y
             p0 = lsd.RegSpectrumData(0)
             p1 = Nothing
             For i = 1 To lsd.RegSpectrumData.Count
