@@ -152,7 +152,7 @@ Public Class RegulationEU
         Importance = 1
         Country = CountryEnum.EU
         St = 1
-        ' Nine entries each, indices 0 to 8; ComputeTReturn reads ag(0) and ag(8).
+        ' Nine entries each, indices 0 to 8.
         ag = New Single(8) {}
         f0 = New Single(8) {}
         tc = New Single(8) {}
@@ -273,11 +273,17 @@ Public Class RegulationEU
             End Try
             Try
                 Dim tex_11 As Bitmap = New Bitmap(ApplicationDataFolder & "res\textures\tex_bradetix.bmp")
+                tex_11.Dispose()
             Catch ex As Exception
                 Logger.Log(ex)
                 texversion += 1
                 Dim tex_11 As Bitmap = My.Resources.Resources.tex_concrete
+                tex_11.Dispose()
             End Try
+            tex_4.Dispose()
+            tex_7.Dispose()
+            tex_8.Dispose()
+            tex_10.Dispose()
             ' One failure shows the singular message; more than one shows the plural message with
             ' the count. Eleven files are tried.
             If texversion = 1 Then
@@ -336,11 +342,18 @@ Public Class RegulationEU
         Dim idx As Integer = 14
         For Each mt As MasonryTypology In MasonryTypologies
             mt.Description = GetFromDictionary(module_name, idx) : idx += 1
+            ' The second typology's brief is a fixed formula, not a dictionary text.
+            If idx = 17 Then Continue For
             mt.Brief = GetFromDictionary(module_name, idx) : idx += 1
         Next
         idx = 25
         For Each tp As LoadItemType In FLAreaItemTypes
-            tp.Description = GetFromDictionary(module_name, idx) : idx += 1
+            ' The wind type uses text 73; every other type has two texts, the first being the description.
+            If tp Is WindType Then
+                tp.Description = GetFromDictionary(module_name, 73)
+                Continue For
+            End If
+            tp.Description = GetFromDictionary(module_name, idx) : idx += 2
         Next
         idx = 65
         For Each rd As RegDestination In RegDestinations
@@ -927,7 +940,8 @@ Public Class RegulationEU
         cb.Items.Add(Language.GetFromDictionary("RegulationEU", "RegulationEU_Msg086"))
     End Sub
     ''' <summary>
-    ''' The combo position is the steel type minus its family base (RCBase 0 or SWBase 100). Returns
+    ''' The combo position is the steel type minus its family base (RCBase 0 or SWBase 100), while
+    ''' UserRC takes the last reinforcing position. Returns
     ''' -1 when the type falls outside the family's nRC or nSW range or beyond the list length.
     ''' Example: S355 (102) gives 2.
     ''' </summary>
@@ -935,6 +949,7 @@ Public Class RegulationEU
         Dim idx As Integer
 
         If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
+            If CType(st.SteelType, SteelTypeEnum) = SteelTypeEnum.UserRC Then Return If(SteelTypeEnum.nRC - 1 < cb.Items.Count, SteelTypeEnum.nRC - 1, -1)
             If CType(st.SteelType, SteelTypeEnum) - SteelTypeEnum.RCBase >= 0 And CType(st.SteelType, SteelTypeEnum) - SteelTypeEnum.RCBase < SteelTypeEnum.nRC Then
                 idx = CType(st.SteelType, SteelTypeEnum) - SteelTypeEnum.RCBase
                 If idx < cb.Items.Count Then
@@ -959,10 +974,12 @@ Public Class RegulationEU
         End If
     End Function
     ''' <summary>
-    ''' Reverse of GetSteelComboIndex: adds the family base to the position, with no range check.
+    ''' Reverse of GetSteelComboIndex: adds the family base to the position, with no range check,
+    ''' except that the last reinforcing position gives UserRC.
     ''' </summary>
     Public Overrides Function GetSteelTypeFromComboIndex(ByVal index As Integer, ByVal st As SteelMaterial) As Integer
         If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
+            If index = SteelTypeEnum.nRC - 1 Then Return SteelTypeEnum.UserRC
             Return SteelTypeEnum.RCBase + index
         Else
             Return SteelTypeEnum.SWBase + index
@@ -1905,9 +1922,13 @@ Public Class RegulationEU
                                         newIndex = 10
                                     Case 14
                                         newIndex = 7
+                                    Case Else
+                                        newIndex = -1
                                 End Select
-                                newType = newReg.FLAreaItemTypes(newIndex)
-                                item.SetTypeForRegulationChange(newType)
+                                If newIndex > -1 Then
+                                    newType = newReg.FLAreaItemTypes(newIndex)
+                                    item.SetTypeForRegulationChange(newType)
+                                End If
                             End If
                         End If
                         If item.RegulationChangeDestinations(newRegIndex) IsNot Nothing Then
@@ -1931,6 +1952,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 4
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -1967,6 +1990,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 4
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2001,6 +2026,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 4
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2065,6 +2092,8 @@ Public Class RegulationEU
                                     newIndex = 12
                                 Case 11
                                     newIndex = 13
+                                Case 12
+                                    newIndex = 4
                             End Select
                             newDestination = newReg.RegDestinations(newIndex)
                             item.SetDestinationForRegulationChange(newDestination)
@@ -2102,9 +2131,13 @@ Public Class RegulationEU
                                         newIndex = 10
                                     Case 14
                                         newIndex = 7
+                                    Case Else
+                                        newIndex = -1
                                 End Select
-                                newType = newReg.FLAreaItemTypes(newIndex)
-                                item.SetTypeForRegulationChange(newType)
+                                If newIndex > -1 Then
+                                    newType = newReg.FLAreaItemTypes(newIndex)
+                                    item.SetTypeForRegulationChange(newType)
+                                End If
                             End If
                         End If
                         If item.RegulationChangeDestinations(newRegIndex) IsNot Nothing Then
@@ -2128,6 +2161,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 4
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2162,6 +2197,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 4
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2196,6 +2233,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 4
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2254,6 +2293,8 @@ Public Class RegulationEU
                                     newIndex = 12
                                 Case 11
                                     newIndex = 13
+                                Case 12
+                                    newIndex = 4
                             End Select
                             newDestination = newReg.RegDestinations(newIndex)
                             item.SetDestinationForRegulationChange(newDestination)
@@ -2290,9 +2331,13 @@ Public Class RegulationEU
                                         newIndex = 10
                                     Case 14
                                         newIndex = 7
+                                    Case Else
+                                        newIndex = -1
                                 End Select
-                                newType = newReg.FLAreaItemTypes(newIndex)
-                                item.SetTypeForRegulationChange(newType)
+                                If newIndex > -1 Then
+                                    newType = newReg.FLAreaItemTypes(newIndex)
+                                    item.SetTypeForRegulationChange(newType)
+                                End If
                             End If
                         End If
                         If item.RegulationChangeDestinations(newRegIndex) IsNot Nothing Then
@@ -2316,6 +2361,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 11
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2350,6 +2397,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 11
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2384,6 +2433,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 11
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2443,6 +2494,8 @@ Public Class RegulationEU
                                     newIndex = 12
                                 Case 11
                                     newIndex = 13
+                                Case 12
+                                    newIndex = 11
                             End Select
                             newDestination = newReg.RegDestinations(newIndex)
                             item.SetDestinationForRegulationChange(newDestination)
@@ -2509,6 +2562,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 13
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2543,6 +2598,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 13
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2577,6 +2634,8 @@ Public Class RegulationEU
                                         newIndex = 5
                                     Case 11
                                         newIndex = 0
+                                    Case 12
+                                        newIndex = 13
                                 End Select
                                 newDestination = newReg.RegDestinations(newIndex)
                                 item.SetDestinationForRegulationChange(newDestination)
@@ -2635,6 +2694,8 @@ Public Class RegulationEU
                                 Case 10
                                     newIndex = 12
                                 Case 11
+                                    newIndex = 13
+                                Case 12
                                     newIndex = 13
                             End Select
                             newDestination = newReg.RegDestinations(newIndex)
@@ -2729,17 +2790,17 @@ Public Class RegulationEU
         ElseIf _ag >= LimitStateDefinitions(2).ag AndAlso Not Ignore_T2475_Limit Then
             Return LimitStateDefinitions(2).Tr
         Else
-            ' ag holds nine entries, 0 to 8. Below the first, the three-point regression is used.
-            ' Above the last, NC's return period is scaled in proportion to ag.
-            If _ag < ag(0) Then
+            ' Below DL's ag, the three-point regression is used. Above NC's ag, NC's return
+            ' period is scaled in proportion to ag.
+            If _ag < LimitStateDefinitions(0).ag Then
                 Return ComputeLogRegressionTr(_ag)
-            ElseIf _ag > ag(8) Then
+            ElseIf _ag > LimitStateDefinitions(2).ag Then
                 ' Twice NC's ag gives twice NC's Tr.
                 Return LimitStateDefinitions(2).Tr * _ag / LimitStateDefinitions(2).ag
             Else
-                ' A bracket is chosen only when _ag lies strictly between two limit-state ag
+                ' A bracket is chosen only when _ag lies strictly between the DL and NC ag
                 ' values.
-                If _ag > LimitStateDefinitions(0).ag AndAlso _ag < LimitStateDefinitions(1).ag Then
+                If _ag > LimitStateDefinitions(0).ag AndAlso _ag <= LimitStateDefinitions(1).ag Then
                     agSLD = LimitStateDefinitions(0).ag
                     agSLV = LimitStateDefinitions(1).ag
                     TrSLD = LimitStateDefinitions(0).Tr
