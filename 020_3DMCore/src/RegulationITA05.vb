@@ -240,7 +240,7 @@ Public Class RegulationITA05
     End Sub
     ''' <summary>
     ''' Relabels entries by position after a language change. Typology i gets keys 14 + 2i and 15 +
-    ''' 2i, load type i gets 37 + i and destination i gets 61 + i. Inserting or reordering an entry
+    ''' 2i, load type i gets 37 + 2i and destination i gets 61 + i. Inserting or reordering an entry
     ''' shifts every label after it.
     ''' </summary>
     Public Overrides Sub UpdateDictionary()
@@ -259,7 +259,7 @@ Public Class RegulationITA05
         ln = 37
         For Each item As LoadItemType In FLAreaItemTypes
             item.Description = GetFromDictionary(base, ln)
-            ln += 1
+            ln += 2
         Next
 
         'RegDestinations
@@ -391,7 +391,7 @@ Public Class RegulationITA05
     End Function
     Public Overloads Sub SetLoadCombination(ByVal loaditem As FLAreaItem, ByVal psi0 As Single, ByVal psi1 As Single, ByVal psi2 As Single)
 
-        Dim LC As New RegITA05_LoadCombinationRule(0.1, 0.2, 0.3, 0.4)
+        Dim LC As New RegITA05_LoadCombinationRule(psi0, psi1, psi2, psi2)
         loaditem.SetCombination(LC)
 
     End Sub
@@ -1578,16 +1578,16 @@ datafileend:
         Select Case info.Zona
             Case 1
                 PGA = 0.35
-                zoneValue = 0
+                Zone = ZoneType.I
             Case 2
                 PGA = 0.25
-                zoneValue = 1
+                Zone = ZoneType.II
             Case 3
                 PGA = 0.15
-                zoneValue = 2
+                Zone = ZoneType.III
             Case 4
                 PGA = 0.05
-                zoneValue = 3
+                Zone = ZoneType.IV
         End Select
 
     End Sub
@@ -1903,8 +1903,8 @@ datafileend:
                         ct.SetRegulationChange(newRegIndex)
                     Else
                         Select Case ct.ConcreteType
-                            ' Several codes share a target: 16, 15, 1 and unknown codes go to 14,
-                            ' and 10 and 9 both go to 9. Converting back cannot restore the
+                            ' Several codes share a target: 16, 15 and unknown codes go to 14,
+                            ' 2 and 1 both go to 3, and 10 and 9 both go to 9. Converting back cannot restore the
                             ' original class.
                             Case 16 : ct.ConcreteType_ = 14
                             Case 15 : ct.ConcreteType_ = 14
@@ -1921,7 +1921,7 @@ datafileend:
                             Case 4 : ct.ConcreteType_ = 4
                             Case 3 : ct.ConcreteType_ = 4
                             Case 2 : ct.ConcreteType_ = 3
-                            Case 1 : ct.ConcreteType_ = 14
+                            Case 1 : ct.ConcreteType_ = 3
                             Case 0 : ct.ConcreteType_ = 2
                             Case 17 'user concrete : leave concrete type alone
 
