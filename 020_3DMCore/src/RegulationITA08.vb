@@ -259,8 +259,8 @@ Public Class RegulationITA08
         ' SetLimitStateAutoSettings and ResetLimitStateDefinition.
         LimitStateDefinitions.Add(New LimitStateDefinition("SLO", 0.0F, 81, 0.0F, 2.5F, 0.0F, 1, model, LimitStateDefinition.OutOfPlaneRoleEnum.DoNotVerify))
         LimitStateDefinitions.Add(New LimitStateDefinition("SLD", 0.0F, 63, 0.0F, 2.5F, 0.0F, 2, model, LimitStateDefinition.OutOfPlaneRoleEnum.SLD))
-        LimitStateDefinitions.Add(New LimitStateDefinition("SLV", 0.0F, 10, 0.0F, 2.5F, 0.0F, 3, model, LimitStateDefinition.OutOfPlaneRoleEnum.DoNotVerify))
-        LimitStateDefinitions.Add(New LimitStateDefinition("SLC", 0.0F, 5, 0.0F, 2.5F, 0.0F, 4, model, LimitStateDefinition.OutOfPlaneRoleEnum.SLV))
+        LimitStateDefinitions.Add(New LimitStateDefinition("SLV", 0.0F, 10, 0.0F, 2.5F, 0.0F, 3, model, LimitStateDefinition.OutOfPlaneRoleEnum.SLV))
+        LimitStateDefinitions.Add(New LimitStateDefinition("SLC", 0.0F, 5, 0.0F, 2.5F, 0.0F, 4, model, LimitStateDefinition.OutOfPlaneRoleEnum.DoNotVerify))
 
         Me.Soil = SoilType.A
         Me.Construction = ConstructionType.OpereOrdinarie
@@ -312,6 +312,7 @@ Public Class RegulationITA08
             End Try
             Try
                 Dim tx4t As Bitmap = New Bitmap(ApplicationDataFolder + "res\textures\tex_4.jpg")
+                tx4t.Dispose()
             Catch ex As Exception
                 Logger.Log(ex)
                 tx_err_cnt += 1
@@ -500,7 +501,7 @@ Public Class RegulationITA08
         Dim item2 As LoadItemType
         For Each item2 In Me.FLAreaItemTypes
             item2.Description = GetFromDictionary(gr, i)
-            i += 1
+            i += 2
         Next
 
         i = 76
@@ -1651,7 +1652,7 @@ Public Class RegulationITA08
                             ColumnY.Add(1.0F)
                             ColumnY.Add(1.2F)
                         Case MortarClassEnum.M15, MortarClassEnum.M20, MortarClassEnum.Md
-                            ColumnY.Add(0.12F)
+                            ColumnY.Add(0.1F)
                             ColumnY.Add(0.22F)
                             ColumnY.Add(0.35F)
                             ColumnY.Add(0.5F)
@@ -2001,7 +2002,7 @@ Public Class RegulationITA08
                     st.fyk = 235 / 10
                 Case SteelTypeEnum.S275, SteelTypeEnum.Fe430
                     st.fyk = 275 / 10
-                Case SteelTypeEnum.S355
+                Case SteelTypeEnum.S355, SteelTypeEnum.Fe510
                     st.fyk = 355 / 10
                 Case SteelTypeEnum.S450
                     st.fyk = 440 / 10
