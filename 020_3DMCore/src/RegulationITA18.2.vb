@@ -98,10 +98,10 @@ Partial Public Class RegulationITA18
 
         Dim Idx As Integer
         Dim R As Single
-        ' The branch is chosen from the model's location, even when lData supplies the
-        ' coordinates.
-        If Me.model.LocationData.Type = LocationData.LocationType.MinorIslands Then
-            Idx = Me.model.LocationData.MinorIslandIndex
+        ' The branch is chosen from the same location that supplies the coordinates.
+        Dim locData As LocationData = If(lData Is Nothing, Me.model.LocationData, lData)
+        If locData.Type = LocationData.LocationType.MinorIslands Then
+            Idx = locData.MinorIslandIndex
             If Idx >= 0 And Idx <= 7 Then
 
                 ' Tabulated ag is divided by g, so the arrays hold fractions of g; 0.186/9.806 ≈
@@ -295,7 +295,7 @@ Partial Public Class RegulationITA18
                 Me.tc(8) = 0.324
 
             End If
-        ElseIf Me.model.LocationData.IsSardinia() Then
+        ElseIf locData.IsSardinia() Then
 
             ' Same values as the first minor-island group.
             Me.ag(0) = 0.186 / g
@@ -513,7 +513,15 @@ Partial Public Class RegulationITA18
 
             Next x
 
+            Dim zeroIdx As Integer = Array.IndexOf(RR_p, 0.0!)
+
             For jj = 0 To 8
+                If zeroIdx >= 0 Then
+                    Me.ag(jj) = ag_geo(zeroIdx, jj)
+                    Me.f0(jj) = f0_geo(zeroIdx, jj)
+                    Me.tc(jj) = Tc_geo(zeroIdx, jj)
+                    Continue For
+                End If
                 ' Inverse-distance weighting over the four quadrant points. With distances 1, 1,
                 ' 2, 2 and ag 0.1, 0.1, 0.2, 0.2: (0.1+0.1+0.1+0.1)/(1+1+0.5+0.5) = 0.4/3 ≈ 0.133.
                 Me.ag(jj) = ((ag_geo(0, jj) / RR_p(0)) + (ag_geo(1, jj) / RR_p(1)) + (ag_geo(2, jj) / RR_p(2)) + (ag_geo(3, jj) / RR_p(3))) /
