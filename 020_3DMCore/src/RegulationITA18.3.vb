@@ -237,7 +237,7 @@ Partial Public Class RegulationITA18
     End Function
     Public Sub SetLoadCombination(loaditem As FLAreaItem, psi0 As Single, psi1 As Single, psi2 As Single)
         Dim LoadCombination As RegITA18_LoadCombinationRule
-        LoadCombination = New RegITA18_LoadCombinationRule(0.1, 0.2, 0.3, 0.4)
+        LoadCombination = New RegITA18_LoadCombinationRule(psi0, psi1, psi2, psi2)
         loaditem.SetCombination(LoadCombination)
     End Sub
     ''' <summary>
