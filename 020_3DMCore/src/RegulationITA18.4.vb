@@ -688,14 +688,14 @@ Partial Public Class RegulationITA18
                 Case SteelTypeEnum.FeB38k
                     st.fyk = 37.5
                 Case SteelTypeEnum.FeB32k
-                    st.fyk = 33.5
+                    st.fyk = 31.5
                 Case SteelTypeEnum.FeB22k
                     st.fyk = 21.5
                 Case SteelTypeEnum.S235, SteelTypeEnum.Fe360
                     st.fyk = 23.5
                 Case SteelTypeEnum.S275, SteelTypeEnum.Fe430
                     st.fyk = 27.5
-                Case SteelTypeEnum.S355
+                Case SteelTypeEnum.S355, SteelTypeEnum.Fe510
                     st.fyk = 35.5
                 Case SteelTypeEnum.S450
                     st.fyk = 44
