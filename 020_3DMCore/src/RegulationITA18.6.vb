@@ -367,8 +367,8 @@ Partial Public Class RegulationITA18
     ''' <param name="mt"></param>
     ''' <param name="scale">Parametro per scalare di uscita, ad esempio consente di ottenre l'output in KPa con scale=1000</param>
     Public Overrides Function mortar_strength(mt As MasonryMaterial, Optional ByVal scale As Single = 1) As Single
-        ' For classes 0 to 4 the table value is multiplied by scale, so class 3 with scale 1000
-        ' gives 1500.
+        ' Every value, the declared strength of class 5 too, is multiplied by scale, so class 3
+        ' with scale 1000 gives 1500.
         Select Case mt.MortarClass
             Case 0
                 Return 0.25 * scale 'NTC 8.7.1
@@ -381,7 +381,7 @@ Partial Public Class RegulationITA18
             Case 4
                 Return 2 * scale
             Case 5
-                Return mt.MortarDeclaredStrength 'Senza campionamento
+                Return mt.MortarDeclaredStrength * scale 'Senza campionamento
         End Select
     End Function
 
@@ -423,8 +423,8 @@ Partial Public Class RegulationITA18
         Next
     End Sub
     Public Sub UpdateTr(ByVal lsd As LimitStateDefinition)
-        ' This overload recomputes only definitions that use spectrum data.
-        If lsd.UseSpectrumData(Regulation.RegulationType.baseclass) Then
+        ' This overload recomputes only definitions that do not use spectrum data.
+        If Not lsd.UseSpectrumData(Regulation.RegulationType.baseclass) Then
             lsd.Tr = -Cu * Vn / Math.Log(1 - lsd.P / 100)
             'Limits Coded in Normativa:
             If lsd.Tr < 30 Then lsd.Tr = 30
