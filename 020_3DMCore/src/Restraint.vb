@@ -543,7 +543,11 @@ Public Class Restraint : Inherits WallElement
                     If model.Elements.FoundationTemplates.Count = 0 Then
                         model.Elements.FoundationTemplates.Add(New FoundationTemplate(Language.GetFromDictionary("Restraint", "Restraint_Msg018"), model, "", "", False, FoundationTemplate.FoundationShapeEnum.Line))
                     End If
-                    Format = model.Elements.FoundationTemplates.PastableFormatCollection(0)
+                    If k >= 0 AndAlso k < model.Elements.FoundationTemplates.Count Then
+                        Format = model.Elements.FoundationTemplates.PastableFormatCollection(k)
+                    Else
+                        Format = model.Elements.FoundationTemplates.PastableFormatCollection(0)
+                    End If
                 Case BFILE_FFORMAT
                     ' The index selects directly from the pastable format collection, so
                     ' templates must already be loaded.
