@@ -72,6 +72,14 @@ Partial Public Class RichLabel
         ' Sub and superscript fonts are 0.8 of the base size, Greek uses Symbol at 1.2, and big
         ' multiplies by 1.2 again. With 10 pt: sub 8, Greek 12, sub Greek 9.6, big 12, big sub
         ' 9.6, big Greek 14.4, big sub Greek 11.52.
+        Dim vecchieEtichette(Me.Controls.Count - 1) As Control
+        Me.Controls.CopyTo(vecchieEtichette, 0)
+        For Each vecchia As Control In vecchieEtichette
+            If vecchia IsNot Label1 Then vecchia.Dispose()
+        Next
+        For Each vecchioFont As Font In New Font() {Me.FontSub, Me.FontGreek, Me.FontSubGreek, Me.FontBigStandard, Me.FontBigSub, Me.FontBigGreek, Me.FontBigSubGreek}
+            If vecchioFont IsNot Nothing AndAlso vecchioFont IsNot Me.Font Then vecchioFont.Dispose()
+        Next
         Me.FontSub = New Font(FontStandard.FontFamily, CType(FontStandard.Size * 0.8, Single), FontStandard.Style, FontStandard.Unit)
         Me.FontGreek = New Font("Symbol", CType(FontStandard.Size * 1.2, Single), FontStandard.Style, FontStandard.Unit)
         Me.FontSubGreek = New Font("Symbol", CType(FontStandard.Size * 1.2 * 0.8, Single), FontStandard.Style, FontStandard.Unit)
