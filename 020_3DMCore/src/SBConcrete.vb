@@ -91,8 +91,8 @@ Public Class SBConcrete
     End Sub
 
     ''' <summary>
-    ''' The 1e9 limits put ec0 and ec1 beyond any real strain, so Rupture is never raised for this
-    ''' material.
+    ''' The 1e9 limits put fcd and ec1 beyond any real strain, so Rupture is never raised for this
+    ''' material. ec0 = 2·fcd/E makes the initial slope of the parabola equal to E.
     ''' </summary>
     Public Sub New(sec As SBSection, c As HLEMaterial)
         id = c.Name
@@ -102,7 +102,7 @@ Public Class SBConcrete
 
         Rck = 0.0
         fcd = 1000000000
-        ec0 = 1000000000
+        ec0 = 2 * fcd / c.E
         ec1 = 1000000000
         E = c.E
         post_init_set()
@@ -122,7 +122,7 @@ Public Class SBConcrete
             E = 5700 * Math.Sqrt(Rck)
         Else
             gammac = 1
-            fck = Gamma * fcd
+            fck = gammac * fcd
         End If
     End Sub
     Public Sub SetConfined()
@@ -130,19 +130,18 @@ Public Class SBConcrete
         Dim ro_t As Single
         Dim kc, kf As Single
 
-        ' The cast to SteelMaterial runs before the mode check, so even Confined = 0 needs steel
-        ' as the section reinforcement.
+        ' The cast to SteelMaterial runs only for Confined = 1, which reads fyt from the section
+        ' reinforcement.
         Dim sect As Section = Section.section
         b = sect.GetB
         h = sect.GetH
-
-        fyt = CType(sect.MaterialReinforcement, SteelMaterial).fy
 
         Select Case Confined
             Case 0
                 Exit Sub
             Case 1
                 '  Activation of "equivalent rectangle" Confinement
+                fyt = CType(sect.MaterialReinforcement, SteelMaterial).fy
                 sa = sect.StirrupSets.SectionShapeStirrupSetCollection(0).Diameter(0) : la = 0
                 pt = sect.StirrupSets.SectionShapeStirrupSetCollection(0).StirrupStep : Lt = 0
                 ' This is the volumetric stirrup ratio. For example, Ast = 50, b = 300, h = 500
@@ -204,7 +203,7 @@ Public Class SBConcrete
         Else
             kv = (1 - (Me.pf - Me.bf) / (2 * hf)) ^ 2
         End If
-        ka = 1 / (1 + Math.Tan(Me.alphaf) ^ 2)
+        ka = 1 / (1 + Math.Tan(Me.alphaf * Math.PI / 180) ^ 2)
         ' The product is capped at 1 so confinement is never amplified.
         If (kh * kv * ka) > 1 Then
             keff = 1
