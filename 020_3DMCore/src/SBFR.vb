@@ -34,6 +34,8 @@ Public Class SBFR
         y = y_
         fiber = fb
         A = A_
+        b = larg
+        h = A_ / larg
         f_fd = f_fd_
     End Sub
     Public Sub New()
@@ -49,6 +51,7 @@ Public Class SBFR
         h = h_
         A = b * h
         ActDef = ActDef_
+        f_fd = Single.MaxValue
     End Sub
     ''' <summary>
     ''' (x, y) is the centre, so the rectangle is drawn from the corner offset by half the size.
