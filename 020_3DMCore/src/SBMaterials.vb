@@ -556,7 +556,7 @@ Public Class TDBDrawingToolPBFrame
 
     Public Overrides Sub Completed()
         MyBase.Completed()
-        CType(Obj, TDBPlan).CurrentFloorFormat = Format
+        CType(Obj, TDBPlan).CurrentFrameFormat = Format
         CType(Obj, TDBPlan).CreateFrame(True, Nothing, Nothing)
         Obj.ElasticLine.Clear()
         Obj.SetModified(False, False, False)
