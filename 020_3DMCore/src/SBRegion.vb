@@ -284,8 +284,8 @@ Public Class SBRegion
         ' matching the read in inSerialize.
         FileUtilities.BinaryWrite(nfile, BFILE_POINTS, Points.Count)
         For i = 0 To Points.Count - 1
-            FileSystem.FilePut(1, Points.Vector2FCollection(i).x)
-            FileSystem.FilePut(1, Points.Vector2FCollection(i).y)
+            FileUtilities.BinaryWrite(nfile, Points.Vector2FCollection(i).x)
+            FileUtilities.BinaryWrite(nfile, Points.Vector2FCollection(i).y)
         Next
         FileUtilities.BDataFileBracketClose(nfile)
     End Sub
