@@ -217,13 +217,13 @@ Public Class SBSection
 
     Public Sub AddConcreteType(ByVal c As ConcreteMaterial)
         SelectRegionMaterial(New SBConcrete(Me, c))
-        frm.ToolStripComboBox1.Items.Add(Name)
+        frm.ToolStripComboBox1.Items.Add(c.Name)
         ConcreteTypes.Add(SelectedRegionMaterial)
     End Sub
 
     Public Sub AddConcreteType(ByVal c As HLEMaterial)
         SelectRegionMaterial(New SBConcrete(Me, c))
-        frm.ToolStripComboBox1.Items.Add(Name)
+        frm.ToolStripComboBox1.Items.Add(c.Name)
         ConcreteTypes.Add(SelectedRegionMaterial)
     End Sub
 
@@ -247,7 +247,8 @@ Public Class SBSection
 
     Public Function AddSteelType(ByVal s As SteelMaterial, Optional ByVal SelectForRegions As Boolean = False) As SBSteel
         If SelectForRegions Then
-            SelectRegionMaterial(New SBSteel(Me, s))
+            SelectedSteel = New SBSteel(Me, s)
+            SelectRegionMaterial(SelectedSteel)
         Else
             SelectedSteel = New SBSteel(Me, s)
         End If
@@ -274,7 +275,8 @@ Public Class SBSection
 
     Public Function AddFRMatType(ByVal s As FiberMaterial, Optional ByVal SelectForRegions As Boolean = False) As SBFRMat
         If SelectForRegions Then
-            SelectRegionMaterial(New SBFRMat(Me, s))
+            SelectedFRMat = New SBFRMat(Me, s)
+            SelectRegionMaterial(SelectedFRMat)
         Else
             SelectedFRMat = New SBFRMat(Me, s)
         End If
@@ -726,6 +728,7 @@ Public Class SBSection
     Public Sub SetCurvatureY(ByVal ki As Single, ByVal xn As Single)
 
         Rupture = False
+        Yielding = False
         TentativeNeutral = xn
         TentativeNeutralType = DirectionType.Y
         'Regioni di calcestruzzo
@@ -1515,7 +1518,7 @@ Public Class SBSection
                 knew = 0.99 * kold
                 deltaki = 0.01 * knew
                 Do
-                    FindNeutral(2 * knew, N, False, lw)
+                    FindNeutral(knew, N, False, lw)
                     If (Yielding Or Rupture) Then
                         Exit Do
                     Else
@@ -2146,6 +2149,7 @@ Public Class SBSection
         Name = UtilBase.FileNameOnly(file)
 
         Dim b As FileStream = FileUtilities.BDataFileOpenRead(file)
+        Try
         If BinRead.GetCode(b) <> 255 Then
             Error 200
         End If
@@ -2255,7 +2259,9 @@ Public Class SBSection
             End Select
         Loop
 
-        b.Close()
+        Finally
+            b.Close()
+        End Try
     End Sub
 
 #End Region
