@@ -104,18 +104,24 @@ Public Class SectionCut
         h = other.h
 
         Panels = New StressCheckerPanelCollection
-        For Each p As StressCheckerPanel In other.Panels
-            Panels.Add(New StressCheckerPanel(p))
-        Next p
+        If other.Panels IsNot Nothing Then
+            For Each p As StressCheckerPanel In other.Panels
+                Panels.Add(New StressCheckerPanel(p))
+            Next p
+        End If
         Bodies = New StressCheckerBodyCollection
-        For Each b As StressCheckerBody In other.Bodies
-            Bodies.Add(New StressCheckerBody(b)) ' per ora le film_face non servono...
-        Next b
+        If other.Bodies IsNot Nothing Then
+            For Each b As StressCheckerBody In other.Bodies
+                Bodies.Add(New StressCheckerBody(b)) ' per ora le film_face non servono...
+            Next b
+        End If
 
         Blocks = New SectionCutBlockCollection
-        For Each blk As SectionCutBlock In other.Blocks
-            Blocks.Add(New SectionCutBlock(blk, Me))
-        Next blk
+        If other.Blocks IsNot Nothing Then
+            For Each blk As SectionCutBlock In other.Blocks
+                Blocks.Add(New SectionCutBlock(blk, Me))
+            Next blk
+        End If
 
         dObj = other.dObj
         WallCheckers = New OOPStressCheckerCollection
@@ -333,7 +339,7 @@ Public Class SectionCut
         gr.FillRectangle(b2, x0 + h, y, Width - h, h)
         ' Text is drawn with the y axis flipped at the bar origin so that it is not mirrored. The
         ' saved transform is restored afterwards.
-        Dim t As System.Drawing.Drawing2D.Matrix = gr.Transform.Clone
+        Dim t As System.Drawing.Drawing2D.Matrix = gr.Transform
         gr.TranslateTransform(x0, y)
         gr.ScaleTransform(1, -1)
         If ID > 0 Then
@@ -348,6 +354,7 @@ Public Class SectionCut
             gr.DrawString(s2, ft, Brushes.Black, h, 0, BaseMain.sfLeftDown)
         End If
         gr.Transform = t
+        t.Dispose()
 
         If Archive = False Then
             gr.DrawRectangle(p, x0 + h, y, Width - h, h)
