@@ -158,6 +158,7 @@ Public Class SectionCutBlock
         ea = other.ea
         ev = other.ev
         x0Transv = other.x0Transv
+        rho_trace = other.rho_trace
 
         ProgressBitmap = other.ProgressBitmap
 
@@ -196,9 +197,11 @@ Public Class SectionCutBlock
 
             If Selected Then
 
-                For Each p As StressCheckerPanel In Panels
-                    p.DrawSectionCut(gr, Brushes.SteelBlue, New Pen(Brushes.Black, 2.0F))
-                Next p
+                Using selPen As New Pen(Brushes.Black, 2.0F)
+                    For Each p As StressCheckerPanel In Panels
+                        p.DrawSectionCut(gr, Brushes.SteelBlue, selPen)
+                    Next p
+                End Using
 
             Else
 
@@ -213,9 +216,11 @@ Public Class SectionCutBlock
         If Not Bodies Is Nothing Then
             If Selected Then
 
-                For Each b As StressCheckerBody In Bodies
-                    b.DrawSectionCut(gr, Brushes.SteelBlue, New Pen(Brushes.Black, 2.0F))
-                Next b
+                Using selPen As New Pen(Brushes.Black, 2.0F)
+                    For Each b As StressCheckerBody In Bodies
+                        b.DrawSectionCut(gr, Brushes.SteelBlue, selPen)
+                    Next b
+                End Using
 
             Else
 
@@ -403,6 +408,8 @@ Public Class SectionCutBlock
             End If
 
 
+            rosso.Dispose() : rossochiaro.Dispose() : verde.Dispose() : giallo.Dispose() : giallochiaro.Dispose()
+
             If isChecked Then gr.DrawString(sCheck, fontsml, Brushes.Black, efullscale + 7 / zf + barheight, 1 / zf, sfLeftUp)  ' il valore di sicurezza
 
         Else
@@ -464,7 +471,11 @@ Public Class SectionCutBlock
 
         ' The resultant sits at sum(F·x) / sum(F); for example, 10 at x = 0 and 30 at x = 2 give
         ' 60 / 40 = 1.5.
-        ProspectUpperForcePosition = ProspectUpperMoment / ProspectUpperForce
+        If ProspectUpperForce <> 0 Then
+            ProspectUpperForcePosition = ProspectUpperMoment / ProspectUpperForce
+        Else
+            ProspectUpperForcePosition = 0.0F
+        End If
         If Area = 0 Then
             x0Long = 0
         Else
@@ -515,10 +526,12 @@ Public Class SectionCutBlock
 
 
             ' Accumulate into polygon
-            dArea = b.Body.GetThickness * (CheckStripX1 - CheckStripX0)
-            Length += (CheckStripX1 - CheckStripX0)
+            Dim bx0 As Single = Min(b.SectionCutPoints(0).X, b.SectionCutPoints(1).X, b.SectionCutPoints(2).X)
+            Dim bx1 As Single = Max(b.SectionCutPoints(0).X, b.SectionCutPoints(1).X, b.SectionCutPoints(2).X)
+            dArea = b.Body.GetThickness * (bx1 - bx0)
+            Length += (bx1 - bx0)
             Area += dArea
-            Mx += dArea * 0.5F * (CheckStripX1 + CheckStripX0)
+            Mx += dArea * 0.5F * (bx1 + bx0)
 
 
         Next b
@@ -600,7 +613,11 @@ Public Class SectionCutBlock
 
             ' This is h / 200; for example, h = 300 gives ea = 1.5.
             ea = (SectionCut.h / 200.0F)
-            ev = Mv / (N1 + N2)
+            If N1 + N2 = 0 Then
+                ev = 0.0F
+            Else
+                ev = Mv / (N1 + N2)
+            End If
 
 
         End If
