@@ -92,6 +92,7 @@ Public Class SectionMaterial
         MyBase.CopyFrom(PF)
         E = CType(PF, SectionMaterial).E
         w = CType(PF, SectionMaterial).w
+        ni = CType(PF, SectionMaterial).ni
 
     End Sub
 
