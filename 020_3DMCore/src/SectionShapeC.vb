@@ -155,7 +155,7 @@ Public Class SectionShapeC
 
         ' Each leg's own centre is at h/2, that is h/2 - Baric from the centroid.
         Return 2 * (bf * h ^ 3 / 12 + bf * h * (h / 2 - Baric(s)) ^ 2) + _
-                   (bw - 2 * bf) * tf ^ 3 / 12 + (bw - 2 * bf) * tf * (Baric(s) - tf) ^ 2
+                   (bw - 2 * bf) * tf ^ 3 / 12 + (bw - 2 * bf) * tf * (Baric(s) - tf / 2) ^ 2
     End Function
 
     Public Overrides Function ElasticXPos(ByVal s As Section) As Single
@@ -188,7 +188,7 @@ Public Class SectionShapeC
         Dim bf As Single = s.Dimensions(2)
         Dim tf As Single = s.Dimensions(3)
 
-        Return 2 * (h * bf * (bw / 2 - bf / 2) + tf * (bw / 2 - bf) / 2)
+        Return 2 * (h * bf * (bw / 2 - bf / 2) + tf * (bw / 2 - bf) ^ 2 / 2)
     End Function
 
     Public Overrides Function PlasticYPos(ByVal s As Section) As Single
