@@ -250,7 +250,7 @@ Public Class SectionShapeFiberLine
             ' Zeroing the chosen width removes it from later picks. fiMax = 0 means no positive
             ' width is left.
             n_ = get_max_fi(ct_, n_s, l_s, nMax, fiMax)
-            If fiMax = 0 Then Exit Sub
+            If fiMax = 0 Then Exit For
             n(i) = nMax
             Ls(i) = fiMax
             n_s(n_) = 0
@@ -269,14 +269,16 @@ Public Class SectionShapeFiberLine
 
         For i = 0 To i_ - 1
             If (IsEven(n(i))) Then
-                n(i) /= 2
+                n(ct_3) = n(i) / 2
+                Ls(ct_3) = Ls(i)
                 ct_3 += 1
             ElseIf n(i) = 1 Then
                 n_s1(ct_2) = 1
                 l_s1(ct_2) = Ls(i)
                 ct_2 += 1
             Else
-                n(i) = (n(i) - 1) / 2
+                n(ct_3) = (n(i) - 1) / 2
+                Ls(ct_3) = Ls(i)
                 n_s1(ct_2) = 1
                 l_s1(ct_2) = Ls(i)
                 ct_2 += 1
