@@ -101,6 +101,7 @@ Public Class SectionShapeFiberSet
                     ff.DrawFiberVert(gr, brush1)
                 End If
             Next
+            brush1.Dispose()
         End If
     End Sub
 
@@ -122,6 +123,7 @@ Public Class SectionShapeFiberSet
         Dim i As Integer
 
         Description = PF.Description
+        Open = PF.Open
         nGroups = PF.nGroups   '! I) leggo numero, larghezze e aree
         GrandTotal = PF.GrandTotal
         ReDim Number(nGroups - 1)
