@@ -59,9 +59,12 @@ Public Class SectionShapeRebarLine
         y0 = y0_
         x1 = x1_
         y1 = y1_
-        ' Corner is recomputed from the geometry alone; the fibre override from the
-        ' constructor is not repeated here.
+        ' Corner is recomputed from the geometry, then the fibre override from the
+        ' constructor is repeated here.
         AutoSetCorner()
+        If fiber Then
+            Corner = True
+        End If
     End Sub
 
     ''' <summary>
@@ -378,17 +381,19 @@ Public Class SectionShapeRebarLine
         ReDim d(ctMax - 1, 1)
         ' Each sorted group is split for symmetry. An even count is halved for the two sides,
         ' a count of one goes to the middle list d, and an odd count above one puts one bar in
-        ' d and (n-1)/2 on each side. The halves are written back into n(i).
+        ' d and (n-1)/2 on each side. The halves are moved, in order, to the front of n and fi.
         For i = 0 To ctMax - 1
             If IsEven(n(i)) Then
-                n(i) /= 2
+                n(c) = n(i) / 2
+                fi(c) = fi(i)
                 c += 1
             ElseIf n(i) = 1 Then
                 d(j, 0) = 1
                 d(j, 1) = fi(i)
                 j += 1
             Else
-                n(i) = (n(i) - 1) / 2
+                n(c) = (n(i) - 1) / 2
+                fi(c) = fi(i)
                 d(j, 0) = 1
                 d(j, 1) = fi(i)
                 j += 1
@@ -601,6 +606,7 @@ Public Class SectionShapeRebarSet
                 End If
 
             Next
+            brush2.Dispose()
 
         End If
 
