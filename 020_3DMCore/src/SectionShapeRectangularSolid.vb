@@ -490,10 +490,10 @@ Public Class SectionShapeRectangularSolid
 
                 'IPOTIZZO Ase = Ase MAX
 
-                alfa = Math.Min(((xi - gamma) / (1 - xi) * epssu / epsyd), 1)
-
                 di = h - cy
                 gamma = diy / di 'occhio che l'asse neutro è piu vicino all'armatura più tesa
+
+                alfa = Math.Min(((xi - gamma) / (1 - xi) * epssu / epsyd), 1)
 
                 fsbil1 = +Fyd * Aes
                 fsbil2 = -Fyd * Aei * alfa
@@ -528,10 +528,10 @@ Public Class SectionShapeRectangularSolid
 
                 'IPOTIZZO Ase = Ase MAX
 
-                alfa = Math.Min((xi - gamma) / (1 - xi) * epssu / epsyd, 1)
-
                 di = h - cy
                 gamma = diy / di 'occhio che l'asse neutro è piu vicino all'armatura più tesa
+
+                alfa = Math.Min((xi - gamma) / (1 - xi) * epssu / epsyd, 1)
 
                 fsbil1 = +Fyd * Aes
                 fsbil2 = -Fyd * Aei * alfa
@@ -563,10 +563,10 @@ Public Class SectionShapeRectangularSolid
 
                 'IPOTIZZO Ase = Ase MAX
 
-                alfa = Math.Min((xi - gamma) / (1 - xi), 1)
-
                 di = h - cy
                 gamma = diy / di 'occhio che l'asse neutro è piu vicino all'armatura più tesa
+
+                alfa = Math.Min((xi - gamma) / (1 - xi), 1)
 
                 fsbil1 = +Fyd * Aes
                 fsbil2 = -Fyd * Aei * alfa
@@ -944,11 +944,11 @@ conclusioni:
 
     ''' <summary>
     ''' Steel stress as a fraction of Fyd, capped at 1. Any u &lt;= 0 returns 0 for every
-    ''' formula, 5 and 6 included. A formula code outside 1 to 6 with u &gt; 0 also returns 0.
+    ''' formula except 5 and 6. A formula code outside 1 to 6 with u &gt; 0 also returns 0.
     ''' </summary>
     Private Function TassoLavoro(ByVal xi As Single, ByVal u As Single, ByVal gamma As Single, ByVal epsyd As Single, ByVal epssu As Single, ByVal epscu As Single, ByVal formula As Byte) As Single
 
-        If u > 0 Then
+        If u > 0 Or formula >= 5 Then
             If formula < 3 Then
                 ' Compression bar at relative depth gamma while the tension bar sits at epssu;
                 ' strains scale with distance from the neutral axis at xi.
@@ -967,7 +967,7 @@ conclusioni:
                 ' neutral axis is deep enough.
                 TassoLavoro = Math.Min(-(1 - xi) / xi * epscu / epsyd, 1)
             ElseIf formula = 6 Then
-                TassoLavoro = Math.Min((1 - xi) / (xi - gamma) * epsyd, 1)
+                TassoLavoro = Math.Min((1 - xi) / (xi - gamma), 1)
             End If
         Else
             TassoLavoro = 0
@@ -1124,7 +1124,7 @@ conclusioni:
 
         Else
 camp3:
-            kappa = TrovaRadiceM(2, kappa1, 1, 0.001, gamma, u, omega, epsyd, epssu, epsc0, epscu)
+            kappa = TrovaRadiceChi(2, kappa1, 1, 0.001, gamma, u, omega, epsyd, epssu, epsc0, epscu)
             beta = -kappa / (kappa - gamma) * epsyd / epsc0
             alfa = betafunction(beta)
             omegal = TassoLavoro(kappa, u, gamma, epsyd, epssu, epscu, 6)
@@ -1338,6 +1338,10 @@ camp3:
             gr.DrawLine(penFC, w / 2 + dx, +h / 2 + dy, w / 2 + dx - d, +h / 2 + dy)
             gr.DrawArc(penFC, w / 2 + dx - 4 * pen.Width, +h / 2 + dy - 4 * pen.Width, 4 * pen.Width, 4 * pen.Width, 0, 90)
         End If
+
+        penArm.Dispose()
+        penArmX.Dispose()
+        penFC.Dispose()
 
     End Sub
 
