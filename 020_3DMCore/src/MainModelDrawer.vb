@@ -479,7 +479,7 @@ Public Class MainModelDrawer
                                 End If
                             Next q
                         End If
-                        If DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings AndAlso Me.model.ViewOptions.DrawQuads Then
+                        If (DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsCountours Or DrawingMode = MainModelDrawer.DrawingModeType.RenderVectorialDrawingsFillings) AndAlso Me.model.ViewOptions.DrawQuads Then
                             For Each q As Quad In V.Elements.Quads
                                 If Me.model.Levels.ToBeShowed(DirectCast(q, StructuralElement)) Then
                                     For Each d As VectorialDrawingMapped In q.MappedDrawings
