@@ -140,6 +140,7 @@ Public Class ModelPostProcessor
         ' within 0 to 50.
         ReDim d(Np), d0(Np)
         FileOpen(1, filename, OpenMode.Input)
+        Try
 
         'cdisp iniziale
         Call ReadColumns(1, d0)
@@ -161,7 +162,9 @@ Public Class ModelPostProcessor
                 psetC.Displ(i).Add(Math.Abs(d(ColCP(i)) - d0(ColCP(i))))
             Next
         Loop
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         psetC.nTracks = N
         psetC.Compute()
