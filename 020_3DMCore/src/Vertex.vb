@@ -2419,7 +2419,8 @@ Public Class Vertex
         For ii = 0 To nNodes - 1
             ' Code 3 means the point coincides with node ii within 0.0001 in x and y. Index is
             ' then the node position 0..2, and the edge ratios are not written.
-            If Math.Abs(pl.x - Node(ii).x) < epsilon And Math.Abs(pl.y - Node(ii).y) < epsilon Then
+            Dim pn As Vector3F = ConvertFromGlobal(Node(ii).GetAsVector3F)
+            If Math.Abs(pl.x - pn.x) < epsilon And Math.Abs(pl.y - pn.y) < epsilon Then
                 Index = ii
                 Return 3
             End If
