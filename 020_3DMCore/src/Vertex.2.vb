@@ -43,7 +43,7 @@ Public Class VertexResponse
 
     Public ugdl(5) As NumericList
     Public fgdl(5) As NumericList
-    Public fdiag(0) As NumericList
+    Public fdiag(1) As NumericList
     Public dUgdl1, dUgdl2, dFgdl1, dFgdl2 As NumericList
 
     Public JointResponses As JointResponseCollection
@@ -107,7 +107,7 @@ Public Class VertexResponse
 
         lst.Groups.Add(Language.GetFromDictionary("VertexResponse", "VertexResponse_Msg010"), Language.GetFromDictionary("VertexResponse", "VertexResponse_Msg011"))
 
-        For i = 0 To 5
+        For i = 0 To 3
             If ugdl(i) IsNot Nothing Then
                 Select Case i
                     Case 0
