@@ -164,7 +164,7 @@ Optional ByVal PanAllowed_ As Boolean = True, Optional ByVal HideVoidLines_ As B
             If w.Id > 0 Then
                 ' Cloned and restored for each wall so the undo-scale above does not pile up from
                 ' one wall to the next.
-                mx = gr.Transform.Clone
+                mx = gr.Transform
                 ' Cancels the zoom and the flip so labels are drawn upright in pixel units.
                 ' DrawFoundationId then scales positions by ScaleFactor and negates Y itself. With
                 ' ScaleFactor 2, model point (100, 50) is drawn at (200, -100) and still reaches
@@ -181,6 +181,7 @@ Optional ByVal PanAllowed_ As Boolean = True, Optional ByVal HideVoidLines_ As B
                 Next
 
                 gr.Transform = mx
+                mx.Dispose()
             End If
         Next
     End Sub
