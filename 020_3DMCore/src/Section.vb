@@ -424,8 +424,8 @@ Fine:
     ''' always lies inside the span: positions 25 and −25 give 50, while 10 and 30 give 30.
     ''' </summary>
     Public Function GetRebarDistanceMaxY() As Single
-        Dim max As Integer = 0
-        Dim min As Integer = 0
+        Dim max As Single = 0
+        Dim min As Single = 0
         For i As Integer = 0 To Me.RebarSets.Count - 1
             If Me.RebarSets.SectionShapeRebarSetCollection(i).GetMeanPosition > max Then
                 max = Me.RebarSets.SectionShapeRebarSetCollection(i).GetMeanPosition
@@ -701,9 +701,9 @@ Fine:
             Dim DHeight As Single = Me.RegionYMax - Me.RegionYMin
             If Me.DoubleProfile Then
                 If Me.DoubleProfileDirection Then
-                    DWidth = 2 * DWidth + Me.DoubleProfileDistance
-                Else
                     DHeight = 2 * DHeight + Me.DoubleProfileDistance
+                Else
+                    DWidth = 2 * DWidth + Me.DoubleProfileDistance
                 End If
             End If
             ' A zero extent would make the fit scale infinite.
@@ -742,6 +742,7 @@ Fine:
             If Not SectionBuilder Is Nothing Then
                 Graphics.DrawLine(Axis3PenExtended, -100, Me.SectionBuilder.Section.yn, +100, Me.SectionBuilder.Section.yn)
             End If
+            Axis3PenExtended.Dispose()
 
 
             Me.drawVArrow(Graphics, Me.Axis2Brush, 0, Me.RegionYMax / Scale * HS * 0.95, Scale)
@@ -850,6 +851,7 @@ Fine:
                     ' diameter divided by 20, in section units.
                     Me.StirrupPen = New Pen(Color.FromArgb(255, 100, 100, 100), Me.StirrupSets.SectionShapeStirrupSetCollection(i).Diameter(0) / 20)
                     Me.StirrupSets.SectionShapeStirrupSetCollection(i).Draw(Graphics, Me.StirrupPen)
+                    Me.StirrupPen.Dispose()
                 End If
             Next i
             'Visualizzazione rettangoli rappresentativi delle ferrature per le sezioni non composite
@@ -878,6 +880,7 @@ Fine:
             Graphics.MultiplyTransform(New Drawing2D.Matrix(1, 0, 0, -1, 0, 0))
             ' After the flip back the text is upright, so the labels are drawn at negative y. The
             ' font size is divided by Scale, as the pen widths are.
+            If Me.AxisFont IsNot Nothing Then Me.AxisFont.Dispose()
             Me.AxisFont = New Font("Arial", 25 / Scale, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
             Graphics.DrawString("2", Me.AxisFont, Me.Axis2Brush, 0, -Me.RegionYMax / Scale * HS * 0.93, BaseMain.sfLeftCenter)
             Graphics.DrawString("3", Me.AxisFont, Me.Axis3Brush, Me.RegionXMax / Scale * WS * 0.93, 0, BaseMain.sfCenterDown)
@@ -2894,7 +2897,7 @@ Trovato:
             lw.Items.Add(li)
             li = New ListViewItem(Language.GetFromDictionary("Section", "Section_Msg023"))
             li.Group = lg
-            If Me.InfiniteNormalPos Then
+            If Me.InfiniteNormalNeg Then
                 li.SubItems.Add(Language.GetFromDictionary("Section", "Section_Msg024"))
             Else
                 li.SubItems.Add(UtilBase.FormatUnits(Me.GetPlasticNormalNeg(), DimensionalFiguresLibrary.dfForce, units))
@@ -2913,7 +2916,7 @@ Trovato:
             lw.Items.Add(li)
             li = New ListViewItem(Language.GetFromDictionary("Section", "Section_Msg028"))
             li.Group = lg
-            If Me.InfiniteNormalPos Then
+            If Me.InfiniteMoments Then
                 li.SubItems.Add(Language.GetFromDictionary("Section", "Section_Msg029"))
             Else
                 li.SubItems.Add(UtilBase.FormatUnits(Me.GetPlasticMoment3Neg(), DimensionalFiguresLibrary.dfMoment, units))
@@ -2972,7 +2975,7 @@ Trovato:
             lw.Items.Add(li)
             li = New ListViewItem(Language.GetFromDictionary("Section", "Section_Msg041"))
             li.Group = lg
-            If Me.InfiniteNormalPos Then
+            If Me.InfiniteMoments Then
                 li.SubItems.Add(Language.GetFromDictionary("Section", "Section_Msg042"))
             Else
                 li.SubItems.Add(UtilBase.FormatUnits(Me.GetPlasticMoment2Neg(), DimensionalFiguresLibrary.dfMoment, units))
