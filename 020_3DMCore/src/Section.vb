@@ -438,8 +438,8 @@ Fine:
     End Function
 
     Public Function GetRebarDistanceMaxX() As Single
-        Dim max As Integer = 0
-        Dim min As Integer = 0
+        Dim max As Single = 0
+        Dim min As Single = 0
         For i As Integer = 0 To Me.RebarSets.Count - 1
             If Me.RebarSets.SectionShapeRebarSetCollection(i).GetMeanPositionDirX > max Then
                 max = Me.RebarSets.SectionShapeRebarSetCollection(i).GetMeanPositionDirX
