@@ -352,6 +352,7 @@ Public Class SectionCutBlock
 
             ' riempie anche questo pezzo
             gr.FillPolygon(leftfurthest, pointFs)
+            leftfurthest.Dispose()
 
 
         End If
@@ -360,7 +361,7 @@ Public Class SectionCutBlock
         ' Text is drawn in a local frame at the bar's corner with y flipped. A y of -0.5 *
         ' barheight lands on the bar's vertical centre. The saved transform is restored after the
         ' text.
-        Dim gs As Drawing2D.Matrix = gr.Transform.Clone()
+        Dim gs As Drawing2D.Matrix = gr.Transform
         gr.TranslateTransform(x0, y0)
         gr.ScaleTransform(1, -1)
 
@@ -417,6 +418,7 @@ Public Class SectionCutBlock
         End If
 
         gr.Transform = gs
+        gs.Dispose()
 
         ' Contorni
         gr.DrawRectangle(checkedcol, x0, y0, barwidth, barheight)
