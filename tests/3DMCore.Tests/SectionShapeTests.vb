@@ -1,0 +1,43 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports _3DMCore
+
+Public Class SectionShapeTests
+
+    ' A custom reinforcement of one 20 bar and four 16 bars on a rebar line, set up as a frame's
+    ' segment does (TDBGeometryFrame: SetFromCustom on each line). The line spreads the five bars
+    ' symmetrically: two 16, the 20 in the middle, two 16.
+    <Fact>
+    Public Sub CustomBarsKeepEveryBarInSymmetricOrder()
+        Dim line As New SectionShapeRebarLine("L", 0, 0, 100, 0)
+        Dim custom As New LongitudinalCustomReinforcementCollection
+        custom.Add(New LongitudinalCustomReinforcement(Nothing, Nothing, "1F20+4F16", 0, 500, 0))
+        line.SetFromCustom(0, 250, custom)
+        Dim diameters As New List(Of Integer)
+        For Each r As Rebar In line.Rebars
+            diameters.Add(r.Diameter)
+        Next
+        Assert.Equal({16, 16, 20, 16, 16}, diameters.ToArray())
+    End Sub
+
+    ' A channel section 30 long with legs 10 thick, 50 wide and a web 5 thick, as the section
+    ' editor builds it (New Section, then SetShape). By its three rectangles (legs 300 at x = 15,
+    ' web 150 at x = 2.5, centroid 12.5): I2 = 2·(22500 + 300·2.5²) + 312.5 + 150·10² = 64062.5,
+    ' and Z3 = 2·300·20 + 2·5·15·7.5 = 13125.
+    <Fact>
+    Public Sub ChannelSectionInertiaAndPlasticModulusMatchItsRectangles()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim s As New Section("C1", m)
+            s.SetShape(New SectionShapeC())
+            s.Dimensions(0) = 30
+            s.Dimensions(1) = 50
+            s.Dimensions(2) = 10
+            s.Dimensions(3) = 5
+            Assert.InRange(s.I2(), 64062.5F - 0.5F, 64062.5F + 0.5F)
+            Assert.InRange(s.Z3Pos(), 13125.0F - 0.5F, 13125.0F + 0.5F)
+        End Using
+    End Sub
+
+End Class
