@@ -1173,7 +1173,7 @@ Public Class RegulationITA03
                 st.fyk = 37.5
 
             Case SteelTypeEnum.FeB32k
-                st.fyk = 33.5
+                st.fyk = 31.5
 
             Case SteelTypeEnum.FeB22k
                 st.fyk = 21.5
