@@ -355,9 +355,11 @@ Public Class RegulationEU
             End If
             tp.Description = GetFromDictionary(module_name, idx) : idx += 2
         Next
-        idx = 65
+        ' SetDestinations takes texts 73 to 76 out of order.
+        Dim destTexts As Integer() = {65, 66, 67, 68, 69, 70, 71, 72, 74, 76, 75, 73, 77}
+        idx = 0
         For Each rd As RegDestination In RegDestinations
-            rd.Description = GetFromDictionary(module_name, idx) : idx += 1
+            rd.Description = GetFromDictionary(module_name, destTexts(idx)) : idx += 1
         Next
     End Sub
 
