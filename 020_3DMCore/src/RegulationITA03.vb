@@ -411,8 +411,8 @@ Public Class RegulationITA03
 
 
     ''' <summary>
-    ''' Reapplies translated texts by consecutive key number: masonry typologies from 12, two keys
-    ''' each; load types from 35 and destinations from 59, one key each. The lists must be in the
+    ''' Reapplies translated texts by consecutive key number: masonry typologies from 12 and load
+    ''' types from 35, two keys each; destinations from 59, one key each. The lists must be in the
     ''' order in which they were built.
     ''' </summary>
     Public Overrides Sub UpdateDictionary()
@@ -426,7 +426,7 @@ Public Class RegulationITA03
 
         n = 35 'Parte basic del Dictionary
         For Each lt As LoadItemType In FLAreaItemTypes
-            lt.Description = GetFromDictionary(XName, n) : n += 1
+            lt.Description = GetFromDictionary(XName, n) : n += 2
         Next
 
         n = 59 'Parte basic del Dictionary
