@@ -2611,27 +2611,27 @@ Public Class RegulationITA03
         info = New LocationInfo With {.Zona = zoneIndex, .Name = LocationData.OldTownIndex}
 
 
-        ' Only zone codes 1 to 4 set PGA, to 0.35, 0.25, 0.15 and 0.05. Any other code returns
-        ' with PGA left at its previous value. The Zone field is not assigned here.
+        ' Only zone codes 1 to 4 set PGA, to 0.35, 0.25, 0.15 and 0.05, and Zone, to I to IV. Any
+        ' other code returns with PGA and Zone left at their previous values.
         Select Case info.Zona
             Case 1
                 PGA = 0.35
 
-                zoneIndex = 0
+                Zone = ZoneType.I
             Case 2
                 PGA = 0.25
 
-                zoneIndex = 1
+                Zone = ZoneType.II
 
             Case 3
                 PGA = 0.15
 
-                zoneIndex = 2
+                Zone = ZoneType.III
 
             Case 4
                 PGA = 0.05
 
-                zoneIndex = 3
+                Zone = ZoneType.IV
 
             Case Else
                 Exit Sub
