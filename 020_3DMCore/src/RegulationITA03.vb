@@ -570,7 +570,7 @@ Public Class RegulationITA03
     End Function
 
     Public Sub SetLoadCombination(ByVal loaditem As FLAreaItem, ByVal psi0 As Single, ByVal psi1 As Single, ByVal psi2 As Single)
-        Dim combo As RegITA03_LoadCombinationRule = New RegITA03_LoadCombinationRule(0.1, 0.2, 0.3, 0.4, 1.0)
+        Dim combo As RegITA03_LoadCombinationRule = New RegITA03_LoadCombinationRule(psi0, psi1, psi2, psi2, 1.0)
         loaditem.SetCombination(combo)
     End Sub
 

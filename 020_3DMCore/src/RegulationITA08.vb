@@ -1246,7 +1246,7 @@ Public Class RegulationITA08
     End Function
 
     Public Sub SetLoadCombination(ByVal loaditem As FLAreaItem, ByVal psi0 As Single, ByVal psi1 As Single, ByVal psi2 As Single)
-        Dim x As New RegITA08_LoadCombinationRule(0.1F, 0.2F, 0.3F, 0.4F)
+        Dim x As New RegITA08_LoadCombinationRule(psi0, psi1, psi2, psi2)
         loaditem.SetCombination(x)
     End Sub
 
