@@ -254,6 +254,7 @@ Public Class RegulationITA03
             End Try
             Try
                 Dim texmediummortar As New Bitmap(ApplicationDataFolder & "res\textures\tex_4.jpg")
+                texmediummortar.Dispose()
             Catch ex As Exception
                 BaseLyr.Logger.Log(ex, , , False)
                 nTex += 1
@@ -282,6 +283,7 @@ Public Class RegulationITA03
             End Try
             Try
                 Dim texholesfull As New Bitmap(ApplicationDataFolder & "res\textures\tex_mattoni_semipieni.jpg")
+                texholesfull.Dispose()
             Catch ex As Exception
                 BaseLyr.Logger.Log(ex, , , False)
                 nTex += 1

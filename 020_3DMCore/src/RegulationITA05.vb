@@ -206,6 +206,8 @@ Public Class RegulationITA05
                 qerrTextureNotFound += 1
                 b10 = My.Resources.tex_concrete
             End Try
+            b4.Dispose()
+            b8.Dispose()
 
             ' One missing texture gets the singular message; more than one gets the message with
             ' the count.
