@@ -1867,6 +1867,8 @@ Public Class RegulationITA03
                                         newIndex = 9
                                     Case 10 'Snow
                                         newIndex = 10
+                                    Case 11
+                                        newIndex = 11
                                 End Select
 
                                 ' FLTypeCollection is indexed by the mapped position. The target
@@ -2010,6 +2012,8 @@ Public Class RegulationITA03
                                         newIndex = 12
                                     Case 10 'Snow
                                         newIndex = 10
+                                    Case 11
+                                        newIndex = 11
                                 End Select
                                 newType = newReg.FLAreaItemTypes.FLTypeCollection(newIndex)
                                 fp.SetTypeForRegulationChange(newType)
@@ -2294,6 +2298,8 @@ Public Class RegulationITA03
                                         newIndex = 12
                                     Case 10 'Snow
                                         newIndex = 10
+                                    Case 11
+                                        newIndex = 11
                                 End Select
                                 newType = newReg.FLAreaItemTypes.FLTypeCollection(newIndex)
                                 fp.SetTypeForRegulationChange(newType)

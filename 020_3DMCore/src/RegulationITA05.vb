@@ -2142,6 +2142,7 @@ datafileend:
                                     Case 8 : newIndex = 8
                                     Case 9 : newIndex = 9
                                     Case 10 : newIndex = 10
+                                    Case 11 : newIndex = 11
                                 End Select
 
                                 newType = newReg.FLAreaItemTypes.FLTypeCollection(newIndex)
@@ -2277,6 +2278,7 @@ datafileend:
                                     Case 8 : newIndex = 14
                                     Case 9 : newIndex = 12
                                     Case 10 : newIndex = 10
+                                    Case 11 : newIndex = 11
                                 End Select
 
                                 newType = newReg.FLAreaItemTypes.FLTypeCollection(newIndex)
@@ -2523,6 +2525,7 @@ datafileend:
                                     Case 8 : newIndex = 14
                                     Case 9 : newIndex = 12
                                     Case 10 : newIndex = 10
+                                    Case 11 : newIndex = 11
                                 End Select
 
                                 newType = newReg.FLAreaItemTypes.FLTypeCollection(newIndex)
