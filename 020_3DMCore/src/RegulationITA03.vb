@@ -1104,6 +1104,8 @@ Public Class RegulationITA03
     ''' </summary>
     Public Overrides Function GetSteelComboIndex(ByVal st As SteelMaterial, ByVal cb As ComboBox) As Integer
         If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
+            ' New steel is listed without FeB32k and FeB22k, so UserRC (4) is at 2, as in ITA08.
+            If st.NewMaterial AndAlso st.SteelType = SteelTypeEnum.UserRC Then Return If(2 < cb.Items.Count, 2, -1)
             If st.SteelType >= SteelTypeEnum.RCBase And st.SteelType < SteelTypeEnum.RCBase + SteelTypeEnum.nRC Then
                 If st.SteelType - SteelTypeEnum.RCBase < cb.Items.Count Then
                     GetSteelComboIndex = st.SteelType - SteelTypeEnum.RCBase
@@ -1133,6 +1135,7 @@ Public Class RegulationITA03
     ''' </summary>
     Public Overrides Function GetSteelTypeFromComboIndex(ByVal index As Integer, ByVal st As SteelMaterial) As Integer
         If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
+            If st.NewMaterial AndAlso index = 2 Then Return SteelTypeEnum.UserRC
             Return SteelTypeEnum.RCBase + index
         Else
             Return SteelTypeEnum.SWBase + index

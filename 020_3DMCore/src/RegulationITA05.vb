@@ -1137,6 +1137,8 @@ datafileend:
     Public Overrides Function GetSteelComboIndex(ByVal st As SteelMaterial, ByVal cb As System.Windows.Forms.ComboBox) As Integer
 
         If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
+            ' New steel is listed without FeB32k and FeB22k, so UserRC (6) is at 4, as in ITA08.
+            If st.NewMaterial AndAlso st.SteelType = SteelTypeEnum.UserRC Then Return If(4 < cb.Items.Count, 4, -1)
             If st.SteelType - SteelTypeEnum.RCBase >= 0 And st.SteelType - SteelTypeEnum.RCBase < SteelTypeEnum.nRC Then
                 If st.SteelType - SteelTypeEnum.RCBase < cb.Items.Count Then
                     Return st.SteelType - SteelTypeEnum.RCBase
@@ -1166,6 +1168,7 @@ datafileend:
     Public Overrides Function GetSteelTypeFromComboIndex(ByVal index As Integer, ByVal st As SteelMaterial) As Integer
 
         If st.Purpose = SteelMaterial.SteelPurpose.ReinforcedConcrete Then
+            If st.NewMaterial AndAlso index = 4 Then Return SteelTypeEnum.UserRC
             Return SteelTypeEnum.RCBase + index
         Else
             Return SteelTypeEnum.SWBase + index
