@@ -1472,7 +1472,7 @@ datafileend:
                 st.fyk = 23.5F
             Case SteelTypeEnum.S275, SteelTypeEnum.Fe430
                 st.fyk = 27.5
-            Case SteelTypeEnum.S355
+            Case SteelTypeEnum.S355, SteelTypeEnum.Fe510
                 st.fyk = 35.5F
             Case SteelTypeEnum.S450
                 st.fyk = 44.0F
