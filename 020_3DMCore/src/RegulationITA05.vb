@@ -1465,7 +1465,7 @@ datafileend:
             Case SteelTypeEnum.FeB38k
                 st.fyk = 37.5F
             Case SteelTypeEnum.FeB32k
-                st.fyk = 33.5F
+                st.fyk = 31.5F
             Case SteelTypeEnum.FeB22k
                 st.fyk = 21.5F
             Case SteelTypeEnum.S235, SteelTypeEnum.Fe360

@@ -1995,7 +1995,7 @@ Public Class RegulationITA08
                 Case SteelTypeEnum.FeB38k
                     st.fyk = 375 / 10
                 Case SteelTypeEnum.FeB32k
-                    st.fyk = 335 / 10
+                    st.fyk = 315 / 10
                 Case SteelTypeEnum.FeB22k
                     st.fyk = 215 / 10
                 Case SteelTypeEnum.S235, SteelTypeEnum.Fe360
