@@ -640,10 +640,10 @@ Public Class RegulationITA08
         Dim else_condition As Integer
         Dim cnt As Integer
 
-        ' The minor-island and Sardinia checks always read model.LocationData. When lData is
-        ' supplied, only the coordinates come from it.
-        If model.LocationData.Type = LocationData.LocationType.MinorIslands Then
-            minor_island_switch = model.LocationData.MinorIslandIndex
+        ' The branch is chosen from the same location that supplies the coordinates.
+        Dim locData As LocationData = If(lData Is Nothing, model.LocationData, lData)
+        If locData.Type = LocationData.LocationType.MinorIslands Then
+            minor_island_switch = locData.MinorIslandIndex
             Select Case minor_island_switch
                 Case 0, 1, 2, 3, 4, 5, 6, 7
                     ag(0) = 0.186 / g
@@ -789,7 +789,7 @@ Public Class RegulationITA08
             End Select
         Else
             ' Sardinia skips the grid files and always uses this one fixed table.
-            If (model.LocationData.IsSardinia()) Then
+            If (locData.IsSardinia()) Then
                 ag(0) = 0.186 / g
                 f0(0) = 2.61F
                 tc(0) = 0.273F
