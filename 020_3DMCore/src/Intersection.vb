@@ -12,12 +12,14 @@ Public Class Intersection
     Sub New(ByVal el As [Element], ByVal ed As Integer, ByVal p0 As Vector3F, ByVal p1 As Vector3F)
         Element = el
         Elementary = 0
+        Edge = ed
         Point(0) = New Vector3F(p0)
         Point(1) = New Vector3F(p1)
     End Sub
     Sub New(ByVal el As [Element], ByVal subel As Integer, ByVal ed As Integer, ByVal p0 As Vector3F, ByVal p1 As Vector3F)
         Element = el
         Elementary = subel
+        Edge = ed
         Point(0) = New Vector3F(p0)
         Point(1) = New Vector3F(p1)
     End Sub
