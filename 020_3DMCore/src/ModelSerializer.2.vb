@@ -149,10 +149,10 @@ Partial Public Class ModelSerializer
                             w.Traces.TraceCollection(i).GFrames.TDBGeometryFrameCollection(k).Mesh.TDBMeshFrameCollection(j1).Index = j1
                         Next
                     Next
+                Next
 
-                    ' These loops sit inside the trace loop, so they repeat once per trace with
-                    ' the same result. A wall with no traces keeps its previous panel, frame, body
-                    ' and point-load indices.
+                    ' These loops run once per wall, after the trace loop, so a wall with no
+                    ' traces also gets its panel, frame, body and point-load indices.
                     For k = 0 To w.Elements.Panels.Count - 1
                         w.Elements.Panels.PanelCollection(k).WallIndex = k
                     Next
@@ -167,7 +167,6 @@ Partial Public Class ModelSerializer
                     For k = 0 To w.PointLoads.Count - 1
                         w.PointLoads.TDBPointLoadCollection(k).Index = k
                     Next
-                Next
             Next
         End If
         If model.Strips IsNot Nothing Then
@@ -194,10 +193,10 @@ Partial Public Class ModelSerializer
             Next
         End If
         ' This must run after the wall loop so the stored index follows the wall's new ModelIndex.
-        ' Nodes with an index of 0 or less, or with no wall, keep their current value.
+        ' Nodes with a negative index, or with no wall, keep their current value.
         If model.Elements IsNot Nothing Then
             For Each nd As Node In model.Elements.Nodes
-                If nd.EvoNodeWallIndex > 0 Then
+                If nd.EvoNodeWallIndex >= 0 Then
                     If nd.EvoNodeWall IsNot Nothing Then
                         nd.EvoNodeWallIndex = nd.EvoNodeWall.ModelIndex
                     End If
@@ -780,7 +779,7 @@ Partial Public Class ModelSerializer
                         Dim ai As Integer = oosscs.StressCheckers.GetUpperBound(0)
                         For i = 0 To ai
                             If oosscs.StressCheckers(i) IsNot Nothing Then
-                                FileUtilities.BDataFileStartBlock(nfile, EnumBL.BDataTag.BSerialChecker, oosscs.StressCheckers(i).Count)
+                                FileUtilities.BDataFileStartBlock(nfile, EnumBL.BDataTag.BSerialChecker, If(oosscs.StressCheckers(i).Count > 0 AndAlso oosscs.StressCheckers(i)(0).Strips.Count > 0, oosscs.StressCheckers(i).Count, 0))
                                 If oosscs.StressCheckers(i).Count > 0 Then
                                     ' The group ID comes from the first strip of the slot's first
                                     ' checker and is written once, ahead of all checkers in that
@@ -833,7 +832,7 @@ Partial Public Class ModelSerializer
 
         ' The preview tag is always written. If no image is returned, nothing follows it.
         FileUtilities.BDataFileStartBlock(nfile, EnumBL.BDataTag.BSerialPreviewImage)
-        Dim imageBytes() As Byte = Me.model.UI.DXView.GetImagePreview
+        Dim imageBytes() As Byte = If(Me.model.UI IsNot Nothing, Me.model.UI.DXView.GetImagePreview, Nothing)
         If imageBytes IsNot Nothing Then
             nfile.Write(imageBytes, 0, imageBytes.Length)
             ' The image length and an ASCII "THMB" marker follow the image bytes. Because these
