@@ -197,6 +197,7 @@ Partial Public Class ModelSerializer
         ' previous model.
         model.DefaultModel()
         model.TreeView1.BeginUpdate()
+        Try
         If (ppdfile.GetModelFromPPD(model, CompleteFileName, Nothing)) Then
             model.SetBlockResults()
             model.ModelSource.SetLoadedFromPPDFile(model.Name, FilePathOnly(CompleteFileName), FileNameWithExt(CompleteFileName))
@@ -213,8 +214,10 @@ Partial Public Class ModelSerializer
         Else
             CustomBoxMsgs("ModelSerializer_err1", MsgBoxStyle.Critical, Language.GetString("ModelSerializer_errtitle"))
         End If
+        Finally
         ' EndUpdate runs on both the success and failure paths to match the BeginUpdate above.
         model.TreeView1.EndUpdate()
+        End Try
         ' This prompt appears after every import attempt, even a failed one. Answering Yes calls
         ' DebugSetPurpose on each analysis of type 1.
         Dim ris As MsgBoxResult = ShowMsg(Language.GetFromDictionary("ModelSerializer", "ModelSerializer_Msg002"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "3DMacro - Debug", False, False, -1)
@@ -250,11 +253,14 @@ Partial Public Class ModelSerializer
         ' class's ShowLog. It is removed afterwards so that a later run does not add a second
         ' subscription.
         AddHandler _3DOutFile.ShowLog, AddressOf ShowLog_Handler
-        OnShowLog("44%")
-        EventOperations.SetEvents(model)
-        OnShowLog("45%")
-        _3DOutFile.ProcessAllAnalyses3DE(model, True, True)
-        RemoveHandler _3DOutFile.ShowLog, AddressOf ShowLog_Handler
+        Try
+            OnShowLog("44%")
+            EventOperations.SetEvents(model)
+            OnShowLog("45%")
+            _3DOutFile.ProcessAllAnalyses3DE(model, True, True)
+        Finally
+            RemoveHandler _3DOutFile.ShowLog, AddressOf ShowLog_Handler
+        End Try
         OnShowLog("46%")
         model.CurrentAn.SetToZero()
         OnShowLog("47%")
@@ -278,11 +284,11 @@ Partial Public Class ModelSerializer
         If model.Software = BaseMain.SoftwareEnum.Macro3D Then
             model.TreeView1.BeginUpdate()
         End If
+        Dim nfile As System.IO.FileStream = Nothing
         Try
             ' A backslash is added only when the path does not already end with one.
             Dim NomeCompleto As String = path + If(Right(path, 1) = "\", "", "\") + fname
             Dim fl As Long
-            Dim nfile As System.IO.FileStream
             Try
                 ' The file length serves both as an existence check and as the progress maximum
                 ' for the wait form. When it cannot be read, the file is also dropped from the
@@ -368,6 +374,7 @@ Partial Public Class ModelSerializer
             Return False
         Catch ex As Exception
             Logger.Log(ex, "", DebugLevel.Catastrophic, False)
+            If (Not nfile Is Nothing) Then nfile.Close()
             model.TreeView1.EndUpdate()
             ShowMsg(Language.GetFromDictionary("ModelSerializer", "ModelSerializer_Msg004") & Chr(34) + Slashed(path) + fname + Chr(34), MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
             UnlockModelFrom3d()
@@ -382,8 +389,11 @@ Partial Public Class ModelSerializer
     Public Sub LoadGroupsFromNativeFile(path As String, fname As String)
         Dim nfile As System.IO.FileStream = BDataFileOpenRead(path + If(Right(path, 1) = "\", "", "\") + fname)
         If (Not nfile Is Nothing) Then
-            inSerialize(nfile)
-            nfile.Close()
+            Try
+                inSerialize(nfile)
+            Finally
+                nfile.Close()
+            End Try
         End If
     End Sub
 End Class
