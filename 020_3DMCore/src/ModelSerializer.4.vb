@@ -1505,7 +1505,7 @@ Partial Public Class ModelSerializer
             ' added. These are four directions (+X, -X, +Y, -Y) for each of Group2 +e, Group1 +e,
             ' Group2 -e and Group1 -e. All are built from AUStaticCollection(0), so at least one
             ' static case must exist.
-            If bFind Is Nothing Then
+            If bFind Is Nothing AndAlso model.Elements.AUStatics.Count > 0 Then
                 If ShowMsg(Language.GetFromDictionary("ModelSerializer", "ModelSerializer_Msg012"), vbYesNo + vbQuestion, "3DMacro", False, False, -1) = vbYes Then
                     Elements.AUStatics.Add(New AUStatic(model, "", AUStatic.DirectionType.PositiveX, AUStatic.ShapeType.Group2PositiveE, model.Elements.AUStatics.AUStaticCollection(0), 0, Analysis.AUAnalysisTypeEnum.SeismicOrDynamic, False))
                     Elements.AUStatics.Add(New AUStatic(model, "", AUStatic.DirectionType.NegativeX, AUStatic.ShapeType.Group2PositiveE, model.Elements.AUStatics.AUStaticCollection(0), 0, Analysis.AUAnalysisTypeEnum.SeismicOrDynamic, False))
