@@ -151,22 +151,22 @@ Partial Public Class ModelSerializer
                     Next
                 Next
 
-                    ' These loops run once per wall, after the trace loop, so a wall with no
-                    ' traces also gets its panel, frame, body and point-load indices.
-                    For k = 0 To w.Elements.Panels.Count - 1
-                        w.Elements.Panels.PanelCollection(k).WallIndex = k
-                    Next
-                    For k = 0 To w.Elements.Frames.Count - 1
-                        w.Elements.Frames.FrameCollection(k).WallIndex = k
-                    Next
+                ' These loops run once per wall, after the trace loop, so a wall with no
+                ' traces also gets its panel, frame, body and point-load indices.
+                For k = 0 To w.Elements.Panels.Count - 1
+                    w.Elements.Panels.PanelCollection(k).WallIndex = k
+                Next
+                For k = 0 To w.Elements.Frames.Count - 1
+                    w.Elements.Frames.FrameCollection(k).WallIndex = k
+                Next
 
-                    For k = 0 To w.Elements.CBodies.Count - 1
-                        w.Elements.CBodies.CompoundBodyCollection(k).WallIndex = k
-                    Next
+                For k = 0 To w.Elements.CBodies.Count - 1
+                    w.Elements.CBodies.CompoundBodyCollection(k).WallIndex = k
+                Next
 
-                    For k = 0 To w.PointLoads.Count - 1
-                        w.PointLoads.TDBPointLoadCollection(k).Index = k
-                    Next
+                For k = 0 To w.PointLoads.Count - 1
+                    w.PointLoads.TDBPointLoadCollection(k).Index = k
+                Next
             Next
         End If
         If model.Strips IsNot Nothing Then
