@@ -374,7 +374,7 @@ Public Class SectionShapeRectangularSolidFiber
 
 
     ''' <summary>
-    ''' The repositioning is gated on the rebar set count, not the fiber set count.
+    ''' The repositioning is gated on the fiber set count.
     ''' </summary>
     Public Overrides Sub RefreshFiberSets(ByVal s As Section)
 
@@ -384,7 +384,7 @@ Public Class SectionShapeRectangularSolidFiber
         _Dimensions1 = s.Dimensions(0)
         _Dimensions2 = s.Dimensions(1)
 
-        If s.RebarSets.Count > 3 Then
+        If s.FiberSets.Count > 3 Then
             CType(s.FiberSets(0), SectionShapeFiberLine).SetPosition(-_Dimensions1 / 2, _Dimensions2 / 2, _Dimensions1 / 2, _Dimensions2 / 2)
             CType(s.FiberSets(1), SectionShapeFiberLine).SetPosition(-_Dimensions1 / 2, -_Dimensions2 / 2, _Dimensions1 / 2, -_Dimensions2 / 2)
             CType(s.FiberSets(2), SectionShapeFiberLine).SetPosition(-_Dimensions1 / 2, -_Dimensions2 / 2, -_Dimensions1 / 2, _Dimensions2 / 2)
@@ -583,10 +583,11 @@ Public Class SectionShapeRectangularSolidFiber
                 ' Example: 0.002 / 0.012 = 0.167.
                 gamma = -epsc0 / (epssu - epsc0)
 
-                Dim xiinf As Single = Min((gamma - u) / (1 - gamma) * epssu / epsyd, 1)
+                Dim xiinf As Single
 
                 d = Dimensions2 - Dimensions3
                 u = Dimensions4 / d
+                xiinf = Min((gamma - u) / (1 - gamma) * epssu / epsyd, 1)
 
                 Nsup = Fyd * AreaTsup
                 Ninf = -Fyd * AreaTinf * xiinf
@@ -601,6 +602,7 @@ Public Class SectionShapeRectangularSolidFiber
                 ' row, and depth taken from the bottom face.
                 d = Dimensions2 - Dimensions4
                 u = Dimensions3 / d
+                xiinf = Min((gamma - u) / (1 - gamma) * epssu / epsyd, 1)
 
                 Nsup = -Fyd * AreaTsup * xiinf
                 Ninf = Fyd * AreaTinf
@@ -624,10 +626,11 @@ Public Class SectionShapeRectangularSolidFiber
                 ' Same scheme, with the concrete at epscu. Example: 0.0035 / 0.0135 = 0.259.
                 gamma = -epscu / (epssu - epscu)
 
-                Dim xiinf As Single = Min((gamma - u) / (1 - gamma) * epssu / epsyd, 1)
+                Dim xiinf As Single
 
                 d = Dimensions2 - Dimensions3
                 u = Dimensions4 / d
+                xiinf = Min((gamma - u) / (1 - gamma) * epssu / epsyd, 1)
 
                 Nsup = Fyd * AreaTsup
                 Ninf = -Fyd * AreaTinf * xiinf
@@ -638,6 +641,7 @@ Public Class SectionShapeRectangularSolidFiber
 
                 d = Dimensions2 - Dimensions4
                 u = Dimensions3 / d
+                xiinf = Min((gamma - u) / (1 - gamma) * epssu / epsyd, 1)
 
                 Nsup = -Fyd * AreaTsup * xiinf
                 Ninf = Fyd * AreaTinf
@@ -661,10 +665,11 @@ Public Class SectionShapeRectangularSolidFiber
                 ' Same scheme, with the tension steel at epsyd instead of epssu.
                 gamma = -epscu / (epsyd - epscu)
 
-                Dim xiinf As Single = Min((gamma - u) / (1 - gamma), 1)
+                Dim xiinf As Single
 
                 d = Dimensions2 - Dimensions3
                 u = Dimensions4 / d
+                xiinf = Min((gamma - u) / (1 - gamma), 1)
 
                 Nsup = Fyd * AreaTsup
                 Ninf = -Fyd * AreaTinf * xiinf
@@ -675,6 +680,7 @@ Public Class SectionShapeRectangularSolidFiber
 
                 d = Dimensions2 - Dimensions4
                 u = Dimensions3 / d
+                xiinf = Min((gamma - u) / (1 - gamma), 1)
 
                 Nsup = -Fyd * AreaTsup * xiinf
                 Ninf = Fyd * AreaTinf
@@ -695,16 +701,16 @@ Public Class SectionShapeRectangularSolidFiber
                 d = Dimensions2 - Dimensions3
                 ' Uniform compressive strain epsc0: the whole section is at fc and both rows are
                 ' at fy*epsc0/epsyd. Nc acts at the centroid, so it is left out of the moment.
-                Nsup = -Fyd * AreaTsup * epsc0 / epsyd
-                Ninf = -Fyd * AreaTinf * epsc0 / epsyd
+                Nsup = Fyd * AreaTsup * epsc0 / epsyd
+                Ninf = Fyd * AreaTinf * epsc0 / epsyd
                 Nc = -AlfaFcd * Dimensions1 * Dimensions2
 
                 Npos = Nc + Nsup + Ninf
                 Mpos = Nsup * (Dimensions2 / 2 - Dimensions3) + Ninf * (Dimensions2 / 2 - Dimensions4)
 
                 d = Dimensions2 - Dimensions4
-                Nsup = -Fyd * AreaTsup * epsc0 / epsyd
-                Ninf = -Fyd * AreaTinf * epsc0 / epsyd
+                Nsup = Fyd * AreaTsup * epsc0 / epsyd
+                Ninf = Fyd * AreaTinf * epsc0 / epsyd
                 Nc = -AlfaFcd * Dimensions1 * Dimensions2
 
                 Nneg = Nc + Nsup + Ninf
@@ -907,7 +913,7 @@ eq3:
             tassoC = TassoLavoro(xi, u, gamma, epsyd, epssu, epscu, 4)
             k = kfunction(etapos)
             'Attenzione condizione non pubblicata ********
-            ChiU = epscu / (xi * d)
+            ChiU = -epscu / (xi * d)
 
             GoTo OmegaCampo
 
@@ -924,7 +930,7 @@ eq4:
         tassoC = TassoLavoro(xi, u, gamma, epsyd, epssu, epscu, 4)
         tassoT = TassoLavoro(xi, u, gamma, epsyd, epssu, epscu, 5)
         'Attenzione condizione non pubblicata ********
-        ChiU = epscu / (xi * d)
+        ChiU = -epscu / (xi * d)
 
 OmegaCampo:
 
@@ -1095,7 +1101,7 @@ OmegaCampo:
             ElseIf formula = 6 Then
                 'formula 6
 
-                TassoLavoro = Min((1 - xi) / (xi - gamma) * epsyd, 1)
+                TassoLavoro = Min((1 - xi) / (xi - gamma), 1)
             End If
         Else
             TassoLavoro = 0
@@ -1287,7 +1293,7 @@ OmegaCampo:
         End If
 eq2:
 
-        xi = TrovaRadiceM(2, xiLim0, 1, 0.001, gamma, u, omega, epsyd, epssu, epsc0, epscu)
+        xi = TrovaRadiceChi(2, xiLim0, 1, 0.001, gamma, u, omega, epsyd, epssu, epsc0, epscu)
 
         'Campo 2 caso generale w < wlim
         eta = -xi / (xi - gamma) * epsyd / epsc0
@@ -1386,7 +1392,7 @@ OmegaCampo:
 
     ''' <summary>
     ''' Set 1 is labelled Asup and set 0 Ainf, matching the top and bottom rows. Parts whose text is
-    ''' empty are skipped. When RebarSets is not Nothing, indices 0 to 3 must exist.
+    ''' empty are skipped. When RebarSets holds any set, indices 0 to 3 must exist.
     ''' </summary>
     Public Overrides Function GetReinforcementDescription(ByVal s As Section, Optional ByVal rtf As Boolean = False, Optional ByVal pref As Boolean = True) As String
 
@@ -1394,7 +1400,7 @@ OmegaCampo:
 
             GetReinforcementDescription = GetFromDictionary("SectionShapeRectangularSolidFiber", "SectionShapeRectangularSolidFiber_Msg017")
 
-        ElseIf s.RebarSets.Count < 0 Then
+        ElseIf s.RebarSets.Count = 0 Then
 
             GetReinforcementDescription = GetFromDictionary("SectionShapeRectangularSolidFiber", "SectionShapeRectangularSolidFiber_Msg018")
 
