@@ -373,7 +373,7 @@ Public Class SectionShapeT
             Case 2
                 Select Case i
                     Case ShearDimensionEnum.d
-                        Return s.Dimensions(1) - s.Dimensions(5)
+                        Return s.Dimensions(1) - s.Dimensions(4)
                     Case ShearDimensionEnum.bw
                         Return s.Dimensions(3)
                     Case ShearDimensionEnum.hw
