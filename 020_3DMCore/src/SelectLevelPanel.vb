@@ -154,8 +154,11 @@ FINE:
     ' This places the top floor 25 units below the upper edge and the base 25 units above the
     ' lower edge.
     e.Graphics.TranslateTransform(2.5, -H - model.BaseLevel - 25)
-    currentTransform = e.Graphics.Transform.Clone
-    currentInvTransform = e.Graphics.Transform.Clone
+    Dim paintTransform As Matrix = e.Graphics.Transform
+    If currentTransform IsNot Nothing Then currentTransform.Dispose()
+    If currentInvTransform IsNot Nothing Then currentInvTransform.Dispose()
+    currentTransform = paintTransform
+    currentInvTransform = paintTransform.Clone
     currentInvTransform.Invert()
 
     e.Graphics.FillRectangle(Brushes.Brown, 0, model.BaseLevel - 50, 100, 50)
@@ -177,6 +180,7 @@ FINE:
         e.Graphics.ScaleTransform(1 / (PictureBox1.ClientSize.Width / 105), -1 / (PictureBox1.ClientSize.Height / (H + 50)))
         e.Graphics.DrawString(levelText, fontbold, Brushes.Black, 0, 0, sfCenter)
         e.Graphics.Transform = oldTransform
+        oldTransform.Dispose()
       ElseIf planBuilt(i) Then
         e.Graphics.FillRectangle(Brushes.BlanchedAlmond, 10, BaseLevel, 80, model.Levels(i).Level - BaseLevel)
         e.Graphics.DrawRectangle(Pens.Black, 10, BaseLevel, 80, model.Levels(i).Level - BaseLevel)
@@ -185,6 +189,7 @@ FINE:
         e.Graphics.ScaleTransform(1 / (PictureBox1.ClientSize.Width / 105), -1 / (PictureBox1.ClientSize.Height / (H + 50)))
         e.Graphics.DrawString(levelText, font, Brushes.Black, 0, 0, sfCenter)
         e.Graphics.Transform = oldTransform
+        oldTransform.Dispose()
       Else
         e.Graphics.FillRectangle(Brushes.WhiteSmoke, 10, BaseLevel, 80, model.Levels(i).Level - BaseLevel)
         e.Graphics.DrawRectangle(Pens.DarkGray, 10, BaseLevel, 80, model.Levels(i).Level - BaseLevel)
@@ -193,6 +198,7 @@ FINE:
         e.Graphics.ScaleTransform(1 / (PictureBox1.ClientSize.Width / 105), -1 / (PictureBox1.ClientSize.Height / (H + 50)))
         e.Graphics.DrawString(levelText, font, Brushes.DarkGray, 0, 0, sfCenter)
         e.Graphics.Transform = oldTransform
+        oldTransform.Dispose()
       End If
 
       BaseLevel = model.Levels(i).Level
@@ -256,5 +262,11 @@ FINE:
       current_size = target_size
     End If
     PictureBox1.Refresh()
+  End Sub
+
+  Private Sub SelectLevelPanel_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+    highbrush.Dispose()
+    CType(font, IDisposable).Dispose()
+    CType(fontbold, IDisposable).Dispose()
   End Sub
 End Class
