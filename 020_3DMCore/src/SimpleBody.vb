@@ -1999,7 +1999,7 @@ Public Class SimpleBody
         Dim s2 As Single = 0.5 * Edge(prv(i)).Len
         Dim s3 As Single = UtilBase.DistanceBetween(Edge(nxt(i)).MidPoint, Edge(prv(i)).MidPoint)
         Dim pp As Single = 0.5 * (s0 + s1 + s2 + s3)
-        Return (Math.Sqrt(pp * (pp - s0) * (pp - s1) * (pp - s2) * (pp - s3)))
+        Return (Math.Sqrt((pp - s0) * (pp - s1) * (pp - s2) * (pp - s3)))
     End Function
 
     ''' <summary>
@@ -2126,7 +2126,7 @@ Public Class SimpleBody
             Next k
             For k = Edge(i).UserNodes.Count - 1 To 0 Step -1
                 If Edge(i).UserNodes.NodeCollection(k) Is Edge(i).Node0 Then
-                    If k <> (Edge(i).MeshNodes.Count - 1) Then Error 200
+                    If k <> (Edge(i).UserNodes.Count - 1) Then Error 200
                     Edge(i).UserNodes.Remove(k)
                 ElseIf Edge(i).UserNodes.NodeCollection(k) Is Edge(i).Node1 Then
                     If k <> 0 Then Error 200
@@ -2914,7 +2914,7 @@ link_nodes:
                 If nNodes <> 4 Then
                     'uguale a None, direzione parallela a primo e secondo nodo computational
                     ShowMsg(GetFromDictionary("SimpleBody", "SimpleBody_Msg056") & Trim(Str(Id)) & GetFromDictionary("SimpleBody", "SimpleBody_Msg057"), MsgBoxStyle.Exclamation, "3DMacro")
-                    Dim v As Vector3F = UtilModel.NewVector(ComputationalNode(0))
+                    Dim v As New Vector3F(ComputationalNode(1).GetAsVector3F, ComputationalNode(0).GetAsVector3F)
                     v.Normalize()
                     Return v
                 End If
@@ -2931,7 +2931,7 @@ link_nodes:
                 If nNodes <> 4 Then
                     'uguale a None, direzione parallela a primo e secondo nodo computational
                     ShowMsg(GetFromDictionary("SimpleBody", "SimpleBody_Msg058") & Trim(Str(Id)) & GetFromDictionary("SimpleBody", "SimpleBody_Msg059"), MsgBoxStyle.Exclamation, "3DMacro")
-                    Dim v As Vector3F = UtilModel.NewVector(ComputationalNode(0))
+                    Dim v As New Vector3F(ComputationalNode(1).GetAsVector3F, ComputationalNode(0).GetAsVector3F)
                     v.Normalize()
                     Return v
                 End If
