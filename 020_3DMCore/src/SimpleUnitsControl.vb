@@ -152,7 +152,11 @@ NextUnit:
         If CurrentUnits Is Nothing Then
             ToolStripDropDownButton1.Text = DefaultString
         Else
-            ToolStripDropDownButton1.Text = u.Name
+            If Figure Is Nothing Then
+                ToolStripDropDownButton1.Text = CurrentUnits.GetSymbol
+            Else
+                ToolStripDropDownButton1.Text = Figure.UnitText(CurrentUnits, False, False, False, 1)
+            End If
         End If
 
         RaiseEvent UnitsClick(CurrentUnits)
