@@ -169,7 +169,8 @@ Public Class SismaBonus
         If index <> -1 Then
             AnalisysType(index, 0) = AnalisysTypeEnum.none
             AnalisysType(index, 1) = AnalisysTypeEnum.none
-            ' With only force checks, PGAd stays 1 and IS_V depends on PGAc alone.
+            ' With only force checks, both start at 1 and the force check below sets them when it
+            ' applies.
             If Not UseDispCheck AndAlso Not UseKinematics AndAlso index = 1 Then
                 PGAc = 1.0F
                 PGAd = 1.0F
@@ -198,6 +199,7 @@ Public Class SismaBonus
 
                     If index = 1 Then
                         PGAc = lsd.CapacityForce_ag * lsd.S
+                        PGAd = lsd.ag * lsd.S
                     End If
                 End If
             End If
