@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Diagnostics
 Imports System.Text
+Imports System.Threading.Tasks
 
 Namespace SlvrRunner
     ''' <summary>
@@ -54,8 +55,8 @@ Namespace SlvrRunner
             LogMessage($"Command: {_executableName} {_arguments}")
             LogMessage($"Directory: {_workingDirectory}")
 
-            ' Start process inside a Using block to guarantee handle disposal
-            Using process As New Process()
+            ' The process is disposed once it has been monitored to the end, or when its start fails
+            Dim process As New Process()
                 process.StartInfo = startInfo
 
                 ' Handle data reception asynchronously
@@ -73,21 +74,34 @@ Namespace SlvrRunner
                     ' blocked on a full pipe buffer for the other.
                     process.BeginErrorReadLine()
 
-                    ' With waitForExit False, the Using block disposes the Process right after
-                    ' starting it. The child keeps running, but its exit code is never logged.
+                    ' With waitForExit False, a background task waits for the child, logs its exit
+                    ' code and then disposes the Process, so the redirected streams stay open.
                     If waitForExit Then
                         ' Parameterless WaitForExit also waits for the redirected streams to end,
                         ' so the last output lines are logged before the exit line.
                         process.WaitForExit()
                         Dim reason = GetExitCodeDescription(process.ExitCode)
                         LogMessage($"--- Session ended with exit code {process.ExitCode} ({reason}) ---")
+                        process.Dispose()
+                    Else
+                        Task.Run(Sub()
+                                     Try
+                                         process.WaitForExit()
+                                         Dim exitReason = GetExitCodeDescription(process.ExitCode)
+                                         LogMessage($"--- Session ended with exit code {process.ExitCode} ({exitReason}) ---")
+                                     Catch bgEx As Exception
+                                         LogMessage("[SYSTEM EXCEPTION] Failed to monitor process: " & bgEx.Message)
+                                     Finally
+                                         process.Dispose()
+                                     End Try
+                                 End Sub)
                     End If
                 Catch ex As Exception
                     LogMessage("[SYSTEM EXCEPTION] Failed to start or monitor process: " & ex.Message)
+                    process.Dispose()
                     ' Rethrows after logging and keeps the original stack trace.
                     Throw
                 End Try
-            End Using
         End Sub
 
         ''' <summary>
