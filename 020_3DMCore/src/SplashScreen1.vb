@@ -54,7 +54,7 @@ Public NotInheritable Class SplashScreen1
         ' The version text is fixed here, and both lines are drawn at fixed PictureBox pixel
         ' positions sized for the 960x540 layout.
         Dim s1 As String = "Versione 2026.1.1"
-        Dim sfmt As New StringFormat
+        Using sfmt As New StringFormat
         sfmt.Alignment = StringAlignment.Near
         sfmt.LineAlignment = StringAlignment.Center
         Dim ppT As New Point(130, 347)
@@ -81,6 +81,7 @@ Public NotInheritable Class SplashScreen1
                     e.Graphics.DrawString(s2, usedFont2, greenColor, ppT2, sfmt)
                 End If
         End Select
+        End Using
     End Sub
 
 End Class
