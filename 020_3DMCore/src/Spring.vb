@@ -623,7 +623,7 @@ Public Class Spring
         For i = 0 To 1
             'Verifica per puntelli e tiranti 10.02.2019
 
-            If VD(i) <> 0 Then
+            If VD(i) <> 0 AndAlso SpringCompanion IsNot Nothing Then
                 ' Example: Ln 1.0, dVƒ 0.5 and dVs 0.1 give psmall 0.4, so the drawn node sits 40%
                 ' of the way toward the opposite end.
                 psmall = (Ln - dVƒ - dVs) / Ln
