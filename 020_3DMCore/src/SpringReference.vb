@@ -381,6 +381,7 @@ Public Class SpringReference
                                     gr.DrawString(StrVal, Me.Spring.model.SpringFont, Brushes.Black, 0, 0, sfCenter)
 
                                     gr.Transform = MAtr
+                                    MAtr.Dispose()
 
                                 End If
                             End If
@@ -448,6 +449,7 @@ Public Class SpringReference
                 End If
 
                 gr.Transform = MAtr
+                MAtr.Dispose()
 
 
         End Select
