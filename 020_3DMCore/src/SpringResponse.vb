@@ -60,10 +60,10 @@ Public Class SpringResponse
                 NumericList.SetNumericList(Elongation, name(0), 0, 0, Me.nStep, False)
 
             Case SpringResponseParameterId.Strength
-                NumericList.SetNumericList(Strength, name(0), 0, 1, Me.nStep, False)
+                NumericList.SetNumericList(Strength, name(1), 0, 1, Me.nStep, False)
 
             Case SpringResponseParameterId.State
-                SpringStateList.SetNumericList(State, name(0), 0, 2, Me.nStep)
+                SpringStateList.SetNumericList(State, name(2), 0, 2, Me.nStep)
 
         End Select
 
@@ -107,7 +107,7 @@ Public Class SpringResponse
         End If
 
         If Not Me.State Is Nothing Then
-            lst.Items.Add(Model.Model_Msg(68), 7)
+            lst.Items.Add(If(Model Is Nothing, Language.GetFromDictionary("SpringResponse", "SpringResponse_Msg006"), Model.Model_Msg(68)), 7)
             lst.Items(lst.Items.Count - 1).SubItems.Add(UtilModel.SpringStateString(Me.State.data(0), False))
             lst.Items(lst.Items.Count - 1).BackColor = backgroundColor
             lst.Items(lst.Items.Count - 1).ForeColor = foregroundColor
