@@ -183,6 +183,7 @@ Public Class SteelMaterial
             End Select
             itemCode = BinRead.GetCode(nfile)
         Loop
+        Return itemCode
     End Function
 
     Public Overrides Function HasYielding() As Boolean
