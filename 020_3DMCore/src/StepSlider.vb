@@ -589,6 +589,7 @@ End Sub
                     ToolStripLabel1.Enabled = False
                     Return
                 End If
+                If CType(SelectedAnalysis, AUStatic).Limitstates.Count <= CurrentLimitState Then CurrentLimitState = 0
 
                 ' And binds tighter than Or, so this reads (demand and nStepDemand < 0) or
                 ' (capacity and nStepCapacity < 0). Both operands of each And are evaluated, so
@@ -613,7 +614,9 @@ End Sub
                     Else
                         Dim actstep As Integer = CType(SelectedAnalysis, AUStatic).Limitstates.AnalysisLimitStateCollection(CurrentLimitState).nStepDemand + 1
                         ToolStripLabel1.Text = CType(SelectedAnalysis, AUStatic).Limitstates.AnalysisLimitStateCollection(CurrentLimitState).LimitState.Name & " (" & actstep & ")"
-                        TrackBar1.Value = actstep
+                        If actstep >= TrackBar1.Minimum And actstep <= TrackBar1.Maximum Then
+                            TrackBar1.Value = actstep
+                        End If
                         ToolStripLabel1.Enabled = True
                     End If
                 End If
