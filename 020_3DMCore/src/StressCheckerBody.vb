@@ -483,6 +483,8 @@ Public Class StressCheckerBody
                                 If ie.Interf.SpringResponsesTransv0(n).Strength.Data.Count > nStep Then
                                     ' Reactions are negated before summing into the force totals.
                                     FR = -ie.Interf.SpringResponsesTransv0(n).Strength.Data(nStep)
+                                Else
+                                    FR = 0
                                 End If
 
                                 wa += FR
@@ -496,6 +498,8 @@ Public Class StressCheckerBody
                             If Not ie.Interf.SpringResponsesTransv1 Is Nothing Then
                                 If ie.Interf.SpringResponsesTransv1(n).Strength.Data.Count > nStep Then
                                     FR = -ie.Interf.SpringResponsesTransv1(n).Strength.Data(nStep)
+                                Else
+                                    FR = 0
                                 End If
 
                                 wa += FR
@@ -509,6 +513,8 @@ Public Class StressCheckerBody
                             If Not ie.Interf.SpringResponsesTransv1 Is Nothing Then
                                 If ie.Interf.SpringResponsesTransv1(n).Strength.Data.Count > nStep Then
                                     FR = -ie.Interf.SpringResponsesTransv1(n).Strength.Data(nStep)
+                                Else
+                                    FR = 0
                                 End If
 
                                 wa += FR
@@ -520,6 +526,8 @@ Public Class StressCheckerBody
                             If Not ie.Interf.SpringResponsesTransv0 Is Nothing Then
                                 If ie.Interf.SpringResponsesTransv0(n).Strength.Data.Count > nStep Then
                                     FR = -ie.Interf.SpringResponsesTransv0(n).Strength.Data(nStep)
+                                Else
+                                    FR = 0
                                 End If
 
                                 wa += FR
@@ -545,6 +553,8 @@ Public Class StressCheckerBody
                                 If Not ie.Interf.SpringResponsesTransv0 Is Nothing Then
                                     If ie.Interf.SpringResponsesTransv0(n).Strength.Data.Count > nStep Then
                                         FR = -ie.Interf.SpringResponsesTransv0(n).Strength.Data(nStep)
+                                    Else
+                                        FR = 0
                                     End If
 
                                     hl += FR
@@ -558,6 +568,8 @@ Public Class StressCheckerBody
                                 If Not ie.Interf.SpringResponsesTransv1 Is Nothing Then
                                     If ie.Interf.SpringResponsesTransv1(n).Strength.Data.Count > nStep Then
                                         FR = -ie.Interf.SpringResponsesTransv1(n).Strength.Data(nStep)
+                                    Else
+                                        FR = 0
                                     End If
 
                                     hl += FR
@@ -573,6 +585,8 @@ Public Class StressCheckerBody
                                 If Not ie.Interf.SpringResponsesTransv1 Is Nothing Then
                                     If ie.Interf.SpringResponsesTransv1(n).Strength.Data.Count > nStep Then
                                         FR = -ie.Interf.SpringResponsesTransv1(n).Strength.Data(nStep)
+                                    Else
+                                        FR = 0
                                     End If
 
                                     hl += FR
@@ -586,6 +600,8 @@ Public Class StressCheckerBody
                                 If Not ie.Interf.SpringResponsesTransv0 Is Nothing Then
                                     If ie.Interf.SpringResponsesTransv0(n).Strength.Data.Count > nStep Then
                                         FR = -ie.Interf.SpringResponsesTransv0(n).Strength.Data(nStep)
+                                    Else
+                                        FR = 0
                                     End If
 
                                     hl += FR
