@@ -59,7 +59,7 @@ Public Class StressCheckerPanelCollection
                 End If
             End If
         Next
-        sptoreturn.marked = True
+        If sptoreturn IsNot Nothing Then sptoreturn.marked = True
         Return sptoreturn
     End Function
 
