@@ -87,40 +87,40 @@ Public Class LoadCombination
         Dim index As Integer = 0
 
         dgv.Rows.Clear()
-        ' AndAlso binds tighter than Or, so a row is written either for a NotSeismic analysis with
-        ' a condition set, or for SeismicOrDynamic when the condition is not Displacement or
+        ' A row is written for a NotSeismic or SeismicOrDynamic analysis when a condition is set
+        ' and it is not Displacement or
         ' UserDisplacement.
         For i As Integer = 0 To Me.Items.Count - 1
             ''In ogni caso nele conta non deve esserci displacement e dei userdisplacement
             If Me.Items.LoadCombinationItemCollection(i).Condition IsNot Nothing AndAlso
-                aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Or aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic AndAlso
+                (aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Or aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic) AndAlso
                 Me.Items.LoadCombinationItemCollection(i).Condition.ConditionType <> LoadCondition.TypeCodeEnum.Displacement AndAlso
                 Me.Items.LoadCombinationItemCollection(i).Condition.ConditionType <> LoadCondition.TypeCodeEnum.UserDisplacement Then
                 dgv.Rows.Add()
-                ' Cells are addressed by item position i, so this needs every earlier item to have
-                ' added a row too.
-                dgv.Item(0, i).Value = Me.Items.LoadCombinationItemCollection(i).Condition.Name
-                dgv.Item(1, i).Value = Me.Items.LoadCombinationItemCollection(i).Coefficient
+                ' Cells are addressed by the running row counter index, which follows the rows
+                ' actually added.
+                dgv.Item(0, index).Value = Me.Items.LoadCombinationItemCollection(i).Condition.Name
+                dgv.Item(1, index).Value = Me.Items.LoadCombinationItemCollection(i).Coefficient
                 ' Gravity never gets eccentricity: the cell is forced False and locked whatever
                 ' the item holds.
                 If Me.Items.LoadCombinationItemCollection(i).Condition.ConditionType = LoadCondition.TypeCodeEnum.Gravity Then
-                    dgv.Item(2, i).Value = False
-                    dgv.Item(2, i).Style.BackColor = Color.LightGray
-                    dgv.Item(2, i).ReadOnly = True
+                    dgv.Item(2, index).Value = False
+                    dgv.Item(2, index).Style.BackColor = Color.LightGray
+                    dgv.Item(2, index).ReadOnly = True
                 Else
                     ' Eccentricity is editable only for SeismicOrDynamic with HasEccentricity;
                     ' otherwise it is shown False and locked.
                     If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic And aus.HasEccentricity Then
-                        dgv.Item(2, i).Value = Me.Items.LoadCombinationItemCollection(i).EnableEccentricity
-                        dgv.Item(2, i).Style.BackColor = Color.White
-                        dgv.Item(2, i).ReadOnly = False
+                        dgv.Item(2, index).Value = Me.Items.LoadCombinationItemCollection(i).EnableEccentricity
+                        dgv.Item(2, index).Style.BackColor = Color.White
+                        dgv.Item(2, index).ReadOnly = False
                     Else
-                        dgv.Item(2, i).Value = False
-                        dgv.Item(2, i).Style.BackColor = Color.LightGray
-                        dgv.Item(2, i).ReadOnly = True
+                        dgv.Item(2, index).Value = False
+                        dgv.Item(2, index).Style.BackColor = Color.LightGray
+                        dgv.Item(2, index).ReadOnly = True
                     End If
                 End If
-                index = i
+                index += 1
             Else
                 ''In ogni caso nele conta non deve esserci displacement
                 If Me.Items.LoadCombinationItemCollection(i).Condition IsNot Nothing AndAlso
@@ -142,7 +142,9 @@ Public Class LoadCombination
         Next
 
         ''Forzo la possibilità di attivare l'eccentricità accidentale per quella ralsalix
-        If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic And aus.HasEccentricity Then
+        If dgv.RowCount = 0 Then
+            ' nessuna riga da aggiornare
+        ElseIf aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic And aus.HasEccentricity Then
             dgv.Item(2, dgv.RowCount - 1).ReadOnly = False
         Else
             dgv.Item(2, dgv.RowCount - 1).ReadOnly = True
