@@ -88,8 +88,8 @@ Public Class SubVaultCollection
     Public Overrides Function ToString() As String
         If List.Count = 0 Then Return lang3dm.Language.GetFromDictionary("SubVaultCollection", "SubVaultCollection_Msg002")
         Dim Out As String = ""
-        For Each vt As Vault In List
-            Out &= vt.ElementName(False) & ", "
+        For Each vt As SubVault In List
+            Out &= vt.Vault.ElementName(False) & " " & CStr(List.IndexOf(vt) + 1) & ", "
         Next
         Out = Left(Out, Len(Out) - 2)
 
