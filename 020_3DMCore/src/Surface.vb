@@ -194,7 +194,7 @@ Public Class Surface
     End Function
     Public Sub AddQuad(ByVal p As Quad)
         Elements.Add(p)
-        Dim pn As System.Windows.Forms.TreeNode = TreeNodePanels.Nodes.Add("Quad " & Trim(Val(p.Id)))
+        Dim pn As System.Windows.Forms.TreeNode = TreeNodeQuads.Nodes.Add("Quad " & Trim(Val(p.Id)))
         pn.ImageIndex = p.IconIndex
         pn.SelectedImageIndex = p.IconIndex
         pn.Tag = New TreeNodeTag(p, "Quad " & Trim(Val(p.Id)))
@@ -232,7 +232,7 @@ Public Class Surface
     End Function
     Public Sub AddVertex(ByVal p As Vertex)
         Elements.Add(p)
-        Dim pn As System.Windows.Forms.TreeNode = TreeNodePanels.Nodes.Add("Vertex " & Trim(Val(p.Id)))
+        Dim pn As System.Windows.Forms.TreeNode = TreeNodeVertexes.Nodes.Add("Vertex " & Trim(Val(p.Id)))
         pn.ImageIndex = p.IconIndex
         pn.SelectedImageIndex = p.IconIndex
         pn.Tag = New TreeNodeTag(p, "Vertex " & Trim(Val(p.Id)))
@@ -398,7 +398,7 @@ Public Class Surface
         Dim pn As System.Windows.Forms.TreeNode = TreeNodeRestraints.Nodes.Add(lang3dm.Language.GetFromDictionary("Surface", "Surface_Msg011") & Trim(Val(r.Id)))
         pn.ImageIndex = r.IconIndex
         pn.SelectedImageIndex = r.IconIndex
-        pn.Tag = New TreeNodeTag("Surface", "Surface_Msg010", Trim(Val(id)), r, "")
+        pn.Tag = New TreeNodeTag("Surface", "Surface_Msg011", Trim(Val(r.Id)), r, "")
         r.TreeNode = pn
         If linef IsNot Nothing Then
             Dim a As Vector2F
@@ -461,6 +461,10 @@ Public Class Surface
                         ' Walks forward to the pair of consecutive loads (jFound13, jFound2) that
                         ' surrounds |p|. The walk stops at the last pair, so a position past the
                         ' last load extrapolates along the final segment.
+                        jFound2 = Math.Min(1, linef.nPointLoad - 1)
+                        k = jFound2
+                        xK1 = linef.PointLoad(jFound13).Position / lentot
+                        yK1 = linef.PointLoad(jFound2).Position / lentot
                         Do While ((jFound2 < linef.nPointLoad - 1 And (linef.PointLoad(jFound2).Position / lentot <= Math.Abs(p)))) 'scorre 
                             jFound13 = k
                             jFound2 = k + 1
@@ -472,7 +476,11 @@ Public Class Surface
                         S1 = 0
                         ' Linear interpolation of ZValue between the pair. Example with relative
                         ' positions 0 and 1 and ZValues 2 and 6: p=0.25 gives 2 + 4 × 0.25 = 3.
-                        yK = linef.PointLoad(jFound13).ZValue + (linef.PointLoad(jFound2).ZValue - linef.PointLoad(jFound13).ZValue) * (p - xK1) / (yK1 - xK1)
+                        If jFound2 = jFound13 Then
+                            yK = linef.PointLoad(jFound13).ZValue
+                        Else
+                            yK = linef.PointLoad(jFound13).ZValue + (linef.PointLoad(jFound2).ZValue - linef.PointLoad(jFound13).ZValue) * (p - xK1) / (yK1 - xK1)
+                        End If
 
                         ' The new load holds only the interpolated value; the first two arguments
                         ' are zero. Model, displacement, load condition, format and format
@@ -642,6 +650,7 @@ Public Class Surface
                 model.Elements.RemoveNode(n(i), True)
             Next
         End If
+        RemoveIdfromList(model.currFaceElementsId, p.Id)
     End Sub
     Public Sub RemoveVertex(ByVal p As Vertex, ByVal RemoveNodesToo As Boolean)
         If p.Wall IsNot Me Then
@@ -662,6 +671,7 @@ Public Class Surface
                 model.Elements.RemoveNode(n(i), True)
             Next
         End If
+        RemoveIdfromList(model.currFaceElementsId, p.Id)
     End Sub
 
     Public Sub RemoveBody(ByVal p As Body, ByVal RemoveNodesToo As Boolean)
@@ -779,7 +789,7 @@ Public Class Surface
         If f.Modeler3D Then
             For i = 0 To 1
                 If f.NodeRestrained(i) Then
-                    Call model.Elements.RemovePointFoundation(a(i))
+                    Call model.Elements.RemovePointFoundation(f.Node(i))
                 End If
             Next i
             If f.ComputationalNode3D IsNot Nothing Then
@@ -2988,6 +2998,7 @@ lend:
             y = 0.5 * (tr.cs1.Point.y + tr.cs2.Point.y)
             pt1 = model.ProjectNode(New Vector3F(x, y, 0), tr, GetReferenceSystem().DirX, uL, Model.ProjectOnType.Model, 0)
 
+            massa = 0
             If tr.Format IsNot Nothing Then
                 massa = tr.Len * tr.Format.Thickness
             End If
@@ -3617,8 +3628,15 @@ lend:
                 Dim auss As AUStatic = aus.GeneratedFrom
 
                 For i As Integer = OOPStressCheckers.Count - 1 To 0 Step -1
-                    If OOPStressCheckers(i).AUStatic Is aus Then
+                    If OOPStressCheckers(i).AUStatic Is auss Then
                         For j As Integer = OOPStressCheckers(i).StressCheckers.Count - 1 To 0 Step -1
+                            If OOPStressCheckers(i).StressCheckers(j) IsNot Nothing Then
+                                For k As Integer = OOPStressCheckers(i).StressCheckers(j).Count - 1 To 0 Step -1
+                                    If OOPStressCheckers(i).StressCheckers(j)(k).aus Is aus Then
+                                        OOPStressCheckers(i).StressCheckers(j).RemoveAt(k)
+                                    End If
+                                Next
+                            End If
                         Next
                         Exit Sub
                     End If
@@ -3706,7 +3724,7 @@ lend:
                         fc.Add(f)
                     End If
                 Else
-                    If IsOnReading AndAlso model.Response IsNot Nothing Then
+                    If IsOnReading AndAlso model.Response IsNot Nothing AndAlso model.Response.WallResponses(0).FrameResponses.Count > i Then
                         f.FrameResponse = model.Response.WallResponses(0).FrameResponses(i)
                     End If
                     fc.Add(f)
