@@ -938,13 +938,15 @@ Public Class SurfaceElementManager
     Dim i As _Interface
     For Each i In Me.Interfaces
       i.Sel(False)
-      Dim s As Spring
-      For Each s In i.SpringsTransversal0
-        s.Sel(False)
-      Next
-      For Each s In i.SpringsTransversal1
-        s.Sel(False)
-      Next
+      If SpringsToo Then
+        Dim s As Spring
+        For Each s In i.SpringsTransversal0
+          s.Sel(False)
+        Next
+        For Each s In i.SpringsTransversal1
+          s.Sel(False)
+        Next
+      End If
     Next
   End Sub
   ''' <summary>
@@ -1176,6 +1178,7 @@ Public Class SurfaceElementManager
             End If
             ' Internal segments are updated only on the second end, after v1 has been assigned.
             If i = 1 Then
+              v0.Assign(frame.MainReferenceSystem.ConvertDispFromParent(New BaseLyr.Vector3F(0, 0, Me.Surface.DisplacementPerpendicular(frame.Node(0)))))
               For j = 0 To frame.nSegment - 1
                 If fr.Internal(j) IsNot Nothing Then
                   Dim cf As Single = frame.SegEnd(j)
@@ -1389,7 +1392,7 @@ Public Class SurfaceElementManager
     Dim x_ As New BaseLyr.Vector3F(p1, p0)
     Dim d0 As Single = x_.Abs
     Dim x As New BaseLyr.Vector3F(p, p0)
-    x.Normalize()
+    x_.Normalize()
     Dim d As Single = x.ScalarProduct(x_)
     If d < -(tol) Then
       Return False
