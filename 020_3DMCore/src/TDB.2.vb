@@ -240,7 +240,7 @@ Partial Public Class TDB
         ElasticLineNormalPen = New Pen(Color.Brown, 2)
         ElasticLineNormalPenRW = ElasticLineNormalPen.Width
         ElasticLineOffsetPen = New Pen(Color.Gray, 1)
-        ElasticLineOffsetPenRW = ElasticLineNormalPen.Width
+        ElasticLineOffsetPenRW = ElasticLineOffsetPen.Width
         ElasticLineRotationPen = New Pen(Color.Blue, 2)
         ElasticLineRotationPenRW = ElasticLineNormalPen.Width
         ' Four-argument FromArgb: alpha 120, then red 120, green 100, blue 100.
@@ -764,8 +764,8 @@ Partial Public Class TDB
     ''' </summary>
     Public Overridable Sub DoWindowSelection(AddToSelection As Boolean)
         If Not AddToSelection Then
-            SelectedHGuideLines.Clear()
-            SelectedVGuideLines.Clear()
+            UnselectAllHGuideLines()
+            UnselectAllVGuideLines()
         End If
         ' In crossing mode (Intersect) a guide line is taken when it crosses the segment pt1-pt2.
         ' Lines already flagged Selected are skipped and keep their state.
@@ -791,7 +791,7 @@ Partial Public Class TDB
             Next
         End If
         If Not AddToSelection Then
-            SelectedPoints.Clear()
+            UnselectAllPoints()
         End If
         ' Only RefVertex snap points can be picked, and only by lying inside the rectangle;
         ' crossing mode makes no difference for them.
@@ -1120,7 +1120,7 @@ Partial Public Class TDB
 
     Public Sub SelectAllPoints()
         SelectedPoints.Clear()
-        For Each sp As TDBSnapPoint In SelectedPoints
+        For Each sp As TDBSnapPoint In SnapPoints
             sp.Selected = True
             SelectedPoints.Add(sp)
         Next
@@ -1167,7 +1167,7 @@ Partial Public Class TDB
 
     Public Sub InvertSelectionPoints()
         SelectedPoints.Clear()
-        For Each sp As TDBSnapPoint In SelectedPoints
+        For Each sp As TDBSnapPoint In SnapPoints
             sp.Selected = Not sp.Selected
             If sp.Selected Then
                 SelectedPoints.Add(sp)
