@@ -499,6 +499,11 @@ Partial Public Class TDB
     ''' are in pixels; e.g. scale 1.5 gives IDFont 21 pixels.
     ''' </summary>
     Public Sub ResizeFonts(Optional ScaleFactor As Single = 1)
+        StandardFont?.Dispose()
+        IDFont?.Dispose()
+        IDFontS?.Dispose()
+        IDFontXS?.Dispose()
+        IDFontXXS?.Dispose()
         StandardFont = New Font("Segoe UI", StandardFontReferenceSize * ScaleFactor, FontStyle.Regular, GraphicsUnit.Point, 0)
         IDFont = New Font("Segoe UI", IDFontReferenceSize * ScaleFactor, FontStyle.Bold, GraphicsUnit.Pixel, 0)
         IDFontS = New Font("Segoe UI", IDFontSReferenceSize * ScaleFactor, FontStyle.Bold, GraphicsUnit.Pixel, 0)
