@@ -58,11 +58,13 @@ Public Class TDBDrawingToolPBColumn
     ' Shifts the section so its plumbing point lands on the cursor: origin (100, 50) and delta
     ' (10, 5) draw it at (90, 45).
     Dim delta As TDBPoint = section.GetDeltaPlumbing(Plumbing)
-    section.DrawSimple(gr, Pens.Pink, _
-                       New SolidBrush(Color.FromArgb(60, Color.Pink)), _
-                       origin.x - delta.x, _
-                       origin.y - delta.y, _
-                       0.0F, False, 1.0F)
+    Using spriteBrush As New SolidBrush(Color.FromArgb(60, Color.Pink))
+      section.DrawSimple(gr, Pens.Pink, _
+                         spriteBrush, _
+                         origin.x - delta.x, _
+                         origin.y - delta.y, _
+                         0.0F, False, 1.0F)
+    End Using
   End Sub
 
   Public Overrides Sub AddSprite(ByVal eline As TDBElasticLine, ByVal origin As Vector2F)
