@@ -10,24 +10,21 @@ Public Class TDBDrawingToolPlanLineRectangle
 
 
 	''' <summary>
-	''' Swaps corners 0↔1 and 2↔3, with their offsets, to reverse the winding while keeping each
+	''' Swaps corners 0↔1 and 2↔3, and side offsets 1↔3, to reverse the winding while keeping each
 	''' side's settings with its points. It expects a closed rectangle of five points.
 	''' </summary>
 	Private Sub circulate_points()
 		If Obj.ElasticLine.Points.Count <> 5 Then Error 200
-		' Copy point 0 and its offset before they are overwritten by slot 1.
+		' Copy point 0 before slot 1 overwrites it, and offset 1 before slot 3 overwrites it.
 		Dim tmpPoint As New TDBPoint(Obj.ElasticLine.Points(0))
-		Dim tmpOffset As New LineOffset(Obj.ElasticLine.Offsets(0))
+		Dim tmpOffset As New LineOffset(Obj.ElasticLine.Offsets(1))
 		Obj.ElasticLine.Points(0).Assign(Obj.ElasticLine.Points(1))
-		Obj.ElasticLine.Offsets(0).CopyFrom(Obj.ElasticLine.Offsets(1))
+		Obj.ElasticLine.Offsets(1).CopyFrom(Obj.ElasticLine.Offsets(3))
 		Obj.ElasticLine.Points(1) = tmpPoint
-		Obj.ElasticLine.Offsets(1) = tmpOffset
+		Obj.ElasticLine.Offsets(3) = tmpOffset
 		Dim tmpPoint2 As New TDBPoint(Obj.ElasticLine.Points(2))
-		Dim tmpOffset2 As New LineOffset(Obj.ElasticLine.Offsets(2))
 		Obj.ElasticLine.Points(2).Assign(Obj.ElasticLine.Points(3))
-		Obj.ElasticLine.Offsets(2).CopyFrom(Obj.ElasticLine.Offsets(3))
 		Obj.ElasticLine.Points(3) = tmpPoint2
-		Obj.ElasticLine.Offsets(3) = tmpOffset2
 		' Re-close the outline, because slot 0 changed.
 		Obj.ElasticLine.Points(4) = Obj.ElasticLine.Points(0)
 	End Sub
