@@ -111,7 +111,9 @@ Public Class TDBDrawingToolPBFramePlane
             Dim s = CType(Format2, FrameTemplate).GetSection
             If Not s Is Nothing Then
                 Dim pt As TDBPoint = s.GetDeltaPlumbing(ColumnPlumbing)
-                s.DrawSimple(gr, Pens.Pink, New SolidBrush(Color.FromArgb(60, Color.Pink)), origin.x - pt.x, origin.y - pt.y, 0, False, 1)
+                Using br As New SolidBrush(Color.FromArgb(60, Color.Pink))
+                    s.DrawSimple(gr, Pens.Pink, br, origin.x - pt.x, origin.y - pt.y, 0, False, 1)
+                End Using
             End If
         End If
     End Sub
@@ -134,7 +136,9 @@ Public Class TDBDrawingToolPBFramePlane
     Public Overrides Function GetThickness() As Single
         ' Thickness is the beam section's B, or 0 with no beam format.
         If Format Is Nothing Then Return 0
-        Return CType(Format, FrameTemplate).GetSection.GetB
+        Dim s = CType(Format, FrameTemplate).GetSection
+        If s Is Nothing Then Return 0
+        Return s.GetB
     End Function
 
 End Class
