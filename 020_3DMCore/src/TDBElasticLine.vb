@@ -79,9 +79,6 @@ Public Class TDBElasticLine
     Public Sub AddPoint(ByVal p As TDBPoint, Optional ByVal IgnoreRectangle As Boolean = False, Optional ByVal SnapPointCollocation_ As Integer = -1)
         Dim sn As TDBSnapPoint
 
-        ' Without the coordinate panel the point is not added at all.
-        If Parent.CoordinateContainerControl Is Nothing Then Exit Sub
-
         Me.Points.Add(p)
 
         sn = New TDBSnapPoint(Parent, p, TDBSnapPoint.SnapPointTypes.ElasticLineVertex, Me)
