@@ -323,30 +323,31 @@ Public Class TDBFloor
         Texture.ErrorState = False
         For Each el In Edges
             If el.DownloadCoefficient <> 0 Then
-                If Not el.HasDownloadElement Then
-                    Texture.ErrorState = True
-                End If
+                Dim edgeError As Boolean = Not el.HasDownloadElement
                 ' An edge without a download element is still accepted when a 3D body edge with
                 ' the same plan ends, in either direction, has download elements.
                 If Not (SimpleBody Is Nothing) And model.Elements.SomeElemensFrom3D Then
                     For Each bSE In Me.SimpleBody.Edge
                         ' Once the error is cleared, the rest of the body edges are not scanned.
-                        If Texture.ErrorState = False Then
+                        If edgeError = False Then
                             Exit For
                         End If
                         If (el.p0.x = bSE.Node0.x And el.p0.y = bSE.Node0.y And _
                         el.p1.x = bSE.Node1.x And el.p1.y = bSE.Node1.y) Then
                             If bSE.DownloadElements.Count > 0 Then
-                                Texture.ErrorState = False
+                                edgeError = False
                             End If
                         End If
                         If (el.p0.x = bSE.Node1.x And el.p0.y = bSE.Node1.y And _
                         el.p1.x = bSE.Node0.x And el.p1.y = bSE.Node0.y) Then
                             If bSE.DownloadElements.Count > 0 Then
-                                Texture.ErrorState = False
+                                edgeError = False
                             End If
                         End If
                     Next
+                End If
+                If edgeError Then
+                    Texture.ErrorState = True
                 End If
             End If
         Next
@@ -370,7 +371,7 @@ Public Class TDBFloor
         ' gives a=4, l0=l1=1, a0=4, s=5, area sqrt(1*4*4*1)=4.
         a0 = DistanceBetween(Edges.Item(nxt(i)).MidPoint.Point, Edges.Item(prv(i)).MidPoint.Point)
         s = 0.5 * (a + l0 + l1 + a0)
-        Return CSng(System.Math.Sqrt(s * (s - a) * (s - l0) * (s - l1) * (s - a0)))
+        Return CSng(System.Math.Sqrt((s - a) * (s - l0) * (s - l1) * (s - a0)))
     End Function
     Public Function EdgeDoubleArea(ByVal i As Integer) As Single
         If Points.Count <> 4 Then
