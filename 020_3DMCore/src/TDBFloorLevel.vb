@@ -89,7 +89,7 @@ Public Class TDBFloorLevel
     Public Function LevelUp() As TDBFloorLevel
         Dim index As Integer
         index = Me.ModelIndex()
-        If index < (model.Levels.Count - 1) Then
+        If index >= 0 AndAlso index < (model.Levels.Count - 1) Then
             'c'è un livello di sopra
             Return model.Levels.TDBFloorLevelCollection(index + 1)
         End If
@@ -117,7 +117,7 @@ Public Class TDBFloorLevel
     Public ReadOnly Property ShortName As String
         Get
             Dim levelIndex As Integer = ModelIndex()
-            If levelIndex = 0 Then
+            If levelIndex <= 0 Then
                 Return Me.model.BaseLevel.ToString + " - " +
                        FormatStd(Me.Level) + " cm"
             Else
@@ -209,9 +209,9 @@ Public Class TDBFloorLevelCollection
             For i = 0 To List.Count - 1 Step 1
                 ' The 0.01 tolerance keeps a q a hair above a floor's Level, from float rounding,
                 ' on that floor instead of the next one up.
-                If (Math.Abs(CType(List.Item(i), TDBFloorLevel).Level - q) < 0.01) OrElse (List.Item(i).Level > q) Then
-                    If CType(List.Item(i), TDBFloorLevel).Seismic Then
-                        level += 1
+                If CType(List.Item(i), TDBFloorLevel).Seismic Then
+                    level += 1
+                    If (Math.Abs(CType(List.Item(i), TDBFloorLevel).Level - q) < 0.01) OrElse (List.Item(i).Level > q) Then
                         Return level
                     End If
                 End If
@@ -239,9 +239,9 @@ Public Class TDBFloorLevelCollection
             For i = 0 To List.Count - 1 Step 1
                 ' Unlike FindLevel there is no tolerance, so a q a hair above a floor moves on to
                 ' the next floor.
-                If List.Item(i).Level >= q Then
-                    If CType(List.Item(i), TDBFloorLevel).Seismic Then
-                        level += 1
+                If CType(List.Item(i), TDBFloorLevel).Seismic Then
+                    level += 1
+                    If List.Item(i).Level >= q Then
                         Return level
                     End If
                 End If
