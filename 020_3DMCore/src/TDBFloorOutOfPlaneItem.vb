@@ -277,7 +277,7 @@ Public Class TDBFloorOutOfPlaneItem
 				Dim EE As Integer = Floor.FindEdgeOn(PlanLine)
 				' A stale Edge is replaced by the edge found on the plan line, which changes the
 				' stored field.
-				If Edge >= Floor.SimpleBody.Edge.Count Then
+				If Edge >= Floor.SimpleBody.Edge.Count AndAlso EE >= 0 Then
 					Edge = EE
 				End If
                 If Floor.SimpleBody.Edge.Count > Edge Then
