@@ -63,7 +63,7 @@ Public Class TDBFloorTexture
             Case FloorTexture.TextureTypes.Uniform13
                 SetUniform13()
             Case FloorTexture.TextureTypes.Direction
-                Direction = New TDBPoint(source.Direction)
+                SetDirection(New TDBPoint(source.Direction))
             Case FloorTexture.TextureTypes.Custom
                 SetCustom()
                 Dim i As Integer
@@ -161,6 +161,7 @@ Public Class TDBFloorTexture
                 SetDirection(Direction)
                 SetArrow(Direction)
             Case FloorTexture.TextureTypes.Custom
+                D = 0.8 * Parent.DistanceEdgeMin()
                 SetCustomArrow()
             Case FloorTexture.TextureTypes.Uniform02
                 SetUniform02()
