@@ -191,7 +191,7 @@ Public Class TDBGeometryFrame
     Public Function GetDescription() As String
         Dim s As String = DirectCast(Format, FrameTemplate).GetFrameTypeString & " ("
         For Each FrM As TDBMeshFrame In Mesh
-            s = s & FrM.Frame.ElementIdString & ", "
+            s = s & If(FrM.Frame Is Nothing, "???", FrM.Frame.ElementIdString) & ", "
         Next
         ' Drops the trailing ", " after the last frame id.
         s = Left(s, s.Length - 2) & ")"
@@ -816,7 +816,7 @@ a1:
         sect.Name = name
 
         For StirrupSetNum As Integer = 0 To sect.StirrupSets.Count - 1
-            If StirrupSetNum >= StirrupCustomReinforcement(StirrupSetNum).StirrupSets.Count Then Continue For
+            If StirrupCustomReinforcement Is Nothing OrElse StirrupCustomReinforcement.FindAbscissaG(x) Is Nothing OrElse StirrupSetNum >= StirrupCustomReinforcement.FindAbscissaG(x).StirrupSets.Count Then Continue For
             sect.StirrupSets(StirrupSetNum).SetFromCustom(StirrupSetNum, x, StirrupCustomReinforcement)
         Next
         For RSNum As Integer = 0 To sect.RebarSets.Count - 1
@@ -901,7 +901,7 @@ a1:
 
         Dim k As Single = UtilBase.DistanceBetween(p0.Point, p1.Point)
 
-        Return UtilBase.LinearY(0, z0, k, kz1, d)
+        Return UtilBase.LinearY(0, z0, k, z1, d)
     End Function
 
     ''' <summary>
