@@ -135,6 +135,13 @@ Public Class TDBGuideLine
     Cutter = source.Cutter
     GlobalLine = source.GlobalLine
     LinkToGlobal = source.LinkToGlobal
+    PartialCutter = source.PartialCutter
+    x0 = source.x0
+    x1 = source.x1
+    Wall = source.Wall
+    PlanLevel = source.PlanLevel
+    Active = source.Active
+    OtherCoordinate = source.OtherCoordinate
     IntersectingWall = False
     Level = source.Level
     If parent_ Is Nothing Then model = source.model
@@ -251,7 +258,7 @@ Public Class TDBGuideLine
     End If
 
     If Highlighted Or Selected Then
-      m = gr.Transform.Clone()
+      m = gr.Transform
       gr.ScaleTransform(1 / Parent.PictureBox.View.ScaleFactor, -1 / Parent.PictureBox.View.ScaleFactor, Drawing2D.MatrixOrder.Prepend)
       txt = ""
       If Name <> "" Then txt = " | " & Name
@@ -261,6 +268,7 @@ Public Class TDBGuideLine
         Adopt(Parent.GLTextBrush)
       End If
       gr.Transform = m
+      m.Dispose()
     End If
   End Sub
 
