@@ -45,6 +45,8 @@ Public Class TDBNLink
         Me.ParentWall = Nothing
         Me.NLink = Nothing
         Me.Format = source.Format
+        Me.Orientation = source.Orientation
+        Me.PointModified()
         Me.Color3D = New dxi.RGBAColor(1, 0, 1, 1)
     End Sub
 
