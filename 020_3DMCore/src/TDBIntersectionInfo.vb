@@ -309,6 +309,7 @@ Public Class TDBIntersectionInfo
       Advanced = Nothing
     End If
     AutoCorner = other.AutoCorner
+    MasonryMaterial = other.MasonryMaterial
     UpdatePoints()
   End Sub
 
