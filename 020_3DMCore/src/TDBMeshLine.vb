@@ -91,10 +91,17 @@ Public Class TDBMeshLine
     Public Sub CopyFrom(ByVal source As TDBMeshLine, ByVal parent_line As TDBPlanLine)
         Me.p0 = New TDBPoint(source.p0)
         Me.p1 = New TDBPoint(source.p1)
-        Me.p0A = New TDBPoint(source.p0A)
-        Me.p0B = New TDBPoint(source.p0B)
-        Me.p1A = New TDBPoint(source.p1A)
-        Me.p1B = New TDBPoint(source.p1B)
+        If source.p0A IsNot Nothing Then
+            Me.p0A = New TDBPoint(source.p0A)
+            Me.p0B = New TDBPoint(source.p0B)
+            Me.p1A = New TDBPoint(source.p1A)
+            Me.p1B = New TDBPoint(source.p1B)
+        Else
+            Me.p0A = Nothing
+            Me.p0B = Nothing
+            Me.p1A = Nothing
+            Me.p1B = Nothing
+        End If
         Me.ParentLine = parent_line
         Me.Level = source.Level
         Me.Coefficient = source.Coefficient
@@ -133,6 +140,7 @@ Public Class TDBMeshLine
 	''' </summary>
 	Public Overrides Sub Offset(ByVal dx As Single, ByVal dy As Single)
 		MyBase.Offset(dx, dy)
+		If Me.p0A Is Nothing Then Return
 		Me.p0A.x += dx
 		Me.p0A.y += dy
 		Me.p1A.x += dx
