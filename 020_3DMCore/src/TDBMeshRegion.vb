@@ -200,7 +200,7 @@ Public Class TDBMeshRegion
         MyBase.New(parent_, source.Name, source.Rigid)
         Me.Rigid = Me.Rigid
         Me.ParentWall = Me.Parent ' this represent the wallregion, useless
-        geometry = geometry ' this represents the geometry region container, this will be replaced
+        Me.Geometry = geometry ' this represents the geometry region container, this will be replaced
         Me.Panel = Nothing
         Me.MeshConditioner = Nothing
         Me.OverridingFeatures = Nothing
@@ -325,7 +325,7 @@ Public Class TDBMeshRegion
             End If
         Next
         For Each g In CObj(Parent).Regions
-            For Each p As TDBPoint In g.Points
+            For Each p As TDBPoint In Me.Points
                 If p.IsInRectangle(g, 0) Then
                     FindGeometry = CType(g, TDBGeometryRegion)
                     Exit Function
