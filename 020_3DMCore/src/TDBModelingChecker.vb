@@ -395,13 +395,18 @@ Public Class TDBModelingChecker
           ' from otherlines(c).p0 becomes p0, while one 20 away is split where it lies.
           Dim threshold As Single = 15!
           Dim p0Modified = False
+          Dim p0Orig As New TDBPoint(pline.p0)
+          Dim p1Orig As New TDBPoint(pline.p1)
+          Dim pending As New System.Collections.Generic.List(Of PlanLineAndPoint)
           For c = 0 To points.Count - 1
             ' A line whose two ends have different levels and which has no Trace cannot be split,
-            ' so the whole check returns False. Entries queued for earlier crossings in this loop
-            ' stay in PlanLinesToDivide.
+            ' so the whole check returns False. Entries for earlier crossings in this loop are
+            ' not yet in PlanLinesToDivide.
             If otherlines(c).Trace Is Nothing AndAlso otherlines(c).p0Level <> otherlines(c).p1Level Then
               Dim s As String = "Attenzione: tentativo di spezzare una linea di pianta con sagomatura a timpano priva di traccia. L'operazione non è supportata. Procedere all'agiornamento del modello uscendo dall'editor di pianta."
               ThemeManagementUI.ShowMessage.ShowMsg(s, MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
+              pline.p0.Assign(p0Orig)
+              pline.p1.Assign(p1Orig)
               Return False
             End If
 
@@ -411,6 +416,8 @@ Public Class TDBModelingChecker
                 Language.GetFromDictionary("TDBModelingChecker", "TDBModelingChecker_Msg031") & vbCrLf & vbCrLf &
                 Language.GetFromDictionary("TDBModelingChecker", "TDBModelingChecker_Msg032"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "3DMacro", False, False, -1) = MsgBoxResult.No Then
                 pline.Parent.ClearCohPoints()
+                pline.p0.Assign(p0Orig)
+                pline.p1.Assign(p1Orig)
                 Return False
               End If
               ' When the crossing is at an end of pline itself, within 0.1, that end moves too, so
@@ -430,20 +437,27 @@ Public Class TDBModelingChecker
                 Language.GetFromDictionary("TDBModelingChecker", "TDBModelingChecker_Msg035") & vbCrLf & vbCrLf &
                 Language.GetFromDictionary("TDBModelingChecker", "TDBModelingChecker_Msg036"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "3DMacro", False, False, -1) = MsgBoxResult.No Then
                 pline.Parent.ClearCohPoints()
+                pline.p0.Assign(p0Orig)
+                pline.p1.Assign(p1Orig)
                 Return False
               End If
               If points(c).IsCoincidentWith(pline.p0, 0.1F) Then
                 pline.p0.Assign(otherlines(c).p1)
+                p0Modified = True
               ElseIf points(c).IsCoincidentWith(pline.p1, 0.1F) Then
                 pline.p1.Assign(otherlines(c).p1)
+                p0Modified = True
               End If
               points(c).Assign(otherlines(c).p1)
             End If
 
             ' Each crossing queues two entries, one for each line, holding the same points(c). The
             ' consumer of PlanLinesToDivide carries out the divisions.
-            DirectCast(pline.Parent, TDBPlan).PlanLinesToDivide.Add(New PlanLineAndPoint(pline, points(c)))
-            DirectCast(pline.Parent, TDBPlan).PlanLinesToDivide.Add(New PlanLineAndPoint(otherlines(c), points(c)))
+            pending.Add(New PlanLineAndPoint(pline, points(c)))
+            pending.Add(New PlanLineAndPoint(otherlines(c), points(c)))
+          Next
+          For Each item As PlanLineAndPoint In pending
+            DirectCast(pline.Parent, TDBPlan).PlanLinesToDivide.Add(item)
           Next
           If p0Modified Then pline.ModifiedState.SetModifiedGeometry(0)
         Else
@@ -777,8 +791,8 @@ Public Class TDBModelingChecker
       End If
     Next
 
-    ' The decision below sits inside this block. When model.ShowRefLines is False, the function
-    ' returns True whatever distances the plan lines gave.
+    ' Reference lines are read only when model.ShowRefLines is True. The decision below uses the
+    ' minima from the plan lines and, when read, the reference lines.
     If model.ShowRefLines Then
 
 
@@ -830,6 +844,7 @@ Public Class TDBModelingChecker
         ListFirstTime = False
 
       Next
+    End If
 
 
       ' A distance of exactly 0 passes, because the endpoint is already on a vertex. p0 is tested
@@ -846,7 +861,6 @@ Public Class TDBModelingChecker
         pl.Parent.CohPoints.Add(New BaseLyr.Vector2F(pl.p1.Point))
         Return False
       End If
-    End If
 
     Return True
 
