@@ -106,14 +106,16 @@ Public Class TDBOutOfPlaneFrame
                 Else
                     gr.FillRectangle(b2, x0, GeometryFrame.p0.y + MinY, 100, sectionHeight)
                     gr.FillRectangle(b_, x0 + 100, GeometryFrame.p0.y + MinY, 20, sectionHeight)
-                    gr.FillRectangle(b_, x0 + 120, GeometryFrame.p0.y + MinY, 10, sectionHeight)
-                    gr.DrawLine(p, x0, GeometryFrame.p0.y + MinY, x0 + 130, GeometryFrame.p0.y + MinY)
-                    gr.DrawLine(p, x0, GeometryFrame.p0.y + MinY + sectionHeight, x0 + 130, GeometryFrame.p0.y + MinY + sectionHeight)
+                    gr.FillRectangle(_b, x0 + 120, GeometryFrame.p0.y + MinY, 10, sectionHeight)
+                    gr.DrawLine(p, x0, GeometryFrame.p0.y + MinY, x0 + 100, GeometryFrame.p0.y + MinY)
+                    gr.DrawLine(p, x0, GeometryFrame.p0.y + MinY + sectionHeight, x0 + 100, GeometryFrame.p0.y + MinY + sectionHeight)
                     gr.DrawLine(p, x0, GeometryFrame.p0.y + MinY, x0, GeometryFrame.p0.y + MinY + sectionHeight)
-                    gr.DrawLine(p, x0 + 100, GeometryFrame.p0.y + MinY, x0 + 130, GeometryFrame.p0.y + MinY)
-                    gr.DrawLine(p, x0 + 100, GeometryFrame.p0.y + MinY + sectionHeight, x0 + 130, GeometryFrame.p0.y + MinY + sectionHeight)
+                    gr.DrawLine(sp, x0 + 100, GeometryFrame.p0.y + MinY, x0 + 130, GeometryFrame.p0.y + MinY)
+                    gr.DrawLine(sp, x0 + 100, GeometryFrame.p0.y + MinY + sectionHeight, x0 + 130, GeometryFrame.p0.y + MinY + sectionHeight)
                 End If
         End Select
+        b_.Dispose()
+        _b.Dispose()
     End Sub
 End Class
 
