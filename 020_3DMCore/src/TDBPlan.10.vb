@@ -371,7 +371,7 @@ Partial Public Class TDBPlan
                 If AnalyzeAll Then
                     rescheck = True
                 Else
-                    Exit Function
+                    Return res
                 End If
             End If
 
@@ -380,7 +380,7 @@ Partial Public Class TDBPlan
                 If AnalyzeAll Then
                     rescheck = True
                 Else
-                    Exit Function
+                    Return res
                 End If
             End If
         Next
@@ -414,6 +414,7 @@ Partial Public Class TDBPlan
                 End If
             End If
         Next
+        Return res
     End Function
 
 
@@ -524,6 +525,7 @@ Partial Public Class TDBPlan
         ' Only the first selected line drives the extension. The selection is rebuilt from every
         ' line on the same wall whose strip is in the same group.
         Dim current_line As TDBPlanLine = SelectedLines(0)
+        If current_line.Trace Is Nothing Then Exit Sub
         Dim current_wall As Wall = current_line.Trace.wall
         Dim current_strip As Strip = current_line.Trace.Strip
         SelectedLines.Clear()
