@@ -40,13 +40,16 @@ Partial Public Class TDBPlan
             End If
 
             If Me.ShowModel Then
+                Using bluePen As New Drawing.Pen(Drawing.Color.LightBlue, 3), redPen As New Drawing.Pen(Drawing.Color.Red, 3),
+                    yellowPen As New Drawing.Pen(Drawing.Color.Yellow, 1), blackPen As New Drawing.Pen(Drawing.Color.Black, 1),
+                    orangePen As New Drawing.Pen(Drawing.Color.Orange, 1), grayPen As New Drawing.Pen(Drawing.Color.Gray, 1)
                 ' A panel is drawn only once its fourth computational node exists, as one line
                 ' from node 0 to node 2.
                 For Each wall As Surface In model.Elements.Walls
                     For Each panel As Panel In wall.Elements.Panels
                         If Not panel.ComputationalNode Is Nothing Then
                             If Not panel.ComputationalNode(3) Is Nothing Then
-                                gr.DrawLine(New Drawing.Pen(Drawing.Color.LightBlue, 3), panel.ComputationalNode(0).x,
+                                gr.DrawLine(bluePen, panel.ComputationalNode(0).x,
                                     panel.ComputationalNode(0).y, panel.ComputationalNode(2).x, panel.ComputationalNode(2).y)
                             End If
                         End If
@@ -64,7 +67,7 @@ Partial Public Class TDBPlan
                     If frame.PerimetralLines.Count > 2 Then
                         gr.FillPolygon(Drawing.Brushes.Red, points)
                     Else
-                        gr.DrawPolygon(New Drawing.Pen(Drawing.Color.Red, 3), points)
+                        gr.DrawPolygon(redPen, points)
                     End If
                 Next
 
@@ -73,14 +76,14 @@ Partial Public Class TDBPlan
                 For Each pl As TDBPlanLine In Lines
                     If Not pl.ModelPlanePoint0 Is Nothing Then
                         If pl.Highlighted Then
-                            gr.DrawLine(New Drawing.Pen(Drawing.Color.Yellow, 1), pl.ModelPlanePoint0.x, pl.ModelPlanePoint0.y,
+                            gr.DrawLine(yellowPen, pl.ModelPlanePoint0.x, pl.ModelPlanePoint0.y,
                                 pl.ModelPlanePoint1.x, pl.ModelPlanePoint1.y)
                             gr.FillEllipse(Drawing.Brushes.Yellow, pl.ModelPlanePoint0.x - ep, pl.ModelPlanePoint0.y - ep,
                                 2 * ep, 2 * ep)
                             gr.FillEllipse(Drawing.Brushes.Yellow, pl.ModelPlanePoint1.x - ep, pl.ModelPlanePoint1.y - ep,
                                 2 * ep, 2 * ep)
                         Else
-                            gr.DrawLine(New Drawing.Pen(Drawing.Color.Black, 1), pl.ModelPlanePoint0.x, pl.ModelPlanePoint0.y,
+                            gr.DrawLine(blackPen, pl.ModelPlanePoint0.x, pl.ModelPlanePoint0.y,
                                 pl.ModelPlanePoint1.x, pl.ModelPlanePoint1.y)
                             gr.FillEllipse(Drawing.Brushes.Black, pl.ModelPlanePoint0.x - ep, pl.ModelPlanePoint0.y - ep,
                                 2 * ep, 2 * ep)
@@ -94,15 +97,15 @@ Partial Public Class TDBPlan
                     ' expected to be set along with it.
                     If Not pl.ModelPlaneOffset0a Is Nothing Then
                         If pl.Highlighted Then
-                            gr.DrawLine(New Drawing.Pen(Drawing.Color.Orange, 1), pl.ModelPlaneOffset0a.x, pl.ModelPlaneOffset0a.y,
+                            gr.DrawLine(orangePen, pl.ModelPlaneOffset0a.x, pl.ModelPlaneOffset0a.y,
                                 pl.ModelPlaneOffset1a.x, pl.ModelPlaneOffset1a.y)
-                            gr.DrawLine(New Drawing.Pen(Drawing.Color.Orange, 1), pl.ModelPlaneOffset0b.x, pl.ModelPlaneOffset0b.y,
+                            gr.DrawLine(orangePen, pl.ModelPlaneOffset0b.x, pl.ModelPlaneOffset0b.y,
                                 pl.ModelPlaneOffset1b.x, pl.ModelPlaneOffset1b.y)
 
                         Else
-                            gr.DrawLine(New Drawing.Pen(Drawing.Color.Gray, 1), pl.ModelPlaneOffset0a.x, pl.ModelPlaneOffset0a.y,
+                            gr.DrawLine(grayPen, pl.ModelPlaneOffset0a.x, pl.ModelPlaneOffset0a.y,
                                 pl.ModelPlaneOffset1a.x, pl.ModelPlaneOffset1a.y)
-                            gr.DrawLine(New Drawing.Pen(Drawing.Color.Gray, 1), pl.ModelPlaneOffset0b.x, pl.ModelPlaneOffset0b.y,
+                            gr.DrawLine(grayPen, pl.ModelPlaneOffset0b.x, pl.ModelPlaneOffset0b.y,
                                 pl.ModelPlaneOffset1b.x, pl.ModelPlaneOffset1b.y)
 
                         End If
@@ -113,6 +116,7 @@ Partial Public Class TDBPlan
                         gr.FillEllipse(Drawing.Brushes.Magenta, v.x - ep, v.y - ep, 2 * ep, 2 * ep)
                     Next
                 End If
+                End Using
             End If
 
             ' Drawn last so the highlighted elements sit above everything painted before.
@@ -534,6 +538,9 @@ nextline:
         c.Orientation = SourceColumn.Orientation
         c.Bias = SourceColumn.Bias
         Columns.Add(c)
+        If IsNew Then
+            c.ModifiedState.SetNew()
+        End If
         UpdateSnaps()
         Return c
     End Function
@@ -552,6 +559,7 @@ nextline:
         Dim previousPlan As TDBPlan = model.TDBModelingChecker.Plan
         model.TDBModelingChecker.Sett(Me)
         If Not model.TDBModelingChecker.CheckPlanLine(NewLine, upperLevel, lowerLevel, False, Group, ctNotValid, ctSuperposition) Then
+            If Not previousPlan Is model.TDBModelingChecker.Plan Then model.TDBModelingChecker.Sett(previousPlan)
             Return Nothing
         End If
         If IsNew Then
