@@ -368,9 +368,11 @@ Partial Public Class TDBPlan
     End Sub
 
     Public Sub UnhighlightAllOpenings()
-        For Each o As TDBPlanOpening In Openings
-            o.Highlighted = False
-        Next
+        If Openings IsNot Nothing Then
+            For Each o As TDBPlanOpening In Openings
+                o.Highlighted = False
+            Next
+        End If
         HighlightedOpening = Nothing
     End Sub
 
@@ -484,6 +486,9 @@ Partial Public Class TDBPlan
     ''' </summary>
     Public Sub SelectLine(ByVal w As Surface)
         Dim l As TDBPlanLine
+        For Each l In SelectedLines
+            l.Selected = False
+        Next
         SelectedLines.Clear()
         For Each l In Lines
             If l.NaviWall Is w Then l.Selected = True : SelectedLines.Add(l)
