@@ -48,7 +48,7 @@ Partial Public Class TDBPlan
 
             Dim lin As TDBPlanLine
             Dim b As Boolean
-            If found Then b = True
+            b = True
             If b Then
                 For Each lin In Lines
                     If HighlightedLine Is Nothing Then
@@ -67,6 +67,7 @@ Partial Public Class TDBPlan
                                     lin.Highlighted = lin.IsOn(pV)
                                 End If
                             End If
+                            If lin.Highlighted Then HighlightedLine = lin
                         Else
                             lin.Highlighted = False
                         End If
