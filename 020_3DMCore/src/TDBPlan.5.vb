@@ -165,6 +165,7 @@ Partial Public Class TDBPlan
 			Exit Sub
 		End If
 		Dim p As TDBPoint = SafeTDBPoint(IntersectionExFict(L1.p0.point, L1.p1.point, L2.p0.point, L2.p1.point))
+		If p Is Nothing Then Exit Sub
 		' An end point moves only when IsAlignedWith does not return 1 for the crossing point. The
 		' nearer end moves, and on a tie p1 moves. E.g. L1 from (0,0) to (5,0) crossing at (8,0):
 		' p1 is 3 away and p0 is 8 away, so p1 becomes (8,0).
@@ -317,7 +318,7 @@ Partial Public Class TDBPlan
 						End If
 					Next
 					If cww > 0 Then
-						model.showCorrespondingLinesEditingWarnings = Not showbox
+						If Not showbox Then model.showCorrespondingLinesEditingWarnings = Not showbox
 					End If
 				End If
 
