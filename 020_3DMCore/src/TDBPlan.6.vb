@@ -435,6 +435,8 @@ Partial Public Class TDBPlan
                                 If (p0.y <> yring) And Math.Abs(p0.y - yring) < MaxMoveTolerance Or _
                                             (p1.y <> yring2) And Math.Abs(p1.y - yring2) < MaxMoveTolerance Then
 
+                                    CnRError += 1
+
                                     Dim res As MsgBoxResult = MsgBoxResult.Yes
 
                                     If Correct Then
