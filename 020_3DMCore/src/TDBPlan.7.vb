@@ -64,9 +64,9 @@ Partial Public Class TDBPlan
                         ' Two per pair, so a line that overlaps several others is counted once per
                         ' overlap.
                         Counter += 2
-                        ' l1 may just have been removed or stretched, so the inner scan stops
-                        ' here; any further overlap of it is found on the next pass.
-                        Exit For
+                        ' In repair mode l1 may just have been removed or stretched, so the inner
+                        ' scan stops here; any further overlap of it is found on the next pass.
+                        If Correct Then Exit For
                     End If
                 Next
             Next
@@ -388,7 +388,7 @@ Partial Public Class TDBPlan
                         ' these lines slope in different directions with respect to p
                         OppositeSlope = True
                         AngToll = TDBUtil.Angle(lc(NearestLine0).p0, lc(NearestLine0).p1)
-                        relangle = TDBUtil.Angle(lc(NearestLine).p1, lc(NearestLine).p0)
+                        relangle = TDBUtil.Angle(lc(NearestLine).p0, lc(NearestLine).p1)
                     Else
                         ' these lines slope in the same direction with respect to p
                         OppositeSlope = False
@@ -398,7 +398,7 @@ Partial Public Class TDBPlan
                     'End Fix 313IM
 
                     relangle = Math.Abs(AngToll - relangle)
-                    If relangle > Math.PI Then relangle = CSng(Math.PI - relangle)
+                    If relangle > Math.PI Then relangle = CSng(2 * Math.PI - relangle)
                     ' And and Or do not short-circuit here, so every operand is evaluated.
                     filletize = (
                         (lc(NearestLine0).Plumbing = TDBDrawingTool.PlumbingType.Middle And
