@@ -341,9 +341,9 @@ skip_gl:
         ' back so the text is upright and keeps a constant screen size. Coordinates are multiplied
         ' by ScaleFactor, with y negated, to land on the same plan point. The transform must be
         ' restored before any further plan-unit drawing.
-        Dim MatrixBackup As Drawing2D.Matrix = gr.Transform.Clone
+        Dim MatrixBackup As Drawing2D.Matrix = gr.Transform
         gr.ScaleTransform(1 / PictureBox.View.ScaleFactor, -1 / PictureBox.View.ScaleFactor, MatrixOrder.Prepend)
-        Dim sz As SizeF = gr.MeasureString(frm, IDFont, New PointF(PictureBox.View.ScaleFactor * x3, -PictureBox.View.ScaleFactor * y0), BaseMain.sfLeftDown)
+        Dim sz As SizeF = gr.MeasureString(frm, IDFontS, New PointF(PictureBox.View.ScaleFactor * x3, -PictureBox.View.ScaleFactor * y0), BaseMain.sfLeftDown)
         ' Four white copies offset by one unit make a halo that keeps the label readable over
         ' other lines.
         gr.DrawString(frm, IDFontS, Brushes.White, PictureBox.View.ScaleFactor * x3 + 1, -PictureBox.View.ScaleFactor * y0 + 1, BaseMain.sfLeftDown)
@@ -352,6 +352,7 @@ skip_gl:
         gr.DrawString(frm, IDFontS, Brushes.White, PictureBox.View.ScaleFactor * x3 - 1, -PictureBox.View.ScaleFactor * y0 - 1, BaseMain.sfLeftDown)
         gr.DrawString(frm, IDFontS, Brush, PictureBox.View.ScaleFactor * x3, -PictureBox.View.ScaleFactor * y0, BaseMain.sfLeftDown)
         gr.Transform = MatrixBackup
+        MatrixBackup.Dispose()
 
         ' The measured text width is divided by ScaleFactor to turn it back into plan units for
         ' the leader line.
