@@ -1208,7 +1208,7 @@ Public Class TDBPlanLine
             B = Math.Abs(-OffsetA + OffsetB) - 2 * DeltaOffSetSfumato
 
             If IsWallEmpty(PBWall) Then
-                If Not FormatFrame Is Nothing Then B = CType(FormatFrame, FrameTemplate).Section.GetB
+                If Not FormatFrame Is Nothing AndAlso CType(FormatFrame, FrameTemplate).Section IsNot Nothing Then B = CType(FormatFrame, FrameTemplate).Section.GetB
                 op = (B) / 2
                 oq = -(B) / 2
             End If
@@ -2512,7 +2512,7 @@ ExitP0:
                     ElseIf TheyIntersect(ptb0.Point, ptb1.Point, p1b0.Point, p1b1.Point, à_à) Then
                         AdjacentLineInPoint1 = pl
                         AdjacentLineInPoint1NodeIndex = 1
-                        If IsAlignedWith(ptb0.Point, p1b0.Point, p1b1.Point, ep) = 1 Then
+                        If IsAlignedWith(ptb0.Point, p1b0.Point, p1b1.Point, à_à) = 1 Then
                             If IsAlignedWith(ptb1.Point, p1b0.Point, p1b1.Point, à_à) = 1 Then
                                 If SquaredDistanceBetween(OffsetPoint1a.Point, p1b0.Point) < SquaredDistanceBetween(OffsetPoint1a.Point, p1b1.Point) Then
                                     ThicknessPoint1A = New TDBPoint(p1b0)
@@ -2734,10 +2734,10 @@ nextlevel:
     End Sub
 
     Public Sub AssignPBWall()
-        Dim pl As TDBPlan
+        Dim pl As TDBPlan = ParentPlan
         If pl IsNot Nothing Then
             For Each l As TDBPlanLine In pl.Lines
-                If p0.IsOn(l, 0.1) And p1.IsOn(l, 0.1) Then
+                If (l IsNot Me) AndAlso (l.PBWall IsNot Nothing) AndAlso p0.IsOn(l, 0.1) AndAlso p1.IsOn(l, 0.1) Then
                     Dim wm As PBWall = l.PBWall
                     wm.AddLine(Me)
                     Me.PBWall = wm
@@ -2963,9 +2963,11 @@ nextlevel:
         pl.FrameOperation = FrameOperationType.Void
 
 
-        ' wm must not be Nothing here.
-        wm.AddLine(Me)
-        wm.AddLine(pl)
+        ' wm is Nothing for a line created without a wall.
+        If Not wm Is Nothing Then
+            wm.AddLine(Me)
+            wm.AddLine(pl)
+        End If
 
         If Not InACycle Then
             CType(parentplan, TDBPlan).FilletLines(Nothing)
@@ -3559,7 +3561,7 @@ nextlevel:
         Dim t As Trace = Me.Trace
         Dim loads As Boolean
         For Each r As TDBGeometryRegion In t.Regions
-            loads = (Not r.LateralLoads Is Nothing) And (r.LateralLoads.Count() > 0)
+            loads = (Not r.LateralLoads Is Nothing) AndAlso (r.LateralLoads.Count() > 0)
         Next
 
 
