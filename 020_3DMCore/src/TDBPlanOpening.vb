@@ -257,7 +257,7 @@ Public Class TDBPlanOpening
                     gr.DrawPolygon(Pen, PointsSurrounding)
                 Case OpeningFinishment.FinishmentEnum.ArchOnTop
                     'Two parametric equations required to draw a circle
-                    Dim len As Single = UtilBase.DistanceBetween(p0.Point, p1.Point)
+                    Dim len As Single = New Vector2F(p1v, p0v).Abs()
                     Dim pl1, pl2 As PointF
                     Dim dy As Single
 
@@ -490,7 +490,7 @@ Public Class TDBPlanOpening
         If xPlanLine Is Nothing Then Return
 
         If LockedTo IsNot Nothing Then
-            LockedTo.ReplaceOpening(Me.PlanLine)
+            LockedTo.ReplaceOpening(xPlanLine)
             Return
         End If
 
