@@ -328,6 +328,7 @@ Public Class TDBPoint
                 Pen.Width /= Parent.PictureBox.View.ScaleFactor
                 gr.FillRectangle(Brush, x - scale / 2, y - scale / 2, scale, scale)
                 gr.DrawRectangle(Pen, x - scale / 2, y - scale / 2, scale, scale)
+                Pen.Dispose()
 
             Case DrawType.ClipBoardBasePoint
 
@@ -340,6 +341,7 @@ Public Class TDBPoint
                 ' The two diagonals draw an X that marks the clipboard base point.
                 gr.DrawLine(Pen, x - scale / 2, y - scale / 2, x + scale / 2, y + scale / 2)
                 gr.DrawLine(Pen, x - scale / 2, y + scale / 2, x + scale / 2, y - scale / 2)
+                Pen.Dispose()
 
         End Select
 
