@@ -79,14 +79,14 @@ Public Class TDBPointCollection
     Function GetMinAbscissa(ByVal p0 As TDBPoint, ByVal dir As TDBPoint) As TDBPoint
         Dim Val As Single
         Dim res As TDBPoint = Nothing
-        Dim v As Integer
+        Dim v As Single
         For Each obj As TDBPoint In List
             If obj.Active Then
                 If res Is Nothing Then
                     res = obj
                     Val = obj.Point.GetAbscissa(p0.Point, dir.Point)
                 Else
-                    v = CInt(obj.Point.GetAbscissa(p0.Point, dir.Point))
+                    v = CSng(obj.Point.GetAbscissa(p0.Point, dir.Point))
                     If v < Val Then
                         Val = v
                         res = obj
