@@ -204,9 +204,11 @@ Public Class TDBVault
                                 ' The shade factor is taken at the middle angle of the strip. It
                                 ' is near 0 at the springings and near 1 at the crown: Index 10
                                 ' gives 1 - cos(85.5°), about 0.92.
-                                gr.FillRectangle(New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad))))),
+                                Using shadeBrush As New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad)))))
+                                    gr.FillRectangle(shadeBrush,
                                                  NewRecMidPntUpLeft.X, NewRecMidPntUpLeft.Y, UtilBase.DistanceBetween(NewUpLeft, NewUpRight),
                                                  UtilBase.DistanceBetween(NewUpLeft, NewRecMidPntUpLeft))
+                                End Using
 
                                 ' Each shading rectangle starts where the previous line ended, so
                                 ' this carry-over must come after the fill.
@@ -252,10 +254,12 @@ Public Class TDBVault
 
                                 gr.DrawLine(Pen, NewUpLeft, NewUpRight)
 
-                                gr.FillRectangle(New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad))))),
+                                Using shadeBrush As New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad)))))
+                                    gr.FillRectangle(shadeBrush,
                                  NewRecMidPntUpLeft.X, NewRecMidPntUpLeft.Y,
                                  UtilBase.DistanceBetween(NewUpLeft, NewRecMidPntUpLeft),
                                  UtilBase.DistanceBetween(NewUpLeft, NewUpRight))
+                                End Using
 
 
                                 NewRecMidPntUpLeft = NewUpLeft
@@ -289,13 +293,13 @@ Public Class TDBVault
                         Dim rectangle(3) As PointF
                         triangle(0) = NewCentreLeft
                         triangle(1) = NewCentreRight
-                        triangle(2).X = (NewCentreRight.X - NewCentreLeft.X) / 2
-                        triangle(2).Y = (NewUpRight.Y - NewCentreLeft.Y) / 2
+                        triangle(2).X = (NewCentreRight.X + NewCentreLeft.X) / 2
+                        triangle(2).Y = (NewUpRight.Y + NewCentreLeft.Y) / 2
 
                         triangleinv(0) = NewUpRight
                         triangleinv(1) = NewUpLeft
-                        triangleinv(2).X = (NewCentreRight.X - NewCentreLeft.X) / 2
-                        triangleinv(2).Y = (NewUpRight.Y - NewCentreLeft.Y) / 2
+                        triangleinv(2).X = (NewCentreRight.X + NewCentreLeft.X) / 2
+                        triangleinv(2).Y = (NewUpRight.Y + NewCentreLeft.Y) / 2
 
 
                         NewUpLeft = NewCentreLeft
@@ -327,10 +331,12 @@ Public Class TDBVault
                             NewCentreRight.Y = DownRight.y + DY * (1 - Math.Cos(Index * DeltaRad))
 
 
-                            gr.FillRectangle(New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad))))),
+                            Using shadeBrush As New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad)))))
+                                gr.FillRectangle(shadeBrush,
                              NewUpLeft.X, NewUpLeft.Y,
                              UtilBase.DistanceBetween(NewCentreLeft, NewCentreRight),
                              UtilBase.DistanceBetween(NewCentreLeft, NewUpLeft))
+                            End Using
                             NewUpLeft = NewCentreLeft
                             NewCentreDown = NewCentreRight
 
@@ -351,10 +357,12 @@ Public Class TDBVault
                             NewCentreRight.Y = UpLeft.y + DY * (1 - Math.Cos(Index * DeltaRad))
 
 
-                            gr.FillRectangle(New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad))))),
+                            Using shadeBrush As New SolidBrush(UtilDrawing.GetCosColor(System.Drawing.Color.Pink, CSng(1 - System.Math.Abs(System.Math.Cos((Index - 0.5) * DeltaRad)))))
+                                gr.FillRectangle(shadeBrush,
                              NewRecMidPntUpDown.X, NewRecMidPntUpDown.Y,
                              UtilBase.DistanceBetween(NewCentreLeft, NewRecMidPntUpDown),
                              UtilBase.DistanceBetween(NewCentreLeft, NewCentreRight))
+                            End Using
                             NewRecMidPntUpDown = NewCentreLeft
                             NewCentreDown = NewCentreRight
 
@@ -487,7 +495,7 @@ Public Class TDBVault
                 End If
             Case FloorTexture.TextureTypes.Custom
 
-                Dim outarea As Integer = 0
+                Dim outarea As Single = 0
                 Dim j As Integer
                 'qui, con la forma decisa per le aree di scarico, si calcolnoi coefficenti le cui somme è 1 per tutti i custom
                 For j = 0 To Edges.Count - 1
@@ -530,7 +538,7 @@ Public Class TDBVault
             ' This is Brahmagupta's formula on the quadrilateral bounded by edge i, half of each
             ' adjacent edge, and the segment joining their midpoints. For a 6 by 4 rectangle with
             ' edge i of length 6: s = 8 and sqrt(2*6*6*2) = 12, which is half the rectangle.
-            EdgeSingleArea = Math.Sqrt(s * (s - dim1) * (s - dimd) * (s - dimn) * (s - dim2))
+            EdgeSingleArea = Math.Sqrt((s - dim1) * (s - dimd) * (s - dimn) * (s - dim2))
         End If
     End Function
     Public Function EdgeDoubleArea(ByVal i As Integer) As Single
