@@ -62,8 +62,12 @@ Public Class TDBView
     End If
     ' y is flipped so world y grows upward, and x is mirrored on request. Example: ScaleFactor
     ' 2, PanX 100, PanY 300, world (10,20) gives screen (120,260), or (80,260) with XInverted.
-    graphics.MultiplyTransform(New System.Drawing.Drawing2D.Matrix(xscale, 0, 0, yscale, 0, 0))
-    Transform = graphics.Transform.Clone
+    Using m As New System.Drawing.Drawing2D.Matrix(xscale, 0, 0, yscale, 0, 0)
+      graphics.MultiplyTransform(m)
+    End Using
+    If Transform IsNot Nothing Then Transform.Dispose()
+    If InvTransform IsNot Nothing Then InvTransform.Dispose()
+    Transform = graphics.Transform
     InvTransform = Transform.Clone
     InvTransform.Invert()
   End Sub
