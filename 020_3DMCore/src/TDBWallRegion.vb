@@ -449,7 +449,7 @@ Public MustInherit Class TDBWallRegion
     End Function
 
     Public Overrides Sub PostModifiedGeometry(Optional ByVal meshShift As Single = 0.0F)
-        MyBase.PostModifiedGeometry()
+        MyBase.PostModifiedGeometry(meshShift)
         ' Marks the mesh stale after any geometry change.
         MeshUpdated = False
     End Sub
