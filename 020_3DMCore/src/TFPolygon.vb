@@ -330,10 +330,13 @@ fine2:      Next
 fine1:  Next
         ' The array stays Nothing when no duplicates were found.
         If VerticalPillars Is Nothing = False Then
-            For i As Integer = 0 To VerticalPillars.Count - 1
-                ' Each removal shifts later frames down by one, so the i-th recorded index is
-                ' reduced by i.
-                model.Elements.ThickFrames.Remove(VerticalPillars(i) - i)
+            Array.Sort(VerticalPillars)
+            For i As Integer = VerticalPillars.Count - 1 To 0 Step -1
+                ' Removing from the highest recorded index down keeps lower indices valid, and a
+                ' repeated index is removed only once.
+                If i = VerticalPillars.Count - 1 OrElse VerticalPillars(i) <> VerticalPillars(i + 1) Then
+                    model.Elements.ThickFrames.Remove(VerticalPillars(i))
+                End If
             Next
         End If
     End Sub
