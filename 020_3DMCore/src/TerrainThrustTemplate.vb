@@ -148,7 +148,7 @@ Public Class TerrainThrustTemplate
 
     'spinta acqua
     Public Function Sw() As Single
-        Return 0.5 * Me.Ka * GammaW * Me.hw ^ 2
+        Return 0.5 * GammaW * Me.hw ^ 2
     End Function
 
     'spinta totale
