@@ -357,8 +357,8 @@ Public Class ThickFrame
             Dim dy_60 As Single = 0.5F * sz
             Dim dis As Single = 1.0F * sz
 
-            Dim xarray1(3), yarray1(3), zarray1(3) As Single
-            Dim xarray2(3), yarray2(3), zarray2(3) As Single
+            Dim xarray1(2), yarray1(2), zarray1(2) As Single
+            Dim xarray2(2), yarray2(2), zarray2(2) As Single
 
             xarray1(0) = PerimetralLines(0).Node1.x + dx_60 'first point
             yarray1(0) = PerimetralLines(0).Node1.y + dy_60
