@@ -125,7 +125,7 @@ Public Class ThirdPartyDataCollection
             Owner = OwnerEnum.TDBObject
             Element = Nothing
             Trace = Nothing
-            Me.TDBObject = Nothing
+            Me.TDBObject = TryCast(tdb_, TDBObject)
         End If
     End Sub
 
