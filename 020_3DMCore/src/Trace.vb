@@ -147,7 +147,7 @@ Public Class Trace
         NotChecked = 0
         CheckedBothSatisfiedBoth = 1
         CheckedLeftSatisfiedLeft = 2
-        CheckedRightSatisfiedRight = 2
+        CheckedRightSatisfiedRight = 3
         CheckBothNotSatisfiedBoth = 11
         CheckedLeftNotSatisfiedLeft = 12
         CheckedRightNotSatisfiedRight = 13
@@ -1001,7 +1001,7 @@ Public Class Trace
                 Dim found As Boolean = False
                 If model.Levels(model.Levels.Count - 1).Level >= pt2.y Then
                     For i As Integer = model.Levels.Count - 1 To 0 Step -1
-                        If model.Levels(i).Level < pt2.y And i > 0 Then
+                        If model.Levels(i).Level < pt2.y Then
                             UpLevel = model.Levels(i + 1)
                             ThemeManagementUI.ShowMessage.CustomBoxMsgs("Trace_notfoundlevel1", vbExclamation, lang3dm.Language.GetString("Trace_notfoundlevel1title", wall.Id), pt2.y, UpLevel.Level)
                             pt2.y = UpLevel.Level
@@ -1987,10 +1987,10 @@ Public Class Trace
             If b.Trace Is Me Then
                 wj = b.GetWeight(z0, z1)
                 w += wj
+                If wj > 0 Then
+                    Panels.Add(b)
+                End If
                 If wj > wmax Then
-                    If wj > 0 Then
-                        Panels.Add(b)
-                    End If
                     wmax = wj
                     MaxWeightPanel = b
                 End If
