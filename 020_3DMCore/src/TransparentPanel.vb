@@ -10,13 +10,15 @@ Public Class TransparentPanel
       ' This style makes the windows beneath paint first so they show through.
       Const WS_EX_TRANSPARENT As Integer = 32
       Dim Params As CreateParams = MyBase.CreateParams
-      Params.ExStyle = WS_EX_TRANSPARENT
+      Params.ExStyle = Params.ExStyle Or WS_EX_TRANSPARENT
       Return Params
     End Get
   End Property
 
   Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
-    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.Blue)), Me.ClientRectangle)
+    Using TintBrush As New SolidBrush(Color.FromArgb(50, Color.Blue))
+      e.Graphics.FillRectangle(TintBrush, Me.ClientRectangle)
+    End Using
   End Sub
 
   ''' <summary>
