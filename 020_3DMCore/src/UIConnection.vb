@@ -333,7 +333,8 @@ Public Class UIConnection
         End If
         ' Opens HKEY_CURRENT_USER\Software for writing and creates the TitleName subkey when
         ' absent.
-        Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True).CreateSubKey(TitleName)
+        Using softwareKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+        Using key As RegistryKey = softwareKey.CreateSubKey(TitleName)
         Dim val As String = CStr(key.GetValue(name, ""))
         ' On first run the current data version is stored; later runs keep the stored value,
         ' and demo and full editions use separate values.
@@ -344,6 +345,8 @@ Public Class UIConnection
             InstalledVersion = val
         End If
         key.Close()
+        End Using
+        End Using
     End Sub
 
     Function UpdateFormTitle(ByVal frm As Form) As String
@@ -420,7 +423,7 @@ Public Class UIConnection
                 Return ""
             End If
         Else
-            Dim SaveNativeFileDialog As New SaveFileDialog
+            Using SaveNativeFileDialog As New SaveFileDialog
             SaveNativeFileDialog.DefaultExt = Language.GetFromDictionary("UIConnection", "UIConnection_Msg001")
             SaveNativeFileDialog.Filter = Language.GetFromDictionary("UIConnection", "UIConnection_Msg002")
             SaveNativeFileDialog.FilterIndex = 0
@@ -447,6 +450,7 @@ Public Class UIConnection
                 SaveNativeFileDialog.FileName = ""
             End If
             Return SaveNativeFileDialog.FileName
+            End Using
         End If
     End Function
 
@@ -470,8 +474,8 @@ Public Class UIConnection
                 Me.model.SetBlockNone(False, False)
             End If
             Dim frm As Form = CType(SaveNativeFileDialog.Tag, Form)
-            ' The title is updated only when this second save returns a file name.
-            Dim nome As String = Me.xSaveModel(frm, False, "")
+            ' The title is updated only when the dialog returned a file name.
+            Dim nome As String = SaveNativeFileDialog.FileName
             If nome <> "" Then
                 Me.model.UI.UpdateFormTitle(frm)
             End If
@@ -505,6 +509,11 @@ Public Class UIConnection
         ' Updates stop before the view is captured or hidden, and restart only in
         ' SetDXActiveMode.
         Me.TimerUpdates.Enabled = False
+        If Not Me.PassiveModeImage Is Nothing Then
+            Me.PictureBoxPassiveView.Image = Nothing
+            Me.PassiveModeImage.Dispose()
+            Me.PassiveModeImage = Nothing
+        End If
         If useBitmap Then
             Application.DoEvents()
             Dim bitmapFilePath As String = BaseMain.ReportTempFolder & "PassiveModeBitmap.bmp"
