@@ -1,4 +1,5 @@
 Imports System.Drawing.Drawing2D
+Imports System.Collections.Generic
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports System.Drawing.Imaging
@@ -27,6 +28,28 @@ Public Class UnitsCell
 
     Private imageCalcolatrice As Image = My.Resources.sm_calc_datagrid
 
+    ' Theme brushes and pens are shared by all cells, one per colour.
+    Private Shared ReadOnly ThemeBrushes As New Dictionary(Of Color, Brush)
+    Private Shared ReadOnly ThemePens As New Dictionary(Of Color, Pen)
+
+    Private Shared Function ThemeBrush(ByVal c As Color) As Brush
+        Dim b As Brush = Nothing
+        If Not ThemeBrushes.TryGetValue(c, b) Then
+            b = New SolidBrush(c)
+            ThemeBrushes(c) = b
+        End If
+        Return b
+    End Function
+
+    Private Shared Function ThemePen(ByVal c As Color) As Pen
+        Dim p As Pen = Nothing
+        If Not ThemePens.TryGetValue(c, p) Then
+            p = New Pen(c)
+            ThemePens(c) = p
+        End If
+        Return p
+    End Function
+
     ''' <summary>
     ''' Set by KeyEntersEditMode before editing starts, read once by InitializeEditingControl and
     ''' then cleared there.
@@ -37,9 +60,9 @@ Public Class UnitsCell
     Public Sub New()
         If ColorManagement.ApplyCustomTheme Then
             With ColorManagement.Theme
-                Me.Foreground = New SolidBrush(.AltForeground)
-                BorderPen = New Pen(New SolidBrush(.AltForeground))
-                ForegroundUnselected = New SolidBrush(.SelectedForeground)
+                Me.Foreground = ThemeBrush(.AltForeground)
+                BorderPen = ThemePen(.AltForeground)
+                ForegroundUnselected = ThemeBrush(.SelectedForeground)
                 imageCalcolatrice = .CalculatorOFF
             End With
         End If
