@@ -101,7 +101,7 @@ Public Class UnitsControl
     ''' The sign selects the format: positive means significant digits, zero or negative means
     ''' decimal places.
     ''' </summary>
-    Public nSignificative As Integer
+    Public nSignificative As Integer = 6
     Dim colorText As Color = Color.Brown
 
     Public Sub Prepare(ByVal m As Model, ByVal Fig As DimensionalFigure, Optional ByVal Validation_ As ValidationType = UnitsControl.ValidationType.None, Optional ByVal ValidationValue1_ As Single = 0.0, Optional ByVal ValidationValue2_ As Single = 1.0, Optional ByVal Description_ As String = "", Optional ByVal PureText_ As String = "", Optional ByVal Other1 As UnitsControl = Nothing, Optional ByVal image As Image = Nothing, Optional ByVal imageReadOnly As Image = Nothing, Optional ByVal Other2 As UnitsControl = Nothing, Optional ByVal HideCalc As Boolean = False)
@@ -474,10 +474,10 @@ Nxt:
             If DoubleValueMode = True Then
                 x1 = CurrentUnits.ConvertFromBase(v1, Figure)
                 x2 = CurrentUnits.ConvertFromBase(v2, Figure)
-                ToolStripTextBox1.Text = UtilBase.FormatStd(x1, Me.nSignificative, False, False) + Separator + UtilBase.FormatStd(x2, Me.nSignificative, False, False)
+                ToolStripTextBox1.Text = FormatByDigits(x1) + Separator + FormatByDigits(x2)
             Else
                 x1 = CurrentUnits.ConvertFromBase(v1, Figure)
-                ToolStripTextBox1.Text = UtilBase.FormatStd(x1, Me.nSignificative, False, False)
+                ToolStripTextBox1.Text = FormatByDigits(x1)
             End If
         Else
             CurrentSynonym = t0.Tag
@@ -508,6 +508,14 @@ Nxt:
         SetInAllControls()
     End Sub
 
+    Private Function FormatByDigits(ByVal x As Single) As String
+        If Me.nSignificative > 0 Then
+            Return UtilBase.FormatStd(x, Me.nSignificative, False, False)
+        Else
+            Return UtilBase.FormatDecimal(x, -Me.nSignificative, False)
+        End If
+    End Function
+
 #End Region
 
     Private Sub SetInAllControls()
@@ -526,7 +534,7 @@ Nxt:
                 UC = c
                 ' Figures are matched by reference, so only controls prepared with the same
                 ' DimensionalFigure instance are updated.
-                If UC.Figure Is Me.Figure Then
+                If UC.Figure Is Me.Figure AndAlso CurrentUnits IsNot Nothing Then
                     UC.SetUnits(CurrentUnits)
                 End If
             End If
@@ -591,9 +599,9 @@ Nxt:
             CurrentSynonym = Nothing
             ToolStripDropDownButton1.Text = Figure.UnitText(CurrentUnits, False, False, False, 1)
             If DoubleValueMode = False Then
-                ToolStripTextBox1.Text = UtilBase.FormatStd(CurrentUnits.ConvertFromBase(v0, Figure), Me.nSignificative, False, False)
+                ToolStripTextBox1.Text = FormatByDigits(CurrentUnits.ConvertFromBase(v0, Figure))
             Else
-                ToolStripTextBox1.Text = UtilBase.FormatStd(CurrentUnits.ConvertFromBase(v1, Figure), Me.nSignificative, False, False) & Separator & UtilBase.FormatStd(CurrentUnits.ConvertFromBase(v2, Figure), Me.nSignificative, False, False)
+                ToolStripTextBox1.Text = FormatByDigits(CurrentUnits.ConvertFromBase(v1, Figure)) & Separator & FormatByDigits(CurrentUnits.ConvertFromBase(v2, Figure))
             End If
             SetSize()
             ' Evento -----------------------------
@@ -609,7 +617,7 @@ Nxt:
     End Sub
 
     Public Function CallValidate() As Boolean
-        Validate(False)
+        Return Validate(False)
     End Function
 
     Private Function Validate(Optional ByVal NoFeedBack As Boolean = False) As Boolean
@@ -623,7 +631,8 @@ Nxt:
             Return True
         End If
 
-        If IsValid() Then
+        Dim ok As Boolean = IsValid()
+        If ok Then
             ' NotValid is an external override. The box stays marked invalid even when the text
             ' passes, until RemoveNotValid is called.
             If NotValid Then
@@ -654,6 +663,7 @@ Nxt:
 
             OnValueChanged()
         End If
+        Return ok And Not NotValid
 
     End Function
 
@@ -1079,7 +1089,7 @@ Nxt:
         Dim r As Single
         ' The tag is the base value, and Assign converts it to the current units.
         r = CType(sender, ToolStripItem).Tag
-        Assign(r)
+        Assign(r, True, Me.nSignificative)
     End Sub
 
 
@@ -1113,12 +1123,18 @@ Nxt:
         e.Graphics.MeasureString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, 10000)
         If Me.Enabled Then
             If MouseOnUnits Then
-                e.Graphics.DrawString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, New System.Drawing.SolidBrush(colorText), 0, ToolStripDropDownButton1.Height * 0.5, BaseMain.sfLeftCenter)
+                Using b As New System.Drawing.SolidBrush(colorText)
+                    e.Graphics.DrawString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, b, 0, ToolStripDropDownButton1.Height * 0.5, BaseMain.sfLeftCenter)
+                End Using
             Else
-                e.Graphics.DrawString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, New System.Drawing.SolidBrush(ToolStripDropDownButton1.ForeColor), 0, ToolStripDropDownButton1.Height * 0.5, BaseMain.sfLeftCenter)
+                Using b As New System.Drawing.SolidBrush(ToolStripDropDownButton1.ForeColor)
+                    e.Graphics.DrawString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, b, 0, ToolStripDropDownButton1.Height * 0.5, BaseMain.sfLeftCenter)
+                End Using
             End If
         Else
-            e.Graphics.DrawString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, New System.Drawing.SolidBrush(System.Drawing.Color.DarkGray), 0, ToolStripDropDownButton1.Height * 0.5, BaseMain.sfLeftCenter)
+            Using b As New System.Drawing.SolidBrush(System.Drawing.Color.DarkGray)
+                e.Graphics.DrawString(ToolStripDropDownButton1.Text, ToolStripDropDownButton1.Font, b, 0, ToolStripDropDownButton1.Height * 0.5, BaseMain.sfLeftCenter)
+            End Using
         End If
 
     End Sub
