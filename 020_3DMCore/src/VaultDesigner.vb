@@ -512,7 +512,7 @@ Public Module VaultDesigner
                     AddBarrell(Vault, M10.x, M10.y, z, M4.x, M4.y, z, Rb, 0, 0, 1, _
                                         vlt.Properties.ThicknessKey, vlt.Properties.ThicknessBase, vlt.Properties.ThicknessLaw, vlt.Properties.mat, Rb, vlt.Properties.MaxElementSize)
 
-                Else
+                ElseIf DistanceBetween(M3, M4) > 0 Then
 
                     AddBarrell(Vault, M3.x, M3.y, z, M4.x, M4.y, z, Rb, 0, 0, 1, _
                                        vlt.Properties.RibThickness, vlt.Properties.RibThickness, vlt.Properties.ThicknessLaw, vlt.Properties.mat, Rb, vlt.Properties.MaxElementSize)
@@ -529,7 +529,7 @@ Public Module VaultDesigner
                     AddBarrell(Vault, M10.x, M10.y, z, M6.x, M6.y, z, Rb, 0, 0, 1, _
                                         vlt.Properties.ThicknessKey, vlt.Properties.ThicknessBase, vlt.Properties.ThicknessLaw, vlt.Properties.mat, Rb, vlt.Properties.MaxElementSize)
 
-                Else
+                ElseIf DistanceBetween(M5, M6) > 0 Then
 
 
                     AddBarrell(Vault, M5.x, M5.y, z, M6.x, M6.y, z, Rb, 0, 0, 1, _
@@ -547,7 +547,7 @@ Public Module VaultDesigner
                     AddBarrell(Vault, M10.x, M10.y, z, M8.x, M8.y, z, Rb, 0, 0, 1, _
                                         vlt.Properties.ThicknessKey, vlt.Properties.ThicknessBase, vlt.Properties.ThicknessLaw, vlt.Properties.mat, Rb, vlt.Properties.MaxElementSize)
 
-                Else
+                ElseIf DistanceBetween(M7, M8) > 0 Then
 
 
                     AddBarrell(Vault, M7.x, M7.y, z, M8.x, M8.y, z, Rb, 0, 0, 1, _
@@ -567,7 +567,7 @@ Public Module VaultDesigner
         ' not the vault is ribbed.
         If vlt.Properties.FullVault = True Then
 
-            If DistanceBetween(M1, M2) > 0 Then
+            If DistanceBetween(M2, M9) > 0 Then
 
 
                 ' If the rib fits inside the barrel, the web keeps the normal law. Otherwise the
@@ -1317,7 +1317,8 @@ Public Module VaultDesigner
                             vl0 = (PuntoNodo.y - yCentro) / R
                             vl2 = (zNodo - zPrec) / R
                             ' Thickness uses the same three-point law as AddBarrell, evaluated at
-                            ' the vertex angle.
+                            ' the vertex angle, mirrored past the crown.
+                            If AngNodo > PI / 2 Then AngNodo = PI / 2 - (AngNodo - PI / 2)
                             Spessore = x02 * AngNodo ^ 2 + beta_b * AngNodo + x03
 
                             UtilBase.Normalize(ul, vl0, vl2)
@@ -1487,14 +1488,14 @@ Public Module VaultDesigner
         lambda_ = New Vector3F((x2 - x1) / DeltaH, (y2 - y1) / DeltaH, 0)
         n_ = New Vector3F(0, 0, 1)
 
-        Dim Win(Nh, Nv) As Boolean
+        Dim Win(Nv, Nh) As Boolean
         Dim J1, J2 As Integer
 
         If Open_ Is Nothing Then
 
             For J1 = 0 To Nh
                 For J2 = 0 To Nv
-                    Win(J1, J2) = False
+                    Win(J2, J1) = False
                 Next
             Next
         Else
