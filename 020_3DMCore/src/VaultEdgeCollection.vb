@@ -84,8 +84,8 @@ Public Class VaultEdgeCollection
     Public Overrides Function ToString() As String
         If List.Count = 0 Then Return lang3dm.Language.GetFromDictionary("VaultEdgeCollection", "VaultEdgeCollection_Msg002")
         Dim Out As String = ""
-        For Each vt As Vault In List
-            Out &= vt.ElementName(False) & ", "
+        For Each vt As VaultEdge In List
+            Out &= vt.SubVault.Vault.ElementName(False) & " " & CStr(List.IndexOf(vt) + 1) & ", "
         Next
         Out = Left(Out, Len(Out) - 2)
 
