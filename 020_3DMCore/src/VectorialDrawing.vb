@@ -110,8 +110,8 @@ Public Class VectorialDrawing
         Select Case norm_type
             Case NormalizationType.All
                 For Each v As Vector3F In last_element.points
-                    v.x /= maxx
-                    v.y /= maxy
+                    If maxx <> 0 Then v.x /= maxx
+                    If maxy <> 0 Then v.y /= maxy
                 Next
             Case NormalizationType.OnlyX
                 For Each v As Vector3F In last_element.points
