@@ -56,7 +56,7 @@ Public Class VectorialDrawingElement
 
         If Polygon Then
 
-            Dim b As SolidBrush = New SolidBrush(System.Drawing.Color.FromArgb(color))
+            Using b As SolidBrush = New SolidBrush(System.Drawing.Color.FromArgb(color))
             Dim v As PointF()
 
             ReDim v(2)
@@ -76,10 +76,11 @@ Public Class VectorialDrawingElement
                     End If
                 End If
             Next
+            End Using
 
         Else
 
-            Dim p As Pen = New Pen(System.Drawing.Color.FromArgb(color))
+            Using p As Pen = New Pen(System.Drawing.Color.FromArgb(color))
             ' Screen point = origin + coordinate × scale, for x and y only.
             Dim v(points.Count - 1) As PointF
 
@@ -93,6 +94,7 @@ Public Class VectorialDrawingElement
             Next
 
             gr.DrawLines(p, v)
+            End Using
 
         End If
 
