@@ -21,7 +21,7 @@ Public Class VectorialDrawingMapped
                 a = p.ComputationalNode(0).GetAsVector3F.SummedWith(p.CurrentDeformation(0).MultipliedBy(element.model.DefScaleTotal))
                 b = p.ComputationalNode(1).GetAsVector3F.SummedWith(p.CurrentDeformation(1).MultipliedBy(element.model.DefScaleTotal))
                 c = p.ComputationalNode(3).GetAsVector3F.SummedWith(p.CurrentDeformation(3).MultipliedBy(element.model.DefScaleTotal))
-                Origin = p.GetComputationalGCentre.SummedWith(p.CurrentDeformation(-1))
+                Origin = p.GetComputationalGCentre.SummedWith(p.CurrentDeformation(-1).MultipliedBy(element.model.DefScaleTotal))
             Else
                 If PanelFace_ = Panel.ElementFace.FaceA Then
                     a = p.NodeA(0)
