@@ -102,7 +102,11 @@ Public Class VertexHistory
 			Dim d As Single = UtilBase.DistanceBetween(x0, y0, z0, x1, y1, z1)
 			If datatype = VertexHistory.DataType.Abscissa Then
 				For i = 0 To Me.nSprings(InterfaceIndex) - 1 Step 1
-					l.Add(Me.Vertex.GetInterfaceTransversalSprings(int)(i).Distance(0) / d)
+					If i < int.NTransversalSprings Then
+						l.Add(Me.Vertex.GetInterfaceTransversalSprings(int)(i).Distance(0) / d)
+					Else
+						l.Add(0.0F)
+					End If
 				Next i
 			Else
 				For i = 0 To Me.nSprings(InterfaceIndex) - 1 Step 1
