@@ -387,7 +387,7 @@ Public Class ViewOptions
 	''' <summary>
 	''' Reads records until the end marker 253 and assigns each value to the field named by its
 	''' code. It then checks the closing bytes and returns the byte that follows them. If a code
-	''' appears twice, the last value read wins.
+	''' appears twice, the last value read wins, except code 36, whose second record is ColorQuads.
 	''' </summary>
 	Public Function inSerialize(nfile As FileStream) As Byte
 
@@ -395,6 +395,7 @@ Public Class ViewOptions
 
 		Dim nc As Byte
 		Dim ns As Single
+		Dim ShowAxesRead As Boolean = False
 		' There is no exit other than code 253 or an error, so a stream without the end marker
 		' fails inside a BinRead call or with error 200.
 		Do
@@ -455,7 +456,13 @@ Public Class ViewOptions
 					ns = BinRead.GetSingle(nfile)
 					ShowNodesOnlySelected = (ns <> 0)
 				Case BFILE_SHOWAXES
-					ShowAxes = BinRead.GetBoolean(nfile)
+					' ShowAxes and ColorQuads share code 36; Serialize writes ShowAxes first.
+					If Not ShowAxesRead Then
+						ShowAxes = BinRead.GetBoolean(nfile)
+						ShowAxesRead = True
+					Else
+						ColorQuads = BinRead.GetBoolean(nfile)
+					End If
 				Case BFILE_AXESONORIGIN
 					' Read as a Single; any non-zero value counts as True.
 					ns = BinRead.GetSingle(nfile)
