@@ -630,7 +630,7 @@ Public MustInherit Class WallElement
         Dim pk As New PlanarityCheckOutput()
         Dim p As New BaseLyr.Vector3F()
         Dim pout As New BaseLyr.Vector3F()
-        Dim frm As New frmPlanarityCheckDetails()
+        Using frm As New frmPlanarityCheckDetails()
         If Details Then
             frm.Prepare(Me)
         End If
@@ -667,6 +667,7 @@ Public MustInherit Class WallElement
         If Details Then
             frm.ShowDialog()
         End If
+        End Using
         Return pk
     End Function
 
@@ -956,6 +957,7 @@ Public MustInherit Class WallElement
                 Return ii
             End If
         Next
+        Return -1
     End Function
 
     Function IsMasonryElement() As Boolean
