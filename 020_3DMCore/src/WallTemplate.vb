@@ -77,8 +77,8 @@ Public Class RCWallTemplate
     ''' </summary>
     Public Overrides Sub Serialize(ByVal nfile As System.IO.FileStream)
         MyBase.Serialize(nfile)
-        FileUtilities.BinaryWrite(nfile, BFILE_CONCRETEMATERIAL, Me.ConcreteMaterial.Index)
-        FileUtilities.BinaryWrite(nfile, BFILE_STEELMATERIAL, Me.ReinforcementMaterial.Index)
+        If Not Me.ConcreteMaterial Is Nothing Then FileUtilities.BinaryWrite(nfile, BFILE_CONCRETEMATERIAL, Me.ConcreteMaterial.Index)
+        If Not Me.ReinforcementMaterial Is Nothing Then FileUtilities.BinaryWrite(nfile, BFILE_STEELMATERIAL, Me.ReinforcementMaterial.Index)
         FileUtilities.BinaryWrite(nfile, BFILE_HREBARS, Me.HRebars.ToString)
         FileUtilities.BinaryWrite(nfile, BFILE_VREBARS, Me.VRebars.ToString)
         FileUtilities.BinaryWrite(nfile, BFILE_HSTEP, Me.HStep)
@@ -334,6 +334,9 @@ Public Class RCWallTemplate
 
         Next i
 
+        PenGray.Dispose()
+        PenWhite.Dispose()
+        myfont.Dispose()
     End Sub
 #End Region
 
