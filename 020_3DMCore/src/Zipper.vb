@@ -18,20 +18,27 @@ Public Class Zipper
         Dim bytesRead As Integer
         ' An existing target file is overwritten.
         Dim fout As New FileStream(zipfile, FileMode.Create, FileAccess.Write)
+        Try
         Dim fin As New FileStream(sourcefile, FileMode.Open, FileAccess.Read)
+        Try
         Dim total As Integer = 0
         Do While total < fin.Length
             bytesRead = fin.Read(buffer, 0, bufferSize)
             fout.Write(buffer, 0, bytesRead)
             total = total + bytesRead
         Loop
+        Finally
         fin.Close()
+        End Try
+        Finally
         fout.Close()
+        End Try
     End Sub
 
     Public Sub ZipFiles(ByVal zipfile As String, ByVal sourcefiles() As String)
         Dim bytesRead, offset As Integer
         Dim fout As New FileStream(zipfile, FileMode.Create, FileAccess.Write)
+        Try
         Dim s As Integer = sourcefiles.GetUpperBound(0) + 1
         Dim names(s - 1) As String
         Dim offsets(s - 1) As Integer
@@ -83,7 +90,9 @@ Public Class Zipper
             Loop
             fin.Close()
         Next
+        Finally
         fout.Close()
+        End Try
     End Sub
 
 End Class
