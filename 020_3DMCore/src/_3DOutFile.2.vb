@@ -111,6 +111,7 @@ Partial Public Module _3DOutFile
 
             fs.Close()
         Catch ex As Exception
+            If fs IsNot Nothing Then fs.Close()
             Logger.Log(ex)
             Call ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", File)
         End Try
@@ -303,6 +304,7 @@ Partial Public Module _3DOutFile
         Dim NFiletoRead As Integer = 0
         Dim disp, force, param As Single
         Dim NParam As Integer = 0
+        Dim ParamResp0, ParamResp1 As SpringResponse
         Dim PrevNFiletoRead As Integer = 0
 
 
@@ -365,6 +367,7 @@ Partial Public Module _3DOutFile
             Do While (UtilBase.FileExists(File))
 
                 fs = New FileStream(File, FileMode.Open, FileAccess.Read)
+                Try
                 NFound = 0
 
                 Do While fs.Position < fs.Length
@@ -378,17 +381,30 @@ Partial Public Module _3DOutFile
                             force = BinRead.GetSingle(fs)
                             NParam = Spr.GetNParam()
 
-                            If NParam > 0 Then
-                                NumericList.SetNumericList(Pan.SpringResponse0.Params, "", 0, 0, NParam, False)
-                                NumericList.SetNumericList(Pan.SpringResponse1.Params, "", 0, 0, NParam, False)
+                            If Not IsNothing(AllWall) Then
+                                ParamResp0 = Pan.SpringResponse0
+                                ParamResp1 = Pan.SpringResponse1
+                            ElseIf Pan Is Pan0 Then
+                                ParamResp0 = SpringResponse0
+                                ParamResp1 = SpringResponse1
+                            Else
+                                ParamResp0 = Nothing
+                                ParamResp1 = Nothing
+                            End If
+
+                            If NParam > 0 AndAlso Not IsNothing(ParamResp0) Then
+                                NumericList.SetNumericList(ParamResp0.Params, "", 0, 0, NParam, False)
+                                NumericList.SetNumericList(ParamResp1.Params, "", 0, 0, NParam, False)
                             End If
 
                             For i = 0 To NParam - 1
                                 param = BinRead.GetSingle(fs)
-                                If j = 0 Then
-                                    Pan.SpringResponse0.Params.Add(param)
-                                Else
-                                    Pan.SpringResponse1.Params.Add(param)
+                                If Not IsNothing(ParamResp0) Then
+                                    If j = 0 Then
+                                        ParamResp0.Params.Add(param)
+                                    Else
+                                        ParamResp1.Params.Add(param)
+                                    End If
                                 End If
                             Next
 
@@ -459,7 +475,9 @@ Partial Public Module _3DOutFile
                         If SpringResponse0.Elongation.NextEntry = SpringResponse0.nStep Then Exit Do
                     End If
                 Loop
-                fs.Close()
+                Finally
+                    fs.Close()
+                End Try
 
                 NFiletoRead += NFound
                 ' The next segment file is named by the number of steps read so far in this call.
@@ -547,11 +565,11 @@ Partial Public Module _3DOutFile
                     NFound += 1
                     If Not IsNothing(AllWall) Then
 
-                        If (NFound + StartStep) = Pan.SpringResponse0.nStep Then Exit Do
+                        If (NStep + NFound + StartStep) = Pan.SpringResponse0.nStep Then Exit Do
 
                     Else
 
-                        If (NFound + StartStep) = SpringResponse0.nStep Then Exit Do
+                        If (NStep + NFound + StartStep) = SpringResponse0.nStep Then Exit Do
 
                     End If
 
