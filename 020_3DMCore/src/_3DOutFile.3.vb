@@ -55,6 +55,7 @@ Partial Public Module _3DOutFile
 
             Str1.Close()
         Catch e As Exception
+            If Str1 IsNot Nothing Then Str1.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -255,6 +256,7 @@ Partial Public Module _3DOutFile
 
             str1.Close()
         Catch e As Exception
+            If str1 IsNot Nothing Then str1.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -316,6 +318,7 @@ Partial Public Module _3DOutFile
 
             Str1.Close()
         Catch e As Exception
+            If Str1 IsNot Nothing Then Str1.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -372,6 +375,7 @@ Partial Public Module _3DOutFile
 
             Str1.Close()
         Catch e As Exception
+            If Str1 IsNot Nothing Then Str1.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
