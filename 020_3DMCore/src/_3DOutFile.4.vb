@@ -120,7 +120,7 @@ Partial Public Module _3DOutFile
 			Dim FileName As String
 			Dim SIdx As Single
 
-			Dim BStream As FileStream
+			Dim BStream As FileStream = Nothing
 			Dim TheInterface As _Interface
 			Dim TheInterfaceResponse As InterfaceResponse
 
@@ -187,6 +187,7 @@ Partial Public Module _3DOutFile
 
 			Catch ex As Exception
 				Log(ex, "", 2, False)
+				If BStream IsNot Nothing Then BStream.Close()
 				ShowMsg(GetFromDictionary("_3DOutFile", "_3DOutFile_Msg015") & FileName, MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
 
 			End Try
@@ -265,6 +266,7 @@ Partial Public Module _3DOutFile
 				'*************************
 				' skip steps response
 				BStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+				Try
 				'Skip requested number of strides
 				If OnlyStep > 0 Then
 					' Every spring contributes 2 + GetNParam singles per step. For example, 2
@@ -334,7 +336,9 @@ Partial Public Module _3DOutFile
 					Next
 				Next
 
-				BStream.Close()
+				Finally
+					BStream.Close()
+				End Try
 			End If
 		End If
 
@@ -475,6 +479,7 @@ Partial Public Module _3DOutFile
 			While FileExists(FileName)
 				'Open the file at the beginning of the stream
 				BStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+				Try
 
 				localnStep = 0
 				FromSequenceNumber = 0
@@ -585,7 +590,9 @@ Partial Public Module _3DOutFile
 					localnStep = localnStep + 1
 				End While
 
-				BStream.Close()
+				Finally
+					BStream.Close()
+				End Try
 
 				' aggiornamento cumulatore step analisi
 				CrStep += localnStep
@@ -735,7 +742,7 @@ Partial Public Module _3DOutFile
 			Dim FileName As String
 			Dim ifc, i, j As Integer
 			Dim SpringType As Model.SpringType
-			Dim BStream As FileStream
+			Dim BStream As FileStream = Nothing
 			Dim TheInterface As _Interface
 			Dim TheInterfaceResponse As InterfaceResponse
 			Dim SpringCol As SpringCollection
@@ -849,6 +856,7 @@ Partial Public Module _3DOutFile
 
 			Catch ex As Exception
 				Log(ex, "", 2, False)
+				If BStream IsNot Nothing Then BStream.Close()
 				CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", FileName)
 
 			End Try
