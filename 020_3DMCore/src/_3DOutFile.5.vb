@@ -157,6 +157,7 @@ Partial Public Module _3DOutFile
                 End If
             Loop
         Catch ex As Exception
+            If StreamR IsNot Nothing Then StreamR.Close()
             Logger.Log(ex)
             ' Displacement read errors are shown to the user, while force read errors are only
             ' logged.
@@ -261,6 +262,7 @@ Partial Public Module _3DOutFile
                 End If
             Loop
         Catch ex As Exception
+            If StreamR IsNot Nothing Then StreamR.Close()
             Logger.Log(ex)
         End Try
 
