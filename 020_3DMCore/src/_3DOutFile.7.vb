@@ -148,6 +148,7 @@ Partial Public Module _3DOutFile
 
 
             Dim Message As String
+            If forcestream IsNot Nothing Then forcestream.Close()
             Logger.Log(ex, , DebugLevel.Config)
 
             Message = ex.StackTrace & "Errore nella lettura del file " & FileName
@@ -233,8 +234,8 @@ Partial Public Module _3DOutFile
                             L += Springs.Count
                         End If
                     Next
-                    StateStream.Seek(OnlyStep * L * Len(datatype), SeekOrigin.Current)
                 Next
+                StateStream.Seek(OnlyStep * L * Len(datatype), SeekOrigin.Current)
             End If
 
             For i = 0 To Frames.Count - 1
@@ -262,6 +263,7 @@ Partial Public Module _3DOutFile
 
         Catch ex As Exception
 
+            If StateStream IsNot Nothing Then StateStream.Close()
             Logger.Log(ex, , DebugLevel.Config)
             Call CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", FileName)
 
@@ -384,7 +386,7 @@ Partial Public Module _3DOutFile
             Exit Sub
         End If
 
-        If Not aDispl Is Nothing Then GetSLFrmS(aDispl, Wall, Nothing, 0, _Step, False)
+        If Not aDispl Is Nothing Then GetSLFrmS(aDispl, Wall, Nothing, 0, _Step - aForces.nStep, False)
 
     End Sub
 
@@ -602,6 +604,7 @@ Partial Public Module _3DOutFile
             Gamma = Genmod * modaldispl
             MassaEff = Genmod / modaldispl
         End If
+        Return True
 
     End Function
 
