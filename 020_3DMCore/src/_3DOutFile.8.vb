@@ -459,6 +459,9 @@ Partial Public Module _3DOutFile
 							End If
 						Catch ex As Exception
 							Logger.Log(ex)
+							If f1 IsNot Nothing Then
+								f1.Close()
+							End If
 							' In this case only an OK message is shown and nothing is removed.
 							' Otherwise the user is asked whether to discard the results.
 							If model.GetOneOfUs AndAlso model.NumOfWorkPath > 0 Then
@@ -538,7 +541,7 @@ Partial Public Module _3DOutFile
 									' 4.0.
 									For j = 0 To au.ForceAnalysis.nStep - 1
 										rdMassa = 0
-										If au.ForceAnalysis.AnalysisResponse.mjDisp IsNot Nothing Then
+										If au.ForceAnalysis.AnalysisResponse.mjDisp IsNot Nothing AndAlso au.ForceAnalysis.CurrentState <> 0 Then
 											For Each mj In au.ModelPoints.FLNamedCollection(i).VirtualList
 												' mj.Index maps each member to its own slot in
 												' mjDisp.
@@ -547,7 +550,7 @@ Partial Public Module _3DOutFile
 											au.ForceAnalysis.AnalysisResponse.mjDisp(i).Add(rdMassa / au.ModelPoints.FLNamedCollection(i).VirtualList.Count)
 										End If
 									Next
-									If au.DisplacementAnalysis IsNot Nothing AndAlso au.DisplacementAnalysis.AnalysisResponse IsNot Nothing Then
+									If au.DisplacementAnalysis IsNot Nothing AndAlso au.DisplacementAnalysis.AnalysisResponse IsNot Nothing AndAlso au.DisplacementAnalysis.CurrentState <> 0 Then
 										If au.DisplacementAnalysis.AnalysisResponse.mjDisp IsNot Nothing Then
 											For j = 0 To au.DisplacementAnalysis.nStep - 1
 												rdMassa = 0
@@ -673,6 +676,9 @@ Partial Public Module _3DOutFile
 						
 					Catch ex As Exception
 						Logger.Log(ex)
+						If f1 IsNot Nothing Then
+							f1.Close()
+						End If
 						' Here the user is always asked; there is no OK-only case as there is for
 						' static units.
 						If ShowMessage.ShowMsg(Language.GetFromDictionary("_3DOutFile", "_3DOutFile_Msg031") & au.Name & Language.GetFromDictionary("_3DOutFile", "_3DOutFile_Msg032") & vbCrLf & vbCrLf & Language.GetFromDictionary("_3DOutFile", "_3DOutFile_Msg033") & ex.Message & ")", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "3DMacro") = MsgBoxResult.Yes Then
