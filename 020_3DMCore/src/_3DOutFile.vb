@@ -132,6 +132,7 @@ Partial Public Module _3DOutFile
             While FileExists(FileName)
 
                 FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+                Using FileStream
                 ' Each Gen file starts with two Int32 values: the exec code and the step count of
                 ' that segment. Exec ends up holding the code of the last segment read.
                 Exec = BinRead.GetInteger(FileStream)
@@ -148,7 +149,8 @@ Partial Public Module _3DOutFile
                     An.NStepsInSegment = NStep
                 End If
 
-                FileStream.Close()
+                End Using
+                If NStep = 0 Then Exit While
 
                 'total number of steps read from segmented files 3DO
                 NStepsTot = NStepsTot + NStep
@@ -499,6 +501,7 @@ Partial Public Module _3DOutFile
         While FileExists(FileName)
 
             FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+            Using FileStream
             Exec = BinRead.GetInteger(FileStream)
             NSteps = BinRead.GetInteger(FileStream)
 
@@ -522,7 +525,8 @@ Partial Public Module _3DOutFile
 
             Next Index
 
-            FileStream.Close()
+            End Using
+            If NSteps = 0 Then Exit While
 
             ' Advances by this segment's own step count, which matches the names built by the scan
             ' in singleAnalysisProcess.
@@ -816,6 +820,7 @@ Partial Public Module _3DOutFile
                 Next
 
                 FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+                Using FileStream
 
                 ' Each step is a block of panels × (4 + TagRot) Singles of 4 bytes. With 10 panels
                 ' in a Rect3D model, step 5 starts at 5 × 10 × 7 × 4 = 1400 bytes. OnlyStep counts
@@ -836,7 +841,7 @@ Partial Public Module _3DOutFile
                     Next
                     PaR.AddDisplacementParameters(Pn, DFn, RFn)
                 Next IP
-                FileStream.Close()
+                End Using
             End If
         End If
 
