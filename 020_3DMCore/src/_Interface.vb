@@ -1272,7 +1272,7 @@ Public Class _Interface
         AttachedDrawings.HasToIncludeSprings()
     End Sub
     ''' <summary>
-    ''' Transv0, TransvOut0, Transv1 and SlidingOut1 act along local Y, and every other type acts
+    ''' Transv0, TransvOut0, Transv1 and TransvOut1 act along local Y, and every other type acts
     ''' along local X. Diagonal raises error 200.
     ''' </summary>
     Public Overrides Sub SpringDirection(ByVal type As Model.SpringType, ByRef nx As Single, ByRef ny As Single, ByRef nz As Single)
@@ -1282,7 +1282,7 @@ Public Class _Interface
         Select Case type
             Case Model.SpringType.Diagonal
                 Error 200
-            Case Model.SpringType.Transv0, Model.SpringType.TransvOut0, Model.SpringType.Transv1, Model.SpringType.SlidingOut1
+            Case Model.SpringType.Transv0, Model.SpringType.TransvOut0, Model.SpringType.Transv1, Model.SpringType.TransvOut1
                 basic_nx = 0
                 basic_ny = 1
                 basic_nz = 0
