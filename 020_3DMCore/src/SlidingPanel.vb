@@ -241,7 +241,9 @@ Public Class SlidingPanel
     Private Sub remove_down(ByRef Name As String, ByRef Index As Integer)
         Name = CType(SplitContainer2.Panel2.Controls(0), SlidingPanelTitle).Name
         Index = CType(SplitContainer2.Panel2.Controls(0), SlidingPanelTitle).Index
+        Dim removed As Control = SplitContainer2.Panel2.Controls(0)
         SplitContainer2.Panel2.Controls.RemoveAt(0)
+        removed.Dispose()
         For Each ctrl As Control In SplitContainer2.Panel2.Controls
             ctrl.Top -= (H + d)
         Next
@@ -252,7 +254,9 @@ Public Class SlidingPanel
     Private Sub remove_up(ByRef Name As String, ByRef Index As Integer)
         Name = CType(SplitContainer1.Panel1.Controls(SplitContainer1.Panel1.Controls.Count - 1), SlidingPanelTitle).Name
         Index = CType(SplitContainer1.Panel1.Controls(SplitContainer1.Panel1.Controls.Count - 1), SlidingPanelTitle).Index
+        Dim removed As Control = SplitContainer1.Panel1.Controls(SplitContainer1.Panel1.Controls.Count - 1)
         SplitContainer1.Panel1.Controls.RemoveAt(SplitContainer1.Panel1.Controls.Count - 1)
+        removed.Dispose()
         UpperButtonsPosition -= (H + d)
         update_splitters()
         UpperCount -= 1
