@@ -189,7 +189,7 @@ Public Class cAnalysisBar
                     AssessCapacities()
                 End If
                 Me.Refresh()
-                If HookedCapacity Is Nothing Then
+                If HookedCapacity Is Nothing AndAlso cs >= 0 Then
                     CurrentStep = cs
                     If bars IsNot Nothing Then
                         For Each b As cEventsBar In bars
@@ -375,7 +375,9 @@ Public Class cAnalysisBar
             ' The scale is undone so text is sized in pixels. The two lines after the draw must
             ' mirror this exactly, or later drawing drifts.
             e.Graphics.ScaleTransform(CSng(1 / (PictureBox1.ClientSize.Width / nStepsView)), 1 / (PictureBox1.ClientSize.Height / 2 / h))
-            e.Graphics.DrawString(Trim(Str(i + 1)), New Font("segoe ui", 10, FontStyle.Bold), Brushes.Black, 0, 0, sfCenter)
+            Using fLabel As New Font("segoe ui", 10, FontStyle.Bold)
+                e.Graphics.DrawString(Trim(Str(i + 1)), fLabel, Brushes.Black, 0, 0, sfCenter)
+            End Using
             e.Graphics.ScaleTransform(CSng(PictureBox1.ClientSize.Width / nStepsView), CSng(PictureBox1.ClientSize.Height / 2 / h))
             e.Graphics.TranslateTransform(-i - 0.5, 0)
         Next
@@ -462,6 +464,7 @@ Public Class cAnalysisBar
             c.Points2(3) = New PointF(CSng(nstep + c.Delta + 0.5 - chw + chw * 0.5 * ct), CSng(0.9 * h - borderSize + delta))
         End If
         gr.FillPolygon(b2, c.Points2)
+        b2.Dispose()
         If c.Highlight Then
             gr.DrawPolygon(pBlack, c.Points2)
         Else
@@ -471,9 +474,13 @@ Public Class cAnalysisBar
         gr.TranslateTransform(CSng(nstep + c.Delta + 0.5), CSng(0.8 * h))
         gr.ScaleTransform(CSng(1 / (PictureBox1.ClientSize.Width / nStepsView)), 1 / (PictureBox1.ClientSize.Height / 2 / h))
         If (c.als IsNot Nothing AndAlso c.als.LimitState.CustomizedCapacity) OrElse (c.ls IsNot Nothing AndAlso c.ls.CustomizedCapacity) Then
-            gr.DrawString(c.InfoPlus(), New Font("segoe ui", 10, FontStyle.Regular), Brushes.Blue, 0, 0, sfCenterDown)
+            Using fInfo As New Font("segoe ui", 10, FontStyle.Regular)
+                gr.DrawString(c.InfoPlus(), fInfo, Brushes.Blue, 0, 0, sfCenterDown)
+            End Using
         Else
-            gr.DrawString(c.InfoPlus(), New Font("segoe ui", 10, FontStyle.Regular), Brushes.Black, 0, 0, sfCenterDown)
+            Using fInfo As New Font("segoe ui", 10, FontStyle.Regular)
+                gr.DrawString(c.InfoPlus(), fInfo, Brushes.Black, 0, 0, sfCenterDown)
+            End Using
         End If
         gr.ScaleTransform(CSng(PictureBox1.ClientSize.Width / nStepsView), CSng(PictureBox1.ClientSize.Height / 2 / h))
         gr.TranslateTransform(-CSng(nstep + c.Delta + 0.5), -CSng(0.8 * h))
@@ -481,7 +488,9 @@ Public Class cAnalysisBar
         If c.Highlight Then
             gr.TranslateTransform(CSng(nstep + c.Delta + 0.5 + chw), h)
             gr.ScaleTransform(CSng(1 / (PictureBox1.ClientSize.Width / nStepsView)), 1 / (PictureBox1.ClientSize.Height / 2 / h))
-            gr.DrawString(c.Info & Language.GetFromDictionary("cAnalysisBar", "cAnalysisBar_Msg004") & Trim(Str(nSteps2)), New Font("segoe ui", 8, FontStyle.Bold), Brushes.Black, 0, 0, sfLeftDown)
+            Using fHigh As New Font("segoe ui", 8, FontStyle.Bold)
+                gr.DrawString(c.Info & Language.GetFromDictionary("cAnalysisBar", "cAnalysisBar_Msg004") & Trim(Str(nSteps2)), fHigh, Brushes.Black, 0, 0, sfLeftDown)
+            End Using
             gr.ScaleTransform(CSng(PictureBox1.ClientSize.Width / nStepsView), CSng(PictureBox1.ClientSize.Height / 2 / h))
             gr.TranslateTransform(-CSng(nstep + c.Delta + 0.5 + chw), -h)
         End If
