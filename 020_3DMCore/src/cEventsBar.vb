@@ -68,7 +68,9 @@ Public Class cEventsBar
                 ' Only a strictly higher level repaints a cell. For equal levels, the first event
                 ' in EventsForce keeps the colour.
                 If EventLevel(kAdd + ev.Step_) >= ev.GetEventLevel Then Continue For
-                e.Graphics.FillRectangle(New SolidBrush(ev.GetEventColor), kAdd + ev.Step_, -5.0!, 1.0!, 10.0!)
+                Using evBrush As New SolidBrush(ev.GetEventColor)
+                    e.Graphics.FillRectangle(evBrush, kAdd + ev.Step_, -5.0!, 1.0!, 10.0!)
+                End Using
                 EventLevel(kAdd + ev.Step_) = ev.GetEventLevel
             Next
         End If
