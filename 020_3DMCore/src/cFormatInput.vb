@@ -84,8 +84,8 @@ Partial Public Class cFormatInput
 
 
     ''' <summary>
-    ''' Set only by PrepareCollection. Whenever it is not Nothing, ShowDialogForm adds it to the
-    ''' dialog as well.
+    ''' Set only by PrepareCollection. ShowDialogForm adds it to the dialog as well when the last
+    ''' prepare call was PrepareCollection.
     ''' </summary>
     Public my_collection As PastableFormatCollection
     Public my_collection_image As System.Drawing.Image
@@ -322,9 +322,12 @@ Partial Public Class cFormatInput
 #Region "Refresh"
     Public Sub RefreshFormats()
         ' Every prepare call resets AllowNothing and removes the none entry along with the rest.
-        ' The flag is saved first, and the entry is appended again at the end, after the formats.
-        ' Only AllowNothing is carried over here.
+        ' The flags are saved first, and the entries are appended again at the end, after the formats.
+        ' The none, default and various choices and the default selection are carried over here.
         Dim oldallownothing As Boolean = AllowNothing
+        Dim oldallowdefault As Boolean = AllowDefault
+        Dim oldallowvarious As Boolean = AllowVarious
+        Dim oldcurrentdefault As Boolean = CurrentDefault
         ' The list is rebuilt in whichever mode was last prepared, using the current filter text
         ' and filter mode.
         If prepare_type = PrepareType.CatFilter Then
@@ -335,6 +338,12 @@ Partial Public Class cFormatInput
             PrepareFIL(model, filter, Nothing, NoFormatString)
         End If
         If oldallownothing Then SetAllowNothing()
+        If oldallowdefault Then SetAllowDefault()
+        If oldallowvarious Then SetAllowVarious()
+        If oldcurrentdefault Then
+            CurrentDefault = True
+            UpdateDisplay()
+        End If
     End Sub
 #End Region
 
@@ -400,6 +409,19 @@ Partial Public Class cFormatInput
 
 #Region "AddFormats"
 
+    Private BoldFont As Drawing.Font
+    Private BoldFontBase As Drawing.Font
+    ''' <summary>
+    ''' Bold font shared by every rebuild, created again only when the control font changes.
+    ''' </summary>
+    Private Function GetBoldFont() As Drawing.Font
+        If BoldFont Is Nothing OrElse BoldFontBase IsNot Me.Font Then
+            BoldFontBase = Me.Font
+            BoldFont = New Drawing.Font(Me.Font, Drawing.FontStyle.Bold)
+        End If
+        Return BoldFont
+    End Function
+
     Private Sub AddFormats(ByVal ty As formatType, Optional ByVal SteelPurpose As SteelPurposeEnum = SteelPurposeEnum.All, Optional ByVal ToForm As frmFormatInput = Nothing, Optional ByVal ShowOverflow As Boolean = True, Optional ByRef OverflowCount As Integer = 0)
         If ToForm Is Nothing Then
             ' Only drop-down fills are recorded, so that ShowDialogForm can replay the same kinds
@@ -407,15 +429,15 @@ Partial Public Class cFormatInput
             ' The array has indexes 0 to 20, and nSavedTypes is reset by each prepare call.
             SavedTypes(nSavedTypes) = ty
             nSavedTypes += 1
-            ' Only one purpose is kept, the one from the most recent recorded call, and the dialog
+            ' Only one purpose is kept, the one from the most recent recorded steel call, and the dialog
             ' replays every saved kind with it.
-            SavedSteelPurpose = SteelPurpose
+            If ty = formatType.SteelMaterial Then SavedSteelPurpose = SteelPurpose
         End If
 
         Dim Ds As ToolStripDropDownItem
         Dim I As Integer
-        ' One bold font per call marks the entry that is Current, compared by reference.
-        Dim BF As New Drawing.Font(Me.Font, Drawing.FontStyle.Bold)
+        ' One shared bold font marks the entry that is Current, compared by reference.
+        Dim BF As Drawing.Font = GetBoldFont()
         ' The limit counts every entry in the drop-down. That includes the filter combo, the
         ' filter text box and the separator at indexes 0 to 2, and anything added by earlier
         ' calls. With 3 fixed entries plus 4 formats the count reaches 7, so a fifth match goes to
@@ -1051,8 +1073,8 @@ Partial Public Class cFormatInput
             ToForm.UpdateFilteredItems()
         End If
         ' Overflow is set only by this call's own loop, while OverflowCount may already carry
-        ' hidden counts from earlier calls in a category group.
-        If Overflow And ShowOverflow Then
+        ' hidden counts from earlier calls in a category group; either one shows the entry.
+        If (Overflow OrElse OverflowCount > 0) AndAlso ShowOverflow Then
             Dim ox As ToolStripItem
             If OverflowCount = 1 Then
                 ox = ToolStripDropDownButton1.DropDownItems.Add(Language.GetFromDictionary("cFormatInput", "cFormatInput_Msg032"), SM_Format_dialog_Icon, evtClickOverflow)
@@ -1085,7 +1107,7 @@ Partial Public Class cFormatInput
 
         Dim Ds As ToolStripDropDownItem
         Dim I As Integer
-        Dim BF As New Drawing.Font(Me.Font, Drawing.FontStyle.Bold)
+        Dim BF As Drawing.Font = GetBoldFont()
         Dim MaxInsert As Int32 = 7
         If ToForm IsNot Nothing Then MaxInsert = 500
         Dim Overflow = False
@@ -1152,9 +1174,9 @@ Partial Public Class cFormatInput
                 AddFormats(formatType.SteelMaterial, SteelPurposeEnum.OnlySteelWorks, , False, NSS)
                 AddFormats(formatType.HLEMaterial, , , , NSS)
             Case catFilterType.MaterialsForComposite
-                AddFormats(formatType.ConcreteMaterial, , , False, NSS)
+                AddFormats(formatType.ConcreteMaterial, , , , NSS)
             Case catFilterType.MaterialsForReinforcement
-                AddFormats(formatType.SteelMaterial, SteelPurposeEnum.OnlyReinforcesConcrete, , False, NSS)
+                AddFormats(formatType.SteelMaterial, SteelPurposeEnum.OnlyReinforcesConcrete, , , NSS)
             Case catFilterType.Sections
                 AddFormats(formatType.FrameSection, , , False, NSS)
                 AddFormats(formatType.FloorSection, , , , NSS)
@@ -1171,8 +1193,8 @@ Partial Public Class cFormatInput
             Case catFilterType.CAM
                 AddFormats(formatType.CAMStripes, , , , NSS)
             Case catFilterType.Fiber
-                AddFormats(formatType.FiberReinforce, , , , NSS)
-                AddFormats(formatType.MasonrySteel, , , , NSS)
+                AddFormats(formatType.FiberReinforce, , , False, NSS)
+                AddFormats(formatType.MasonrySteel, , , False, NSS)
                 AddFormats(formatType.Armox, , , , NSS)
 
         End Select
@@ -1326,6 +1348,7 @@ Partial Public Class cFormatInput
     Public Sub SetFormat(ByVal f As PastableFormat, Optional ByVal DoTheEvent As Boolean = False)
         Current = f
         CurrentDefault = False
+        CurrentVarious = False
         If Current IsNot Nothing Then
             ToolStrip1.Tag = Current.my_color
         Else
@@ -1437,7 +1460,8 @@ Partial Public Class cFormatInput
             SetFormat(DirectCast(sender, ToolStripMenuItem).Tag)
         End If
         ' Rebuilding moves the bold marker to the new choice. The rebuild goes through a prepare
-        ' call, which resets AllowVarious, and also AllowDefault when it is prepare_first.
+        ' call, which resets AllowVarious, and also AllowDefault when it is prepare_first;
+        ' RefreshFormats restores them and the default selection.
         RefreshFormats()
         RaiseEvent ValueChanged()
     End Sub
@@ -1511,13 +1535,14 @@ Partial Public Class cFormatInput
         Next
         ' Collection mode records nothing in SavedTypes, so its collection is replayed into the
         ' form separately.
-        If Not Me.my_collection Is Nothing Then
+        If prepare_type = PrepareType.Collection AndAlso Not Me.my_collection Is Nothing Then
             AddFormats(Me.my_collection, Me.my_collection_image, , frm)
         End If
         ' The form opens with the current format selected. ShowDialog is modal, so this method
         ' returns only after the form closes.
         frm.SelectItem(Me.Current)
         frm.ShowDialog(Me)
+        frm.Dispose()
     End Sub
 
     Private Sub ToolStripTextBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripTextBox1.Click
