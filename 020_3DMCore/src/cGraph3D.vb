@@ -811,13 +811,15 @@ Public Class cGraph3D
         Dim v As Double
         Dim delta As Double = (Surfaces(0).ColorRangeMax - Surfaces(0).ColorRangeMin) / 20 'step costante
         ' Twenty equal steps from max down to min. Example: a range of 0 to 10 gives delta 0.5 and
-        ' 21 entries. The range must not be empty: with delta 0 the loop cannot advance.
-        For v = Surfaces(0).ColorRangeMax To Surfaces(0).ColorRangeMin Step -delta
-            Legend.Add(System.Drawing.Color.FromArgb(Surfaces(0).ColorCoordinateNew(0, 0, v)), UtilBase.FormatDecimal(v, 4))
-        Next
+        ' 21 entries. An empty range gives delta 0 and only the single entry for the minimum.
+        If delta <> 0 Then
+            For v = Surfaces(0).ColorRangeMax To Surfaces(0).ColorRangeMin Step -delta
+                Legend.Add(System.Drawing.Color.FromArgb(Surfaces(0).ColorCoordinateNew(0, 0, v)), UtilBase.FormatDecimal(v, 4))
+            Next
+        End If
         ' After the loop, v is one step past the last drawn value, so v + delta is that value. If
         ' rounding stopped the loop short of the minimum, the minimum is added as a final entry.
-        If Math.Abs(v + delta - Surfaces(0).ColorRangeMin) > 0.0001 Then
+        If delta = 0 OrElse Math.Abs(v + delta - Surfaces(0).ColorRangeMin) > 0.0001 Then
             Legend.Add(System.Drawing.Color.FromArgb(Surfaces(0).ColorCoordinateNew(0, 0, Surfaces(0).ColorRangeMin)), UtilBase.FormatDecimal(Surfaces(0).ColorRangeMin, 4))
         End If
         ShowLegend = True
