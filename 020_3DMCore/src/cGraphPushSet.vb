@@ -157,7 +157,7 @@ Public Class cGraphPushSet
 #End Region
     'Aggiunge il punto di controllo della a base della curva pushover sulla serie 
     Public Sub AddControlPoint(ByVal POvr As PushSet)
-        MyBase.Add("CP", POvr.CPDispl, POvr.Vb, CType(3, cGraph.cGraphColor), 1, 1 / POvr.GetWeight, True, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg008"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
+        MyBase.Add("CP", POvr.CPDispl, POvr.Vb, CType(3, cGraph.cGraphColor), 1, 1 / getWeight(POvr.GetWeight(), POvr.AUStatic), True, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg008"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
         Me.Refresh()
     End Sub
 
@@ -165,14 +165,14 @@ Public Class cGraphPushSet
     'Aggiunge la curva del sistema ridotto alla serie
     Public Sub AddReduced(ByVal POvr As PushSet)
         If Not POvr.Reduced Is Nothing Then
-            MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg009"), POvr.Reduced.Displ, POvr.Reduced.Vb, CType(2, cGraph.cGraphColor), 1, 1 / POvr.GetWeight, False, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg010"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
+            MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg009"), POvr.Reduced.Displ, POvr.Reduced.Vb, CType(2, cGraph.cGraphColor), 1, 1 / getWeight(POvr.GetWeight(), POvr.AUStatic), False, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg010"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
             Me.Refresh()
         End If
     End Sub
 
     'Aggiunge la curva del sistema bilineare alla serie
     Public Sub AddBilinear(ByVal POvr As PushSet)
-        MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg011"), POvr.Bilinear.Displ, POvr.Bilinear.Vb, CType(0, cGraph.cGraphColor), 1, 1 / POvr.GetWeight, False, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg012"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
+        MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg011"), POvr.Bilinear.Displ, POvr.Bilinear.Vb, CType(0, cGraph.cGraphColor), 1, 1 / getWeight(POvr.GetWeight(), POvr.AUStatic), False, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg012"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
         Me.Refresh()
     End Sub
 
