@@ -28,8 +28,8 @@ Public Class diArrow
         H = 0.2
         application = appl
 
-        Pen = New Pen(Color.Black)
-        Brush = New SolidBrush(Color.Black)
+        Pen = Pens.Black
+        Brush = DirectCast(Brushes.Black, SolidBrush)
     End Sub
 
     Public Sub New(ByVal diagram As Diagram,
@@ -50,8 +50,8 @@ Public Class diArrow
         H = 0.2
         application = appl
 
-        Pen = New Pen(Color.Black)
-        Brush = New SolidBrush(Color.Black)
+        Pen = Pens.Black
+        Brush = DirectCast(Brushes.Black, SolidBrush)
     End Sub
 
     Public Sub SetPosition(ByVal p As Vector2F)
