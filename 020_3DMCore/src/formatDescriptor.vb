@@ -21,6 +21,8 @@ Public Class formatDescriptor
 
         ' Add any initialization after the InitializeComponent() call.
         InitDictionary()
+        ColorStandard = Me.BackColor
+        ColorSelected = SystemColors.Highlight
 
     End Sub
     Public Sub InitDictionary()
@@ -28,6 +30,7 @@ Public Class formatDescriptor
         Label1.Text = GetFromDictionary("formatDescriptor", "Label1", "Text", "Controls")
     End Sub
     Public Sub DoSelect()
+        If Not Selected Then ColorStandard = Me.BackColor
         Selected = True
         Me.BackColor = ColorSelected
     End Sub
