@@ -466,9 +466,9 @@ Public Class FrameHistory
                     End If
 
                     ' forza di taglio interne
-                    For j As Integer = 2 To Me.Frame.nSegment
+                    For j As Integer = 1 To Me.Frame.nSegment
                         If SafeSet(ForceYShearing(j), nStep) Then
-                            ForceYShearing(j).Data(nStep) = ForceYShearing(j - 1).Data(0) - (f1 - f2) / Me.Frame.nSegment
+                            ForceYShearing(j).Data(nStep) = ForceYShearing(j - 1).Data(nStep) - (f1 - f2) / Me.Frame.nSegment
                         Else
                             Return False
                         End If
@@ -1067,8 +1067,8 @@ Public Class FrameHistory
             Dim res As NumericList = New NumericList(2 * Me.Frame.nSegment, False)
             If datatype = DataType.Abscissa Then
                 res.Add(0.0)
-                For j As Integer = 0 To Me.Frame.nSegment - 1
-                    ' Each segment end is added twice. Abscissas run from 0 to 1.
+                For j As Integer = 0 To Me.Frame.nSegment - 2
+                    ' Each interior segment end is added twice. Abscissas run from 0 to 1.
                     res.Add(Me.Frame.SegEnd(j))
                     res.Add(Me.Frame.SegEnd(j))
                 Next
@@ -1266,10 +1266,9 @@ Public Class FrameHistory
         If datatype = DataType.Abscissa Then
             res.Data(0) = 0
             For j As Integer = 0 To Me.Frame.nSegment - 1
-                ' Rotation stations use the same midpoint rule, but the list has only nSegment + 1
-                ' slots. Index nSegment is then overwritten with 1.0, so the last segment's
-                ' midpoint is never plotted.
-                res.Data(j + 1) = Me.Frame.SegEnd(j) - Me.Frame.SegLen(j) / Me.Frame.Len / 2
+                ' Rotations are stored at the nodes, so each station sits at its segment end.
+                ' Index nSegment is then set to exactly 1.0.
+                res.Data(j + 1) = Me.Frame.SegEnd(j)
             Next
             res.Data(Me.Frame.nSegment) = 1.0
         Else
