@@ -107,7 +107,7 @@ Partial Public Class frmAUPushoverSet
                 CType(Me.DataGridView1.Item(2, c), DataGridViewComboBoxCell).Items.Add(lang3dm.Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg010")) ' (ambiente inedito)")
                 For Each ln As AUStatic In Me.AUStaticsbk
                     If Not ln Is n Then
-                        If (ln.LoadCombination.ToGenerate = False) Then
+                        If (ln.LoadCombination Is Nothing OrElse ln.LoadCombination.ToGenerate = False) Then
                             CType(Me.DataGridView1.Item(2, c), DataGridViewComboBoxCell).Items.Add(ln.Name)
                         End If
                     End If
