@@ -63,7 +63,7 @@ Partial Public Class frmAUPushoverSet
         Me.Panel1.Enabled = True
 
         Dim aus As AUStatic = Me.DataGridView1.Rows(row).Tag
-        If aus Is Nothing Then Exit Sub
+        If aus Is Nothing Then SuspendPanelEvents = False : Exit Sub
         EnableControls(aus, row)
 
         ToolStripLabel2.Text = aus.Name
@@ -416,6 +416,7 @@ Partial Public Class frmAUPushoverSet
                     DataGridView2.EndEdit()
                 End If
                 SuspendPanelEvents = False
+                Exit For
             End If
         Next
         Try
@@ -468,7 +469,7 @@ Partial Public Class frmAUPushoverSet
                 SuspendPanelEvents = True
                 Dim msg As String = Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg072") & """" & aus.Name & """" & Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg073")
                 If ShowMsg(msg, 52, "3DMacro", False, False, -1) = vbNo Then
-                    ComboBox1.SelectedIndex = aus.LoadCombination.CombinationType
+                    ComboBox1.SelectedIndex = If(aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLUGeo, 5, CInt(aus.LoadCombination.CombinationType))
                     SuspendPanelEvents = False
                     Exit Sub
                 End If
