@@ -210,15 +210,16 @@ Partial Public Class frmAUPushoverSet
 
         Dim aus As AUStatic = CType(DataGridView1.SelectedRows(0).Tag, AUStatic)
         If e.KeyCode = Keys.Delete Then
-            ' The group check uses the row of the first selected cell as an index into the
-            ' collection, guarded against running past its end.
-            If AUStaticsbk.Count > DataGridView1.SelectedCells(0).RowIndex AndAlso AUStaticsbk.AUStaticCollection(DataGridView1.SelectedCells(0).RowIndex).IsInGroup Then
+            ' The group check uses the analysis on the row of the first selected cell, guarded
+            ' against running past the collection's end.
+            Dim selAus As AUStatic = TryCast(DataGridView1.Rows(DataGridView1.SelectedCells(0).RowIndex).Tag, AUStatic)
+            If AUStaticsbk.Count > DataGridView1.SelectedCells(0).RowIndex AndAlso selAus IsNot Nothing AndAlso selAus.IsInGroup Then
                 Dim res As MsgBoxResult = ShowMessage.ShowMsg(Language.GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg070"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "3DMacro")
                 If res = MsgBoxResult.No Then
                     e.SuppressKeyPress = True
                     Return
                 Else
-                    Dim tname As String = AUStaticsbk.AUStaticCollection(DataGridView1.SelectedCells(0).RowIndex).GroupName
+                    Dim tname As String = selAus.GroupName
                     ' Walks backwards so that removing a row does not shift the rows still to be
                     ' visited. The last grid row is never visited.
                     For i As Integer = DataGridView1.RowCount - 2 To 0 Step -1
