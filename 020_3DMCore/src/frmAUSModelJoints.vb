@@ -10,6 +10,7 @@ Public Class frmAUSModelJoints
         ' With no analysis case, the list is only cleared. The title, column texts and theme stay
         ' as they were.
         If (Not IsNothing(aus)) Then
+            Call InitDictionary()
             Me.Text = GetFromDictionary(Me.Name, "frmAUSModelJoints_Msg001") & aus.Name
             If Not aus.ModelPoints Is Nothing Then
                 For Each p As AnalysisModelJoint In aus.ModelPoints
@@ -38,7 +39,6 @@ Public Class frmAUSModelJoints
             ListView1.Columns.Item(2).Width = -2
             ListView1.Columns.Item(3).Width = -2
             ListView1.Columns.Item(4).Width = -2
-            Call InitDictionary()
             ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me)
         End If
     End Sub
