@@ -80,9 +80,9 @@ Public Class frmAddLoadCondition
         'se è una condizione di carico normale aggiungo alle analisi verticali
         If CheckBox1.Checked = False Then
             If CheckBox3.Checked = False Then
-                ' Answering No skips only the vertical analyses and leaves the form open; the
+                ' Answering No skips only the vertical analyses and closes the form; the
                 ' condition is already in the model and in any SLU/SLE combinations.
-                If ShowMsg(Language.GetFromDictionary("frmAddLoadCondition", "frmAddLoadCondition_Msg004"), MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.No Then Exit Sub
+                If ShowMsg(Language.GetFromDictionary("frmAddLoadCondition", "frmAddLoadCondition_Msg004"), MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.No Then Me.Dispose() : Exit Sub
             End If
             For Each ausVert As AUStatic In currentModel.Elements.AUStatics
                 If ausVert.IsVert Then ausVert.LoadCombination.Add(lcnew, 1)
