@@ -171,11 +171,13 @@ Public Class frmAdvancedOptionsArmox
                 CurrentFormat.ARM_DuctilityTraction = System.Convert.ToSingle(Me.NumericUpDown6.Value)
             End If
 
-            ' These are written for every template, including when CLT_GB is hidden and the CLT
-            ' controls were never assigned from the template.
-            CurrentFormat.CLT_Beta_tau = Me.CLTUnitsControl_beta_tau.GetValue(0)
-            CurrentFormat.CLT_tau0 = Me.CLTUnitsControl_tau0.GetValue(0)
-            CurrentFormat.CLT_b_Cacovic = Me.CLTUnitsControl_b_Cacovic.GetValue(0)
+            ' These are written only for CLT templates, whose CLT controls were prepared and
+            ' assigned from the template.
+            If CurrentFormat.IsCLT Then
+                CurrentFormat.CLT_Beta_tau = Me.CLTUnitsControl_beta_tau.GetValue(0)
+                CurrentFormat.CLT_tau0 = Me.CLTUnitsControl_tau0.GetValue(0)
+                CurrentFormat.CLT_b_Cacovic = Me.CLTUnitsControl_b_Cacovic.GetValue(0)
+            End If
 
             ' The form is closed by disposing it, and no DialogResult is set.
             Me.Dispose()
