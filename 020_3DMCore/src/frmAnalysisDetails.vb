@@ -202,5 +202,6 @@ Public Class frmAnalysisDetails
         If Me.ListBox1.SelectedItem Is Nothing Then Me.ListBox1.SelectedIndex = 0
         fao.Prepare(CType(Me.ListBox1.SelectedItem, AUStatic), Nothing)
         fao.ShowDialog(Me)
+        fao.Dispose()
     End Sub
 End Class
