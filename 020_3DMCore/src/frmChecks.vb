@@ -404,7 +404,6 @@ NxtLSD:
         ElseIf n = 1 Then
             ' Show result
             ShowMessage.CustomBoxMsgs("frmChecks_framefailure", MsgBoxStyle.Information, "3DMacro")
-            Exit Sub
         Else
             ' Show result
             ShowMessage.CustomBoxMsgs("frmChecks_framesfailure", MsgBoxStyle.Information, "3DMacro", n)
@@ -1065,7 +1064,9 @@ NxtLSD:
                     ' With a single frame selected, only its afference walls are visited, plus its
                     ' own wall for a column. do_checks_for_aus then checks only that frame.
                     If Not SelectedFrame.GeometryFrame Is Nothing AndAlso SelectedFrame.GeometryFrame.AfferenceWalls.Count > 0 Then
-                        OnlyWalls = SelectedFrame.GeometryFrame.AfferenceWalls
+                        For Each aw As Object In SelectedFrame.GeometryFrame.AfferenceWalls
+                            OnlyWalls.Add(aw)
+                        Next
                     Else
                         OnlyWalls.Add(SelectedFrame.Wall)
                     End If
@@ -1244,7 +1245,7 @@ NxtLSD:
                 Dim start As AnalysisLimitStateStep = ch_.LimitState
                 Dim frame As Frame = ch_.Frame
 
-                do_checks_for_aus(aus, wall, nCompleted, nChecked, nNo, start, frame)
+                do_checks_for_aus(aus, wall, nCompleted, nChecked, nNo, start, frame, ch_.nStep)
 
                 SetLabel2(Language.GetFromDictionary("frmChecks", "frmChecks_Msg022") + Trim(Str(nChecked)))
                 SetLabel3(Language.GetFromDictionary("frmChecks", "frmChecks_Msg023") + Trim(Str(ListView1.Items.Count)))
