@@ -64,10 +64,11 @@ Partial Public Class frmDetailsOnCAMTemplates
         UnitsControl86.Assign(p.Fy, True, 6)
         UnitsControl85.Assign(p.An, True, 6)
         UnitsControl84.Assign(p.E, True, 6)
-        UnitsControl1.Assign(p.Ductility, True, 6)
+        Dim ductility As Single = p.Ductility
         CheckBox4.Checked = p.HCheck
         CheckBox3.Checked = p.VCheck
         CheckBox5.Checked = p.DCheck
+        UnitsControl1.Assign(ductility, True, 6)
         RadioButton1.Checked = p.Collocation = CAMStripesTemplate.CAMCollocationEnum.Rectangular
         RadioButton2.Checked = p.Collocation = CAMStripesTemplate.CAMCollocationEnum.Quinconce
         NumericUpDown7.Value = p.HEnvelop
@@ -448,7 +449,9 @@ Partial Public Class frmDetailsOnCAMTemplates
 
     Private Sub UnitsControl1_ValueChanged() Handles UnitsControl1.ValueChanged
 
-        CType(CurrentFormat, CAMStripesTemplate).Ductility = UnitsControl1.GetValue(0)
+        If Not (ParentFormEditTemplates Is Nothing) Then _
+        ParentFormEditTemplates.Modified = True
+        If Not (CurrentFormat Is Nothing) Then CType(CurrentFormat, CAMStripesTemplate).Ductility = UnitsControl1.GetValue(0)
 
     End Sub
 
