@@ -486,6 +486,7 @@ Partial Public Class frmDetailsOnElementTemplates
             Dim frm As New frmFrameSection
             frm.Prepare(model, FormatRepositories, d)
             frm.ShowDialog()
+            frm.Dispose()
 
             CFormatInput5.PrepareFIL(model, formatType.FrameSection, f, lang3dm.Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg054"))
             CFormatInput5.SetAllowNothing(False)
@@ -512,6 +513,7 @@ Partial Public Class frmDetailsOnElementTemplates
             Dim frm As New frmFrameSection
             frm.Prepare(model, FormatRepositories, d)
             frm.ShowDialog()
+            frm.Dispose()
 
             CFormatInput1.PrepareFIL(model, formatType.FrameSection, f, lang3dm.Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg057"))
             CFormatInput1.SetAllowNothing(False)
