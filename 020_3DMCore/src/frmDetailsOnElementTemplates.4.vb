@@ -352,6 +352,7 @@ Partial Public Class frmDetailsOnElementTemplates
       Dim f As New frmMasonryMaterial
       f.Prepare(model, FormatRepositories, CType(CurrentFormat, MasonryWallTemplate))
       f.ShowDialog()
+      f.Dispose()
       ' The selector is rebuilt with the new material selected, and empty selection is switched
       ' off.
       CFormatInput11.PrepareFIL(model, formatType.MasonryMaterial, m, Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg060"))
@@ -442,6 +443,7 @@ Partial Public Class frmDetailsOnElementTemplates
     Dim f As New frmMasonryMaterial
     f.Prepare(model, FormatRepositories, CType(CurrentFormat, MasonryWallTemplate))
     f.ShowDialog()
+    f.Dispose()
     tShowDetails(CType(CurrentFormat, MasonryWallTemplate))
   End Sub
 
@@ -753,12 +755,18 @@ Partial Public Class frmDetailsOnElementTemplates
     If CFormatInput17.GetFormat Is Nothing Then
       Dim newname As String
       newname = InputBox(Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg067"), "3DMacro", Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg068"))
+      'no empty command, empty cancel
+      If newname = "" Then
+        tShowDetails(CType(CurrentFormat, FoundationTemplate))
+        Return
+      End If
       Dim Sec As Section = New Section(newname, model, "", "", False)
       model.Elements.FrameSections.Add(Sec)
       CType(CurrentFormat, FoundationTemplate).Section = Sec
       Dim f As New frmFrameSection
       f.Prepare(model, FormatRepositories, CType(CurrentFormat, FoundationTemplate))
       f.ShowDialog()
+      f.Dispose()
       CFormatInput17.PrepareFIL(model, formatType.FrameSection, Sec, Language.GetFromDictionary("frmDetailsOnElementTemplates", "frmDetailsOnElementTemplates_Msg069"))
       CFormatInput17.SetAllowNothing(False)
       tShowDetails(CType(CurrentFormat, FoundationTemplate))
