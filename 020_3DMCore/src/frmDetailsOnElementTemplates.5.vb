@@ -144,7 +144,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
 
     Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim LineString As String
+        Dim LineString As String = CType(sender, TextBox).Text
         Dim N As Integer
         Dim D(20), I(20) As Integer
         If UtilBase.ProcessRebarString(LineString, N, D, I, False) Then
@@ -256,6 +256,7 @@ Partial Public Class frmDetailsOnElementTemplates
             ShowMessage.CustomBoxMsgs("frmDetailsOnElementTemplates_onlyrectangol", MsgBoxStyle.Exclamation, "3DMacro")
             Exit Sub
         End If
+        If S.StirrupSets Is Nothing OrElse S.StirrupSets.Count = 0 Then Exit Sub
         For Each S2 As Section In FormatRepositories.RepSections.bkSectionTemplate
             ' Templates with no stirrup sets are skipped rather than given one. The copy only
             ' overwrites an existing first set.
