@@ -197,16 +197,18 @@ Partial Public Class frmDetailsOnElementTemplates
             End If
             If ok Then
                 Dim index As Integer = ftm.DataGridView2.SelectedCells(0).RowIndex
-                ' Only the last-row case returns early; the other messages are informational and
-                ' the method goes on to open the editor below, as it also does when PrepareOk is
-                ' False.
+                ' The last-row case returns early, as do an invalid selection and a failed
+                ' PrepareSections, so the editor below opens only in a prepared, valid state.
                 If index = ftm.DataGridView2.RowCount - 1 Then
                     ShowMessage.CustomBoxMsgs("frmEditTemplates_nocopy", MsgBoxStyle.Exclamation, "3DMacro")
                     Return
                 End If
             Else
                 ShowMessage.CustomBoxMsgs("frmEditTemplates_nomulticopy", MsgBoxStyle.Exclamation, "3DMacro")
+                Return
             End If
+        Else
+            Return
         End If
 
         ftm.ShowFormats(CType(CurrentFormat, FrameTemplate).Section.Copy)
@@ -233,7 +235,7 @@ Partial Public Class frmDetailsOnElementTemplates
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' modifica del profilo nodale 
-        Dim InputName As String = UtilModel.GetUniqueName(CType(CurrentFormat, FrameTemplate).Section.Name & "_Copia", model.Elements.FrameSections)
+        Dim InputName As String = UtilModel.GetUniqueName(CType(CurrentFormat, FrameTemplate).SectionNode.Name & "_Copia", model.Elements.FrameSections)
         Dim sectioncopy As Section = New Section(InputName, model, False)
         sectioncopy.CopyFromBase(CType(CurrentFormat, FrameTemplate).SectionNode)
         sectioncopy.Name = InputName
@@ -323,9 +325,9 @@ Partial Public Class frmDetailsOnElementTemplates
         Dim Re As RestraintDOF
         Dim i As Integer
         For i = 0 To 5
-            ' A missing array or a missing entry resets all six combos to Fixed, including ones
-            ' set on earlier passes; later non-null entries then overwrite their own combo.
-            If rft.Res Is Nothing OrElse rft.Res(i) Is Nothing Then
+            ' A missing array resets all six combos to Fixed; a missing entry resets only its
+            ' own combo.
+            If rft.Res Is Nothing Then
                 ComboBox1.SelectedIndex = 0
                 ComboBox3.SelectedIndex = 0
                 ComboBox4.SelectedIndex = 0
@@ -341,17 +343,17 @@ Partial Public Class frmDetailsOnElementTemplates
                         ' SelectedIndex is taken straight from RestraintType, so the combo items
                         ' must stay in enum order: 0 Fixed, 1 Free, 2 Spring, matching the
                         ' SelectedIndexChanged handlers.
-                        ComboBox1.SelectedIndex = Re.RestraintType
+                        ComboBox1.SelectedIndex = If(Re Is Nothing, 0, CInt(Re.RestraintType))
                     Case 1
-                        ComboBox3.SelectedIndex = Re.RestraintType
+                        ComboBox3.SelectedIndex = If(Re Is Nothing, 0, CInt(Re.RestraintType))
                     Case 2
-                        ComboBox4.SelectedIndex = Re.RestraintType
+                        ComboBox4.SelectedIndex = If(Re Is Nothing, 0, CInt(Re.RestraintType))
                     Case 3
-                        ComboBox6.SelectedIndex = Re.RestraintType
+                        ComboBox6.SelectedIndex = If(Re Is Nothing, 0, CInt(Re.RestraintType))
                     Case 4
-                        ComboBox7.SelectedIndex = Re.RestraintType
+                        ComboBox7.SelectedIndex = If(Re Is Nothing, 0, CInt(Re.RestraintType))
                     Case 5
-                        ComboBox8.SelectedIndex = Re.RestraintType
+                        ComboBox8.SelectedIndex = If(Re Is Nothing, 0, CInt(Re.RestraintType))
                 End Select
             End If
         Next i
