@@ -317,14 +317,14 @@ Partial Public Class frmDetailsOnElementTemplates : Inherits ThemeManagementUI.F
 
                 UnitsControl67.PrepareForcePerSurface(model, UnitsControl.ValidationType.Positive, 0, 1, "", Nothing, Nothing)
                 SimpleUnitsControl5.Prepare(model, Nothing, True)
-                ' The loop reuses Sct as its loop variable. After the loop, Sct refers to the last
-                ' floor section, not the first one assigned above, and that is the section shown
+                ' The loop has its own loop variable. After the loop, Sct still refers to the first
+                ' floor section assigned above, and that is the section shown
                 ' and used below.
-                For Each Sct In model.Elements.FloorSections
+                For Each fSct As FloorSection In model.Elements.FloorSections
                     ' SWA takes the value of SelfWeightArea as it stands before UpdateParameters
                     ' runs on that section.
-                    Sct.SWA = Sct.SelfWeightArea
-                    Sct.UpdateParameters()
+                    fSct.SWA = fSct.SelfWeightArea
+                    fSct.UpdateParameters()
                 Next
 
                 ShowFloorSectionDimensionalParameters(Sct)
