@@ -369,9 +369,10 @@ Partial Public Class frmDetailsOnFiberTemplates
                     SplitContainer2.Panel1Collapsed = True
                 End If
 
-                ' The label is shown only for bonded anchoring, and strain is hidden for
+                ' The anchoring length is shown only for bonded anchoring, and strain is hidden for
                 ' mechanical anchoring, as on the drape tab.
                 Label36.Visible = RadioButton10.Checked
+                UnitsControl30.Visible = RadioButton10.Checked
                 Label23.Visible = Not RadioButton9.Checked
                 UnitsControl22.Visible = Not RadioButton9.Checked
                 Me.ParentFormEditTemplates.Modified = OldModified
