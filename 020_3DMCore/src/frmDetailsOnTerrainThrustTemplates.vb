@@ -159,9 +159,10 @@ Public Class frmDetailsOnTerrainThrustTemplates
     End Sub
 
     ''' <summary>
-    ''' This assumes CurrentFormat holds a TerrainThrustTemplate before the first paint.
+    ''' Nothing is drawn while CurrentFormat does not hold a TerrainThrustTemplate.
     ''' </summary>
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
+        If TryCast(CurrentFormat, TerrainThrustTemplate) Is Nothing Then Exit Sub
 
         ' Flip the y axis so that levels grow upwards, then move the origin to 10 px above the
         ' bottom edge of the box.
@@ -218,8 +219,10 @@ Public Class frmDetailsOnTerrainThrustTemplates
         poEarth(3) = New PointF(x2 - pw, DirectCast(CurrentFormat, TerrainThrustTemplate).hw)
 
         ' An alpha of 50 keeps the soil bands visible under the diagrams.
-        e.Graphics.FillPolygon(New SolidBrush(Color.FromArgb(50, Color.Orange)), poTerrain)
-        e.Graphics.FillPolygon(New SolidBrush(Color.FromArgb(50, Color.Red)), poEarth)
+        Using brTerrain As New SolidBrush(Color.FromArgb(50, Color.Orange)), brEarth As New SolidBrush(Color.FromArgb(50, Color.Red))
+            e.Graphics.FillPolygon(brTerrain, poTerrain)
+            e.Graphics.FillPolygon(brEarth, poEarth)
+        End Using
         e.Graphics.DrawLine(Pens.Black, x2, DirectCast(CurrentFormat, TerrainThrustTemplate).h0, x2, DirectCast(CurrentFormat, TerrainThrustTemplate).h)
         e.Graphics.DrawLine(Pens.Black, x2 - pt, DirectCast(CurrentFormat, TerrainThrustTemplate).h, x2 - pw, DirectCast(CurrentFormat, TerrainThrustTemplate).hw)
         e.Graphics.DrawLine(Pens.Black, x2 - pw, DirectCast(CurrentFormat, TerrainThrustTemplate).hw, x2 - pb, DirectCast(CurrentFormat, TerrainThrustTemplate).h0)
