@@ -348,6 +348,7 @@ Public Class frmDynamic
     End Sub
 
     Private Sub PrepareForNewDynamic()
+        CurrentAnalysis = Nothing
         lwLoad1.Items.Clear()
         cbCI.SelectedIndex = 0
         ' The default name is the localized prefix followed by the analysis count plus one, so
