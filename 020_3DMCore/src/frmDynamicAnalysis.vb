@@ -297,6 +297,7 @@ Public Class frmDynamicAnalysis
         If index < 0 Then Exit Sub
         Dim d As AUDynamic
         d = CType(DataGridView1.Rows(index).Tag, AUDynamic)
+        If d Is Nothing Then Exit Sub
         d.CheckT = RadioButton1.Checked
         If d.CheckT Then
             RichLabel1.RichText = "T_1"
@@ -319,6 +320,7 @@ Public Class frmDynamicAnalysis
         If index < 0 Then Exit Sub
         Dim d As AUDynamic
         d = CType(DataGridView1.Rows(index).Tag, AUDynamic)
+        If d Is Nothing Then Exit Sub
         d.CheckC = RadioButton2.Checked
         If d.CheckC Then
             RichLabel1.RichText = Language.GetFromDictionary("frmDynamicAnalysis",
@@ -600,6 +602,7 @@ Public Class frmDynamicAnalysis
             For i = 0 To d.AccList.Count - 1
                 d.AccList.AccelerogramCollection(i).Index = i
             Next
+            d.NumberAcc = d.AccList.Count
         ElseIf DataGridView2.SelectedCells.Count = 0 Then
             ThemeManagementUI.ShowMessage.ShowMsg(Language.GetFromDictionary("frmDynamicAnalysis",
                                                            "frmDynamicAnalysis_Msg014"), MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
