@@ -112,6 +112,10 @@ Public Class frmEditLevel
             TextBox5.Text = oldlev.Comment
             TextBox5.Enabled = True
 
+            CheckBox1.Enabled = True
+            Label4.Visible = False
+            CheckBox1.Checked = oldlev.Seismic
+
             ' Unless the user is OneOfUs or the level is already seismic, the seismic box stays
             ' locked when any line or point foundation sits exactly at this elevation. The match
             ' is exact equality of Single values.
@@ -122,22 +126,19 @@ Public Class frmEditLevel
                             If l.MinZ = CurrentLevel.Level Then
                                 CheckBox1.Enabled = False
                                 Label4.Visible = True
-                                Exit Sub
-                            End If
-                        Next
-                        For Each p As PointFoundation In CurrentModel.Elements.PointFoundations
-                            If p.ZLevel = CurrentLevel.Level Then
-                                CheckBox1.Enabled = False
-                                Label4.Visible = True
-                                Exit Sub
+                                Exit For
                             End If
                         Next
                     Next
+                    For Each p As PointFoundation In CurrentModel.Elements.PointFoundations
+                        If p.ZLevel = CurrentLevel.Level Then
+                            CheckBox1.Enabled = False
+                            Label4.Visible = True
+                            Exit For
+                        End If
+                    Next
                 End If
             End If
-            CheckBox1.Enabled = True
-            Label4.Visible = False
-            CheckBox1.Checked = oldlev.Seismic
 
         End If
 
