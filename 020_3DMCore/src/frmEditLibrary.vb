@@ -168,12 +168,12 @@ Public Class frmEditLibrary
             MyReader.TextFieldType = FileIO.FieldType.Delimited
             MyReader.SetDelimiters(vbTab)
             While Not MyReader.EndOfData
-                Me.DataGridView1.Rows.Add()
                 Try
                     Dim currentRow As String() = MyReader.ReadFields()
-                    For i = 0 To maxNCol
-                        ' Each line must carry at least 15 fields; fields beyond the 15th are
-                        ' ignored.
+                    Me.DataGridView1.Rows.Add()
+                    For i = 0 To Math.Min(maxNCol, currentRow.Length - 1)
+                        ' Missing fields on a short line leave their cells empty; fields beyond
+                        ' the 15th are ignored.
                         ColType = currentRow(i)
                         If ColIndex(i) >= 0 Then
                             ' The first three fields are text kept as-is; the rest go through Val,
