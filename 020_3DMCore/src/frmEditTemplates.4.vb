@@ -427,7 +427,8 @@ Partial Public Class frmEditTemplates
         str = Trim(CStr(DataGridView2.Item(actcol, actrow).Value))
 
         If actcol = 0 Then 'Name column
-            ' A blank name on the new row creates nothing.
+            ' A blank name on the new row goes to the Else below, which writes the default name
+            ' and so creates the template under that name.
             If NewFormat And str <> "" Then
                 ' CreateNewFormat both sets CurrentFormat and adds the new template to Formats.
                 ' olderror keeps the value NewFormat had here, which is True, before the flag is
