@@ -495,9 +495,9 @@ Partial Public Class frmEditTemplates
         Me.SuspendRowsRemovedEvents = True
         System.Windows.Forms.Application.DoEvents()
 
-        ' RowCount - 2 is the last data row, just above the new-row placeholder. It needs at least
-        ' one data row to exist.
-        DataGridView2.CurrentCell = DataGridView2(0, DataGridView2.RowCount - 2)
+        ' RowCount - 2 is the last data row, just above the new-row placeholder. With no data row
+        ' the current cell is left as it is.
+        If DataGridView2.RowCount > 1 Then DataGridView2.CurrentCell = DataGridView2(0, DataGridView2.RowCount - 2)
         'new Sections is added for default material
         'The first steel material with appropriate purpose is used as default
         Dim s As New Section(UtilBase.SubSpacesAndEqualsWithUnderscore(it.Name), model, "", "", True)
