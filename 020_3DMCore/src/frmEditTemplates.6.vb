@@ -41,7 +41,7 @@ Partial Public Class frmEditTemplates
             For Each index In SelectedRows
                 If index = DataGridView2.RowCount - 1 Then
                     ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmEditTemplates_noelementerase1", MsgBoxStyle.Exclamation, "3DMacro")
-                ElseIf DataGridView2.RowCount = 2 Then
+                ElseIf ToDelete.Count >= DataGridView2.RowCount - 2 Then
                     ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmEditTemplates_lastelement", MsgBoxStyle.Exclamation, "3DMacro")
                 Else
                     ' An in-use frame section may still be deleted once the user confirms. Its
@@ -347,10 +347,10 @@ Partial Public Class frmEditTemplates
 
             For index As Integer = iFrom To iTo
                 ' Reaching the placeholder row stops the loop. Copies already made for earlier
-                ' rows are kept, and ShowFormats is not called for them.
+                ' rows are kept, and ShowFormats is called for them.
                 If index = DataGridView2.RowCount - 1 Then
                     ThemeManagementUI.ShowMessage.CustomBoxMsgs("frmEditTemplates_nocopy", MsgBoxStyle.Exclamation,"3DMacro")
-                    Exit Sub
+                    Exit For
                 End If
 
                 Dim NewName As String = GetUniqueName(Formats(index).Name & "_" & Language.GetFromDictionary("frmEditTemplates", "frmEditTemplates_Msg059"))
@@ -568,9 +568,10 @@ Partial Public Class frmEditTemplates
 #End Region
 
     ''' <summary>
-    ''' Clicking the box marks the form modified. This throws if no template is current.
+    ''' Clicking the box marks the form modified. Nothing happens if no template is current.
     ''' </summary>
     Private Sub ToolStripTextBox3_Click(sender As Object, e As EventArgs) Handles ToolStripTextBox3.Click
+        If CurrentFormat Is Nothing Then Exit Sub
         Modified = True
         CurrentFormat.Text1 = ToolStripTextBox3.Text
     End Sub
