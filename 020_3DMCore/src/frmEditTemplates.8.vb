@@ -125,6 +125,7 @@ Partial Public Class frmEditTemplates
                                                     If Not TypeOf s0.Shape Is SectionShapeRectangularSolid Then s0.SetShape(New SectionShapeRectangularSolid)
                                                     If s0.StirrupSets Is Nothing Then s0.StirrupSets = New SectionShapeStirrupSetCollection
                                                     s0.Composite = True
+                                                    b = CSng(s0.Dimensions(0)) : h = CSng(s0.Dimensions(1)) : c = CSng(s0.Dimensions(2))
                                                 Case "Mat"
                                                     If s0 IsNot Nothing Then
                                                         Dim mateRein As SectionMaterial = model.Elements.ConcreteMaterials.FindByName(f)
@@ -288,6 +289,7 @@ Partial Public Class frmEditTemplates
                                                 Case "Confinamento"
                                                     ' Each code sets only its own flag. Flags set
                                                     ' earlier are not cleared.
+                                                    If s0 IsNot Nothing Then
                                                     Select Case f
                                                         Case "N"
                                                             s0.Material.Confined = SectionMaterial.ConfinedType.None
@@ -298,9 +300,10 @@ Partial Public Class frmEditTemplates
                                                         Case "C"
                                                             s0.CBX16IsChecked = True
                                                     End Select
+                                                    End If
 
                                                 Case "Commento"
-                                                    s0.Text1 = f
+                                                    If s0 IsNot Nothing Then s0.Text1 = f
                                             End Select
 
                                         End If
@@ -309,6 +312,7 @@ Partial Public Class frmEditTemplates
                                     ' Derived geometry is rebuilt once per row, after every column
                                     ' has been applied, so it reflects the final dimensions and
                                     ' rebars.
+                                    If s0 IsNot Nothing Then
                                     s0.UpdateRegions()
                                     s0.UpdateVertices()
                                     s0.UpdateDimensionLines()
@@ -317,6 +321,7 @@ Partial Public Class frmEditTemplates
                                     ' The template is created or updated only after the section is
                                     ' complete, using the frame type read from this row.
                                     AddFrameTemplate(s0, ft)
+                                    End If
                                 End If
                                 line = sr.ReadLine
                             End While
