@@ -169,6 +169,7 @@ Partial Public Class frmElementResponse
         update_mousemode_controls()
         ResetDiagramScale()
         UpdateDiagramToolbar()
+        SwitchToDiag()
     End Sub
 
     Private Sub DeformazioneInterfacceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeformazioneInterfacceToolStripMenuItem.Click
