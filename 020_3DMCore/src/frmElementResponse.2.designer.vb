@@ -1809,7 +1809,7 @@ Partial Class frmElementResponse
         Me.NessunoToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.NessunoToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.White
         Me.NessunoToolStripMenuItem.Name = "NessunoToolStripMenuItem"
-        Me.NessunoToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
+        Me.NessunoToolStripMenuItem.ShortcutKeys = System.Windows.Forms.Keys.None
         Me.NessunoToolStripMenuItem.Size = New System.Drawing.Size(311, 30)
         Me.NessunoToolStripMenuItem.Text = "Nessuno"
         '
