@@ -168,7 +168,7 @@ Partial Public Class frmElementResponse
         OverallMaximum = 0
         OverallMinimum = 0
         Dim isfirst As Boolean = True
-        Dim maximum As Integer
+        Dim maximum As Double
         For Each d As Diagram In Diagrams
 
             ' Every diagram's ERParent must be an ERFrameLine here; any other parent makes CType
@@ -195,7 +195,7 @@ Partial Public Class frmElementResponse
         OverallMaximum = 0
         OverallMinimum = 0
         Dim isfirst As Boolean = True
-        Dim maximum As Integer
+        Dim maximum As Double
         For Each d As Diagram In Diagrams
 
             maximum = CType(d.ERParent, ERPanelRegion).PanelHistory.GetOverallMaximum(diatype)
