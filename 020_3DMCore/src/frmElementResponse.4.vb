@@ -34,6 +34,7 @@ Partial Public Class frmElementResponse
         _3DOutFile.GetInterfaceSpringsStatus(An.ForceAnalysis, Nothing, Model.SpringType.Transv0, 0, Nothing, 0, Wall)
         If An.DisplacementAnalysis IsNot Nothing Then
             _3DOutFile.GetInterfaceSpringsResponse(An.DisplacementAnalysis, Nothing, Model.SpringType.Transv0, 0, Nothing, False, 0, Wall)
+            _3DOutFile.GetInterfaceSpringsResponse(An.DisplacementAnalysis, Nothing, Model.SpringType.TransvOut0, 0, Nothing, False, 0, Wall)
             _3DOutFile.GetInterfaceSpringsStatus(An.DisplacementAnalysis, Nothing, Model.SpringType.Transv0, 0, Nothing, An.ForceAnalysis.nStep, Wall)
         End If
         _3DOutFile.GetInterfaceSpringsResponse(An.ForceAnalysis, Nothing, Model.SpringType.Transv1, 0, Nothing, True, TotalSteps, Wall)
@@ -41,6 +42,7 @@ Partial Public Class frmElementResponse
         _3DOutFile.GetInterfaceSpringsStatus(An.ForceAnalysis, Nothing, Model.SpringType.Transv1, 0, Nothing, 0, Wall)
         If An.DisplacementAnalysis IsNot Nothing Then
             _3DOutFile.GetInterfaceSpringsResponse(An.DisplacementAnalysis, Nothing, Model.SpringType.Transv1, 0, Nothing, False, 0, Wall)
+            _3DOutFile.GetInterfaceSpringsResponse(An.DisplacementAnalysis, Nothing, Model.SpringType.TransvOut1, 0, Nothing, False, 0, Wall)
             _3DOutFile.GetInterfaceSpringsStatus(An.DisplacementAnalysis, Nothing, Model.SpringType.Transv1, 0, Nothing, An.ForceAnalysis.nStep, Wall)
         End If
 
@@ -275,7 +277,7 @@ Partial Public Class frmElementResponse
         If An.DisplacementAnalysis IsNot Nothing Then
             TotalSteps = TotalSteps + An.DisplacementAnalysis.nStep
         End If
-        If CAnalysisBar1.CurrentStep > TotalSteps Then
+        If CAnalysisBar1.CurrentStep >= TotalSteps Then
             ' This moves the analysis bar back to the last step when it points past the
             ' combined force-plus-displacement timeline.
             SetCurrentStep(TotalSteps - 1)
