@@ -789,7 +789,7 @@ camp3:
 
             ' Failure is set by the concrete edge at epscu, which lies kappa * d from the
             ' neutral axis.
-            ChiU = epscu / (kappa * d)
+            ChiU = -epscu / (kappa * d)
             GoTo conclusioni
         Else
 campf:
@@ -801,7 +801,7 @@ campf:
             alfainf = TassoLavoro(kappa, u, gamma, epsyd, epssu, epscu, 5)
             alfa = TassoLavoro(kappa, u, gamma, epsyd, epssu, epscu, 4)
 
-            ChiU = epscu / (kappa * d)
+            ChiU = -epscu / (kappa * d)
         End If
 
 conclusioni:
