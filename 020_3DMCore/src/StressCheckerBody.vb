@@ -696,7 +696,7 @@ Public Class StressCheckerBodyCollection
             End If
         Next
 
-        m.marked = True
+        If m IsNot Nothing Then m.marked = True
 
         Return m
     End Function
