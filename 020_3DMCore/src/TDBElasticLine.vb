@@ -1105,7 +1105,7 @@ Public Class TDBElasticLine
         ' Wall offset lines are drawn only while a new open line is being drawn.
         If Me.Mode = ElasticLineMode.NewOpenLine Then
             'disegno segmenti
-            Adopt(Parent.ElasticLineOffsetPen, Me.Parent.ElasticLineNormalPenRW, False, -1)
+            Adopt(Parent.ElasticLineOffsetPen, Me.Parent.ElasticLineOffsetPenRW, False, -1)
             If OffsetPoints1.Count > 1 Then
                 ' Offset points are stored in pairs, one pair per segment.
                 For i As Integer = 0 To OffsetPoints1.Count - 1 Step 2
