@@ -2106,7 +2106,9 @@ Public NotInheritable Class ModelDrawer
         deltaPlumbing = section.GetDeltaPlumbing(Plumbing)
 
         snap1 = ModelDesigner.SnapFounded.Point.GetAsVector2F()
-        section.DrawSimple(gr, Pens.Gray, New SolidBrush(Color.FromArgb(60, Color.Gray)), snap1.x - deltaPlumbing.x, snap1.y - deltaPlumbing.y, 0, False, 1)
+        Using spriteBrush As New SolidBrush(Color.FromArgb(60, Color.Gray))
+            section.DrawSimple(gr, Pens.Gray, spriteBrush, snap1.x - deltaPlumbing.x, snap1.y - deltaPlumbing.y, 0, False, 1)
+        End Using
     End Sub
 
     ''' <summary>
