@@ -562,7 +562,7 @@ Public Class TDBMeshRegion
                     If TextSize.Width / Parent.PictureBox.View.ScaleFactor <= Width And TextSize.Height / Parent.PictureBox.View.ScaleFactor < Height Then
                         ' The transform is saved and restored so the text scaling and flip do not
                         ' leak into later drawing.
-                        Dim prev As System.Drawing.Drawing2D.Matrix = gr.Transform.Clone
+                        Dim prev As System.Drawing.Drawing2D.Matrix = gr.Transform
                         UpdateGCentre()
                         gr.TranslateTransform(GCentre.x, GCentre.y)
                         ' Prepending the inverse scale with a negative y keeps the text upright
@@ -571,6 +571,7 @@ Public Class TDBMeshRegion
                         Adopt(CType(ParentWall.IDBrush, Brush))
                         gr.DrawString(myStr, MyFont, Brush, 0, 0, BaseLyr.BaseMain.sfCenter)
                         gr.Transform = prev
+                        prev.Dispose()
                         Exit For
                     End If
                 Next

@@ -616,7 +616,7 @@ Public Class TDBPlanLine
                 End If
                 gr.FillEllipse(Brush, CSng(0.5 * (p0.x + p1.x) - size), CSng(0.5 * (p0.y + p1.y) - size), 2 * size, 2 * size)
 
-                Dim m As Drawing.Drawing2D.Matrix = gr.Transform.Clone
+                Dim m As Drawing.Drawing2D.Matrix = gr.Transform
 
                 ' Prepending a 1/ScaleFactor, -1/ScaleFactor scale makes the text upright in
                 ' screen units over the y-flipped world transform. Positions are therefore
@@ -627,6 +627,7 @@ Public Class TDBPlanLine
                 gr.DrawString(s, ParentPlan.IDFont, Brush, Parent.PictureBox.View.ScaleFactor * 0.5 * (p0.x + p1.x), -Parent.PictureBox.View.ScaleFactor * 0.5 * (p0.y + p1.y), sfCenter)
                 ' Restores the saved transform so later drawing is back in world units.
                 gr.Transform = m
+                m.Dispose()
 
             End If
             Exit Sub
@@ -1087,7 +1088,7 @@ Public Class TDBPlanLine
                         End If
                     End If
 
-                    Dim m As Drawing.Drawing2D.Matrix = gr.Transform.Clone
+                    Dim m As Drawing.Drawing2D.Matrix = gr.Transform
                     ' draw the id of the plan line with an inverted graphic (to have normalized text when drawn on screen)
                     gr.ScaleTransform(1 / Parent.PictureBox.View.ScaleFactor, -1 / Parent.PictureBox.View.ScaleFactor, Drawing.Drawing2D.MatrixOrder.Prepend)
 
@@ -1136,6 +1137,7 @@ Public Class TDBPlanLine
                     'draw the string text over
                     gr.DrawString(s, f, Brushes.Black, Parent.PictureBox.View.ScaleFactor * 0.5 * (0.5 * (OffsetPoint0a.x + OffsetPoint0b.x) + 0.5 * (OffsetPoint1a.x + OffsetPoint1b.x)), -Parent.PictureBox.View.ScaleFactor * 0.5 * (0.5 * (OffsetPoint0a.y + OffsetPoint0b.y) + 0.5 * (OffsetPoint1a.y + OffsetPoint1b.y)), sfCenter)
                     gr.Transform = m
+                    m.Dispose()
 
                 End If
             End If
