@@ -148,7 +148,7 @@ Public Class PlanControlKC
                         Trace.OutOfPlaneCheckEnum.CheckedBothNotSatisfiedRight
                         TextBkColor = System.Drawing.Color.FromArgb(100, Color.Pink)
                         pl.Adopt(Brushes.Pink)
-                    Case Trace.OutOfPlaneCheckEnum.CheckedBothSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft
+                    Case Trace.OutOfPlaneCheckEnum.CheckedBothSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft, Trace.OutOfPlaneCheckEnum.CheckedRightSatisfiedRight
                         TextBkColor = System.Drawing.Color.FromArgb(100, Color.LightGreen)
                         pl.Adopt(Brushes.LightGreen)
                     ' Any other state leaves the brush and the caller's TextBkColor unchanged.
@@ -236,7 +236,7 @@ Public Class PlanControlKC
                         Trace.OutOfPlaneCheckEnum.CheckedBothNotSatisfiedRight
                         TextBkColor = System.Drawing.Color.Red
                         pl.Adopt(Brushes.Red)
-                    Case Trace.OutOfPlaneCheckEnum.CheckedBothSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft
+                    Case Trace.OutOfPlaneCheckEnum.CheckedBothSatisfiedBoth, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft, Trace.OutOfPlaneCheckEnum.CheckedRightSatisfiedRight
                         TextBkColor = System.Drawing.Color.Green
                         pl.Adopt(Brushes.Green)
                     Case Else

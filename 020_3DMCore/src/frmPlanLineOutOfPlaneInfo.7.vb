@@ -670,7 +670,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                     End If
                 Else
                     If StateRight(j) = BaseLyr.CheckOkEnum.OK Then
-                        pls.SetOutOfPlaneCheck(j, Trace.OutOfPlaneCheckEnum.CheckedLeftSatisfiedLeft)
+                        pls.SetOutOfPlaneCheck(j, Trace.OutOfPlaneCheckEnum.CheckedRightSatisfiedRight)
                     ElseIf StateRight(j) = BaseLyr.CheckOkEnum.NotOK Then
                         pls.SetOutOfPlaneCheck(j, Trace.OutOfPlaneCheckEnum.CheckedRightNotSatisfiedRight)
                         pl.Trace.SetOutOfPlaneArrowRight(j, pl)
