@@ -346,6 +346,7 @@ Public Class Vertex
         matBending = Source.matBending
         matSliding = Source.matSliding
         ExplicitMass = Source.ExplicitMass
+        Normal = New Vector3F(Source.Normal)
         ' SelfMass restarts at 0 while ExplicitMass is copied. SinA and CosA are recomputed from
         ' the nodes rather than copied.
         SelfMass = 0
@@ -703,7 +704,7 @@ Public Class Vertex
         If model.CurrentAn Is Nothing Then
             Return 0
         ElseIf i < 0 Then
-            Return 0.25 * (CurrentXDeformation(0) + CurrentXDeformation(1) + CurrentXDeformation(2) + CurrentXDeformation(3))
+            Return (CurrentXDeformation(0) + CurrentXDeformation(1) + CurrentXDeformation(2)) / 3
         ElseIf model.CurrentAn.AnType = 0 Then
             Return 0
         ElseIf model.CurrentAn.AnType = AnalysisType.Rgdl Then
@@ -743,7 +744,7 @@ Public Class Vertex
         If model.CurrentAn Is Nothing Then
             Return 0
         ElseIf i < 0 Then
-            Return 0.25 * (CurrentYDeformation(0) + CurrentYDeformation(1) + CurrentYDeformation(2) + CurrentYDeformation(3))
+            Return (CurrentYDeformation(0) + CurrentYDeformation(1) + CurrentYDeformation(2)) / 3
         ElseIf model.CurrentAn.AnType = 0 Then
             Return 0
         ElseIf model.CurrentAn.AnType = AnalysisType.Rgdl Then
@@ -778,7 +779,7 @@ Public Class Vertex
         If model.CurrentAn Is Nothing Then
 
         ElseIf i < 0 Then
-            Return 0.25 * (CurrentZDeformation(0) + CurrentZDeformation(1) + CurrentZDeformation(2) + CurrentZDeformation(3))
+            Return (CurrentZDeformation(0) + CurrentZDeformation(1) + CurrentZDeformation(2)) / 3
         ElseIf model.CurrentAn.AnType = 0 Then
             Return 0
         ElseIf model.CurrentAn.AnType = AnalysisType.Rgdl Then
@@ -816,7 +817,7 @@ Public Class Vertex
     ''' </summary>
     Public Function CurrentXLocalDeformation(ByVal i As Integer) As Single
         If i < 0 Then
-            Return 0.25 * (CurrentXLocalDeformation(0) + CurrentXLocalDeformation(1) + CurrentXLocalDeformation(2) + CurrentXLocalDeformation(3))
+            Return (CurrentXLocalDeformation(0) + CurrentXLocalDeformation(1) + CurrentXLocalDeformation(2)) / 3
         ElseIf model.CurrentAn.AnType = 0 Then
             Return 0
         ElseIf model.CurrentAn.AnType = AnalysisType.Rgdl Then
@@ -843,7 +844,7 @@ Public Class Vertex
 
     Public Function CurrentYLocalDeformation(ByVal i As Integer) As Single
         If i < 0 Then
-            Return 0.25 * (CurrentYLocalDeformation(0) + CurrentYLocalDeformation(1) + CurrentYLocalDeformation(2) + CurrentYLocalDeformation(3))
+            Return (CurrentYLocalDeformation(0) + CurrentYLocalDeformation(1) + CurrentYLocalDeformation(2)) / 3
         ElseIf model.CurrentAn.AnType = 0 Then
             Return 0
         ElseIf model.CurrentAn.AnType = AnalysisType.Rgdl Then
@@ -871,7 +872,7 @@ Public Class Vertex
 
     Public Function CurrentZLocalDeformation(ByVal i As Integer) As Single
         If i < 0 Then
-            Return 0.25 * (CurrentZLocalDeformation(0) + CurrentZLocalDeformation(1) + CurrentZLocalDeformation(2) + CurrentZLocalDeformation(3))
+            Return (CurrentZLocalDeformation(0) + CurrentZLocalDeformation(1) + CurrentZLocalDeformation(2)) / 3
         ElseIf model.CurrentAn.AnType = 0 Then
             Return 0
         ElseIf model.CurrentAn.AnType = AnalysisType.Rgdl Then
@@ -926,6 +927,8 @@ Public Class Vertex
             Return SpringState.Unloaded
         ElseIf model.CurrentAn.An Is Nothing Then       'Analisi corrente non inizializzata
             Return SpringState.Unloaded
+        ElseIf model.Response Is Nothing Then
+            Return SpringState.Unloaded
         ElseIf model.Response.WallResponses Is Nothing Then
             Return SpringState.Unloaded
         ElseIf model.Response.WallResponses(Wall.ModelIndex) Is Nothing Then 'Possibile che non esista la risposta di quel muro perchè in GetRispostaMonotona((True) non viene mai richiesta
@@ -960,13 +963,13 @@ Public Class Vertex
     ''' </summary>
     Public Sub DisplacementsFromGdl(ByVal gdl() As Single, ByRef ux() As Single, ByRef uy() As Single, ByRef uz() As Single, ByRef uxloc() As Single, ByRef uyloc() As Single)
         'Spostamento lungo ux
-        ux(0) = gdl(0) + gdl(4) * (Node(0).z + G.z) + gdl(5) * (-Node(0).y + G.y)
+        ux(0) = gdl(0) + gdl(4) * (Node(0).z - G.z) + gdl(5) * (-Node(0).y + G.y)
         uy(0) = gdl(1) + gdl(3) * (-Node(0).z + G.z) + gdl(5) * (Node(0).x - G.x)
         uz(0) = gdl(2) + gdl(3) * (Node(0).y - G.y) + gdl(4) * (-Node(0).x + G.x)
-        ux(1) = gdl(0) + gdl(4) * (Node(1).z + G.z) + gdl(5) * (-Node(1).y + G.y)
+        ux(1) = gdl(0) + gdl(4) * (Node(1).z - G.z) + gdl(5) * (-Node(1).y + G.y)
         uy(1) = gdl(1) + gdl(3) * (-Node(1).z + G.z) + gdl(5) * (Node(1).x - G.x)
         uz(1) = gdl(2) + gdl(3) * (Node(1).y - G.y) + gdl(4) * (-Node(1).x + G.x)
-        ux(2) = gdl(0) + gdl(4) * (Node(2).z + G.z) + gdl(5) * (-Node(2).y + G.y)
+        ux(2) = gdl(0) + gdl(4) * (Node(2).z - G.z) + gdl(5) * (-Node(2).y + G.y)
         uy(2) = gdl(1) + gdl(3) * (-Node(2).z + G.z) + gdl(5) * (Node(2).x - G.x)
         uz(2) = gdl(2) + gdl(3) * (Node(2).y - G.y) + gdl(4) * (-Node(2).x + G.x)
     End Sub
@@ -1128,12 +1131,13 @@ Public Class Vertex
 
         'Sono i vettori che aggiungo se ho estensioni del vertex
         Dim DH0, DH1 As Single
-        Dim OverH0, OverH1 As Boolean
+        Dim OverH0, OverH1, OverLinkH1 As Boolean
 
         DH0 = 0.0
         OverH0 = False
         DH1 = 0.0
         OverH1 = False
+        OverLinkH1 = False
 
         Dim SpTickness As Single = 0
         Dim LinkH0 As Single = 0
@@ -1415,7 +1419,7 @@ Public Class Vertex
                             End If
                         End If
                         If i12 Then
-                            If Not OverH0 Then
+                            If Not OverLinkH1 Then
                                 fm = fra.GetReferenceWall
                                 If Not fra.GetSection Is Nothing Then
                                     Dim t0, t1 As TDBPoint
@@ -1433,7 +1437,7 @@ Public Class Vertex
                                         Dim t As TDBPoint = fra.Trace.GetVersor()
                                         LinkH1 = LinkH1 - dz * t.Point.PerpDot(v.Point)
                                     End If
-                                    OverH0 = True
+                                    OverLinkH1 = True
                                 End If
                             End If
                         End If
