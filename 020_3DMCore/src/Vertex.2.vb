@@ -454,7 +454,7 @@ Public Class drButton
         Dim mat As System.Drawing.Drawing2D.Matrix
         ' The transform is saved so the translate and flip below do not leak into later drawing on
         ' gr.
-        mat = gr.Transform.Clone
+        mat = gr.Transform
         ' The origin moves up by the zoomed image height because the negative Y scale next draws
         ' the image downward from there, keeping it upright on a y-up canvas.
         gr.TranslateTransform(Location.X, Location.Y + Image.Height / zf)
@@ -470,6 +470,7 @@ Public Class drButton
         Location.Width = Image.Width / zf
         Location.Height = Image.Height / zf
         gr.Transform = mat
+        mat.Dispose()
     End Sub
     ''' <summary>
     ''' This is the image width in pixels, not the zoomed size stored in Location.
