@@ -90,7 +90,7 @@ Public Class cEventsBar
         ' Dragging with the left button scrubs steps the same way a click does.
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim i As Integer = Int(e.X / (PictureBox1.ClientSize.Width) * nStepsView)
-            If i >= nSteps OrElse i = AnalysisBar.CurrentStep Then Exit Sub
+            If i < 0 OrElse i >= nSteps OrElse i = AnalysisBar.CurrentStep Then Exit Sub
             AnalysisBar.CurrentStep = i
             For Each bar As cEventsBar In AnalysisBar.bars
                 bar.Refresh()
