@@ -178,13 +178,13 @@ Public Class cGraphPushSet
 
     'Aggiunge la curva del sistema ridotto alla serie
     Public Sub AddReduced(ByVal Reduced As ReducedSystem, ByVal Weight As Single)
-        MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg009"), Reduced.Displ, Reduced.Vb, CType(2, cGraph.cGraphColor), 1, 1 / Weight, False, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg010"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, False)
+        MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg009"), Reduced.Displ, Reduced.Vb, CType(2, cGraph.cGraphColor), 1, 1 / If(Weight = 0, 1, Weight), False, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg010"), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, False)
         Me.Refresh()
     End Sub
 
     'Aggiunge la curva del sistema bilineare alla serie
     Public Sub AddBilinear(ByVal Bilinear As BilinearSystem, ByVal Weight As Single, ByVal descr As String, ByVal dashed As Boolean)
-        MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg011"), Bilinear.Displ, Bilinear.Vb, CType(0, cGraph.cGraphColor), 1, 1 / Weight, dashed, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg012") + descr, Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, False)
+        MyBase.Add(Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg011"), Bilinear.Displ, Bilinear.Vb, CType(0, cGraph.cGraphColor), 1, 1 / If(Weight = 0, 1, Weight), dashed, Language.GetFromDictionary("cGraphPushSet", "cGraphPushSet_Msg012") + descr, Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, False)
         Me.Refresh()
     End Sub
 
