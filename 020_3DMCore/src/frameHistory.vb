@@ -548,9 +548,9 @@ Public Class FrameHistory
                     End If
 
                     'forza di taglio interne
-                    For j As Integer = 2 To Me.Frame.nSegment
+                    For j As Integer = 1 To Me.Frame.nSegment
                         If SafeSet(ForceZShearing(j), nStep) Then
-                            ForceZShearing(j).Data(nStep) = ForceZShearing(j - 1).Data(0) - (f1 - f2) / Me.Frame.nSegment
+                            ForceZShearing(j).Data(nStep) = ForceZShearing(j - 1).Data(nStep) - (f1 - f2) / Me.Frame.nSegment
                         Else
                             Return False
                         End If
@@ -1125,7 +1125,7 @@ Public Class FrameHistory
             Dim res As NumericList = New NumericList(2 * Me.Frame.nSegment, False)
             If datatype = DataType.Abscissa Then
                 res.Add(0.0)
-                For j As Integer = 0 To Me.Frame.nSegment - 1
+                For j As Integer = 0 To Me.Frame.nSegment - 2
                     res.Add(Me.Frame.SegEnd(j))
                     res.Add(Me.Frame.SegEnd(j))
                 Next
@@ -1304,7 +1304,7 @@ Public Class FrameHistory
         If datatype = DataType.Abscissa Then
             res.Data(0) = 0
             For j As Integer = 0 To Me.Frame.nSegment - 1
-                res.Data(j + 1) = Me.Frame.SegEnd(j) - Me.Frame.SegLen(j) / Me.Frame.Len / 2
+                res.Data(j + 1) = Me.Frame.SegEnd(j)
             Next
             res.Data(Me.Frame.nSegment) = 1.0
 
