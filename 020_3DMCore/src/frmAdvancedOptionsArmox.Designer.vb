@@ -182,7 +182,7 @@ Partial Class frmAdvancedOptionsArmox
         'NumericUpDown6
         '
         Me.NumericUpDown6.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown6.DecimalPlaces = 1
+        Me.NumericUpDown6.DecimalPlaces = 2
         Me.NumericUpDown6.Increment = New Decimal(New Integer() {1, 0, 0, 131072})
         Me.NumericUpDown6.Location = New System.Drawing.Point(304, 169)
         Me.NumericUpDown6.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
@@ -196,7 +196,7 @@ Partial Class frmAdvancedOptionsArmox
         'NumericUpDown5
         '
         Me.NumericUpDown5.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown5.DecimalPlaces = 1
+        Me.NumericUpDown5.DecimalPlaces = 2
         Me.NumericUpDown5.Increment = New Decimal(New Integer() {1, 0, 0, 131072})
         Me.NumericUpDown5.Location = New System.Drawing.Point(304, 143)
         Me.NumericUpDown5.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
