@@ -126,6 +126,7 @@ Partial Public Class frmAUPushoverSet
         Dim f2 As New frmAnalysisOptions
         f2.Prepare(aus, auss)
         f2.ShowDialog(Me)
+        f2.Dispose()
         UpdateControl()
     End Sub
 

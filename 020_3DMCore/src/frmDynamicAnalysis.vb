@@ -184,6 +184,7 @@ Public Class frmDynamicAnalysis
         Dim f As New frmAnalysisOptions
         f.Prepare(d)
         f.ShowDialog(Me)
+        f.Dispose()
     End Sub
 
     ''' <summary>

@@ -197,6 +197,7 @@ Partial Public Class frmRun
         End If
         frm.Prepare(CType(ListBox1.SelectedItem, AUStatic), Nothing)
         frm.ShowDialog(Me)
+        frm.Dispose()
     End Sub
 
     Private Sub PictureBox1_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox1.Paint
