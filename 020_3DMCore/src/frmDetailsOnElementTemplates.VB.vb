@@ -265,7 +265,10 @@ Partial Public Class frmDetailsOnElementTemplates
                 End If
             Else
                 ShowMessage.CustomBoxMsgs("frmEditTemplates_nomulticopy", MsgBoxStyle.Exclamation, "3DMacro")
+                Return
             End If
+        Else
+            Return
         End If
 
         ftm.ShowFormats(CType(CurrentFormat, FrameTemplate).SectionNode.Copy)
