@@ -37,4 +37,36 @@ Public Class FloorCornerTests
         End Using
     End Sub
 
+    ' The same 400 x 300 rectangle drawn as a vault on a plan: edge 0 carries the half beside it,
+    ' 400 x 150.
+    <Fact>
+    Public Sub SingleAreaOfARectangleVaultEdgeIsTheHalfBesideIt()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim plan As New TDBPlan(m, New ExPictureBox, Nothing, 0, f, New ToolStripButton, New ToolStripButton, New ToolStripButton, Nothing)
+            Dim v As New TDBVault(plan, "v")
+            v.AddPoint(0, 0) : v.AddPoint(400, 0) : v.AddPoint(400, 300) : v.AddPoint(0, 300)
+            v.CreateEdges()
+            Assert.Equal(60000.0, v.EdgeSingleArea(0), 0)
+        End Using
+    End Sub
+
+    ' A 400 x 200 floor on a plan: in a one-way texture, edge 0 carries the half of the floor
+    ' beside it, 400 x 100.
+    <Fact>
+    Public Sub SingleAreaOfAPlanFloorEdgeIsTheHalfBesideIt()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim fl As New TDBFloor(New TDBPlan(m, Nothing, New TDBFloorLevel(m, 300), 0, Nothing, Nothing, Nothing, Nothing, Nothing), "")
+            fl.AddPoint(0, 0)
+            fl.AddPoint(400, 0)
+            fl.AddPoint(400, 200)
+            fl.AddPoint(0, 200)
+            fl.CreateEdges()
+            Assert.Equal(40000.0, fl.EdgeSingleArea(0), 0)
+        End Using
+    End Sub
+
 End Class

@@ -48,4 +48,25 @@ Public Class FrameSegmentTests
         End Using
     End Sub
 
+    ' With interaction the shear diagram holds a start and an end value for each of the 3
+    ' segments, and each value gets its own abscissa: 0 and 0.25 for the first segment, 0.25 and
+    ' 0.75 for the second, 0.75 and 1 for the third.
+    <Fact>
+    Public Sub ShearDiagramHasOneAbscissaPerValue()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            Dim fr As Frame = NewBeam(m)
+            Dim frm As New frmElementResponse
+            frm.CurrentAnalysis = CType(m.Elements.AUStatics(0), AUStatic)
+            Dim h As New FrameHistory(frm, 1, fr, frm.CurrentAnalysis.ForceAnalysis)
+            Dim x = h.GetForceYShearingAtStep(0, FrameHistory.DataType.Abscissa)
+            Dim v = h.GetForceYShearingAtStep(0, FrameHistory.DataType.Data)
+            Assert.Equal(6, v.NumOfData)
+            Assert.Equal(v.NumOfData, x.NumOfData)
+            Assert.Equal(0.25F, x.Data(2), 4)
+            Assert.Equal(0.75F, x.Data(3), 4)
+            Assert.Equal(1.0F, x.Data(5), 4)
+        End Using
+    End Sub
+
 End Class

@@ -40,4 +40,42 @@ Public Class SectionShapeTests
         End Using
     End Sub
 
+    ' A 30 x 50 section with covers 3, as the section editor builds it, with only the top row
+    ' reinforced: ten 16 bars, 20.1 cm². With fc 20, fy 450, E 200000, epsc0 0.002, epscu 0.0035
+    ' and epsu 0.01, omega = 20.1 / (30·47) · 450 / 20 = 0.321 puts the ultimate state in field 3,
+    ' where the concrete edge at epscu sets the curvature: xi = 0.321 / 0.81 = 0.396 and
+    ' ChiU = 0.0035 / (0.396 · 47) = 1.88e-4, positive like the curvatures of fields 1 and 2, in
+    ' the plain rectangle as in the fibre one.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub HeavilyReinforcedSectionHasPositiveUltimateCurvature(fibre As Boolean)
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim s As New Section("R1", m)
+            s.Composite = True
+            If fibre Then s.SetShape(New SectionShapeRectangularSolidFiber()) Else s.SetShape(New SectionShapeRectangularSolid())
+            Dim c As New ConcreteMaterial("C", m)
+            c.fc = 20
+            c.epsc0 = 0.002
+            c.epscu = 0.0035
+            Dim st As New SteelMaterial("S", m)
+            st.fy = 450
+            st.E = 200000
+            st.epsu = 0.01
+            s.Material = c
+            s.MaterialReinforcement = st
+            For Each r As SectionShapeRebarSet In s.RebarSets
+                r.nGroups = 0
+            Next
+            s.RebarSets(1).nGroups = 1
+            s.RebarSets(1).Number = {10}
+            s.RebarSets(1).Diameter = {16}
+            Dim mpos, mneg, chiUPos, chiUNeg As Single
+            s.Shape.ClosedFormM(s, 0, 0, False, mpos, mneg, chiUPos, chiUNeg, 0)
+            Assert.InRange(chiUPos, 0.000183F, 0.000193F)
+        End Using
+    End Sub
+
 End Class
