@@ -381,11 +381,7 @@ Nxt:
             ' If formatting fails, the error is logged and the old text stays, while Value is
             ' already updated.
             Try
-                If Me.nSignificative > 0 Then
-                    ToolStripTextBox1.Text = UtilBase.FormatStd(v1, Me.nSignificative, False, False)
-                Else
-                    ToolStripTextBox1.Text = UtilBase.FormatDecimal(v1, -Me.nSignificative, False)
-                End If
+                ToolStripTextBox1.Text = FormatByDigits(v1)
             Catch ex As Exception
                 Logger.Log(ex, "")
             End Try
@@ -411,11 +407,7 @@ Nxt:
         Value1 = v1
         Value2 = v2
         UpdateValueTip()
-        If Me.nSignificative > 0 Then
-            ToolStripTextBox1.Text = UtilBase.FormatStd(v1, Me.nSignificative, False, False) + Separator + UtilBase.FormatStd(v2, Me.nSignificative, False, False)
-        Else
-            ToolStripTextBox1.Text = UtilBase.FormatDecimal(v1, -Me.nSignificative, False) + Separator + UtilBase.FormatDecimal(v2, -Me.nSignificative, False)
-        End If
+        ToolStripTextBox1.Text = FormatByDigits(v1) + Separator + FormatByDigits(v2)
     End Sub
 
     ''' <summary>
