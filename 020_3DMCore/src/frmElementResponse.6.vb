@@ -291,12 +291,14 @@ Partial Public Class frmElementResponse
                     U = MPot * (10 ^ MCof)
                     UOut = U * ScaleCosto
                     ' The bar is capped at the client height and at a tenth of the client width;
-                    ' the label still shows U.
+                    ' when capped, U is recomputed so the label matches the drawn length.
                     If UOut > PictureBox1.ClientSize.Height Then
                         UOut = PictureBox1.ClientSize.Height
+                        U = UOut / ScaleCosto
                     End If
                     If UOut > PictureBox1.ClientSize.Width / 10 Then
                         UOut = PictureBox1.ClientSize.Width / 10
+                        U = UOut / ScaleCosto
                     End If
 
                     ' The scale bar is drawn in raw pixels, measured from the bottom-left corner,
@@ -311,6 +313,9 @@ Partial Public Class frmElementResponse
                     e.Graphics.DrawString("0", FontScala, Drawing.Brushes.Black, 50, PictureBox1.ClientSize.Height - 75, BaseMain.sfCenterDown)
                     VLabel = Wall.model.CurrentUnits.ConvertFromBase(U, DimensionUnits)
                     e.Graphics.DrawString(UtilBase.FormatStd(VLabel) + " " + UnitsString, FontScala, Drawing.Brushes.Black, 50 + UOut, PictureBox1.ClientSize.Height - 75, BaseMain.sfLeftDown)
+                    PenScala.Dispose()
+                    PenBarre.Dispose()
+                    FontScala.Dispose()
 
                     e.Graphics.Transform = GraphicsTransform0
                     ScalebarSet = True
@@ -362,7 +367,7 @@ Partial Public Class frmElementResponse
     End Sub
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
-        MyBase.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>
