@@ -165,13 +165,18 @@ Partial Public Class frmElementResponse
     Private Sub LoadWallResponseHistories()
         CurrentAnalysis = ComboBox1.SelectedItem
         ' Aborting the running load raises ThreadAbortException inside load_wrh, whose handler
-        ' closes open files, hides the progress bar and clears LoadingInProgress before the new
-        ' thread starts over.
-        If Me.LoadingInProgress Then Me.LoadingThread.Abort()
+        ' closes open files; the new thread starts only after the old one has ended.
+        Dim oldThread As System.Threading.Thread = Me.LoadingThread
+        Dim wasLoading As Boolean = Me.LoadingInProgress
 
         ' The load runs off the UI thread; every control change it makes goes through the
         ' InvokeRequired wrappers below.
         LoadingThread = New System.Threading.Thread(AddressOf load_wrh)
+        If wasLoading AndAlso oldThread IsNot Nothing Then
+            oldThread.Abort()
+            oldThread.Join()
+        End If
+        LoadingInProgress = True
         Me.LoadingThread.Priority = ThreadPriority.Highest
         Me.LoadingThread.Start()
     End Sub
@@ -375,8 +380,10 @@ Partial Public Class frmElementResponse
             LoadingInProgress = False
         Catch ex As Threading.ThreadAbortException
             FileClose()
-            HideProgressBar()
-            LoadingInProgress = False
+            If System.Threading.Thread.CurrentThread Is Me.LoadingThread Then
+                HideProgressBar()
+                LoadingInProgress = False
+            End If
         End Try
 
     End Sub
@@ -487,6 +494,7 @@ Partial Public Class frmElementResponse
 
                 ' The spring graph takes its Y range from the Coulomb graph so both panes use the
                 ' same force scale.
+                Me.CGraphSpring.Add("", l1, l2, cGraph.cGraphColor.kBlue)
                 Me.CGraphSpring.SetYAxisLimits(ymincurve, ymaxcurve)
 
                 ' The marker is drawn only when the current step lies within the loaded data.
@@ -554,9 +562,11 @@ Partial Public Class frmElementResponse
                             l2.Multiply(Me.Wall.model.CurrentUnits.ConvertFromBase(1, Me.DimensionForcePerArea) / a)
                             Me.CGraphSpring.SetYAxisLabel("σ [" & DimensionForcePerArea.UnitText(Me.Wall.model.CurrentUnits) & "]")
                         Else
+                            l2.Multiply(Me.Wall.model.CurrentUnits.ConvertFromBase(1, Me.DimensionForce))
                             Me.CGraphSpring.SetYAxisLabel("F [" & DimensionForce.UnitText(Me.Wall.model.CurrentUnits) & "]")
                         End If
                     ElseIf TypeOf CurrentSpring.Spring.Owner Is Panel Then
+                        l2.Multiply(Me.Wall.model.CurrentUnits.ConvertFromBase(1, Me.DimensionForce))
                         Me.CGraphSpring.SetYAxisLabel("F [" & DimensionForce.UnitText(Me.Wall.model.CurrentUnits) & "]")
                     End If
 
