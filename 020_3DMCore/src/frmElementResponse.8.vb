@@ -172,9 +172,9 @@ Partial Public Class frmElementResponse
                 Dim _P As ERPanelRegion = _E
                 If _P.Springs IsNot Nothing Then
                     For Each SR As SpringReference In _P.Springs
-                        ' If a spring's history is shorter than the current step, the step is
-                        ' reset to 0 for the reads that follow.
-                        If SR.Response.Strength.NumOfData < CAnalysisBar1.CurrentStep Then CAnalysisBar1.CurrentStep = 0
+                        ' A spring whose history does not reach the current step is left out of
+                        ' the sums.
+                        If SR.Response.Strength.NumOfData <= CAnalysisBar1.CurrentStep Then Continue For
                         Select Case SR.SpringType
                             Case SpringReference.SpringTypeEnum.PanelInterfaceUpper
                                 If Not CType(SR.Spring.Owner, _Interface).ElementResponseMark Then
@@ -193,7 +193,7 @@ Partial Public Class frmElementResponse
                 Dim _P As ERBodyRegion = _E
                 If _P.Springs IsNot Nothing Then
                     For Each SR As SpringReference In _P.Springs
-                        If SR.Response.Strength.NumOfData < CAnalysisBar1.CurrentStep Then CAnalysisBar1.CurrentStep = 0
+                        If SR.Response.Strength.NumOfData <= CAnalysisBar1.CurrentStep Then Continue For
                         Select Case SR.SpringType
                             Case SpringReference.SpringTypeEnum.PanelInterfaceUpper
                                 If Not CType(SR.Spring.Owner, _Interface).ElementResponseMark Then
@@ -373,8 +373,14 @@ Partial Public Class frmElementResponse
                 ' Setting Visible and UserControl hands Excel over to the user.
                 xlApp.Visible = True
                 xlApp.UserControl = True
+            Else
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
             End If
-        Catch
+        Catch ex As Exception
+            ShowMsg(ex.Message, 0, "3DMacro")
+            xlApp.DisplayAlerts = False
+            xlApp.Quit()
         End Try
 
     End Sub
