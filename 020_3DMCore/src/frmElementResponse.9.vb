@@ -169,6 +169,7 @@ Partial Public Class frmElementResponse
             Dim sec As Section = CType(CurrentElement, Frame).GetSection()
             frm.Prepare(sec, CurrentHinge, 0, 0, Nothing, Nothing)
             frm.ShowDialog(Me)
+            frm.Dispose()
         Else
             ShowMessage.CustomBoxMsgs("frmElementResponse_needextramodulus", MsgBoxStyle.Exclamation, "3DMacro")
         End If
