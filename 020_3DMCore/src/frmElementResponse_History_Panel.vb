@@ -183,7 +183,13 @@ Partial Public Class frmElementResponse
                     myExcel.Visible = True
                     myExcel.UserControl = True
                 End If
-            Catch
+            Catch ex As Exception
+                ShowMessage.ShowMsg(ex.Message)
+            Finally
+                If Not myExcel.Visible Then
+                    myBook.Close(False)
+                    myExcel.Quit()
+                End If
             End Try
 
         End If
@@ -360,7 +366,13 @@ Partial Public Class frmElementResponse
                 myExcel.Visible = True
                 myExcel.UserControl = True
             End If
-        Catch
+        Catch ex As Exception
+            ShowMessage.ShowMsg(ex.Message)
+        Finally
+            If Not myExcel.Visible Then
+                myBook.Close(False)
+                myExcel.Quit()
+            End If
         End Try
     End Sub
 
