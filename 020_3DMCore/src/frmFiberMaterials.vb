@@ -259,7 +259,7 @@ Public Class frmFiberMaterials
     ''' same state.
     ''' </summary>
     Private Sub RadioButton3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged, RadioButton4.CheckedChanged
-        If ParentFormEditTemplates IsNot Nothing Then ParentFormEditTemplates.Modified = True
+        If Not Suspend AndAlso ParentFormEditTemplates IsNot Nothing Then ParentFormEditTemplates.Modified = True
         If CurrentFormat Is Nothing Then Exit Sub
 
         FromSetReadOnly = True
