@@ -72,13 +72,13 @@ Public Class frmGridLine3DOffset
         End If
         Select Case gl.Direction
             Case GridLine3D.DirectionEnum.Horizontal
-                GroupBox3.Text = GroupBox3.Text & " Orizzontale"
+                GroupBox3.Text = Language.GetFromDictionary("frmGuideLineOffset", "GroupBox3", "Text", "Controls") & " Orizzontale"
                 Label2.Text = "Z = " & gl.p0.Z.ToString & " cm"
                 Label1.Text = "ang = " & gl.ang.ToString & "°"
                 Label3.Text = "Dz"
                 Label5.Text = "Dxy"
             Case GridLine3D.DirectionEnum.Vertical
-                GroupBox3.Text = GroupBox3.Text & " Verticale"
+                GroupBox3.Text = Language.GetFromDictionary("frmGuideLineOffset", "GroupBox3", "Text", "Controls") & " Verticale"
                 Label2.Text = "X = " & gl.p0.X.ToString & " cm"
                 Label1.Text = "Y = " & gl.p0.Y.ToString & " cm"
                 Label3.Text = "Dx"
