@@ -60,15 +60,15 @@ Public Class frmInputOpenings
         ' RowCount includes the empty new-entry row. Its Nothing values convert to 0, and the size
         ' check skips it.
         For i = 0 To rows - 1
-            b = DataGridView1.Item(2, i).Value
-            h = DataGridView1.Item(3, i).Value
+            b = Val(CStr(DataGridView1.Item(2, i).Value))
+            h = Val(CStr(DataGridView1.Item(3, i).Value))
             If ReverseMode Then
                 ' This is the inverse of the reverse conversion in ShowOpenings.
-                x = Wall.Wall.WBLen - DataGridView1.Item(0, i).Value - b
+                x = Wall.Wall.WBLen - Val(CStr(DataGridView1.Item(0, i).Value)) - b
             Else
-                x = DataGridView1.Item(0, i).Value
+                x = Val(CStr(DataGridView1.Item(0, i).Value))
             End If
-            y = DataGridView1.Item(1, i).Value
+            y = Val(CStr(DataGridView1.Item(1, i).Value))
             If b > 0 And h > 0 Then
                 vf.Clear()
                 Wall.AddGeometricRegion("temp", Nothing, vf, Nothing, False, False)
