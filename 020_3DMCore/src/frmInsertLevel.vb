@@ -51,8 +51,8 @@ Public Class frmInsertLevel
             NextLevel = theModel.Levels.TDBFloorLevelCollection(0)
             [next] = NextLevel.Level
             ' Below the first level the range runs from BaseLevel to the first level and uses
-            ' Interval validation. The branch for a level above uses OpenInterval.
-            UnitsControl4.PrepareLen(theModel, UnitsControl.ValidationType.Interval, theModel.BaseLevel, [next])
+            ' OpenInterval validation, like the branch for a level above.
+            UnitsControl4.PrepareLen(theModel, UnitsControl.ValidationType.OpenInterval, theModel.BaseLevel, [next])
             prev = theModel.BaseLevel
             ' The default height is the midpoint of the range. For example, bounds 3.0 and 6.0
             ' give 4.5.
