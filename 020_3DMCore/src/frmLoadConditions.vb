@@ -178,6 +178,7 @@ Public Class frmLoadConditions
                 Next
             Else
                 For Each lcl As LoadCondition In currentModel.Elements.LoadConditions
+                    item = Nothing
                     Select Case lcl.ConditionType
                         Case LoadCondition.TypeCodeEnum.Gravity
                             item = ListView1.Items.Add(lcl.Name, 0)
@@ -276,6 +277,7 @@ Public Class frmLoadConditions
         Dim frm As New frmAddLoadCondition
         frm.Prepare(currentModel)
         frm.ShowDialog()
+        frm.Dispose()
         UpdateList(False)
     End Sub
 
@@ -389,27 +391,64 @@ Public Class frmLoadConditions
         ' is not added to the list.
         If currentModel.UserInfo.DispAddOn Then displ = New LoadCondition(currentModel, lang3dm.Language.GetFromDictionary("Model", "Model_Msg031"), LoadCondition.TypeCodeEnum.Displacement)
 
-        'analizzo pianerottoli
+        'analizzo pianerottoli, tratti rampa e carichi puntuali
+        Dim loadItems As New List(Of LoadItemBase)
         For Each pl As FLArea In currentModel.Elements.FloorLoadAreas
-            For Each item As FLAreaItem In pl.Items
-                Select Case item.Condition.ConditionType
-                    Case LoadCondition.TypeCodeEnum.Gravity
-                        item.Condition = g
-                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
-                        item.Condition = npNOTDEF
-                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
-                        item.Condition = npDEF
-                    Case LoadCondition.TypeCodeEnum.StructuralPermanent
-                        item.Condition = sp
-                    Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
-                        item.Condition = pvar
-                    Case LoadCondition.TypeCodeEnum.Displacement
-                        item.Condition = displ
-                End Select
-            Next
+            loadItems.AddRange(pl.Items.Cast(Of LoadItemBase))
+        Next
+        For Each rp As LoadSpan In currentModel.Elements.LoadSpans
+            loadItems.AddRange(rp.Items.Cast(Of LoadItemBase))
+        Next
+        For Each lp As LoadPoint In currentModel.Elements.LoadPoints
+            loadItems.AddRange(lp.Items.Cast(Of LoadItemBase))
+        Next
+        For Each item As LoadItemBase In loadItems
+            Select Case item.Condition.ConditionType
+                Case LoadCondition.TypeCodeEnum.Gravity
+                    item.Condition = g
+                Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
+                    item.Condition = npNOTDEF
+                Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
+                    item.Condition = npDEF
+                Case LoadCondition.TypeCodeEnum.StructuralPermanent
+                    item.Condition = sp
+                Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
+                    item.Condition = pvar
+                Case LoadCondition.TypeCodeEnum.Point
+                    item.Condition = puntuale
+                Case LoadCondition.TypeCodeEnum.WindPressure
+                    item.Condition = vento
+                Case LoadCondition.TypeCodeEnum.TerrainThrust
+                    item.Condition = spinta
+                Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
+                    item.Condition = displ
+            End Select
         Next
         'Analizza combinazioni SLU
         For Each aus As AUStatic In currentModel.Elements.AUStatics
+            If aus.LoadCombination Is Nothing Then Continue For
+            If aus.LoadCombination.MainCondition IsNot Nothing Then
+                Select Case aus.LoadCombination.MainCondition.ConditionType
+                    Case LoadCondition.TypeCodeEnum.Gravity
+                        aus.LoadCombination.MainCondition = g
+                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
+                        aus.LoadCombination.MainCondition = npNOTDEF
+                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
+                        aus.LoadCombination.MainCondition = npDEF
+                    Case LoadCondition.TypeCodeEnum.StructuralPermanent
+                        aus.LoadCombination.MainCondition = sp
+                    Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
+                        aus.LoadCombination.MainCondition = pvar
+                    Case LoadCondition.TypeCodeEnum.Point
+                        aus.LoadCombination.MainCondition = puntuale
+                    Case LoadCondition.TypeCodeEnum.WindPressure
+                        aus.LoadCombination.MainCondition = vento
+                    Case LoadCondition.TypeCodeEnum.TerrainThrust
+                        aus.LoadCombination.MainCondition = spinta
+                    Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
+                        aus.LoadCombination.MainCondition = displ
+                End Select
+            End If
             For Each item As LoadCombinationItem In aus.LoadCombination.Items
                 Select Case item.Condition.ConditionType
                     Case LoadCondition.TypeCodeEnum.Gravity
@@ -422,7 +461,13 @@ Public Class frmLoadConditions
                         item.Condition = sp
                     Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
                         item.Condition = pvar
-                    Case LoadCondition.TypeCodeEnum.Displacement
+                    Case LoadCondition.TypeCodeEnum.Point
+                        item.Condition = puntuale
+                    Case LoadCondition.TypeCodeEnum.WindPressure
+                        item.Condition = vento
+                    Case LoadCondition.TypeCodeEnum.TerrainThrust
+                        item.Condition = spinta
+                    Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
                         item.Condition = displ
                 End Select
             Next
