@@ -90,17 +90,19 @@ Public Class frmMasonryAdvanced
         RadioButton6.Checked = p.YieldingCriterion = MasonryMaterial.YieldingCriteria.TurnsekCacovic
         UnitsControl11.Assign(p.b, True, 6)
 
+        ' The decay values are assigned before the checkboxes, because checking a box copies the
+        ' shown values back into CurrentFormat.
+        UnitsControl5.Assign(p.a, True, 6)
+        UnitsControl6.Assign(p.gamma, True, 6)
+        UnitsControl7.Assign(p.alpha, True, 6)
         CheckBox1.Checked = p.KinematicDecay
         CheckBox2.Checked = p.CyclicDecay
         ' On a box that starts unchecked, setting Checked to False raises no CheckedChanged. The
         ' handler's enabling and its -1 write therefore do not run here, which is why Enabled is
         ' set explicitly.
         UnitsControl5.Enabled = CheckBox1.Checked
-        UnitsControl5.Assign(p.a, True, 6)
         UnitsControl6.Enabled = CheckBox2.Checked
-        UnitsControl6.Assign(p.gamma, True, 6)
         UnitsControl7.Enabled = CheckBox2.Checked
-        UnitsControl7.Assign(p.alpha, True, 6)
         ' SelectedIndex is the Unload value itself, so the three items built in InitDictionary
         ' must stay in enum order. Setting it raises ComboBox1_SelectedIndexChanged, which for a
         ' non-Takeda rule overwrites beta with the index before the Assign below reads p.beta.
@@ -353,7 +355,7 @@ Public Class frmMasonryAdvanced
 
         Else
             UnitsControl70.Enabled = True
-            UnitsControl61.Enabled = True
+            UnitsControl61.Enabled = CurrentFormat.YieldingCriterion <> MasonryMaterial.YieldingCriteria.TurnsekCacovic
             UnitsControl60.Enabled = True
             RadioButton4.Enabled = True
             RadioButton6.Enabled = True
@@ -522,7 +524,7 @@ Public Class frmMasonryAdvanced
     ''' </summary>
     Private Sub RadioButton4_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton4.CheckedChanged
         If RadioButton4.Checked = True Then
-            UnitsControl61.Enabled = True
+            UnitsControl61.Enabled = Not CurrentFormat.diag_linear
             UnitsControl11.Enabled = False
             CurrentFormat.YieldingCriterion = MasonryMaterial.YieldingCriteria.MohrCoulomb
             Label154.Text = Language.GetFromDictionary("frmMasonryAdvanced", "Label154", "Text", "Controls") & ", tau0"
@@ -532,7 +534,7 @@ Public Class frmMasonryAdvanced
     Private Sub RadioButton6_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton6.CheckedChanged
         If RadioButton6.Checked = True Then
             UnitsControl61.Enabled = False
-            UnitsControl11.Enabled = True
+            UnitsControl11.Enabled = Not CurrentFormat.diag_linear
             CurrentFormat.YieldingCriterion = MasonryMaterial.YieldingCriteria.TurnsekCacovic
             Label154.Text = Language.GetFromDictionary("frmMasonryAdvanced", "Label154", "Text", "Controls") & ", tau0"
         End If
@@ -591,20 +593,21 @@ Public Class frmMasonryAdvanced
     End Sub
 
     ''' <summary>
-    ''' Unchecking writes -1 into a. Checking again does not restore a from UnitsControl5; a changes
-    ''' only when that control's value changes.
+    ''' Unchecking writes -1 into a. Checking again restores a from UnitsControl5.
     ''' </summary>
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
         CurrentFormat.KinematicDecay = CheckBox1.Checked
         UnitsControl5.Enabled = CheckBox1.Checked
         If CheckBox1.Checked = False Then
             CurrentFormat.a = -1
+        Else
+            CurrentFormat.a = UnitsControl5.GetValue(0)
         End If
     End Sub
 
     ''' <summary>
-    ''' Unchecking writes -1 into both alpha and gamma. Checking again leaves them at -1 until their
-    ''' controls change.
+    ''' Unchecking writes -1 into both alpha and gamma. Checking again restores them from their
+    ''' controls.
     ''' </summary>
     Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         CurrentFormat.CyclicDecay = CheckBox2.Checked
@@ -613,6 +616,9 @@ Public Class frmMasonryAdvanced
         If CheckBox2.Checked = False Then
             CurrentFormat.alpha = -1
             CurrentFormat.gamma = -1
+        Else
+            CurrentFormat.alpha = UnitsControl7.GetValue(0)
+            CurrentFormat.gamma = UnitsControl6.GetValue(0)
         End If
     End Sub
 
