@@ -147,10 +147,11 @@ Public Class frmMasonryStandard
         UpdateModelBlockForMasonryStandard()
 
         ' Labels 4 and 5 show the confidence factor only under the ITA18 regulation.
-        Label4.Visible = model.Regulations(model.CurrentRegulation).Type = Regulation.RegulationType.ITA18
-        Label5.Visible = model.Regulations(model.CurrentRegulation).Type = Regulation.RegulationType.ITA18
+        Label4.Visible = model.Regulations(model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 AndAlso Not p.UserValues
+        Label5.Visible = model.Regulations(model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 AndAlso Not p.UserValues
 
         InitDictionary()
+        Me.Text = lang3dm.Language.GetFromDictionary("frmMasonryStandard", "frmMasonryStandard_Msg001") & CurrentFormat.Name
 
         ' This must follow InitDictionary, which overwrites Label2.Text. Appending earlier would
         ' be lost.
