@@ -7,6 +7,7 @@ Public Class frmMasonryTypology
     Private TypologyAvailable As Boolean
     Private NoneAvailable As Boolean
     Private CurrentSelectedIndex As Integer = 0
+    Private AdvancedShift As Boolean = False
 
     Public Sub Prepare(ByVal model As Model, ByVal cb As System.Windows.Forms.ComboBox)
         Me.Text = GetFromDictionary("frmMasonryTypology", "frmMasonryTypology_Msg001")
@@ -42,6 +43,7 @@ Public Class frmMasonryTypology
             If Not FromTypology Then
                 ' In advanced mode the combo index moves up by one, except 0, before selecting a
                 ' child. Combo index 2 selects child 3.
+                AdvancedShift = True
                 If selectedIndex <> 0 Then
                     selectedIndex += 1
                 End If
@@ -87,6 +89,8 @@ Public Class frmMasonryTypology
     Private Sub CPictureChoiceContainer1_UserOk() Handles CPictureChoiceContainer1.UserOk
         ' Undoes the +1 stored in SelectedItemChanged, so the combo gets the child index back.
         If TypologyAvailable Or NoneAvailable Then
+            ComboBox.SelectedIndex = CurrentSelectedIndex - 1
+        ElseIf AdvancedShift AndAlso CurrentSelectedIndex <> 0 Then
             ComboBox.SelectedIndex = CurrentSelectedIndex - 1
         Else
             ComboBox.SelectedIndex = CurrentSelectedIndex
