@@ -390,6 +390,9 @@ Public Class frmMaterialCSVEditor
                     Throw New Exception("Il parametro '" & paramName & "' non è valido per il materiale '" & matName & "' di tipo '" & actualMatType & "' alla riga " & i + 1 & ".")
                 End If
 
+                cols(0) = matType
+                cols(1) = matName
+                cols(2) = paramName
                 dataRows.Add(cols)
             Next
 
