@@ -128,7 +128,7 @@ Public Class frmModal
             combocorreziosis = 1
             Me.DataGridView2.Enabled = False
         Else
-            combocorreziosis = 1
+            combocorreziosis = 0
             Me.DataGridView2.Enabled = True
 
         End If
@@ -371,8 +371,8 @@ Public Class frmModal
 
     Private Sub Updatencv()
 
-        ' Example: 10 modes give 21 vectors. Above 149 modes the result exceeds the 300 maximum of
-        ' numLanczos_NuD.
+        ' Example: 10 modes give 21 vectors. NumericUpDown1 holds at most 100 modes (its default
+        ' Maximum), so the result stays within the 300 maximum of numLanczos_NuD.
         Me.bkModal.ncv = 2 * Me.bkModal.NumModes + 1
         Me.numLanczos_NuD.Value = bkModal.ncv
 
