@@ -14,9 +14,10 @@ Public Class frmModelJoints
             ToolStripComboBox1.Items.Add(ausv)
         Next
 
-        ' Assumes the model has at least one static analysis. Setting index 0 on an empty list
-        ' throws.
-        ToolStripComboBox1.SelectedIndex = 0
+        ' Selects the first static analysis, if the model has any.
+        If ToolStripComboBox1.Items.Count > 0 Then
+            ToolStripComboBox1.SelectedIndex = 0
+        End If
 
     End Sub
 
