@@ -557,7 +557,7 @@ Partial Public Class frmModelSettings
                 End If
 
                 cnt += 1
-            Loop While cnt <= 5
+            Loop While cnt < 5
 
             ' cnt becomes the series index and grows only for plotted states, so it always points
             ' at the series just added.
