@@ -130,6 +130,7 @@ Partial Public Class frmModelSettings
         Modified = True
         ' UnitsControl1 stays read-only unless the EU branch selects class V.
         Dim suspend As Boolean = True
+        TextBox19.ReadOnly = True
         ' if ITA05
         If bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA05 Then
             Select Case ComboBox10.SelectedIndex
@@ -348,8 +349,8 @@ Partial Public Class frmModelSettings
 
                 Case RegulationEU.ImportanceFactorType.V
                     TextBox19.Text = GetFromDictionary("frmModelSettings", "frmModelSettings_Msg085")
-                    ' Only class V makes TextBox19 editable. No branch here sets it back to
-                    ' read-only.
+                    ' Only class V makes TextBox19 editable. It is set back to read-only at the
+                    ' start of this handler.
                     TextBox19.ReadOnly = False
                     DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationEU).ImportanceFactor = RegulationEU.ImportanceFactorType.V
                     suspend = False
