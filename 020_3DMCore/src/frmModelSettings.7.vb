@@ -223,16 +223,15 @@ Partial Public Class frmModelSettings
                             DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA03).TopographicCondition = RegulationITA03.TopographicConditionType.T2
                         Case 2
                             TextBox29.Text = Language.GetFromDictionary("frmModelSettings", "frmModelSettings_Msg107")
-                            St = 1.4
-                            TextBox28.Text = Trim(UtilBase.FormatStd(St))
-                            DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA03).TopographicCondition = RegulationITA03.TopographicConditionType.T3
-                        ' Indices 2 and 3 both store T3 and differ only in St: 1.4 for index 2 and
-                        ' 1.2 for index 3.
-                        Case 3
-                            TextBox29.Text = Language.GetFromDictionary("frmModelSettings", "frmModelSettings_Msg108")
                             St = 1.2
                             TextBox28.Text = Trim(UtilBase.FormatStd(St))
                             DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA03).TopographicCondition = RegulationITA03.TopographicConditionType.T3
+                        ' Index 2 stores T3 with St 1.2 and index 3 stores T4 with St 1.4.
+                        Case 3
+                            TextBox29.Text = Language.GetFromDictionary("frmModelSettings", "frmModelSettings_Msg108")
+                            St = 1.4
+                            TextBox28.Text = Trim(UtilBase.FormatStd(St))
+                            DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA03).TopographicCondition = RegulationITA03.TopographicConditionType.T4
                     End Select
                     ' St is written to the regulation after the Select, so every case shares this
                     ' single assignment.
