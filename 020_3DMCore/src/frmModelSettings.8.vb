@@ -35,8 +35,6 @@ Partial Public Class frmModelSettings
                 Else
                     CGraph1.Reset()
                 End If
-                PrepareSpectrumGraph(model, bkExistingBuilding)
-                CGraph1.ScaleFit()
             ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.EU Then
             ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA18 Then
 
@@ -476,7 +474,6 @@ Partial Public Class frmModelSettings
             'niente finestra modale
         End If
 
-        Modified = False
     End Sub
 
     Public Sub UpdateModelBlockForGeneralOptions()
