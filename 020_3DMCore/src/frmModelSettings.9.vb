@@ -46,11 +46,11 @@ Partial Public Class frmModelSettings
             SL4.BackColor = Color.White : P_SL4.BackColor = Color.White : Tr_SL4.BackColor = Color.White : Pga_SL4.BackColor = Color.White : Fo_SL4.BackColor = Color.White : T_SL4.BackColor = Color.White : Eta_SL4.BackColor = Color.White : S_SL4.BackColor = Color.White : Tb_SL4.BackColor = Color.White : Tc_SL4.BackColor = Color.White : Td_SL4.BackColor = Color.White : Label187.BackColor = Color.White
         End If
         If i = 4 Then
-            SL5.BackColor = Color.Yellow
+            SL5.BackColor = Color.Yellow : P_SL5.BackColor = Color.Yellow : Tr_SL5.BackColor = Color.Yellow : Pga_SL5.BackColor = Color.Yellow : Fo_SL5.BackColor = Color.Yellow : T_SL5.BackColor = Color.Yellow : Eta_SL5.BackColor = Color.Yellow : S_SL5.BackColor = Color.Yellow : Tb_SL5.BackColor = Color.Yellow : Tc_SL5.BackColor = Color.Yellow : Td_SL5.BackColor = Color.Yellow : Label188.BackColor = Color.Yellow
             'Get current SL
             Label181.Text = language.GetFromDictionary("frmModelSettings", "frmModelSettings_Msg125") & SL5.Text : ToolStripLabel2.Text = SL5.Text
         Else
-            SL5.BackColor = Color.White
+            SL5.BackColor = Color.White : P_SL5.BackColor = Color.White : Tr_SL5.BackColor = Color.White : Pga_SL5.BackColor = Color.White : Fo_SL5.BackColor = Color.White : T_SL5.BackColor = Color.White : Eta_SL5.BackColor = Color.White : S_SL5.BackColor = Color.White : Tb_SL5.BackColor = Color.White : Tc_SL5.BackColor = Color.White : Td_SL5.BackColor = Color.White : Label188.BackColor = Color.White
         End If
         ' A SplitContainer cannot have both panels collapsed. Setting Panel2Collapsed here
         ' re-expands Panel1, and the custom branch does the reverse, so each mode undoes the
