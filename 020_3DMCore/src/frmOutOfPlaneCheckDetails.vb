@@ -422,7 +422,7 @@ Public Class frmOutOfPlaneCheckDetails
             '-----CERCA SPETTRO SLV-------'
             Dim Tnt, Snt As NumericList
             Dim Tsl1, Ssl1, Tsl2, Ssl2 As NumericList
-            Dim adem4() As Single
+            Dim adem4(1) As Single
             riaccarica = True
             For Each currentLimitState As LimitStateDefinition In model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions
                 If currentLimitState.OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLV OrElse currentLimitState.OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLC Then
@@ -732,7 +732,9 @@ Public Class frmOutOfPlaneCheckDetails
         graph.Legend.NColumns = 2
         ' The legend is drawn once on a throwaway bitmap before its Location size is read for the
         ' bitmap size on the next line.
-        graph.Legend.Draw(Graphics.FromImage(New Bitmap(10, 10)), 0, 0)
+        Using tmpBmp As New Bitmap(10, 10), tmpGr As Graphics = Graphics.FromImage(tmpBmp)
+            graph.Legend.Draw(tmpGr, 0, 0)
+        End Using
         ' The width is the graph plus the kinematics picture, or the legend plus 6 px if wider.
         ' The height is the taller of the two plus the legend. Example: graph 766×536, picture
         ' 210×299, legend 500×60 gives 976×597.
@@ -763,6 +765,8 @@ Public Class frmOutOfPlaneCheckDetails
             If Me.Kinematics.Wall IsNot Nothing Then err = " per la parete " & Me.Kinematics.Wall.Id.ToString
             ShowMessage.ShowMsg("Attenzione: impossibile riportare in relazione i risultati dei cinematismi" & err & ". Nome del file troppo lungo.", vbCritical + vbOKOnly, "3DMacro")
         End Try
+        gr.Dispose()
+        bmp.Dispose()
 
     End Sub
 
