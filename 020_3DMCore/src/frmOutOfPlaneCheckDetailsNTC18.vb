@@ -476,15 +476,15 @@ Private _startingPage As Integer
                 ' A star marks the ground demand and a triangle the elevation demand, both placed
                 ' at their displacement and acceleration.
                 If aIsolatedDemandNL(0) < dCapacit2 Then
-                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg034"), aIsolatedDemandNL(0), kin.aDemandSLU(0) / 980.7F, 10, cGraphColor.Red, cGraphMarker.ShapeEnum.Star, 0, 0, 999, cGraphColor.Black, 1)
+                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg034"), aIsolatedDemandNL(0), kin.aDemandSLU(0) / 980.7F, 10, cGraphColor.Green, cGraphMarker.ShapeEnum.Star, 0, 0, 999, cGraphColor.Black, 1)
                 Else
-                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg035"), aIsolatedDemandNL(0), kin.aDemandSLU(0) / 980.7F, 10, cGraphColor.Green, cGraphMarker.ShapeEnum.Star, 0, 0, 999, cGraphColor.Black, 1)
+                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg035"), aIsolatedDemandNL(0), kin.aDemandSLU(0) / 980.7F, 10, cGraphColor.Red, cGraphMarker.ShapeEnum.Star, 0, 0, 999, cGraphColor.Black, 1)
                 End If
 
                 If aIsolatedDemandNL(1) < dCapacit2 Then
-                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg040"), aIsolatedDemandNL(1), kin.aDemandSLU(1) / 980.7F, 10, cGraphColor.Red, cGraphMarker.ShapeEnum.Triangle, 0, 0, 999, cGraphColor.Black, 1)
+                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg040"), aIsolatedDemandNL(1), kin.aDemandSLU(1) / 980.7F, 10, cGraphColor.Green, cGraphMarker.ShapeEnum.Triangle, 0, 0, 999, cGraphColor.Black, 1)
                 Else
-                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg041"), aIsolatedDemandNL(1), kin.aDemandSLU(1) / 980.7F, 10, cGraphColor.Green, cGraphMarker.ShapeEnum.Triangle, 0, 0, 999, cGraphColor.Black, 1)
+                    CGraph1.AddMarker(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg041"), aIsolatedDemandNL(1), kin.aDemandSLU(1) / 980.7F, 10, cGraphColor.Red, cGraphMarker.ShapeEnum.Triangle, 0, 0, 999, cGraphColor.Black, 1)
                 End If
 
                 ' The capacity bar and the two demand bars lie on the x axis, each at its own
@@ -547,9 +547,9 @@ Private _startingPage As Integer
 
     Public Sub UpdateGauge()
         Dim index As Integer = 0
-        ' Once tabs have been removed, the selected index is always 1 whatever page it holds. The
-        ' requested page number is used instead.
-        If _showOnlyStartingPage Then
+        ' Once tabs have been removed, index 1 holds the requested page whatever its number, so
+        ' that number is used for it instead.
+        If _showOnlyStartingPage AndAlso _startingPage <> 0 AndAlso TabControl1.SelectedIndex = 1 Then
             index = _startingPage
         Else
             index = TabControl1.SelectedIndex
@@ -661,7 +661,9 @@ Private _startingPage As Integer
         graph.Legend.NColumns = 2
         ' Drawing the legend onto a throwaway 10×10 bitmap only computes Legend.Location, which
         ' sizes the output bitmap below.
-        graph.Legend.Draw(Graphics.FromImage(New Bitmap(10, 10)), 0, 0, 0, VLegendBase.Alignment.Left, False, False, -1)
+        Using tmpBmp As New Bitmap(10, 10), tmpGr As Graphics = Graphics.FromImage(tmpBmp)
+            graph.Legend.Draw(tmpGr, 0, 0, 0, VLegendBase.Alignment.Left, False, False, -1)
+        End Using
 
 
         ' Width is the larger of graph plus sketch and legend plus 6. Height is the taller of
@@ -701,6 +703,8 @@ Private _startingPage As Integer
             ShowMessage.ShowMsg(Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg050") & msg & Language.GetFromDictionary("frmOutOfPlaneCheckDetails", "frmOutOfPlaneCheckDetails_Msg051"), MsgBoxStyle.Critical, "3DMacro", False, False, -1)
 
         End Try
+        gr.Dispose()
+        bmp.Dispose()
     End Sub
 
 
