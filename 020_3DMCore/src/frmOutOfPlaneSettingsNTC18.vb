@@ -187,7 +187,7 @@ Public Class frmOutOfPlaneSettingsNTC18
             For Each d As LimitStateDefinition In model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions
                 d.OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.DoNotVerify
             Next
-            CType(ComboBox1.SelectedItem, LimitStateDefinition).OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLD
+            If ComboBox1.SelectedItem IsNot Nothing Then CType(ComboBox1.SelectedItem, LimitStateDefinition).OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLD
             Dim lsd As LimitStateDefinition = CType(ComboBox2.SelectedItem, LimitStateDefinition)
             If lsd IsNot Nothing Then
                 With lsd
