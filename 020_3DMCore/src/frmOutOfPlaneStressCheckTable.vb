@@ -222,9 +222,10 @@ Public Class frmOutOfPlaneStressCheckTable
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If Not (Checker Is Nothing OrElse Not Transversal) Then
-            Dim frm As New frmOutOfPlaneStressCheckEccentricity
-            frm.Prepare(Checker)
-            frm.ShowDialog(Me)
+            Using frm As New frmOutOfPlaneStressCheckEccentricity
+                frm.Prepare(Checker)
+                frm.ShowDialog(Me)
+            End Using
         End If
     End Sub
 
