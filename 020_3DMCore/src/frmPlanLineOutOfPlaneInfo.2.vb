@@ -383,7 +383,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 For a = 0 To Me.PlanLinesAbove(i).Count - 1
                     If Not Me.PlanLinesAbove(i)(a).Foundation Is Nothing Then
                         Me.RestrainedPlanLines.Add(Me.PlanLinesAbove(i)(a))
-                        Dim WallId = Me.PlanLines(i).Trace.wall.Id
+                        Dim WallId = If(Me.PlanLines(i).Trace IsNot Nothing, Me.PlanLines(i).Trace.wall.Id, Nothing)
                         Me.xRestraintLevel = Me.PlanLinesAbove(i)(a).ParentPlan.LowerLevel
                         RestraintFound = True
                     End If
@@ -517,10 +517,10 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                     Dim p1 As TDBPoint = Nothing
 
                     Dim Position As TDBOutOfPlaneFrame.PositionEnum = out_of_plane_frame_position(pl, gf)
-                    ' The first in-plane column frame stops the scan of this trace, so later
-                    ' frames of the same trace are not added.
+                    ' In-plane column frames of the trace are skipped here; the scan goes on with
+                    ' the later frames of the same trace.
                     If Position = TDBOutOfPlaneFrame.PositionEnum.InPlaneColumn Then
-                        Exit For
+                        Continue For
                     End If
 
                     If Not p1 Is Nothing Then
