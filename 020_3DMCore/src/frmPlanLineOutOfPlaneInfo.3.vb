@@ -552,25 +552,27 @@ SelezionatoOggetto:
         If (TransformPBPlan IsNot Nothing) Then
             ' The inverse is taken on a copy so the stored transform used for drawing stays
             ' unchanged.
-            Dim m = TransformPBPlan.Clone
+            Using m = TransformPBPlan.Clone
             m.Invert()
             Dim pt As New Drawing.Point(X, Y)
             Dim t() As Drawing.PointF = {pt}
 
             m.TransformPoints(t)
             Return t(0)
+            End Using
         End If
     End Function
 
     Private Function FromPBSectionToWorld(X As Integer, Y As Integer) As Drawing.PointF
         If (TransformPBSection IsNot Nothing) Then
-            Dim m = TransformPBSection.Clone
+            Using m = TransformPBSection.Clone
             m.Invert()
             Dim pt As New Drawing.Point(X, Y)
             Dim t() As Drawing.PointF = {pt}
 
             m.TransformPoints(t)
             Return t(0)
+            End Using
         End If
     End Function
 
