@@ -117,7 +117,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 If Not WorkingKinematics Is Nothing Then
                     ' Verse sets which side the mechanism is offset to: -35 or +35.
                     If WorkingKinematics.Verse Then
-                        WorkingKinematics.Draw(e.Graphics, -35, 25, WorkingPlanLine.ParentPlan.LowerLevel, WorkingPlanLine.ParentPlan.Level, AvailableWidth, False, ShowForcePosition, True)
+                        WorkingKinematics.Draw(e.Graphics, -35, 25, WorkingPlanLine.ParentPlan.LowerLevel, WorkingPlanLine.ParentPlan.Level, AvailableWidth, False, ShowForcePosition, Not HideKins)
                     Else
                         WorkingKinematics.Draw(e.Graphics, 35, 25, WorkingPlanLine.ParentPlan.LowerLevel, WorkingPlanLine.ParentPlan.Level, AvailableWidth, False, ShowForcePosition, Not HideKins)
                     End If
@@ -256,13 +256,17 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 For Each APlanLine As TDBPlanLine In PlanLinesBelow(planLineIndex)
                     For Each item As TDBOutOfPlaneFrictionRestraint In APlanLine.FrictionRestraints
                         e.Graphics.DrawLine(Pens.DarkGray, -300, item.Level, 300, item.Level)
-                        e.Graphics.DrawImage(My.Resources.kin_friction1, 300, item.Level, 69, 66)
+                        Using FrictionIcon As System.Drawing.Bitmap = My.Resources.kin_friction1
+                            e.Graphics.DrawImage(FrictionIcon, 300, item.Level, 69, 66)
+                        End Using
                     Next
                 Next
                 For Each APlanLine As TDBPlanLine In PlanLinesAbove(planLineIndex)
                     For Each item As TDBOutOfPlaneFrictionRestraint In APlanLine.FrictionRestraints
                         e.Graphics.DrawLine(Pens.DarkGray, -300, item.Level, 300, item.Level)
-                        e.Graphics.DrawImage(My.Resources.kin_friction1, 300, item.Level, 69, 66)
+                        Using FrictionIcon As System.Drawing.Bitmap = My.Resources.kin_friction1
+                            e.Graphics.DrawImage(FrictionIcon, 300, item.Level, 69, 66)
+                        End Using
                     Next
                 Next
                 ' The section's own wall, columns, frames, floors, ties and friction restraints
@@ -325,7 +329,9 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                 ' neighbours' grey ones.
                 For Each item As TDBOutOfPlaneFrictionRestraint In FrictionRestraints
                     e.Graphics.DrawLine(Pens.DarkOrange, -300, item.Level, 300, item.Level)
-                    e.Graphics.DrawImage(My.Resources.kin_friction1, 300, item.Level, 69, 66)
+                    Using FrictionIcon As System.Drawing.Bitmap = My.Resources.kin_friction1
+                        e.Graphics.DrawImage(FrictionIcon, 300, item.Level, 69, 66)
+                    End Using
                 Next
             End If
         Catch ex As Exception
