@@ -521,7 +521,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             If PlanLines.TDBPlanLineCollection(0).Trace.Strip.GroupID > 0 Then
                 For Each p As TDBPlan In PlanControl.Plans
                     For Each pl As TDBPlanLine In p.Lines
-                        If pl.Trace.Strip.GroupID = PlanLines.TDBPlanLineCollection(0).Trace.Strip.GroupID Then
+                        If pl.Trace IsNot Nothing AndAlso pl.Trace.Strip IsNot Nothing AndAlso pl.Trace.Strip.GroupID = PlanLines.TDBPlanLineCollection(0).Trace.Strip.GroupID Then
                             If pl.Trace.Foundation IsNot Nothing AndAlso pls.Contains(pl) = False Then
                                 pls.Add(pl)
                             End If
