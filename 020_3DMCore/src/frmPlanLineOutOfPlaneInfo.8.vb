@@ -158,6 +158,9 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
         Next
 
         gr.DrawLine(p, -(SectionPictureBox.ClientSize.Width / sc - w) / 2 + margin + deltaL, model.BaseLevel, -(SectionPictureBox.ClientSize.Width / sc - w) / 2 + margin + deltaL, model.Levels.TDBFloorLevelCollection(model.Levels.Count - 1).Level)
+        p.Dispose()
+        p2.Dispose()
+        f.Dispose()
     End Sub
 
     Private Sub PictureBox1_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PlanPictureBox.MouseUp
@@ -242,7 +245,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             PlanViewMouseWheel(p.X, p.Y, delta)
             retValue = True
         Else
-            v = PointToClient(SectionPictureBox.PointToScreen(New Point(0, 0)))
+            v = SectionPictureBox.PointToScreen(New Point(0, 0))
             If mx > v.X And mx < v.X + SectionPictureBox.ClientRectangle.Width And my > v.Y And my < v.Y + SectionPictureBox.ClientRectangle.Height Then
                 Dim p As Point = SectionPictureBox.PointToClient(New Point(mx, my))
                 SectionViewMouseWheel(p.X, p.Y, delta)
@@ -411,6 +414,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
             Prepare(pc, True, PlanLineClassificationEnum.Undefined, False, False, Nothing)
 
         Catch ex As Exception
+            ApplicationSettings.SuspendDrawing = False
             Logger.Log(ex.ToString(), DebugLevel.Error, False)
         End Try
     End Sub
