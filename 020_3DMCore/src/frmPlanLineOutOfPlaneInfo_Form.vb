@@ -94,6 +94,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
        End Select
        Dim l As TDBPlanLine
        Dim FF As TDBOutOfPlaneFrame
+       Dim FormListCleared As Boolean = False
        For Each l In Pl
            ' Lines with automatic restraints switched off keep the restraints they already have.
            If l.AutoFrictionRestraints Then
@@ -104,8 +105,8 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
                ' configuration outside the three below therefore leaves an automatic line with
                ' none.
                l.FrictionRestraints.Clear()
-               ' The form's own list is cleared only when working on the current storey.
-               If ThisLevel Then FrictionRestraints.Clear()
+               ' The form's own list is cleared once, and only when working on the current storey.
+               If ThisLevel AndAlso Not FormListCleared Then FrictionRestraints.Clear() : FormListCleared = True
                Select Case FrameConfiguration
                    Case BaseLyr.FrameConfigurationEnum.Parallel, BaseLyr.FrameConfigurationEnum.ParallelAboveConstraints, BaseLyr.FrameConfigurationEnum.Perpendicular
                        For Each FF In Frames
