@@ -321,7 +321,7 @@ Partial Public Class frmRiskIndex
                 .Item(RowFasc_ret3, 10).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
                 .Item(RowFasc_ret3, 11).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(RowFasc_ret3, 8).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg035")
+                    .Item(RowFasc_ret3, GlobalFirstRow).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg035")
                     .Item(RowFasc_ret3, 13).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg036")
                     .Item(RowFasc_ret3, 14).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
                     .Item(RowFasc_ret3, 15).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
@@ -644,7 +644,7 @@ Partial Public Class frmRiskIndex
                 .Item(RowFasc_ret3, 10).Style = style05
                 .Item(RowFasc_ret3, 11).Style = style05
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(RowFasc_ret3, 8).Style = style05
+                    .Item(RowFasc_ret3, GlobalFirstRow).Style = style05
                     .Item(RowFasc_ret3, 13).Style = style05
                     .Item(RowFasc_ret3, 14).Style = style05
                     .Item(RowFasc_ret3, 15).Style = style05
@@ -776,7 +776,7 @@ Partial Public Class frmRiskIndex
                 .Item(RowFasc_ret, 10).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                 .Item(RowFasc_ret, 11).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(RowFasc_ret, 8).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
+                    .Item(RowFasc_ret, GlobalFirstRow).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(RowFasc_ret, 13).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(RowFasc_ret, 14).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(RowFasc_ret, 15).Value = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
@@ -1055,7 +1055,7 @@ Partial Public Class frmRiskIndex
                 .Item(RowFasc_ret, 10).Style = style05
                 .Item(RowFasc_ret, 11).Style = style05
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(RowFasc_ret, 8).Style = style05
+                    .Item(RowFasc_ret, GlobalFirstRow).Style = style05
                     .Item(RowFasc_ret, 13).Style = style05
                     .Item(RowFasc_ret, 14).Style = style05
                     .Item(RowFasc_ret, 15).Style = style05
