@@ -46,14 +46,17 @@ Partial Public Class frmRiskIndex
 
                 ' Under ITA18 the SLC force rows sit at 12-15. Every other case uses rows 8-11.
                 ' These cells are first set to "--" with the disabled style, and later code
-                ' overwrites only the cells that have data.
+                ' overwrites only the cells that have data. The name column cc is left out, so
+                ' the names gathered there from earlier limit states stay.
                 If (reg.Type = Regulation.RegulationType.ITA18) And ld.Name = "SLC" Then
                     r = GlobalFirstRow
                     For rr = 0 To 3
                         .Item(c, r + rr).Value = "--"
                         .Item(c, r + rr).Style = DisabledStyle
-                        .Item(c + 1, r + rr).Value = "--"
-                        .Item(c + 1, r + rr).Style = DisabledStyle
+                        If c + 1 <> cc Then
+                            .Item(c + 1, r + rr).Value = "--"
+                            .Item(c + 1, r + rr).Style = DisabledStyle
+                        End If
                         .Item(c + 2, r + rr).Value = "--"
                         .Item(c + 2, r + rr).Style = DisabledStyle
                     Next
@@ -62,9 +65,11 @@ Partial Public Class frmRiskIndex
                     For rr = 0 To 3
                         .Item(c, r + rr).Value = "--"
                         .Item(c, r + rr).Style = DisabledStyle
-                        .Item(c + 1, r + rr).Value = "--"
-                        .Item(c + 1, r + rr).Style = DisabledStyle
-                        If reg.Type <> Regulation.RegulationType.EU Then
+                        If c + 1 <> cc Then
+                            .Item(c + 1, r + rr).Value = "--"
+                            .Item(c + 1, r + rr).Style = DisabledStyle
+                        End If
+                        If reg.Type <> Regulation.RegulationType.EU AndAlso c + 3 <> cc Then
                             .Item(c + 3, r + rr).Value = "--"
                             .Item(c + 3, r + rr).Style = DisabledStyle
                         End If
