@@ -104,7 +104,7 @@ Partial Public Class frmRiskIndex
                 .Item(column, 10).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
                 .Item(column, 11).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(column, 8).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg035")
+                    .Item(column, 12).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg035")
                     .Item(column, 13).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg036")
                     .Item(column, 14).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
                     .Item(column, 15).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")
@@ -349,7 +349,7 @@ Partial Public Class frmRiskIndex
                 .Item(column, 10).Style = NotVerifiedStyle
                 .Item(column, 11).Style = NotVerifiedStyle
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(column, 8).Style = NotVerifiedStyle
+                    .Item(column, 12).Style = NotVerifiedStyle
                     .Item(column, 13).Style = NotVerifiedStyle
                     .Item(column, 14).Style = NotVerifiedStyle
                     .Item(column, 15).Style = NotVerifiedStyle
