@@ -93,7 +93,16 @@ Partial Public Class frmRun
 
             ' With OnlyPrepared the data file is the only output. The solver is not started and
             ' nothing is logged.
-            If DataFile.CreateDataFile(Me, DataFileName, Model, Nothing) = False Then Return False
+            If DataFile.CreateDataFile(Me, DataFileName, Model, Nothing) = False Then
+                Me.DataGridView1.Enabled = True
+                Me.ToolStripButton1.Enabled = True
+                Me.Button2.Enabled = True
+                Me.SplitContainer4.Panel1.Enabled = True
+                Me.SplitContainer4.Panel2.Enabled = True
+                Me.ToolStripButton12.Enabled = True
+                Me.ToolStrip4.Enabled = True
+                Return False
+            End If
 
             On Error GoTo 0
 
@@ -153,7 +162,7 @@ Partial Public Class frmRun
                                     ' first, so a file from an earlier run cannot be left behind
                                     ' if this run does not rewrite it.
                                     If UtilBase.FileExists(file3n) Then
-                                        My.Computer.FileSystem.DeleteFile(file3n)
+                                        DeleteResultFile(file3n, Logger)
                                     End If
                                 Else
                                     Logger.WriteLine("")
@@ -172,7 +181,7 @@ Partial Public Class frmRun
                                     ' The same rule applies to the displacement analysis result
                                     ' file.
                                     If UtilBase.FileExists(file3n) Then
-                                        My.Computer.FileSystem.DeleteFile(file3n)
+                                        DeleteResultFile(file3n, Logger)
                                     End If
                                 Else
                                     Logger.WriteLine("")
@@ -214,9 +223,7 @@ Partial Public Class frmRun
                             IsToDebug = True
                         End If
                     End If
-                    If IsToDebug Then
-                        SLVR.SLVRDebug.Start("void", UtilBase.SubSpacesWithAt(WorkPath), UtilBase.SubSpacesWithAt(DataFileName))
-                    Else
+                    If Not IsToDebug Then
                         slvrExePath = "slvr.exe"
                     End If
 
@@ -372,6 +379,15 @@ Partial Public Class frmRun
         End If
 
     End Function
+
+    Private Sub DeleteResultFile(ByVal fileName As String, ByVal logger As StreamWriter)
+        Try
+            My.Computer.FileSystem.DeleteFile(fileName)
+        Catch
+            logger.Close()
+            Throw
+        End Try
+    End Sub
 
     ''' <summary>
     ''' An empty FileName clears both remote fields. Otherwise the name and the folder are split out
