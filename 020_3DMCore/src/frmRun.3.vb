@@ -145,7 +145,7 @@ Partial Public Class frmRun
                                             SuspendCheckEvent2 = True
                                             DataGridView1(0, ind).Value = True
 
-                                            If st.Control = 0 Then
+                                            If stm.Control = 0 Then
                                                 ShowAnalysisAsToBeExecuted(ind, True, False)
                                             Else
                                                 ShowAnalysisAsToBeExecuted(ind, True, True)
@@ -430,6 +430,7 @@ Partial Public Class frmRun
                 frm.Prepare(Analysis)
                 ' Modal, with this form as owner, so the run window waits until the dialog closes.
                 frm.ShowDialog(Me)
+                frm.Dispose()
 
             End If
         End If
