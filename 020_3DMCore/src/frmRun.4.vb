@@ -281,15 +281,16 @@ Partial Public Class frmRun
                                         For IIII As Integer = 0 To DataGridView1.Rows.Count - 1
                                             itemChecked = False
                                             If DataGridView1.Item(0, IIII).Value = True Then
+                                                Dim auStaticChecked As AUStatic = Nothing
                                                 If TypeOf DataGridView1.Rows(IIII).Tag Is AUStatic Then
-                                                    auStatic = DataGridView1.Rows(IIII).Tag
+                                                    auStaticChecked = DataGridView1.Rows(IIII).Tag
                                                 End If
-                                                Dim auModal As AUModal
+                                                Dim auModal As AUModal = Nothing
                                                 If TypeOf DataGridView1.Rows(IIII).Tag Is AUModal Then
                                                     auModal = DataGridView1.Rows(IIII).Tag
                                                 End If
 
-                                                If Not auStatic Is Nothing AndAlso auStatic.Initial Is auStatic_run Then
+                                                If Not auStaticChecked Is Nothing AndAlso auStaticChecked.Initial Is auStatic_run Then
                                                     itemChecked = CBool(auStatic_run.CurrentState = 0)
                                                     Exit For
                                                 End If
@@ -335,11 +336,12 @@ Partial Public Class frmRun
                             If auStatic_run Is auModal.Initial Then
                                 For III As Integer = 0 To DataGridView1.Rows.Count - 1
                                     If DataGridView1.Item(0, III).Value = True Then
+                                        Dim auStaticChecked As AUStatic = Nothing
                                         If TypeOf DataGridView1.Rows(III).Tag Is AUStatic Then
-                                            auStatic = DataGridView1.Rows(III).Tag
+                                            auStaticChecked = DataGridView1.Rows(III).Tag
                                         End If
 
-                                        If Not auStatic Is Nothing AndAlso auStatic.Initial Is auStatic_run Then
+                                        If Not auStaticChecked Is Nothing AndAlso auStaticChecked.Initial Is auStatic_run Then
                                             If DataGridView1.Rows(II).Tag.currentstate = 1 Or DataGridView1.Rows(II).Tag.currentstate = 2 Then
                                                 IsModalfor = False
                                             Else
@@ -465,7 +467,7 @@ nextitem:
     Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton12.Click
         Dim localAll() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses()
         For Each thisProc As System.Diagnostics.Process In localAll
-            If thisProc.ProcessName.Equals("slvr.exe") Then
+            If thisProc.ProcessName.Equals("slvr") Then
                 thisProc.Kill()
             End If
         Next
