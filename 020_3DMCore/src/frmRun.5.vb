@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports System.IO
+Imports System.Globalization
 Imports BaseLyr
 Imports _3DMCore.UtilModel
 Partial Public Class frmRun
@@ -54,10 +55,7 @@ Partial Public Class frmRun
             End If
             If FASuggestion = Analysis.SolverEndCodeSuggestionEnum.CheckTheModel Or DASuggestion = Analysis.SolverEndCodeSuggestionEnum.CheckTheModel Then
                 Label5.Visible = True
-            Else
-                Label5.Visible = False
-            End If
-            If FASuggestion = Analysis.SolverEndCodeSuggestionEnum.CheckElementDisp Or DASuggestion = Analysis.SolverEndCodeSuggestionEnum.CheckElementDisp Then
+            ElseIf FASuggestion = Analysis.SolverEndCodeSuggestionEnum.CheckElementDisp Or DASuggestion = Analysis.SolverEndCodeSuggestionEnum.CheckElementDisp Then
                 Label5.Visible = True
             Else
                 Label5.Visible = False
@@ -191,12 +189,14 @@ Partial Public Class frmRun
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim frm As New frmAnalysisOptions
         ' Setting the index raises SelectedIndexChanged, which refreshes the panel first. The cast
-        ' below throws unless the item is an AUStatic.
+        ' below runs only when the item is an AUStatic.
         If ListBox1.SelectedItem Is Nothing Then
             ListBox1.SelectedIndex = 0
         End If
-        frm.Prepare(CType(ListBox1.SelectedItem, AUStatic), Nothing)
-        frm.ShowDialog(Me)
+        If TypeOf ListBox1.SelectedItem Is AUStatic Then
+            frm.Prepare(CType(ListBox1.SelectedItem, AUStatic), Nothing)
+            frm.ShowDialog(Me)
+        End If
         frm.Dispose()
     End Sub
 
@@ -348,6 +348,7 @@ Partial Public Class frmRun
             _pathCSV = fCSV.SelectedFilePath
             materialsNumb = fCSV.GetMaterialsNumb()
             description = fCSV.GetListOfMateriasPar()
+            fCSV.Dispose()
         End If
         If _pathCSV = "" Then
             Exit Sub
@@ -432,9 +433,9 @@ Partial Public Class frmRun
             Dim hasMaterialChanged As Boolean = False
             If (clsmod IsNot Nothing AndAlso clsmod(0) = "Cls") Then
                 Dim theConcrete As ConcreteMaterial
-                ' The dot becomes a comma before parsing with the current culture, so "25.5" is
-                ' read as "25,5". If TryParse fails, it leaves the strength at 0.
-                Single.TryParse(Replace(clsmod(i + 3), ".", ","), clsStrenght)
+                ' The comma becomes a dot before parsing with the invariant culture, so "25,5" is
+                ' read as "25.5". If TryParse fails, it leaves the strength at 0.
+                Single.TryParse(Replace(clsmod(i + 3), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, clsStrenght)
                 theConcrete = model.Elements.ConcreteMaterials.FindByName(clsmod(1))
                 If theConcrete IsNot Nothing Then
                     If clsmod(2) = "E" Then
@@ -461,7 +462,7 @@ Partial Public Class frmRun
 
             If (accmod IsNot Nothing AndAlso accmod(0) = "Acc") Then
                 Dim theSteel As SteelMaterial
-                Single.TryParse(Replace(accmod(i + 3), ".", ","), accStrenght)
+                Single.TryParse(Replace(accmod(i + 3), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, accStrenght)
                 theSteel = model.Elements.SteelMaterials.FindByName(accmod(1))
                 If theSteel IsNot Nothing Then
                     theSteel.fy = accStrenght
@@ -476,7 +477,7 @@ Partial Public Class frmRun
 
             If (murmod IsNot Nothing AndAlso murmod(0) = "Mur") Then
                 Dim theMasonry As MasonryMaterial
-                Single.TryParse(Replace(murmod(i + 3), ".", ","), murStrenght)
+                Single.TryParse(Replace(murmod(i + 3), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, murStrenght)
                 theMasonry = model.Elements.MasonryMaterials.FindByName(murmod(1))
                 If theMasonry IsNot Nothing Then
                     If murmod(2) = "tau0" Then
