@@ -123,7 +123,7 @@ Partial Public Class frmRun
     ' Salva la nuova versione del file CSV
     System.IO.File.WriteAllLines(newFilePath, originalData)
     ' Drops the trailing ", " and ends with a period: "03, 07, " becomes "03, 07.".
-    abortedIterationString = abortedIterationString.Remove(abortedIterationString.Count - 2) & "."
+    If abortedIterationString.Length >= 2 Then abortedIterationString = abortedIterationString.Remove(abortedIterationString.Length - 2) & "."
     ThemeManagementUI.ShowMessage.ShowMsg("Individuate " & numAborted.ToString & " iterazioni interrotte. Dovranno essere rilanciate le analisi delle versioni: " & abortedIterationString, MsgBoxStyle.Information, "3DMacro")
 
   End Sub
