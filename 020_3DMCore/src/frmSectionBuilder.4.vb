@@ -203,14 +203,15 @@ Partial Public Class frmSectionBuilder
 
     Private Sub OpenFileDialog2_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog2.FileOk
         Dim dxfReader As New DXF_IO
-        ' FileOpenIn returns 1 on success. On an exception, FileClose is not reached and the view
-        ' is not re-zoomed.
-        If dxfReader.FileOpenIn(1, OpenFileDialog2.FileName) = 1 Then
+        ' FileOpenIn returns -1 (True) on success and 0 on failure. On an exception, the file is
+        ' closed and the view is not re-zoomed.
+        If dxfReader.FileOpenIn(1, OpenFileDialog2.FileName) <> 0 Then
             Try
                 dxfReader.FindEntities()
                 dxfReader.DoScanSB(Me)
                 dxfReader.FileClose()
             Catch ex As Exception
+                dxfReader.FileClose()
                 Logger.Log(ex)
                 ShowMsg(GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg007"), vbCritical, GetFromDictionary("frmSectionBuilder", "frmSectionBuilder_Msg008"))
                 Exit Sub
@@ -274,16 +275,16 @@ Partial Public Class frmSectionBuilder
         Dim mx As Single = e.X
         Dim mouseY As Single = e.Y
         Dim ff As Single
-        ' The factor is the wheel delta in units of 120, and a negative delta gives the
+        ' The factor doubles for every wheel delta of 240, and a negative delta gives the
         ' reciprocal. Example: a delta of 240 doubles the zoom and -240 halves it.
         If e.Delta > 0 Then
-            ff = e.Delta / 120.0F
+            ff = 2 ^ (e.Delta / 240.0F)
         Else
-            ff = 1 / (-e.Delta / 120.0F)
+            ff = 1 / (2 ^ (-e.Delta / 240.0F))
         End If
-        ZoomToolStripMenuItem.Text = Val(ZoomToolStripMenuItem.Text) * ff
-        Dim a As Single = PanXToolStripMenuItem.Text
-        Dim b As Single = PanYToolStripMenuItem.Text
+        ZoomToolStripMenuItem.Text = Str(Val(ZoomToolStripMenuItem.Text) * ff)
+        Dim a As Single = Val(PanXToolStripMenuItem.Text)
+        Dim b As Single = Val(PanYToolStripMenuItem.Text)
         ' The offset passed to Pan keeps the model point under the cursor on the same pixel, given
         ' screen = pan + zoom × model as ZoomAll sets up. Example: pan 100, cursor 300 and ff 2
         ' give an offset of 200, so the pan moves to -100.
