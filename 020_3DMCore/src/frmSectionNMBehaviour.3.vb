@@ -102,15 +102,15 @@ Partial Public Class frmSectionNMBehaviour
         ' ProcessNUltimate runs on the builder before ProcessNFixed. Keep this order when changing
         ' the sequence.
         s.ProcessNUltimate()
-        ' Val ignores the current culture and stops at the first character it cannot read, so an
-        ' empty box gives 0 and "1,5" gives 1. CSng then narrows the value to Single.
-        s.ProcessNFixed(CSng(Val(ToolStripTextBox1.Text)), AnalizedAxis2, ListView1, ToolStripProgressBar1, ToolStripStatusLabel1)
+        ' The text is read in the current culture, falling back to Val when that fails, so an
+        ' empty box gives 0. CSng then narrows the value to Single.
+        s.ProcessNFixed(CSng(ParseAxialLoad(ToolStripTextBox1.Text)), AnalizedAxis2, ListView1, ToolStripProgressBar1, ToolStripStatusLabel1)
 
         CGraph1.Reset()
         ' Shows the section's computed normal force minus the requested load. For example, a
-        ' computed 100.2 against a typed 100 displays 0.2. The box text is parsed again with Val
-        ' here, so it must not change between the two reads.
-        ToolStripTextBox2.Text = UtilBase.FormatStd(CSng(s.Section.NormalForce() - Val(ToolStripTextBox1.Text)))
+        ' computed 100.2 against a typed 100 displays 0.2. The box text is parsed again here, so
+        ' it must not change between the two reads.
+        ToolStripTextBox2.Text = UtilBase.FormatStd(CSng(s.Section.NormalForce() - ParseAxialLoad(ToolStripTextBox1.Text)))
         ' AnalizedAxis2 False fills the X series and the boxes 12 to 15. True fills the Y series
         ' and the boxes 7 to 10. Each branch writes only its own set of boxes, so the other set
         ' keeps whatever it held before.
@@ -148,6 +148,12 @@ Partial Public Class frmSectionNMBehaviour
         ListView1.Columns(0).AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
 
     End Sub
+
+    Private Function ParseAxialLoad(ByVal text As String) As Double
+        Dim v As Double
+        If Double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, v) Then Return v
+        Return Val(text)
+    End Function
     ''' <summary>
     ''' Builds the axial force and moment interaction domains. Unlike UpdateMChi, this calls Section
     ''' directly rather than going through a builder, and it does not read the axial load box.
