@@ -38,7 +38,7 @@ Public Class frmSetOpening
         '
     End Sub
     ''' <summary>
-    ''' Only x and B are loaded from op. x and elevation may be zero, while B and H must be
+    ''' x, B, H and elevation are loaded from op. x and elevation may be zero, while B and H must be
     ''' positive.
     ''' </summary>
     Public Sub Prepare(ByVal op As TDBPlanOpening)
@@ -55,6 +55,8 @@ Public Class frmSetOpening
         '
         UnitsControl4.Assign(Opening.GetDistance, True, 6)
         UnitsControl1.Assign(Opening.GetB, True, 6)
+        UnitsControl2.Assign(Opening.H, True, 6)
+        UnitsControl3.Assign(Opening.Elevation, True, 6)
         '
     End Sub
 
