@@ -325,8 +325,7 @@ Partial Public Class frmSettingSeismicSheet
             Next
 
             ' mm1 takes the first material with IsUsedNoCopy. mm2 is considered only once mm1 is
-            ' set and requires IsUsed instead. mm1 is assigned before the mm2 check in the same
-            ' pass, so changing the order of these two blocks changes which material lands in mm2.
+            ' set and requires IsUsed instead. mm2 must be a different material from mm1.
             For Each c As MasonryMaterial In model.Elements.MasonryMaterials
                 If c.IsUsedNoCopy Then
                     If mm1 Is Nothing Then mm1 = c
@@ -334,7 +333,7 @@ Partial Public Class frmSettingSeismicSheet
 
                 If c.IsUsed Then
                     If Not (mm1 Is Nothing) Then
-                        If mm2 Is Nothing Then mm2 = c
+                        If mm2 Is Nothing AndAlso c IsNot mm1 Then mm2 = c
                     End If
                 End If
 
@@ -411,6 +410,7 @@ Partial Public Class frmSettingSeismicSheet
             DataGridView2(8, 2).Value = 0
             DataGridView2(5, 3).Value = 0
             DataGridView2(8, 3).Value = 0
+            DataGridView2(5, 4).Value = 0
             DataGridView2(8, 4).Value = 0
             data4first = False
             ' Default mode always selects RadioButton96, the button that custom mode uses for
