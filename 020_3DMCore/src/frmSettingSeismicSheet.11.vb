@@ -121,8 +121,8 @@ Partial Public Class frmSettingSeismicSheet
                             DataGridView4(3, 5).Value = FormatStd(model.PanelShear.TRet, -3, False, False)
 
                             ' Case 0 assigns slots 0 and 1 outright. Cases 1 to 4 replace them
-                            ' only on a strict greater-than, so on a tie the earlier mechanism's
-                            ' value stays.
+                            ' when still 0 or on a strict greater-than, so on a tie the earlier
+                            ' mechanism's value stays.
                             PGARiskFactor(0) = model.RiskFactorPGA(i, 3)
                             PGARiskFactor(1) = model.RiskFactorPGA(i, 2)
 
@@ -136,19 +136,19 @@ Partial Public Class frmSettingSeismicSheet
                             DataGridView4(1, 4).Value = FormatStd(model.PanelLimitRotation.TRet, -3, False, False)
                             DataGridView4(1, 5).Value = FormatStd(model.PanelLimitRotation.TRet, -3, False, False)
 
-                            If PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
+                            If PGARiskFactor(0) = 0 Or PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
                                 PGARiskFactor(0) = model.RiskFactorPGA(i, 3)
                             End If
 
-                            If PGARiskFactor(1) > model.RiskFactorPGA(i, 2) Then
+                            If PGARiskFactor(1) = 0 Or PGARiskFactor(1) > model.RiskFactorPGA(i, 2) Then
                                 PGARiskFactor(1) = model.RiskFactorPGA(i, 2)
                             End If
 
-                            If TrRiskFactor(0) > model.RiskFactorTret(i, 3) Then
+                            If TrRiskFactor(0) = 0 Or TrRiskFactor(0) > model.RiskFactorTret(i, 3) Then
                                 TrRiskFactor(0) = model.RiskFactorTret(i, 3)
                             End If
 
-                            If TrRiskFactor(1) > model.RiskFactorTret(i, 2) Then
+                            If TrRiskFactor(1) = 0 Or TrRiskFactor(1) > model.RiskFactorTret(i, 2) Then
                                 TrRiskFactor(1) = model.RiskFactorTret(i, 2)
                             End If
                         End If
@@ -159,19 +159,19 @@ Partial Public Class frmSettingSeismicSheet
                             DataGridView3(1, 4).Value = FormatStd(model.FrameShearCheck.TRet, -3, False, False)
                             DataGridView3(1, 5).Value = FormatStd(model.FrameShearCheck.TRet, -3, False, False)
 
-                            If PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
+                            If PGARiskFactor(0) = 0 Or PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
                                 PGARiskFactor(0) = model.RiskFactorPGA(i, 3)
                             End If
 
-                            If PGARiskFactor(1) > model.RiskFactorPGA(i, 2) Then
+                            If PGARiskFactor(1) = 0 Or PGARiskFactor(1) > model.RiskFactorPGA(i, 2) Then
                                 PGARiskFactor(1) = model.RiskFactorPGA(i, 2)
                             End If
 
-                            If TrRiskFactor(0) > model.RiskFactorTret(i, 3) Then
+                            If TrRiskFactor(0) = 0 Or TrRiskFactor(0) > model.RiskFactorTret(i, 3) Then
                                 TrRiskFactor(0) = model.RiskFactorTret(i, 3)
                             End If
 
-                            If TrRiskFactor(1) > model.RiskFactorTret(i, 2) Then
+                            If TrRiskFactor(1) = 0 Or TrRiskFactor(1) > model.RiskFactorTret(i, 2) Then
                                 TrRiskFactor(1) = model.RiskFactorTret(i, 2)
                             End If
                         End If
@@ -183,11 +183,11 @@ Partial Public Class frmSettingSeismicSheet
                             DataGridView3(3, 0).Value = FormatStd(model.FrameLimitRotation.Envelope_ag * lsd.LimitStateDefinitionCollection(3).S, -3, False, False)
                             DataGridView3(3, 4).Value = FormatStd(model.FrameLimitRotation.TRet, -3, False, False)
 
-                            If PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
+                            If PGARiskFactor(0) = 0 Or PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
                                 PGARiskFactor(0) = model.RiskFactorPGA(i, 3)
                             End If
 
-                            If TrRiskFactor(0) > model.RiskFactorTret(i, 3) Then
+                            If TrRiskFactor(0) = 0 Or TrRiskFactor(0) > model.RiskFactorTret(i, 3) Then
                                 TrRiskFactor(0) = model.RiskFactorTret(i, 3)
                             End If
                         End If
@@ -196,11 +196,11 @@ Partial Public Class frmSettingSeismicSheet
                             DataGridView3(3, 1).Value = FormatStd(model.Frame75LimitRotation.Envelope_ag * lsd.LimitStateDefinitionCollection(2).S, -3, False, False)
                             DataGridView3(3, 5).Value = FormatStd(model.Frame75LimitRotation.TRet, -3, False, False)
 
-                            If PGARiskFactor(1) > model.RiskFactorPGA(i, 2) Then
+                            If PGARiskFactor(1) = 0 Or PGARiskFactor(1) > model.RiskFactorPGA(i, 2) Then
                                 PGARiskFactor(1) = model.RiskFactorPGA(i, 2)
                             End If
 
-                            If TrRiskFactor(1) > model.RiskFactorTret(i, 2) Then
+                            If TrRiskFactor(1) = 0 Or TrRiskFactor(1) > model.RiskFactorTret(i, 2) Then
                                 TrRiskFactor(1) = model.RiskFactorTret(i, 2)
                             End If
                         End If
@@ -229,7 +229,7 @@ Partial Public Class frmSettingSeismicSheet
                             DataGridView4(2, 4).Value = FormatStd(model.OutOfPlaneSLVTret, -3, False, False) 'Tr
                             DataGridView4(2, 5).Value = FormatStd(model.OutOfPlaneSLVTret, -3, False, False) 'Tr
 
-                            ' Unlike cases 1 to 4, a slot still at 0 is replaced here by the
+                            ' As in cases 1 to 4, a slot still at 0 is replaced here by the
                             ' out-of-plane index whatever the comparison would give.
                             If PGARiskFactor(0) = 0 Or PGARiskFactor(0) > model.RiskFactorPGA(i, 3) Then
                                 PGARiskFactor(0) = model.RiskFactorPGA(i, 3)
