@@ -251,6 +251,10 @@ Partial Public Class frmSettingSeismicSheet
             RiskPga.SetValue(0, 1)
             RiskTr.SetValue(0, 1)
         End If
+        For i = 0 To 1
+            If CSng(RiskPga.GetValue(i)) = 9999 Then RiskPga.SetValue(0, i)
+            If CSng(RiskTr.GetValue(i)) = 9999 Then RiskTr.SetValue(0, i)
+        Next
 
         ' Demand PGA per limit state is ag × S, e.g. ag 0.2 with S 1.5 gives 0.3.
         TextBox120.Text = FormatStd(Lsd.LimitStateDefinitionCollection(3).ag * Lsd.LimitStateDefinitionCollection(3).S)
@@ -331,6 +335,7 @@ Partial Public Class frmSettingSeismicSheet
         i = 1
         buf = ""
         buf = FN.ReadToEnd
+        FN.Close()
         totLen = Len(buf)
         Application.DoEvents()
         ' The template is copied in 100-character chunks, with Mid being 1-based. A chunk exactly
