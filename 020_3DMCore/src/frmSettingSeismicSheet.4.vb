@@ -85,8 +85,8 @@ Partial Public Class frmSettingSeismicSheet
 
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim prefix As String = ""
-        If ComboBox1.SelectedIndex < 10 Then prefix = "0"
-        ' The region code is SelectedIndex + 1 with a "0" in front for indices below 10. Index 0
+        If ComboBox1.SelectedIndex < 9 Then prefix = "0"
+        ' The region code is SelectedIndex + 1 with a "0" in front for indices below 9. Index 0
         ' gives "01" and index 4 gives "05". With no selection (index -1) it gives "00".
         TextBox1.Text = prefix & Trim(Str(ComboBox1.SelectedIndex + 1))
         ' The province list must be refilled before index 0 is selected. Selecting it raises
@@ -258,6 +258,7 @@ Partial Public Class frmSettingSeismicSheet
     ''' municipality is selected. That runs ComboBox3's handler, which stores the municipality too.
     ''' </summary>
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
+        If ComboBox2.SelectedItem Is Nothing Then Exit Sub
         Dim part As IstatLocationCode = ComboBox2.SelectedItem
         TextBox2.Text = part.IstatCode
         ' The data file is chosen by the first three characters of the selected region's text,
