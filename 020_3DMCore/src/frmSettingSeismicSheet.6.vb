@@ -487,29 +487,29 @@ Partial Public Class frmSettingSeismicSheet
     Private Sub TextBox50_TextChanged(sender As Object, e As EventArgs) Handles TextBox50.TextChanged
         If ss IsNot Nothing Then
             ' CSng parses with the current culture, unlike Val in the spectral grid. Empty or
-            ' non-numeric text raises InvalidCastException, and that includes the moment the box
-            ' is cleared during typing. The same holds for every CSng text handler below.
-            ss.Vs30 = CSng(TextBox50.Text)
+            ' non-numeric text stores 0, as Val would, so a cleared box leaves no stale value in
+            ' ss. The same holds for every CSng text handler below.
+            ss.Vs30 = If(IsNumeric(TextBox50.Text), CSng(TextBox50.Text), 0)
         End If
     End Sub
 
     Private Sub TextBox51_TextChanged(sender As Object, e As EventArgs) Handles TextBox51.TextChanged
         If ss IsNot Nothing Then
             ' CInt rounds halves to even, so "12.5" stores 12 and "13.5" stores 14. Text that does
-            ' not parse raises the same exception as CSng.
-            ss.Nspt = CInt(TextBox51.Text)
+            ' not parse stores 0, as with CSng.
+            ss.Nspt = If(IsNumeric(TextBox51.Text), CInt(TextBox51.Text), 0)
         End If
     End Sub
 
     Private Sub TextBox52_TextChanged(sender As Object, e As EventArgs) Handles TextBox52.TextChanged
         If ss IsNot Nothing Then
-            ss.qc = CSng(TextBox52.Text)
+            ss.qc = If(IsNumeric(TextBox52.Text), CSng(TextBox52.Text), 0)
         End If
     End Sub
 
     Private Sub TextBox53_TextChanged(sender As Object, e As EventArgs) Handles TextBox53.TextChanged
         If ss IsNot Nothing Then
-            ss.Cu = CSng(TextBox53.Text)
+            ss.Cu = If(IsNumeric(TextBox53.Text), CSng(TextBox53.Text), 0)
         End If
     End Sub
 
@@ -528,13 +528,13 @@ Partial Public Class frmSettingSeismicSheet
 
     Private Sub TextBox54_TextChanged(sender As Object, e As EventArgs) Handles TextBox54.TextChanged
         If ss IsNot Nothing Then
-            ss.Zw = CSng(TextBox54.Text)
+            ss.Zw = If(IsNumeric(TextBox54.Text), CSng(TextBox54.Text), 0)
         End If
     End Sub
 
     Private Sub TextBox55_TextChanged(sender As Object, e As EventArgs) Handles TextBox55.TextChanged
         If ss IsNot Nothing Then
-            ss.Zg = CSng(TextBox55.Text)
+            ss.Zg = If(IsNumeric(TextBox55.Text), CSng(TextBox55.Text), 0)
         End If
     End Sub
 
@@ -546,19 +546,19 @@ Partial Public Class frmSettingSeismicSheet
 
     Private Sub TextBox56_TextChanged(sender As Object, e As EventArgs) Handles TextBox56.TextChanged
         If ss IsNot Nothing Then
-            ss.FineSandDepth = CSng(TextBox56.Text)
+            ss.FineSandDepth = If(IsNumeric(TextBox56.Text), CSng(TextBox56.Text), 0)
         End If
     End Sub
 
     Private Sub TextBox57_TextChanged(sender As Object, e As EventArgs) Handles TextBox57.TextChanged
         If ss IsNot Nothing Then
-            ss.MediumSandDepth = CSng(TextBox57.Text)
+            ss.MediumSandDepth = If(IsNumeric(TextBox57.Text), CSng(TextBox57.Text), 0)
         End If
     End Sub
 
     Private Sub TextBox58_TextChanged(sender As Object, e As EventArgs) Handles TextBox58.TextChanged
         If ss IsNot Nothing Then
-            ss.LargeSandDepth = CSng(TextBox58.Text)
+            ss.LargeSandDepth = If(IsNumeric(TextBox58.Text), CSng(TextBox58.Text), 0)
         End If
     End Sub
 
@@ -610,7 +610,7 @@ Partial Public Class frmSettingSeismicSheet
 
     Private Sub TextBox62_TextChanged(sender As Object, e As EventArgs) Handles TextBox62.TextChanged
         If ss IsNot Nothing Then
-            ss.St = CSng(TextBox62.Text)
+            ss.St = If(IsNumeric(TextBox62.Text), CSng(TextBox62.Text), 0)
         End If
     End Sub
 
