@@ -621,7 +621,7 @@ Partial Public Class frmSettingSeismicSheet
         ss.Other2Name = TextBox112.Text
     End Sub
 
-    Private Sub RadioButton114_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton112.CheckedChanged, RadioButton113.CheckedChanged, RadioButton106.CheckedChanged
+    Private Sub RadioButton114_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton112.CheckedChanged, RadioButton113.CheckedChanged, RadioButton114.CheckedChanged
         If ss Is Nothing Then Exit Sub
         ' Same mapping applied to Other2Stiffness. When none of the three buttons tested here is
         ' checked, the previous value is kept.
