@@ -82,7 +82,7 @@ Partial Public Class frmSettingSeismicSheet
     ''' Committing on the dirty-state change makes CellValueChanged fire at once, instead of only
     ''' when the cell loses focus. This matters most for checkbox and combo cells.
     ''' </summary>
-    Private Sub DataGridView3_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles DataGridView3.CurrentCellDirtyStateChanged, DataGridView5.CellValueChanged, DataGridView4.CellValueChanged
+    Private Sub DataGridView3_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles DataGridView3.CurrentCellDirtyStateChanged, DataGridView5.CurrentCellDirtyStateChanged, DataGridView4.CurrentCellDirtyStateChanged
         ' At most one grid is committed per call, checked in the order 3, 4, 5.
         If Me.DataGridView3.IsCurrentCellDirty Then
             ' This fires the cell value changed handler
