@@ -41,6 +41,7 @@ Partial Class frmSettingSeismicSheet
 
             ' Region items are compared as plain values against the saved name. The match must be
             ' exact.
+            Me.combofirst = True
             For i As Integer = 0 To Me.ComboBox1.Items.Count - 1
 
                 If Me.ComboBox1.Items.Item(i) = Me.ss.Regione Then
@@ -217,9 +218,8 @@ Partial Class frmSettingSeismicSheet
 
         End If
 
-        ' These run after the branch, so they override its settings. In the GB case ComboBox5 was
-        ' disabled but ends up enabled again when customize is True. ComboBox6 keeps whatever the
-        ' branch set.
+        ' These run after the branch, so they override its settings. ComboBox5 and ComboBox6 are
+        ' enabled only when customize is True, and only the one that matches the GB selection.
         Me.TextBox33.Enabled = customize
 
         Me.ComboBox1.Enabled = customize
@@ -232,7 +232,8 @@ Partial Class frmSettingSeismicSheet
         Me.RadioButton117.Enabled = customize
         Me.RadioButton118.Enabled = customize
         Me.RadioButton119.Enabled = customize
-        Me.ComboBox5.Enabled = customize
+        Me.ComboBox5.Enabled = customize AndAlso Not Me.RadioButton119.Checked
+        Me.ComboBox6.Enabled = customize AndAlso Me.RadioButton119.Checked
 
     End Sub
 
