@@ -30,6 +30,10 @@ Partial Public Class frmSettingSeismicSheet
 
         ' The calendar is added to Controls and starts hidden. It exists before the theme is
         ' applied at the end.
+        If cal IsNot Nothing Then
+            Me.Controls.Remove(cal)
+            cal.Dispose()
+        End If
         cal = New MonthCalendar
         Me.Controls.Add(cal)
         cal.Visible = False
