@@ -43,7 +43,7 @@ Public Class frmSimpleGrid
         Dim Xe As Single = UnitsControl1.GetValue(0)
         Dim Ye As Single = UnitsControl2.GetValue(0)
         Dim Nx As Integer = NumericUpDown1.Value
-        Dim Ny As Integer = NumericUpDown2.Value
+        Dim Ny As Integer = Math.Max(1, CInt(NumericUpDown2.Value))
 
         ' This is the spacing per division. For example, 500 with 4 divisions gives 125, with
         ' lines at 0, 125, 250, 375 and 500. NumericUpDown1 has a minimum of 1, so Nx is never
