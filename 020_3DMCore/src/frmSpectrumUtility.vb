@@ -8,18 +8,17 @@ Public Class frmSpectrumUtility
         ' riallineamento del passo
         For ii = 1 To Int(_T.Last / DT)
             If (DT * ii <= _T.Last) Then
-                T.Add(DT * ii)
+                For kk = 0 To _Ag.Count - 2
+                    If (DT * ii >= _T(kk) AndAlso DT * ii <= _T(kk + 1)) Then
+                        T.Add(DT * ii)
+                        ' Linear interpolation inside the segment that contains the new period.
+                        Ag.Add(_Ag(kk) + (_Ag(kk + 1) - _Ag(kk)) / (_T(kk + 1) - _T(kk)) * (T.Last - _T(kk)))
+                        ' A period on a shared segment boundary takes its value from the earlier
+                        ' segment only.
+                        Exit For
+                    End If
+                Next kk
             End If
-
-            For kk = 0 To _Ag.Count - 2
-                If (T.Last >= _T(kk) AndAlso T.Last <= _T(kk + 1)) Then
-                    ' Linear interpolation inside the segment that contains the new period.
-                    Ag.Add(_Ag(kk) + (_Ag(kk + 1) - _Ag(kk)) / (_T(kk + 1) - _T(kk)) * (T.Last - _T(kk)))
-                    ' A period on a shared segment boundary takes its value from the earlier
-                    ' segment only.
-                    Exit For
-                End If
-            Next kk
         Next ii
     End Sub
     Public Shared Function RegolarizedSpectrum(ByVal frmparent As frmSpectrum, ByVal dg As DataGridView, ByVal _DT As Single, ByVal _NumT As Single, Optional ByVal _lsd As LimitStateDefinition = Nothing) As List(Of PointF)
@@ -48,6 +47,8 @@ Public Class frmSpectrumUtility
                         End If
                     Next
                     AverageSpectrum(LSt, DT, px, SAm, SVm)
+                Else
+                    Return Nothing
                 End If
                 ' Corner period from the ratio of the mean velocity to the mean acceleration.
                 ' Example: SVm = 0.16, SAm = 1 gives Tc ≈ 1.0 and Tb ≈ 0.33.
