@@ -290,7 +290,7 @@ Public Class DXModelView
         ' -1 means no colour was given, so a default is used.
         If XAxisColor = -1 Then XAxisColor = Color.Red.ToArgb
         If YAxisColor = -1 Then YAxisColor = Color.Blue.ToArgb
-        If ZAxisColor = -1 Then YAxisColor = Color.Blue.ToArgb
+        If ZAxisColor = -1 Then ZAxisColor = Color.Blue.ToArgb
 
         Dim size As System.Drawing.Size = Parent.ClientSize
 
@@ -399,7 +399,7 @@ Public Class DXModelView
                     Try
                         device.DrawUserPrimitives(PrimitiveType.TriangleList, polygon.NTriangles, polygon.TriangleVerticesC)
                     Catch ex As Exception
-
+                        Logger.Log(ex)
                     End Try
 
 
@@ -744,10 +744,13 @@ Public Class DXModelView
             ' This reads the back buffer left by the last Present. Only the rect region is
             ' copied into the bitmap stream.
             Using backSurface As Direct3D.Surface = device.GetBackBuffer(0, 0, BackBufferType.Mono)
-                Dim backSurfaceStream = SurfaceLoader.SaveToStream( _
+                Using backSurfaceStream = SurfaceLoader.SaveToStream( _
                                                     ImageFileFormat.Bmp, backSurface, rect)
-                bmpSurface = New System.Drawing.Bitmap(backSurfaceStream)
-                bmpSurface.Save(fileName)
+                    Using orig As New System.Drawing.Bitmap(backSurfaceStream)
+                        orig.Save(fileName)
+                        bmpSurface = New System.Drawing.Bitmap(orig)
+                    End Using
+                End Using
             End Using
             Return bmpSurface
         Catch ex As Exception
@@ -757,13 +760,14 @@ Public Class DXModelView
     End Function
 
     Public Function WriteBitmap(ByVal filename As String, ByVal CaptureModel As Boolean) As Size
-        Dim img As Image = GetImage(CaptureModel, filename)
-        If Not img Is Nothing Then
-            Return New Size(img.Width, img.Height)
-        Else
-            ' A 0x0 size means capture failed.
-            Return New Size(0, 0)
-        End If
+        Using img As Image = GetImage(CaptureModel, filename)
+            If Not img Is Nothing Then
+                Return New Size(img.Width, img.Height)
+            Else
+                ' A 0x0 size means capture failed.
+                Return New Size(0, 0)
+            End If
+        End Using
     End Function
 
     ''' <summary>
@@ -809,7 +813,19 @@ Public Class DXModelView
 
             Dim rect As Rectangle
             rect = model.Drawer.GetScreenBoundingRectangle
-            If rect = Nothing Then Return Nothing
+            If rect = Nothing Then
+                model.ViewOptions.SkyColor = OldSkyColor
+                model.ViewOptions.ShowGround = OldShowGround
+                model.ViewOptions.IncludeHiddenWallsInZoom = OldIncludeNicheHiddenDuringZoom
+
+                model.UI.Camera.CopyFrom(cam)
+                model.UI.CompleteCamera()
+                model.RidisegnaTutto()
+                Application.DoEvents()
+                Me.model.UI.SetDXActiveMode()
+                Me.model.UI.MouseMgr.model.UI.MouseMgr.ActivateRotateViewFree()
+                Return Nothing
+            End If
             rect.X -= rect.Width * 0.05
             rect.Y -= rect.Height * 0.05
             rect.Width *= 1.1
@@ -1131,7 +1147,7 @@ Public Class DXModelView
             Else
                 g.Clear(Color.Black)
 
-                Dim tex_ferro As New TextureBrush(My.Resources.Resources.tex_steel)
+                Using steelBmp As Bitmap = My.Resources.Resources.tex_steel, tex_ferro As New TextureBrush(steelBmp)
 
                 If diagonal Then
                     Dim p0 As PointF = New PointF(0, dy)
@@ -1207,6 +1223,7 @@ Public Class DXModelView
                     g.FillRectangle(tex_ferro, -dx, -dy, s, 2 * dy)
                     g.FillRectangle(tex_ferro, dx - s, -dy, s, 2 * dy)
                 End If
+                End Using
 
 
                 ' Plates drawn at ±dx or ±dy are clipped by the bitmap edge, so each tile
