@@ -211,11 +211,11 @@ Public Class frmWindSettings
         If DataGridView1.SelectedCells.Count = 0 Then Exit Sub
         Dim i As Integer = DataGridView1.SelectedCells(0).RowIndex
         If i = 0 Then
-            model.WindSettings.Process(model.BaseLevel)
+            CurrentZ = model.BaseLevel
         Else
             ' Row 0 is the base level and row i is level i - 1. This mapping relies on the row
             ' order built in ShowValuesAtLevels.
-            model.WindSettings.Process(model.Levels.TDBFloorLevelCollection(i - 1).Level)
+            CurrentZ = model.Levels.TDBFloorLevelCollection(i - 1).Level
         End If
         UpdateValues()
     End Sub
