@@ -25,12 +25,13 @@ Public Class frmWorkPath
             DataGridView1.Rows(r).Tag = model.CurrentWorkPath
         Next
 
-        ' Reset so the model does not stay on the last listed suffix; a suffix is set again only
-        ' when a row is chosen.
+        ' Reset so the model does not stay on the last listed suffix; a suffix is set again when
+        ' a row is chosen or when only one row is listed.
         model.CurrentWorkPath = ""
 
         ' With one row or none, the dialog closes and returns False.
         If DataGridView1.Rows.Count - 1 <= 0 Then
+            If DataGridView1.Rows.Count = 1 Then model.CurrentWorkPath = CStr(DataGridView1.Rows(0).Tag)
             Me.Close()
             Return False
         End If
