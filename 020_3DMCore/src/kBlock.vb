@@ -37,14 +37,15 @@ Public Class kBlock
     Private Sub PutText(ByVal gr As Graphics, ByVal txt As String, ByVal font As Font _
                          , ByVal brush As Brush, ByVal x As Single, ByVal y As Single _
                          , ByVal sf As StringFormat)
-        Dim m As System.Drawing.Drawing2D.Matrix = gr.Transform.Clone
+        Dim m As System.Drawing.Drawing2D.Matrix = gr.Transform
         gr.TranslateTransform(x, y)
         gr.ScaleTransform(1, -1) ' Vertical mirror
         gr.DrawString(txt, font, brush, 0, 0, sf)
 
         ' Restoring the saved transform keeps the translate and mirror from leaking into later
         ' drawing on gr.
-        gr.Transform = m.Clone
+        gr.Transform = m
+        m.Dispose()
     End Sub
 
     ' Generate block form
@@ -277,12 +278,12 @@ Public Class kBlock
                     If Phase = DrawPhase.DrawAll Or Phase = DrawPhase.OnlyForces Then
                         ' Panel is read here, so it must be set whenever PointLoadX is nonzero
                         ' and ShowForcePosition is True.
+                        Dim fxScale As Single = Scale
                         If Not Panel.TerrainThrustLoadSource Is Nothing Then
-                            ' Scale is ByVal, so this reduction lasts until the end of the
-                            ' call. The R, Rb, N and H arrows drawn after it shrink too. Net
+                            ' This reduction applies to the Fx arrow only. Net
                             ' factor with the 100 below: Scale 1 gives 100 without terrain
                             ' thrust and 2.5 with it.
-                            Scale *= 0.025
+                            fxScale *= 0.025
                         End If
                         ' In DrawAll/OnlyForces the label end sits 20 units left or right of
                         ' the arrow point, depending on k.Verse. GenerateForces below always
@@ -295,7 +296,7 @@ Public Class kBlock
                           , 0.3, -0.3, -0.15, Brushes.Red _
                           , Brushes.Pink, Pens.White, k.Font, P_text, pText _
                           , ToolTipForm, ToolTip)
-                        vV.Draw(gr, ToolTipPosition, 100 * Scale)
+                        vV.Draw(gr, ToolTipPosition, 100 * fxScale)
                     ElseIf Phase = DrawPhase.GenerateForces Then
                         vV = New VectorInfo(New Vector2F(xG + 100 + dxLabel, zG), New Vector2F(xG + 100, zG) _
                                           , 0.3, -0.3, -0.15, Brushes.Red _
@@ -439,9 +440,9 @@ Public Class kBlock
                         ' The text is right-aligned to end at .x - 10 - icon width, so its
                         ' left end is that minus maxW. It is drawn only if half the sheet
                         ' reaches that far left. Example: .x = 0, icon 20, text 60 gives left
-                        ' end -90, so SheetWidth must exceed 180. A negative SheetWidth does
-                        ' not bypass this test.
-                        If SheetWidth / 2.0 > -(.x - 10 - vForce.Width - maxW) Then
+                        ' end -90, so SheetWidth must exceed 180. A negative SheetWidth skips
+                        ' this test.
+                        If SheetWidth < 0 Or SheetWidth / 2.0 > -(.x - 10 - vForce.Width - maxW) Then
 
                             PutText(gr, pText, k.Font, Brushes.Black, .x - 10 - _
                                     vForce.Width, .y, sfRightCenter)
