@@ -117,6 +117,7 @@ Public Class InitMain
         destPath = ""
         ' Only files directly inside "@reloc" are read, not its subfolders.
         fileList = My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.CombinePath(ApplicationDataFolder, "@reloc"))
+        Try
         For Each file In fileList
             fileName = GetFileNameFromReloc(My.Computer.FileSystem.GetFileInfo(file).Name, destPath)
             dirName = My.Computer.FileSystem.GetFileInfo(file).DirectoryName
@@ -134,6 +135,10 @@ Public Class InitMain
                 My.Computer.FileSystem.CopyFile(dirName & "\" & fileName, My.Computer.FileSystem.CombinePath(ApplicationDataFolder, destPath) & "\" & fileName, True)
             End If
         Next
+        Catch ex As Exception
+            MsgBox("Errore durante la finalizzazione dell'aggiornamento di 3DMacro.", MsgBoxStyle.Exclamation, "3DMacro")
+            Exit Sub
+        End Try
 
         ' Deletes the whole staging folder, including files that were not relocated. An error in
         ' the loop stops before this, so "@reloc" is kept.
