@@ -581,7 +581,7 @@ Public Class frmOutOfPlaneCheckDetails
         End If
         ' When only one page is kept, the other result page is removed, so the kept page always
         ' ends up at index 1. For startingPage 2 the SLV tab moves from index 2 to index 1. From
-        ' then on SelectedIndex no longer names the page, and UpdateGauge reads _startingPage
+        ' then on index 1 no longer names the page, and UpdateGauge reads _startingPage for it
         ' instead. With startingPage 0 nothing is removed.
         If showOnlyStartingPage Then
             If startingPage = 1 Then
@@ -621,13 +621,13 @@ Public Class frmOutOfPlaneCheckDetails
     Public Sub UpdateGauge()
 
         Dim selectedIndex As Integer = 0
-        If _showOnlyStartingPage Then
+        If _showOnlyStartingPage AndAlso _startingPage <> 0 AndAlso TabControl1.SelectedIndex = 1 Then
             selectedIndex = _startingPage
         Else
             selectedIndex = TabControl1.SelectedIndex
         End If
         ' Index 0 is the general page, 1 the SLD page and 2 the SLV page. After a page is removed,
-        ' selectedIndex comes from _startingPage so this mapping still holds.
+        ' the kept page at index 1 takes its number from _startingPage so this mapping still holds.
         Select Case selectedIndex
             Case 0
                 ' On the general page the gauge shows the smaller of the SLD and SLV ratios, in
