@@ -127,13 +127,12 @@ Public Class frmOutOfPlaneSettings
                 model.OutOfPlaneQFactor = Me.UnitsControl3.GetValue(0)
             End If
             ' Every role is cleared first, so only the two selected definitions keep a role after
-            ' OK. Both combos must have a selection here, since a cast of an empty SelectedItem
-            ' gives Nothing.
+            ' OK. A combo with no selection gives no definition its role.
             For Each ldef As LimitStateDefinition In model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions
                 ldef.OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.DoNotVerify
             Next
-            CType(Me.ComboBox1.SelectedItem, LimitStateDefinition).OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLD
-            CType(Me.ComboBox2.SelectedItem, LimitStateDefinition).OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLV
+            If Me.ComboBox1.SelectedItem IsNot Nothing Then CType(Me.ComboBox1.SelectedItem, LimitStateDefinition).OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLD
+            If Me.ComboBox2.SelectedItem IsNot Nothing Then CType(Me.ComboBox2.SelectedItem, LimitStateDefinition).OutOfPlaneRole = LimitStateDefinition.OutOfPlaneRoleEnum.SLV
             model.MaxSectioncutDistance = Me.UnitsControl4.GetValue(0)
             Me.Dispose()
         End If
