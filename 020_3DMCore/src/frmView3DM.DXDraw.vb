@@ -1228,19 +1228,21 @@ Public Class DXModelView
 
                 ' Plates drawn at ±dx or ±dy are clipped by the bitmap edge, so each tile
                 ' holds half a plate and neighbours complete it.
-                g.DrawImage(My.Resources.Resources.tex_cam_plate, -dx - px, -py, 2 * px, 2 * py)
-                g.DrawImage(My.Resources.Resources.tex_cam_plate, dx - px, -py, 2 * px, 2 * py)
-                g.DrawImage(My.Resources.Resources.tex_cam_plate, -px, dy - py, 2 * px, 2 * py)
-                g.DrawImage(My.Resources.Resources.tex_cam_plate, -px, -dy - py, 2 * px, 2 * py)
+                Using plate As Bitmap = My.Resources.Resources.tex_cam_plate
+                    g.DrawImage(plate, -dx - px, -py, 2 * px, 2 * py)
+                    g.DrawImage(plate, dx - px, -py, 2 * px, 2 * py)
+                    g.DrawImage(plate, -px, dy - py, 2 * px, 2 * py)
+                    g.DrawImage(plate, -px, -dy - py, 2 * px, 2 * py)
 
 
-                If rectangular Then
-                    g.DrawImage(My.Resources.Resources.tex_cam_plate, -px, -py, 2 * px, 2 * py)
-                    g.DrawImage(My.Resources.Resources.tex_cam_plate, -dx - px, -dy - py, 2 * px, 2 * py)
-                    g.DrawImage(My.Resources.Resources.tex_cam_plate, -dx - px, dy - py, 2 * px, 2 * py)
-                    g.DrawImage(My.Resources.Resources.tex_cam_plate, dx - px, -dy - py, 2 * px, 2 * py)
-                    g.DrawImage(My.Resources.Resources.tex_cam_plate, dx - px, dy - py, 2 * px, 2 * py)
-                End If
+                    If rectangular Then
+                        g.DrawImage(plate, -px, -py, 2 * px, 2 * py)
+                        g.DrawImage(plate, -dx - px, -dy - py, 2 * px, 2 * py)
+                        g.DrawImage(plate, -dx - px, dy - py, 2 * px, 2 * py)
+                        g.DrawImage(plate, dx - px, -dy - py, 2 * px, 2 * py)
+                        g.DrawImage(plate, dx - px, dy - py, 2 * px, 2 * py)
+                    End If
+                End Using
             End If
         End Using
         Return bitmap
