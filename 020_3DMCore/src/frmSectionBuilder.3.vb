@@ -191,11 +191,12 @@ Partial Public Class frmSectionBuilder
     ''' <summary>
     ''' The pan offset lives only in the two menu item texts, which the paint handler reads back.
     ''' Editing those fields by hand moves the view the same way dragging does. The offset
-    ''' accumulates, so each call adds x and y to whatever is there.
+    ''' accumulates, so each call adds x and y to whatever is there. Str writes a period, so Val
+    ''' reads the fraction back whatever the culture.
     ''' </summary>
     Private Sub Pan(ByVal x As Single, ByVal y As Single)
-        PanXToolStripMenuItem.Text = Val(PanXToolStripMenuItem.Text) + x
-        PanYToolStripMenuItem.Text = Val(PanYToolStripMenuItem.Text) + y
+        PanXToolStripMenuItem.Text = Str(Val(PanXToolStripMenuItem.Text) + x)
+        PanYToolStripMenuItem.Text = Str(Val(PanYToolStripMenuItem.Text) + y)
 
     End Sub
 
