@@ -401,9 +401,9 @@ Partial Public Class frmSectionNMBehaviour
     Private Sub UpdateFixedKi()
 
         ' Val returns 0 for non-numeric text and always reads "." as the decimal separator,
-        ' whatever the culture.
+        ' whatever the culture. The axial load box is read as UpdateMChi reads it.
         Dim Ki As Single = Val(TextBox1.Text)
-        Dim trialM As Single = Val(ToolStripTextBox1.Text)
+        Dim trialM As Single = CSng(ParseAxialLoad(ToolStripTextBox1.Text))
 
         Dim newsection As New frmSectionBuilder
         newsection.ImportSection(Section)
