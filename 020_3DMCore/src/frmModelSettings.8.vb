@@ -47,12 +47,12 @@ Partial Public Class frmModelSettings
                 For i As Integer = 0 To DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA18).LimitStateDefinitions.Count - 1
                     DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA18).UpdateTr(DirectCast(bkRegulations.RegulationCollection(bkCurrentRegulation), RegulationITA18).LimitStateDefinitions.LimitStateDefinitionCollection(i))
                 Next
-                If ValidatePanel(True) = False Then
+                If ValidatePanel(True) Then
+                    PrepareSpectrumGraph(model, bkExistingBuilding)
+                    CGraph1.ScaleFit()
+                Else
                     CGraph1.Reset()
                 End If
-
-                PrepareSpectrumGraph(model, bkExistingBuilding)
-                CGraph1.ScaleFit()
             ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA05 Then
             ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA03 Then
             ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.baseclass Then
