@@ -119,7 +119,7 @@ Partial Public Class frmRiskIndex
                 .Item(column, 11).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")  'S3
 
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(column, 8).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg035")  'Spgalim
+                    .Item(column, GlobalFirstRow).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg035")  'Spgalim
                     .Item(column, 13).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg036")  'S1
                     .Item(column, 14).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")  'S2
                     .Item(column, 15).Value = GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg037")  'S3
@@ -325,7 +325,7 @@ Partial Public Class frmRiskIndex
                 End If
             Else
                 ' No pushover in any direction: rows 0-11 are all not verified. Under ITA18 rows
-                ' 13-15 are too, along with every row of every considered limit-state block.
+                ' 12-15 are too, along with every row of every considered limit-state block.
                 .Item(column, 0).Style = NotVerifiedStyle
                 .Item(column, 1).Style = NotVerifiedStyle
                 .Item(column, 2).Style = NotVerifiedStyle
@@ -339,7 +339,7 @@ Partial Public Class frmRiskIndex
                 .Item(column, 10).Style = NotVerifiedStyle
                 .Item(column, 11).Style = NotVerifiedStyle
                 If reg.Type = Regulation.RegulationType.ITA18 Then
-                    .Item(column, 8).Style = NotVerifiedStyle
+                    .Item(column, GlobalFirstRow).Style = NotVerifiedStyle
                     .Item(column, 13).Style = NotVerifiedStyle
                     .Item(column, 14).Style = NotVerifiedStyle
                     .Item(column, 15).Style = NotVerifiedStyle

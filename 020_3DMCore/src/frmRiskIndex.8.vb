@@ -98,9 +98,9 @@ Partial Public Class frmRiskIndex
                 .Item(column, 9).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                 .Item(column, 10).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                 .Item(column, 11).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
-                ' ITA18 adds rows 13 to 15, the direction counterparts of row 12.
+                ' ITA18 adds rows 12 to 15, the SLC counterparts of rows 8 to 11.
                 If reg.Type() = Regulation.RegulationType.ITA18 Then
-                    .Item(column, 8).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
+                    .Item(column, GlobalFirstRow).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(column, 13).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(column, 14).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
                     .Item(column, 15).Value = lang3dm.Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg033")
@@ -404,7 +404,7 @@ Partial Public Class frmRiskIndex
                 .Item(column, 10).Style = NotVerifiedStyle
                 .Item(column, 11).Style = NotVerifiedStyle
                 If reg.Type() = Regulation.RegulationType.ITA18 Then
-                    .Item(column, 8).Style = NotVerifiedStyle
+                    .Item(column, GlobalFirstRow).Style = NotVerifiedStyle
                     .Item(column, 13).Style = NotVerifiedStyle
                     .Item(column, 14).Style = NotVerifiedStyle
                     .Item(column, 15).Style = NotVerifiedStyle
