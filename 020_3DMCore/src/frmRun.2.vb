@@ -840,6 +840,7 @@ Partial Public Class frmRun
         Dim f As New frmWorkDir
         f.Prepare(Me.model)
         f.ShowDialog(Me)
+        f.Dispose()
 
         If Not model Is Nothing Then
             ' The form is prepared again with the same model after the work-directory dialog

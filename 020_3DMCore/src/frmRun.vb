@@ -180,6 +180,7 @@ Partial Public Class frmRun
                     Dim f As New frmWorkDir
                     f.Prepare(model)
                     f.ShowDialog(Me)
+                    f.Dispose()
                     Continue While
                 Case 2
                     model.RemoveAnalysesLastState()
@@ -202,6 +203,7 @@ Partial Public Class frmRun
                     Dim f As New frmWorkDir
                     f.Prepare(model)
                     f.ShowDialog(Me)
+                    f.Dispose()
                 Case 2
                     model.RemoveAnalysesOutFiles()
                 Case Else
