@@ -146,10 +146,10 @@ Public Class frmInputOpenings
         Dim x, b As Single
         Dim row As DataGridViewRow
         For Each row In Me.DataGridView1.SelectedRows
-            x = row.Cells(0).Value
-            b = row.Cells(2).Value
+            x = Val(CStr(row.Cells(0).Value))
+            b = Val(CStr(row.Cells(2).Value))
             ' Acts only on selected rows. Example: X 320, width 80 becomes 240.
-            row.Cells(0).Value = x - b
+            row.Cells(0).Value = Trim(Str(x - b))
         Next
     End Sub
 End Class
