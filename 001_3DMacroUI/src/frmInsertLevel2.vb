@@ -43,7 +43,7 @@ Public Class frmInsertLevel2
             Else
                 Me.NextLevel = model.Levels.TDBFloorLevelCollection(0)
                 Me.[next] = Me.NextLevel.Level
-                UnitsControl4.PrepareLen(model, UnitsControl.ValidationType.Interval, model.BaseLevel, [next], "", Nothing, Nothing)
+                UnitsControl4.PrepareLen(model, UnitsControl.ValidationType.OpenInterval, model.BaseLevel, [next], "", Nothing, Nothing)
                 Me.prev = model.BaseLevel
                 ' The initial value is the midpoint of the interval. For example, prev 0 and next
                 ' 3 give 1.5.
@@ -71,7 +71,7 @@ Public Class frmInsertLevel2
                 Me.[next] = 9999
             End If
 
-            UnitsControl4.PrepareLen(model, UnitsControl.ValidationType.Interval, Me.prev, Me.[next], "", Nothing, Nothing)
+            UnitsControl4.PrepareLen(model, UnitsControl.ValidationType.OpenInterval, Me.prev, Me.[next], "", Nothing, Nothing)
 
             UnitsControl4.Assign(0.5 * (Me.prev + Me.[next]), True, 6)
             TextBox5.Text = lang3dm.Language.GetFromDictionary("frmInsertLevel", "frmInsertLevel_Msg004") 'NewLevel1bis
