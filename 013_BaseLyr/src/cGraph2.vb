@@ -433,7 +433,9 @@ Partial Public Class cGraph2
                     xlApp.Quit()
                 End If
 
-            Catch
+            Catch ex As Exception
+                ShowMsg(ex.Message, MsgBoxStyle.OkOnly, "3DMacro", False, False, -1)
+                If Not xlApp.Visible Then xlApp.Quit()
             End Try
 
         ElseIf SaveFileDialog1.FilterIndex = 2 Then
