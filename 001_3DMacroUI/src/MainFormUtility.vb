@@ -508,6 +508,8 @@ Public Class MainFormUtility
             ' ends.
             Excel.Visible = True
             Excel.UserControl = True
+        Else
+            Excel.Quit()
         End If
     End Sub
 
