@@ -108,6 +108,27 @@ Public Class AnalysisJobTests
         Assert.Empty(Messages)
     End Sub
 
+    ' A step of a material batch (the run form's solver-iterations file): iteration 1 gives the steel
+    ' the strength of its column, "450.5", as 450.5 also when the program runs in English.
+    <Fact>
+    Public Sub BatchIterationGivesTheSteelTheDecimalStrengthOfItsColumn()
+        Dim steel As SteelMaterial = CType(m.Elements.SteelMaterials(0), SteelMaterial)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Using run As New frmRun
+                Assert.True(run.Prepare(m, New LocalUI With {.UIForm = Host}, New FormatRepositories))
+                GetType(frmRun).GetField("accmod", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(run, New String() {"Acc", steel.Name, "fy", "450", "450.5"})
+                GetType(frmRun).GetField("IsIncluded", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(run, New List(Of Boolean) From {True})
+                Dim args As Object() = {1, WorkPath, ""}
+                Assert.True(CBool(GetType(frmRun).GetMethod("RunIterations", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(run, args)))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(450.5F, steel.fy)
+    End Sub
+
     ' The direction the data file gives the solver ("Dir") for pushovers at an angle: the signs of the
     ' angle's quadrant, as for 135, 225 and 315 degrees.
     <Fact>

@@ -11,6 +11,8 @@ Partial Public Class JobTests
         Assert.Equal("0", f("step"))
         Assert.Equal("f = 66.6667 N", f("f"))
         Assert.StartsWith("u = 0.000000666", f("u"))
+        ' A click on that (Coulomb) spring draws its load path on the spring graph too.
+        Assert.Equal("1", f("curves"))
     End Sub
 
     <Fact>

@@ -8,7 +8,7 @@ Partial Public Class Jobs
     ''' The vertical analysis and the first pushover (+X) run; a panel of the first wall selected;
     ''' Output, Element response: once the window has read the run, its interface-force diagram,
     ''' its springs tool and the pointer on the panel's first diagonal spring, whose values the
-    ''' status bar shows.
+    ''' status bar shows; a click on that spring, which draws its graph.
     ''' </summary>
     Public Shared Function ElementResponse(ByVal f As Facts) As IEnumerable(Of JobStep)
         Return Run(f, {0, 6}, Sub(w, grid, row) w.Close()).Concat(
@@ -19,8 +19,7 @@ Partial Public Class Jobs
                                         End Sub),
                 New JobStep("frmElementResponse", Sub(w)
                                                       Dim er As _3DMCore.frmElementResponse = CType(w, _3DMCore.frmElementResponse)
-                                                      ' The loading thread sets LoadingInProgress itself, so that flag may still be False
-                                                      ' here: the step waits for the thread to end.
+                                                      ' The step waits for the loading thread to end.
                                                       While er.LoadingThread IsNot Nothing AndAlso er.LoadingThread.IsAlive
                                                           Application.DoEvents()
                                                       End While
@@ -33,6 +32,9 @@ Partial Public Class Jobs
                                                       f("step") = Member(Of _3DMCore.cAnalysisBar)(er, "CAnalysisBar1").CurrentStep.ToString()
                                                       f("u") = Member(Of ToolStripStatusLabel)(er, "ToolStripStatusLabel2").Text
                                                       f("f") = Member(Of ToolStripStatusLabel)(er, "ToolStripStatusLabel3").Text
+                                                      ' A click on that spring draws its graph.
+                                                      Raise(Member(Of PictureBox)(er, "PictureBox1"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, CInt(s.x), CInt(s.y), 0))
+                                                      f("curves") = Member(Of Object)(Member(Of Object)(er, "CGraphSpring"), "ZedGraphControl1").GraphPane.CurveList.Count.ToString()
                                                       w.Close()
                                                   End Sub)})
     End Function
