@@ -391,85 +391,56 @@ Public Class frmLoadConditions
         ' is not added to the list.
         If currentModel.UserInfo.DispAddOn Then displ = New LoadCondition(currentModel, lang3dm.Language.GetFromDictionary("Model", "Model_Msg031"), LoadCondition.TypeCodeEnum.Displacement)
 
-        'analizzo pianerottoli, tratti rampa e carichi puntuali
-        Dim loadItems As New List(Of LoadItemBase)
+        ' Each condition type maps onto its restored default condition.
+        Dim restored As Func(Of LoadCondition, LoadCondition) =
+            Function(c As LoadCondition) As LoadCondition
+                Select Case c.ConditionType
+                    Case LoadCondition.TypeCodeEnum.Gravity
+                        Return g
+                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
+                        Return npNOTDEF
+                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
+                        Return npDEF
+                    Case LoadCondition.TypeCodeEnum.StructuralPermanent
+                        Return sp
+                    Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
+                        Return pvar
+                    Case LoadCondition.TypeCodeEnum.Point
+                        Return puntuale
+                    Case LoadCondition.TypeCodeEnum.WindPressure
+                        Return vento
+                    Case LoadCondition.TypeCodeEnum.TerrainThrust
+                        Return spinta
+                    Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
+                        Return displ
+                End Select
+                Return c
+            End Function
+
+        'analizzo pianerottoli
         For Each pl As FLArea In currentModel.Elements.FloorLoadAreas
-            loadItems.AddRange(pl.Items.Cast(Of LoadItemBase))
+            For Each item As FLAreaItem In pl.Items
+                item.Condition = restored(item.Condition)
+            Next
         Next
+        'analizzo tratti rampa
         For Each rp As LoadSpan In currentModel.Elements.LoadSpans
-            loadItems.AddRange(rp.Items.Cast(Of LoadItemBase))
+            For Each item As LoadSpanItem In rp.Items
+                item.Condition = restored(item.Condition)
+            Next
         Next
+        'analizzo carichi puntuali
         For Each lp As LoadPoint In currentModel.Elements.LoadPoints
-            loadItems.AddRange(lp.Items.Cast(Of LoadItemBase))
-        Next
-        For Each item As LoadItemBase In loadItems
-            Select Case item.Condition.ConditionType
-                Case LoadCondition.TypeCodeEnum.Gravity
-                    item.Condition = g
-                Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
-                    item.Condition = npNOTDEF
-                Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
-                    item.Condition = npDEF
-                Case LoadCondition.TypeCodeEnum.StructuralPermanent
-                    item.Condition = sp
-                Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
-                    item.Condition = pvar
-                Case LoadCondition.TypeCodeEnum.Point
-                    item.Condition = puntuale
-                Case LoadCondition.TypeCodeEnum.WindPressure
-                    item.Condition = vento
-                Case LoadCondition.TypeCodeEnum.TerrainThrust
-                    item.Condition = spinta
-                Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
-                    item.Condition = displ
-            End Select
+            For Each item As LoadPointItem In lp.Items
+                item.Condition = restored(item.Condition)
+            Next
         Next
         'Analizza combinazioni SLU
         For Each aus As AUStatic In currentModel.Elements.AUStatics
             If aus.LoadCombination Is Nothing Then Continue For
-            If aus.LoadCombination.MainCondition IsNot Nothing Then
-                Select Case aus.LoadCombination.MainCondition.ConditionType
-                    Case LoadCondition.TypeCodeEnum.Gravity
-                        aus.LoadCombination.MainCondition = g
-                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
-                        aus.LoadCombination.MainCondition = npNOTDEF
-                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
-                        aus.LoadCombination.MainCondition = npDEF
-                    Case LoadCondition.TypeCodeEnum.StructuralPermanent
-                        aus.LoadCombination.MainCondition = sp
-                    Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
-                        aus.LoadCombination.MainCondition = pvar
-                    Case LoadCondition.TypeCodeEnum.Point
-                        aus.LoadCombination.MainCondition = puntuale
-                    Case LoadCondition.TypeCodeEnum.WindPressure
-                        aus.LoadCombination.MainCondition = vento
-                    Case LoadCondition.TypeCodeEnum.TerrainThrust
-                        aus.LoadCombination.MainCondition = spinta
-                    Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
-                        aus.LoadCombination.MainCondition = displ
-                End Select
-            End If
+            If aus.LoadCombination.MainCondition IsNot Nothing Then aus.LoadCombination.MainCondition = restored(aus.LoadCombination.MainCondition)
             For Each item As LoadCombinationItem In aus.LoadCombination.Items
-                Select Case item.Condition.ConditionType
-                    Case LoadCondition.TypeCodeEnum.Gravity
-                        item.Condition = g
-                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanent
-                        item.Condition = npNOTDEF
-                    Case LoadCondition.TypeCodeEnum.NonStructuralPermanentDefined
-                        item.Condition = npDEF
-                    Case LoadCondition.TypeCodeEnum.StructuralPermanent
-                        item.Condition = sp
-                    Case LoadCondition.TypeCodeEnum.Variable, LoadCondition.TypeCodeEnum.UserVariable
-                        item.Condition = pvar
-                    Case LoadCondition.TypeCodeEnum.Point
-                        item.Condition = puntuale
-                    Case LoadCondition.TypeCodeEnum.WindPressure
-                        item.Condition = vento
-                    Case LoadCondition.TypeCodeEnum.TerrainThrust
-                        item.Condition = spinta
-                    Case LoadCondition.TypeCodeEnum.Displacement, LoadCondition.TypeCodeEnum.UserDisplacement
-                        item.Condition = displ
-                End Select
+                item.Condition = restored(item.Condition)
             Next
         Next
 
