@@ -373,14 +373,14 @@ Partial Public Class frmElementResponse
                 ' Setting Visible and UserControl hands Excel over to the user.
                 xlApp.Visible = True
                 xlApp.UserControl = True
-            Else
-                xlApp.DisplayAlerts = False
-                xlApp.Quit()
             End If
         Catch ex As Exception
             ShowMsg(ex.Message, 0, "3DMacro")
-            xlApp.DisplayAlerts = False
-            xlApp.Quit()
+        Finally
+            If Not xlApp.Visible Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
         End Try
 
     End Sub
