@@ -36,20 +36,20 @@ Public Class CustomForm : Inherits FormBase
         centerWindow()
 
     End Sub
-    Private Sub Button12_Click(sender As Object, e As EventArgs) Handles MaximizeButton.Click
+    Private Sub MaximizeButton_Click(sender As Object, e As EventArgs) Handles MaximizeButton.Click
         If WindowState = FormWindowState.Normal Then
             WindowState = FormWindowState.Maximized
         Else
             WindowState = FormWindowState.Normal
         End If
     End Sub
-    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
+    Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
         Close()
     End Sub
-    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles MinimizeButton.Click
+    Private Sub MinimizeButton_Click(sender As Object, e As EventArgs) Handles MinimizeButton.Click
         Me.WindowState = FormWindowState.Minimized
     End Sub
-    Private Sub Panel3_MouseDown(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseDown, Panel1.MouseDown
+    Private Sub TitleBox_MouseDown(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseDown, Panel1.MouseDown
         drag = True
         ' Screen coordinates are used because TitleBox and Panel1 share these handlers and their
         ' e.X/e.Y have different origins.
@@ -57,18 +57,18 @@ Public Class CustomForm : Inherits FormBase
         mousey = Windows.Forms.Cursor.Position.Y - Top
     End Sub
 
-    Private Sub Panel3_MouseUp(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseUp, Panel1.MouseUp
+    Private Sub TitleBox_MouseUp(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseUp, Panel1.MouseUp
         drag = False
     End Sub
 
-    Private Sub Panel3_MouseMove(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseMove, Panel1.MouseMove
+    Private Sub TitleBox_MouseMove(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseMove, Panel1.MouseMove
         If drag Then
             Top = Windows.Forms.Cursor.Position.Y - mousey
             Left = Windows.Forms.Cursor.Position.X - mousex
         End If
     End Sub
 
-    Private Sub Panel3_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseDoubleClick, Panel1.MouseDoubleClick
+    Private Sub TitleBox_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles TitleBox.MouseDoubleClick, Panel1.MouseDoubleClick
         ' The double-click toggle is ignored when the maximize button is hidden.
         If _maximizable Then
             If WindowState = FormWindowState.Normal Then
