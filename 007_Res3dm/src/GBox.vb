@@ -285,7 +285,7 @@ Public Class GBox
         GroupStateChanged()
     End Sub
 
-    Private Sub UserControl1_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub GBox_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         Resized()
     End Sub
 
