@@ -11,7 +11,7 @@ Public Class CustomRadioButton
 			g.Clear(currentTheme.Background)
 			' The circle's diameter follows the control height. For example, a height of 24 gives
 			' 15 px.
-			Dim rectsize As Integer = CInt(ClientRectangle.Height - 9)
+			Dim rectsize As Integer = ClientRectangle.Height - 9
 			Dim EllipseRect As New RectangleF(0, 0, rectsize, rectsize)
 			g.FillEllipse(Brushes.White, EllipseRect)
 			g.DrawEllipse(SystemPens.Control, EllipseRect)
