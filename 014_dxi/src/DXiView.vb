@@ -892,7 +892,7 @@ Public Class DXiView
                 device.SetTextureStageState(0, TextureStageStates.AlphaArgument1, TextureArgument.TextureColor)
                 ' alpha goes into the top byte of an ARGB constant. For example, 128 gives
                 ' &H80000000, so the texture alpha is multiplied by about 0.5.
-                device.SetTextureStageState(0, TextureStageStates.Constant, (CType(alpha, Integer) << 24))
+                device.SetTextureStageState(0, TextureStageStates.Constant, (alpha << 24))
                 device.SetTextureStageState(0, TextureStageStates.AlphaArgument2, TextureArgument.Constant)
             End If
             device.TextureState(0).TextureTransform = TextureTransform.Disable

@@ -10,7 +10,7 @@ Public Class frmGrids
     Public Sub Prepare(ByVal m As Modeller)
         modeller = m
         FillList()
-        ThemeManagementUI.ColorManagement.ApplyThemeToControl(CType(Me, Control))
+        ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me)
     End Sub
 
     Private Sub FillList()

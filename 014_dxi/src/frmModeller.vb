@@ -17,7 +17,7 @@ Public Class frmModeller
         Next
         Label1.Text = lang3dm.Language.GetFromDictionary("frmModeller", "frmModeller_Msg001")
         SplitContainer1.Panel2Collapsed = True
-        ThemeManagementUI.ColorManagement.ApplyThemeToControl(CType(Me, Control))
+        ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me)
     End Sub
     ''' <summary>
     ''' Field initializers run at construction, so this shared handler exists before Prepare uses
