@@ -532,9 +532,9 @@ Public Class Vector2FCollection
             If v.Active = True Then
                 If p Is Nothing Then
                     p = v
-                    dd = CType(v, Vector2F).GetAbscissa(p0, dir)
+                    dd = v.GetAbscissa(p0, dir)
                 Else
-                    Dim d As Single = CType(v, Vector2F).GetAbscissa(p0, dir)
+                    Dim d As Single = v.GetAbscissa(p0, dir)
                     If d < dd Then
                         dd = d
                         p = v

@@ -329,8 +329,8 @@ Partial Public Class cGraph2
                     x = New List(Of Single)
                     y = New List(Of Single)
                     For p = 0 To ZedGraphControl1.GraphPane.CurveList(g).Points.Count - 1
-                        x.Add(CType(ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p), ZedGraph.PointPairBase).X)
-                        y.Add(CType(ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p), ZedGraph.PointPairBase).Y)
+                        x.Add(ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p).X)
+                        y.Add(ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p).Y)
                     Next
 
                     ' Only the pairs present in both lists are written. Ten points fill rows 3 to
@@ -459,8 +459,8 @@ Partial Public Class cGraph2
                 y = New List(Of Single)
 
                 For p = 0 To Me.ZedGraphControl1.GraphPane.CurveList(g).Points.Count - 1
-                    x.Add(CType(Me.ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p), ZedGraph.PointPairBase).X)
-                    y.Add(CType(Me.ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p), ZedGraph.PointPairBase).Y)
+                    x.Add(Me.ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p).X)
+                    y.Add(Me.ZedGraphControl1.GraphPane.CurveList(g).Points.Item(p).Y)
                 Next
                 alX.Add(x)
                 alY.Add(y)
