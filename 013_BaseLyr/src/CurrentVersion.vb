@@ -32,7 +32,7 @@ Public Class CurrentVersion
             Select Case GetCode(nfile)
                 ' Code 253 ends the block. One more code always follows it; that code is read and
                 ' discarded.
-                Case 253 ' ET_EndOfData
+                Case BDATAFILE_BRACKET_CLOSE
                     GetCode(nfile) ' Valore 0 seguente
                     Exit Do
                 Case BFILE_CURRENTVERSION
