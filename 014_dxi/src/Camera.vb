@@ -572,7 +572,7 @@ Public Class Camera
         While True
             cd = GetCode(nfile)
             Select Case cd
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     GoTo EndOfBFileInCam
                 Case BFILE_NAME
                     Name = BinRead.GetString(nfile, False)
