@@ -140,7 +140,7 @@ Public Class frmEndRun
                         ' lines are read here.
                         Dim LogRecordType As SolverLog.LogRecordTypeEnum = CType(Val(reader.ReadLine), SolverLog.LogRecordTypeEnum)
                         Dim VersionNumber As Integer = CType(Val(reader.ReadLine), Integer)
-                        If CType(LogRecordType, Integer) = 0 Then
+                        If LogRecordType = SolverLog.LogRecordTypeEnum.AfterAnalysis Then
                             Dim Nome As String = reader.ReadLine
                             Dim NumStepEseguiti As Integer = CType(Val(reader.ReadLine), Integer)
                             Dim ExecCode As Integer = CType(Val(reader.ReadLine), Integer)
