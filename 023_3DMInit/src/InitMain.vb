@@ -25,18 +25,18 @@ Public Class InitMain
 
     Public Sub RemoveReadOnly()
         Dim fInfo As System.IO.FileInfo, temp As String = ""
-        Dim Files As String
+        Dim filePath As String
         Try
-            For Each Files In My.Computer.FileSystem.GetFiles(Application.StartupPath, FileIO.SearchOption.SearchAllSubDirectories)
+            For Each filePath In My.Computer.FileSystem.GetFiles(Application.StartupPath, FileIO.SearchOption.SearchAllSubDirectories)
                 ' Keeps the current path so the error message names the file that failed. The
                 ' first failure ends the whole scan.
-                temp = Files
+                temp = filePath
                 ' The extension check ignores case and covers all subfolders.
                 If UCase(Microsoft.VisualBasic.Right(temp, 4)) = ".DAT" Then
                     fInfo = New System.IO.FileInfo(temp)
                     fInfo.IsReadOnly = False
                 End If
-            Next Files
+            Next filePath
         Catch ex As Exception
             MsgBox("Errore nell'inizializzazione dei files dell'applicazione: " & temp, MsgBoxStyle.Exclamation, "3DMacro")
         End Try
