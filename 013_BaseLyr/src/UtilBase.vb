@@ -3285,10 +3285,10 @@ Public Module UtilBase
     ''' offset).
     ''' </summary>
     Public Function GetPlane(ByVal Point1 As Vector3F, ByVal Point2 As Vector3F, ByVal Point3 As Vector3F) As Vector4F
-        Dim p21 As New Vector3F
-        p21.CrossProduct(Point2.Subtracted(Point1), Point3.Subtracted(Point1))
-        p21.Normalize()
-        Return New Vector4F(p21.x, p21.y, p21.z, -p21.x * Point1.x - p21.y * Point1.y - p21.z * Point1.z)
+        Dim normal As New Vector3F
+        normal.CrossProduct(Point2.Subtracted(Point1), Point3.Subtracted(Point1))
+        normal.Normalize()
+        Return New Vector4F(normal.x, normal.y, normal.z, -normal.x * Point1.x - normal.y * Point1.y - normal.z * Point1.z)
     End Function
 
     Public Function IsPointInPlane(ByVal plan As Vector4F, ByVal p As Vector3F,
@@ -4112,13 +4112,13 @@ Public Module UtilBase
         ' The normal comes from the cross product and is normalised. Px*x + Py*y + Pz*z + Pw
         ' is therefore the signed distance of (x, y, z) from the plane. Collinear points give
         ' a zero cross product and define no plane.
-        Dim p21 As New Vector3F
-        p21.CrossProduct(P2.Subtracted(P1), P3.Subtracted(P1))
-        p21.Normalize()
-        Px = p21.x
-        Py = p21.y
-        Pz = p21.z
-        Pw = -p21.x * P1.x - p21.y * P1.y - p21.z * P1.z
+        Dim normal As New Vector3F
+        normal.CrossProduct(P2.Subtracted(P1), P3.Subtracted(P1))
+        normal.Normalize()
+        Px = normal.x
+        Py = normal.y
+        Pz = normal.z
+        Pw = -normal.x * P1.x - normal.y * P1.y - normal.z * P1.z
     End Sub
 
     'Cerca l'intersezione tra un Piano determinato dai 4 parametri X Y Z W e un raggio la cui direazione è definita dal vettore direction, 
