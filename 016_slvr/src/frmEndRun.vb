@@ -160,7 +160,7 @@ Public Class frmEndRun
                                 ElseIf AUItem.name.Replace(" ", "_") = Nome Then
                                     AUItem.ForceAnalysisExecCode = ExecCode
                                     AUItem.ForceAnalysisEndCode = EndCode
-                                    AUItem.DisplacementAnalysisExecCode = 0
+                                    AUItem.DisplacementAnalysisExecCode = AnItem.anNotExec
                                     AUItem.DisplacementAnalysisEndCode = 0
                                 End If
                             Next
@@ -263,16 +263,16 @@ Public Class frmEndRun
         ' Mono does not (here and below).
         SplitContainer2.Panel2Collapsed = False
         SplitContainer2.Panel1Collapsed = True
-        If AUStatic.CurrentState() = 2 OrElse AUStatic.CurrentState() = 1 Then
+        If AUStatic.CurrentState() = AnItem.anExec OrElse AUStatic.CurrentState() = AnItem.anIncomplete Then
             Dim txt As String = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg036")
             Dim sug1 As SolverEndCodeSuggestionEnum
             txt = EndCodeMessage(AUStatic.ForceAnalysisEndCode, False, sug1)
             Label19.Text = txt
             Dim txt2 As String = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg037")
             Dim sug2 As SolverEndCodeSuggestionEnum
-            ' If the displacement phase is not in state 1 or 2, the dictionary text in txt2 is
+            ' If the displacement phase is neither anIncomplete nor anExec, the dictionary text in txt2 is
             ' shown instead of an end-code message.
-            If AUStatic.DisplacementAnalysisState() = 2 OrElse AUStatic.DisplacementAnalysisState() = 1 Then
+            If AUStatic.DisplacementAnalysisState() = AnItem.anExec OrElse AUStatic.DisplacementAnalysisState() = AnItem.anIncomplete Then
                 txt2 = EndCodeMessage(AUStatic.DisplacementAnalysisEndCode, True, sug2)
             End If
             Label20.Text = txt2
@@ -324,7 +324,7 @@ Public Class frmEndRun
         Label21.Text = AuModal.name
         SplitContainer2.Panel2Collapsed = False
         SplitContainer2.Panel1Collapsed = True
-        If AuModal.CurrentState() = 2 Or AuModal.CurrentState() = 1 Then
+        If AuModal.CurrentState() = AnItem.anExec Or AuModal.CurrentState() = AnItem.anIncomplete Then
             Dim txt As String = lang3dm.Language.GetFromDictionary("frmRun", "frmRun_Msg040")
             Dim sug1 As SolverEndCodeSuggestionEnum
             txt = EndCodeMessage(AuModal.SolverEndCode, False, sug1)
