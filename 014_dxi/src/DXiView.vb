@@ -1637,11 +1637,11 @@ Public Class DXiView
 
     Private Function CreateRigidFoundationBitmap() As Bitmap
         Dim w As Integer = 200
-        Dim raDix As New Bitmap(w, w)
+        Dim bmp As New Bitmap(w, w)
         Dim backColor = Color.SaddleBrown
         Dim c As Pen = Pens.BlanchedAlmond.Clone
         c.Width = 3
-        Using g As Graphics = Graphics.FromImage(raDix)
+        Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(backColor)
             Dim i As Integer
             ' Step w / 4 = 50 gives nine 45° stripes from (i, 0) to (i + 200, 200). Starting
@@ -1650,7 +1650,7 @@ Public Class DXiView
                 g.DrawLine(c, i, 0, i + w, w)
             Next
         End Using
-        Return raDix
+        Return bmp
     End Function
 
 
