@@ -298,15 +298,15 @@ Public Class MouseModeManager
                     RVCurrentRadius.y *= -1
 
                     RVOrbit = True
-                    Dim iii As Single = 1
-                    If dxp > 0 Then iii = -1
+                    Dim sign As Single = 1
+                    If dxp > 0 Then sign = -1
                     ' Radial motion tilts the view, and moving outward by one full orbit radius
                     ' turns it by pi/2. With a radius of 140, a 14 px move gives pi/20, about 9
                     ' degrees.
-                    Dim Angle As Double = iii * Math.PI * (dis - disp) / (2 * RVOrbitRadius)
+                    Dim Angle As Double = sign * Math.PI * (dis - disp) / (2 * RVOrbitRadius)
                     ' Circular motion around the centre spins the view about the radius vector, by
                     ' the signed change in angle.
-                    Dim Angle2 As Single = -iii * AngleDifference(dy, dx, dyp, dxp)
+                    Dim Angle2 As Single = -sign * AngleDifference(dy, dx, dyp, dxp)
                     Dim cross As New BaseLyr.Vector3F
 
                     ' patch to correct moving axis
