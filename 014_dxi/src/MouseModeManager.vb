@@ -309,7 +309,7 @@ Public Class MouseModeManager
                     Dim Angle2 As Single = -sign * AngleDifference(dy, dx, dyp, dxp)
                     Dim cross As New BaseLyr.Vector3F
 
-                    ' patch to correct moving axis
+                    ' The tilt axis is the radius vector turned a quarter turn in the screen plane.
 
                     cross.x = RVCurrentRadius.y
                     cross.y = -RVCurrentRadius.x
