@@ -44,12 +44,12 @@ Public Class HTMLtoDOCX
                 End If
             End Using
 
-            Dim System1 As String = My.Computer.FileSystem.CombinePath(System.Windows.Forms.Application.StartupPath, "DocxMaker.exe")
+            Dim docxMakerPath As String = My.Computer.FileSystem.CombinePath(System.Windows.Forms.Application.StartupPath, "DocxMaker.exe")
 
             Dim oldStamp As DateTime = IO.File.GetLastWriteTimeUtc(targetFile)
 
             Using DocxMaker As System.Diagnostics.Process = New System.Diagnostics.Process
-                DocxMaker.StartInfo = New System.Diagnostics.ProcessStartInfo(System1)
+                DocxMaker.StartInfo = New System.Diagnostics.ProcessStartInfo(docxMakerPath)
                 DocxMaker.Start()
                 ' Blocks until DocxMaker exits. Success is judged by targetFile existing
                 ' afterwards with a write time different from the one it had before.

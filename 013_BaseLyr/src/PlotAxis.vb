@@ -108,16 +108,16 @@ Public Class PlotAxis
 
 		Dim numb As String
 
-		Dim gois As Integer
+		Dim labelExponent As Integer
 		' Labels are scaled by this exponent. Its suffix is appended to the axis label below.
-		If NoExponent Then gois = 0 Else gois = UtilBase.Exponent(max)
+		If NoExponent Then labelExponent = 0 Else labelExponent = UtilBase.Exponent(max)
 		Dim k As Double = Math.Max(0.0, Math.Ceiling(CDbl(min) / tick))
 		Dim d As Single = CSng(k * tick)
 		' Ticks run outward from 0 in both directions, starting at the first multiple of tick
 		' in range, so labels always fall on multiples of tick whatever min is.
 		While d <= max
 			If d >= min Then
-				numb = UtilBase.Format(d, 3, gois, False, False, True)
+				numb = UtilBase.Format(d, 3, labelExponent, False, False, True)
 				If XAxis Then
 					If Grid And Not NoGrid Then g.DrawLine(PenGrid, area.VX(d), area.VY(area.YAxis.min), area.VX(d), area.VY(area.YAxis.max))
 					' Circle centred on the data origin with radius d.
@@ -142,7 +142,7 @@ Public Class PlotAxis
 			d = CSng(k * tick)
 			While d >= min
 				If d <= max Then
-					numb = UtilBase.Format(d, 3, gois, False, False, True)
+					numb = UtilBase.Format(d, 3, labelExponent, False, False, True)
 					If XAxis Then
 						If Grid And Not NoGrid Then g.DrawLine(PenGrid, area.VX(d), area.VY(area.YAxis.min), area.VX(d), area.VY(area.YAxis.max))
 						If CircularGrid And Not NoGrid Then g.DrawEllipse(PenGrid, area.VX(-d), area.VY(d), area.VX(d) - area.VX(-d), -area.VY(d) + area.VY(-d))
@@ -177,7 +177,7 @@ Public Class PlotAxis
 		End If
 
 		If XAxis Then
-			g.DrawString(Label & UtilBase.StringExp(gois), AxisFont, NumberBrush, area.VX(((min + max) * 0.5)), area.VY(area.YAxis.min) + 3 * markd, sfCenter)
+			g.DrawString(Label & UtilBase.StringExp(labelExponent), AxisFont, NumberBrush, area.VX(((min + max) * 0.5)), area.VY(area.YAxis.min) + 3 * markd, sfCenter)
 		Else
 			' Saves the transform and rotates -90 degrees so the Y label reads bottom to top.
 			' In the rotated frame, x is -VY and y is VX. The saved transform is restored
@@ -186,7 +186,7 @@ Public Class PlotAxis
 			g.RotateTransform(-90.0!)
 			' The offset is capped at 0.8 of x0, e.g. markd 10, x0 60 gives 48 pixels instead
 			' of 80.
-			g.DrawString(Label & UtilBase.StringExp(gois), AxisFont, NumberBrush, -area.VY(((min + max) * 0.5)), area.VX(area.XAxis.min) - Math.Min(8 * markd, x0 * 0.8), sfCenter)
+			g.DrawString(Label & UtilBase.StringExp(labelExponent), AxisFont, NumberBrush, -area.VY(((min + max) * 0.5)), area.VX(area.XAxis.min) - Math.Min(8 * markd, x0 * 0.8), sfCenter)
 			g.Transform = ourMatrix
 			ourMatrix.Dispose()
 		End If

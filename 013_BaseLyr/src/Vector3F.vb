@@ -552,15 +552,15 @@ Public Class Vector3F
     ''' </summary>
     ''' <remarks></remarks>
     Public Function Normalize() As Vector3F
-        Dim dummy As Single = Me.Abs
+        Dim magnitude As Single = Me.Abs
         ' A zero vector is left unchanged and Nothing is returned, so chained calls such as
         ' Normalize().Multiply(...) throw on it.
-        If dummy = 0 Then
+        If magnitude = 0 Then
             Return Nothing
         End If
-        x = x / dummy
-        y = y / dummy
-        z = z / dummy
+        x = x / magnitude
+        y = y / magnitude
+        z = z / magnitude
         Return Me
     End Function
     ''' <summary>
@@ -571,14 +571,14 @@ Public Class Vector3F
     ''' <remarks></remarks>
     Public Function GetNormalized() As Vector3F
         GetNormalized = New Vector3F
-        Dim dummy As Single = Me.Abs
+        Dim magnitude As Single = Me.Abs
         ' Zero length returns Nothing instead of a vector.
-        If dummy = 0 Then
+        If magnitude = 0 Then
             Return Nothing
         End If
-        GetNormalized.x = x / dummy
-        GetNormalized.y = y / dummy
-        GetNormalized.z = z / dummy
+        GetNormalized.x = x / magnitude
+        GetNormalized.y = y / magnitude
+        GetNormalized.z = z / magnitude
         Return GetNormalized
     End Function
 
@@ -833,10 +833,10 @@ Public Class Vector3F
     Public Function ConvertDispTo(ADirX As Vector3F, ADirY As Vector3F, ADirZ As Vector3F) As Vector3F
         ' Calls the same UtilBase.ConvertDispFrom as ConvertDispFrom below, so both methods give
         ' the same result.
-        Dim dummy As Vector3F = UtilBase.ConvertDispFrom(ADirX, ADirY, ADirZ, Me)
-        Me.x = dummy.x
-        Me.y = dummy.y
-        Me.z = dummy.z
+        Dim converted As Vector3F = UtilBase.ConvertDispFrom(ADirX, ADirY, ADirZ, Me)
+        Me.x = converted.x
+        Me.y = converted.y
+        Me.z = converted.z
         Return Me
     End Function
 
@@ -849,10 +849,10 @@ Public Class Vector3F
     ''' <returns>Restituisce il vettore aggiornato</returns>
     ''' <remarks>Il vettore viene modificato stesso e restituitoi anche come risultato.</remarks>
     Public Function ConvertDispFrom(ADirX As Vector3F, ADirY As Vector3F, ADirZ As Vector3F) As Vector3F
-        Dim dummy As Vector3F = UtilBase.ConvertDispFrom(ADirX, ADirY, ADirZ, Me)
-        Me.x = dummy.x 'Coord. x Nella terna locale
-        Me.y = dummy.y 'Coord. y Nella terna locale
-        Me.z = dummy.z 'Coord. z Nella terna locale
+        Dim converted As Vector3F = UtilBase.ConvertDispFrom(ADirX, ADirY, ADirZ, Me)
+        Me.x = converted.x 'Coord. x Nella terna locale
+        Me.y = converted.y 'Coord. y Nella terna locale
+        Me.z = converted.z 'Coord. z Nella terna locale
         Return Me
     End Function
 
