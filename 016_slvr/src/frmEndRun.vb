@@ -183,8 +183,6 @@ Public Class frmEndRun
     Sub applyTheme()
         ' applico il tema grafico personalizzato a tutti i controlli della maschera
         If ApplyCustomTheme = True Then
-            Dim tmpTheme As ThemeManagementUI.Theme
-            tmpTheme = Theme
             ApplyThemeToControl(Me, True, True)
         End If
     End Sub
