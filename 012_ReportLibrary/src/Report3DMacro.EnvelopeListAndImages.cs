@@ -28,8 +28,7 @@ namespace ReportLibrary
 				if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
 				{
 					string text2 = "_capacity";
-					bool flag = (bool)array[2];
-					if (!flag)
+					if (!(bool)array[2])
 					{
 						text2 = "_demand";
 					}

@@ -28,8 +28,7 @@ namespace ReportLibrary
 			string[] array2 = null;
 			// Count > 0 is checked so that an empty soil list never yields a table with only
 			// headers.
-			bool flag = this.tableselected.Contains(ReportTableEnum.Litotipi) && this._ModelGeo.Terreni.Count > 0;
-			if (flag)
+			if (this.tableselected.Contains(ReportTableEnum.Litotipi) && this._ModelGeo.Terreni.Count > 0)
 			{
 				// The width 18 must equal both the sum of the header spans and the number of
 				// AddColumn calls. The spans are 8 columns × 1, plus 2 + 1 + 3 + 4, which gives
@@ -84,8 +83,7 @@ namespace ReportLibrary
 					// C# precedence makes this (CalcolaE_by_OCR & CalcolaE) | CalcolaEed. Vp is
 					// shown when the modulus is computed from OCR together with CalcolaE, or when
 					// CalcolaEed is set. The non-short-circuit operators evaluate all three flags.
-					bool flag2 = terreno.CalcolaE_by_OCR & terreno.CalcolaE | terreno.CalcolaEed;
-					if (flag2)
+					if (terreno.CalcolaE_by_OCR & terreno.CalcolaE | terreno.CalcolaEed)
 					{
 						this.SetRow(ref table, ref array, ref num, terreno.Vp, 1, 1, 2, "", 0, 0);
 					}
@@ -96,8 +94,7 @@ namespace ReportLibrary
 					this.SetRow(ref table, ref array, ref num, terreno.Vs, 1, 1, 2, "", 0, 0);
 					this.SetRow(ref table, ref array, ref num, terreno.G, 1, 1, 2, "", 0, 0);
 					// This branch fills the two SLU CD cells, c'k and φK.
-					bool cd_SLU = terreno.CD_SLU;
-					if (cd_SLU)
+					if (terreno.CD_SLU)
 					{
 						this.SetRow(ref table, ref array, ref num, terreno.C, 1, 1, 2, "", 0, 0);
 						this.SetRow(ref table, ref array, ref num, terreno.Phi, 1, 1, 2, "", 0, 0);
@@ -107,8 +104,7 @@ namespace ReportLibrary
 						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
-					bool cnd_SLU = terreno.CND_SLU;
-					if (cnd_SLU)
+					if (terreno.CND_SLU)
 					{
 						this.SetRow(ref table, ref array, ref num, terreno.Cu, 1, 1, 2, "", 0, 0);
 					}
@@ -118,8 +114,7 @@ namespace ReportLibrary
 					}
 					// This branch fills the three SLE CD cells: Ed, Nspt and BBc. Which of them
 					// holds a value depends on the model-wide settlement method, not on the soil.
-					bool cd_SLE = terreno.CD_SLE;
-					if (cd_SLE)
+					if (terreno.CD_SLE)
 					{
 						// Edometric fills only Ed. SPT fills Nspt and the BBc code instead.
 						switch (this._ModelGeo.CalcoloCedCD)
@@ -134,15 +129,13 @@ namespace ReportLibrary
 							this.SetRow(ref table, ref array, ref num, terreno.Nspt, 1, 1, 2, "", 0, 0);
 							// BBc code: 1 when the sand flag is set, 2 for gravel, and 0
 							// otherwise. Sand takes precedence when both flags are set.
-							bool bb_Sabbia = terreno.BB_Sabbia;
-							if (bb_Sabbia)
+							if (terreno.BB_Sabbia)
 							{
 								this.SetRow(ref table, ref array, ref num, "1", 1, 1, 0, 0);
 							}
 							else
 							{
-								bool bb_Ghiaia = terreno.BB_Ghiaia;
-								if (bb_Ghiaia)
+								if (terreno.BB_Ghiaia)
 								{
 									this.SetRow(ref table, ref array, ref num, "2", 1, 1, 0, 0);
 								}
@@ -161,8 +154,7 @@ namespace ReportLibrary
 						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
 					// This branch fills the four SLE CND cells: Eed, Eu, w0/wed and wc/wed.
-					bool cnd_SLE = terreno.CND_SLE;
-					if (cnd_SLE)
+					if (terreno.CND_SLE)
 					{
 						// Eed is written for every method. Eu is written only with SkemptonBjerrum,
 						// and the two Padfield-Sharrock ratios only with PadfieldSharrock.
@@ -200,8 +192,7 @@ namespace ReportLibrary
 						this.SetRow(ref table, ref array, ref num, "ND", 1, 1, 0, 0);
 					}
 				}
-				bool flag3 = table != null;
-				if (flag3)
+				if (table != null)
 				{
 					// Localized title and legend. The legend follows the column order of the
 					// table.
@@ -226,15 +217,13 @@ namespace ReportLibrary
 					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg130"), null, true);
 					// Only the legend line for the active CD settlement method is added, matching
 					// the cells filled in the rows.
-					bool flag4 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Schmertmann;
-					if (flag4)
+					if (this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.Schmertmann)
 					{
 						this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg131"), null, false);
 					}
 					else
 					{
-						bool flag5 = this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.BurlandBurbidge;
-						if (flag5)
+						if (this._ModelGeo.CalcoloCedCD == _3DMGeoCore.ModelGeo.CalcoloCedCDEnum.BurlandBurbidge)
 						{
 							this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg132"), null, false);
 						}
@@ -248,22 +237,19 @@ namespace ReportLibrary
 					this.SetLegend(ref table, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg139"), null, true);
 					// The same applies to the CND method: one legend line is added for Edometrico,
 					// SkemptonBjerrum or PadfieldSharrock.
-					bool flag6 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico;
-					if (flag6)
+					if (this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.Edometrico)
 					{
 						this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg140"), null, false);
 					}
 					else
 					{
-						bool flag7 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum;
-						if (flag7)
+						if (this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
 						{
 							this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg141"), null, false);
 						}
 						else
 						{
-							bool flag8 = this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock;
-							if (flag8)
+							if (this._ModelGeo.CalcoloCedCND == _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
 							{
 								this.SetLegend(ref table, this.rient(4) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg142"), null, false);
 							}
@@ -278,8 +264,7 @@ namespace ReportLibrary
 			}
 			// Count > 0 is checked so that an empty profile list never yields a table with only
 			// headers.
-			bool flag9 = this.tableselected.Contains(ReportTableEnum.Stratigrafie) && this._ModelGeo.Stratigrafie.Count > 0;
-			if (flag9)
+			if (this.tableselected.Contains(ReportTableEnum.Stratigrafie) && this._ModelGeo.Stratigrafie.Count > 0)
 			{
 				// The nine span-1 headers match the nine AddColumn calls below.
 				ReportBase.Table table2 = this.InitArray(ref array2, ref array, 9);
@@ -316,8 +301,7 @@ namespace ReportLibrary
 						// layers writes Id, borehole, water tables and Wamm once, merged over 3
 						// rows.
 						int num2 = stratigrafia.Strati.Count;
-						bool flag11 = flag10;
-						if (flag11)
+						if (flag10)
 						{
 							this.SetRow(ref table2, ref array, ref num, stratigrafia.Name, num2, 1, 0, 0);
 							this.SetRow(ref table2, ref array, ref num, stratigrafia.Sondaggio, num2, 1, 0, 0);
@@ -325,8 +309,7 @@ namespace ReportLibrary
 							// give 3.5.
 							this.SetRow(ref table2, ref array, ref num, strato.Hinf - strato.Hsup, 1, 1, 2, "", 0, 0);
 							this.SetRow(ref table2, ref array, ref num, strato.Terreno.Name, 1, 1, 0, 0);
-							bool faldaCD = stratigrafia.FaldaCD;
-							if (faldaCD)
+							if (stratigrafia.FaldaCD)
 							{
 								// Each water table always takes two cells (a label plus a depth,
 								// or "-"), so the row width stays at 9 whether or not the water
@@ -339,8 +322,7 @@ namespace ReportLibrary
 								this.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg226"), num2, 1, 0, 0);
 								this.SetRow(ref table2, ref array, ref num, "-", num2, 1, 0, 0);
 							}
-							bool faldaCND = stratigrafia.FaldaCND;
-							if (faldaCND)
+							if (stratigrafia.FaldaCND)
 							{
 								this.SetRow(ref table2, ref array, ref num, lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg227"), num2, 1, 0, 0);
 								this.SetRow(ref table2, ref array, ref num, stratigrafia.ProfonditaFaldaCND, num2, 1, 2, "", 0, 0);
@@ -370,8 +352,7 @@ namespace ReportLibrary
 						}
 					}
 				}
-				bool flag12 = table2 != null;
-				if (flag12)
+				if (table2 != null)
 				{
 					table2.text = lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg200");
 					this.SetLegend(ref table2, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg202"), null, false);
@@ -387,8 +368,7 @@ namespace ReportLibrary
 				yield return table2;
 			}
 			// A foundation table is built only when the model has at least one line foundation.
-			bool flag13 = this.tableselected.Contains(ReportTableEnum.FondazioniGeo) && this.LineFoundationCount > 0;
-			if (flag13)
+			if (this.tableselected.Contains(ReportTableEnum.FondazioniGeo) && this.LineFoundationCount > 0)
 			{
 				// The width 14 comes from the header spans: Id 1, V1 3, V2 3, and seven further
 				// columns × 1. That equals the fourteen AddColumn calls.
@@ -439,13 +419,11 @@ namespace ReportLibrary
 						// Geotechnical data is looked up by this geo model in the trace's
 						// third-party data. Without a match, the five geo cells are written as
 						// "ND".
-						bool flag14 = lineFoundation.Trace.ThirdPartyData != null && lineFoundation.Trace.ThirdPartyData.Find(this._ModelGeo) != null;
-						if (flag14)
+						if (lineFoundation.Trace.ThirdPartyData != null && lineFoundation.Trace.ThirdPartyData.Find(this._ModelGeo) != null)
 						{
 							thirdPartyData = lineFoundation.Trace.ThirdPartyData.Find(this._ModelGeo);
 						}
-						bool flag15 = thirdPartyData == null;
-						if (flag15)
+						if (thirdPartyData == null)
 						{
 							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
 							this.SetRow(ref table3, ref array, ref num, "ND", 1, 1, 0, 0);
@@ -458,8 +436,7 @@ namespace ReportLibrary
 							_3DMGeoCore.DatiFondazione datiFondazione = (_3DMGeoCore.DatiFondazione)thirdPartyData;
 							// A foundation with data but no assigned profile is also reported as
 							// "ND" in all five cells.
-							bool flag16 = datiFondazione.Stratigrafia != null;
-							if (flag16)
+							if (datiFondazione.Stratigrafia != null)
 							{
 								this.SetRow(ref table3, ref array, ref num, datiFondazione.D, 1, 1, 2, "", 0, 0);
 								this.SetRow(ref table3, ref array, ref num, datiFondazione.Stratigrafia.Name, 1, 1, 0, 0);
@@ -467,8 +444,7 @@ namespace ReportLibrary
 								this.SetRow(ref table3, ref array, ref num, datiFondazione.beta, 1, 1, 2, "", 0, 0);
 								// Rigid foundations are marked "FR". Every other foundation type
 								// is marked "FD".
-								bool flag17 = datiFondazione.TypeFoundation == _3DMGeoCore.ModelGeo.TypeFoundationEnum.Rigido;
-								if (flag17)
+								if (datiFondazione.TypeFoundation == _3DMGeoCore.ModelGeo.TypeFoundationEnum.Rigido)
 								{
 									this.SetRow(ref table3, ref array, ref num, "FR", 1, 1, 0, 0);
 								}
@@ -488,8 +464,7 @@ namespace ReportLibrary
 						}
 					}
 				}
-				bool flag18 = table3 != null;
-				if (flag18)
+				if (table3 != null)
 				{
 					table3.text = lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg230");
 					this.SetLegend(ref table3, this.rient(2) + lang3dm.Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg232"), null, false);
