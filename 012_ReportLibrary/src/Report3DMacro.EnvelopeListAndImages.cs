@@ -10,7 +10,7 @@ namespace ReportLibrary
 	{
 		private Paragraph ParagraphENVELOPLIST()
 		{
-			string text = "";
+			string listText = "";
 			if (EnvelopeList == null)
 			{
 				return null;
@@ -21,61 +21,61 @@ namespace ReportLibrary
 			{
 				// Each entry holds the limit state at [0], the step number at [1] and, for MPO
 				// analyses, a capacity flag at [2].
-				object[] array = EnvelopeList[i];
-				_3DMCore.LimitState limitState = (_3DMCore.LimitState)array[0];
+				object[] entry = EnvelopeList[i];
+				_3DMCore.LimitState limitState = (_3DMCore.LimitState)entry[0];
 				AUStatic POvr = limitState.POvr.AUStatic;
-				int num = (int)array[1];
+				int step = (int)entry[1];
 				if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
 				{
-					string text2 = "_capacity";
-					if (!(bool)array[2])
+					string suffix = "_capacity";
+					if (!(bool)entry[2])
 					{
-						text2 = "_demand";
+						suffix = "_demand";
 					}
 
-					string text3;
+					string stepLabel;
 					// limitState was already dereferenced above, so this null branch cannot be
 					// reached with a null value.
 					if (limitState != null)
 					{
-						text3 = limitState.Name.ToString();
+						stepLabel = limitState.Name.ToString();
 					}
 					else
 					{
-						text3 = num.ToString();
-						text2 = "";
+						stepLabel = step.ToString();
+						suffix = "";
 					}
 
-					text = text + "- " + POvr.Name + "_step_" + text3 + text2 + "<br/>";
+					listText = listText + "- " + POvr.Name + "_step_" + stepLabel + suffix + "<br/>";
 				}
 				else if (POvr.AUAnalysisType == _3DMCore.Analysis.AUAnalysisTypeEnum.Displacement)
 				{
-					text = text + "- " + POvr.Name + "_step_" + num.ToString() + "<br/>";
+					listText = listText + "- " + POvr.Name + "_step_" + step.ToString() + "<br/>";
 				}
 			}
 			return new Paragraph
 			{
 				title = SetProgressiveMessagges(1787).Replace(":", "") + Language.GetFromDictionary("frmTab", "frmTab_Msg1831b") + EnvelopIndex.ToString() + ":",
-				body = text,
+				body = listText,
 				alignment = Alignment.Left
 			};
 		}
 
 		private Image AddImageAndCaption(string filename, string caption, float _width = -1f, float _height = -1f)
 		{
-			string text = BaseLyr.BaseMain.ReportTempFolder + filename;
-			if (!System.IO.File.Exists(text))
+			string path = BaseLyr.BaseMain.ReportTempFolder + filename;
+			if (!System.IO.File.Exists(path))
 			{
 				return null;
 			}
 			if (_width == -1f || _height == -1f)
 			{
-				return new Image(this, text)
+				return new Image(this, path)
 				{
 					text = caption
 				};
 			}
-			return new Image(this, text)
+			return new Image(this, path)
 			{
 				text = caption,
 				width = (double)_width,
@@ -119,19 +119,19 @@ namespace ReportLibrary
 		{
 			// Aspect ratio as height over width; e.g. 200x100 gives 2, so capping h at maxH 50
 			// gives w 25.
-			float num = sz.Height / sz.Width;
+			float aspect = sz.Height / sz.Width;
 			if (sz.Height > sz.Width)
 			{
 				if (sz.Height > maxH)
 				{
 					h = maxH;
-					w = maxH / num;
+					w = maxH / aspect;
 				}
 				// The second check reads w and h as passed in when the first limit did not apply,
 				// not the original size.
 				if (w > maxW)
 				{
-					h = maxW * num;
+					h = maxW * aspect;
 					w = maxW;
 					return;
 				}
@@ -140,12 +140,12 @@ namespace ReportLibrary
 			{
 				if (sz.Width > maxW)
 				{
-					h = maxW * num;
+					h = maxW * aspect;
 					w = maxW;
 				}
 				if (h > maxH)
 				{
-					w = maxH / num;
+					w = maxH / aspect;
 					h = maxH;
 				}
 			}

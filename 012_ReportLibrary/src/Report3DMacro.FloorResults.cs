@@ -18,148 +18,148 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 	private IEnumerable<Table> Read__DispAndForceDeformableFloor()
 	{
 		int idCol = 0;
-		string[] formatType, array;
-		formatType = null;
-		array = null;
+		string[] units, cells;
+		units = null;
+		cells = null;
 		if (tableselected.Contains(ReportTableEnum.DispAndForceDeformableFloor) && CBPlateCount > 0)
 		{
 			// The column count passed here must match the columns added below: five main headers
 			// over nine sub-columns.
-			Table info = InitArray(ref formatType, ref array, 9);
+			Table info = InitArray(ref units, ref cells, 9);
 			// SetProgressiveMessagges(ref ww) advances ww on each call, so the order of these
 			// calls decides which message each header gets. Inserting a call shifts every later
 			// header and legend entry.
 			ww = 1112;
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, "Id", 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, "Id", 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
 			// The last main header spans five sub-columns: node, u, v, Fx and Fy.
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 5, Alignment.Left);
-			AddColumn(ref info, ref array, ref idCol, title: string.Empty, UnitsArray: ref formatType,
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 5, Alignment.Left);
+			AddColumn(ref info, ref cells, ref idCol, title: string.Empty, UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNm);
-			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), ref formatType);
-			AddColumn(ref info, ref array, ref idCol, title: "u", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, string.Empty, ref units);
+			AddColumn(ref info, ref cells, ref idCol, string.Empty, ref units);
+			AddColumn(ref info, ref cells, ref idCol, string.Empty, ref units);
+			AddColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), ref units);
+			AddColumn(ref info, ref cells, ref idCol, title: "u", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "v", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "v", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "Fx", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "Fx", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "Fy", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "Fy", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
-			int num = 0;
-			int num2 = 0;
-			// The size starts at 1, so array2 always has at least two slots even when no body
+			int lastNodeIndex = 0;
+			int nextSlot = 0;
+			// The size starts at 1, so nodeIds always has at least two slots even when no body
 			// reports plate nodes.
-			int num3 = 1;
+			int slotCount = 1;
 			foreach (var cBody in _model.Elements.Walls[0].Elements.CBodies)
 			{
-				int num4 = ((CompoundBody)cBody).CountPlateNodes();
-				if (num4 > num3)
+				int plateNodes = ((CompoundBody)cBody).CountPlateNodes();
+				if (plateNodes > slotCount)
 				{
-					num3 = num4;
+					slotCount = plateNodes;
 				}
 			}
 
 			// Slots are doubled so one array can hold a body's computational nodes followed by its
 			// edge mesh nodes.
-			num3 *= 2;
+			slotCount *= 2;
 			foreach (CompoundBody cBody2 in _model.Elements.Walls[0].Elements.CBodies)
 			{
 				// Skips bodies with no format and bodies that are not suspended deformable slabs.
 				if (TeltaZo.ReflectUti.IsNull(cBody2.GetFormat()) ||
 				    cBody2.GetFormat().StructuralBehaviour !=
 				    FloorTemplate.StructuralType.Plate) continue;
-				bool flag2 = true;
-				// num2 is reset only per compound body, so node ids of every element in the same
+				bool firstBodyRow = true;
+				// nextSlot is reset only per compound body, so node ids of every element in the same
 				// floor body go into one array.
-				num2 = 0;
-				int[] array2 = new int[num3];
+				nextSlot = 0;
+				int[] nodeIds = new int[slotCount];
 				foreach (SimpleBody simpleBody in cBody2.Elements)
 				{
-					// num starts at -1 so that after both loops it is the last index used for this
+					// lastNodeIndex starts at -1 so that after both loops it is the last index used for this
 					// element's nodes.
-					num = -1;
-					bool flag3 = true;
+					lastNodeIndex = -1;
+					bool firstElementRow = true;
 					foreach (Node node in ((WallElement)simpleBody).ComputationalNode)
 					{
-						num++;
-						array2[num2] = node.Id;
-						num2++;
+						lastNodeIndex++;
+						nodeIds[nextSlot] = node.Id;
+						nextSlot++;
 					}
 
 					foreach (SimpleBodyEdge sbe in simpleBody.Edge)
 						foreach (Node node in sbe.ComputationalMeshNodes)
 						{
-							num++;
-							array2[num2] = node.Id;
-							num2++;
+							lastNodeIndex++;
+							nodeIds[nextSlot] = node.Id;
+							nextSlot++;
 						}
 
-					// Row -1 is the barycentre row, so an element writes num*2+3 rows. For
-					// example, num = 3 gives j from -1 to 7, which is 9 rows. This matches the row
+					// Row -1 is the barycentre row, so an element writes lastNodeIndex*2+3 rows. For
+					// example, lastNodeIndex = 3 gives j from -1 to 7, which is 9 rows. This matches the row
 					// span passed to SetRow for the merged cells.
-					for (int j = -1; j <= num * 2 + 1; j++)
+					for (int j = -1; j <= lastNodeIndex * 2 + 1; j++)
 					{
 						// Only the first row of a floor body writes level and id, merged over the
 						// element's rows. Later rows write "@" placeholders that continue the
 						// merged cell.
-						if (flag2)
+						if (firstBodyRow)
 						{
-							SetRow(ref info, ref array, ref idCol, cBody2.FloorLevel.Level, num * 2 + 3, 1, 2);
-							SetRow(ref info, ref array, ref idCol, cBody2.Id, num * 2 + 3);
-							flag2 = false;
+							SetRow(ref info, ref cells, ref idCol, cBody2.FloorLevel.Level, lastNodeIndex * 2 + 3, 1, 2);
+							SetRow(ref info, ref cells, ref idCol, cBody2.Id, lastNodeIndex * 2 + 3);
+							firstBodyRow = false;
 						}
 						else
 						{
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
 						}
 
 						// The element id and format name work the same way, once per element.
-						if (flag3)
+						if (firstElementRow)
 						{
-							SetRow(ref info, ref array, ref idCol, simpleBody.Id, num * 2 + 3);
-							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name, num * 2 + 3);
-							flag3 = false;
+							SetRow(ref info, ref cells, ref idCol, simpleBody.Id, lastNodeIndex * 2 + 3);
+							SetRow(ref info, ref cells, ref idCol, simpleBody.Format.Name, lastNodeIndex * 2 + 3);
+							firstElementRow = false;
 						}
 						else
 						{
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
 						}
 
 						if (j == -1)
 						{
-							SetRow(ref info, ref array, ref idCol, "Baric");
+							SetRow(ref info, ref cells, ref idCol, "Baric");
 						}
-						else if (array2[j] != 0)
+						else if (nodeIds[j] != 0)
 						{
-							SetRow(ref info, ref array, ref idCol, array2[j]);
+							SetRow(ref info, ref cells, ref idCol, nodeIds[j]);
 						}
 						else
 						{
 							// An empty closing slot is filled with the first id, so the last
 							// segment ends on the starting node.
-							if (array2[j - num] == 0)
+							if (nodeIds[j - lastNodeIndex] == 0)
 							{
-								array2[j - num] = array2[0];
+								nodeIds[j - lastNodeIndex] = nodeIds[0];
 							}
 
-							SetRow(ref info, ref array, ref idCol, array2[j - num - 1] + " - " + array2[j - num]);
+							SetRow(ref info, ref cells, ref idCol, nodeIds[j - lastNodeIndex - 1] + " - " + nodeIds[j - lastNodeIndex]);
 						}
 
 						// Each call passes j, so row -1 reads the barycentre values and other rows
 						// read node or segment values.
-						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).x,
+						SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).x,
 							nd: 2);
-						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).y,
+						SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeDisplacementAll(j).y,
 							nd: 2);
-						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).x, nd: 2);
-						SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForceAll(j).y, nd: 2);
+						SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeForceAll(j).x, nd: 2);
+						SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeForceAll(j).y, nd: 2);
 					}
 				}
 			}
@@ -190,77 +190,77 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 		{
 			// The rigid table has ten columns: six main headers, with the last two spanning three
 			// sub-columns each for displacement and force.
-			Table info = InitArray(ref formatType, ref array, 10);
+			Table info = InitArray(ref units, ref cells, 10);
 			ww = 1132;
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, "Id", 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
-			AddMainColumn(ref info, ref array, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
-			AddColumn(ref info, ref array, ref idCol, title: string.Empty, UnitsArray: ref formatType,
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, "Id", 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 1, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
+			AddMainColumn(ref info, ref cells, ref idCol, SetProgressiveMessagges(ref ww), 3, Alignment.Left);
+			AddColumn(ref info, ref cells, ref idCol, title: string.Empty, UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNm);
-			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, string.Empty, ref formatType);
-			AddColumn(ref info, ref array, ref idCol, title: "u", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, string.Empty, ref units);
+			AddColumn(ref info, ref cells, ref idCol, string.Empty, ref units);
+			AddColumn(ref info, ref cells, ref idCol, string.Empty, ref units);
+			AddColumn(ref info, ref cells, ref idCol, title: "u", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "v", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "v", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "w", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "w", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfLen, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "Fx", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "Fx", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "Fy", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "Fy", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
-			AddColumn(ref info, ref array, ref idCol, title: "Fz", UnitsArray: ref formatType,
+			AddColumn(ref info, ref cells, ref idCol, title: "Fz", UnitsArray: ref units,
 				df: DimensionalFiguresLibrary.dfForce, UnitsSystem: UnitsNmm);
 			foreach (CompoundBody cBody in _model.Elements.Walls[0].Elements.CBodies)
 			{
-				bool flag2 = true;
+				bool firstBodyRow = true;
 				if (!TeltaZo.ReflectUti.IsNull(cBody.GetFormat()) &&
 				    cBody.GetFormat().StructuralBehaviour == FloorTemplate.StructuralType.Rigid)
 				{
 					foreach (SimpleBody simpleBody in cBody.Elements)
 					{
-						if (flag2)
+						if (firstBodyRow)
 						{
 							// A rigid slab body gets a single set of displacements and forces,
 							// taken from its first element at index -1. These values are merged
 							// over all Count element rows.
-							SetRow(ref info, ref array, ref idCol, cBody.FloorLevel.Level,
+							SetRow(ref info, ref cells, ref idCol, cBody.FloorLevel.Level,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							SetRow(ref info, ref array, ref idCol, cBody.Id, ((CollectionBase)cBody.Elements).Count);
-							SetRow(ref info, ref array, ref idCol, simpleBody.Id);
-							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name);
-							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).x,
+							SetRow(ref info, ref cells, ref idCol, cBody.Id, ((CollectionBase)cBody.Elements).Count);
+							SetRow(ref info, ref cells, ref idCol, simpleBody.Id);
+							SetRow(ref info, ref cells, ref idCol, simpleBody.Format.Name);
+							SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeDisplacement(-1).x,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).y,
+							SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeDisplacement(-1).y,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeDisplacement(-1).z,
+							SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeDisplacement(-1).z,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).x,
+							SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeForce(-1).x,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).y,
+							SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeForce(-1).y,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							SetRow(ref info, ref array, ref idCol, simpleBody.CurrentNodeForce(-1).z,
+							SetRow(ref info, ref cells, ref idCol, simpleBody.CurrentNodeForce(-1).z,
 								((CollectionBase)cBody.Elements).Count, nd: 2);
-							flag2 = false;
+							firstBodyRow = false;
 						}
 						else
 						{
 							// Later elements add only their own id and name. Every shared column
 							// gets "@" so the merged cell continues.
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, simpleBody.Id);
-							SetRow(ref info, ref array, ref idCol, simpleBody.Format.Name);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
-							SetRow(ref info, ref array, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, simpleBody.Id);
+							SetRow(ref info, ref cells, ref idCol, simpleBody.Format.Name);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
+							SetRow(ref info, ref cells, ref idCol, "@", 1, 1);
 						}
 					}
 				}

@@ -21,16 +21,16 @@ namespace ReportLibrary
         {
             get
             {
-                // num, array and intestazioniColonne are shared by all three tables. InitArray
-                // resets the header and row buffers for each table, and num is passed by reference
+                // col, cells and units are shared by all three tables. InitArray
+                // resets the header and row buffers for each table, and col is passed by reference
                 // to every AddColumn and SetRow call.
-                int num = 0;
-                string[] array = null;
-                string[] intestazioniColonne = null;
+                int col = 0;
+                string[] cells = null;
+                string[] units = null;
 
                 if (this.tableselected.Contains(ReportTableEnum.DispPanelNodes) && this.MansoryPanelCount > 0)
                 {
-                    ReportBase.Table result = this.InitArray(ref intestazioniColonne, ref array, 17);
+                    ReportBase.Table result = this.InitArray(ref units, ref cells, 17);
 
                     // SetProgressiveMessagges(ref ww) reads a message and moves ww on. The five
                     // main headers therefore take consecutive message numbers starting at this
@@ -40,28 +40,28 @@ namespace ReportLibrary
                     // The spans of the main columns add up to the 17 columns passed to InitArray:
                     // 1 + 4 + 4 + 4 + 4. This matches 1 label column plus four groups of Id, u, v
                     // and w.
-                    this.AddMainColumn(ref result, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 1);
-                    this.AddMainColumn(ref result, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 4);
-                    this.AddMainColumn(ref result, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 4);
-                    this.AddMainColumn(ref result, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 4);
-                    this.AddMainColumn(ref result, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 4);
-                    this.AddColumn(ref result, ref array, ref num, "", ref intestazioniColonne);
-                    this.AddColumn(ref result, ref array, ref num, "Id", ref intestazioniColonne);
-                    this.AddColumn(ref result, ref array, ref num, "u", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "v", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "w", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "Id", ref intestazioniColonne);
-                    this.AddColumn(ref result, ref array, ref num, "u", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "v", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "w", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "Id", ref intestazioniColonne);
-                    this.AddColumn(ref result, ref array, ref num, "u", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "v", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "w", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "Id", ref intestazioniColonne);
-                    this.AddColumn(ref result, ref array, ref num, "u", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "v", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                    this.AddColumn(ref result, ref array, ref num, "w", ref intestazioniColonne, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddMainColumn(ref result, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 1);
+                    this.AddMainColumn(ref result, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 4);
+                    this.AddMainColumn(ref result, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 4);
+                    this.AddMainColumn(ref result, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 4);
+                    this.AddMainColumn(ref result, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 4);
+                    this.AddColumn(ref result, ref cells, ref col, "", ref units);
+                    this.AddColumn(ref result, ref cells, ref col, "Id", ref units);
+                    this.AddColumn(ref result, ref cells, ref col, "u", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "v", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "Id", ref units);
+                    this.AddColumn(ref result, ref cells, ref col, "u", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "v", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "Id", ref units);
+                    this.AddColumn(ref result, ref cells, ref col, "u", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "v", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "Id", ref units);
+                    this.AddColumn(ref result, ref cells, ref col, "u", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "v", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                    this.AddColumn(ref result, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
                     float dispU = 0f;
                     float dispV = 0f;
                     float dispW = 0f;
@@ -80,19 +80,19 @@ namespace ReportLibrary
                             {
                                 // One panel id cell, followed by four cells for each node. The
                                 // layout fits the 17 columns only when nNodes is 4. With any other
-                                // node count, num goes out of step with the column count and rows
+                                // node count, col goes out of step with the column count and rows
                                 // wrap into the wrong places.
-                                this.SetRow(ref result, ref array, ref num, panel.Id, 1, 1);
+                                this.SetRow(ref result, ref cells, ref col, panel.Id, 1, 1);
                                 for (int i = 0; i <= panel.nNodes - 1; i++)
                                 {
                                     // dispU, dispV and dispW are filled by reference for each
                                     // node. They are declared outside the loops and reused, so
                                     // every value written comes from the call just made.
                                     panel.NodeWallDisplacements(panel.ComputationalNode[i], ref dispU, ref dispV, ref dispW);
-                                    this.SetRow(ref result, ref array, ref num, panel.ComputationalNode[i].Id, 1, 1);
-                                    this.SetRow(ref result, ref array, ref num, dispU, 1, 1, 2);
-                                    this.SetRow(ref result, ref array, ref num, dispV, 1, 1, 2);
-                                    this.SetRow(ref result, ref array, ref num, dispW, 1, 1, 2);
+                                    this.SetRow(ref result, ref cells, ref col, panel.ComputationalNode[i].Id, 1, 1);
+                                    this.SetRow(ref result, ref cells, ref col, dispU, 1, 1, 2);
+                                    this.SetRow(ref result, ref cells, ref col, dispV, 1, 1, 2);
+                                    this.SetRow(ref result, ref cells, ref col, dispW, 1, 1, 2);
                                 }
                             }
                         }
@@ -120,27 +120,27 @@ namespace ReportLibrary
                     // 10 columns, split as 1 Id + 1 edge label + 3 forces (N, V, M) + 2 ξ values +
                     // 3 sliding values (A, V, εpl). This matches the spans 1, 1, 3, 2, 3 of the
                     // main headers.
-                    ReportBase.Table result2 = this.InitArray(ref intestazioniColonne, ref array, 10);
+                    ReportBase.Table result2 = this.InitArray(ref units, ref cells, 10);
 
                     this.ww = 996;
-                    this.AddMainColumn(ref result2, ref array, ref num, "Id", 1);
-                    this.AddMainColumn(ref result2, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 1);
-                    this.AddMainColumn(ref result2, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 3);
-                    this.AddMainColumn(ref result2, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 2);
-                    this.AddMainColumn(ref result2, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 3);
-                    this.AddColumn(ref result2, ref array, ref num, "", ref intestazioniColonne);
-                    this.AddColumn(ref result2, ref array, ref num, "", ref intestazioniColonne);
-                    this.AddColumn(ref result2, ref array, ref num, "N", ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result2, ref array, ref num, "V", ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result2, ref array, ref num, "M", ref intestazioniColonne, DimensionalFiguresLibrary.dfMoment, this.UnitsKNm);
-                    this.AddColumn(ref result2, ref array, ref num, "ξt", ref intestazioniColonne);
-                    this.AddColumn(ref result2, ref array, ref num, "ξc", ref intestazioniColonne);
+                    this.AddMainColumn(ref result2, ref cells, ref col, "Id", 1);
+                    this.AddMainColumn(ref result2, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 1);
+                    this.AddMainColumn(ref result2, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 3);
+                    this.AddMainColumn(ref result2, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 2);
+                    this.AddMainColumn(ref result2, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 3);
+                    this.AddColumn(ref result2, ref cells, ref col, "", ref units);
+                    this.AddColumn(ref result2, ref cells, ref col, "", ref units);
+                    this.AddColumn(ref result2, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result2, ref cells, ref col, "V", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result2, ref cells, ref col, "M", ref units, DimensionalFiguresLibrary.dfMoment, this.UnitsKNm);
+                    this.AddColumn(ref result2, ref cells, ref col, "ξt", ref units);
+                    this.AddColumn(ref result2, ref cells, ref col, "ξc", ref units);
                     // The suffixes for "A" and "V" continue the same ww sequence as the main
                     // headers above, so they take the two message numbers right after the last
                     // main header.
-                    this.AddColumn(ref result2, ref array, ref num, "A" + this.SetProgressiveMessagges(ref this.ww), ref intestazioniColonne, DimensionalFiguresLibrary.dfArea, this.UnitsNcm);
-                    this.AddColumn(ref result2, ref array, ref num, "V" + this.SetProgressiveMessagges(ref this.ww), ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result2, ref array, ref num, "εpl", ref intestazioniColonne);
+                    this.AddColumn(ref result2, ref cells, ref col, "A" + this.SetProgressiveMessagges(ref this.ww), ref units, DimensionalFiguresLibrary.dfArea, this.UnitsNcm);
+                    this.AddColumn(ref result2, ref cells, ref col, "V" + this.SetProgressiveMessagges(ref this.ww), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result2, ref cells, ref col, "εpl", ref units);
                     int side = 0;
                     float abscissa0 = 0f;
                     float abscissa1 = 0f;
@@ -280,17 +280,17 @@ namespace ReportLibrary
                                     // follows after the loop.
                                     if (multiple)
                                     {
-                                        this.SetRow(ref result2, ref array, ref num, panel.Id, 1, 1);
-                                        this.SetRow(ref result2, ref array, ref num, "*" + UtilBase.Format(4, interf.Interf.Node[0].Id) + " -" + UtilBase.Format(4, interf.Interf.Node[1].Id), 1, 1);
-                                        this.SetRow(ref result2, ref array, ref num, n, 1, 1, 2);
-                                        this.SetRow(ref result2, ref array, ref num, t, 1, 1, 2);
-                                        this.SetRow(ref result2, ref array, ref num, moment, 1, 1, 2);
-                                        this.SetRow(ref result2, ref array, ref num, UtilBase.FormatTab(xiTension, 2, false), 1, 1);
-                                        this.SetRow(ref result2, ref array, ref num, UtilBase.FormatTab(xiCompression, 2, false), 1, 1);
+                                        this.SetRow(ref result2, ref cells, ref col, panel.Id, 1, 1);
+                                        this.SetRow(ref result2, ref cells, ref col, "*" + UtilBase.Format(4, interf.Interf.Node[0].Id) + " -" + UtilBase.Format(4, interf.Interf.Node[1].Id), 1, 1);
+                                        this.SetRow(ref result2, ref cells, ref col, n, 1, 1, 2);
+                                        this.SetRow(ref result2, ref cells, ref col, t, 1, 1, 2);
+                                        this.SetRow(ref result2, ref cells, ref col, moment, 1, 1, 2);
+                                        this.SetRow(ref result2, ref cells, ref col, UtilBase.FormatTab(xiTension, 2, false), 1, 1);
+                                        this.SetRow(ref result2, ref cells, ref col, UtilBase.FormatTab(xiCompression, 2, false), 1, 1);
                                         if (((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.sliding_enabled)
                                         {
-                                            this.SetRow(ref result2, ref array, ref num, contactArea, 1, 1, 2);
-                                            this.SetRow(ref result2, ref array, ref num, slidingStrength, 1, 1, 2);
+                                            this.SetRow(ref result2, ref cells, ref col, contactArea, 1, 1, 2);
+                                            this.SetRow(ref result2, ref cells, ref col, slidingStrength, 1, 1, 2);
                                             float elongation = 0f;
                                             // The elongation is the sum of the first spring of
                                             // each sliding set, and each set is counted only when
@@ -303,13 +303,13 @@ namespace ReportLibrary
                                             {
                                                 elongation += interf.Interf.SpringSliding1[0].CurrentElongation();
                                             }
-                                            this.SetRow(ref result2, ref array, ref num, elongation, 1, 1, 2);
+                                            this.SetRow(ref result2, ref cells, ref col, elongation, 1, 1, 2);
                                         }
                                         else
                                         {
-                                            this.SetRow(ref result2, ref array, ref num, "N.A.", 1, 1);
-                                            this.SetRow(ref result2, ref array, ref num, "N.A.", 1, 1);
-                                            this.SetRow(ref result2, ref array, ref num, "N.A.", 1, 1);
+                                            this.SetRow(ref result2, ref cells, ref col, "N.A.", 1, 1);
+                                            this.SetRow(ref result2, ref cells, ref col, "N.A.", 1, 1);
+                                            this.SetRow(ref result2, ref cells, ref col, "N.A.", 1, 1);
                                         }
                                     }
                                     count++;
@@ -318,32 +318,32 @@ namespace ReportLibrary
                                 // per-interface columns are filled with empty cells.
                                 if (multiple)
                                 {
-                                    this.SetRow(ref result2, ref array, ref num, panel.Id, 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[next].Id), 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, normalSum, 1, 1, 2);
-                                    this.SetRow(ref result2, ref array, ref num, shearSum, 1, 1, 2);
-                                    this.SetRow(ref result2, ref array, ref num, momentSum, 1, 1, 2);
-                                    this.SetRow(ref result2, ref array, ref num, "", 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, "", 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, "", 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, "", 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, "", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, panel.Id, 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[next].Id), 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, normalSum, 1, 1, 2);
+                                    this.SetRow(ref result2, ref cells, ref col, shearSum, 1, 1, 2);
+                                    this.SetRow(ref result2, ref cells, ref col, momentSum, 1, 1, 2);
+                                    this.SetRow(ref result2, ref cells, ref col, "", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "", 1, 1);
                                     continue;
                                 }
                                 // Single-interface row. ξ, contactArea and slidingStrength come
                                 // from the last (and only) interface processed on this edge.
-                                this.SetRow(ref result2, ref array, ref num, panel.Id, 1, 1);
-                                this.SetRow(ref result2, ref array, ref num, " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[next].Id), 1, 1);
-                                this.SetRow(ref result2, ref array, ref num, normalSum, 1, 1, 2);
-                                this.SetRow(ref result2, ref array, ref num, shearSum, 1, 1, 2);
-                                this.SetRow(ref result2, ref array, ref num, momentSum, 1, 1, 2);
-                                this.SetRow(ref result2, ref array, ref num, UtilBase.FormatTab(xiTension, 2, false), 1, 1);
-                                this.SetRow(ref result2, ref array, ref num, UtilBase.FormatTab(xiCompression, 2, false), 1, 1);
+                                this.SetRow(ref result2, ref cells, ref col, panel.Id, 1, 1);
+                                this.SetRow(ref result2, ref cells, ref col, " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[next].Id), 1, 1);
+                                this.SetRow(ref result2, ref cells, ref col, normalSum, 1, 1, 2);
+                                this.SetRow(ref result2, ref cells, ref col, shearSum, 1, 1, 2);
+                                this.SetRow(ref result2, ref cells, ref col, momentSum, 1, 1, 2);
+                                this.SetRow(ref result2, ref cells, ref col, UtilBase.FormatTab(xiTension, 2, false), 1, 1);
+                                this.SetRow(ref result2, ref cells, ref col, UtilBase.FormatTab(xiCompression, 2, false), 1, 1);
                                 float totalElongation = 0f;
                                 if (((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.sliding_enabled)
                                 {
-                                    this.SetRow(ref result2, ref array, ref num, contactArea, 1, 1, 2);
-                                    this.SetRow(ref result2, ref array, ref num, slidingStrength, 1, 1, 2);
+                                    this.SetRow(ref result2, ref cells, ref col, contactArea, 1, 1, 2);
+                                    this.SetRow(ref result2, ref cells, ref col, slidingStrength, 1, 1, 2);
                                     // Elongation is read from the panel's first interface, not
                                     // from the interface matched to this edge. Rows on different
                                     // edges of one panel therefore show the same value.
@@ -355,13 +355,13 @@ namespace ReportLibrary
                                     {
                                         totalElongation += panel.Interfaces[0].Interf.SpringSliding1[0].CurrentElongation();
                                     }
-                                    this.SetRow(ref result2, ref array, ref num, totalElongation, 1, 1, 2);
+                                    this.SetRow(ref result2, ref cells, ref col, totalElongation, 1, 1, 2);
                                 }
                                 else
                                 {
-                                    this.SetRow(ref result2, ref array, ref num, "N.A.", 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, "N.A.", 1, 1);
-                                    this.SetRow(ref result2, ref array, ref num, "N.A.", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "N.A.", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "N.A.", 1, 1);
+                                    this.SetRow(ref result2, ref cells, ref col, "N.A.", 1, 1);
                                 }
                             }
                         }
@@ -394,22 +394,22 @@ namespace ReportLibrary
                 {
                     // 7 columns: Id, three force-group columns and three shear or state columns,
                     // matching the spans 1, 3, 3 below.
-                    ReportBase.Table result3 = this.InitArray(ref intestazioniColonne, ref array, 7);
+                    ReportBase.Table result3 = this.InitArray(ref units, ref cells, 7);
 
                     this.ww = 1021;
-                    this.AddMainColumn(ref result3, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 1);
-                    this.AddMainColumn(ref result3, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 3);
-                    this.AddMainColumn(ref result3, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), 3);
-                    this.AddColumn(ref result3, ref array, ref num, "", ref intestazioniColonne);
-                    this.AddColumn(ref result3, ref array, ref num, "V", ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result3, ref array, ref num, "N" + this.SetProgressiveMessagges(ref this.ww), ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result3, ref array, ref num, "N" + this.SetProgressiveMessagges(ref this.ww), ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result3, ref array, ref num, "V" + this.SetProgressiveMessagges(ref this.ww), ref intestazioniColonne, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                    this.AddColumn(ref result3, ref array, ref num, "γ", ref intestazioniColonne, DimensionalFiguresLibrary.dfPercent, this.UnitsKNm);
+                    this.AddMainColumn(ref result3, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 1);
+                    this.AddMainColumn(ref result3, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 3);
+                    this.AddMainColumn(ref result3, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), 3);
+                    this.AddColumn(ref result3, ref cells, ref col, "", ref units);
+                    this.AddColumn(ref result3, ref cells, ref col, "V", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result3, ref cells, ref col, "N" + this.SetProgressiveMessagges(ref this.ww), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result3, ref cells, ref col, "N" + this.SetProgressiveMessagges(ref this.ww), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result3, ref cells, ref col, "V" + this.SetProgressiveMessagges(ref this.ww), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                    this.AddColumn(ref result3, ref cells, ref col, "γ", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsKNm);
                     // ww jumps to 1027 for the state column header, so it does not take the next
                     // message in the 1021 sequence.
                     this.ww = 1027;
-                    this.AddColumn(ref result3, ref array, ref num, this.SetProgressiveMessagges(ref this.ww), ref intestazioniColonne);
+                    this.AddColumn(ref result3, ref cells, ref col, this.SetProgressiveMessagges(ref this.ww), ref units);
                     float width = 0f;
                     float height = 0f;
                     int vertical = 0;
@@ -450,14 +450,14 @@ namespace ReportLibrary
                             // absolute value, so no sign is shown. A zero width or height gives
                             // infinity or NaN.
                             float gamma = System.Math.Abs((panelResponse.ugdl[2].Data[0] - panelResponse.ugdl[0].Data[0]) / height + (panelResponse.ugdl[1].Data[0] - panelResponse.ugdl[3].Data[0]) / width);
-                            this.SetRow(ref result3, ref array, ref num, panel.Id, 1, 1);
-                            this.SetRow(ref result3, ref array, ref num, shear, 1, 1, 2);
-                            this.SetRow(ref result3, ref array, ref num, horizontalForce, 1, 1, 2);
-                            this.SetRow(ref result3, ref array, ref num, verticalForce, 1, 1, 2);
+                            this.SetRow(ref result3, ref cells, ref col, panel.Id, 1, 1);
+                            this.SetRow(ref result3, ref cells, ref col, shear, 1, 1, 2);
+                            this.SetRow(ref result3, ref cells, ref col, horizontalForce, 1, 1, 2);
+                            this.SetRow(ref result3, ref cells, ref col, verticalForce, 1, 1, 2);
                             // The limit is τ0·B·thickness + μ·(Nh + Nv). It adds both force
                             // components, not only the one normal to the shear.
-                            this.SetRow(ref result3, ref array, ref num, ((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.tau0 * panel.B * panel.Format.Thickness + ((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.mu * (horizontalForce + verticalForce), 1, 1, 2);
-                            this.SetRow(ref result3, ref array, ref num, gamma, 1, 1, 2);
+                            this.SetRow(ref result3, ref cells, ref col, ((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.tau0 * panel.B * panel.Format.Thickness + ((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.mu * (horizontalForce + verticalForce), 1, 1, 2);
+                            this.SetRow(ref result3, ref cells, ref col, gamma, 1, 1, 2);
                             // The state label comes from the first diagonal spring only. States
                             // listed as elastic print "EL", damaged or plastic states print "SN",
                             // and any other state prints "RT".
@@ -467,7 +467,7 @@ namespace ReportLibrary
                                 case SpringState.ElasticTraction:
                                 case SpringState.CoulombElastic:
                                 case SpringState.CoulombElasticReturn:
-                                    this.SetRow(ref result3, ref array, ref num, "EL", 1, 1);
+                                    this.SetRow(ref result3, ref cells, ref col, "EL", 1, 1);
                                     break;
                                 case SpringState.CoulombPlastic1:
                                 case SpringState.CoulombPlastic2:
@@ -475,10 +475,10 @@ namespace ReportLibrary
                                 case SpringState.CoulombSlip:
                                 case SpringState.PlasticTraction:
                                 case SpringState.PlasticCompression:
-                                    this.SetRow(ref result3, ref array, ref num, "SN", 1, 1);
+                                    this.SetRow(ref result3, ref cells, ref col, "SN", 1, 1);
                                     break;
                                 default:
-                                    this.SetRow(ref result3, ref array, ref num, "RT", 1, 1);
+                                    this.SetRow(ref result3, ref cells, ref col, "RT", 1, 1);
                                     break;
                             }
                         }

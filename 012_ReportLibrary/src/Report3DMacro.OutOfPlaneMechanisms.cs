@@ -97,19 +97,19 @@ namespace ReportLibrary
                                         {
                                             if (kGroup.KinematicsLeft != null)
                                             {
-                                                // flag marks the first block of a side. That block
+                                                // firstBlock marks the first block of a side. That block
                                                 // carries the strip label and the block count, which
                                                 // is passed with the label so the label can cover
                                                 // all of the side's rows. Every later block shows
                                                 // "@".
-                                                bool flag = true;
+                                                bool firstBlock = true;
 
                                                 foreach (_3DMCore.kBlock kinblk in kGroup.KinematicsLeft.kBlocks)
                                                 {
-                                                    if (flag)
+                                                    if (firstBlock)
                                                     {
                                                         SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("L"), kGroup.KinematicsLeft.kBlocks.Count);
-                                                        flag = false;
+                                                        firstBlock = false;
                                                     }
                                                     else
                                                     {
@@ -177,16 +177,16 @@ namespace ReportLibrary
                                             // produces none.
                                             if (kGroup.KinematicsRight != null)
                                             {
-                                                bool flag = true;
+                                                bool firstBlock = true;
                                                 // This body mirrors the left-side loop cell for
                                                 // cell. Any change to one side must also be made to
                                                 // the other and to the two fallback loops.
                                                 foreach (_3DMCore.kBlock kinblk in kGroup.KinematicsRight.kBlocks)
                                                 {
-                                                    if (flag)
+                                                    if (firstBlock)
                                                     {
                                                         SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("R"), kGroup.KinematicsRight.kBlocks.Count);
-                                                        flag = false;
+                                                        firstBlock = false;
                                                     }
                                                     else
                                                     {
@@ -242,7 +242,7 @@ namespace ReportLibrary
                                         // Fallback branch: it lists the blocks of collection 0
                                         // only. Any further collections held by KinematicsLeft or
                                         // KinematicsRight are not reported.
-                                        bool flag = true;
+                                        bool firstBlock = true;
                                         // The Count check ensures collection 0 exists before
                                         // get_KinCollection(0) is read.
                                         if (KChecker.KinematicsLeft != null && KChecker.KinematicsLeft.Count > 0)
@@ -252,10 +252,10 @@ namespace ReportLibrary
                                             // collection for the count to match the rows written.
                                             foreach (_3DMCore.kBlock kinblk in KChecker.KinematicsLeft[0].Kinematics.kBlocks)
                                             {
-                                                if (flag)
+                                                if (firstBlock)
                                                 {
                                                     SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("L"), KChecker.KinematicsLeft[0].Kinematics.kBlocks.Count);
-                                                    flag = false;
+                                                    firstBlock = false;
                                                 }
                                                 else
                                                 {
@@ -305,17 +305,17 @@ namespace ReportLibrary
                                             }
 
                                         }
-                                        // flag is reset so the right side's first block gets its
+                                        // firstBlock is reset so the right side's first block gets its
                                         // own label row again.
-                                        flag = true;
+                                        firstBlock = true;
                                         if (KChecker.KinematicsRight != null && KChecker.KinematicsRight.Count > 0)
                                         {
                                             foreach (_3DMCore.kBlock kinblk in KChecker.KinematicsRight[0].Kinematics.kBlocks)
                                             {
-                                                if (flag)
+                                                if (firstBlock)
                                                 {
                                                     SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("R"), KChecker.KinematicsRight[0].Kinematics.kBlocks.Count);
-                                                    flag = false;
+                                                    firstBlock = false;
                                                 }
                                                 else
                                                 {

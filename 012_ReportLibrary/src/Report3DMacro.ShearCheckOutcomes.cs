@@ -37,7 +37,7 @@ namespace ReportLibrary
             // This counter only detects whether any checker qualifies. It starts at 2 and is
             // compared with 2 below, so any increment means at least one row will be written. Its
             // value is never used as a row count.
-            int num = 2;
+            int qualifyingCount = 2;
 
             foreach (Wall wall in _model.Elements.Walls)
             {
@@ -61,7 +61,7 @@ namespace ReportLibrary
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (!frame.EnvelopeCheckers[index].check2 | !frame.EnvelopeCheckers[index].check3)
                                     {
-                                        num = num + 1; 
+                                        qualifyingCount = qualifyingCount + 1; 
                                     }
                             }
                             else if (frame.GetBehaviour() == (int)FrameTemplate.BehaviourType.BH)
@@ -71,7 +71,7 @@ namespace ReportLibrary
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (!frame.EnvelopeCheckers[index].check2)
                                     {
-                                        num = num + 1;
+                                        qualifyingCount = qualifyingCount + 1;
                                     }
                             }
                         }
@@ -82,7 +82,7 @@ namespace ReportLibrary
             // No qualifying checker was found, so the method returns null before any column is
             // built. Callers therefore get either no table or a table with at least one data row,
             // never a header-only table.
-            if (num == 2) return null;
+            if (qualifyingCount == 2) return null;
             // The table is created with nine columns. The nine AddMainColumn headers and the nine
             // AddColumn calls below must each match that count and the order in which cells are
             // written.
@@ -306,7 +306,7 @@ namespace ReportLibrary
 
             // This counter only detects whether any checker qualifies, by comparing with its
             // starting value of 2.
-            int num = 2;
+            int qualifyingCount = 2;
 
             foreach (Wall wall in _model.Elements.Walls)
                 
@@ -325,7 +325,7 @@ namespace ReportLibrary
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (frame.EnvelopeCheckers[index].check2 & frame.EnvelopeCheckers[index].check3)
                                     {
-                                        num = num + 1;
+                                        qualifyingCount = qualifyingCount + 1;
                                     }
                             }
                             else 
@@ -333,7 +333,7 @@ namespace ReportLibrary
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (frame.EnvelopeCheckers[index].check2)
                                     {
-                                        num = num + 1;
+                                        qualifyingCount = qualifyingCount + 1;
                                     }
                             }
                         }
@@ -341,7 +341,7 @@ namespace ReportLibrary
                 }
 
             // When nothing passes, null is returned and no table is built.
-            if (num == 2) return null;
+            if (qualifyingCount == 2) return null;
             var tableP = InitArray(ref heightsP, ref headerP, 9);
 
             AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab178"));
