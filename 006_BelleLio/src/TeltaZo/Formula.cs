@@ -478,12 +478,12 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						// num is the tallest part above any baseline and num1 the deepest part
+						// ascent is the tallest part above any baseline and descent the deepest part
 						// below. Example: items of height 30 with baseline 15 and height 20 with
 						// baseline 5 give 15 above and max(15, 15) = 15 below, so the row is 30
 						// high.
-						int num = 0;
-						int num1 = 0;
+						int ascent = 0;
+						int descent = 0;
 						int width = 0;
 						using (IEnumerator<Formula.Element> enumerator = this.Items.GetEnumerator())
 						{
@@ -491,14 +491,14 @@ namespace TeltaZo
 							{
 								Formula.Element current = enumerator.Current;
 								int height = current.Rendered.Height;
-								num = Math.Max(num, current.baseline);
-								num1 = Math.Max(num1, height - current.baseline);
+								ascent = Math.Max(ascent, current.baseline);
+								descent = Math.Max(descent, height - current.baseline);
 								width += current.Rendered.Width;
 							}
 						}
 						// An empty group still returns a 1x1 bitmap, because a Bitmap cannot have
 						// zero size. Its baseline stays 0.
-						if (width == 0 || num + num1 == 0)
+						if (width == 0 || ascent + descent == 0)
 						{
 							this.bitmap = new Bitmap(1, 1);
 							using (Graphics graphic = Graphics.FromImage(this.bitmap))
@@ -508,12 +508,12 @@ namespace TeltaZo
 						}
 						else
 						{
-							this.bitmap = new Bitmap(width, num + num1);
-							this.baseline = num;
+							this.bitmap = new Bitmap(width, ascent + descent);
+							this.baseline = ascent;
 							using (Graphics graphic1 = Graphics.FromImage(this.bitmap))
 							{
 								graphic1.Clear(this.owner.bkColor);
-								int num2 = 0;
+								int x = 0;
 								using (IEnumerator<Formula.Element> enumerator1 = this.Items.GetEnumerator())
 								{
 									while (enumerator1.MoveNext())
@@ -522,8 +522,8 @@ namespace TeltaZo
 										// Each item is shifted down by the gap between the row
 										// baseline and its own baseline so that all baselines fall
 										// on one line.
-										graphic1.DrawImage(element.Rendered, num2, (this.baseline - element.baseline));
-										num2 += element.Rendered.Width;
+										graphic1.DrawImage(element.Rendered, x, (this.baseline - element.baseline));
+										x += element.Rendered.Width;
 									}
 								}
 							}
@@ -665,16 +665,16 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						int num = Math.Max(this.numerator.Rendered.Width, this.denominator.Rendered.Width);
-						int num1 = this.numerator.Rendered.Height + this.denominator.Rendered.Height + 5;
-						this.bitmap = new Bitmap(num, num1);
+						int width = Math.Max(this.numerator.Rendered.Width, this.denominator.Rendered.Width);
+						int height = this.numerator.Rendered.Height + this.denominator.Rendered.Height + 5;
+						this.bitmap = new Bitmap(width, height);
 						this.baseline = this.numerator.Rendered.Height + 2;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.numerator.Rendered, (num - this.numerator.Rendered.Width) / 2, 0);
-							graphic.DrawImage(this.denominator.Rendered, (num - this.denominator.Rendered.Width) / 2, num1 - this.denominator.Rendered.Height);
-							graphic.DrawLine(this.owner.linePen, 0, this.baseline, num, this.baseline);
+							graphic.DrawImage(this.numerator.Rendered, (width - this.numerator.Rendered.Width) / 2, 0);
+							graphic.DrawImage(this.denominator.Rendered, (width - this.denominator.Rendered.Width) / 2, height - this.denominator.Rendered.Height);
+							graphic.DrawLine(this.owner.linePen, 0, this.baseline, width, this.baseline);
 						}
 					}
 					return this.bitmap;
@@ -702,15 +702,15 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						int num = this.baseElement.Rendered.Width + this.exponent.Rendered.Width;
+						int width = this.baseElement.Rendered.Width + this.exponent.Rendered.Width;
 						// Because the inner Max is never below the exponent height, this reduces
 						// to max(base height, 1.5 × exponent height). Example: a base of 30 and an
 						// exponent of 20 give max(30, 30) = 30.
-						int num1 = Math.Max(this.baseElement.Rendered.Height, this.exponent.Rendered.Height / 2 + Math.Max(this.exponent.Rendered.Height / 2, this.exponent.Rendered.Height));
-						this.bitmap = new Bitmap(num, num1);
+						int height = Math.Max(this.baseElement.Rendered.Height, this.exponent.Rendered.Height / 2 + Math.Max(this.exponent.Rendered.Height / 2, this.exponent.Rendered.Height));
+						this.bitmap = new Bitmap(width, height);
 						// The base is drawn against the bottom edge, so the baseline is the base's
 						// own baseline plus the space left above the base.
-						this.baseline = num1 - this.baseElement.Rendered.Height + this.baseElement.baseline;
+						this.baseline = height - this.baseElement.Rendered.Height + this.baseElement.baseline;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
@@ -750,15 +750,15 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						int num = this.baseElement.Rendered.Width + this.index.Rendered.Width;
-						int num1 = Math.Max(this.baseElement.Rendered.Height, this.index.Rendered.Height / 2 + Math.Max(this.index.Rendered.Height / 2, this.index.Rendered.Height));
-						this.bitmap = new Bitmap(num, num1);
+						int width = this.baseElement.Rendered.Width + this.index.Rendered.Width;
+						int height = Math.Max(this.baseElement.Rendered.Height, this.index.Rendered.Height / 2 + Math.Max(this.index.Rendered.Height / 2, this.index.Rendered.Height));
+						this.bitmap = new Bitmap(width, height);
 						this.baseline = this.baseElement.baseline;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
 							graphic.DrawImage(this.baseElement.Rendered, 0, 0);
-							graphic.DrawImage(this.index.Rendered, this.baseElement.Rendered.Width, num1 - this.index.Rendered.Height);
+							graphic.DrawImage(this.index.Rendered, this.baseElement.Rendered.Width, height - this.index.Rendered.Height);
 						}
 					}
 					return this.bitmap;
@@ -799,19 +799,19 @@ namespace TeltaZo
 					{
 						// The width counts the wider of the two scripts, so both fit beside the
 						// base.
-						int num = this.baseElement.Rendered.Width + Math.Max(this.upper.Rendered.Width, this.lower.Rendered.Width);
-						int num1 = Math.Max(this.baseElement.Rendered.Height / 2, this.upper.Rendered.Height);
-						int num2 = Math.Max(this.baseElement.Rendered.Height / 2, this.lower.Rendered.Height);
-						int num3 = num1 - this.baseElement.Rendered.Height / 2;
-						int num4 = num1 + num2;
-						this.bitmap = new Bitmap(num, num4);
-						this.baseline = this.baseElement.baseline + num3;
+						int width = this.baseElement.Rendered.Width + Math.Max(this.upper.Rendered.Width, this.lower.Rendered.Width);
+						int upperHeight = Math.Max(this.baseElement.Rendered.Height / 2, this.upper.Rendered.Height);
+						int lowerHeight = Math.Max(this.baseElement.Rendered.Height / 2, this.lower.Rendered.Height);
+						int baseTop = upperHeight - this.baseElement.Rendered.Height / 2;
+						int height = upperHeight + lowerHeight;
+						this.bitmap = new Bitmap(width, height);
+						this.baseline = this.baseElement.baseline + baseTop;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.baseElement.Rendered, 0, num3);
+							graphic.DrawImage(this.baseElement.Rendered, 0, baseTop);
 							graphic.DrawImage(this.upper.Rendered, this.baseElement.Rendered.Width, 0);
-							graphic.DrawImage(this.lower.Rendered, this.baseElement.Rendered.Width, num4 - this.lower.Rendered.Height);
+							graphic.DrawImage(this.lower.Rendered, this.baseElement.Rendered.Width, height - this.lower.Rendered.Height);
 						}
 					}
 					return this.bitmap;
@@ -848,20 +848,20 @@ namespace TeltaZo
 					{
 						int width = this.sign.Rendered.Width;
 						int height = this.sign.Rendered.Height;
-						int num = this.upper.Rendered.Width;
+						int upperWidth = this.upper.Rendered.Width;
 						int height1 = this.upper.Rendered.Height;
 						int width1 = this.lower.Rendered.Width;
 						int height2 = this.lower.Rendered.Height;
-						int num1 = MathUti.Max<int>(width, num, width1);
-						int num2 = height + height1 + height2;
-						this.bitmap = new Bitmap(num1, num2);
+						int totalWidth = MathUti.Max<int>(width, upperWidth, width1);
+						int totalHeight = height + height1 + height2;
+						this.bitmap = new Bitmap(totalWidth, totalHeight);
 						this.baseline = height1 + this.sign.baseline;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.upper.Rendered, (num1 - num) / 2, 0);
-							graphic.DrawImage(this.lower.Rendered, (num1 - width1) / 2, height1 + height);
-							graphic.DrawImage(this.sign.Rendered, (num1 - width) / 2, height1);
+							graphic.DrawImage(this.upper.Rendered, (totalWidth - upperWidth) / 2, 0);
+							graphic.DrawImage(this.lower.Rendered, (totalWidth - width1) / 2, height1 + height);
+							graphic.DrawImage(this.sign.Rendered, (totalWidth - width) / 2, height1);
 						}
 					}
 					return this.bitmap;
@@ -891,23 +891,23 @@ namespace TeltaZo
 					{
 						// The arc width comes from 15 percent of the content height. Example:
 						// content 40 px high gives 6, so each arc is drawn in a 12 px wide box.
-						int height = 15 * this.content.Rendered.Height / 100;
-						int num = 0;
-						int num1 = 1;
-						int num2 = 0;
+						int arcWidth = 15 * this.content.Rendered.Height / 100;
+						int inset = 0;
+						int marginX = 1;
+						int marginY = 0;
 						// The bitmap adds about 1.86 arc widths, a 1 px margin on each side and
 						// the pen width to the content width, leaving room for both arcs around
 						// the content.
-						this.bitmap = new Bitmap((int)(this.content.Rendered.Width + 1.86 * height + 2 * num1 - 2 * num + (double)this.owner.bracketPen.Width), this.content.Rendered.Height + 2 * num2);
+						this.bitmap = new Bitmap((int)(this.content.Rendered.Width + 1.86 * arcWidth + 2 * marginX - 2 * inset + (double)this.owner.bracketPen.Width), this.content.Rendered.Height + 2 * marginY);
 						this.baseline = this.content.baseline;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.content.Rendered, height - num + num1, num2, (int)this.content.Rendered.Width, (int)this.content.Rendered.Height);
+							graphic.DrawImage(this.content.Rendered, arcWidth - inset + marginX, marginY, (int)this.content.Rendered.Width, (int)this.content.Rendered.Height);
 							// The left arc covers the 90° to 270° sweep, which is the left half of
 							// its ellipse. The right arc at 270° covers the right half.
-							graphic.DrawArc(this.owner.bracketPen, num1, num2, 2 * height, (int)(this.bitmap.Height), 90, 180);
-							graphic.DrawArc(this.owner.bracketPen, height - num + num1 + this.content.Rendered.Width - num - height * 1.2f, (float)(num2), (float)(2 * height), (float)(this.bitmap.Height), 270, 180);
+							graphic.DrawArc(this.owner.bracketPen, marginX, marginY, 2 * arcWidth, (int)(this.bitmap.Height), 90, 180);
+							graphic.DrawArc(this.owner.bracketPen, arcWidth - inset + marginX + this.content.Rendered.Width - inset - arcWidth * 1.2f, (float)(marginY), (float)(2 * arcWidth), (float)(this.bitmap.Height), 270, 180);
 						}
 					}
 					return this.bitmap;
@@ -939,20 +939,20 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						// Example: at 20 pt the curve depth is 10 and num is 5, so the content is
+						// Example: at 20 pt the curve depth is 10 and curveInset is 5, so the content is
 						// shifted right by 10 + 5 + 1 = 16 px.
 						float fontSize = this.owner.fontSize * 0.5f;
-						float num = fontSize / 2f;
-						int num1 = 1;
-						int num2 = 0;
-						this.bitmap = new Bitmap((int)(this.content.Rendered.Width + 1.86 * fontSize + 2 * num1 + 2f * num), this.content.Rendered.Height + 2 * num2);
+						float curveInset = fontSize / 2f;
+						int marginX = 1;
+						int marginY = 0;
+						this.bitmap = new Bitmap((int)(this.content.Rendered.Width + 1.86 * fontSize + 2 * marginX + 2f * curveInset), this.content.Rendered.Height + 2 * marginY);
 						this.baseline = this.content.baseline;
 						int width = this.bitmap.Width;
 						int height = this.bitmap.Height;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.content.Rendered, fontSize + num + num1, num2, (int)this.content.Rendered.Width, (int)this.content.Rendered.Height);
+							graphic.DrawImage(this.content.Rendered, fontSize + curveInset + marginX, marginY, (int)this.content.Rendered.Width, (int)this.content.Rendered.Height);
 							graphic.DrawBezier(this.owner.bracketPen, new PointF(1f + fontSize, 0 * height / 2), new PointF(1, (float)(0.3 * height / 2)), new PointF(1f + fontSize, (float)(0.6 * height / 2)), new PointF(1, (float)(1d * height / 2d)));
 							graphic.DrawBezier(this.owner.bracketPen, new PointF(1, height / 2 + 0 * height / 2), new PointF((float)(1f + fontSize), (float)(height / 2 + 0.3 * height / 2)), new PointF(1, (float)(height / 2 + 0.6 * height / 2)), new PointF(1f + fontSize, (float)(height / 2 + 1d * height / 2d)));
 							graphic.DrawBezier(this.owner.bracketPen, new PointF(width - 1 - fontSize, 0 * height / 2), new PointF(width - 1, (float)(0.3 * height / 2)), new PointF(width - 1 - fontSize, (float)(0.6 * height / 2)), new PointF(width - 1, (float)(1d * height / 2d)));
@@ -986,21 +986,21 @@ namespace TeltaZo
 				{
 					if (this.bitmap == null)
 					{
-						int num = 10;
-						int num1 = 5;
-						int num2 = 5;
-						this.bitmap = new Bitmap(this.content.Rendered.Width + 2 * num1, this.content.Rendered.Height + 2 * num2);
+						int hookLength = 10;
+						int marginX = 5;
+						int marginY = 5;
+						this.bitmap = new Bitmap(this.content.Rendered.Width + 2 * marginX, this.content.Rendered.Height + 2 * marginY);
 						this.baseline = this.content.baseline;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.content.Rendered, num1, num2, this.content.Rendered.Width, this.content.Rendered.Height);
-							graphic.DrawLine(this.owner.bracketPen, 0, 0, num, 0);
+							graphic.DrawImage(this.content.Rendered, marginX, marginY, this.content.Rendered.Width, this.content.Rendered.Height);
+							graphic.DrawLine(this.owner.bracketPen, 0, 0, hookLength, 0);
 							graphic.DrawLine(this.owner.bracketPen, 0, 0, 0, Rendered.Height - 1);
-							graphic.DrawLine(this.owner.bracketPen, 0, Rendered.Height - 1, num, Rendered.Height - 1);
-							graphic.DrawLine(this.owner.bracketPen, Rendered.Width - 1, 0, Rendered.Width - num, 0);
+							graphic.DrawLine(this.owner.bracketPen, 0, Rendered.Height - 1, hookLength, Rendered.Height - 1);
+							graphic.DrawLine(this.owner.bracketPen, Rendered.Width - 1, 0, Rendered.Width - hookLength, 0);
 							graphic.DrawLine(this.owner.bracketPen, Rendered.Width - 1, 0, Rendered.Width - 1, Rendered.Height - 1);
-							graphic.DrawLine(this.owner.bracketPen, Rendered.Width - 1, Rendered.Height - 1, Rendered.Width - num, Rendered.Height - 1);
+							graphic.DrawLine(this.owner.bracketPen, Rendered.Width - 1, Rendered.Height - 1, Rendered.Width - hookLength, Rendered.Height - 1);
 						}
 					}
 					return this.bitmap;
@@ -1033,16 +1033,16 @@ namespace TeltaZo
 					{
 						float fontSize = this.owner.fontSize * 0.4f;
 						float height = this.content.Rendered.Height * 1.2f;
-						int num = 0;
-						int num1 = 0;
+						int marginX = 0;
+						int marginY = 0;
 						float single = fontSize * 0.2f;
-						float width = this.content.Rendered.Width + fontSize + 2 * num;
-						this.bitmap = new Bitmap((int)(content.Rendered.Width + 2d * fontSize + 2 * num), content.Rendered.Height + 2 * num1 + 1);
+						float width = this.content.Rendered.Width + fontSize + 2 * marginX;
+						this.bitmap = new Bitmap((int)(content.Rendered.Width + 2d * fontSize + 2 * marginX), content.Rendered.Height + 2 * marginY + 1);
 						this.baseline = this.content.baseline;
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.content.Rendered, fontSize + single + num, num1, this.content.Rendered.Width, this.content.Rendered.Height);
+							graphic.DrawImage(this.content.Rendered, fontSize + single + marginX, marginY, this.content.Rendered.Width, this.content.Rendered.Height);
 							graphic.DrawLine(this.owner.bracketPen, 0, 0.3f * height, fontSize / 2f, height);
 							graphic.DrawLine(this.owner.bracketPen, fontSize / 2f, height, fontSize, 0);
 							graphic.DrawLine(this.owner.bracketPen, fontSize , 0, width, 0);

@@ -96,24 +96,24 @@ namespace TeltaZo
         public object Read(string name, Type type)
         {
             object obj = null;
-            Type type2 = MatchExpectedType(GetNodeType(CurrentNode), type);
-            if (type2 != null)
+            Type matchedType = MatchExpectedType(GetNodeType(CurrentNode), type);
+            if (matchedType != null)
             {
-                type = type2;
+                type = matchedType;
             }
             if (type != null)
             {
-                object obj2 = CreateInstance(type);
-                if (obj2 != null)
+                object instance = CreateInstance(type);
+                if (instance != null)
                 {
-                    if (obj2 is ISerializeBeforeRead serializeBeforeRead)
+                    if (instance is ISerializeBeforeRead serializeBeforeRead)
                     {
                         serializeBeforeRead.OnBeforeRead();
                     }
-                    if (obj2 is ISerializable serializable)
+                    if (instance is ISerializable serializable)
                     {
-                        Serializer.ReadAttributes(this, obj2);
-                        Serializer.ReadMembers(this, obj2);
+                        Serializer.ReadAttributes(this, instance);
+                        Serializer.ReadMembers(this, instance);
                         serializable.Read(this);
                     }
                     else
@@ -122,15 +122,15 @@ namespace TeltaZo
                         {
                             throw new NotImplementedException();
                         }
-                        ReadObject(obj2);
+                        ReadObject(instance);
                     }
-                    if (obj2 is ISerializeAfterRead serializeAfterRead)
+                    if (instance is ISerializeAfterRead serializeAfterRead)
                     {
                         serializeAfterRead.OnAfterRead();
                     }
                 }
-                obj = obj2;
-                Serializer.RaiseAfterLoad(this, obj2);
+                obj = instance;
+                Serializer.RaiseAfterLoad(this, instance);
             }
             return obj;
         }
@@ -211,10 +211,10 @@ namespace TeltaZo
                     }
                     if (mi != null && mi.HasAttribute<SerializeAttribute>() && mi.Attribute<SerializeAttribute>().nativeSerializer)
                     {
-                        object obj2 = (obj as string).Deserialize();
-                        if (obj2 != null && type.IsAssignableFrom(obj2.GetType()))
+                        object deserialized = (obj as string).Deserialize();
+                        if (deserialized != null && type.IsAssignableFrom(deserialized.GetType()))
                         {
-                            return obj2;
+                            return deserialized;
                         }
                         return null;
                     }
@@ -257,10 +257,10 @@ namespace TeltaZo
 
         public object ReadChild(SerializableChildDef cd, Type type)
         {
-            Type type2 = MatchExpectedType(GetNodeType(CurrentNode), type);
-            if (type2 != null)
+            Type matchedType = MatchExpectedType(GetNodeType(CurrentNode), type);
+            if (matchedType != null)
             {
-                type = type2;
+                type = matchedType;
             }
             if (Serializer.IsAttribute(type) && CurrentNode.Attributes.ContainsKey("fields"))
             {
@@ -398,29 +398,29 @@ namespace TeltaZo
                 return;
             }
             SerializeDictionaryAttribute serializeDictionaryAttribute = saCurrent as SerializeDictionaryAttribute;
-            string text = (serializeDictionaryAttribute != null) ? serializeDictionaryAttribute.rowName : "row";
-            string text2 = (serializeDictionaryAttribute != null) ? serializeDictionaryAttribute.keyName : "key";
-            Type type = dictionary.GetType().GetGenericArguments()[0];
-            Type type2 = dictionary.GetType().GetGenericArguments()[1];
+            string rowName = (serializeDictionaryAttribute != null) ? serializeDictionaryAttribute.rowName : "row";
+            string keyName = (serializeDictionaryAttribute != null) ? serializeDictionaryAttribute.keyName : "key";
+            Type keyType = dictionary.GetType().GetGenericArguments()[0];
+            Type valueType = dictionary.GetType().GetGenericArguments()[1];
             foreach (Node item in CurrentNode.Nodes)
             {
-                if (!(item.Name != text))
+                if (!(item.Name != rowName))
                 {
                     nodeStack.Push(item);
                     try
                     {
-                        object key = ReadAttribute(null, text2, type) ?? ReadAttribute(null, "value", type);
-                        object obj = ReadAttribute(null, "fields", type2);
-                        bool flag = obj == null && "input" == (ReadAttribute(null, "fields", typeof(string)) as string);
-                        if (obj == null && !flag)
+                        object key = ReadAttribute(null, keyName, keyType) ?? ReadAttribute(null, "value", keyType);
+                        object obj = ReadAttribute(null, "fields", valueType);
+                        bool isInputField = obj == null && "input" == (ReadAttribute(null, "fields", typeof(string)) as string);
+                        if (obj == null && !isInputField)
                         {
                             string typeText = GetTypeName(CurrentNode);
-                            Type type3 = (!typeText.IsNull()) ? MatchExpectedType(typeText.FindType(), type2) : null;
-                            if (type3 == null)
+                            Type itemType = (!typeText.IsNull()) ? MatchExpectedType(typeText.FindType(), valueType) : null;
+                            if (itemType == null)
                             {
-                                type3 = type2;
+                                itemType = valueType;
                             }
-                            obj = CreateInstance(type3);
+                            obj = CreateInstance(itemType);
                             if (obj == null)
                             {
                                 continue;
@@ -458,14 +458,14 @@ namespace TeltaZo
         private void ReadList(IList list)
         {
             SerializeListAttribute serializeListAttribute = saCurrent as SerializeListAttribute;
-            string text = (serializeListAttribute != null) ? serializeListAttribute.rowName : "row";
+            string rowName = (serializeListAttribute != null) ? serializeListAttribute.rowName : "row";
             list.Clear();
             Type implementedType = ReflectUti.GetImplementedType(list);
             if (Serializer.IsAttribute(implementedType))
             {
                 foreach (Node item in CurrentNode.Nodes)
                 {
-                    if (!(item.Name != text))
+                    if (!(item.Name != rowName))
                     {
                         nodeStack.Push(item);
                         try
@@ -483,7 +483,7 @@ namespace TeltaZo
             }
             foreach (Node item2 in CurrentNode.Nodes)
             {
-                if (!(item2.Name != text))
+                if (!(item2.Name != rowName))
                 {
                     nodeStack.Push(item2);
                     try
@@ -672,13 +672,13 @@ namespace TeltaZo
                     return new Rectangle(reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32());
                 case ValueMarker.DoubleArrayValue:
                     {
-                        int num2 = reader.ReadInt32();
-                        double[] array2 = new double[num2];
-                        for (int i = 0; i < num2; i++)
+                        int count = reader.ReadInt32();
+                        double[] values = new double[count];
+                        for (int i = 0; i < count; i++)
                         {
-                            array2[i] = reader.ReadDouble();
+                            values[i] = reader.ReadDouble();
                         }
-                        return array2;
+                        return values;
                     }
                 default:
                     return null;
