@@ -49,11 +49,9 @@ namespace TeltaZo
 					// Column is counted from 1 after the increment and reset on each '\n'; the
 					// error message adds 1 to both line and column.
 					column++;
-					bool isText = c != '<';
-					if (isText)
+					if (c != '<')
 					{
-						bool sameLine = c != '\n';
-						if (sameLine)
+						if (c != '\n')
 						{
 							text += c.ToString();
 						}
@@ -68,8 +66,7 @@ namespace TeltaZo
 					{
 						// Reading i + 1 past the end throws, which the catch turns into a
 						// positioned parse error.
-						bool isClosingTag = html[i + 1] == '/';
-						if (isClosingTag)
+						if (html[i + 1] == '/')
 						{
 							i++;
 							while (html[i] != '>')
@@ -81,8 +78,7 @@ namespace TeltaZo
 							HtmlTag htmlTag = stack.Pop();
 							// Text collected since the last tag belongs to the tag being closed,
 							// so it is attached before that tag joins its parent.
-							bool hasText = !StringUti.IsNull(text);
-							if (hasText)
+							if (!StringUti.IsNull(text))
 							{
 								htmlTag.children.Add(new HtmlLiteral
 								{
@@ -90,8 +86,7 @@ namespace TeltaZo
 								});
 								text = string.Empty;
 							}
-							bool hasParent = stack.Count > 0;
-							if (hasParent)
+							if (stack.Count > 0)
 							{
 								stack.Peek().children.Add(htmlTag);
 							}
@@ -104,11 +99,9 @@ namespace TeltaZo
 						{
 							// Pending text is flushed before a new tag so sibling order matches
 							// the source.
-							bool hasText = !StringUti.IsNull(text);
-							if (hasText)
+							if (!StringUti.IsNull(text))
 							{
-								bool hasParent = stack.Count > 0;
-								if (hasParent)
+								if (stack.Count > 0)
 								{
 									stack.Peek().children.Add(new HtmlLiteral
 									{
@@ -132,13 +125,11 @@ namespace TeltaZo
 							{
 								if (autoClosing)
 								{
-									bool isTag = htmlElement is HtmlTag;
-									if (isTag)
+									if (htmlElement is HtmlTag)
 									{
 										(htmlElement as HtmlTag).autoClosing = true;
 									}
-									bool hasParent = stack.Count > 0;
-									if (hasParent)
+									if (stack.Count > 0)
 									{
 										stack.Peek().children.Add(htmlElement);
 									}
@@ -157,8 +148,7 @@ namespace TeltaZo
 						}
 					}
 				}
-				bool hasOpenText = stack.Count > 0 && !StringUti.IsNull(text);
-				if (hasOpenText)
+				if (stack.Count > 0 && !StringUti.IsNull(text))
 				{
 					stack.Peek().children.Add(new HtmlLiteral
 					{
@@ -171,8 +161,7 @@ namespace TeltaZo
 				while (stack.Count > 0)
 				{
 					HtmlTag openTag = stack.Pop();
-					bool hasParent = stack.Count > 0;
-					if (hasParent)
+					if (stack.Count > 0)
 					{
 						stack.Peek().children.Add(openTag);
 					}
@@ -181,8 +170,7 @@ namespace TeltaZo
 						this.elements.Add(openTag);
 					}
 				}
-				bool hasTrailingText = !StringUti.IsNull(text);
-				if (hasTrailingText)
+				if (!StringUti.IsNull(text))
 				{
 					this.elements.Add(new HtmlLiteral
 					{
@@ -232,8 +220,7 @@ namespace TeltaZo
 				{
 					// On a match position is left on the final '>', which the caller's loop
 					// increment steps past.
-					bool commentEnd = html[position] == '-' && position < html.Length - 2 && html[position + 1] == '-' && html[position + 2] == '>';
-					if (commentEnd)
+					if (html[position] == '-' && position < html.Length - 2 && html[position + 1] == '-' && html[position + 2] == '>')
 					{
 						position += 2;
 						break;
@@ -275,8 +262,7 @@ namespace TeltaZo
 						char c = html[position];
 						if (c == '/')
 						{
-							bool notClosed = html[position + 1] != '>';
-							if (notClosed)
+							if (html[position + 1] != '>')
 							{
 								throw new Exception(LineTree.ResolveAssembly(13475));
 							}
@@ -323,8 +309,7 @@ namespace TeltaZo
 					while (position < html.Length)
 					{
 						c = html[position];
-						bool isSlash = c == '/';
-						if (isSlash)
+						if (c == '/')
 						{
 							bool closes = html[position + 1] == '>';
 							if (closes)
@@ -381,8 +366,7 @@ namespace TeltaZo
 				case '"':
 				case '\'':
 				{
-					bool closesValue = quote != '.' && c == quote;
-					if (closesValue)
+					if (quote != '.' && c == quote)
 					{
 						// Attribute names are stored lower-cased, so a repeated name overwrites
 						// the earlier value.
@@ -396,18 +380,15 @@ namespace TeltaZo
 				}
 				case '=':
 				{
-					bool assigns = inName && !StringUti.IsNull(name);
-					if (assigns)
+					if (inName && !StringUti.IsNull(name))
 					{
-						bool invalid = StringUti.IsNull(name) || quote != '.';
-						if (invalid)
+						if (StringUti.IsNull(name) || quote != '.')
 						{
 							throw new Exception(LineTree.ResolveAssembly(13559));
 						}
 						// The character after '=' must be a quote; unquoted values are rejected.
 						quote = html[++position];
-						bool notQuoted = quote != '\'' && quote != '"';
-						if (notQuoted)
+						if (quote != '\'' && quote != '"')
 						{
 							throw new Exception(LineTree.ResolveAssembly(13598));
 						}
@@ -428,8 +409,7 @@ namespace TeltaZo
 					{
 						return;
 					}
-					bool inValue = quote != '.';
-					if (inValue)
+					if (quote != '.')
 					{
 						value.Append(c);
 					}

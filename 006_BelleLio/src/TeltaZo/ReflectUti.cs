@@ -2003,8 +2003,7 @@ namespace TeltaZo
             {
                 new BinaryFormatter().Serialize(ms, obj);
 
-                string result = Convert.ToBase64String(ms.ToArray());
-                return result;
+                return Convert.ToBase64String(ms.ToArray());
             }
         }
 

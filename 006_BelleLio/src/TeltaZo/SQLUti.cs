@@ -1058,8 +1058,7 @@ namespace TeltaZo
 
 		public static string SurroundField(string Field, DbConnection Connection)
 		{
-			string s1 = "[" + Field + "]";
-			return s1;
+			return "[" + Field + "]";
 		}
 
 		public static SqlDbType GetSqlDbType(this DataColumn dc)

@@ -779,8 +779,7 @@ namespace TeltaZo {
 			name = StringUti.ToFilename(name, null, int.MaxValue);
 			SetMutexName(name);
 			mutex = new Mutex(false, name);
-			bool isLock = mutex.WaitOne(timeout);
-			if (!isLock) {
+			if (!mutex.WaitOne(timeout)) {
 				mutex.Close();
 				mutex = null;
 				throw new TimeoutException("Unable to acquire mutex.");
