@@ -903,10 +903,10 @@ namespace TeltaZo
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.content.Rendered, arcWidth - inset + marginX, marginY, (int)this.content.Rendered.Width, (int)this.content.Rendered.Height);
+							graphic.DrawImage(this.content.Rendered, arcWidth - inset + marginX, marginY, this.content.Rendered.Width, this.content.Rendered.Height);
 							// The left arc covers the 90° to 270° sweep, which is the left half of
 							// its ellipse. The right arc at 270° covers the right half.
-							graphic.DrawArc(this.owner.bracketPen, marginX, marginY, 2 * arcWidth, (int)(this.bitmap.Height), 90, 180);
+							graphic.DrawArc(this.owner.bracketPen, marginX, marginY, 2 * arcWidth, this.bitmap.Height, 90, 180);
 							graphic.DrawArc(this.owner.bracketPen, arcWidth - inset + marginX + this.content.Rendered.Width - inset - arcWidth * 1.2f, (float)(marginY), (float)(2 * arcWidth), (float)(this.bitmap.Height), 270, 180);
 						}
 					}
@@ -952,7 +952,7 @@ namespace TeltaZo
 						using (Graphics graphic = Graphics.FromImage(this.bitmap))
 						{
 							graphic.Clear(this.owner.bkColor);
-							graphic.DrawImage(this.content.Rendered, fontSize + curveInset + marginX, marginY, (int)this.content.Rendered.Width, (int)this.content.Rendered.Height);
+							graphic.DrawImage(this.content.Rendered, fontSize + curveInset + marginX, marginY, this.content.Rendered.Width, this.content.Rendered.Height);
 							graphic.DrawBezier(this.owner.bracketPen, new PointF(1f + fontSize, 0 * height / 2), new PointF(1, (float)(0.3 * height / 2)), new PointF(1f + fontSize, (float)(0.6 * height / 2)), new PointF(1, (float)(1d * height / 2d)));
 							graphic.DrawBezier(this.owner.bracketPen, new PointF(1, height / 2 + 0 * height / 2), new PointF((float)(1f + fontSize), (float)(height / 2 + 0.3 * height / 2)), new PointF(1, (float)(height / 2 + 0.6 * height / 2)), new PointF(1f + fontSize, (float)(height / 2 + 1d * height / 2d)));
 							graphic.DrawBezier(this.owner.bracketPen, new PointF(width - 1 - fontSize, 0 * height / 2), new PointF(width - 1, (float)(0.3 * height / 2)), new PointF(width - 1 - fontSize, (float)(0.6 * height / 2)), new PointF(width - 1, (float)(1d * height / 2d)));
