@@ -244,7 +244,7 @@ namespace ReportLibrary
             string stype = ret as string;
 
             if (stype != null)
-                return (string)stype;
+                return stype;
             if (ret is int)
                 return ((int)ret).ToString();
             if (ret is float)

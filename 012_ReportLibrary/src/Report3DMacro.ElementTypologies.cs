@@ -512,12 +512,12 @@ namespace ReportLibrary
                                         SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].Description);
                                         // DataFiber index 0 is not shown; indices 1 to 6 fill the
                                         // six per-set columns.
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[1], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[2], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[3], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[4], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[5], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[6], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[1], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[2], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[3], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[4], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[5], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[6], 1, 1, 2);
                                         // Shear-wrap fields are listed only when the template
                                         // declares a shear fiber; otherwise eight spanned "--"
                                         // cells keep the column count.
@@ -572,12 +572,12 @@ namespace ReportLibrary
                                         SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
                                         SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
                                         SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].Description);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[1], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[2], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[3], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[4], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[5], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, ((object[])section4.FiberSets[l].DataFiber)[6], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[1], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[2], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[3], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[4], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[5], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[6], 1, 1, 2);
                                         // These eight "@" cells match the eight shear-wrap cells
                                         // spanned from the first row.
                                         SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");

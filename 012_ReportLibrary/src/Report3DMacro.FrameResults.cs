@@ -45,8 +45,8 @@ namespace ReportLibrary
                 AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
                 AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
                 AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 5);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), (int)5);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab01"), (int)1);
+                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 5);
+                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab01"), 1);
 
                 // The empty sub-headers sit under single-span main columns whose caption is
                 // already given above them.

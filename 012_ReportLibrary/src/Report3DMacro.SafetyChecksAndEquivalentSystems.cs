@@ -26,7 +26,7 @@ namespace ReportLibrary
                 if (reg.Type() == Regulation.RegulationType.ITA08)
                 {
                     int n = 2;
-                    ModelPostProcessor nPP = _model.PostProcessor as ModelPostProcessor;
+                    ModelPostProcessor nPP = _model.PostProcessor;
                     // True only when UserPushSets is empty, so no table is built for zero push
                     // sets. nPP is dereferenced here without a null check.
                     if (n + nPP.UserPushSets.Count == 2) { return null; }
@@ -86,7 +86,7 @@ namespace ReportLibrary
                     // The DCPM2020 layout has a name column plus two groups of four columns, one
                     // group for each assessed limit state.
                     int n = 3;
-                    ModelPostProcessor nPP = _model.PostProcessor as ModelPostProcessor;
+                    ModelPostProcessor nPP = _model.PostProcessor;
                     // True only when UserPushSets is empty.
                     if (n + nPP.UserPushSets.Count == 3) { return null; }
                     // Nine leaf columns: 1 + 4 + 4, matching the main-header spans of 1, 4 and 4.
@@ -249,7 +249,7 @@ namespace ReportLibrary
             string[] b = null;
             string[] t = null;
             int n = 3;
-            ModelPostProcessor nPP = _model.PostProcessor as ModelPostProcessor;
+            ModelPostProcessor nPP = _model.PostProcessor;
             // True only when UserPushSets is empty.
             if (n + nPP.UserPushSets.Count == 3) { return null; }
             // Eight leaf columns, matching the main-header spans of 1 + 3 + 1 + 3.
@@ -326,7 +326,7 @@ namespace ReportLibrary
             int y = 0;
             string[] b = null;
             string[] t = null;
-            ModelPostProcessor nPP = _model.PostProcessor as ModelPostProcessor;
+            ModelPostProcessor nPP = _model.PostProcessor;
             // True only when UserPushSets is empty.
             if ((2 + nPP.UserPushSets.Count) == 2) { return null; }
             // Eight single-span columns: the name followed by the seven bilinear values, in the

@@ -88,7 +88,7 @@ namespace ReportLibrary
         {
             _model = model;
             this.dict = dict;
-            mp = _model.PostProcessor as ModelPostProcessor;
+            mp = _model.PostProcessor;
             tableselected = _tableselected;
 
             // The active standard is read once, here, from the model's current regulation.

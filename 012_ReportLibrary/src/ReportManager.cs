@@ -844,11 +844,11 @@ namespace ReportLibrary
                     // The total step count adds the force and displacement analyses when a
                     // displacement analysis exists, e.g. 20 + 30 gives 50. Otherwise it is the
                     // force steps alone.
-                    NPush = (int)((StaticAnalysis)AnStep.An).ParentPush.ForceAnalysis.nStep + (int)((StaticAnalysis)AnStep.An).ParentPush.DisplacementAnalysis.nStep;
+                    NPush = ((StaticAnalysis)AnStep.An).ParentPush.ForceAnalysis.nStep + ((StaticAnalysis)AnStep.An).ParentPush.DisplacementAnalysis.nStep;
                 }
                 else
                 {
-                    NPush = (int)((StaticAnalysis)AnStep.An).ParentPush.ForceAnalysis.nStep;
+                    NPush = ((StaticAnalysis)AnStep.An).ParentPush.ForceAnalysis.nStep;
                 }
                 // The limit-state suffix is added only when the step has a limit-state string, and
                 // each variant uses its own set of message keys.

@@ -534,7 +534,7 @@ namespace ReportLibrary
                 for (int i = 0; i < envelopeList.Count() - 1; i++)
                 {
 
-                    object[] limitStateEntry = (object[])envelopeList[i];
+                    object[] limitStateEntry = envelopeList[i];
                     var ls = (LimitState)limitStateEntry[0];
                     int index = (int)limitStateEntry[1];
                     TreeNode node = new TreeNode();
