@@ -501,17 +501,17 @@ namespace lang3dm
             Language.dizionario = null;
             Language.dizionario = new SortedList<string, SortedList<string, SortedList<string, SortedList<string, string>>>>();
 
-            string[] array = Directory.GetFiles(dict.PathSessionDir + @"XML", "*.xml");
-            int num = checked(array.Count<string>() - 1);
-            for (int i = 0; i <= num; i = checked(i + 1))
+            string[] files = Directory.GetFiles(dict.PathSessionDir + @"XML", "*.xml");
+            int lastIndex = checked(files.Count<string>() - 1);
+            for (int i = 0; i <= lastIndex; i = checked(i + 1))
             {
                 XmlDocument xmldoc = new XmlDocument();
-                xmldoc.Load(array[i]);
-                string fileNameWithoutExtension = Path.GetFileNameWithoutExtension(array[i]);
-                int num2 = 0;
+                xmldoc.Load(files[i]);
+                string fileNameWithoutExtension = Path.GetFileNameWithoutExtension(files[i]);
+                int firstDigit = 0;
                 // XML dictionary keys for file names starting with a digit get a "_" prefix.
                 // GetFromDictionary and GetString add the same prefix, so lookups still match.
-                if (int.TryParse(Conversions.ToString(fileNameWithoutExtension[0]), out num2))
+                if (int.TryParse(Conversions.ToString(fileNameWithoutExtension[0]), out firstDigit))
                 {
                     fileNameWithoutExtension = "_" + fileNameWithoutExtension;
                 }
@@ -543,9 +543,9 @@ namespace lang3dm
                                         if (xmlNode4 != null && xmlNode4.ChildNodes.Count > 0 && !sortedList2.ContainsKey(xmlNode4.Name))
                                         {
                                             SortedList<string, string> sortedList3 = new SortedList<string, string>();
-                                            foreach (object obj4 in xmlNode4.ChildNodes)
+                                            foreach (object item in xmlNode4.ChildNodes)
                                             {
-                                                XmlNode xmlNode5 = (XmlNode)obj4;
+                                                XmlNode xmlNode5 = (XmlNode)item;
                                                 string value;
                                                 // In Italian the text is taken as is. Any other
                                                 // language goes through the per-entry translated
@@ -625,8 +625,8 @@ namespace lang3dm
             string result;
             try
             {
-                int num = 0;
-                if (int.TryParse(Conversions.ToString(Name[0]), out num))
+                int firstDigit = 0;
+                if (int.TryParse(Conversions.ToString(Name[0]), out firstDigit))
                 {
                     Name = "_" + Name;
                 }
@@ -653,14 +653,14 @@ namespace lang3dm
         /// </summary>
         public static string GetString(string s)
         {
-            bool flag = true;
+            bool firstTry = true;
             if (s.IndexOf("IT_") == 0 | s.IndexOf("EN_") == 0)
             {
                 s = s.Remove(0, 3);
             }
 
-            int num = 0;
-            if (int.TryParse(Conversions.ToString(s[0]), out num))
+            int firstDigit = 0;
+            if (int.TryParse(Conversions.ToString(s[0]), out firstDigit))
             {
                 s = "_" + s;
             }
@@ -680,11 +680,11 @@ namespace lang3dm
                     result = result.Replace("\\n", Constants.vbCrLf);
                     return result;
                 }
-                if (!flag)
+                if (!firstTry)
                 {
                     break;
                 }
-                flag = false;
+                firstTry = false;
             }
             result = "(Err2)String not found.";
             return result;
@@ -698,8 +698,8 @@ namespace lang3dm
         public static object GetString(string s, params object[] @params)
         {
             string text = Language.GetString(s);
-            int num = checked(@params.Count<object>());
-            for (int i = 1; i <= num; i = checked(i + 1))
+            int count = checked(@params.Count<object>());
+            for (int i = 1; i <= count; i = checked(i + 1))
             {
                 // Conversion.Str puts a leading space before non-negative numbers, so Trim is
                 // needed to build "%1" rather than "% 1".
