@@ -54,10 +54,10 @@ namespace mdlr3dm
                 // shared by several members from adding duplicate snaps.
                 this.SnapsManager.AddIfNotPresent(n.x, n.y, n.z, false);
             }
-            // Each grid entry is cast to Grid3D, so a grid of any other type throws here.
+            // The collection's indexer casts each entry to Grid3D, so a grid of any other type throws here.
             for (int i = 0; i < this.Grids.Count; i++)
             {
-                Grid3D gr = (Grid3D)(this.Grids[i]);
+                Grid3D gr = this.Grids[i];
                 this.AddSnapFromGrid(gr);
             }
 
