@@ -577,20 +577,20 @@ namespace ReportLibrary
         /// </summary>
         Table Table01Zonaralsalix()
         {
-            int index = 0;
-            string[] name = null;
-            string[] text = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
             // The third argument sets the number of header columns, and it must match the
             // AddMainColumn calls that follow.
-            Table tb = InitArray(ref text, ref name, 3);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab01"), 1, Alignment.Left, VerticalAlignment.Top);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab02"), 1, Alignment.Left, VerticalAlignment.Top);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab03"), 1, Alignment.Left, VerticalAlignment.Top);
+            Table tb = InitArray(ref units, ref cells, 3);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab01"), 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab02"), 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab03"), 1, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
-            SetRow(ref tb, ref name, ref index, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
-            SetRow(ref tb, ref name, ref index, regTa.Zone.ToString(), 1, 1, Alignment.Left, VerticalAlignment.Top);
-            SetRow(ref tb, ref name, ref index, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.Zone.ToString(), 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab04"); ;
 
             return tb;
@@ -601,18 +601,18 @@ namespace ReportLibrary
 
         Table Table02Tipologiastruttura()
         {
-            int index = 0;
-            string[] name = null;
-            string[] text = null;
-            Table tb = InitArray(ref text, ref name, 2);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab05"), 1, Alignment.Left, VerticalAlignment.Top);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab06"), 1, Alignment.Left, VerticalAlignment.Top);
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
+            Table tb = InitArray(ref units, ref cells, 2);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab05"), 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab06"), 1, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
-            SetRow(ref tb, ref name, ref index, regTa.BuildingTypeForDamage, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.BuildingTypeForDamage, 1, 1, Alignment.Left, VerticalAlignment.Top);
             // Casting to int drops any fractional part of the importance factor, so 1.2 is printed
             // as 1.
-            SetRow(ref tb, ref name, ref index, (int)regTa.ImportanceFactor, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, (int)regTa.ImportanceFactor, 1, 1, Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab07");
 
             return tb;
@@ -623,25 +623,25 @@ namespace ReportLibrary
 
         Table Table03Caratterizzazionesuolo()
         {
-            int index = 0;
-            string[] name = null;
-            string[] text = null;
-            Table tb = InitArray(ref text, ref name, 3);
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab08"), 1, Alignment.Left, VerticalAlignment.Top);
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
+            Table tb = InitArray(ref units, ref cells, 3);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab08"), 1, Alignment.Left, VerticalAlignment.Top);
             // This main column spans two sub-columns, which are filled by the second and third
             // AddColumn calls. The first AddColumn with an empty title sits under the first main
             // column.
-            AddMainColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab09"), 2, Alignment.Left, VerticalAlignment.Top);
-            AddColumn(ref tb, ref name, ref index, "", ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
-            AddColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab10"), ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
-            AddColumn(ref tb, ref name, ref index, Language.GetFromDictionary("frmTab", "ReportTab11"), ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab09"), 2, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref cells, ref col, "", ref units, null, null, null, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab10"), ref units, null, null, null, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab11"), ref units, null, null, null, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
-            SetRow(ref tb, ref name, ref index, (int)regTa.Soil, 1, 1, Alignment.Left, VerticalAlignment.Top);
-            SetRow(ref tb, ref name, ref index, (int)regTa.TopographicCondition, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, (int)regTa.Soil, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, (int)regTa.TopographicCondition, 1, 1, Alignment.Left, VerticalAlignment.Top);
             // The 2 passed here spans two cells, matching the two sub-columns under the second
             // main header.
-            SetRow(ref tb, ref name, ref index, regTa.St, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.St, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab12"); ;
 
             return tb;
@@ -653,20 +653,20 @@ namespace ReportLibrary
 
         Table Table04Smorzamento()
         {
-            int index = 0;
-            string[] name = null;
-            string[] text = null;
-            Table tb = InitArray(ref text, ref name, 2);
-            AddMainColumn(ref tb, ref name, ref index, "ξ", 1, Alignment.Left, VerticalAlignment.Top);
-            AddMainColumn(ref tb, ref name, ref index, "μ", 1, Alignment.Left, VerticalAlignment.Top);
-            AddColumn(ref tb, ref name, ref index, "", ref text, DimensionalFiguresLibrary.dfPercent, UnitsNm, null, Alignment.Left, VerticalAlignment.Top);
-            AddColumn(ref tb, ref name, ref index, "", ref text, null, null, null, Alignment.Left, VerticalAlignment.Top);
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
+            Table tb = InitArray(ref units, ref cells, 2);
+            AddMainColumn(ref tb, ref cells, ref col, "ξ", 1, Alignment.Left, VerticalAlignment.Top);
+            AddMainColumn(ref tb, ref cells, ref col, "μ", 1, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, UnitsNm, null, Alignment.Left, VerticalAlignment.Top);
+            AddColumn(ref tb, ref cells, ref col, "", ref units, null, null, null, Alignment.Left, VerticalAlignment.Top);
             RegulationITA03 regTa;
             regTa = (RegulationITA03)reg;
             // csi is divided by 100 so that the percent column receives a fraction. For example, a
             // stored value of 5 becomes 0.05.
-            SetRow(ref tb, ref name, ref index, regTa.csi / 100f, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
-            SetRow(ref tb, ref name, ref index, regTa.eta, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.csi / 100f, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
+            SetRow(ref tb, ref cells, ref col, regTa.eta, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab13");
 
             return tb;

@@ -16,9 +16,9 @@ namespace ReportLibrary
     {
         private IEnumerable<Table> TablesFoundationOutput()
         {
-            int currentRow = 0;
-            string[] mergingColorRow = null;
-            string[] mergingColorCol = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
             if (tableselected.Contains(ReportTableEnum.DispAndForceNodeFoundations))
             {
                 if (FoundationCount > 0)
@@ -26,36 +26,36 @@ namespace ReportLibrary
                     // The 15 passed to InitArray must equal the number of AddColumn calls below: 3
                     // descriptive columns plus 12 quantity columns. The main-column spans
                     // 1+1+1+6+6 also add up to 15.
-                    Table LoadCombinationsTable = InitArray(ref mergingColorCol, ref mergingColorRow, 15);
+                    Table LoadCombinationsTable = InitArray(ref units, ref cells, 15);
                     // ww is a shared counter. Each SetProgressiveMessagges(ref ww) call uses it
                     // and moves it on, so reordering these calls changes which text each header
                     // receives.
                     ww = 1282;
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "Id", 1);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, Language.GetFromDictionary("frmTab", "OutputTab94"), 1);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 6);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "Id", 1);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab94"), 1);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 6);
                     // The two 6-wide main headers group the six displacement/rotation columns and
                     // the six force/moment columns that follow.
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 6);  //6 misuro colonne di cui campo scritto su due righe.
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 6);  //6 misuro colonne di cui campo scritto su due righe.
 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "u", ref mergingColorCol, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "v", ref mergingColorCol, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "w", ref mergingColorCol, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "u", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "v", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
                     // Rotations use the per-mille figure but keep the N-mm unit set, the same as
                     // the displacements u, v and w.
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "φ" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfPermill, UnitsNmm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "φ" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfPermill, UnitsNmm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "φ" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfPermill, UnitsNmm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "N", ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "V" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "V" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfPermill, UnitsNmm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfPermill, UnitsNmm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfPermill, UnitsNmm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
 
                     // Only walls with a non-zero Id are listed. Each listed wall gets a fill row
                     // with its name, even if it has no foundation beam.
@@ -75,29 +75,29 @@ namespace ReportLibrary
                                     // indexer fails.
                                     for (int i = 0; i <= 1; i++)
                                     {
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.Id, 1, 1);
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.ComputationalNode[i].Id, 1, 1);
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.Id, 1, 1);
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.ComputationalNode[i].Id, 1, 1);
                                         // A beam without a foundation format shows "-" in place of
                                         // a name, so the row keeps its column count and the
                                         // following cells do not shift left.
                                         if (currentTrave.FoundationFormat == null)
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "-", 1, 1);
-                                        else SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationFormat.Name, 1, 1);
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentXAxialExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentYShearingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentZShearingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentYBendingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentZBendingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentXTorsionalExternal(i), 1, 1, 2, "");
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, "-", 1, 1);
+                                        else SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.FoundationFormat.Name, 1, 1);
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentXAxialExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentYShearingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentZShearingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentYBendingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentZBendingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentXTorsionalExternal(i), 1, 1, 2, "");
                                         // The axial force is read at the node index i, like the
                                         // other quantities, so each row of a beam shows the N
                                         // value of its own node.
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceXAxialExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceYShearingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentForceZShearingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentMomentYBendingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentMomentZBendingExternal(i), 1, 1, 2, "");
-                                        SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentMomentXTorsionalExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentForceXAxialExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentForceYShearingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentForceZShearingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentMomentYBendingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentMomentZBendingExternal(i), 1, 1, 2, "");
+                                        SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentMomentXTorsionalExternal(i), 1, 1, 2, "");
                                     }
                                 }
                             }
@@ -148,9 +148,9 @@ namespace ReportLibrary
         }
         private IEnumerable<Table> TablesDischargeOutput()
         {
-            int currentRow = 0;
-            string[] mergingColorRow = null;
-            string[] mergingColorCol = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
 
             if (tableselected.Contains(ReportTableEnum.DischargesConstraints))
             {
@@ -159,27 +159,27 @@ namespace ReportLibrary
                     // There are 10 columns: 1 description column, 3 columns for N/V/M and 6
                     // columns for the three F and three M components. This matches the main-header
                     // spans 1+3+6.
-                    Table LoadCombinationsTable = InitArray(ref mergingColorCol, ref mergingColorRow, 10);
+                    Table LoadCombinationsTable = InitArray(ref units, ref cells, 10);
                     ww = 1311;
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 6);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 6);
 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);//descrizione 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "N", ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "V", ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M", ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "F" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "F" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "F" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M" + SetProgressiveMessagges(ref ww), ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);//descrizione 
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "V", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M", ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "F" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "F" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "F" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
 
                     _3DMCore.DataTable LoadDataTable = null;
-                    // TabRestraints fills the rows and advances currentRow. LoadDataTable starts
+                    // TabRestraints fills the rows and advances col. LoadDataTable starts
                     // as null and is passed by ref for that call to fill.
-                    TabRestraints(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, ref LoadDataTable);
+                    TabRestraints(ref LoadCombinationsTable, ref cells, ref col, ref LoadDataTable);
 
                     if (LoadCombinationsTable != null)
                     {
@@ -215,9 +215,9 @@ namespace ReportLibrary
         }
         private IEnumerable<Table> TablesCheckOutput()
         {
-            int currentRow = 0;
-            string[] mergingColorRow = null;
-            string[] mergingColorCol = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
            
                 // No guard on foundation count exists here. The table is built whenever this
                 // report entry is selected, even when no wall has a foundation beam.
@@ -226,74 +226,74 @@ namespace ReportLibrary
                     // The 14 passed to InitArray is the sum of the main-header spans 3+5+3+3,
                     // which differs from the ten AddColumn calls. The three 4-wide headers that
                     // follow form a second header band.
-                    Table LoadCombinationsTable = InitArray(ref mergingColorCol, ref mergingColorRow, 14);
+                    Table LoadCombinationsTable = InitArray(ref units, ref cells, 14);
 
                     // ww is not reset at the start of this method, so these headers continue from
                     // the value that earlier calls left in ww.
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 5);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 3);  //3 misuro colonne di cui campo scritto su tre righe.
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 5);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);  //3 misuro colonne di cui campo scritto su tre righe.
 
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 4, (Alignment)1);  // scrivo la dicitura trave poi estendendo sulla colonna csuccessiva
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 4, (Alignment)1);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 4, (Alignment)1);   //4 misuro colonne di cui campo scritto su tre righe.
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, (Alignment)1);  // scrivo la dicitura trave poi estendendo sulla colonna csuccessiva
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, (Alignment)1);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, (Alignment)1);   //4 misuro colonne di cui campo scritto su tre righe.
 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);//descrizione 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww),ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPermill);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);//descrizione 
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww),ref units, BaseLyr.DimensionalFiguresLibrary.dfPermill);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
 
                     // These SetRow calls fill a fixed block of header text cells before any beam
                     // data. Each spans two columns, aligned left and top.
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, "", 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
 
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
                     // The counter is set to 591 so that the five labels below come from a fixed
                     // range, whatever the header block used before.
                     ww = 591;
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 1);
 
                     foreach (Surface item in _model.Elements.Walls)
                     {
@@ -318,37 +318,37 @@ namespace ReportLibrary
                                 bool ok = currentTrave.CalcCheckFondation1(ref lvalore);
                                 for (int i = 0; i <= 1; i++)
                                     {
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.Id, 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.ComputationalNode[i].Id, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.Id, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.ComputationalNode[i].Id, 1, 1);
 
                                             // Foundation width, height and depth go through the
                                             // numeric SetRow, so they pick up the column unit set
                                             // by AddColumn.
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationWidth, 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationHeight, 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.FoundationDepth, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.FoundationWidth, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.FoundationHeight, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.FoundationDepth, 1, 1);
                                             // Two literal zeros fill these cells so that
                                             // DistYTorsional lands in its own column.
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.DistYTorsional(), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.DistYTorsional(), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
 
                                             // The indices are read in the order 6, 7, 0, 1, 2, 3,
                                             // 4, 5 to match the column order. The last argument of
                                             // each SetRow call (1, 2 or 3) is the vertical
                                             // alignment (Top, Middle, Bottom).
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 6), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 7), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 6), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 7), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 1), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 1), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 2), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 2), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 4), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 4), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 5), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)3);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 5), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)3);
                                 }
 
                             }
@@ -369,46 +369,46 @@ namespace ReportLibrary
         /// </summary>
         private IEnumerable<Table> TablesOutOfPlaneChecks()
         {
-            int currentRow = 0;
-            string[] mergingColorRow = null;
-            string[] mergingColorCol = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
             
                 if (tableselected.Contains(ReportTableEnum.ReactionCalculations))
                 {
                     // The table has 9 columns, which equals the first main-header spans 4+2+2+1.
                     // The SetMainColumn and trailing AddMainColumn calls lay a second header band
                     // over those columns.
-                    Table LoadCombinationsTable = InitArray(ref mergingColorCol, ref mergingColorRow, 9);
+                    Table LoadCombinationsTable = InitArray(ref units, ref cells, 9);
 
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 4);  // scrivo la dicitura trave poi estendendo sulla colonna csuccessiva
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 1);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4);  // scrivo la dicitura trave poi estendendo sulla colonna csuccessiva
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
                     // t1 and TableRow are copies of the table reference and the row counter, so
-                    // SetMainColumn writes its three-column header without advancing currentRow.
+                    // SetMainColumn writes its three-column header without advancing col.
                     // The next AddMainColumn starts from the same row position as this header.
                     Table t1 = LoadCombinationsTable;
-                    int TableRow = currentRow;
+                    int TableRow = col;
                     SetMainColumn(ref t1, ref TableRow, SetProgressiveMessagges(ref ww), 3, Alignment.Center);   //3 misuro colonne di cui campo scritto su tre righe.
                     // The trailing 0 passed to these two calls selects an alignment value, unlike
                     // the three-column header written through t1, which is centered explicitly.
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 3, 0);
-                    AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), 2, 0);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3, 0);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 2, 0);
 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);//descrizione 
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "N", ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "V", ref mergingColorCol, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "M", ref mergingColorCol, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPermill);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
-                    AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref ww), ref mergingColorCol, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);//descrizione 
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "V", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, "M", ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPermill);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
+                    AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, BaseLyr.DimensionalFiguresLibrary.dfPure);
 
                     foreach (Surface item in _model.Elements.Walls)
                     {
@@ -432,21 +432,21 @@ namespace ReportLibrary
                                     bool ok = currentTrave.CalcCheckFondation1(ref lvalore);
                                     for (int i = 0; i <= 1; i++)
                                     {
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.Id, 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.ComputationalNode[i].Id, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.Id, 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.ComputationalNode[i].Id, 1, 1);
 
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentXAxialExternal(i), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.CurrentYShearingExternal(i), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentXAxialExternal(i), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.CurrentYShearingExternal(i), 1, 1);
                                             // DistYShearing and YEccentricity take no node index,
                                             // so both rows of a beam show the same values. Only N
                                             // and V change between the two nodes.
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.DistYShearing(), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTrave.YEccentricity(), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 1), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 2), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, SetProgressiveMessagges(ref lvalore, 4), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.DistYShearing(), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.YEccentricity(), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 1), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 2), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 4), 1, 1);
                                     }
 
                                 }
@@ -469,37 +469,37 @@ namespace ReportLibrary
         private Table TableGeo6001()
         {
 
-            int currentRow = 0;
-            string[] mergingColorRow = null;
-            string[] mergingColorCol = null;
-            Table LoadCombinationsTable = InitArray(ref mergingColorCol, ref mergingColorRow, 7);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg969"), 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "γ", 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "γ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg970"), 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "γ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg971"), 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "ρ", 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "G", 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg972"), 1);
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
+            Table LoadCombinationsTable = InitArray(ref units, ref cells, 7);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg969"), 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "γ", 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "γ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg970"), 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "γ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg971"), 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "ρ", 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "G", 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg972"), 1);
 
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);
             // The three unit weights share the force-per-volume figure in kN-m. G uses N-mm and Vs
             // uses N-m, so these cells are not in one common unit system.
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfDensity, UnitsKNm);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfDensity, UnitsKNm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
 
             foreach (Terreno currentTerreno in _ModelGeo.Terreni)
             {
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Name, 1,  1);
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Gamma, 1,  1, 2, "");
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Gammaeff, 1, 1, 2, "");
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Gammasat, 1, 1, 2, "");
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Ro, 1, 1, 2, "");
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.G, 1, 1, 2, "");
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Vs, 1, 1, 2, "");
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Name, 1,  1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Gamma, 1,  1, 2, "");
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Gammaeff, 1, 1, 2, "");
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Gammasat, 1, 1, 2, "");
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Ro, 1, 1, 2, "");
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.G, 1, 1, 2, "");
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Vs, 1, 1, 2, "");
             }
             return LoadCombinationsTable;
 
@@ -510,46 +510,46 @@ namespace ReportLibrary
         /// </summary>
         private Table TableGeo6002()
         {
-            int currentRow = 0;
-            string[] mergingColorRow = null;
-            string[] mergingColorCol = null;
-            Table LoadCombinationsTable = InitArray(ref mergingColorCol, ref mergingColorRow, 4);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg975"), 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg976"), 1);
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
+            Table LoadCombinationsTable = InitArray(ref units, ref cells, 4);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg975"), 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg976"), 1);
 
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "φ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg977"), 1);
-            AddMainColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg978"), 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, "φ" + Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg977"), 1);
+            AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg978"), 1);
 
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfPure, UnitsKgcm,"°");
-            AddColumn(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "", ref mergingColorCol, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPure, UnitsKgcm,"°");
+            AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
 
             foreach (Terreno currentTerreno in _ModelGeo.Terreni)
             {
-                SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Name, 1, 1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Name, 1, 1);
                 // Soils whose CD_SLU flag is false get "ND" for both C and Phi. This keeps four
                 // cells per row, so the columns do not shift.
                 if (currentTerreno.CD_SLU)
                 {
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.C, 1, 1, 2, "");
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Phi, 1, 1, 2, "");
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.C, 1, 1, 2, "");
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Phi, 1, 1, 2, "");
                 }
                 else
                 {
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "ND", 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "ND", 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, "ND", 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, "ND", 1, 1);
                 }
 
                 // Cu follows its own flag, independent of CD_SLU, so a row can show C and Phi
                 // values together with an "ND" Cu, or the other way round.
                 if (currentTerreno.CND_SLU)
                 {
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, currentTerreno.Cu, 1, 1, 2, "");
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTerreno.Cu, 1, 1, 2, "");
                 }
                 else
                 {
-                    SetRow(ref LoadCombinationsTable, ref mergingColorRow, ref currentRow, "ND", 1, 1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, "ND", 1, 1);
                 }
 
             }

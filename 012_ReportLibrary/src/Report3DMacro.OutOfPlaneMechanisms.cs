@@ -17,56 +17,56 @@ namespace ReportLibrary
             // i is the running cell cursor shared by every AddMainColumn, AddColumn and SetRow
             // call. It is passed by reference so each call moves it on.
             int i = 0;
-            string[] fopan = null;
-            string[] CutterPartelms = null;
+            string[] cells = null;
+            string[] units = null;
 
             if (tableselected.Contains(ReportTableEnum.Outofplane) && KinematicsCount > 0)
             {
                 // The 13 here must equal the number of AddColumn calls below and the number of
                 // SetRow cells written per block. Changing one without the others shifts every
                 // later value into the wrong column.
-                ReportBase.Table TabCutterPart = InitArray(ref CutterPartelms, ref fopan, 13);
+                ReportBase.Table TabCutterPart = InitArray(ref units, ref cells, 13);
                 // ww is passed by reference to SetProgressiveMessagges, so the header calls read
                 // it in sequence. Reordering or removing any of these calls changes which text
                 // lands on which header.
                 ww = 945;
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, SetProgressiveMessagges(ref ww), 1); // Wall ID
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, SetProgressiveMessagges(ref ww), 1); // Wall ID
                 // This uses a fixed message id instead of ww, so the ww sequence started above is
                 // not advanced here.
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, SetProgressiveMessagges(1769), 1); // Strip ID
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, "Sp", 1); // Strip thickness
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, "x" + SetProgressiveMessagges(ref ww), 1); // Wall base section position
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, SetProgressiveMessagges(1769), 1); // Strip ID
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, "Sp", 1); // Strip thickness
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, "x" + SetProgressiveMessagges(ref ww), 1); // Wall base section position
 
                 // Moves the ww sequence on to a new starting id before the next group of headers.
                 ww = 948;
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, "P", 1); // Axial force
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, "ρ", 1); // rho lateral constraint factor
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, "P", 1); // Axial force
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, "ρ", 1); // rho lateral constraint factor
                 // The last argument is how many leaf columns this main heading spans. The spans
                 // here are 1+1+1+1+1+1+5+2, which adds up to 13.
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, SetProgressiveMessagges(ref ww), 5); // Element Mechanical Section
-                AddMainColumn(ref TabCutterPart, ref fopan, ref i, SetProgressiveMessagges(ref ww), 2); // Element geometric Section
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, SetProgressiveMessagges(ref ww), 5); // Element Mechanical Section
+                AddMainColumn(ref TabCutterPart, ref cells, ref i, SetProgressiveMessagges(ref ww), 2); // Element geometric Section
 
                 // This first leaf column receives the strip label with an L or R subscript on a
                 // block's first row, and "@" on each following row of the same side.
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "", ref CutterPartelms); // @, L or R
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "", ref CutterPartelms, DimensionalFiguresLibrary.dfLen, UnitsNcm); // Element base section position
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "", ref CutterPartelms, DimensionalFiguresLibrary.dfLen, UnitsNcm); // Element base section Width
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "", ref CutterPartelms);  // Min x position of element 
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "", ref CutterPartelms, DimensionalFiguresLibrary.dfForce, UnitsNcm); // Axial force
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "", ref CutterPartelms);
+                AddColumn(ref TabCutterPart, ref cells, ref i, "", ref units); // @, L or R
+                AddColumn(ref TabCutterPart, ref cells, ref i, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm); // Element base section position
+                AddColumn(ref TabCutterPart, ref cells, ref i, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm); // Element base section Width
+                AddColumn(ref TabCutterPart, ref cells, ref i, "", ref units);  // Min x position of element 
+                AddColumn(ref TabCutterPart, ref cells, ref i, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsNcm); // Axial force
+                AddColumn(ref TabCutterPart, ref cells, ref i, "", ref units);
 
                 // The leaf columns below must stay in the same order as the SetRow cells written
                 // for each block. That order is zG, Width, LowerLeft.x, P, rho, N, e, two
                 // restraint cells, α and two height cells.
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "N", ref CutterPartelms, DimensionalFiguresLibrary.dfForce, UnitsNcm);
+                AddColumn(ref TabCutterPart, ref cells, ref i, "N", ref units, DimensionalFiguresLibrary.dfForce, UnitsNcm);
 
                 // This header joins two consecutive messages, so it consumes two steps of ww.
-                AddColumn(ref TabCutterPart, ref fopan, ref i, SetProgressiveMessagges(ref ww) + SetProgressiveMessagges(ref ww), ref CutterPartelms, DimensionalFiguresLibrary.dfLen, UnitsNcm); // element height
-                AddColumn(ref TabCutterPart, ref fopan, ref i, SetProgressiveMessagges(ref ww), ref CutterPartelms); // element height gravity center
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "μ", ref CutterPartelms); // lateral constraint factor
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "α", ref CutterPartelms); // parete cappa
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "T", ref CutterPartelms, DimensionalFiguresLibrary.dfForce, UnitsNcm); // out-of-plane strength
-                AddColumn(ref TabCutterPart, ref fopan, ref i, "h" + SetProgressiveMessagges(ref ww), ref CutterPartelms, DimensionalFiguresLibrary.dfLen, UnitsNcm); //Cutter Part height
+                AddColumn(ref TabCutterPart, ref cells, ref i, SetProgressiveMessagges(ref ww) + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm); // element height
+                AddColumn(ref TabCutterPart, ref cells, ref i, SetProgressiveMessagges(ref ww), ref units); // element height gravity center
+                AddColumn(ref TabCutterPart, ref cells, ref i, "μ", ref units); // lateral constraint factor
+                AddColumn(ref TabCutterPart, ref cells, ref i, "α", ref units); // parete cappa
+                AddColumn(ref TabCutterPart, ref cells, ref i, "T", ref units, DimensionalFiguresLibrary.dfForce, UnitsNcm); // out-of-plane strength
+                AddColumn(ref TabCutterPart, ref cells, ref i, "h" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm); //Cutter Part height
 
                 foreach (_3DMCore.Surface wall in _model.Elements.Walls)
                 {
@@ -108,27 +108,27 @@ namespace ReportLibrary
                                                 {
                                                     if (firstBlock)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("L"), kGroup.KinematicsLeft.kBlocks.Count);
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, strip.UserID + Sub("L"), kGroup.KinematicsLeft.kBlocks.Count);
                                                         firstBlock = false;
                                                     }
                                                     else
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "@");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "@");
                                                     }
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG); // Element base section position
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Width); // Element base section Width / Thickness
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.P); // Axial force
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG); // Element base section position
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Width); // Element base section Width / Thickness
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.P); // Axial force
                                                     // This cast requires each block's Panel to be a
                                                     // WallElement. Any other panel type throws
                                                     // InvalidCastException and ends the whole
                                                     // enumeration.
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
 
 
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.N); // flipped Axial force
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.N); // flipped Axial force
 
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
 
                                                     // Restraint selects what goes in the two restraint
                                                     // cells. A value of -1 gives "r" and "-". A value of
@@ -136,38 +136,38 @@ namespace ReportLibrary
                                                     // followed by the restraint value itself.
                                                     if (kinblk.Restraint == -1)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "r");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "r");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                     }
                                                     else if (kinblk.Restraint == 0)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                     }
                                                     else
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "a");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Restraint); // in wall panel height
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "a");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Restraint); // in wall panel height
                                                     }
 
                                                     // parete cappa
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
 
                                                     // When H is zero or negative, both height cells are
                                                     // written as "-", so the row still fills exactly 13
                                                     // cells.
                                                     if (kinblk.H > 0.0f)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.H); //Strip Wall height
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, kinblk.H); //Strip Wall height
                                                         // The second height cell is zG plus half of Height,
                                                         // not of H. For example, zG = 120 and Height = 300
                                                         // give 270.
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
                                                     }
                                                     else
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                     }
                                                 }
                                             }
@@ -185,53 +185,53 @@ namespace ReportLibrary
                                                 {
                                                     if (firstBlock)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("R"), kGroup.KinematicsRight.kBlocks.Count);
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, strip.UserID + Sub("R"), kGroup.KinematicsRight.kBlocks.Count);
                                                         firstBlock = false;
                                                     }
                                                     else
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "@");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "@");
                                                     }
 
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG); // Element base section position
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Width); // Element base section Width / Thickness
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.P); // Axial force
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG); // Element base section position
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Width); // Element base section Width / Thickness
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.P); // Axial force
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
 
 
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.N); // flipped Axial force
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.N); // flipped Axial force
 
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
 
                                                     if (kinblk.Restraint == -1)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "r");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "r");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                     }
                                                     else if (kinblk.Restraint == 0)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                     }
                                                     else
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "a");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Restraint); // in wall panel height
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "a");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Restraint); // in wall panel height
                                                     }
 
                                                     // parete cappa
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
 
                                                     if (kinblk.H > 0.0f)
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.H); //Strip Wall height
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, kinblk.H); //Strip Wall height
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
                                                     }
                                                     else
                                                     {
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                        SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                        SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                     }
                                                 }
                                             }
@@ -254,53 +254,53 @@ namespace ReportLibrary
                                             {
                                                 if (firstBlock)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("L"), KChecker.KinematicsLeft[0].Kinematics.kBlocks.Count);
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, strip.UserID + Sub("L"), KChecker.KinematicsLeft[0].Kinematics.kBlocks.Count);
                                                     firstBlock = false;
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "@");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "@");
                                                 }
 
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG); // Element base section position
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Width); // Element base section Width / Thickness
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.P); // Axial force
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG); // Element base section position
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Width); // Element base section Width / Thickness
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.P); // Axial force
+                                                SetRow(ref TabCutterPart, ref cells, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
 
 
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.N); // flipped Axial force
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.N); // flipped Axial force
 
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
 
                                                 if (kinblk.Restraint == -1)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "r");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "r");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                 }
                                                 else if (kinblk.Restraint == 0)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "a");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Restraint); // in wall panel height
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "a");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Restraint); // in wall panel height
                                                 }
 
                                                 // parete cappa
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
+                                                SetRow(ref TabCutterPart, ref cells, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
 
                                                 if (kinblk.H > 0.0f)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.H); //Strip Wall height
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.H); //Strip Wall height
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                 }
                                             }
 
@@ -314,53 +314,53 @@ namespace ReportLibrary
                                             {
                                                 if (firstBlock)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, strip.UserID + Sub("R"), KChecker.KinematicsRight[0].Kinematics.kBlocks.Count);
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, strip.UserID + Sub("R"), KChecker.KinematicsRight[0].Kinematics.kBlocks.Count);
                                                     firstBlock = false;
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "@");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "@");
                                                 }
 
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG); // Element base section position
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Width); // Element base section Width / Thickness
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.P); // Axial force
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG); // Element base section position
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Width); // Element base section Width / Thickness
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.LowerLeft.x); // Min X of Cutter Part
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.P); // Axial force
+                                                SetRow(ref TabCutterPart, ref cells, ref i, ((_3DMCore.WallElement)kinblk.Panel).Trace.rho); //Constraint factor
 
 
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.N); // flipped Axial force
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.N); // flipped Axial force
 
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
+                                                SetRow(ref TabCutterPart, ref cells, ref i, kinblk.e); // distance between bearing block center of gravity and wall base centroid
 
                                                 if (kinblk.Restraint == -1)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "r");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "r");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                 }
                                                 else if (kinblk.Restraint == 0)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "a");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.Restraint); // in wall panel height
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "a");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.Restraint); // in wall panel height
                                                 }
 
                                                 // parete cappa
-                                                SetRow(ref TabCutterPart, ref fopan, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
+                                                SetRow(ref TabCutterPart, ref cells, ref i, 1f - 2f * Math.Abs(kinblk.e) / kinblk.Width);
 
                                                 if (kinblk.H > 0.0f)
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.H); //Strip Wall height
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.H); //Strip Wall height
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, kinblk.zG + kinblk.Height / 2); // Strip Wall height gravity center
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
-                                                    SetRow(ref TabCutterPart, ref fopan, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
+                                                    SetRow(ref TabCutterPart, ref cells, ref i, "-");
                                                 }
                                             }
                                         }

@@ -26,12 +26,12 @@ namespace ReportLibrary
         private IEnumerable<Table> RCWallTablesCreator(List<Table> tables)
         {
 
-            // indColumn, indRow and iniCorner are cursors shared by all three tables. InitArray
-            // resets iniCorner and indRow for each new table, while AddMainColumn, AddColumn and
-            // SetRow move them forward as cells are written.
+            // indColumn, cells and units are shared by all three tables. InitArray
+            // resets cells and units for each new table, while AddMainColumn, AddColumn and
+            // SetRow move indColumn forward as cells are written.
             int indColumn = 0;
-            string[] indRow = null;
-            string[] iniCorner = null;
+            string[] cells = null;
+            string[] units = null;
 
             Table table = null;
 
@@ -41,57 +41,57 @@ namespace ReportLibrary
                 // Seventeen columns: one for the panel Id, then four groups of node Id plus u, v,
                 // w. That gives 1 + 4 × 4 = 17, and the span of 1 + 4 + 4 + 4 + 4 in the main
                 // headers below must add up to the same count.
-                table = InitArray(ref iniCorner, ref indRow, 17);
+                table = InitArray(ref units, ref cells, 17);
                 // ww is a running message index. Each SetProgressiveMessagges(ref ww) call fetches
                 // one message and moves ww on, so the order of the header calls decides which
                 // caption lands in which column.
                 ww = 1038;
-                AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 1,
+                AddMainColumn(ref table, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 1,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
+                AddMainColumn(ref table, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 4,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
+                AddMainColumn(ref table, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 4,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
+                AddMainColumn(ref table, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 4,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 4,
+                AddMainColumn(ref table, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 4,
                     Alignment.Center, VerticalAlignment.Middle);
 
                 // Sub-headers are written in column order under the main headers. The first cell
                 // is blank because the panel Id column has no sub-caption.
-                AddColumn(ref table, ref indRow, ref indColumn, "", ref iniCorner, null, null,
+                AddColumn(ref table, ref cells, ref indColumn, "", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
+                AddColumn(ref table, ref cells, ref indColumn, "Id", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "u", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "v", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "w", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
+                AddColumn(ref table, ref cells, ref indColumn, "Id", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "u", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "v", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "w", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
+                AddColumn(ref table, ref cells, ref indColumn, "Id", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "u", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "v", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "w", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "Id", ref iniCorner, null, null,
+                AddColumn(ref table, ref cells, ref indColumn, "Id", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "u", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "u", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "v", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "v", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table, ref indRow, ref indColumn, "w", ref iniCorner, DimensionalFiguresLibrary.dfLen,
+                AddColumn(ref table, ref cells, ref indColumn, "w", ref units, DimensionalFiguresLibrary.dfLen,
                     UnitsNmm, null, Alignment.Center, VerticalAlignment.Middle);
 
                 // Output buffers filled by NodeWallDisplacements for each node. They are reused
@@ -117,7 +117,7 @@ namespace ReportLibrary
                                 // that wrap across rows through the SetRow cursor. Four nodes fill
                                 // exactly 1 + 4 × 4 columns. A different node count would leave
                                 // the row short or spill into the next one.
-                                SetRow(ref table, ref indRow, ref indColumn, panel.Id, 1, 1, Alignment.Center,
+                                SetRow(ref table, ref cells, ref indColumn, panel.Id, 1, 1, Alignment.Center,
                                     VerticalAlignment.Middle);
 
 
@@ -125,13 +125,13 @@ namespace ReportLibrary
                                 {
                                     panel.NodeWallDisplacements(panel.ComputationalNode[i], ref ufloat, ref vfloat, ref wfloat);
 
-                                    SetRow(ref table, ref indRow, ref indColumn, panel.ComputationalNode[i].Id,
+                                    SetRow(ref table, ref cells, ref indColumn, panel.ComputationalNode[i].Id,
                                         1, 1, Alignment.Center, VerticalAlignment.Middle);
-                                    SetRow(ref table, ref indRow, ref indColumn, ufloat, 1, 1,
+                                    SetRow(ref table, ref cells, ref indColumn, ufloat, 1, 1,
                                         2, "", Alignment.Center, VerticalAlignment.Middle);
-                                    SetRow(ref table, ref indRow, ref indColumn, vfloat, 1, 1,
+                                    SetRow(ref table, ref cells, ref indColumn, vfloat, 1, 1,
                                         2, "", Alignment.Center, VerticalAlignment.Middle);
-                                    SetRow(ref table, ref indRow, ref indColumn, wfloat, 1, 1,
+                                    SetRow(ref table, ref cells, ref indColumn, wfloat, 1, 1,
                                         2, "", Alignment.Center, VerticalAlignment.Middle);
                                 }
                             }
@@ -165,41 +165,41 @@ namespace ReportLibrary
             {
                 // Ten columns: Id, edge, N V M (3), ξt ξc (2), and A, V, εpl (3). This is 1 + 1 +
                 // 3 + 2 + 3 = 10, matching the main header spans below.
-                Table table1 = InitArray(ref iniCorner, ref indRow, 10);
+                Table table1 = InitArray(ref units, ref cells, 10);
                 ww = 1067;
-                AddMainColumn(ref table1, ref indRow, ref indColumn, "Id", 1,
+                AddMainColumn(ref table1, ref cells, ref indColumn, "Id", 1,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 1,
+                AddMainColumn(ref table1, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 1,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
+                AddMainColumn(ref table1, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 3,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 2,
+                AddMainColumn(ref table1, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 2,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table1, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
+                AddMainColumn(ref table1, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 3,
                     Alignment.Center, VerticalAlignment.Middle);
 
-                AddColumn(ref table1, ref indRow, ref indColumn, "", ref iniCorner, null, null,
+                AddColumn(ref table1, ref cells, ref indColumn, "", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "", ref iniCorner, null, null,
+                AddColumn(ref table1, ref cells, ref indColumn, "", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "N", ref iniCorner, DimensionalFiguresLibrary.dfForce,
+                AddColumn(ref table1, ref cells, ref indColumn, "N", ref units, DimensionalFiguresLibrary.dfForce,
                     UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "V", ref iniCorner, DimensionalFiguresLibrary.dfForce,
+                AddColumn(ref table1, ref cells, ref indColumn, "V", ref units, DimensionalFiguresLibrary.dfForce,
                     UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "M", ref iniCorner, DimensionalFiguresLibrary.dfMoment,
+                AddColumn(ref table1, ref cells, ref indColumn, "M", ref units, DimensionalFiguresLibrary.dfMoment,
                     UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "ξt", ref iniCorner, null, null, null,
+                AddColumn(ref table1, ref cells, ref indColumn, "ξt", ref units, null, null, null,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "ξc", ref iniCorner, null, null, null,
+                AddColumn(ref table1, ref cells, ref indColumn, "ξc", ref units, null, null, null,
                     Alignment.Center, VerticalAlignment.Middle);
                 // These two captions add a suffix from the running ww to a fixed symbol, so they
                 // also consume message indices. Moving them would shift every caption that comes
                 // after them.
-                AddColumn(ref table1, ref indRow, ref indColumn, "A" + SetProgressiveMessagges(ref ww), ref iniCorner,
+                AddColumn(ref table1, ref cells, ref indColumn, "A" + SetProgressiveMessagges(ref ww), ref units,
                     DimensionalFiguresLibrary.dfArea, UnitsNcm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "V" + SetProgressiveMessagges(ref ww), ref iniCorner,
+                AddColumn(ref table1, ref cells, ref indColumn, "V" + SetProgressiveMessagges(ref ww), ref units,
                     DimensionalFiguresLibrary.dfForce, UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table1, ref indRow, ref indColumn, "εpl", ref iniCorner, null, null, null,
+                AddColumn(ref table1, ref cells, ref indColumn, "εpl", ref units, null, null, null,
                     Alignment.Center, VerticalAlignment.Middle);
 
 
@@ -377,19 +377,19 @@ namespace ReportLibrary
                                             // ids, before the edge totals row.
                                             if (scissoring)
                                             {
-                                                SetRow(ref table1, ref indRow, ref indColumn, panel.Id, 1, 1,
+                                                SetRow(ref table1, ref cells, ref indColumn, panel.Id, 1, 1,
                                                     Alignment.Center, VerticalAlignment.Middle);
-                                                SetRow(ref table1, ref indRow, ref indColumn, "*" + UtilBase.Format(4, ((WallElement)edge.Interf).Node[0].Id) + " -" + UtilBase.Format(4, ((WallElement)edge.Interf).Node[1].Id), 1, 1,
+                                                SetRow(ref table1, ref cells, ref indColumn, "*" + UtilBase.Format(4, ((WallElement)edge.Interf).Node[0].Id) + " -" + UtilBase.Format(4, ((WallElement)edge.Interf).Node[1].Id), 1, 1,
                                                    Alignment.Center, VerticalAlignment.Middle);
-                                                SetRow(ref table1, ref indRow, ref indColumn, nwliftedge,
+                                                SetRow(ref table1, ref cells, ref indColumn, nwliftedge,
                                                     1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                                SetRow(ref table1, ref indRow, ref indColumn, vwliftedge,
+                                                SetRow(ref table1, ref cells, ref indColumn, vwliftedge,
                                                     1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                                SetRow(ref table1, ref indRow, ref indColumn, EccordWall,
+                                                SetRow(ref table1, ref cells, ref indColumn, EccordWall,
                                                     1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                                SetRow(ref table1, ref indRow, ref indColumn, UtilBase.FormatTab(PverCyl, 2, false),
+                                                SetRow(ref table1, ref cells, ref indColumn, UtilBase.FormatTab(PverCyl, 2, false),
                                                     1, 1, Alignment.Center, VerticalAlignment.Middle);
-                                                SetRow(ref table1, ref indRow, ref indColumn,
+                                                SetRow(ref table1, ref cells, ref indColumn,
                                                     UtilBase.FormatTab(PhordCyl, 2, false), 1, 1,
                                                     Alignment.Center, VerticalAlignment.Middle);
 
@@ -400,11 +400,11 @@ namespace ReportLibrary
                                                     ((MasonryWallTemplate)panel.Format).MasonryMaterial
                                                     .sliding_enabled)
                                                 {
-                                                    SetRow(ref table1, ref indRow, ref indColumn, Lliftedge,
+                                                    SetRow(ref table1, ref cells, ref indColumn, Lliftedge,
                                                         1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
 
 
-                                                    SetRow(ref table1, ref indRow, ref indColumn, thMort, 1,
+                                                    SetRow(ref table1, ref cells, ref indColumn, thMort, 1,
                                                         1, 2, "", Alignment.Center, VerticalAlignment.Middle);
 
                                                     float rr = 0.0f;
@@ -426,18 +426,18 @@ namespace ReportLibrary
                                                                 .CurrentElongation();
                                                     }
 
-                                                    SetRow(ref table1, ref indRow, ref indColumn, rr, 1, 1,
+                                                    SetRow(ref table1, ref cells, ref indColumn, rr, 1, 1,
                                                         2, "", Alignment.Center, VerticalAlignment.Middle);
                                                 }
                                                 else
                                                 {
-                                                    SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
+                                                    SetRow(ref table1, ref cells, ref indColumn, "N.A.", 1,
                                                         1, Alignment.Center, VerticalAlignment.Middle);
 
-                                                    SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
+                                                    SetRow(ref table1, ref cells, ref indColumn, "N.A.", 1,
                                                         1, Alignment.Center, VerticalAlignment.Middle);
 
-                                                    SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
+                                                    SetRow(ref table1, ref cells, ref indColumn, "N.A.", 1,
                                                         1, Alignment.Center, VerticalAlignment.Middle);
                                                 }
                                             }
@@ -454,55 +454,55 @@ namespace ReportLibrary
                                     nedge[i] += ntot;
                                     if (scissoring)
                                     {
-                                        SetRow(ref table1, ref indRow, ref indColumn, panel.Id, 1, 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, panel.Id, 1, 1,
                                             Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow,
+                                        SetRow(ref table1, ref cells,
                                      ref indColumn,
                                      " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[j].Id), 1, 1,
                                      Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, ntot, 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, ntot, 1,
                                             1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, vtot,
+                                        SetRow(ref table1, ref cells, ref indColumn, vtot,
                                             1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, mtot,
+                                        SetRow(ref table1, ref cells, ref indColumn, mtot,
                                             1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
 
-                                        SetRow(ref table1, ref indRow, ref indColumn, "",
+                                        SetRow(ref table1, ref cells, ref indColumn, "",
                                             1, 1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
                                     }
                                     else
                                     {
-                                        SetRow(ref table1, ref indRow, ref indColumn, panel.Id, 1, 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, panel.Id, 1, 1,
                                             Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow,
+                                        SetRow(ref table1, ref cells,
                                      ref indColumn,
                                      " " + UtilBase.Format(4, panel.ComputationalNode[i].Id) + " -" + UtilBase.Format(4, panel.ComputationalNode[j].Id), 1, 1,
                                      Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, ntot, 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, ntot, 1,
                                             1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, vtot,
+                                        SetRow(ref table1, ref cells, ref indColumn, vtot,
                                             1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, mtot,
+                                        SetRow(ref table1, ref cells, ref indColumn, mtot,
                                             1, 1, 2, "", Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn,
+                                        SetRow(ref table1, ref cells, ref indColumn,
                                             UtilBase.FormatTab(PverCyl, 2, false), 1, 1,
                                             Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn,
+                                        SetRow(ref table1, ref cells, ref indColumn,
                                     UtilBase.FormatTab(PhordCyl, 2, false),
                                     1, 1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "N.A.", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "N.A.", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
-                                        SetRow(ref table1, ref indRow, ref indColumn, "N.A.", 1,
+                                        SetRow(ref table1, ref cells, ref indColumn, "N.A.", 1,
                                             1, Alignment.Center, VerticalAlignment.Middle);
                                     }
                                 }
@@ -548,30 +548,30 @@ namespace ReportLibrary
             if (tableselected.Contains(ReportTableEnum.OnPlaneBehaviourRCWalls) && RCWallCount > 0)
             {
                 // Seven columns: Id, V with two N (3), and V, γ, state (3). This is 1 + 3 + 3 = 7.
-                Table table2 = InitArray(ref iniCorner, ref indRow, 7);
+                Table table2 = InitArray(ref units, ref cells, 7);
                 ww = 1092;
-                AddMainColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 1,
+                AddMainColumn(ref table2, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 1,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
+                AddMainColumn(ref table2, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 3,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddMainColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(ref ww), 3,
+                AddMainColumn(ref table2, ref cells, ref indColumn, SetProgressiveMessagges(ref ww), 3,
                     Alignment.Center, VerticalAlignment.Middle);
 
-                AddColumn(ref table2, ref indRow, ref indColumn, "", ref iniCorner, null, null,
+                AddColumn(ref table2, ref cells, ref indColumn, "", ref units, null, null,
                     null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table2, ref indRow, ref indColumn, "V", ref iniCorner, DimensionalFiguresLibrary.dfForce,
+                AddColumn(ref table2, ref cells, ref indColumn, "V", ref units, DimensionalFiguresLibrary.dfForce,
                     UnitsKNm, null, Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table2, ref indRow, ref indColumn, "N" + SetProgressiveMessagges(ref ww), ref iniCorner, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
+                AddColumn(ref table2, ref cells, ref indColumn, "N" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table2, ref indRow, ref indColumn, "N" + SetProgressiveMessagges(ref ww), ref iniCorner, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
+                AddColumn(ref table2, ref cells, ref indColumn, "N" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table2, ref indRow, ref indColumn, "V" + SetProgressiveMessagges(ref ww), ref iniCorner, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
+                AddColumn(ref table2, ref cells, ref indColumn, "V" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm, null,
                     Alignment.Center, VerticalAlignment.Middle);
-                AddColumn(ref table2, ref indRow, ref indColumn, "γ", ref iniCorner, DimensionalFiguresLibrary.dfPercent, UnitsKNm, null,
+                AddColumn(ref table2, ref cells, ref indColumn, "γ", ref units, DimensionalFiguresLibrary.dfPercent, UnitsKNm, null,
                     Alignment.Center, VerticalAlignment.Middle);
                 // The last header takes a fixed message number rather than the running ww, so ww
                 // is not advanced here.
-                AddColumn(ref table2, ref indRow, ref indColumn, SetProgressiveMessagges(1098), ref iniCorner, null, null, null,
+                AddColumn(ref table2, ref cells, ref indColumn, SetProgressiveMessagges(1098), ref units, null, null, null,
                     Alignment.Center, VerticalAlignment.Middle);
 
 
@@ -642,20 +642,20 @@ namespace ReportLibrary
                                              (panelresponse.ugdl[1].Data[0] - panelresponse.ugdl[3].Data[0]) / dx);
 
 
-                                SetRow(ref table2, ref indRow, ref indColumn, panel.Id, 1, 1, Alignment.Center,
+                                SetRow(ref table2, ref cells, ref indColumn, panel.Id, 1, 1, Alignment.Center,
                                     VerticalAlignment.Middle);
-                                SetRow(ref table2, ref indRow, ref indColumn, VshearMAx, 1, 1, 2, "",
+                                SetRow(ref table2, ref cells, ref indColumn, VshearMAx, 1, 1, 2, "",
                                     Alignment.Center, VerticalAlignment.Middle);
-                                SetRow(ref table2, ref indRow, ref indColumn, VshearMin, 1, 1, 2, "",
+                                SetRow(ref table2, ref cells, ref indColumn, VshearMin, 1, 1, 2, "",
                                     Alignment.Center, VerticalAlignment.Middle);
-                                SetRow(ref table2, ref indRow, ref indColumn, NcompMAx, 1, 1, 2, "",
+                                SetRow(ref table2, ref cells, ref indColumn, NcompMAx, 1, 1, 2, "",
                                     Alignment.Center, VerticalAlignment.Middle);
                                 // The V column from the second group is left blank. The row cell
                                 // count must still reach seven so that the state cell lands in the
                                 // last column.
-                                SetRow(ref table2, ref indRow, ref indColumn, "", 1, 1, Alignment.Center,
+                                SetRow(ref table2, ref cells, ref indColumn, "", 1, 1, Alignment.Center,
                                     VerticalAlignment.Middle);
-                                SetRow(ref table2, ref indRow, ref indColumn, OnPlaneBehaviour, 1, 1, 2, "",
+                                SetRow(ref table2, ref cells, ref indColumn, OnPlaneBehaviour, 1, 1, 2, "",
                                     Alignment.Center, VerticalAlignment.Middle);
 
                                 // The first diagonal spring's state is grouped into three labels:
@@ -669,7 +669,7 @@ namespace ReportLibrary
                                     case 1:
                                     case 10:
                                     {
-                                        SetRow(ref table2, ref indRow,
+                                        SetRow(ref table2, ref cells,
                                             ref indColumn, "EL",
                                             1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         break;
@@ -681,7 +681,7 @@ namespace ReportLibrary
                                     case  -4:
                                     case 4:
                                     {
-                                        SetRow(ref table2, ref indRow,
+                                        SetRow(ref table2, ref cells,
                                             ref indColumn, "SN",
                                             1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         break;
@@ -695,7 +695,7 @@ namespace ReportLibrary
                                     case 8:
                                     case 9:
                                     default:
-                                        SetRow(ref table2, ref indRow,
+                                        SetRow(ref table2, ref cells,
                                             ref indColumn, "RT",
                                             1, 1, Alignment.Center, VerticalAlignment.Middle);
                                         break;

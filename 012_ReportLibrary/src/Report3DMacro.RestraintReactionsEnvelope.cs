@@ -16,10 +16,10 @@ namespace ReportLibrary
         /// </summary>
         private Table TableDischargeOutputEnvelop()
         {
-            int row = 0;
-            string[] tableTitle = null;
-            string[] mergeRow = null;
-            Table t = InitArray(ref mergeRow, ref tableTitle, 10);
+            int cellIndex = 0;
+            string[] cells = null;
+            string[] units = null;
+            Table t = InitArray(ref units, ref cells, 10);
 
             if (tableselected.Contains(ReportTableEnum.DischargesConstraintsEnv) && RestraintCount > 0 && EnvelopeList != null)
             {
@@ -27,19 +27,19 @@ namespace ReportLibrary
                 // order is tied to the order of these calls; inserting or moving a column shifts
                 // every later caption.
                 ww = 1311;
-                AddMainColumn(ref t, ref tableTitle, ref row, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref t, ref tableTitle, ref row, SetProgressiveMessagges(ref ww), 3);
-                AddMainColumn(ref t, ref tableTitle, ref row, SetProgressiveMessagges(ref ww), 6);
-                AddColumn(ref t, ref tableTitle, ref row, String.Empty, ref mergeRow);
-                AddColumn(ref t, ref tableTitle, ref row, "N", ref mergeRow, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "V", ref mergeRow, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "M", ref mergeRow, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "F" + SetProgressiveMessagges(ref ww), ref mergeRow, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "F" + SetProgressiveMessagges(ref ww), ref mergeRow, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "F" + SetProgressiveMessagges(ref ww), ref mergeRow, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "M" + SetProgressiveMessagges(ref ww), ref mergeRow, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "M" + SetProgressiveMessagges(ref ww), ref mergeRow, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                AddColumn(ref t, ref tableTitle, ref row, "M" + SetProgressiveMessagges(ref ww), ref mergeRow, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                AddMainColumn(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 3);
+                AddMainColumn(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 6);
+                AddColumn(ref t, ref cells, ref cellIndex, String.Empty, ref units);
+                AddColumn(ref t, ref cells, ref cellIndex, "N", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "V", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "M", ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "F" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "F" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "F" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                AddColumn(ref t, ref cells, ref cellIndex, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
 
                 // dTab has 9 columns matching N, V, M and the three force and three moment
                 // components. Its rows are read in the same order as the walk below.
@@ -61,7 +61,7 @@ namespace ReportLibrary
                     // A fresh null table is passed on each pass, so only dTab and the row and
                     // title state carry results between envelope entries.
                     Table tabRetsraints = null;
-                    TabRestraints(ref tabRetsraints, ref tableTitle, ref row, ref dTab);
+                    TabRestraints(ref tabRetsraints, ref cells, ref cellIndex, ref dTab);
                 }
 
                 // This only sets freeFrames when some frame of wall collection 0 has no afference
@@ -96,24 +96,24 @@ namespace ReportLibrary
                                     // The label and Id come from FindElement(false) when the found
                                     // element has Type 1, and from FindElement(true) otherwise.
                                     if (((Element)oRestraint.FindElement(true)).Type == 1)
-                                        SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1822) + ((StructuralElement)oRestraint.FindElement(false)).Id.ToString(), 1, 1);
+                                        SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1822) + ((StructuralElement)oRestraint.FindElement(false)).Id.ToString(), 1, 1);
                                     else
-                                        SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1823) + ((StructuralElement)oRestraint.FindElement(true)).Id.ToString(), 1, 1);
+                                        SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1823) + ((StructuralElement)oRestraint.FindElement(true)).Id.ToString(), 1, 1);
 
                                     // Line restraints print all 9 values, N, V and M included.
                                     for (int col = 0; col < 9; col++)
-                                        SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                                        SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
                                 }
                                 else
                                 {
                                     // Point restraints have no N, V or M, so three "-" cells stand
                                     // in for them and only columns 3 to 8 are read.
-                                    SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1824) + ((Frame)_model.Finder.FindFrame(((WallElement)oRestraint).Node[0], false)).Id, 1, 1);
-                                    SetRow(ref t, ref tableTitle, ref row, "-");
-                                    SetRow(ref t, ref tableTitle, ref row, "-");
-                                    SetRow(ref t, ref tableTitle, ref row, "-");
+                                    SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1824) + ((Frame)_model.Finder.FindFrame(((WallElement)oRestraint).Node[0], false)).Id, 1, 1);
+                                    SetRow(ref t, ref cells, ref cellIndex, "-");
+                                    SetRow(ref t, ref cells, ref cellIndex, "-");
+                                    SetRow(ref t, ref cells, ref cellIndex, "-");
                                     for (int col = 3; col < 9; col++)
-                                        SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                                        SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
                                 }
                                 index++;
                             }
@@ -127,12 +127,12 @@ namespace ReportLibrary
                                 {
                                     if (oFrame.NodeRestrained[0] || oFrame.NodeRestrained[1])
                                     {
-                                        SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1817) + oFrame.Id.ToString(), 1, 1);
-                                        SetRow(ref t, ref tableTitle, ref row, "-");
-                                        SetRow(ref t, ref tableTitle, ref row, "-");
-                                        SetRow(ref t, ref tableTitle, ref row, "-");
+                                        SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1817) + oFrame.Id.ToString(), 1, 1);
+                                        SetRow(ref t, ref cells, ref cellIndex, "-");
+                                        SetRow(ref t, ref cells, ref cellIndex, "-");
+                                        SetRow(ref t, ref cells, ref cellIndex, "-");
                                         for (int col = 3; col < 9; col++)
-                                            SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                                            SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
                                         index++;
                                     }
                                 }
@@ -140,12 +140,12 @@ namespace ReportLibrary
 
                             // The wall subtotal row spans 4 cells; the three "@" entries fill the
                             // merged cells so the force components line up.
-                            SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1826) + oWall.Id.ToString().Trim() + ", Gw = " + oWall.ForceCentre.GetAsString(), 1, 4);
-                            SetRow(ref t, ref tableTitle, ref row, "@");
-                            SetRow(ref t, ref tableTitle, ref row, "@");
-                            SetRow(ref t, ref tableTitle, ref row, "@");
+                            SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1826) + oWall.Id.ToString().Trim() + ", Gw = " + oWall.ForceCentre.GetAsString(), 1, 4);
+                            SetRow(ref t, ref cells, ref cellIndex, "@");
+                            SetRow(ref t, ref cells, ref cellIndex, "@");
+                            SetRow(ref t, ref cells, ref cellIndex, "@");
                             for (int col = 3; col < 9; col++)
-                                SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                                SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
                             index++;
                         }
                     }
@@ -160,36 +160,36 @@ namespace ReportLibrary
                             {
                                 if (oFrame.NodeRestrained[0] || oFrame.NodeRestrained[1])
                                 {
-                                    SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1817) + oFrame.Id.ToString(), 1, 1);
-                                    SetRow(ref t, ref tableTitle, ref row, "-");
-                                    SetRow(ref t, ref tableTitle, ref row, "-");
-                                    SetRow(ref t, ref tableTitle, ref row, "-");
+                                    SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1817) + oFrame.Id.ToString(), 1, 1);
+                                    SetRow(ref t, ref cells, ref cellIndex, "-");
+                                    SetRow(ref t, ref cells, ref cellIndex, "-");
+                                    SetRow(ref t, ref cells, ref cellIndex, "-");
                                     for (int col = 3; col < 9; col++)
-                                        SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                                        SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
                                     index++;
                                 }
                             }
                         }
                         // The subtotal for frames outside walls takes one dTab row, just like a
                         // wall subtotal.
-                        SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1819), 1, 4);
-                        SetRow(ref t, ref tableTitle, ref row, "@");
-                        SetRow(ref t, ref tableTitle, ref row, "@");
-                        SetRow(ref t, ref tableTitle, ref row, "@");
+                        SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1819), 1, 4);
+                        SetRow(ref t, ref cells, ref cellIndex, "@");
+                        SetRow(ref t, ref cells, ref cellIndex, "@");
+                        SetRow(ref t, ref cells, ref cellIndex, "@");
                         for (int col = 3; col < 9; col++)
-                            SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                            SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
                         index++;
                     }
                 }
                 // The building total is read at the final index, which is not incremented
                 // afterwards.
                 WriteFill(ref t, SetProgressiveMessagges(1827));
-                SetRow(ref t, ref tableTitle, ref row, SetProgressiveMessagges(1828) + _model.ForceCentre.GetAsString(), 1, 4);
-                SetRow(ref t, ref tableTitle, ref row, "@");
-                SetRow(ref t, ref tableTitle, ref row, "@");
-                SetRow(ref t, ref tableTitle, ref row, "@");
+                SetRow(ref t, ref cells, ref cellIndex, SetProgressiveMessagges(1828) + _model.ForceCentre.GetAsString(), 1, 4);
+                SetRow(ref t, ref cells, ref cellIndex, "@");
+                SetRow(ref t, ref cells, ref cellIndex, "@");
+                SetRow(ref t, ref cells, ref cellIndex, "@");
                 for (int col = 3; col < 9; col++)
-                    SetRow(ref t, ref tableTitle, ref row, dTab[index, col], 1, 1, 2, "");
+                    SetRow(ref t, ref cells, ref cellIndex, dTab[index, col], 1, 1, 2, "");
 
                 if (t != null)
                 {

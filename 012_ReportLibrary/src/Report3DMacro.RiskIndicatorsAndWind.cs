@@ -18,9 +18,9 @@ namespace ReportLibrary
 
         private Table Table30IndicatoridirischioPGA()
         {
-            int index = 0;
-            string[] strUnitInTitle = null;
-            string[] strFormatInTitle = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
             string NonCalcolatoTag = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041");
             string MolleTag = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg021");
             // Risk-index tables are built only for these three regulations; any other regulation
@@ -41,38 +41,38 @@ namespace ReportLibrary
                     // The table is sized two narrower than the grid because two grid columns are
                     // skipped below; with the EU columns (3 ζ) the headers total 8, so the grid is
                     // expected to have 10 columns there and 11 otherwise.
-                    Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, dt.ColumnCount - 2);
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab188"), 1);//"Stato limite" 
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab189") + Sub("C"), 1);//"Categoria di" + Sub("C"
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab189") + Sub("D"), 1);//"Categoria di" + Sub("D")
+                    Table table = InitArray(ref units, ref cells, dt.ColumnCount - 2);
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab188"), 1);//"Stato limite" 
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab189") + Sub("C"), 1);//"Categoria di" + Sub("C"
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab189") + Sub("D"), 1);//"Categoria di" + Sub("D")
                     if (reg is RegulationEU)
                     {
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab190")), 1);//"ζ" + Sub("Fmax")
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab191")), 1);//"ζ" + Sub("Ecr")
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab192")), 1);//"ζ" + Sub("d")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab190")), 1);//"ζ" + Sub("Fmax")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab191")), 1);//"ζ" + Sub("Ecr")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab192")), 1);//"ζ" + Sub("d")
                     }
                     else
                     {
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab193")), 1);//"ζ" + Sub("error")
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab198")), 1);//"ζ" + Sub("Ecr")
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab203")), 1);//"ζ" + Sub("VEd")
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab208")), 1);//"ζ" + Sub("d")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab193")), 1);//"ζ" + Sub("error")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab198")), 1);//"ζ" + Sub("Ecr")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab203")), 1);//"ζ" + Sub("VEd")
+                        AddMainColumn(ref table, ref cells, ref col, "ζ" + Sub(Language.GetFromDictionary("frmTab", "ReportTab208")), 1);//"ζ" + Sub("d")
                     }
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab213"), 1);// Vita nominale [non + utilizzato]
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab214"), 1);// Classe d'uso [non + utilizzato]
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab213"), 1);// Vita nominale [non + utilizzato]
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab214"), 1);// Classe d'uso [non + utilizzato]
 
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, null);//"Stato limite"
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, "g");//"Categoria di" + Sub("C"
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, "g");//"Categoria di" + Sub("D"
+                    AddColumn(ref table, ref cells, ref col, "", ref units, null, null, null);//"Stato limite"
+                    AddColumn(ref table, ref cells, ref col, "", ref units, null, null, "g");//"Categoria di" + Sub("C"
+                    AddColumn(ref table, ref cells, ref col, "", ref units, null, null, "g");//"Categoria di" + Sub("D"
                     // Only the non-EU layout has the extra ζ column, matching the four ζ headers
                     // added above; the EU branch adds three, so headers and data columns stay in
                     // step.
-                    if (!(reg is RegulationEU)) AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("error
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("Ecr")
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("VEd/VRd")
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("d")
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//Vita nominale
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//Classe d'uso
+                    if (!(reg is RegulationEU)) AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("error
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("Ecr")
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("VEd/VRd")
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("d")
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//Vita nominale
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//Classe d'uso
 
                     for (int i = 0; i <= dt.RowCount - 1; i++)
                     {
@@ -93,7 +93,7 @@ namespace ReportLibrary
                                         // they are formatted to three decimals; any other value is
                                         // written as text.
                                         if (dt[j, i].Value is float)
-                                            SetRow(ref table, ref strUnitInTitle, ref index, Convert.ToSingle(dt[j, i].Value), 1, 1, 3);
+                                            SetRow(ref table, ref cells, ref col, Convert.ToSingle(dt[j, i].Value), 1, 1, 3);
                                         else
                                         {
                                             // Columns 1 and 3 have their "g" stripped, because the
@@ -101,13 +101,13 @@ namespace ReportLibrary
                                             // MolleTag text is kept whole so that replacing "g"
                                             // cannot change it.
                                             if (j == 1 || j == 3)
-                                                SetRow(ref table, ref strUnitInTitle, ref index, dt[j, i].Value.ToString() != MolleTag ? dt[j, i].Value.ToString().Replace("g","") : MolleTag);
+                                                SetRow(ref table, ref cells, ref col, dt[j, i].Value.ToString() != MolleTag ? dt[j, i].Value.ToString().Replace("g","") : MolleTag);
                                             if (!(j == 1 || j == 3))
-                                                SetRow(ref table, ref strUnitInTitle, ref index, dt[j, i].Value.ToString());
+                                                SetRow(ref table, ref cells, ref col, dt[j, i].Value.ToString());
                                         }
                                     }
                                     else
-                                        SetRow(ref table, ref strUnitInTitle, ref index, "");
+                                        SetRow(ref table, ref cells, ref col, "");
                                 }
                             }
                         }
@@ -125,9 +125,9 @@ namespace ReportLibrary
 
         private Table Table31IndicatoridirischioTr()
         {
-            int index = 0;
-            string[] strUnitInTitle = null;
-            string[] strFormatInTitle = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
             string NonCalcolatoTag = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg041");
             string MolleTag = Language.GetFromDictionary("frmRiskIndex", "frmRiskIndex_Msg021");
             if (reg is RegulationITA08 || reg is RegulationITA18 || reg is RegulationEU)
@@ -144,37 +144,37 @@ namespace ReportLibrary
 
                     // Sized as in the PGA table: the two skipped grid columns are taken off the
                     // width.
-                    Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, dt.ColumnCount - 2);//Tr
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab216"), 1);//Stato limite" 
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab217") + Sub("C"), 1);//Tipo" + Sub("C"
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab217") + Sub("D"), 1);//Tipo" + Sub("D"
+                    Table table = InitArray(ref units, ref cells, dt.ColumnCount - 2);//Tr
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab216"), 1);//Stato limite" 
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab217") + Sub("C"), 1);//Tipo" + Sub("C"
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab217") + Sub("D"), 1);//Tipo" + Sub("D"
                     if (reg is RegulationEU)
                     {
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab218") + Sub(Language.GetFromDictionary("frmTab", "ReportTab219")) + Language.GetFromDictionary("frmTab", "ReportTab220") + Sub(Language.GetFromDictionary("frmTab", "ReportTab221")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLU" << "ζ" + Sub("Fmax" << "VR durata prevista + a"
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab222") + Sub(Language.GetFromDictionary("frmTab", "ReportTab223")) + Language.GetFromDictionary("frmTab", "ReportTab224") + Sub(Language.GetFromDictionary("frmTab", "ReportTab225")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << "ζ" + Sub("Ecr" << VR durata prevista + a"
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab226") + Sub(Language.GetFromDictionary("frmTab", "ReportTab227")) + Language.GetFromDictionary("frmTab", "ReportTab228") + Sub(Language.GetFromDictionary("frmTab", "ReportTab229")) + ")" + Sup("a"), 1);// << Tipo" + Sub("DLE" << ζ" + Sub("d" << VR durata prevista + Sup("a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab218") + Sub(Language.GetFromDictionary("frmTab", "ReportTab219")) + Language.GetFromDictionary("frmTab", "ReportTab220") + Sub(Language.GetFromDictionary("frmTab", "ReportTab221")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLU" << "ζ" + Sub("Fmax" << "VR durata prevista + a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab222") + Sub(Language.GetFromDictionary("frmTab", "ReportTab223")) + Language.GetFromDictionary("frmTab", "ReportTab224") + Sub(Language.GetFromDictionary("frmTab", "ReportTab225")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << "ζ" + Sub("Ecr" << VR durata prevista + a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab226") + Sub(Language.GetFromDictionary("frmTab", "ReportTab227")) + Language.GetFromDictionary("frmTab", "ReportTab228") + Sub(Language.GetFromDictionary("frmTab", "ReportTab229")) + ")" + Sup("a"), 1);// << Tipo" + Sub("DLE" << ζ" + Sub("d" << VR durata prevista + Sup("a"
                     }
                     else
                     {
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab230") + Sub(Language.GetFromDictionary("frmTab", "ReportTab231")) + Language.GetFromDictionary("frmTab", "ReportTab232") + Sub(Language.GetFromDictionary("frmTab", "ReportTab233")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLU" << ζ" + Sub("error" << VR durata prevista + Sup("a"
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab234") + Sub(Language.GetFromDictionary("frmTab", "ReportTab235")) + Language.GetFromDictionary("frmTab", "ReportTab236") + Sub(Language.GetFromDictionary("frmTab", "ReportTab237")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << ζ" + Sub("Ecr" << VR durata prevista + Sup("a"
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab238") + Sub(Language.GetFromDictionary("frmTab", "ReportTab239")) + Language.GetFromDictionary("frmTab", "ReportTab240") + Sub(Language.GetFromDictionary("frmTab", "ReportTab241")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << ζ" + Sub("VEd/VRd" << VR durata prevista + Sup("a"
-                        AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab242") + Sub(Language.GetFromDictionary("frmTab", "ReportTab243")) + Language.GetFromDictionary("frmTab", "ReportTab244") + Sub(Language.GetFromDictionary("frmTab", "ReportTab245")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << ζ" + Sub("d" << VR durata prevista + Sup("a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab230") + Sub(Language.GetFromDictionary("frmTab", "ReportTab231")) + Language.GetFromDictionary("frmTab", "ReportTab232") + Sub(Language.GetFromDictionary("frmTab", "ReportTab233")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLU" << ζ" + Sub("error" << VR durata prevista + Sup("a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab234") + Sub(Language.GetFromDictionary("frmTab", "ReportTab235")) + Language.GetFromDictionary("frmTab", "ReportTab236") + Sub(Language.GetFromDictionary("frmTab", "ReportTab237")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << ζ" + Sub("Ecr" << VR durata prevista + Sup("a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab238") + Sub(Language.GetFromDictionary("frmTab", "ReportTab239")) + Language.GetFromDictionary("frmTab", "ReportTab240") + Sub(Language.GetFromDictionary("frmTab", "ReportTab241")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << ζ" + Sub("VEd/VRd" << VR durata prevista + Sup("a"
+                        AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab242") + Sub(Language.GetFromDictionary("frmTab", "ReportTab243")) + Language.GetFromDictionary("frmTab", "ReportTab244") + Sub(Language.GetFromDictionary("frmTab", "ReportTab245")) + ")" + Sup("a"), 1);// << Tipo" + Sub("SLE" << ζ" + Sub("d" << VR durata prevista + Sup("a"
                     }
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab246"), 1);//Vita nominale
-                    AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab247"), 1);//Classe d'uso
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab246"), 1);//Vita nominale
+                    AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab247"), 1);//Classe d'uso
 
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, null);//Stato limite
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, Language.GetFromDictionary("frmTab", "ReportTab248"));//Tipo" + Sub("C"
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, Language.GetFromDictionary("frmTab", "ReportTab248"));//Tipo" + Sub("D"
+                    AddColumn(ref table, ref cells, ref col, "", ref units, null, null, null);//Stato limite
+                    AddColumn(ref table, ref cells, ref col, "", ref units, null, null, Language.GetFromDictionary("frmTab", "ReportTab248"));//Tipo" + Sub("C"
+                    AddColumn(ref table, ref cells, ref col, "", ref units, null, null, Language.GetFromDictionary("frmTab", "ReportTab248"));//Tipo" + Sub("D"
                     // As in the PGA table, the extra ζ column exists only outside the EU branch,
                     // matching the header count above.
-                    if (!(reg is RegulationEU)) AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("error
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("Ecr")
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("VEd/VRd")
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//"ζ" + Sub("d")
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//Vita nominale
-                    AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);//Classe d'uso
+                    if (!(reg is RegulationEU)) AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("error
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("Ecr")
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("VEd/VRd")
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//"ζ" + Sub("d")
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//Vita nominale
+                    AddColumn(ref table, ref cells, ref col, "", ref units);//Classe d'uso
 
                     for (int i = 0; i <= dt.RowCount - 1; i++)
                     {
@@ -192,21 +192,21 @@ namespace ReportLibrary
                                     if (dt[j, i].Value != null)
                                     {
                                         if (dt[j, i].Value is float)
-                                            SetRow(ref table, ref strUnitInTitle, ref index, Convert.ToSingle(dt[j, i].Value), 1, 1, 3);
+                                            SetRow(ref table, ref cells, ref col, Convert.ToSingle(dt[j, i].Value), 1, 1, 3);
                                         else
                                         {
                                             // Columns 2 and 4 have the "not computed" marker
                                             // removed, so those cells show blank when no value was
                                             // computed.
                                             if (j == 2 || j == 4)
-                                                SetRow(ref table, ref strUnitInTitle, ref index, dt[j, i].Value.ToString().Replace(NonCalcolatoTag, ""));
+                                                SetRow(ref table, ref cells, ref col, dt[j, i].Value.ToString().Replace(NonCalcolatoTag, ""));
 
                                             if (!(j == 2 || j == 4))
-                                                SetRow(ref table, ref strUnitInTitle, ref index, dt[j, i].Value.ToString());
+                                                SetRow(ref table, ref cells, ref col, dt[j, i].Value.ToString());
                                         }
                                     }
                                     else
-                                        SetRow(ref table, ref strUnitInTitle, ref index, "");
+                                        SetRow(ref table, ref cells, ref col, "");
                                 }
                             }
                         }
@@ -258,30 +258,30 @@ namespace ReportLibrary
         /// </summary>
         private Table Tables_Combinazioninonsismiche(int l)
         {
-            int index = 0;
-            string[] strUnitInTitle = null;
-            string[] strFormatInTitle = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
             List<AUStatic> analyses = _model.Elements.AUStatics.Cast<AUStatic>().Where(a => a.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && a.LoadCombination != null).ToList();
             if (analyses.Count == 0) return null;
 
-            Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 4);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab95"), 1);
+            Table table = InitArray(ref units, ref cells, 4);
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab95"), 1);
             // The captions of the load combination table: combination type, condition, coefficient.
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, SetProgressiveMessagges(854), 1);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, SetProgressiveMessagges(855), 1);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, SetProgressiveMessagges(856), 1);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            AddMainColumn(ref table, ref cells, ref col, SetProgressiveMessagges(854), 1);
+            AddMainColumn(ref table, ref cells, ref col, SetProgressiveMessagges(855), 1);
+            AddMainColumn(ref table, ref cells, ref col, SetProgressiveMessagges(856), 1);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
             foreach (AUStatic a in analyses)
             {
                 foreach (LoadCombinationItem item in a.LoadCombination.Items)
                 {
-                    SetRow(ref table, ref strUnitInTitle, ref index, a.Name);
-                    SetRow(ref table, ref strUnitInTitle, ref index, a.LoadCombination.ToString());
-                    SetRow(ref table, ref strUnitInTitle, ref index, item.Condition != null ? item.Condition.Name : "-");
-                    SetRow(ref table, ref strUnitInTitle, ref index, item.Coefficient, 1, 1, 2);
+                    SetRow(ref table, ref cells, ref col, a.Name);
+                    SetRow(ref table, ref cells, ref col, a.LoadCombination.ToString());
+                    SetRow(ref table, ref cells, ref col, item.Condition != null ? item.Condition.Name : "-");
+                    SetRow(ref table, ref cells, ref col, item.Coefficient, 1, 1, 2);
                 }
             }
             table.text = Language.GetFromDictionary("frmTab", "ReportTab114") + " - " + ((SectionMaterial.SectionMaterialType)l).ToString();
@@ -291,55 +291,55 @@ namespace ReportLibrary
 
         private Table Table33Categoriadiesposizione()
         {
-            int index = 0;
-            string[] strUnitInTitle = null;
-            string[] strFormatInTitle = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
 
             // Five data columns; the SetRow calls below must come in the same order as these
             // columns: zone, roughness, distance, altitude, exposure.
-            Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 5);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab258"), 1);//La costruzione si trova ubicata in un -Dato- del territorio italiano per il quale - Dato - definita in Normativa Tecnica
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab262"), 1);//Data la categoria di rugosità dedotta
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab259"), 1);//Distanza dal mare
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab260"), 1);//Altitudine
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab261"), 1);//Scelta la categoria di esposizione
+            Table table = InitArray(ref units, ref cells, 5);
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab258"), 1);//La costruzione si trova ubicata in un -Dato- del territorio italiano per il quale - Dato - definita in Normativa Tecnica
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab262"), 1);//Data la categoria di rugosità dedotta
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab259"), 1);//Distanza dal mare
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab260"), 1);//Altitudine
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab261"), 1);//Scelta la categoria di esposizione
 
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, Language.GetFromDictionary("frmTab", "ReportTab263"));//"km"
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, null, null, "m");
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units, null, null, Language.GetFromDictionary("frmTab", "ReportTab263"));//"km"
+            AddColumn(ref table, ref cells, ref col, "", ref units, null, null, "m");
+            AddColumn(ref table, ref cells, ref col, "", ref units);
 
             //zona
             switch (_model.WindSettings.Zone)
             {
                 case WindSettings.ZoneEnum.Zone1:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "1");
+                    SetRow(ref table, ref cells, ref col, "1");
                     break;
                 case WindSettings.ZoneEnum.Zone2:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "2");
+                    SetRow(ref table, ref cells, ref col, "2");
                     break;
                 case WindSettings.ZoneEnum.Zone3:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "3");
+                    SetRow(ref table, ref cells, ref col, "3");
                     break;
                 case WindSettings.ZoneEnum.Zone4:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "4");
+                    SetRow(ref table, ref cells, ref col, "4");
                     break;
                 case WindSettings.ZoneEnum.Zone5:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "5");
+                    SetRow(ref table, ref cells, ref col, "5");
                     break;
                 case WindSettings.ZoneEnum.Zone6:
                     // The special zone is written as "6", in sequence between Zone5 and Zone7.
-                    SetRow(ref table, ref strUnitInTitle, ref index, "6");
+                    SetRow(ref table, ref cells, ref col, "6");
                     break;
                 case WindSettings.ZoneEnum.Zone7:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "7");
+                    SetRow(ref table, ref cells, ref col, "7");
                     break;
                 case WindSettings.ZoneEnum.Zone8:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "8");
+                    SetRow(ref table, ref cells, ref col, "8");
                     break;
                 case WindSettings.ZoneEnum.Zone9:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "9");
+                    SetRow(ref table, ref cells, ref col, "9");
                     break;
             }
 
@@ -347,40 +347,40 @@ namespace ReportLibrary
             switch (_model.WindSettings.Roughness)
             {
                 case WindSettings.RoughnessEnum.ClassA:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "A");
+                    SetRow(ref table, ref cells, ref col, "A");
                     break;
                 case WindSettings.RoughnessEnum.ClassB:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "B");
+                    SetRow(ref table, ref cells, ref col, "B");
                     break;
                 case WindSettings.RoughnessEnum.ClassC:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "C");
+                    SetRow(ref table, ref cells, ref col, "C");
                     break;
                 case WindSettings.RoughnessEnum.ClassD:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "D");
+                    SetRow(ref table, ref cells, ref col, "D");
                     break;
             }
 
             // Shore distance and altitude fill the km and m columns set up above.
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.ShoreDistance);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.Altitude);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.ShoreDistance);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.Altitude);
 
             //Categoria di Esposizione
             switch (_model.WindSettings.Exposition)
             {
                 case WindSettings.ExpositionEnum.CatI:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "I");
+                    SetRow(ref table, ref cells, ref col, "I");
                     break;
                 case WindSettings.ExpositionEnum.CatII:
-                    SetRow(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab264")); //"II significativa (sovrastanti ostacoli di ridotte dimensioni)"
+                    SetRow(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab264")); //"II significativa (sovrastanti ostacoli di ridotte dimensioni)"
                     break;
                 case WindSettings.ExpositionEnum.CatIII:
-                    SetRow(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab265")); //"III ordinaria"
+                    SetRow(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab265")); //"III ordinaria"
                     break;
                 case WindSettings.ExpositionEnum.CatIV:
-                    SetRow(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab266")); // "IV Aree urbane industriali e silvestri circondati ostacoli di grandi dimensioni"
+                    SetRow(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab266")); // "IV Aree urbane industriali e silvestri circondati ostacoli di grandi dimensioni"
                     break;
                 case WindSettings.ExpositionEnum.CatV:
-                    SetRow(ref table, ref strUnitInTitle, ref index, "V");
+                    SetRow(ref table, ref cells, ref col, "V");
                     break;
             }
 
@@ -390,34 +390,34 @@ namespace ReportLibrary
 
         private Table Table34Pressionecinetica()
         {
-            int index = 0;
-            string[] strUnitInTitle = null;
-            string[] strFormatInTitle = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
 
             // The five values must follow the header order: base velocity, return period, α_r,
             // reference velocity, kinetic pressure.
-            Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 5);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab268"), 1);//La pressione cinetica di riferimento -Descrizione- calcolata a partire dalla velocità base di riferimento
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab269"), 1);//definita assumendo
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, "α" + Sub("r"), 1);//in Tab.3.3.II della Normativa Tecnica, con - Descrizione -
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab270"), 1);//è pari a
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab271"), 1);//è dedotto dall'equazione (Enum.21)
+            Table table = InitArray(ref units, ref cells, 5);
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab268"), 1);//La pressione cinetica di riferimento -Descrizione- calcolata a partire dalla velocità base di riferimento
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab269"), 1);//definita assumendo
+            AddMainColumn(ref table, ref cells, ref col, "α" + Sub("r"), 1);//in Tab.3.3.II della Normativa Tecnica, con - Descrizione -
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab270"), 1);//è pari a
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab271"), 1);//è dedotto dall'equazione (Enum.21)
 
             // Base velocity and reference velocity both use velocity units, while qb is shown as
             // force per surface in the current units.
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
+            AddColumn(ref table, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
+            AddColumn(ref table, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfVelocity, UnitsNm);
+            AddColumn(ref table, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
 
             // Vb0, Tr and alpha_r are site settings; Vb and qb are read from zVals, the values
             // already computed for the reference height.
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.Vb0);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.Tr);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.alpha_r);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.zVals.Vb);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.zVals.qb);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.Vb0);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.Tr);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.alpha_r);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.zVals.Vb);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.zVals.qb);
 
             if (table != null) table.text = Language.GetFromDictionary("frmTab", "ReportTab272");//Determinazione della pressione cinetica di riferimento
             return table;
@@ -425,28 +425,28 @@ namespace ReportLibrary
 
         private Table Table35Pressionedelvento()
         {
-            int index = 0;
-            string[] strUnitInTitle = null;
-            string[] strFormatInTitle = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
 
             // Three columns: reference height, exposure coefficient c_e and wind pressure, written
             // in this same order below.
-            Table table = InitArray(ref strFormatInTitle, ref strUnitInTitle, 3);
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab273"), 1);//Assunta la quota di riferimento Z pari a -Dato-,
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, "c" + Sub("e"), 1);//in tab.3.3.III della Normativa Tecnica,
-            AddMainColumn(ref table, ref strUnitInTitle, ref index, Language.GetFromDictionary("frmTab", "ReportTab274"), 1);//si ricava equazione (Enum.24)
+            Table table = InitArray(ref units, ref cells, 3);
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab273"), 1);//Assunta la quota di riferimento Z pari a -Dato-,
+            AddMainColumn(ref table, ref cells, ref col, "c" + Sub("e"), 1);//in tab.3.3.III della Normativa Tecnica,
+            AddMainColumn(ref table, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab274"), 1);//si ricava equazione (Enum.24)
 
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfLen, UnitsNm);
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle);
+            AddColumn(ref table, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNm);
+            AddColumn(ref table, ref cells, ref col, "", ref units);
             // Wind pressure is shown as force per surface, like qb in the kinetic-pressure
             // table.
-            AddColumn(ref table, ref strUnitInTitle, ref index, "", ref strFormatInTitle, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
+            AddColumn(ref table, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
 
             // All three values come from zVals, so they refer to its current reference height
             // CurrentZ.
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.zVals.CurrentZ);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.zVals.Ce);
-            SetRow(ref table, ref strUnitInTitle, ref index, _model.WindSettings.zVals.p);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.zVals.CurrentZ);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.zVals.Ce);
+            SetRow(ref table, ref cells, ref col, _model.WindSettings.zVals.p);
 
             if (table != null) table.text = Language.GetFromDictionary("frmTab", "ReportTab275");//Determinazione Della pressione Del Vento
             return table;

@@ -29,9 +29,9 @@ namespace ReportLibrary
             // When the model has no elements collection, no table is produced.
             if (ReflectUti.IsNull(_model.Elements)) return null;
 
-            int rowP = 0;
-            string[] headerP = null;
-            string[] heightsP = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
 
 
             // This counter only detects whether any checker qualifies. It starts at 2 and is
@@ -86,32 +86,32 @@ namespace ReportLibrary
             // The table is created with nine columns. The nine AddMainColumn headers and the nine
             // AddColumn calls below must each match that count and the order in which cells are
             // written.
-            var tableP = InitArray(ref heightsP, ref headerP, 9);
+            var tableP = InitArray(ref units, ref cells, 9);
 
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab168"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab169"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab170"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab171"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab172"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab173"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab168"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab169"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab170"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab171"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab172"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab173"));
             // The two shear headers are built as a "V" followed by a subscripted dictionary label.
             // They head the acting and resisting shear columns.
-            AddMainColumn(ref tableP, ref headerP, ref rowP, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab174")));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab175")));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab176"));
+            AddMainColumn(ref tableP, ref cells, ref col, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab174")));
+            AddMainColumn(ref tableP, ref cells, ref col, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab175")));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab176"));
 
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
             // The position column carries length units and the two shear columns carry force
             // units, so their values are shown in the units selected by UnitsKNm. The other
             // columns are plain text or unitless.
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
 
             foreach (Wall wall in _model.Elements.Walls)
             {
@@ -132,19 +132,19 @@ namespace ReportLibrary
                                     {
                                         // Each qualifying checker writes exactly nine cells, in
                                         // column order: element, section, analysis, wall, limit
-                                        // state, position, Vsd, Vrd, ratio. rowP advances on every
+                                        // state, position, Vsd, Vrd, ratio. col advances on every
                                         // call, so adding or dropping a cell in any branch shifts
                                         // every later cell into the wrong column.
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.Id);
+                                        SetRow(ref tableP, ref cells, ref col, frame.Id);
                                         // Foundation beams take their section from
                                         // FoundationFormat. Other frames use Format.
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.FoundationFormat.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.FoundationFormat.Name);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.Format.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.Format.Name);
                                         }
                                         // The direction with the smaller safety ratio governs the
                                         // analysis name shown. For example, SafetyRatio2 = 0.8 and
@@ -158,22 +158,22 @@ namespace ReportLibrary
                                             // is still written and keeps its nine cells.
                                             if (frame.EnvelopeCheckers[index].EnvelopAnalysis2 != null)
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
+                                                SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
                                             }
                                             else
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                                SetRow(ref tableP, ref cells, ref col, "--");
                                             }
                                         }
                                         else
                                         {
                                             if (frame.EnvelopeCheckers[index].EnvelopAnalysis3 != null)
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopAnalysis3.Name);
+                                                SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopAnalysis3.Name);
                                             }
                                             else
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                                SetRow(ref tableP, ref cells, ref col, "--");
                                             }
                                         }
                                         // A foundation beam is cast to WallElement to reach its
@@ -181,25 +181,25 @@ namespace ReportLibrary
                                         // AfferenceWalls, or "--" when that list is null or empty.
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, ((WallElement)frame).Wall.Id);
+                                            SetRow(ref tableP, ref cells, ref col, ((WallElement)frame).Wall.Id);
                                         }
                                         else if (frame.GeometryFrame.AfferenceWalls != null && frame.GeometryFrame.AfferenceWalls.Count > 0)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.GeometryFrame.AfferenceWalls[0].Id);
+                                            SetRow(ref tableP, ref cells, ref col, frame.GeometryFrame.AfferenceWalls[0].Id);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         // A missing limit state definition is shown as "--" rather
                                         // than dereferenced.
                                         if (frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition == null)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
                                         }
 
                                         // This is the same comparison as the one that chose the
@@ -209,17 +209,17 @@ namespace ReportLibrary
                                         // and 0.8.
                                         if (frame.EnvelopeCheckers[index].SafetyRatio2 < frame.EnvelopeCheckers[index].SafetyRatio3)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex3), 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vsd3, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vrd3, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].SafetyRatio3, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex3), 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vsd3, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vrd3, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].SafetyRatio3, 1, 1, 2, "");
                                         }
                                     }
                             }
@@ -231,50 +231,50 @@ namespace ReportLibrary
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (!frame.EnvelopeCheckers[index].check2)
                                     {
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.Id);
+                                        SetRow(ref tableP, ref cells, ref col, frame.Id);
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.FoundationFormat.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.FoundationFormat.Name);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.Format.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.Format.Name);
                                         }
                                         if (frame.EnvelopeCheckers[index].EnvelopAnalysis2 != null)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, ((WallElement)frame).Wall.Id);
+                                            SetRow(ref tableP, ref cells, ref col, ((WallElement)frame).Wall.Id);
                                         }
                                         else if (frame.GeometryFrame.AfferenceWalls != null && frame.GeometryFrame.AfferenceWalls.Count > 0)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.GeometryFrame.AfferenceWalls[0].Id);
+                                            SetRow(ref tableP, ref cells, ref col, frame.GeometryFrame.AfferenceWalls[0].Id);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         if (frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition == null)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
                                         }
 
                                         // Non-MRF rows always report direction 2, with no
                                         // comparison against SafetyRatio3.
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
 
                                     }
                             }
@@ -300,9 +300,9 @@ namespace ReportLibrary
 
             if (ReflectUti.IsNull(_model.Elements)) return null;
 
-            int rowP = 0;
-            string[] headerP = null;
-            string[] heightsP = null;
+            int col = 0;
+            string[] cells = null;
+            string[] units = null;
 
             // This counter only detects whether any checker qualifies, by comparing with its
             // starting value of 2.
@@ -342,26 +342,26 @@ namespace ReportLibrary
 
             // When nothing passes, null is returned and no table is built.
             if (qualifyingCount == 2) return null;
-            var tableP = InitArray(ref heightsP, ref headerP, 9);
+            var tableP = InitArray(ref units, ref cells, 9);
 
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab178"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab179"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab180"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab181"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab182"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab183"));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab184")));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab185")));
-            AddMainColumn(ref tableP, ref headerP, ref rowP, Language.GetFromDictionary("frmTab", "ReportTab186"));
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-            AddColumn(ref tableP, ref headerP, ref rowP, "", ref heightsP);
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab178"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab179"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab180"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab181"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab182"));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab183"));
+            AddMainColumn(ref tableP, ref cells, ref col, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab184")));
+            AddMainColumn(ref tableP, ref cells, ref col, "V" + Sub(Language.GetFromDictionary("frmTab", "ReportTab185")));
+            AddMainColumn(ref tableP, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab186"));
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+            AddColumn(ref tableP, ref cells, ref col, "", ref units);
 
             foreach (Wall wall in _model.Elements.Walls)
             {
@@ -382,15 +382,15 @@ namespace ReportLibrary
                                     {
                                         // There are nine cells per row in column order. Any branch
                                         // that skips a cell misaligns every following cell,
-                                        // because rowP is shared across rows.
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.Id);
+                                        // because col is shared across rows.
+                                        SetRow(ref tableP, ref cells, ref col, frame.Id);
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.FoundationFormat.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.FoundationFormat.Name);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.Format.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.Format.Name);
                                         }
                                         // The governing direction is the one with the smaller
                                         // safety ratio, with ties going to direction 3. The same
@@ -400,22 +400,22 @@ namespace ReportLibrary
                                         {
                                             if (frame.EnvelopeCheckers[index].EnvelopAnalysis2 != null)
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
+                                                SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
                                             }
                                             else
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                                SetRow(ref tableP, ref cells, ref col, "--");
                                             }
                                         }
                                         else
                                         {
                                             if (frame.EnvelopeCheckers[index].EnvelopAnalysis3 != null)
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopAnalysis3.Name);
+                                                SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopAnalysis3.Name);
                                             }
                                             else
                                             {
-                                                SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                                SetRow(ref tableP, ref cells, ref col, "--");
                                             }
                                         }
                                         // Foundation beams are cast to WallElement to report their
@@ -423,23 +423,23 @@ namespace ReportLibrary
                                         // or "--" when there is none.
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, ((WallElement)frame).Wall.Id);
+                                            SetRow(ref tableP, ref cells, ref col, ((WallElement)frame).Wall.Id);
                                         }
                                         else if (frame.GeometryFrame.AfferenceWalls != null && frame.GeometryFrame.AfferenceWalls.Count > 0)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.GeometryFrame.AfferenceWalls[0].Id);
+                                            SetRow(ref tableP, ref cells, ref col, frame.GeometryFrame.AfferenceWalls[0].Id);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         if (frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition == null)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
                                         }
 
                                         // This must match the comparison used for the analysis
@@ -447,17 +447,17 @@ namespace ReportLibrary
                                         // direction.
                                         if (frame.EnvelopeCheckers[index].SafetyRatio2 < frame.EnvelopeCheckers[index].SafetyRatio3)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex3), 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vsd3, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vrd3, 1, 1, 2, "");
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].SafetyRatio3, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex3), 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vsd3, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vrd3, 1, 1, 2, "");
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].SafetyRatio3, 1, 1, 2, "");
                                         }
                                     }
                             }
@@ -468,48 +468,48 @@ namespace ReportLibrary
                                 if (!frame.EnvelopeCheckers[index].EnvelopeNew)
                                     if (frame.EnvelopeCheckers[index].check2)
                                     {
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.Id);
+                                        SetRow(ref tableP, ref cells, ref col, frame.Id);
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.FoundationFormat.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.FoundationFormat.Name);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.Format.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.Format.Name);
                                         }
                                         if (frame.EnvelopeCheckers[index].EnvelopAnalysis2 != null)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopAnalysis2.Name);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         if (frame.FoundationBeam)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, ((WallElement)frame).Wall.Id);
+                                            SetRow(ref tableP, ref cells, ref col, ((WallElement)frame).Wall.Id);
                                         }
                                         else if (frame.GeometryFrame.AfferenceWalls != null && frame.GeometryFrame.AfferenceWalls.Count > 0)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.GeometryFrame.AfferenceWalls[0].Id);
+                                            SetRow(ref tableP, ref cells, ref col, frame.GeometryFrame.AfferenceWalls[0].Id);
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         if (frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition == null)
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, "--");
+                                            SetRow(ref tableP, ref cells, ref col, "--");
                                         }
                                         else
                                         {
-                                            SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
+                                            SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].EnvelopeLimitStateDefinition.Name);
                                         }
 
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
-                                        SetRow(ref tableP, ref headerP, ref rowP, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.SegPosition(frame.EnvelopeCheckers[index].EnvelopHingeIndex2), 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vsd2, 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].Vrd2, 1, 1, 2, "");
+                                        SetRow(ref tableP, ref cells, ref col, frame.EnvelopeCheckers[index].SafetyRatio2, 1, 1, 2, "");
                                     }
                             }
                                 
