@@ -527,7 +527,7 @@ namespace ReportLibrary
                     // When this flag is true, the oscillation captions omit their appended text.
                     // It requires masonry structure type 0 or 3, option 0 for the PGA setting, and
                     // at least one SAP pushover.
-                    var typePostfix = ((int)_model.BuildingStructure == 0/*Muratura*/ ||
+                    var typePostfix = (_model.BuildingStructure == Model.BuildingStructureType.Masonry ||
                                        (int)_model.BuildingStructure == 3/*Masonry*/) && ((RegulationEU)reg).OptionSamePGA == 0/*Tutti uguali*/ &&
                                       _model.OOPMechanisms.Any(op => op.AnalysisType == OOPAnalysisType.Pushover_SAP);
                     
@@ -573,7 +573,7 @@ namespace ReportLibrary
                         firstPath = false;
                         yield return AddImage(BaseMain.ReportTempFolder + "KinematicSAGOscill.bmp", 1, -1);
                         yield return AddImage(BaseMain.ReportTempFolder + "KinematicSAGMonotone.bmp", 1, -1);
-                        if ((int)_model.BuildingStructure == 0/*Muratura*/)
+                        if (_model.BuildingStructure == Model.BuildingStructureType.Masonry)
                         {
                             yield return AddImage(BaseMain.ReportTempFolder + "TranslationalSAPP.bmp", 1, -1);
                             yield return AddImage(BaseMain.ReportTempFolder + "TranslationalU.bmp", 1, -1);
