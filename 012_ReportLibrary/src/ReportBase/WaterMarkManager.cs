@@ -28,8 +28,8 @@ namespace ReportBase {
                 textFont.Color = new BaseColor(color);
                 textFont2.Color = new BaseColor(color);
 
-                Phrase text1 = new Phrase(text, textFont);
-                Phrase text2 = new Phrase(text, textFont2);
+                Phrase phrase = new Phrase(text, textFont);
+                Phrase smallPhrase = new Phrase(text, textFont2);
 
 
                 var x = (psize.Left + psize.Right) / 2;
@@ -60,9 +60,9 @@ namespace ReportBase {
                         overContent.SetGState(gState);
 
 
-                        ColumnText.ShowTextAligned(overContent, Element.ALIGN_CENTER, text1, x, y, (float)angleDegree);
-                        ColumnText.ShowTextAligned(overContent, Element.ALIGN_CENTER, text2, x1, y1, (float)angleDegree);
-                        ColumnText.ShowTextAligned(overContent, Element.ALIGN_CENTER, text2, x2, y2,(float) angleDegree);
+                        ColumnText.ShowTextAligned(overContent, Element.ALIGN_CENTER, phrase, x, y, (float)angleDegree);
+                        ColumnText.ShowTextAligned(overContent, Element.ALIGN_CENTER, smallPhrase, x1, y1, (float)angleDegree);
+                        ColumnText.ShowTextAligned(overContent, Element.ALIGN_CENTER, smallPhrase, x2, y2,(float) angleDegree);
 
                         
 
