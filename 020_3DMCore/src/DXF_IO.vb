@@ -185,7 +185,7 @@ Public Class DXF_IO
     Public Function DoScanForLayers() As Boolean
         Dim code As Integer
         Dim arg As String, action As String
-        Dim flag As Boolean = False
+        Dim prefaceSkipped As Boolean = False
         Dim cont As Boolean = True
 
         ' Clearing the list and counter makes each scan reflect only the file just read.
@@ -193,13 +193,13 @@ Public Class DXF_IO
         ctCouples = 0
 
         ' skip preface
-        While Not flag
+        While Not prefaceSkipped
             ' Pairs before the first code 0 are skipped. That pair's value names the first
             ' entity, or is EOF or ENDSEC when there is none.
             ReadCouple(code, arg)
 
             If code = 0 Then
-                flag = True
+                prefaceSkipped = True
             End If
         End While
 
@@ -343,15 +343,15 @@ Public Class DXF_IO
 
         Dim code As Integer
         Dim arg As String, action As String
-        Dim flag As Boolean = False
+        Dim prefaceSkipped As Boolean = False
         Dim cont As Boolean = True
 
         ' skip preface
-        While Not flag
+        While Not prefaceSkipped
             ReadCouple(code, arg)
             Application.DoEvents()
             If code = 0 Then
-                flag = True
+                prefaceSkipped = True
             End If
         End While
 
@@ -459,15 +459,15 @@ Public Class DXF_IO
 
         Dim code As Integer
         Dim arg As String, action As String
-        Dim flag As Boolean = False
+        Dim prefaceSkipped As Boolean = False
         Dim cont As Boolean = True
 
         ' skip preface
-        While Not flag
+        While Not prefaceSkipped
             ReadCouple(code, arg)
             Application.DoEvents()
             If code = 0 Then
-                flag = True
+                prefaceSkipped = True
             End If
         End While
 
@@ -562,15 +562,15 @@ Public Class DXF_IO
 
         Dim code As Integer
         Dim arg As String, action As String
-        Dim flag As Boolean = False
+        Dim prefaceSkipped As Boolean = False
         Dim cont As Boolean = True
 
         ' skip preface
-        While Not flag
+        While Not prefaceSkipped
             ReadCouple(code, arg)
             Application.DoEvents()
             If code = 0 Then
-                flag = True
+                prefaceSkipped = True
             End If
         End While
 

@@ -49,7 +49,7 @@ Partial Public Class Frame
         Dim zpolzero(3) As Single
         Dim xpolzero(3) As Single
 
-        Dim flag As Boolean
+        Dim isFirstPoint As Boolean
 
         Dim NVertex As New Vector3F
 
@@ -437,9 +437,9 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                 nPlanePoints = Section.Regions(r).Points.Count
             End If
 
-            ' flag restarts for every region, so the first point of each region reseeds all
+            ' isFirstPoint restarts for every region, so the first point of each region reseeds all
             ' four extremes.
-            flag = True
+            isFirstPoint = True
             If ShowComputationalModel Then
 
                 ' The computational cap always has the four box corners around pii(0), with no
@@ -517,7 +517,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                         ' because the side faces are already done. The compared values include
                         ' deltaz and deltazero. Strict comparisons keep the first point on
                         ' ties.
-                        If flag Then
+                        If isFirstPoint Then
                             zf = ymax
                             SectionPointYmax(0).Assign(NormalTemp)
                             zmin = ymax
@@ -526,7 +526,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                             SectionPointZmax(0).Assign(NormalTemp)
                             ymin = zmax
                             SectionPointZmin(0).Assign(NormalTemp)
-                            flag = False
+                            isFirstPoint = False
                         Else
                             If ymax > zf Then
                                 zf = ymax
@@ -597,7 +597,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                         End If
 
 
-                        If flag Then
+                        If isFirstPoint Then
                             zf = ymax
                             SectionPointYmax(0).Assign(NormalTemp)
                             zmin = ymax
@@ -606,7 +606,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                             SectionPointZmax(0).Assign(NormalTemp)
                             ymin = zmax
                             SectionPointZmin(0).Assign(NormalTemp)
-                            flag = False
+                            isFirstPoint = False
                         Else
                             If ymax > zf Then
                                 zf = ymax
@@ -667,7 +667,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                 nPlanePoints = Section.Regions(r).Points.Count
             End If
 
-            flag = True
+            isFirstPoint = True
 
             If ShowComputationalModel Then
 
@@ -737,7 +737,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                         zpolzero(nPlanePoints - v - 1) = NormalTemp1.y
                         xpolzero(nPlanePoints - v - 1) = NormalTemp1.z
                         ' Same extreme tracking as on the start cap, stored at index 1.
-                        If flag Then
+                        If isFirstPoint Then
                             zf = ymax
                             SectionPointYmax(1).Assign(NormalTemp1)
                             zmin = ymax
@@ -746,7 +746,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                             SectionPointZmax(1).Assign(NormalTemp1)
                             ymin = zmax
                             SectionPointZmin(1).Assign(NormalTemp1)
-                            flag = False
+                            isFirstPoint = False
                         Else
                             If ymax > zf Then
                                 zf = ymax
@@ -808,7 +808,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                             xpolzero(nPlanePoints - v - 1) = NormalTemp1.z
                         End If
 
-                        If flag Then
+                        If isFirstPoint Then
                             zf = ymax
                             SectionPointYmax(1).Assign(NormalTemp1)
                             zmin = ymax
@@ -817,7 +817,7 @@ Problem:        'occorre distinguere tra pressostruttura e tensostruttura'
                             SectionPointZmax(1).Assign(NormalTemp1)
                             ymin = zmax
                             SectionPointZmin(1).Assign(NormalTemp1)
-                            flag = False
+                            isFirstPoint = False
                         Else
                             If ymax > zf Then
                                 zf = ymax

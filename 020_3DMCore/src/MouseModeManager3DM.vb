@@ -99,7 +99,7 @@ Public Class MouseModeManager3DM
 
         ' Reset on every call, so a flag from an earlier click cannot open a menu.
         SameSelection = False
-        Dim flag As Boolean = False
+        Dim menuWithoutElement As Boolean = False
         If Button = Windows.Forms.MouseButtons.Left Or Button = Windows.Forms.MouseButtons.Right Then 'selected Nodes
 
             '_______________________________ elements ____________________________________________________
@@ -125,7 +125,7 @@ Public Class MouseModeManager3DM
                         Else
                             model.Selector.SelectElement(ed, model.Selector.SelectionMode)
                         End If
-                        flag = False
+                        menuWithoutElement = False
                     Case Is = dxi.MouseModeManager.MouseElementSelectType.InFormEditNodes
                     Case Else
                 End Select
@@ -162,7 +162,7 @@ Public Class MouseModeManager3DM
         ' with exactly one element selected.
         If Button = Windows.Forms.MouseButtons.Right And (SameSelection OrElse MouseMode = dxi.MouseModeManager.MouseModeType.ElementSelection) Then
             If model.Selector.MultipleSelection.Count = 1 Then
-                If flag Then
+                If menuWithoutElement Then
                     model.UI.MainUISettings.UIOrders.AddOrder(UIOrders.UIOrdersEnum.ShowContextMenu, Nothing, x, y)
                 Else
                     If MouseMode = dxi.MouseModeManager.MouseModeType.Modeller Then Exit Sub 'aggiunto per ritardare il chiamare immediato del context menu delle dimensioni

@@ -1366,7 +1366,7 @@ Public Class TDBObjectRegion
     ''' edge, and Position is still set.
     ''' </summary>
     Public Function HasEdgeAtLevel(ByVal level As Single, ByRef Position As PositionType) As TDBEdge
-        Dim flag1 As Boolean
+        Dim edgeOnLevel As Boolean
         Dim tol As Single = 0.01
         Dim ee As TDBEdge = Nothing
 
@@ -1377,9 +1377,9 @@ Public Class TDBObjectRegion
         'tutta sotto oppure a cavallo
         For Each e As TDBEdge In Edges
 
-            flag1 = Math.Abs(e.p0.y - level) < tol And Math.Abs(e.p1.y - level) < tol
+            edgeOnLevel = Math.Abs(e.p0.y - level) < tol And Math.Abs(e.p1.y - level) < tol
 
-            If flag1 Then
+            If edgeOnLevel Then
                 ee = e
                 ' Returns as soon as both a level edge and a Mixed position are known. Otherwise
                 ' the last level edge found is returned after the loop.

@@ -6,7 +6,7 @@ Partial Public Module _3DOutFile
     Private Sub GetSLQuaF(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         Dim NFile As String, ForceField() As Single, i As Integer, f As Integer, Nfields As Integer
-        Dim Str1 As System.IO.FileStream, Quad As Quad, r As QuadResponse
+        Dim resultStream As System.IO.FileStream, Quad As Quad, r As QuadResponse
         Dim s As Single
 
         ' Each quad stores 7 Singles per step, in the same order as Wall.Elements.Quads.
@@ -35,12 +35,12 @@ Partial Public Module _3DOutFile
                 Next
             Next
 
-            Str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+            resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
             ' OnlyStep 0 reads the first step from the start of the file. A positive value skips
             ' whole steps: 10 quads at step 3 skip 3 * 10 * 7 * 4 = 840 bytes. Only one step is
             ' read per call.
             If OnlyStep > 0 Then
-                xSeek(Str1, OnlyStep * Wall.Elements.Quads.Count * Nfields * Len(s))
+                xSeek(resultStream, OnlyStep * Wall.Elements.Quads.Count * Nfields * Len(s))
             End If
 
             'Read the dynamic file
@@ -48,14 +48,14 @@ Partial Public Module _3DOutFile
                 Quad = Wall.Elements.Quads(i)
                 r = An.model.Response.WallResponses(Wall.ModelIndex).QuadResponses(i)
                 For f = 0 To Nfields - 1
-                    ForceField(f) = BinRead.GetSingle(Str1)
+                    ForceField(f) = BinRead.GetSingle(resultStream)
                 Next
                 r.AddForceParameters(Quad, ForceField)
             Next i
 
-            Str1.Close()
+            resultStream.Close()
         Catch e As Exception
-            If Str1 IsNot Nothing Then Str1.Close()
+            If resultStream IsNot Nothing Then resultStream.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -63,7 +63,7 @@ Partial Public Module _3DOutFile
     End Sub
     Private Sub GetSLQuaS(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
         Dim NFile As String, DisplField(10) As Single, i As Integer, f As Integer, Nfields As Integer
-        Dim str1 As System.IO.FileStream
+        Dim resultStream As System.IO.FileStream
         Dim Quad As Quad, Spring As Spring, sr As SpringResponse, r As QuadResponse
         Dim d As Single, s As Single, j As Integer
 
@@ -83,7 +83,7 @@ Partial Public Module _3DOutFile
             sr.Rewind(0)
         Next
         If SegmentStart >= 0 Then
-            str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+            resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
             If OnlyStep > 0 Then
                 Nfields = 0
                 For i = 0 To Wall.Elements.Quads.Count - 1
@@ -94,7 +94,7 @@ Partial Public Module _3DOutFile
                     ' bytes.
                     Nfields = Nfields + 2 + Spring.GetNParam
                 Next i
-                xSeek(str1, OnlyStep * Nfields * Len(s))
+                xSeek(resultStream, OnlyStep * Nfields * Len(s))
             End If
 
             For i = 0 To Wall.Elements.Quads.Count - 1
@@ -103,27 +103,27 @@ Partial Public Module _3DOutFile
                 Spring = Quad.GetSpring(Model.SpringType.Diagonal, 0)
                 sr = r.GetSpringResponse(Model.SpringType.Diagonal, 0)
 
-                d = BinRead.GetSingle(str1)
-                s = BinRead.GetSingle(str1)
+                d = BinRead.GetSingle(resultStream)
+                s = BinRead.GetSingle(resultStream)
                 ' The extra parameters are read only to keep the stream aligned with the next quad
                 ' and are not passed on. DisplField holds 11 values, so GetNParam must not exceed
                 ' 11.
                 For j = 0 To Spring.GetNParam - 1
-                    DisplField(j) = BinRead.GetSingle(str1)
+                    DisplField(j) = BinRead.GetSingle(resultStream)
                 Next
 
                 sr.AddDisplacementParameters(Spring, d)
                 sr.AddForceParameters(Spring, s)
             Next i
 
-            str1.Close()
+            resultStream.Close()
         End If
 
     End Sub
     Private Sub GetSLQuaSt(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
         Dim NFile As String
         Dim i As Integer, f As Integer, Nfields As Integer, Status As Integer
-        Dim str1 As System.IO.FileStream
+        Dim resultStream As System.IO.FileStream
         Dim Quad As Quad, Spring As Spring, sr As SpringResponse, r As QuadResponse
 
         If SegmentStart < 0 Then
@@ -141,11 +141,11 @@ Partial Public Module _3DOutFile
             sr.RewindStateParameters(0)
         Next
         ' This reader has no Try, so an open or read failure reaches the caller.
-        str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+        resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
         If OnlyStep > 0 Then
             ' The state file holds one 4-byte Integer per quad per step, which is why Len(Nfields)
             ' gives the record width. 10 quads at step 2 skip 2 * 10 * 4 = 80 bytes.
-            xSeek(str1, OnlyStep * Wall.Elements.Quads.Count * Len(Nfields))
+            xSeek(resultStream, OnlyStep * Wall.Elements.Quads.Count * Len(Nfields))
         End If
 
         For i = 0 To Wall.Elements.Quads.Count - 1
@@ -154,16 +154,16 @@ Partial Public Module _3DOutFile
             Spring = Quad.GetSpring(Model.SpringType.Diagonal, 0)
             sr = r.GetSpringResponse(Model.SpringType.Diagonal, 0)
 
-            Status = BinRead.GetInteger(str1)
+            Status = BinRead.GetInteger(resultStream)
 
             sr.AddStateParameters(Spring, Status)
         Next i
-        str1.Close()
+        resultStream.Close()
 
     End Sub
     Private Sub GetSLVerD(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
         Dim NFile As String, DisplField() As Single, i As Integer, f As Integer, Nfields As Integer
-        Dim str1 As System.IO.FileStream
+        Dim resultStream As System.IO.FileStream
         Dim Ver As Vertex, v As VertexResponse
         Dim s As Single
 
@@ -187,9 +187,9 @@ Partial Public Module _3DOutFile
             v.RewindDisplacementParameters(0)
         Next i
 
-        str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+        resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
         If OnlyStep > 0 Then
-            xSeek(str1, OnlyStep * Wall.Elements.Vertexes.Count * Nfields * Len(s))
+            xSeek(resultStream, OnlyStep * Wall.Elements.Vertexes.Count * Nfields * Len(s))
 
         End If
 
@@ -199,16 +199,16 @@ Partial Public Module _3DOutFile
             v = An.model.Response.WallResponses(Wall.ModelIndex).VertexResponses(i)
 
             For f = 0 To Nfields - 1
-                DisplField(f) = BinRead.GetSingle(str1)
+                DisplField(f) = BinRead.GetSingle(resultStream)
             Next
             v.AddDisplacementParameters(Ver, DisplField)
         Next i
 
-        str1.Close()
+        resultStream.Close()
     End Sub
     Private Sub GetSLVerF(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
         Dim NFile As String, ForceField() As Single, i As Integer, f As Integer, Nfields As Integer
-        Dim str1 As System.IO.FileStream
+        Dim resultStream As System.IO.FileStream
         Dim Ver As Vertex, v As VertexResponse
         Dim s As Single
 
@@ -237,9 +237,9 @@ Partial Public Module _3DOutFile
                 Next
             Next
 
-            str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+            resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
             If OnlyStep > 0 Then
-                xSeek(str1, OnlyStep * Wall.Elements.Vertexes.Count * Nfields * Len(s))
+                xSeek(resultStream, OnlyStep * Wall.Elements.Vertexes.Count * Nfields * Len(s))
 
             End If
 
@@ -249,14 +249,14 @@ Partial Public Module _3DOutFile
                 v = An.model.Response.WallResponses(Wall.ModelIndex).VertexResponses(i)
 
                 For f = 0 To Nfields - 1
-                    ForceField(f) = BinRead.GetSingle(str1)
+                    ForceField(f) = BinRead.GetSingle(resultStream)
                 Next
                 v.AddForceParameters(Ver, ForceField)
             Next i
 
-            str1.Close()
+            resultStream.Close()
         Catch e As Exception
-            If str1 IsNot Nothing Then str1.Close()
+            If resultStream IsNot Nothing Then resultStream.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -265,7 +265,7 @@ Partial Public Module _3DOutFile
     Private Sub GetSLNliD(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         Dim NFile As String, StepField As Single, DisplField() As Single, i As Integer, f As Integer, NParam As Integer
-        Dim Str1 As System.IO.FileStream, Link As NLink, Status As Integer, r As NLinkResponse
+        Dim resultStream As System.IO.FileStream, Link As NLink, Status As Integer, r As NLinkResponse
 
         ' Nonlinear link results are not read in simple mode.
         If Wall.model.Response.IsSimpleMode(False) Then Exit Sub
@@ -290,7 +290,7 @@ Partial Public Module _3DOutFile
 
             If SegmentStart < 0 Then Exit Sub
 
-            Str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+            resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
             If OnlyStep > 0 Then
                 NParam = 0
                 For i = 0 To Wall.Elements.NLinks.Count - 1
@@ -299,7 +299,7 @@ Partial Public Module _3DOutFile
                     NParam = NParam + Wall.Elements.NLinks(i).NParam
                 Next i
 
-                xSeek(Str1, OnlyStep * NParam * Len(StepField))
+                xSeek(resultStream, OnlyStep * NParam * Len(StepField))
             End If
 
             'Read the dynamic file
@@ -310,15 +310,15 @@ Partial Public Module _3DOutFile
                 ' Only the first NParam slots are filled, and the array is shared across links.
                 ' Later slots keep values from an earlier link.
                 For f = 0 To Link.NParam - 1
-                    DisplField(f) = BinRead.GetSingle(Str1)
+                    DisplField(f) = BinRead.GetSingle(resultStream)
                 Next
 
                 r.AddDisplacementParameters(Link, DisplField, Nothing)
             Next i
 
-            Str1.Close()
+            resultStream.Close()
         Catch e As Exception
-            If Str1 IsNot Nothing Then Str1.Close()
+            If resultStream IsNot Nothing Then resultStream.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -327,7 +327,7 @@ Partial Public Module _3DOutFile
     Private Sub GetSLNliF(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         Dim NFile As String, StepField As Single, ForceField() As Single, i As Integer, f As Integer, NParam As Integer
-        Dim Str1 As System.IO.FileStream, Link As NLink, r As NLinkResponse
+        Dim resultStream As System.IO.FileStream, Link As NLink, r As NLinkResponse
 
         If Wall.model.Response.IsSimpleMode(False) Then Exit Sub
 
@@ -351,7 +351,7 @@ Partial Public Module _3DOutFile
                 r.RewindForceParameters(0)
             Next i
 
-            Str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+            resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
             If OnlyStep > 0 Then
                 NParam = 0
                 For i = 0 To Wall.Elements.NLinks.Count - 1
@@ -359,7 +359,7 @@ Partial Public Module _3DOutFile
                     ' displacement file.
                     NParam = NParam + Wall.Elements.NLinks(i).NParam
                 Next i
-                xSeek(Str1, OnlyStep * NParam * Len(StepField))
+                xSeek(resultStream, OnlyStep * NParam * Len(StepField))
             End If
 
             'Read the dynamic file
@@ -368,14 +368,14 @@ Partial Public Module _3DOutFile
                 r = An.model.Response.WallResponses(Wall.ModelIndex).NLinkResponses(i)
 
                 For f = 0 To Link.NParam - 1
-                    ForceField(f) = BinRead.GetSingle(Str1)
+                    ForceField(f) = BinRead.GetSingle(resultStream)
                 Next
                 r.AddForceParameters(Link, ForceField)
             Next i
 
-            Str1.Close()
+            resultStream.Close()
         Catch e As Exception
-            If Str1 IsNot Nothing Then Str1.Close()
+            If resultStream IsNot Nothing Then resultStream.Close()
             Logger.Log(e, "", DebugLevel.Error, False)
             ShowMessage.CustomBoxMsgs("3DOutFile_readfileerr", MsgBoxStyle.Exclamation, "3DMacro", NFile)
         End Try
@@ -526,7 +526,7 @@ Partial Public Module _3DOutFile
     Private Sub GetSLBodD(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         Dim NFile As String, NParam As Integer, DisplField() As Single, i As Integer, j As Integer
-        Dim Str1 As System.IO.FileStream
+        Dim resultStream As System.IO.FileStream
         Dim Body As Body, r As BodyResponse
         Dim cr As CompoundBodyResponse
         Dim z As Integer, g As Integer
@@ -554,7 +554,7 @@ Partial Public Module _3DOutFile
                 If SegmentStart < 0 Then
                     Exit Sub
                 End If
-                Str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+                resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
                 If OnlyStep > 0 Then
                     j = 0
                     For i = 0 To Wall.Elements.Bodies.Count - 1
@@ -562,19 +562,19 @@ Partial Public Module _3DOutFile
                         ' step 5 skip 5 * 24 * 4 = 480 bytes.
                         j = j + NParam
                     Next i
-                    xSeek(Str1, OnlyStep * j * Len(s))
+                    xSeek(resultStream, OnlyStep * j * Len(s))
                 End If
                 For i = 0 To Wall.Elements.Bodies.Count - 1
                     Body = Wall.Elements.Bodies(i)
                     r = An.model.Response.WallResponses(Wall.ModelIndex).BodyResponses(i)
                     For j = 0 To NParam - 1
-                        DisplField(j) = BinRead.GetSingle(Str1)
+                        DisplField(j) = BinRead.GetSingle(resultStream)
                     Next
 
                     r.AddDisplacementParameters(Body, DisplField)
                 Next i
 
-                Str1.Close()
+                resultStream.Close()
 
             End If
         Else
@@ -593,7 +593,7 @@ Partial Public Module _3DOutFile
                 If SegmentStart < 0 Then
                     Exit Sub
                 End If
-                Str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+                resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
                 If OnlyStep > 0 Then
                     z = 0
                     For i = 0 To Wall.Elements.CBodies.Count - 1
@@ -605,7 +605,7 @@ Partial Public Module _3DOutFile
                             End If
                         End If
                     Next i
-                    xSeek(Str1, OnlyStep * z * Len(s))
+                    xSeek(resultStream, OnlyStep * z * Len(s))
                 End If
                 For i = 0 To Wall.Elements.CBodies.Count - 1
                     If Wall.Elements.CBodies.CompoundBodyCollection(i).IsStructuralBody Then
@@ -616,14 +616,14 @@ Partial Public Module _3DOutFile
                             cr = An.model.Response.WallResponses(Wall.ModelIndex).CBodyResponses(i)
 
                             For j = 0 To NParam - 1
-                                DisplField(j) = BinRead.GetSingle(Str1)
+                                DisplField(j) = BinRead.GetSingle(resultStream)
                             Next
 
                             cr.AddDisplacementParameters(DisplField)
                         End If
                     End If
                 Next i
-                Str1.Close()
+                resultStream.Close()
             End If
         End If
 
@@ -632,7 +632,7 @@ Partial Public Module _3DOutFile
     Private Sub GetSLBodF(ByVal An As Analysis, ByVal Wall As Surface, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean)
 
         Dim NFile As String, NParam As Integer, ForceField() As Single, i As Integer, j As Integer
-        Dim Str1 As System.IO.FileStream
+        Dim resultStream As System.IO.FileStream
         Dim r As CompoundBodyResponse
         Dim s As Single, g As Integer
 
@@ -661,7 +661,7 @@ Partial Public Module _3DOutFile
                     If SegmentStart < 0 Then
                         Exit Sub
                     End If
-                    Str1 = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
+                    resultStream = New System.IO.FileStream(NFile, IO.FileMode.Open, IO.FileAccess.Read)
                     If OnlyStep > 0 Then
                         g = 0
                         For i = 0 To Wall.Elements.CBodies.Count - 1
@@ -673,7 +673,7 @@ Partial Public Module _3DOutFile
                                 End If
                             End If
                         Next i
-                        xSeek(Str1, OnlyStep * g * Len(s))
+                        xSeek(resultStream, OnlyStep * g * Len(s))
                     End If
                     For i = 0 To Wall.Elements.CBodies.Count - 1
                         If Wall.Elements.CBodies.CompoundBodyCollection(i).IsStructuralBody Then
@@ -685,13 +685,13 @@ Partial Public Module _3DOutFile
                                 r = An.model.Response.WallResponses(Wall.ModelIndex).CBodyResponses(i)
 
                                 For j = 0 To NParam - 1
-                                    ForceField(j) = BinRead.GetSingle(Str1)
+                                    ForceField(j) = BinRead.GetSingle(resultStream)
                                 Next
                                 r.AddForceParameters(ForceField)
                             End If
                         End If
                     Next i
-                    Str1.Close()
+                    resultStream.Close()
                 End If
 
             End If

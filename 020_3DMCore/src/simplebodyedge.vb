@@ -143,13 +143,13 @@ Public Class SimpleBodyEdge
             End If
         Next
         Dim d As Single = UtilModel.DistanceBetween(ni, Me.Node0)
-        Dim flag As Integer = edgeMeshnodes.Count
+        Dim insertIndex As Integer = edgeMeshnodes.Count
         Dim j As Integer
         ' The new node goes before the first node that is strictly farther from Node0, so ties go
         ' after the existing nodes. With distances 0.5 and 2.0, a node at 1.2 lands at index 1.
         For j = 0 To edgeMeshnodes.Count - 1
             If UtilModel.DistanceBetween(edgeMeshnodes.NodeCollection(j), Me.Node0) > d Then
-                flag = j
+                insertIndex = j
                 Exit For
             End If
         Next
@@ -158,11 +158,11 @@ Public Class SimpleBodyEdge
             tempMeshNodes.AddIfNotPresent(edgeMeshnodes.NodeCollection(j), 1, False)
         Next
         edgeMeshnodes = New NodeCollection
-        For j = 0 To flag - 1
+        For j = 0 To insertIndex - 1
             edgeMeshnodes.AddIfNotPresent(tempMeshNodes.NodeCollection(j), 1, False)
         Next
         edgeMeshnodes.AddIfNotPresent(ni, 1, False)
-        For j = flag To tempMeshNodes.Count - 1
+        For j = insertIndex To tempMeshNodes.Count - 1
             edgeMeshnodes.AddIfNotPresent(tempMeshNodes.NodeCollection(j), 1, False)
         Next
 
@@ -644,28 +644,28 @@ Public Class SimpleBodyEdge
             ' within 0.1 of one, and lies on this edge within tolerance 1.
             If i0 >= 0 Then
                 If Not Me.SimpleBody.Node.Contains(ec0.Element.Node(i0)) Then
-                    Dim flag3 As Boolean = False
+                    Dim nearSlabNode As Boolean = False
                     For Each n As Node In Me.SimpleBody.Node
                         If n.Coincide(ec0.Element.Node(i0), 0.1) Then
-                            flag3 = True
+                            nearSlabNode = True
                             Exit For
                         End If
                     Next
-                    If flag3 = False Then
+                    If nearSlabNode = False Then
                         If UtilModel.IsAlignedWithEx(ec0.Element.Node(i0), Me.Node0, Me.Node1, 1) = 1 Then
                             Me.MeshNodes.AddIfNotPresent(ec0.Element.Node(i0), 1, False)
                         End If
                     End If
                 End If
                 If Not Me.SimpleBody.Node.Contains(ec0.Element.Node(ec0.Element.nxt(i0))) Then
-                    Dim flag3 As Boolean = False
+                    Dim nearSlabNode As Boolean = False
                     For Each n As Node In Me.SimpleBody.Node
                         If n.Coincide(ec0.Element.Node(ec0.Element.nxt(i0)), 0.1) Then
-                            flag3 = True
+                            nearSlabNode = True
                             Exit For
                         End If
                     Next
-                    If flag3 = False Then
+                    If nearSlabNode = False Then
                         If UtilModel.IsAlignedWithEx(ec0.Element.Node(ec0.Element.nxt(i0)), Me.Node0, Me.Node1, 1) = 1 Then
                             Me.MeshNodes.AddIfNotPresent(ec0.Element.Node(ec0.Element.nxt(i0)), 1, False)
                         End If
