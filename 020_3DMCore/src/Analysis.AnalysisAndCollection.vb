@@ -587,7 +587,7 @@ Public Class AnalysisCollection
             AnalysisCollection = CType(List.Item(index), Analysis)
         End Get
         Set(ByVal Value As Analysis)
-            List.Item(index) = CType(Value, Analysis)
+            List.Item(index) = Value
         End Set
     End Property
 

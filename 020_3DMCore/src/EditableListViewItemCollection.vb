@@ -4,7 +4,7 @@ Public Class EditableListViewItemCollection
     Inherits ElementCollectionBase
 
     Public Sub Add(ByVal item As PropBoxItem)
-        List.Add(DirectCast(item, PropBoxItem))
+        List.Add(item)
     End Sub
 
     ''' <summary>

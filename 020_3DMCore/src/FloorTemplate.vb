@@ -100,10 +100,10 @@ Public Class FloorTemplate
         If Model.Elements.DefaultFloorTemplate Is Me Then
             FileUtilities.BinaryWrite(nfile, CByte(5), True)
         End If
-        FileUtilities.BinaryWrite(nfile, CByte(BFILE_SECTION), Section.Index)
-        FileUtilities.BinaryWrite(nfile, CByte(BFILE_STRUCTURALBEHAVIOUR), CInt(StructuralBehaviour))
-        FileUtilities.BinaryWrite(nfile, CByte(BFILE_OWNWAUTO), OwnWeightAuto)
-        FileUtilities.BinaryWrite(nfile, CByte(BFILE_OWNW), OwnWeight)
+        FileUtilities.BinaryWrite(nfile, BFILE_SECTION, Section.Index)
+        FileUtilities.BinaryWrite(nfile, BFILE_STRUCTURALBEHAVIOUR, CInt(StructuralBehaviour))
+        FileUtilities.BinaryWrite(nfile, BFILE_OWNWAUTO, OwnWeightAuto)
+        FileUtilities.BinaryWrite(nfile, BFILE_OWNW, OwnWeight)
         FileUtilities.BDataFileBracketClose(nfile)
     End Sub
 

@@ -77,17 +77,17 @@ Partial Public Class Frame
 
             For Each P As Panel In Wl.Elements.Panels
 
-                For i As Integer = 0 To CType(P, Panel).nNodes - 1
+                For i As Integer = 0 To P.nNodes - 1
 
                     ' Panels and bodies are matched by node identity, not distance. A candidate
                     ' must also be listed in that node's CorrespondingComputationalNodes.
-                    If CType(P, Panel).Node(i) Is n Then
+                    If P.Node(i) Is n Then
 
-                        If CType(P, Panel).ComputationalNode IsNot Nothing Then
+                        If P.ComputationalNode IsNot Nothing Then
 
-                            For Each CN As Node In CType(P, Panel).ComputationalNode
+                            For Each CN As Node In P.ComputationalNode
 
-                                If CType(P, Panel).Node(i).CorrespondingComputationalNodes.Contains(CN) Then
+                                If P.Node(i).CorrespondingComputationalNodes.Contains(CN) Then
 
                                     If Me.Column Then
 
@@ -225,14 +225,14 @@ Partial Public Class Frame
 
                 For Each P As Panel In Wl.Elements.Panels
 
-                    For i As Integer = 0 To CType(P, Panel).nNodes - 1
-                        If CType(P, Panel).Node(i) Is n Then
+                    For i As Integer = 0 To P.nNodes - 1
+                        If P.Node(i) Is n Then
 
-                            If CType(P, Panel).ComputationalNode IsNot Nothing Then
+                            If P.ComputationalNode IsNot Nothing Then
 
-                                For Each CN In CType(P, Panel).ComputationalNode
+                                For Each CN In P.ComputationalNode
 
-                                    If CType(P, Panel).Node(i).CorrespondingComputationalNodes.Contains(CN) Then
+                                    If P.Node(i).CorrespondingComputationalNodes.Contains(CN) Then
 
                                         If Me.Column Then
 

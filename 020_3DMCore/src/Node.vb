@@ -879,8 +879,8 @@ Public Class Node
             If TypeOf el Is WallElement Then
                 Dim n() As Node = CType(el, WallElement).Node
                 For Each nn As Node In n
-                    If CType(nn, Node).CorrespondingComputationalNodes(0) Is Me Then
-                        Return CType(nn, Node)
+                    If nn.CorrespondingComputationalNodes(0) Is Me Then
+                        Return nn
                     End If
                 Next
             Else

@@ -2366,7 +2366,7 @@ Public Class Panel
                                         group_end = i
                                     Else
                                         'process spring group
-                                        process_spring_group(ie, layer, group_start, group_end, group_state_current, normVD, ninvertiCulling, Depth, CType(TranslationOfTheSecondFrameOnThePanel, Single), CType(TranslationOfOtherFramesOnThePanel2, Single), CType(0, Single), derivTransv0, derivTransv1)
+                                        process_spring_group(ie, layer, group_start, group_end, group_state_current, normVD, ninvertiCulling, Depth, TranslationOfTheSecondFrameOnThePanel, TranslationOfOtherFramesOnThePanel2, CType(0, Single), derivTransv0, derivTransv1)
                                         'restart
                                         group_state_current = group_state
                                         group_start = i
@@ -2380,7 +2380,7 @@ Public Class Panel
                                 ' TranslationOfOtherFramesOnThePanel2 as shiftRight, 0 as
                                 ' shiftDown, and the two scaled corner displacements as
                                 ' p0_panel and p1_panel.
-                                process_spring_group(ie, layer, group_start, group_end, group_state_current, normVD, ninvertiCulling, Depth, CType(TranslationOfTheSecondFrameOnThePanel, Single), CType(TranslationOfOtherFramesOnThePanel2, Single), CType(0, Single), derivTransv0, derivTransv1)
+                                process_spring_group(ie, layer, group_start, group_end, group_state_current, normVD, ninvertiCulling, Depth, TranslationOfTheSecondFrameOnThePanel, TranslationOfOtherFramesOnThePanel2, CType(0, Single), derivTransv0, derivTransv1)
 
 
                             End If

@@ -54,7 +54,7 @@ Public Class QuadResponse
         MyBase.New()
         Dim jnt As Joint
         nStep = n
-        Owner = DirectCast(e, Quad)
+        Owner = e
         JointResponses = New JointResponseCollection
         For Each jnt In e.Joints
             JointResponses.Add(New JointResponse(n, jnt))

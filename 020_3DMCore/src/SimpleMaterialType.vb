@@ -61,7 +61,7 @@ Public Class SimpleMaterialTypeCollection
             MaterialTypeCollection = CType(List.Item(index), SimpleMaterialType)
         End Get
         Set(ByVal Value As SimpleMaterialType)
-            List.Item(index) = CType(Value, SimpleMaterialType)
+            List.Item(index) = Value
         End Set
     End Property
 

@@ -208,19 +208,19 @@ Public Class TDBGuideLine
         If Horizontal Then
           dx = p(1).X - p(0).X
           Adopt(Parent.GuideLineTempGradient2Pen, Parent.GuideLineTempPenGradient2RW, False, -1)
-          gr.DrawLine(Pen, CSng(OtherCoordinate - 0.375 * dx), CSng(Position), CSng(OtherCoordinate + 3 * dx / 8), CSng(Position))
+          gr.DrawLine(Pen, CSng(OtherCoordinate - 0.375 * dx), Position, CSng(OtherCoordinate + 3 * dx / 8), Position)
           Adopt(Parent.GuideLineTempGradient1Pen, Parent.GuideLineTempPenGradient1RW, False, -1)
-          gr.DrawLine(Pen, CSng(OtherCoordinate - 0.25 * dx), CSng(Position), CSng(OtherCoordinate + 2 * dx / 8), CSng(Position))
+          gr.DrawLine(Pen, CSng(OtherCoordinate - 0.25 * dx), Position, CSng(OtherCoordinate + 2 * dx / 8), Position)
           Adopt(Parent.GuideLineTempPen, Parent.GuideLineTempPenRW, False, -1)
-          gr.DrawLine(Pen, CSng(OtherCoordinate - 0.125 * dx), CSng(Position), CSng(OtherCoordinate + 1 * dx / 8), CSng(Position))
+          gr.DrawLine(Pen, CSng(OtherCoordinate - 0.125 * dx), Position, CSng(OtherCoordinate + 1 * dx / 8), Position)
         Else
           dy = p(1).Y - p(0).Y
           Adopt(Parent.GuideLineTempGradient2Pen, Parent.GuideLineTempPenGradient2RW, False, -1)
-          gr.DrawLine(Pen, CSng(Position), CSng(OtherCoordinate - 0.375 * dy), CSng(Position), CSng(OtherCoordinate + 3 * dy / 8))
+          gr.DrawLine(Pen, Position, CSng(OtherCoordinate - 0.375 * dy), Position, CSng(OtherCoordinate + 3 * dy / 8))
           Adopt(Parent.GuideLineTempGradient1Pen, Parent.GuideLineTempPenGradient1RW, False, -1)
-          gr.DrawLine(Pen, CSng(Position), CSng(OtherCoordinate - 0.25 * dy), CSng(Position), CSng(OtherCoordinate + 2 * dy / 8))
+          gr.DrawLine(Pen, Position, CSng(OtherCoordinate - 0.25 * dy), Position, CSng(OtherCoordinate + 2 * dy / 8))
           Adopt(Parent.GuideLineTempPen, Parent.GuideLineTempPenRW, False, -1)
-          gr.DrawLine(Pen, CSng(Position), CSng(OtherCoordinate - 0.125 * dy), CSng(Position), CSng(OtherCoordinate + 1 * dy / 8))
+          gr.DrawLine(Pen, Position, CSng(OtherCoordinate - 0.125 * dy), Position, CSng(OtherCoordinate + 1 * dy / 8))
         End If
         Exit Sub
       End If

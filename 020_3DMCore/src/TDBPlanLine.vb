@@ -2883,7 +2883,7 @@ nextlevel:
         ' With InACycle, SetModified, FilletLines and RefreshForm are left to the caller, so a
         ' batch of splits refreshes only once.
         If Not InACycle Then
-            CType(parentplan, TDBPlan).SetModified(False, False)
+            parentplan.SetModified(False, False)
         End If
 
         ' The copy constructor sets Foundation to Nothing, so the foundation saved before the
@@ -2897,9 +2897,9 @@ nextlevel:
 
         If Not InACycle Then
 
-            CType(parentplan, TDBPlan).FilletLines(Nothing)
+            parentplan.FilletLines(Nothing)
 
-            CType(parentplan, TDBPlan).RefreshForm()
+            parentplan.RefreshForm()
         End If
 
         Return pl
@@ -2972,9 +2972,9 @@ nextlevel:
         End If
 
         If Not InACycle Then
-            CType(parentplan, TDBPlan).FilletLines(Nothing)
+            parentplan.FilletLines(Nothing)
 
-            CType(parentplan, TDBPlan).RefreshForm()
+            parentplan.RefreshForm()
         End If
         Return True
     End Function
@@ -3015,7 +3015,7 @@ nextlevel:
         p0.Assign(p0BeforeEditing)
         p1.Assign(p1BeforeEditing)
         Me.AssignPBWall()
-        CType(parentplan, TDBPlan).FilletLines(Nothing)
+        parentplan.FilletLines(Nothing)
 
     End Function
 

@@ -220,7 +220,7 @@ Public Class UnitsCell
 
                     ' Draw Units symbol
                     graphics.DrawString(.UnitsText, DataGridView.Font, Me.ForegroundUnselected,
-                               x + CInt(separator), cellBounds.Y + cellBounds.Height \ 2,
+                               x + separator, cellBounds.Y + cellBounds.Height \ 2,
                               BaseMain.sfLeftCenter)
 
                     ' Draw Calculator

@@ -521,7 +521,7 @@ Partial Public Module _3DOutFile
 
                 ' Times are appended and not cleared here, so segments follow one another in step
                 ' order. A second call on the same analysis appends them again.
-                An.Time.Add(CType(NStepsRead, Single))
+                An.Time.Add(NStepsRead)
 
             Next Index
 

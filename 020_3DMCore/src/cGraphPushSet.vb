@@ -44,7 +44,7 @@ Public Class cGraphPushSet
         Dim Weight As Single = getWeight(POvr.AUStatic.Weight, POvr.AUStatic)
         ' The y scale is 1/Weight, so a base shear of 500 with a weight of 2000 plots as 0.25. The
         ' label numbers control points from 1.
-        MyBase.Add(name, POvr.model.CurrentUnits.ConvertFromBaseNL(POvr.Displ(i), DimensionalFiguresLibrary.dfLen), POvr.Vb, CType(color, Integer), 1, 1 / Weight, False, Description + " CP " & Trim(Str(i + 1)), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
+        MyBase.Add(name, POvr.model.CurrentUnits.ConvertFromBaseNL(POvr.Displ(i), DimensionalFiguresLibrary.dfLen), POvr.Vb, color, 1, 1 / Weight, False, Description + " CP " & Trim(Str(i + 1)), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
     End Sub
 
 
@@ -76,7 +76,7 @@ Public Class cGraphPushSet
         ' it.
         aus.UpdateWeight()
         Dim Weight As Single = getWeight(aus.Weight, aus)
-        MyBase.Add(name, disp, BaseShear, CType(color, Integer), 1, 1 / Weight, False, Description + " CP " & Trim(Str(i + 1)), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
+        MyBase.Add(name, disp, BaseShear, color, 1, 1 / Weight, False, Description + " CP " & Trim(Str(i + 1)), Nothing, 0, 4, -1, -1, 0, Nothing, "", Nothing, True)
     End Sub
 
     ' Aggiunge la curva "pushover" alla serie
