@@ -564,7 +564,6 @@ Partial Public Class Frame
         If i < 0 Then
             Error 200
         End If
-        Dim p As PointOfElement = New PointOfElement(Me.Node(i), Me)
-        Return p
+        Return New PointOfElement(Me.Node(i), Me)
     End Function
 End Class

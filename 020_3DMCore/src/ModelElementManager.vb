@@ -502,8 +502,7 @@ Public Class ModelElementManager
 
     Public Function AddVertex(ByVal id As Integer, ByVal w As Surface, ByVal n1 As Node, ByVal n2 As Node, ByVal n3 As Node, ByVal mass As Single, ByVal swmass As Single) As Vertex
         model.Loaded = True
-        Dim v As Vertex = w.AddVertex(id, n1, n2, n3, mass, swmass)
-        Return v
+        Return w.AddVertex(id, n1, n2, n3, mass, swmass)
     End Function
 
     Public Function AddBody(ByVal w As Surface) As Body

@@ -2795,8 +2795,7 @@ Trovato:
     End Function
 
     Function ClosedFormAvailable() As Boolean
-        Dim r As Boolean = False
-        Return r
+        Return False
     End Function
 
     Function AreReinforcesAdequate() As Boolean
