@@ -716,8 +716,8 @@ Public Class Body
             If model.CurrentAn Is Nothing Then Return 0
             Select Case model.CurrentAn.An.CurrentState
                 ' States 1 and 2 fall through to read results; every other state returns 0.
-                Case 1, 2
-                Case 0
+                Case Analysis.anIncomplete, Analysis.anExec
+                Case Analysis.anNotExec
                     Return 0
                 Case Else
                     Return 0
@@ -749,8 +749,8 @@ Public Class Body
             If model.Elements.Analyses.Count() = 0 Then Return 0
             If model.CurrentAn Is Nothing Then Return 0
             Select Case model.CurrentAn.An.CurrentState
-                Case 1, 2
-                Case 0
+                Case Analysis.anIncomplete, Analysis.anExec
+                Case Analysis.anNotExec
                     Return 0
                 Case Else
                     Return 0
@@ -783,8 +783,8 @@ Public Class Body
             If model.Elements.Analyses.Count() = 0 Then Return 0
             If model.CurrentAn Is Nothing Then Return 0
             Select Case model.CurrentAn.An.CurrentState
-                Case 1, 2
-                Case 0
+                Case Analysis.anIncomplete, Analysis.anExec
+                Case Analysis.anNotExec
                     Return 0
                 Case Else
                     Return 0
@@ -888,12 +888,12 @@ Public Class Body
         ' replace the ones just read, and in state 0 the result is zero. In any other state
         ' gdl keeps its values, which are zero unless the IL branch filled them.
         Select Case model.CurrentAn.An.CurrentState
-            Case 1, 2
+            Case Analysis.anIncomplete, Analysis.anExec
                 If model.Response.WallResponses(Wall.ModelIndex).BodyResponses(WallIndex).ugdl(0) Is Nothing Then Return New Vector3F(0, 0, 0)
                 For i = 0 To 5
                     gdl(i) = model.Response.WallResponses(Wall.ModelIndex).BodyResponses(WallIndex).ugdl(i).data(0)
                 Next
-            Case 0
+            Case Analysis.anNotExec
                 Return New Vector3F(0, 0, 0)
         End Select
 

@@ -23,7 +23,7 @@ Public Class Joint
     End Sub
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 210
+            Return Model.elemJoint
         End Get
     End Property
     Public Overrides Sub ShowProps(ByVal lst As EditableListView)

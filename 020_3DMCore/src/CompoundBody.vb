@@ -169,7 +169,7 @@ Public Class CompoundBody
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 152
+            Return Model.elemCompoundBody
         End Get
     End Property
 

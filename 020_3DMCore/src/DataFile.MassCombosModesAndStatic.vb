@@ -59,7 +59,7 @@ Partial Public Module DataFile
         If ToBeCalculated Then
           ' Uniform distribution is only expected on type 6 elements. Other types show a warning
           ' for each element but are still added.
-          If le.Element.Type <> 6 And le.Distribution = Model.LoadDistributionType.Uniform Then
+          If le.Element.Type <> Model.elemFrame And le.Distribution = Model.LoadDistributionType.Uniform Then
             ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation, "3DMacro", le.Element.ElementName(False))
           End If
           If le.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
@@ -68,7 +68,7 @@ Partial Public Module DataFile
               ' A uniform load on a type 6 element is scaled by the Frame length, so the
               ' per-length value becomes a total. Example: Z=980.7, coefficient 0.5, Len 4 gives
               ' 980.7*2/980.7 = 2.
-              If le.Element.Type = 6 AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
+              If le.Element.Type = Model.elemFrame AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
                 CoeffMass *= CType(le.Element, Frame).Len
               End If
               ' Index 0 sums all three components. Any other index adds only to x and y and leaves
@@ -235,21 +235,21 @@ Partial Public Module DataFile
           actual_linecount += 1
           DataFileBracketOpen(nfile, "AddMassElement")
           DataFileAssign(nfile, "Type", le.Element.ElementTypeName(True), False, False)
-          If le.Element.Type <> 6 And le.Distribution = Model.LoadDistributionType.Uniform Then
+          If le.Element.Type <> Model.elemFrame And le.Distribution = Model.LoadDistributionType.Uniform Then
             ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation, "3DMacro", le.Element.ElementName(False))
           End If
           DataFileAssign(nfile, "Elem", CType(le.Element, StructuralElement).ElementIdString, False, False)
           If le.LoadType = LoadElement.LoadTypeEnum.ForceOrDisplacement Then
             If Not le.Displacement Then
               Dim CoeffMass As Single = p.model.Elements.AUModal.LoadMassesCoefficient
-              If le.Element.Type = 6 AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
+              If le.Element.Type = Model.elemFrame AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
                 CoeffMass *= CType(le.Element, Frame).Len
               End If
               If p.Index = 0 Then
                 ' AndAlso binds tighter than OrElse. This branch is taken for loads whose source
                 ' body is a polyhedron, or for distributed loads on type 6 elements. These write
                 ' |Z| in all three directions.
-                If Not le.SourceSimpleBody Is Nothing AndAlso le.SourceSimpleBody.CBody.GetCBType = FloorTemplate.StructuralType.Rigid OrElse le.Element.Type = 6 AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
+                If Not le.SourceSimpleBody Is Nothing AndAlso le.SourceSimpleBody.CBody.GetCBType = FloorTemplate.StructuralType.Rigid OrElse le.Element.Type = Model.elemFrame AndAlso le.Distribution = Model.LoadDistributionType.Uniform Then
                   DataFileAssign(nfile, "Mx", ConvertToString(Math.Abs(le.Z * CoeffMass / 980.7!)), False, False)
                   DataFileAssign(nfile, "My", ConvertToString(Math.Abs(le.Z * CoeffMass / 980.7!)), False, False)
                   DataFileAssign(nfile, "Mz", ConvertToString(Math.Abs(le.Z * CoeffMass / 980.7!)), False, False)
@@ -360,12 +360,12 @@ Partial Public Module DataFile
           actual_linecount += 1
           DataFileBracketOpen(nfile, "AddLoadElement")
           ' Element types 7 and 152 are both exported as Panel.
-          If le.Element.Type = 7 Or le.Element.Type = 152 Then
+          If le.Element.Type = Model.elemBody Or le.Element.Type = Model.elemCompoundBody Then
             DataFileAssign(nfile, "Type", "Panel", False, False)
           Else
             DataFileAssign(nfile, "Type", le.Element.ElementTypeName(True), False, False)
           End If
-          If le.Element.Type <> 6 And le.Distribution = Model.LoadDistributionType.Uniform Then
+          If le.Element.Type <> Model.elemFrame And le.Distribution = Model.LoadDistributionType.Uniform Then
             ShowMessage.CustomBoxMsgs("DataFile_uniforonlyforframe", MsgBoxStyle.Exclamation, "3DMacro", le.Element.ElementName(False))
           End If
           DataFileAssign(nfile, "Elem", CType(le.Element, StructuralElement).ElementIdString, False, False)

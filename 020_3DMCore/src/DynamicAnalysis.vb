@@ -110,11 +110,11 @@ Public Class DynamicAnalysis
         ' States 0 and 1 set ToBeExecuted and 2 clears it. Any other value leaves it
         ' unchanged.
         Select Case CurrentState
-            Case 0
+            Case Analysis.anNotExec
                 ToBeExecuted = True
-            Case 1
+            Case Analysis.anIncomplete
                 ToBeExecuted = True
-            Case 2
+            Case Analysis.anExec
                 ToBeExecuted = False
         End Select
     End Sub

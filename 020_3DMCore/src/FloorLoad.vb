@@ -132,7 +132,7 @@ Public Class FloorLoad
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Type = 211
+            Type = Model.elemFloorLoad
         End Get
     End Property
 

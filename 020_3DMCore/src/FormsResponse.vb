@@ -31,7 +31,7 @@ Public Class FormsResponse
         If Not model.Selector.Selection Is Nothing Then
             ' For selection types 1, 6, 7 and 252 the element itself is shown, even when it
             ' belongs to a wall.
-            If Not model.Selector.Selection.Type = 1 And Not model.Selector.Selection.Type = 7 And Not model.Selector.Selection.Type = 6 And Not model.Selector.Selection.Type = 252 Then  '07/12/2010 Bugfix per selezione elemento non lineare e selezione scala per inelastica cfd e sporgenti
+            If Not model.Selector.Selection.Type = Model.elemPanel And Not model.Selector.Selection.Type = Model.elemBody And Not model.Selector.Selection.Type = Model.elemFrame And Not model.Selector.Selection.Type = Model.elemLineFoundation Then  '07/12/2010 Bugfix per selezione elemento non lineare e selezione scala per inelastica cfd e sporgenti
                 If model.Selector.Selection.BelongsTo = Element.BelongsToType.TheWall Then
                     ' A wall at index 0 is not taken, so the element stays selected.
                     If CType(model.Selector.Selection, WallElement).Wall.ModelIndex > 0 Then

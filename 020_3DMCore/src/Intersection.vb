@@ -46,17 +46,17 @@ Public Class Intersection
     ''' type 6 frame gives full or no interaction according to its own setting.
     ''' </summary>
     Public Function Interaction() As InteractionType
-        If Element.Type = 6 Then
+        If Element.Type = Model.elemFrame Then
             If CType(Element, Frame).GetInteraction() Then
                 Interaction = InteractionType.F
             Else
                 Interaction = InteractionType.N
             End If
-        ElseIf Element.Type = 1 Then
+        ElseIf Element.Type = Model.elemPanel Then
             Interaction = InteractionType.P
-        ElseIf Element.Type = 7 Then
+        ElseIf Element.Type = Model.elemBody Then
             Interaction = InteractionType.P
-        ElseIf Element.Type = 4 Then
+        ElseIf Element.Type = Model.elemRestraint Then
             Interaction = InteractionType.P
         Else
             Error 200  ' error 200 undefined

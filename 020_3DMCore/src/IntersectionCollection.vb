@@ -54,7 +54,7 @@ Public Class IntersectionCollection
         Dim inter As Intersection
         Dim nf As Integer = 0
         For Each inter In Me.List
-            If inter.Element.Type = 6 AndAlso CType(inter.Element, Frame).GetInteraction() Then nf += 1
+            If inter.Element.Type = Model.elemFrame AndAlso CType(inter.Element, Frame).GetInteraction() Then nf += 1
         Next
         CountInteractingFrames = nf
     End Function

@@ -137,7 +137,7 @@ Public Class LineFoundation
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 252
+            Return Model.elemLineFoundation
         End Get
     End Property
 

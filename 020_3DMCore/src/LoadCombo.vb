@@ -144,7 +144,7 @@ Public Class LineLoad
     End Sub
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 251
+            Return Model.elemLineLoad
         End Get
     End Property
     Public Function GetGlobal() As Vector3F

@@ -184,19 +184,19 @@ Partial Public Class Model
         ' Maps element type codes to the scheme shared by that type. Element groups (207) carry
         ' their own scheme. Any unlisted type returns Nothing, so callers must handle that case.
         Select Case elem.Type
-            Case 1
+            Case Model.elemPanel
                 Return Me.PanelResponseScheme
-            Case 7
+            Case Model.elemBody
                 Return Me.BodyResponseScheme
-            Case 6
+            Case Model.elemFrame
                 Return Me.FrameResponseScheme
-            Case 5
+            Case Model.elemInterface
                 Return Me.InterfaceResponseScheme
             Case Model.elemSpring
                 Return Me.SpringResponseScheme
-            Case 210
+            Case Model.elemJoint
                 Return Me.JointResponseScheme
-            Case 207
+            Case Model.elemGroup
                 Return CType(elem, ElementGroup).ResponseScheme
             Case Else
                 Return Nothing
@@ -259,13 +259,13 @@ Partial Public Class Model
         ' Only panels, bodies, frames and restraints can be resolved. Any other type raises error
         ' 200. A missing ID line leaves ElemID at 0.
         Select Case ElemType
-            Case 1
+            Case Model.elemPanel
                 Return Finder.FindPanel(ElemID)
-            Case 7
+            Case Model.elemBody
                 Return Finder.FindBody(ElemID)
-            Case 6
+            Case Model.elemFrame
                 Return Finder.FindFrame(ElemID)
-            Case 4
+            Case Model.elemRestraint
                 Return Finder.FindRestraint(ElemID)
             Case Else
                 Error 200
@@ -284,11 +284,11 @@ Partial Public Class Model
         ' afference walls are consulted, and the first afference wall wins.
         If Selector.Selection.Type = Model.elemWall Then
             Return Selector.Selection.GetAsWall
-        ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).FoundationBeam Then
+        ElseIf Selector.Selection.Type = Model.elemFrame AndAlso CType(Selector.Selection, Frame).FoundationBeam Then
             Return CType(Selector.Selection, Frame).Wall
-        ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing AndAlso CType(Selector.Selection, Frame).GeometryFrame.AfferenceWalls.Count > 0 Then
+        ElseIf Selector.Selection.Type = Model.elemFrame AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing AndAlso CType(Selector.Selection, Frame).GeometryFrame.AfferenceWalls.Count > 0 Then
             Return CType(Selector.Selection, Frame).GeometryFrame.AfferenceWalls(0)
-        ElseIf Selector.Selection.Type = 6 AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing Then
+        ElseIf Selector.Selection.Type = Model.elemFrame AndAlso CType(Selector.Selection, Frame).GeometryFrame IsNot Nothing Then
             ' A frame with no afference wall gets a wall object with index -1, carrying only the
             ' frame's reference system.
             Dim newelemwall = New Wall(-1, Me, -1, Nothing, Nothing)

@@ -161,7 +161,7 @@ Public Class NLink
     ''' </summary>
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Type = 8
+            Type = Model.elemNLink
         End Get
     End Property
     ''' <summary>

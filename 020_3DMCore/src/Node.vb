@@ -331,7 +331,7 @@ Public Class Node
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 99
+            Return Model.elemNode
         End Get
     End Property
 
@@ -1105,7 +1105,7 @@ Public Class Node
             Return False
         Else
             ' Each match is cast to Frame, so elements of Type 6 must be Frames.
-            Dim lista = From x In Me.Elements Where x.Type = 6 Select x
+            Dim lista = From x In Me.Elements Where x.Type = Model.elemFrame Select x
 
             For Each F_ As Frame In lista
                 Dim TDBGF_ As TDBGeometryFrame = F_.GeometryFrame

@@ -49,7 +49,7 @@ Public Class Pilaster
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 253
+            Return Model.elemPilaster
         End Get
     End Property
 

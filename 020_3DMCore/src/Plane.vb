@@ -42,7 +42,7 @@ Public Class Plane
 
 	Public Overrides ReadOnly Property Type() As Integer
 		Get
-			Return 220
+			Return Model.elemPlane
 		End Get
 	End Property
 	Public Overrides ReadOnly Property BelongsTo() As Element.BelongsToType

@@ -67,7 +67,7 @@ Public Class PointFoundation
     End Sub
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 252
+            Return Model.elemPointFoundation
         End Get
     End Property
     Public Overrides Sub ShowProps(ByVal lst As Res3dm.GBox)

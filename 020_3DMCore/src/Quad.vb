@@ -527,7 +527,7 @@ Public Class Quad
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 102
+            Return Model.elemQuad
         End Get
     End Property
 

@@ -227,7 +227,7 @@ Public Class SimpleMaterial
 
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 202
+            Return Model.elemMaterial
         End Get
     End Property
 

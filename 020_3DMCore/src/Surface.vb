@@ -1583,22 +1583,22 @@ qui:
         Dim iex As NLink = Nothing
         Dim ip As Vector3F = n.GetAsVector3F
         If Except IsNot Nothing Then
-            If Except.Type = 1 Then
+            If Except.Type = Model.elemPanel Then
                 pex = Except.GetAsPanel
             End If
-            If Except.Type = 7 Then
+            If Except.Type = Model.elemBody Then
                 bex = Except.GetAsBody
             End If
-            If Except.Type = 152 Then
+            If Except.Type = Model.elemCompoundBody Then
                 cex = Except.GetAsCompoundBody
             End If
-            If Except.Type = 6 Then
+            If Except.Type = Model.elemFrame Then
                 fex = Except.GetAsFrame
             End If
-            If Except.Type = 4 Then
+            If Except.Type = Model.elemRestraint Then
                 rex = Except.GetAsRestraint
             End If
-            If Except.Type = 8 Then
+            If Except.Type = Model.elemNLink Then
                 iex = Except.GetAsNLink
             End If
         End If
@@ -1794,19 +1794,19 @@ qui:
         Dim rex As Restraint = Nothing
         Dim cex As CompoundBody = Nothing
         If Except IsNot Nothing Then
-            If Except.Type = 1 Then
+            If Except.Type = Model.elemPanel Then
                 pex = Except.GetAsPanel
             End If
-            If Except.Type = 7 Then
+            If Except.Type = Model.elemBody Then
                 bex = Except.GetAsBody
             End If
-            If Except.Type = 152 Then
+            If Except.Type = Model.elemCompoundBody Then
                 cex = Except.GetAsCompoundBody
             End If
-            If Except.Type = 6 Then
+            If Except.Type = Model.elemFrame Then
                 fex = Except.GetAsFrame
             End If
-            If Except.Type = 4 Then
+            If Except.Type = Model.elemRestraint Then
                 rex = Except.GetAsRestraint
             End If
         End If

@@ -525,7 +525,7 @@ Public Class Vertex
     ''' </summary>
     Public Overrides ReadOnly Property Type() As Integer
         Get
-            Return 103
+            Return Model.elemVertex
         End Get
     End Property
 

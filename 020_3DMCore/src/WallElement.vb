@@ -228,7 +228,7 @@ Public MustInherit Class WallElement
     ''' </summary>
     Function CreatePointOnEdge(n As Node, ByRef EdgeIndex As Integer, ByRef IsCorner As Boolean) As LinearPoint 'Computational nodes
         Dim corr As Integer
-        If Type = 6 Then
+        If Type = Model.elemFrame Then
             corr = 1
         Else
             corr = 0
@@ -384,7 +384,7 @@ Public MustInherit Class WallElement
     ''' </summary>
     Sub AllocNodeOffset()
         Dim i As Integer, lastIndex As Integer
-        If Type = 5 Then
+        If Type = Model.elemInterface Then
             lastIndex = 4 - 1
         Else
             lastIndex = nNodes - 1
@@ -692,7 +692,7 @@ Public MustInherit Class WallElement
     ''' For Types 5 and 4 the geometric nodes also serve as computational nodes.
     ''' </summary>
     Function GetComputationalNode(index As Integer) As Node
-        If Type = 5 Or Type = 4 Then
+        If Type = Model.elemInterface Or Type = Model.elemRestraint Then
             Return Node(index)
         Else
             Return ComputationalNode(index)
@@ -703,7 +703,7 @@ Public MustInherit Class WallElement
     ''' it is nNodes.
     ''' </summary>
     Function GetComputationalNodeCount() As Integer
-        If Type = 151 Then
+        If Type = Model.elemSimpleBody Then
             Return ComputationalNode.Length
         Else
             Return nNodes

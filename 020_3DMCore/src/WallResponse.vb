@@ -94,16 +94,16 @@ Public Class WallResponse
   Public Function GetSpringResponse(Owner As WallElement, type As Integer, i As Integer) As SpringResponse
     If Owner.Wall Is wall Then
       Select Case Owner.Type
-        Case 5
+        Case Model.elemInterface
           GetSpringResponse = InterfaceResponses(Owner.WallIndex).GetSpringResponse(type, i)
           Exit Function
-        Case 1
+        Case Model.elemPanel
           GetSpringResponse = PanelResponses(Owner.WallIndex).GetSpringResponse(type, i)
           Exit Function
-        Case 102
+        Case Model.elemQuad
           GetSpringResponse = QuadResponses(Owner.WallIndex).GetSpringResponse(type, i)
           Exit Function
-        Case 6
+        Case Model.elemFrame
           GetSpringResponse = FrameResponses(Owner.WallIndex).GetSpringResponse(type, i)
           Exit Function
         Case Else
@@ -119,13 +119,13 @@ Public Class WallResponse
   Public Function GetJointResponse(Owner As WallElement, i As Integer) As JointResponse
     If Owner.Wall Is wall Then
       Select Case Owner.Type
-        Case 1
+        Case Model.elemPanel
           GetJointResponse = PanelResponses(Owner.WallIndex).GetJointResponse(i)
           Exit Function
-        Case 102
+        Case Model.elemQuad
           GetJointResponse = QuadResponses(Owner.WallIndex).GetJointResponse(i)
           Exit Function
-        Case 103
+        Case Model.elemVertex
           GetJointResponse = VertexResponses(Owner.WallIndex).GetJointResponse(i)
           Exit Function
         Case Else
@@ -143,21 +143,21 @@ Public Class WallResponse
   ''' </summary>
   Public Function GetElementResponse(e As WallElement) As ElementResponse
     Select Case e.Type
-      Case 1
+      Case Model.elemPanel
         GetElementResponse = PanelResponses(e.WallIndex)
-      Case 102
+      Case Model.elemQuad
         GetElementResponse = QuadResponses(e.WallIndex)
-      Case 103
+      Case Model.elemVertex
         GetElementResponse = VertexResponses(e.WallIndex)
-      Case 7
+      Case Model.elemBody
         GetElementResponse = BodyResponses(e.WallIndex)
-      Case 152
+      Case Model.elemCompoundBody
         GetElementResponse = CBodyResponses(e.WallIndex)
-      Case 6
+      Case Model.elemFrame
         GetElementResponse = FrameResponses(e.WallIndex)
-      Case 5
+      Case Model.elemInterface
         GetElementResponse = InterfaceResponses(e.WallIndex)
-      Case 8
+      Case Model.elemNLink
         GetElementResponse = NLinkResponses(e.WallIndex)
       Case Else
         Error 200
