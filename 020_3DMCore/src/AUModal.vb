@@ -811,7 +811,7 @@ Public Class AUModal
     ''' </summary>
     Public Overrides Sub inSerialize(ByVal nfile As FileStream)
 
-        Dim bdfcd As Byte, gruppo As Byte
+        Dim tagCode As Byte, gruppo As Byte
 
         Initial = Nothing
         LoadFromAUS = Nothing
@@ -820,8 +820,8 @@ Public Class AUModal
 
         Do
 
-            bdfcd = BinRead.GetCode(nfile)
-            Select Case bdfcd
+            tagCode = BinRead.GetCode(nfile)
+            Select Case tagCode
                 Case 253
                     Exit Do
 
