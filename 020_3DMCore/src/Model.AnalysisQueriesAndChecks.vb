@@ -436,10 +436,7 @@ Partial Public Class Model
         Model_Msg.Add(7, Language.GetFromDictionary("Frame", "Frame_Msg158"))
         Model_Msg.Add(8, Language.GetFromDictionary("TDBWall", "TDBWall_Msg210"))
         Model_Msg.Add(9, Language.GetFromDictionary("Surface", "Surface_Msg001"))
-        ' The key comes from anUserPushover, which is 10, so keys stay a contiguous 1 to 69. If
-        ' that constant became any other value from 1 to 69, this Add would hit an existing key
-        ' and throw.
-        Model_Msg.Add(anUserPushover, Language.GetFromDictionary("Surface", "Surface_Msg007"))
+        Model_Msg.Add(10, Language.GetFromDictionary("Surface", "Surface_Msg007"))
         Model_Msg.Add(11, Language.GetFromDictionary("TDBWall", "TDBWall_Msg158"))
         Model_Msg.Add(12, Language.GetFromDictionary("TDBWall", "TDBWall_Msg159"))
         Model_Msg.Add(13, Language.GetFromDictionary("TDBWall", "TDBWall_Msg160"))
@@ -545,7 +542,7 @@ Partial Public Class Model
                                 ' third. Each text is shown in its own debug message.
                                 If nDrawList < 50 Then
                                     solutionString(0) += cb.ToString & " - " & sb.ToString & " - lato " & (j + 1).ToString & " ha un coefficiente di scarico totale pari al " + (somma * 100).ToString & "%;" + vbCrLf
-                                ElseIf nDrawList < elemSpring Then
+                                ElseIf nDrawList < 100 Then
                                     solutionString(1) += cb.ToString & " - " & sb.ToString & " - lato " & (j + 1).ToString & " ha un coefficiente di scarico totale pari al " + (somma * 100).ToString & "%;" + vbCrLf
                                 Else
                                     solutionString(2) += cb.ToString & " - " & sb.ToString & " - lato " & (j + 1).ToString & " ha un coefficiente di scarico totale pari al " + (somma * 100).ToString & "%;" + vbCrLf

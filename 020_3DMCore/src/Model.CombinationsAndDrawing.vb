@@ -216,7 +216,7 @@ Partial Public Class Model
                 aus_.GeneratedFrom = aus
                 ' Name is the source name, the padded main index and the padded pattern number, so
                 ' each generated analysis from one source and main gets its own name.
-                aus_.Name = aus.Name & " # " & UtilBase.AddLeadingZerosUpTo(mainIndex, UtilBase.Max(Elements.LoadConditions.Count, anUserPushover)) _
+                aus_.Name = aus.Name & " # " & UtilBase.AddLeadingZerosUpTo(mainIndex, UtilBase.Max(Elements.LoadConditions.Count, 10)) _
                          & "-" & UtilBase.AddLeadingZerosUpTo(actualCombination, numberOfCombinations)
                 aus_.LoadCombination.SetMain(Elements.LoadConditions.LoadConditionCollection(mainIndex))
                 For Each lci As LoadCombinationItem In aus_.LoadCombination.Items

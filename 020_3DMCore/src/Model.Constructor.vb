@@ -117,7 +117,7 @@ Partial Public Class Model
             End Select
             ' Color.FromArgb throws ArgumentException if a component is outside 0 to 255, so an
             ' out-of-range stored back colour falls into the Catch below.
-            Me.ViewOptions.SkyColor = Drawing.Color.FromArgb(elemVault, My.Settings.BackColorR, My.Settings.BackColorG, My.Settings.BackColorB)
+            Me.ViewOptions.SkyColor = Drawing.Color.FromArgb(255, My.Settings.BackColorR, My.Settings.BackColorG, My.Settings.BackColorB)
         Catch ex As Exception
             ' This flag stays set only until it is cleared after the collections are built, so a
             ' settings failure pauses property-box updates only during construction. A failure
@@ -171,11 +171,11 @@ Partial Public Class Model
         ' unassigned after raising nColors stays Color.Empty.
         ReDim Me.ColorCollection(nColors - 1)
         ' FacesOpacity is used as alpha and must be within 0 to 255, or FromArgb throws.
-        Me.ColorCollection(0) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 0, elemWallNode, elemVault)
-        Me.ColorCollection(1) = Color.FromArgb(Me.ViewOptions.FacesOpacity, elemWallNode, 0, elemVault)
-        Me.ColorCollection(2) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 0, elemVault, elemWallNode)
-        Me.ColorCollection(3) = Color.FromArgb(Me.ViewOptions.FacesOpacity, elemVault, 0, elemWallNode)
-        Me.ColorCollection(4) = Color.FromArgb(Me.ViewOptions.FacesOpacity, elemSpring, elemSpring, elemVault)
+        Me.ColorCollection(0) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 0, 200, 255)
+        Me.ColorCollection(1) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 200, 0, 255)
+        Me.ColorCollection(2) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 0, 255, 200)
+        Me.ColorCollection(3) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 255, 0, 200)
+        Me.ColorCollection(4) = Color.FromArgb(Me.ViewOptions.FacesOpacity, 100, 100, 255)
         Application.DoEvents()
         Me.Tree.Init(Me.TreeView1)
 

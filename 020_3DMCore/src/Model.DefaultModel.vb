@@ -64,8 +64,8 @@ Partial Public Class Model
                 newsection2.RebarSets.SectionShapeRebarSetCollection(0).SetRebars(1, _anrebn, _anrebd)
                 ReDim _anrebn(0)
                 ' Only _anrebn is reallocated here; _anrebd keeps its value of 20 from set 0. Set
-                ' 3 therefore gets _anrebn = 10 (anUserPushover) with _anrebd = 20.
-                _anrebn(0) = anUserPushover
+                ' 3 therefore gets _anrebn = 10 with _anrebd = 20.
+                _anrebn(0) = 10
                 newsection2.RebarSets.SectionShapeRebarSetCollection(3).SetRebars(1, _anrebn, _anrebd)
                 Exit For
             End If

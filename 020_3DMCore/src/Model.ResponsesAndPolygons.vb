@@ -209,8 +209,8 @@ Partial Public Class Model
     ''' <remarks></remarks>
     Public Function UpdateElementGroupResponses() As Integer
         ' Returns how many analyses reported an update, and 0 when there is none.
-        For Each elemGroup As Analysis In Elements.Analyses
-            If elemGroup.UpdateGroupResponses Then UpdateElementGroupResponses += 1
+        For Each an As Analysis In Elements.Analyses
+            If an.UpdateGroupResponses Then UpdateElementGroupResponses += 1
         Next
     End Function
 
@@ -543,9 +543,9 @@ Partial Public Class Model
             End If
             If frmMain IsNot Nothing Then
                 FormWait.HideFrmWait()
-                FormWait.ShowFrmWait(frmMain, True, "Aggiornamento grafico del modello...", Model.elemSpring)
+                FormWait.ShowFrmWait(frmMain, True, "Aggiornamento grafico del modello...", 100)
             ElseIf FormWait.frmWait.MyParentForm IsNot Nothing Then
-                FormWait.ShowFrmWait(FormWait.frmWait.MyParentForm, True, "Aggiornamento grafico del modello...", Model.elemSpring)
+                FormWait.ShowFrmWait(FormWait.frmWait.MyParentForm, True, "Aggiornamento grafico del modello...", 100)
             End If
             ' Progress runs in three stages: initialise the graphics, update them, then finish.
             FormWait.frmWait.SetString("Inizializzazione degli oggetti grafici...", 1, 3)
