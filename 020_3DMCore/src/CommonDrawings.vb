@@ -398,7 +398,7 @@ Public Class CommonDrawings
                     ' Spring types 7 to 10 use the darker Spring0 pens. Every other spring type,
                     ' including values not listed, uses the normal spring pens.
                     Select Case element.GetAsSpring().SpringType
-                        Case 7, 8, 9, 10
+                        Case Model.SpringType.Transv1, Model.SpringType.Sliding1, Model.SpringType.SlidingOut1, Model.SpringType.TransvOut1
                             If element.IsSelectedWall = True Then
                                 Return PenSelSpring0
                             Else

@@ -336,7 +336,7 @@ Public Class Spring
                         ' On the foundation-beam side the soil decides: hard rock gives Elastic
                         ' and any other soil gives ElastoPlastic. On the other side the flexure
                         ' flag decides.
-                        Case 2, 3
+                        Case Model.SpringType.Transv0, Model.SpringType.TransvOut0
                             'caso trattato doppiamente: molla dell'interfaccia e molla del suolo di fondazione
                             If suoloFondaleGettoCLS Then
                                 If quale_trave_fondazione = 0 Then
@@ -357,7 +357,7 @@ Public Class Spring
                                     SpringModel = SpringModelType.ElastoPlastic
                                 End If
                             End If
-                        Case 7, 10
+                        Case Model.SpringType.Transv1, Model.SpringType.TransvOut1
                             'caso trattato doppiamente: molla dell'interfaccia e molla del suolo di fondazione
                             If suoloFondaleGettoCLS Then
                                 If quale_trave_fondazione = 1 Then
@@ -380,28 +380,28 @@ Public Class Spring
                             End If
                         ' A sliding spring on the foundation-beam side is always Elastic, whatever
                         ' the wall material.
-                        Case 5
+                        Case Model.SpringType.Sliding0
                             If SLIDE_0 And Not (suoloFondaleGettoCLS And quale_trave_fondazione = 0) Then
                                 SpringModel = SpringModelType.Coulomb
                             Else
                                 SpringModel = SpringModelType.Elastic
                             End If
 
-                        Case 8
+                        Case Model.SpringType.Sliding1
                             If SLIDE_1 And Not (suoloFondaleGettoCLS And quale_trave_fondazione = 1) Then
                                 SpringModel = SpringModelType.Coulomb
                             Else
                                 SpringModel = SpringModelType.Elastic
                             End If
 
-                        Case 6
+                        Case Model.SpringType.SlidingOut0
                             If SLIDE_0 And Not (suoloFondaleGettoCLS And quale_trave_fondazione = 0) Then
                                 SpringModel = SpringModelType.Coulomb
                             Else
                                 SpringModel = SpringModelType.Elastic
                             End If
 
-                        Case 9
+                        Case Model.SpringType.SlidingOut1
                             If SLIDE_1 And Not (suoloFondaleGettoCLS And quale_trave_fondazione = 1) Then
                                 SpringModel = SpringModelType.Coulomb
                             Else
