@@ -40,17 +40,17 @@ Public Class ModelElementFinder
     ''' </summary>
     Public Function FindElement(ByVal type As Integer, ByVal id As Integer) As Element
         Select Case type
-            Case 99
+            Case Model.elemNode
                 Return FindNode(id)
-            Case 204
+            Case Model.elemWall
                 Return FindWall(id)
-            Case 1
+            Case Model.elemPanel
                 Return FindPanel(id)
-            Case 102
+            Case Model.elemQuad
                 Return FindQuad(id)
-            Case 103
+            Case Model.elemVertex
                 Return FindVertex(id)
-            Case 7
+            Case Model.elemBody
                 ' Code 7 checks simple bodies first and falls back to compound bodies, so a
                 ' body and a compound body with the same id resolve to the body.
                 Dim bo As Element = FindBody(id)
@@ -59,15 +59,15 @@ Public Class ModelElementFinder
                 Else
                     Return bo
                 End If
-            Case 152
+            Case Model.elemCompoundBody
                 Return FindCBody(id)
-            Case 6
+            Case Model.elemFrame
                 Return FindFrame(id)
-            Case 4
+            Case Model.elemRestraint
                 Return FindRestraint(id)
-            Case 5
+            Case Model.elemInterface
                 Return FindInterface(id)
-            Case 8
+            Case Model.elemNLink
                 Return FindNLink(id)
             Case Else
                 Call ThemeManagementUI.ShowMessage.CustomBoxMsgs("ModelElementFinder_err", vbExclamation, "3DMacro")
@@ -747,23 +747,23 @@ exit_for:
                 Dim w As Surface = model.Elements.Walls.WallCollection(idx1)
                 If w Is Nothing Then Return Nothing
                 Select Case type
-                    Case 1
+                    Case Model.elemPanel
                         ' If idx2 is past the end of the matching list, the Case ends without
                         ' a Return and the function yields Nothing.
                         If w.Elements.Panels.Count > idx2 Then Return w.Elements.Panels.PanelCollection(idx2)
-                    Case 7
+                    Case Model.elemBody
                         If idx2 < w.Elements.Bodies.Count Then Return w.Elements.Bodies.BodyCollection(idx2)
-                    Case 6
+                    Case Model.elemFrame
                         If idx2 < w.Elements.Frames.Count Then Return w.Elements.Frames.FrameCollection(idx2)
-                    Case 5
+                    Case Model.elemInterface
                         If w.Elements.Interfaces.Count > idx2 Then Return w.Elements.Interfaces.InterfaceCollection(idx2)
-                    Case 4
+                    Case Model.elemRestraint
                         If w.Elements.Restraints.Count > idx2 Then Return w.Elements.Restraints.RestraintCollection(idx2)
                     Case Else
                         Return Nothing
                 End Select
             Case 0
-                If type = 99 Then
+                If type = Model.elemNode Then
                     Return model.Elements.Nodes.NodeCollection(idx2)
                 Else
                     Return Nothing

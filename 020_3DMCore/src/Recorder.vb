@@ -301,10 +301,10 @@ Public Class RecorderElement
             result = "SpringU"
         Else
             Select Case ElementType
-                Case 1 : result = "DispGdl"
-                Case 5 : result = "IntDispGdl"
-                Case 6 : result = lang3dm.Language.GetFromDictionary("RecorderElement", "RecorderElement_Msg005")
-                Case 101 : result = "CorDispGdl"
+                Case Model.elemPanel : result = "DispGdl"
+                Case Model.elemInterface : result = "IntDispGdl"
+                Case Model.elemFrame : result = lang3dm.Language.GetFromDictionary("RecorderElement", "RecorderElement_Msg005")
+                Case Model.elemCorner : result = "CorDispGdl"
                 Case Else : Error 200
             End Select
         End If
@@ -316,11 +316,11 @@ Public Class RecorderElement
             result = "SpringF"
         Else
             Select Case ElementType
-                Case 1 : result = "ForceGdl"
-                Case 5 : result = "IntForceGdl"
+                Case Model.elemPanel : result = "ForceGdl"
+                Case Model.elemInterface : result = "IntForceGdl"
                 ' Family 6 has no element force name and yields an empty string.
-                Case 6 : result = ""
-                Case 101 : result = "CorForceGdl"
+                Case Model.elemFrame : result = ""
+                Case Model.elemCorner : result = "CorForceGdl"
                 Case Else : Error 200
             End Select
         End If
