@@ -27,12 +27,12 @@ Partial Public Class Frame
         ' below throws, so a new field needs its own case here or older readers fail.
         Do Until ncode = 2 OrElse ncode = 29 OrElse ncode = 253 'TTS Code fine file Oppure TTS Code fine modello
             Select Case ncode
-                Case 1
+                Case BFILE_ID
                     Me.Id = BinRead.GetInteger(nfile)
                     If Me.TreeNode IsNot Nothing Then TreeNode.Text = Me.ElementName()
-                Case 20
+                Case BFILE_NAME
                     Me.Name = BinRead.GetString(nfile)
-                Case 3
+                Case BFILE_NODES
                     Dim tmpNodeId(1) As Integer
                     If BinRead.GetIntArray(nfile, tmpNodeId) <> 2 Then Throw New Res3DM.Res3dmException
                     ReDim Me.Node(1)
@@ -40,26 +40,26 @@ Partial Public Class Frame
                         Me.Node(k) = model.Elements.Nodes.NodeCollection(tmpNodeId(k))
                     Next k
                     Me.nNodes = 2
-                Case 25
+                Case BFILE_COMPUTATIONALNODES
                     Dim tmpNodeId(1) As Integer
                     If BinRead.GetIntArray(nfile, tmpNodeId) <> 2 Then Throw New Res3DM.Res3dmException
                     ' The two ids are read only to advance the stream. The array gets two empty
                     ' slots.
                     Me.ComputationalNode = New Node(1) {}
-                Case 40 'lettura nodi personalizzati
+                Case BFILE_USERCONTROLNODE 'lettura nodi personalizzati
                     ' Stored value is the count. Subtracting one gives the last index, so a count
                     ' of zero reads nothing.
                     Nnode = BinRead.GetInteger(nfile) - 1
                     For k = 0 To Nnode
                         Me.UserControlNode(k) = BinRead.GetBoolean(nfile)
                     Next
-                Case 4
+                Case BFILE_ELEMWALLS
                     If BinRead.GetIntArray(nfile, NodeId) <> 2 Then Throw New Res3DM.Res3dmException
-                Case 5
+                Case BFILE_ELEMTYPES
                     If BinRead.GetIntArray(nfile, ConstrType) <> 2 Then Throw New Res3DM.Res3dmException
-                Case 6
+                Case BFILE_ELEMS
                     If BinRead.GetIntArray(nfile, SearchAttachId) <> 2 Then Throw New Res3DM.Res3dmException
-                Case 18
+                Case BFILE_SEARCHATTACH0
                     If BinRead.GetBoolean(nfile) Then
                         ' The older boolean format maps only to Both or None. Codes 38 and 39
                         ' carry the full enum value.
@@ -67,21 +67,21 @@ Partial Public Class Frame
                     Else
                         Me.SearchAttachType(0) = Frame.AttachType.None
                     End If
-                Case 19
+                Case BFILE_SEARCHATTACH1
                     If BinRead.GetBoolean(nfile) Then
                         Me.SearchAttachType(1) = Frame.AttachType.Both
                     Else
                         Me.SearchAttachType(1) = Frame.AttachType.None
                     End If
-                Case 38
+                Case BFILE_SEARCHATTACHTYPE0
                     Me.SearchAttachType(0) = CType(BinRead.GetInteger(nfile), Frame.AttachType)
-                Case 39
+                Case BFILE_SEARCHATTACHTYPE1
                     Me.SearchAttachType(1) = CType(BinRead.GetInteger(nfile), Frame.AttachType)
-                Case 41
+                Case BFILE_FOUNDATIONBEAM
                     FoundationBeam = BinRead.GetBoolean(nfile)
-                Case 7
+                Case BFILE_RELEASES
                     Throw New Res3DM.Res3dmException
-                Case 17
+                Case BFILE_FORMAT
                     Dim l As Integer
                     l = BinRead.GetInteger(nfile)
                     ' An index past the end of the template list falls back to the first template
@@ -91,20 +91,20 @@ Partial Public Class Frame
                     Else
                         Me.Format = CType(model.Elements.FrameTemplates.PastableFormatCollection(0), FrameTemplate)
                     End If
-                Case 61
+                Case BFILE_RELEASES0
                     Me.Releases(0) = CType(BinRead.GetInteger(nfile), Frame.ReleaseType)
-                Case 62
+                Case BFILE_RELEASES1
                     Me.Releases(1) = CType(BinRead.GetInteger(nfile), Frame.ReleaseType)
-                Case 42
+                Case BFILE_FOUNDATIONFORMAT
                     FoundationFormat = CType(model.Elements.FoundationTemplates.PastableFormatCollection(BinRead.GetInteger(nfile)), FoundationTemplate)
-                Case 8
+                Case BFILE_SECTION
                     Section = CType(model.Elements.FrameSections.PastableFormatCollection(BinRead.GetInteger(nfile)), Section)
-                Case 9
+                Case BFILE_INTERACTING
                     ' Obsolete fields are still read so that the stream position stays aligned.
                     BinRead.GetBoolean(nfile)
-                Case 10
+                Case BFILE_BEHAVIOUR
                     BinRead.GetInteger(nfile)
-                Case 11
+                Case BFILE_DIVIDEMAX
                     Divide_max = BinRead.GetSingle(nfile)
                     'gestisce errore lunghezza nulla download/81751
                     If Divide_max = 0 Then
@@ -114,7 +114,7 @@ Partial Public Class Frame
                         Divide_max = DistanceBetween(Node(0), Node(1))
                     End If
 
-                Case 12
+                Case BFILE_DIVIDEEFF
                     Divide_eff = BinRead.GetSingle(nfile)
                     'gestisce errore lunghezza nulla download/81751
                     If Divide_eff = 0 Then
@@ -123,7 +123,7 @@ Partial Public Class Frame
                         ' needs the nodes already read.
                         Divide_eff = DistanceBetween(Node(0), Node(1))
                     End If
-                Case 13
+                Case BFILE_NSEGMENT
                     nSegment = BinRead.GetInteger(nfile)
                     'download/170631
                     If nSegment = 0 Then
@@ -131,32 +131,32 @@ Partial Public Class Frame
                         ' see an empty segment count.
                         nSegment = 1
                     End If
-                Case 14
+                Case BFILE_REFNODE
                     Dim cconnectionFSection As Integer = BinRead.GetInteger(nfile)
-                Case 30
+                Case BFILE_THU2POS
                     BinRead.GetSingle(nfile)
-                Case 31
+                Case BFILE_THU2NEG
                     BinRead.GetSingle(nfile)
-                Case 32
+                Case BFILE_THU3POS
                     BinRead.GetSingle(nfile)
-                Case 33
+                Case BFILE_THU3NEG
                     BinRead.GetSingle(nfile)
-                Case 34
+                Case BFILE_THY2POS
                     ThY2pos = BinRead.GetSingle(nfile)
-                Case 35
+                Case BFILE_THY2NEG
                     ThY2neg = BinRead.GetSingle(nfile)
-                Case 36
+                Case BFILE_THY3POS
                     ThY3pos = BinRead.GetSingle(nfile)
-                Case 37
+                Case BFILE_THY3NEG
                     ThY3neg = BinRead.GetSingle(nfile)
-                Case 28
+                Case BFILE_SECTIONORIENTATION
                     SectionOrientation = CType(BinRead.GetInteger(nfile), Frame.SectionOrientationEnum)
-                Case 16
+                Case BFILE_BIAS
                     SectionBiasAngle = BinRead.GetSingle(nfile)
                 Case 251
                     sectionsURI = CType(model.Elements.FrameSections.PastableFormatCollection(BinRead.GetInteger(nfile)), Section).Name
                     inSerializeOrient(nfile)
-                Case 21
+                Case BFILE_LOAD
                     Dim lSpan As Integer
                     lSpan = BinRead.GetInteger(nfile)
                     ' A load span index past the end of the list leaves the frame with no load and
@@ -167,7 +167,7 @@ Partial Public Class Frame
                         model.AddWarning(Language.GetFromDictionary("Frame", "Frame_Msg131"))
                         Me.Load = Nothing
                     End If
-                Case 47
+                Case BFILE_POINTLOAD0
                     ' The leading integer is read and discarded. The point load itself follows as
                     ' a nested block.
                     Dim pL1 As Integer
@@ -175,25 +175,25 @@ Partial Public Class Frame
                     Me.PointLoad(0) = New PointLoad(model)
                     FileUtilities.BFileCheckAdd(nfile)
                     Me.PointLoad(0).inSerialize(nfile)
-                Case 48
+                Case BFILE_POINTLOAD1
                     Dim pL1 As Integer
                     pL1 = BinRead.GetInteger(nfile)
                     Me.PointLoad(1) = New PointLoad(model)
                     FileUtilities.BFileCheckAdd(nfile)
                     Me.PointLoad(1).inSerialize(nfile)
-                Case 27
+                Case BFILE_TRACEWALL
                     Dim ns As Integer = BinRead.GetInteger(nfile)
                     ' Code 27 must come before code 22 for the trace to be taken from this wall.
                     ' Otherwise code 22 looks in the frame's own Wall.
                     l2Wall = CType(model.Elements.Walls.WallCollection(ns), Surface)
-                Case 22
+                Case BFILE_TRACE
                     Dim ns As Integer = BinRead.GetInteger(nfile)
                     If l2Wall Is Nothing Then
                         Me.Trace = Me.Wall.Traces.TraceCollection(ns)
                     Else
                         Me.Trace = l2Wall.Traces.TraceCollection(ns)
                     End If
-                Case 23
+                Case BFILE_GEOMETRYFRAME
                     Dim ns As Integer = BinRead.GetInteger(nfile)
                     ' Depends on code 22 having set Trace first. If no trace is set, the record is
                     ' read and ignored. An out-of-range index leaves GeometryFrame as Nothing with
@@ -206,17 +206,17 @@ Partial Public Class Frame
                             Me.GeometryFrame = Nothing
                         End If
                     End If
-                Case 24
+                Case BFILE_NODETOGEOMETRY
                     Dim ns As Integer = BinRead.GetInteger(nfile)
                     NodeToGeometry = CType(ns, TDBMeshFrame.NodeToGeometryEnum)
-                Case 26  'definizione architrave
+                Case BFILE_ARCH  'definizione architrave
                     ' A false flag leaves FrameFunction unchanged. Code 43, if present, sets the
                     ' function directly.
                     If Not BinRead.GetBoolean(nfile) Then Exit Select
                     Me.FrameFunction = Frame.FrameFunctionEnum.Architrave
-                Case 43
+                Case BFILE_FRAMEFUNCTION
                     Me.FrameFunction = CType(BinRead.GetInteger(nfile), Frame.FrameFunctionEnum)
-                Case 44
+                Case BFILE_CUSTOMREINFORCEMENTS
 
                     Dim stirf As Integer
                     stirf = BinRead.GetInteger(nfile)
@@ -224,22 +224,22 @@ Partial Public Class Frame
                         Dim lamiereIniez As New StirrupCustomReinforcement(Me, True)
                         lamiereIniez.inSerialize(nfile)
                     Next
-                Case 45
+                Case BFILE_COLUMN
                     Me.Column = BinRead.GetBoolean(nfile)
                     'assegnamento della variabile DeltaColumn
                     DeltaColumn = New TDBPoint(0, 0, 0, False)
 
-                Case 52
+                Case BFILE_NEWCOLUMN
                     NewColumn = BinRead.GetBoolean(nfile)
-                Case 53
+                Case BFILE_AUTOPOSITIONING
                     AutoPositioning = BinRead.GetBoolean(nfile)
-                Case 50
+                Case BFILE_DELTACOLUMNX
                     DeltaColumn.x = BinRead.GetSingle(nfile)
-                Case 51
+                Case BFILE_DELTACOLUMNY
                     DeltaColumn.y = BinRead.GetSingle(nfile)
-                Case 46
+                Case BFILE_PLUMBING
                     Plumbing = CType(BinRead.GetInteger(nfile), TDBDrawingTool.PlumbingType)
-                Case 49
+                Case BFILE_AFFERENCEWALLS
                     'lettura codice -1  'download/63835
                     Dim ln As Integer
                     ln = BinRead.GetInteger(nfile)
@@ -248,25 +248,25 @@ Partial Public Class Frame
                     For i As Integer = 1 To ln
                         BinRead.GetInteger(nfile)
                     Next
-                Case 54
+                Case BFILE_TOTALSPRINGPARAMETERS
                     TotalSpringParameters = BinRead.GetInteger(nfile)
-                Case 59
+                Case BFILE_TOTALSPRINGSCOUNT
                     TotalSpringCount = BinRead.GetInteger(nfile)
-                Case 55
+                Case BFILE_AXIALPARAMETERS
                     AxialParameters = BinRead.GetInteger(nfile)
-                Case 56
+                Case BFILE_FLEXPARAMETERS
                     FlexParameters = BinRead.GetInteger(nfile)
-                Case 57
+                Case BFILE_INTERNALPARAMETERS
                     InternalParameters = BinRead.GetInteger(nfile)
-                Case 58
+                Case BFILE_TOTALINTERNALPARAMETERS
                     TotalInternalParameters = BinRead.GetInteger(nfile)
-                Case 60
+                Case BFILE_TOTALSHEARPARAMETERS
                     TotalShearParameters = BinRead.GetInteger(nfile)
-                Case 15
+                Case BFILE_DUMMY
                     BinRead.GetBoolean(nfile)
-                Case 63
+                Case BFILE_MODELER3D
                     Modeler3D = BinRead.GetBoolean(nfile)
-                Case 64
+                Case BFILE_COMPUTATIONALNODE3D
                     nNode = BinRead.GetInteger(nfile)
                     'se la 3DCollection non è creata viene generata
                     ComputationalNode3D = New NodeCollection

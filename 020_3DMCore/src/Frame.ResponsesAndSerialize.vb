@@ -415,95 +415,95 @@ Partial Public Class Frame
         ' Nothing are skipped entirely, so a reader must accept a missing tag.
         BaseLyr.FileUtilities.BDataFileBracketAdd(nfile)
 
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(1), Id)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(20), Name)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_ID, Id)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_NAME, Name)
 
         ' Tag 3 holds the node indices. Tag 40 gives the count, then one untagged control-node
         ' entry per node.
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(3), nNodes, GetNodeIndexArray)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(40), nNodes)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_NODES, nNodes, GetNodeIndexArray)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_USERCONTROLNODE, nNodes)
         For T = 0 To nNodes - 1
             BaseLyr.FileUtilities.BinaryWrite(nfile, UserControlNode(T))
         Next
         ' Tags 4, 6 and 5 are parallel arrays indexed by node, with -1 where no face element
         ' is attached.
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(4), nNodes, GetWallOfElemIndexArray)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(6), nNodes, GetElemIndexArray)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(5), nNodes, GetTypeOfElemIndexArray)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_ELEMWALLS, nNodes, GetWallOfElemIndexArray)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_ELEMS, nNodes, GetElemIndexArray)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_ELEMTYPES, nNodes, GetTypeOfElemIndexArray)
         ' SearchAttachType and Releases must hold at least two entries, one for each end.
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(38), CInt(SearchAttachType(0)))
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(39), CInt(SearchAttachType(1)))
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(61), CInt(Releases(0)))
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(62), CInt(Releases(1)))
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(41), FoundationBeam)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SEARCHATTACHTYPE0, CInt(SearchAttachType(0)))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SEARCHATTACHTYPE1, CInt(SearchAttachType(1)))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_RELEASES0, CInt(Releases(0)))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_RELEASES1, CInt(Releases(1)))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_FOUNDATIONBEAM, FoundationBeam)
         If Not Format Is Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(17), Format.Index)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_FORMAT, Format.Index)
         End If
         If Not FoundationFormat Is Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(42), FoundationFormat.Index)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_FOUNDATIONFORMAT, FoundationFormat.Index)
         End If
         If Not Section Is Nothing Then
             ThemeManagementUI.ShowMessage.ShowMsg(lang3dm.Language.GetFromDictionary("Frame", "Frame_Msg130"), MsgBoxStyle.Information, "3DMacro", False, False, -1)
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(8), Me.Section.Index)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SECTION, Me.Section.Index)
         End If
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(11), Divide_max)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(12), Divide_eff)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(13), nSegment)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DIVIDEMAX, Divide_max)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DIVIDEEFF, Divide_eff)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_NSEGMENT, nSegment)
         If Not Load Is Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(21), Load.Index)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_LOAD, Load.Index)
         End If
         ' Tags 47 and 48 mark the point load on the left and on the right. Each tag is
         ' followed by that load's own serialized block. PointLoad must hold two entries.
         If PointLoad(0) IsNot Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(47), 1) '1=ho un carico puntuale a sx
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_POINTLOAD0, 1) '1=ho un carico puntuale a sx
             PointLoad(0).Serialize(nfile)
         End If
         If PointLoad(1) IsNot Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(48), 1) '1=ho un carico puntuale a dx
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_POINTLOAD1, 1) '1=ho un carico puntuale a dx
             PointLoad(1).Serialize(nfile)
         End If
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(28), CInt(SectionOrientation))
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(16), SectionBiasAngle)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_SECTIONORIENTATION, CInt(SectionOrientation))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_BIAS, SectionBiasAngle)
 
         ' A trace is saved as the model index of its wall followed by its own index.
         If Not Trace Is Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(27), Me.Trace.wall.ModelIndex)
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(22), Me.Trace.Index)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TRACEWALL, Me.Trace.wall.ModelIndex)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TRACE, Me.Trace.Index)
         End If
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(34), ThY2pos)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(35), ThY2neg)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(36), ThY3pos)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(37), ThY3neg)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_THY2POS, ThY2pos)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_THY2NEG, ThY2neg)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_THY3POS, ThY3pos)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_THY3NEG, ThY3neg)
         If Not GeometryFrame Is Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(23), GeometryFrame.Index)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_GEOMETRYFRAME, GeometryFrame.Index)
         End If
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(24), CInt(NodeToGeometry))       'attacco trave-piano-->modificato da 26 a 24
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(43), CInt(FrameFunction))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_NODETOGEOMETRY, CInt(NodeToGeometry))       'attacco trave-piano-->modificato da 26 a 24
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_FRAMEFUNCTION, CInt(FrameFunction))
         '---------09-01-2012
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(45), Column)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_COLUMN, Column)
         '---------22-10-2014     
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(52), NewColumn)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(53), AutoPositioning)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_NEWCOLUMN, NewColumn)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_AUTOPOSITIONING, AutoPositioning)
         ' Only the x and y of DeltaColumn are stored.
         If Not DeltaColumn Is Nothing Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(50), DeltaColumn.x)
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(51), DeltaColumn.y)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DELTACOLUMNX, DeltaColumn.x)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DELTACOLUMNY, DeltaColumn.y)
         End If
         '--------22-07-2011
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(46), CInt(Plumbing))
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_PLUMBING, CInt(Plumbing))
         '-------------------------------------------------------------------------
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(54), TotalSpringParameters)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(59), TotalSpringCount)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TOTALSPRINGPARAMETERS, TotalSpringParameters)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TOTALSPRINGSCOUNT, TotalSpringCount)
         '--------------------------13-12-2012
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(55), AxialParameters)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(56), FlexParameters)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(57), InternalParameters)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(58), TotalInternalParameters)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(60), TotalShearParameters)
-        BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(63), Modeler3D)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_AXIALPARAMETERS, AxialParameters)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_FLEXPARAMETERS, FlexParameters)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_INTERNALPARAMETERS, InternalParameters)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TOTALINTERNALPARAMETERS, TotalInternalParameters)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TOTALSHEARPARAMETERS, TotalShearParameters)
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_MODELER3D, Modeler3D)
         '--------------------------------
         If Not ComputationalNode3D Is Nothing AndAlso ComputationalNode3D.Count > 0 Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, Convert.ToByte(64), ComputationalNode3D.Count)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_COMPUTATIONALNODE3D, ComputationalNode3D.Count)
             For Each compNode As Node In ComputationalNode3D
                 compNode.Serialize(nfile)
             Next
