@@ -51,28 +51,28 @@ Partial Public Class ModelSerializer
                     Error 200
                 Case 253
                     Exit While
-                Case 1 'model.name
+                Case BFILE_NAME 'model.name
                     model.Name = BinRead.GetString(nfile)
-                Case 5 'Author
+                Case BFILE_AUTHOR 'Author
                     model.Author = BinRead.GetString(nfile)
-                Case 6 'Company
+                Case BFILE_COMPANY 'Company
                     model.Company = BinRead.GetString(nfile)
-                Case 7 'Comment
+                Case BFILE_COMMENT 'Comment
                     model.Comment = BinRead.GetString(nfile)
-                Case 95 'LocationData
+                Case BFILE_LOCATIONDATA 'LocationData
                     model.LocationData = New LocationData()
                     ' This integer is read and discarded before LocationData reads its own data.
                     BinRead.GetInteger(nfile) 'apertura
                     model.LocationData.inSerialize(nfile)
-                Case 59 'Indirizzo dell'edificio: Luogo
+                Case BFILE_LOCATION 'Indirizzo dell'edificio: Luogo
                     model.Location = BinRead.GetString(nfile)
-                Case 60 'Indirizzo dell'edificio: Via/piazza
+                Case BFILE_ADDRESS 'Indirizzo dell'edificio: Via/piazza
                     model.Address = BinRead.GetString(nfile)
-                Case 64
+                Case BFILE_BUILDINGEXISTING
                     model.ExistingBuilding = BinRead.GetBoolean(nfile)
-                Case 65
+                Case BFILE_DEFAULTKNOWLEDGELEVEL
                     model.DefaultKnowledgeLevel = BinRead.GetInteger(nfile)
-                Case 66
+                Case BFILE_BUILDINGSTRUCTURE
                     model.BuildingStructure = BinRead.GetInteger(nfile)
                     ' The add-on check runs only when Software is 0. Application.Exit only asks
                     ' the forms to close and then returns, so this loop goes on reading the rest
@@ -84,70 +84,70 @@ Partial Public Class ModelSerializer
                             Application.Exit() 'chiudo safely
                         End If
                     End If
-                Case 67
+                Case BFILE_BUILDINGPOSITIONING
                     model.BuildingPositioning = BinRead.GetInteger(nfile)
-                Case 2 'model.fileformat
+                Case BFILE_FILEFORMAT 'model.fileformat
                     model.FileFormat = BinRead.GetString(nfile)
-                Case 4 'model.programstep
+                Case BFILE_PROGRAMSTEP 'model.programstep
                     model.ProgramStep = BinRead.GetInteger(nfile)
-                Case 3 'model.programversion
+                Case BFILE_PROGRAMVERSION 'model.programversion
                     model.ProgramVersion = BinRead.GetString(nfile)
-                Case 23
+                Case BFILE_NGDL
                     model.NGdl = BinRead.GetInteger(nfile)
-                Case 76
+                Case BFILE_SOLVERDETAILEDOUTPUT
                     model.SolverDetailedOutput = BinRead.GetBoolean(nfile)
-                Case 92
+                Case BFILE_SOLVERSEARCHLABILITY
                     model.SearchLability = BinRead.GetBoolean(nfile)
-                Case 26
+                Case BFILE_IMAX
                     model.iMax = BinRead.GetSingle(nfile)
-                Case 36
+                Case BFILE_IMAX2
                     model.iMax2 = BinRead.GetSingle(nfile)
-                Case 53
+                Case BFILE_IMAX_AUTO
                     model.iMaxAuto = BinRead.GetBoolean(nfile)
-                Case 54
+                Case BFILE_MESHARATIOCHECK
                     model.MeshRatioCheck = BinRead.GetBoolean(nfile)
-                Case 55
+                Case BFILE_MAXMESHARATIO
                     model.maxMeshRatio = BinRead.GetSingle(nfile)
-                Case 56
+                Case BFILE_MESHLENCHECK
                     model.MeshLenCheck = BinRead.GetBoolean(nfile)
-                Case 57
+                Case BFILE_MAXMESHLEN
                     model.maxMeshLen = BinRead.GetSingle(nfile)
-                Case 63
+                Case BFILE_MESHBREAKATFLOORS
                     model.MeshBreakAtFloors = BinRead.GetBoolean(nfile)
-                Case 96
+                Case BFILE_AMMORSSTRATEGY
                     ' The stored value is read to stay aligned, but the strategy is always set to
                     ' Advanced, whatever the file holds.
                     BinRead.GetInteger(nfile)
                     model.AmmorsStrategy = Model.AmmorsStrategyEnum.Advanced
-                Case 97
+                Case BFILE_ONSHEARRUPTURE
                     model.OnShearRupture = BinRead.GetBoolean(nfile)
-                Case 98
+                Case BFILE_ONFLEXURALRUPTURE
                     model.OnFlexuralRupture = BinRead.GetBoolean(nfile)
-                Case 104
+                Case BFILE_CHECKFRAMEDIVISION
                     model.CheckFrameDivision = BinRead.GetBoolean(nfile)
-                Case 105
+                Case BFILE_MAXFRAMEDIVISION
                     model.MaxFrameDivision = BinRead.GetInteger(nfile)
-                Case 106
+                Case BFILE_AUTOCORNEREFFECTIVE
                     model.AutoCornerEffective = BinRead.GetBoolean(nfile)
-                Case 69 'lastoffset
+                Case BFILE_TDB_LASTOFFSET 'lastoffset
                     model.LastOffset = BinRead.GetSingle(nfile)
-                Case 70 'showguideline
+                Case BFILE_TDB_SHOWGUIDELINES 'showguideline
                     model.ShowGuideLines = BinRead.GetBoolean(nfile)
-                Case 71 'showreferencelines
+                Case BFILE_TDB_SHOWREFLINES 'showreferencelines
                     model.ShowRefLines = BinRead.GetBoolean(nfile)
-                Case 94
+                Case BFILE_TDB_REFLINESONTOP
                     model.RefLinesOnTop = BinRead.GetBoolean(nfile)
-                Case 72 'lockreferencelines
+                Case BFILE_TDB_LOCKREFLINES 'lockreferencelines
                     model.LockRefLines = BinRead.GetBoolean(nfile)
-                Case 73 'showlevelid
+                Case BFILE_TDB_SHOWFLOORUSERPOINTS 'showlevelid
                     model.ShowFloorID = BinRead.GetBoolean(nfile)
-                Case 74 'showlinesinwalleditingwarnings
+                Case BFILE_TDB_SHOWLINESINWALLEDITINGWARNINGS 'showlinesinwalleditingwarnings
                     model.ShowLinesInWallEditingWarnings = BinRead.GetBoolean(nfile)
-                Case 82 'showcorrespondinglinesEditingwarnings
+                Case BFILE_TDB_SHOWCORRESPONDINGLINESEDITINGWARNINGS 'showcorrespondinglinesEditingwarnings
                     model.ShowCorrespondingLinesEditingWarnings = BinRead.GetBoolean(nfile)
-                Case 75
+                Case BFILE_TDB_ADDGUIDELINESOPENINGS
                     model.AddGuidelinesOpenings = BinRead.GetBoolean(nfile)
-                Case 8
+                Case BFILE_BEHAVIOUR
                     model.Behaviour = BinRead.GetInteger(nfile)
 
                     ' Loading a 3D behaviour without the 3D add-on offers two choices. Yes sets
@@ -165,46 +165,46 @@ Partial Public Class ModelSerializer
                             Exit Function
                         End If
                     End If
-                Case 79
+                Case BFILE_GENERATETHICKFRAMESALWAYS
                     model.NewGenerationThickFrames = BinRead.GetBoolean(nfile)
-                Case 81
+                Case BFILE_SAVEWALLSHEAR
                     model.SaveWallShear = BinRead.GetBoolean(nfile)
-                Case 25
+                Case BFILE_VERTICALDIRECTION
                     model.VerticalDirection = BinRead.GetInteger(nfile)
-                Case 22
+                Case BFILE_BLOCKLEVEL
                     model.BlockLevel = BinRead.GetInteger(nfile)
-                Case 9
+                Case BFILE_MASSPROPDAMPING
                     model.MassProp = BinRead.GetSingle(nfile)
-                Case 10
+                Case BFILE_STIFFPROPDAMPING
                     model.StiffProp = BinRead.GetSingle(nfile)
-                Case 11
+                Case BFILE_DAMPT1
                     model.DampT1 = BinRead.GetSingle(nfile)
-                Case 13
+                Case BFILE_DAMPT2
                     model.DampT2 = BinRead.GetSingle(nfile)
-                Case 12
+                Case BFILE_DAMPZ1
                     model.DampZ1 = BinRead.GetSingle(nfile)
-                Case 14
+                Case BFILE_DAMPZ2
                     model.DampZ2 = BinRead.GetSingle(nfile)
-                Case 15
+                Case BFILE_DAMPVALID
                     model.DampValid = BinRead.GetInteger(nfile)
-                Case 24
+                Case BFILE_USEFRAMEDATAFORINTERACTINGSPRINGS
                     model.UseFrameDataForInteractingSprings = BinRead.GetBoolean(nfile)
-                Case 17
+                Case BFILE_XMAX
                     model.Drawer.XMax = BinRead.GetSingle(nfile)
-                Case 16
+                Case BFILE_XMIN
                     model.Drawer.XMin = BinRead.GetSingle(nfile)
-                Case 19
+                Case BFILE_YMAX
                     model.Drawer.YMax = BinRead.GetSingle(nfile)
-                Case 18
+                Case BFILE_YMIN
                     model.Drawer.YMin = BinRead.GetSingle(nfile)
-                Case 21
+                Case BFILE_ZMAX
                     model.Drawer.ZMax = BinRead.GetSingle(nfile)
-                Case 20
+                Case BFILE_ZMIN
                     model.Drawer.ZMin = BinRead.GetSingle(nfile)
-                Case 30
+                Case BFILE_BASELEVEL
                     model.BaseLevel = BinRead.GetSingle(nfile)
                     'livello relativo
-                Case 27
+                Case BFILE_NLEVELS
                     nlevels = BinRead.GetInteger(nfile)
                     ' Rejects a negative count, or a count larger than the number of bytes still
                     ' in the stream. This keeps the arrays in tags 28 and 29 from being sized from
@@ -215,7 +215,7 @@ Partial Public Class ModelSerializer
                 ' Uses nlevels from tag 27, which starts at 0. If tag 28 comes first, Levels is
                 ' simply cleared. The array is declared 0..nlevels, one slot more than the count
                 ' read into it.
-                Case 28
+                Case BFILE_LEVELS
                     Dim levelHeigth(nlevels) As Single
                     BinRead.GetSingleArray(nfile, nlevels, levelHeigth)
                     model.Levels.Clear()
@@ -223,25 +223,25 @@ Partial Public Class ModelSerializer
                     For i = 0 To nlevels - 1
                         model.Levels.Add(New TDBFloorLevel(model, levelHeigth(i), ""))
                     Next
-                Case 29
+                Case BFILE_LEVELCUTTERS
                     Dim levelVisible(nlevels) As Boolean
                     BinRead.GetBooleanArray(nfile, nlevels, levelVisible)
                     Dim i As Integer
                     For i = 0 To nlevels - 1
                     Next i
-                Case 58
+                Case BFILE_LEVELCOMMENTS
                     Dim f As Integer = BinRead.GetInteger(nfile)
                     ' Tags 58 and 62 index Levels by position, so tag 28 must already have created
                     ' nlevels levels.
                     For i As Integer = 0 To nlevels - 1
                         model.Levels.TDBFloorLevelCollection(i).Comment = BinRead.GetString(nfile)
                     Next
-                Case 62
+                Case BFILE_LEVELSEISMIC
                     Dim f As Integer = BinRead.GetInteger(nfile)
                     For i As Integer = 0 To nlevels - 1
                         model.Levels.TDBFloorLevelCollection(i).Seismic = BinRead.GetBoolean(nfile)
                     Next
-                Case 68
+                Case BFILE_LEVELREFERENCELINES
                     ' g reference lines follow, all attached to the level at position IdOrder.
                     Dim g As Integer = BinRead.GetInteger(nfile)
                     Dim IdOrder As Integer = BinRead.GetInteger(nfile)
@@ -250,96 +250,96 @@ Partial Public Class ModelSerializer
                         refLine.inSerialize(nfile)
                         model.Levels.TDBFloorLevelCollection(IdOrder).ReferenceLines.Add(refLine)
                     Next
-                Case 31 'maschera del primo livello
+                Case BFILE_INCLUDEGRAVITYINPUSH 'maschera del primo livello
                     ' Tags 31 to 34 and 37 to 52 are read and discarded, only to keep the stream
                     ' aligned.
                     BinRead.GetBoolean(nfile)
-                Case 32
+                Case BFILE_WEIGHTMODE
                     BinRead.GetInteger(nfile)
-                Case 33
+                Case BFILE_WEIGHTASSIGNED
                     BinRead.GetSingle(nfile)
-                Case 34
+                Case BFILE_WEIGHTANALYSIS
                     BinRead.GetInteger(nfile)
-                Case 35
+                Case BFILE_REGULATION
                     model.CurrentRegulation = BinRead.GetInteger(nfile)
                     ' CurrentRegulation is used as an index, and that regulation object then reads
                     ' its own building data from the stream.
                     model.Regulations.RegulationCollection(model.CurrentRegulation).inSerializeBuildingData(nfile)
 
-                Case 93
+                Case BFILE_SERVICE_PUSHSET
                     Dim IdOrder As Integer = BinRead.GetInteger(nfile)
                     model.PostProcessor.inSerializeGeneralData(nfile)
-                Case 37
+                Case BFILE_VULN_DEFAULT_PHISHAPE
                     BinRead.GetInteger(nfile)
-                Case 38
+                Case BFILE_VULN_DEFAULT_BILINEARTANGENT
                     BinRead.GetBoolean(nfile)
-                Case 39
+                Case BFILE_VULN_DEFAULT_ESTIMATIONMETHOD
                     BinRead.GetInteger(nfile)
-                Case 40
+                Case BFILE_SHOWLOAD_AREA
                     BinRead.GetInteger(nfile)
-                Case 41
+                Case BFILE_SHOWLOAD_LINE
                     BinRead.GetInteger(nfile)
-                Case 42
+                Case BFILE_LOADSCALEFORCE_USER
                     BinRead.GetSingle(nfile)
-                Case 43
+                Case BFILE_LOADSCALEDISP_USER
                     BinRead.GetSingle(nfile)
-                Case 44
+                Case BFILE_LOADSCALELINE_USER
                     BinRead.GetSingle(nfile)
-                Case 45
+                Case BFILE_LOADSCALEAREA_USER
                     BinRead.GetSingle(nfile)
-                Case 46
+                Case BFILE_LOADSCALEFORCE_AUTO
                     BinRead.GetSingle(nfile)
-                Case 47
+                Case BFILE_LOADSCALEDISP_AUTO
                     BinRead.GetSingle(nfile)
-                Case 48
+                Case BFILE_LOADSCALELINE_AUTO
                     BinRead.GetSingle(nfile)
-                Case 49
+                Case BFILE_LOADSCALEAREA_AUTO
                     BinRead.GetSingle(nfile)
-                Case 50
+                Case BFILE_LOADMAX_ELEM
                     Error 200
-                Case 51
+                Case BFILE_LOADMAX_LINE
                     BinRead.GetSingle(nfile)
-                Case 52
+                Case BFILE_LOADMAX_AREA
                     BinRead.GetSingle(nfile)
-                Case 61
+                Case BFILE_AUTOMANAGECOLORS
                     model.AutoManageColors = BinRead.GetBoolean(nfile)
-                Case 80
+                Case BFILE_LIMITSTATESLOCKED
                     model.LimitStatesLocked = BinRead.GetBoolean(nfile)
-                Case 77
+                Case BFILE_TRIMCURVES
                     BinRead.GetBoolean(nfile)
                     ' The stored flag is read and dropped, and TrimCurves is always forced to
                     ' False.
                     model.TrimCurves = False 'Gli spigoli vengono sempre riportati ad angolo retto
-                Case 78
+                Case BFILE_TRIMVALUE
                     model.TrimValue = BinRead.GetSingle(nfile)
-                Case 85
+                Case BFILE_REPORTIMAGESRESOLUTION
                     model.ReportImagesResolution = BinRead.GetInteger(nfile)
                     '....Cantiere
-                Case 83
+                Case BFILE_OUTOFPLANEBLOCKDIM
                     model.MaxOutOfPlaneBlock = BinRead.GetSingle(nfile)
-                Case 84
+                Case BFILE_OUTOFPLANEQFACTOR
                     model.OutOfPlaneQFactor = BinRead.GetSingle(nfile)
-                Case 88
+                Case BFILE_OUTOFPLANET1
                     model.OutOfPlaneT1 = BinRead.GetInteger(nfile)
-                Case 89
+                Case BFILE_OUTOFPLANET1ASSIGNED
                     model.OutOfPlaneT1Assigned = BinRead.GetSingle(nfile)
-                Case 90
+                Case BFILE_OUTOFPLANESLVSTATEGY
                     model.OutOfPlaneSLVStrategy = BinRead.GetInteger(nfile)
-                Case 91
+                Case BFILE_LOADSDEFAULTUNITS
                     model.LoadsDefaultUnits = BinRead.GetInteger(nfile)
-                Case 100 'ToleranceCS
+                Case BFILE_TOLERANCECS 'ToleranceCS
                     model.ToleranceCS = BinRead.GetSingle(nfile)
                     ' Finder may not exist yet. The tolerance is still kept on the model either
                     ' way.
                     If Not model.Finder Is Nothing Then model.Finder.ToleranceCS = model.ToleranceCS
-                Case 99 'TDBtolerance
+                Case BFILE_TDBTOLERANCE 'TDBtolerance
                     model.TDBTolerance = BinRead.GetSingle(nfile)
                     If Not model.Finder Is Nothing Then model.Finder.TDBTolerance = model.TDBTolerance
-                Case 101
+                Case BFILE_MAXSECTIONCUTDISTANCE
                     model.MaxSectioncutDistance = BinRead.GetSingle(nfile)
-                Case 102
+                Case BFILE_OFFSETMODELLINE
                     model.OffsetModelLine = BinRead.GetBoolean(nfile)
-                Case 103 'CurrentVersList
+                Case BFILE_CURRENTVERSION 'CurrentVersList
                     Dim countCurrVersList As Integer = BinRead.GetInteger(nfile)
                     For pos As Integer = 1 To countCurrVersList
                         Dim cv As New CurrentVersion("", "", "")
@@ -355,29 +355,29 @@ Partial Public Class ModelSerializer
                             model.CurrentVersList.Add(cv)
                         End If
                     Next
-                Case 107
+                Case BFILE_PHITYPEDEFAULT
                     model.PhiTypeDefault = BinRead.GetInteger(nfile)
-                Case 108
+                Case BFILE_AUTOMATICGROUPS
                     model.AutomaticGroups = BinRead.GetBoolean(nfile)
-                Case 119
+                Case BFILE_ONLYSEISMICLEVELTOPIERS
                     model.OnlySeismicLevelToPiers = BinRead.GetBoolean(nfile)
-                Case 109
+                Case BFILE_OutOfPlaneBeta
                     model.OutOfPlaneBeta = BinRead.GetSingle(nfile)
-                Case 110 'NumModi
+                Case BFILE_OutOfPlaneNumModi 'NumModi
                     model.OutOfPlaneNumModi = BinRead.GetInteger(nfile)
-                Case 111 'NTC18
+                Case BFILE_OutOfPlaneNTC18 'NTC18
                     model.OutOfPlaneNTC18 = BinRead.GetInteger(nfile)
-                Case 112 'SolverExclusiveMode
+                Case BFILE_SolverEsclusivo 'SolverExclusiveMode
                     model.SolverExclusiveMode = BinRead.GetBoolean(nfile)
-                Case 113 'IsParallel
+                Case BFILE_IsParallel 'IsParallel
                     model.IsParallel = BinRead.GetBoolean(nfile)
-                Case 114 'MinNumItemsParallel
+                Case BFILE_MinNumItemsParallel 'MinNumItemsParallel
                     model.MinNumItemsParallel = BinRead.GetInteger(nfile)
-                Case 115 'IsSimpleMode
+                Case BFILE_IsSimpleMode 'IsSimpleMode
                     model.IsSimpleMode = BinRead.GetBoolean(nfile)
-                Case 116 'IgnoreTrLimit
+                Case BFILE_IgnorePGALimit 'IgnoreTrLimit
                     model.IgnoreTrLimit = BinRead.GetBoolean(nfile)
-                Case 117 'Solver 64bit
+                Case BFILE_SolverType 'Solver 64bit
                     model.SolverType = BinRead.GetInteger(nfile)
                     ' On a 32-bit OS the solver is always x86. Otherwise, by model release: 3
                     ' gives x64; 4 with patch 0 gives x64; 4 with patch 1 or higher, and 5 or
@@ -395,19 +395,19 @@ Partial Public Class ModelSerializer
                     Else
                         model.SolverType = Model.SolverTypeEnum.x64
                     End If
-                Case 118
+                Case BFILE_AutoCuttingElement
                     model.AutoCuttingElement = BinRead.GetBoolean(nfile)
-                Case 120
+                Case BFILE_tolPivot
                     model.tolPivot = BinRead.GetSingle(nfile)
-                Case 121
+                Case BFILE_tolPivotSym
                     model.tolPivotSym = BinRead.GetSingle(nfile)
-                Case 122
+                Case BFILE_GlobalNodeCheckWay
                     model.GlobalNodeCheckWay = BinRead.GetBoolean(nfile)
-                Case 123
+                Case BFILE_CheckCompressionNodeCheck
                     model.CheckCompressionNodeCheck = BinRead.GetBoolean(nfile)
-                Case 124
+                Case BFILE_Assigned_T1
                     model.Assigned_T1 = BinRead.GetBoolean(nfile)
-                Case 125
+                Case BFILE_NumOfWorkPath
                     model.NumOfWorkPath = BinRead.GetInteger(nfile)
 
                 Case Else
