@@ -259,45 +259,45 @@ Partial Public Class RegulationITA18
         ' This opens the block whose end the reader detects through the &HFD code.
         FileUtilities.BDataFileBracketAdd(nfile)
 
-        FileUtilities.BinaryWrite(nfile, CByte(1), NewBuilding)
+        FileUtilities.BinaryWrite(nfile, BFILE_NEWBUILDING, NewBuilding)
         ' Enums are stored as their integer values and read back with GetInteger. Reordering or
         ' renumbering SoilType, ConstructionType, UseClassType, TopographicConditionType or
         ' MasonryTypeNTC18Enum changes the meaning of saved files.
-        FileUtilities.BinaryWrite(nfile, CByte(2), Soil)
-        FileUtilities.BinaryWrite(nfile, CByte(3), BuildingTypeForDamage)
-        FileUtilities.BinaryWrite(nfile, CByte(4), csi)
-        FileUtilities.BinaryWrite(nfile, CByte(5), eta)
-        FileUtilities.BinaryWrite(nfile, CByte(6), Construction)
-        FileUtilities.BinaryWrite(nfile, CByte(7), UseClass)
-        FileUtilities.BinaryWrite(nfile, CByte(8), TopographicCondition)
-        FileUtilities.BinaryWrite(nfile, CByte(9), Vn)
-        FileUtilities.BinaryWrite(nfile, CByte(10), Cu)
-        FileUtilities.BinaryWrite(nfile, CByte(11), Vr)
-        FileUtilities.BinaryWrite(nfile, CByte(12), St)
-        FileUtilities.BinaryWrite(nfile, CByte(13), ag_475)
+        FileUtilities.BinaryWrite(nfile, BFILE_SOIL, Soil)
+        FileUtilities.BinaryWrite(nfile, BFILE_TYPEFORDAMAGE, BuildingTypeForDamage)
+        FileUtilities.BinaryWrite(nfile, BFILE_CSI, csi)
+        FileUtilities.BinaryWrite(nfile, BFILE_ETA, eta)
+        FileUtilities.BinaryWrite(nfile, BFILE_CONSTRUCTION, Construction)
+        FileUtilities.BinaryWrite(nfile, BFILE_USECLASS, UseClass)
+        FileUtilities.BinaryWrite(nfile, BFILE_TOPOGRAPHICCONDITION, TopographicCondition)
+        FileUtilities.BinaryWrite(nfile, BFILE_VN, Vn)
+        FileUtilities.BinaryWrite(nfile, BFILE_CU, Cu)
+        FileUtilities.BinaryWrite(nfile, BFILE_VR, Vr)
+        FileUtilities.BinaryWrite(nfile, BFILE_ST, St)
+        FileUtilities.BinaryWrite(nfile, BFILE_PGA, ag_475)
         ' Tag 30 is written after tag 13 and before 20. Only the tag value ties it to ag_50 on
         ' reading.
-        FileUtilities.BinaryWrite(nfile, CByte(30), ag_50)
-        FileUtilities.BinaryWrite(nfile, CByte(20), H)
-        FileUtilities.BinaryWrite(nfile, CByte(21), H_opera)
+        FileUtilities.BinaryWrite(nfile, BFILE_PGA_50, ag_50)
+        FileUtilities.BinaryWrite(nfile, BFILE_H, H)
+        FileUtilities.BinaryWrite(nfile, BFILE_HOPERA, H_opera)
 
         'limit states
-        FileUtilities.BinaryWrite(nfile, CByte(22), LimitStateDefinitions.Count)
+        FileUtilities.BinaryWrite(nfile, BFILE_LIMITSTATES, LimitStateDefinitions.Count)
         For Each lsd As LimitStateDefinition In LimitStateDefinitions
             lsd.Serialize(nfile)
         Next
 
-        FileUtilities.BinaryWrite(nfile, CByte(23), Name)
-        FileUtilities.BinaryWrite(nfile, CByte(24), ShortName)
+        FileUtilities.BinaryWrite(nfile, BFILE_NAME, Name)
+        FileUtilities.BinaryWrite(nfile, BFILE_SHORTNAME, ShortName)
 
         ' This is written as a plain string and read back unchanged under tag 25.
         FileUtilities.BinaryWrite(nfile, CByte(25), ConnectedRegulations)
 
         ' The flag and the amplifier string are stored separately, so one can be reloaded without
         ' the other if a file holds only one tag.
-        FileUtilities.BinaryWrite(nfile, CByte(28), IsPGAAmplified)
-        FileUtilities.BinaryWrite(nfile, CByte(29), PGAAmplifier)
-        FileUtilities.BinaryWrite(nfile, CByte(31), MasonryTypeNTC18)
+        FileUtilities.BinaryWrite(nfile, BFILE_ISPGAAMPLIFIED, IsPGAAmplified)
+        FileUtilities.BinaryWrite(nfile, BFILE_PGAAMPLIFIER, PGAAmplifier)
+        FileUtilities.BinaryWrite(nfile, BFILE_MasonryTypeNTC18, MasonryTypeNTC18)
 
         FileUtilities.BDataFileBracketClose(nfile)
     End Sub
@@ -330,46 +330,46 @@ Partial Public Class RegulationITA18
                     ' The end marker carries no value, so the loop exits before any value read.
                     Exit While ' evita di leggere un record in più  
 
-                Case 1
+                Case BFILE_NEWBUILDING
                     NewBuilding = BaseLyr.BinRead.GetBoolean(nfile)
 
-                Case 2
+                Case BFILE_SOIL
                     Soil = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 3
+                Case BFILE_TYPEFORDAMAGE
                     BuildingTypeForDamage = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 4
+                Case BFILE_CSI
                     csi = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 5
+                Case BFILE_ETA
                     eta = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 6
+                Case BFILE_CONSTRUCTION
                     Construction = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 7
+                Case BFILE_USECLASS
                     UseClass = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 8
+                Case BFILE_TOPOGRAPHICCONDITION
                     TopographicCondition = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 9
+                Case BFILE_VN
                     Vn = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 10
+                Case BFILE_CU
                     Cu = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 11
+                Case BFILE_VR
                     Vr = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 12
+                Case BFILE_ST
                     St = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 13
+                Case BFILE_PGA
                     ag_475 = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 30
+                Case BFILE_PGA_50
                     ag_50 = BaseLyr.BinRead.GetSingle(nfile)
 
                 ' Codes 14-19, 26 and 27 are never written by SerializeBuildingData. When a file
@@ -409,13 +409,13 @@ Partial Public Class RegulationITA18
                     ' counts as True.
                     UseIslands = BaseLyr.BinRead.GetInteger(nfile)
 
-                Case 20
+                Case BFILE_H
                     H = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 21
+                Case BFILE_HOPERA
                     H_opera = BaseLyr.BinRead.GetSingle(nfile)
 
-                Case 22
+                Case BFILE_LIMITSTATES
                     Dim count As Integer
 
                     count = BaseLyr.BinRead.GetInteger(nfile)
@@ -430,24 +430,24 @@ Partial Public Class RegulationITA18
                         LimitStateDefinitions.Add(newLSD)
                     Next
 
-                Case 23
+                Case BFILE_NAME
                     ' The stored name is read only to advance past the record; it is not assigned,
                     ' so Name keeps its current value.
                     BaseLyr.BinRead.GetString(nfile, False)
 
-                Case 24
+                Case BFILE_SHORTNAME
                     ShortName = BaseLyr.BinRead.GetString(nfile, False)
 
                 Case 25
                     ConnectedRegulations = BaseLyr.BinRead.GetString(nfile, False)
 
-                Case 28
+                Case BFILE_ISPGAAMPLIFIED
                     IsPGAAmplified = BaseLyr.BinRead.GetBoolean(nfile)
 
-                Case 29
+                Case BFILE_PGAAMPLIFIER
                     PGAAmplifier = BaseLyr.BinRead.GetString(nfile, False)
 
-                Case 31
+                Case BFILE_MasonryTypeNTC18
                     MasonryTypeNTC18 = BaseLyr.BinRead.GetInteger(nfile)
 
                 Case Else
