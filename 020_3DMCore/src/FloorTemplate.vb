@@ -98,7 +98,7 @@ Public Class FloorTemplate
         MyBase.Serialize(nfile)
         ' Tag 5 is written right after the base data, and only for the default template.
         If Model.Elements.DefaultFloorTemplate Is Me Then
-            FileUtilities.BinaryWrite(nfile, CByte(5), True)
+            FileUtilities.BinaryWrite(nfile, BFILE_DEFAULT, True)
         End If
         FileUtilities.BinaryWrite(nfile, BFILE_SECTION, Section.Index)
         FileUtilities.BinaryWrite(nfile, BFILE_STRUCTURALBEHAVIOUR, CInt(StructuralBehaviour))
@@ -120,7 +120,7 @@ Public Class FloorTemplate
             Select Case code
                 ' Tag 5 is written only for the model's default template, so reading True restores
                 ' that default.
-                Case 5
+                Case BFILE_DEFAULT
                     If BinRead.GetBoolean(nfile) Then Model.Elements.DefaultFloorTemplate = Me
                 Case BFILE_SECTION
                     Dim i As Integer = BinRead.GetInteger(nfile)

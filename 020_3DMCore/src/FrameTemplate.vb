@@ -232,7 +232,7 @@ Public Class FrameTemplate
         ' Tag 5 marks this template as the model default. The reader reassigns
         ' DefaultFrameTemplate when it meets the tag.
         If Model.Elements.DefaultFrameTemplate Is Me Then
-            Call BinaryWrite(nfile, CByte(5), True)
+            Call BinaryWrite(nfile, BFILE_DEFAULT, True)
         End If
         Call BinaryWrite(nfile, BFILE_PLASTICHINGEPOSITIONING, PlasticHingePositioning)
         Call BinaryWrite(nfile, BFILE_IgnoreInteraction, IgnoreInteraction)
@@ -278,7 +278,7 @@ Public Class FrameTemplate
                     SectionNode = Model.Elements.FrameSections(idx)
                 Case BFILE_LOAD
                     Dim lidx As Integer = BinRead.GetInteger(nfile)
-                Case 5
+                Case BFILE_DEFAULT
                     If BinRead.GetBoolean(nfile) Then
                         Model.Elements.DefaultFrameTemplate = Me
                     End If

@@ -64,7 +64,7 @@ Public Class MasonryWallTemplate
         ' Tag 5 is written only by the model's default panel template, and reading it as True
         ' restores that role.
         If Model.Elements.DefaultPanelTemplate Is Me Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, CByte(5), True)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DEFAULT, True)
         End If
         ' The material is stored by its position in the model's masonry material list, so that
         ' list must be loaded first and keep the same order.
@@ -106,7 +106,7 @@ Public Class MasonryWallTemplate
                             MasonryMaterial = Nothing
                         End If
                     End If
-                Case 5
+                Case BFILE_DEFAULT
                     If BaseLyr.BinRead.GetBoolean(nfile) Then
                         Model.Elements.DefaultPanelTemplate = Me
                     End If

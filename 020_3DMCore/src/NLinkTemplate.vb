@@ -127,7 +127,7 @@ Public Class NLinkTemplate
         ' Only the default template writes tag 5. Being the default comes from the model's
         ' reference, not from a field here.
         If Model.Elements.DefaultNLinkTemplate Is Me Then
-            BaseLyr.FileUtilities.BinaryWrite(nfile, CByte(5), True)
+            BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_DEFAULT, True)
         End If
         ' The bracket must close after every tag, or the reader would run past this record.
         BaseLyr.FileUtilities.BDataFileBracketClose(nfile)
@@ -182,7 +182,7 @@ Public Class NLinkTemplate
                 Case BFILE_DAMPINGRZ
                     DampRZ = BinRead.GetSingle(nFile)
 
-                Case 5
+                Case BFILE_DEFAULT
                     If BinRead.GetBoolean(nFile) Then Model.Elements.DefaultNLinkTemplate = Me
 
                 ' Code 253 ends the record and the loop.
