@@ -261,7 +261,7 @@ NewCode:
             Case BFILE_ID, BFILE_JOINT, _
                 BFILE_F1, BFILE_F2, 9, BFILE_A, BFILE_B, _
                 BFILE_SCALE, BFILE_AUD_ATUTO_SAVE, BFILE_AUD_SAVE_STEP : GoTo UnknownCode
-            Case 253 : GoTo EndSub
+            Case FileUtilities.BDATAFILE_BRACKET_CLOSE : GoTo EndSub
 
             Case BFILE_NAME : Name = BaseLyr.BinRead.GetString(nfile, False)
             Case BFILE_TIMEANALYSIS : TimeAnalysis = BaseLyr.BinRead.GetSingle(nfile)

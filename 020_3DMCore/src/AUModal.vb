@@ -822,7 +822,7 @@ Public Class AUModal
 
             tagCode = BinRead.GetCode(nfile)
             Select Case tagCode
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
 
                 Case BFILE_NAME

@@ -2037,7 +2037,7 @@ Public Class AUStatic
                 Case BFILE_STAGE : Stage = BinRead.GetInteger(nfile)
                 Case BFILE_ISFROMUSER : IsFromUser = BinRead.GetBoolean(nfile) 'Si trova in inSerialize e serialize
                 Case BFILE_UseSLCriterion : UseSLCriterion = BinRead.GetBoolean(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case Else : Error 200
             End Select

@@ -54,7 +54,7 @@ Public Class Accelerogram
 NewCode:
         bcode = BaseLyr.BinRead.GetCode(nfile)
         Select Case bcode
-            Case 253 : GoTo EndSub
+            Case FileUtilities.BDATAFILE_BRACKET_CLOSE : GoTo EndSub
             Case BFILE_ID : Id = BaseLyr.BinRead.GetInteger(nfile)
             Case BFILE_INDEX : Index = BaseLyr.BinRead.GetInteger(nfile)
             Case BFILE_ACCFILENAME : AccFileName = BaseLyr.BinRead.GetString(nfile, False)

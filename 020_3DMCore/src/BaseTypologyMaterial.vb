@@ -43,7 +43,7 @@ Public Class BaseTypologyMaterial
             Select Case BinRead.GetCode(nfile)
                 ' Code 253 ends the field list; tags may come in any order, and a tag absent from
                 ' the file leaves that field at its default.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     '... niente... esco
                     Exit Do
                 Case BFILE_ISCHECKED

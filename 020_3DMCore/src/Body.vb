@@ -1492,7 +1492,7 @@ Public Class Body
                     BinRead.GetBoolean(nfile)
                 Case BFILE_GCENTER
                     gcenter.Assign(BinRead.GetVector3F(nfile))
-                Case 251
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
                     BinRead.GetInteger(nfile)
                     inSerializeOrient(nfile)
                 Case BFILE_ELEMENTARY
@@ -1574,7 +1574,7 @@ Public Class Body
                     If Not Trace Is Nothing Then
                         Region = Trace.Regions.WBRegionCollection(index)
                     End If
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case Else
                     Error 200

@@ -46,7 +46,7 @@ Public Class CBAggregate
 			Select Case AC
 				Case BFILE_ID
 					ID = BinRead.GetInteger(nfile)
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					AC = BinRead.GetCode(nfile) ' sarebbe lo zero
 					Exit Do
 				Case Else

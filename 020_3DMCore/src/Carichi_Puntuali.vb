@@ -70,7 +70,7 @@ Public Class LoadPoint
                     Next
                 ' Code 253 ends this object's block. One further code is consumed after it
                 ' before returning.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

@@ -156,7 +156,7 @@ Public Class ChosenPoint
 
         Do While Continua1
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Continua1 = False                                               ' @ chiusura
                 Case BFILE_TYPE
                     Type = BinRead.GetInteger(nfile)                                ' 1. Type

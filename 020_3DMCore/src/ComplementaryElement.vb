@@ -129,7 +129,7 @@ Public Class ControlPoint
         ' its current value, and an unknown tag raises error 200.
         While True
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_MODELPOINT1
                     ModelPoint1 = BinRead.GetInteger(nfile)

@@ -263,7 +263,7 @@ Public Class CompoundBody
 		Do
 			cf = BinRead.GetCode(nfile)
 			Select Case cf
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					Exit Do
 				' Reading the ID resets the floor and slave flags, so the ID must come before
 				' those tags in the stream, as Serialize writes it.
@@ -301,7 +301,7 @@ Public Class CompoundBody
                     Next i
                 ' Code 251 starts the orientation data. One integer is skipped, then
                 ' inSerializeOrient reads the rest.
-                Case 251
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
 					Call BinRead.GetInteger(nfile)
 					inSerializeOrient(nfile)
                     Continue Do
@@ -341,7 +341,7 @@ Public Class CompoundBody
                     For i = 0 To BinRead.GetInteger(nfile) - 1
                         Elements(i).inSerializePost(nfile)
                     Next i
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case Else
                     Error 200

@@ -221,7 +221,7 @@ Public Class ConcreteMaterial
 
                 ' Code 253 ends this record, and the code after it is read before leaving the
                 ' loop.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     itemCode = BinRead.GetCode(nfile)
                     Exit Do
 

@@ -71,7 +71,7 @@ Public Class CornerStone
         Do
             nTipo = BinRead.GetCode(nfile)
             Select Case nTipo
-                Case 253 : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit Do
                 Case BFILE_X : Point.x = BinRead.GetSingle(nfile)
                 Case BFILE_Y : Point.y = BinRead.GetSingle(nfile)
                 ' Any code other than 253, X or Y raises error 200 and stops the read.

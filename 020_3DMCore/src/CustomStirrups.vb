@@ -232,7 +232,7 @@ Public Class StirrupCustomReinforcement
             COD = BinRead.GetCode(nfile)
             Select Case COD
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_SEGMENTSTART
                     SegmentStart = BinRead.GetSingle(nfile)

@@ -357,7 +357,7 @@ Public Class SectionShapeStirrupSet
                     tipo = CType(BinRead.GetInteger(nfile), SetTypeEnum)
                 ' The code byte after 253 is consumed as well, leaving the stream past the end
                 ' of this block.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit While
                 Case Else

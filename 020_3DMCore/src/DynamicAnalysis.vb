@@ -207,7 +207,7 @@ Public Class DynamicAnalysis
             Else
                 'SWITCH ON DYNAMIC SUBCLASS CODE
                 Select Case code
-                    Case 253
+                    Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                         Exit While
                     Case BFILE_TIMESTART
                         TimeStart = BinRead.GetSingle(nfile)

@@ -462,7 +462,7 @@ Public MustInherit Class Element
     ''' </summary>
     Public Sub SerializeOrient(ByVal fs As FileStream)
         If MainReferenceSystem Is Nothing Then Exit Sub
-        FileUtilities.BinaryWrite(fs, CByte(251), 0)
+        FileUtilities.BinaryWrite(fs, FileUtilities.BFILE_ELEMENTORIENTATION, 0)
         FileUtilities.BDataFileBracketAdd(fs)
         FileUtilities.BinaryWrite(fs, BFILE_DIRX0, MainReferenceSystem.DirX.x)
         FileUtilities.BinaryWrite(fs, BFILE_DIRX1, MainReferenceSystem.DirX.y)
@@ -489,7 +489,7 @@ Public MustInherit Class Element
         Do
             b0 = BinRead.GetCode(fs)
             Select Case b0
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     b1 = True
                 Case BFILE_DIRX0
                     b = BinRead.GetSingle(fs)

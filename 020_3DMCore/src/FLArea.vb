@@ -72,7 +72,7 @@ Public Class FLArea
                 Case BFILE_DESTINATION : BaseLyr.BinRead.GetInteger(nfile) 'legacy
                 Case BFILE_COEFFICIENTQSEISMIC : BaseLyr.BinRead.GetSingle(nfile)
                 ' Code 253 ends this block. One more code is read and ignored before leaving.
-                Case 253 : BaseLyr.BinRead.GetCode(nfile) : Exit Do
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE : BaseLyr.BinRead.GetCode(nfile) : Exit Do
                 ' Any other code aborts loading, so every new tag written by Serialize must get a
                 ' case here.
                 Case Else : Error 200 ' coding error :  Format update problem

@@ -83,7 +83,7 @@ Public Class FUElastoPlastic
                 Case BFILE_UC
                     uc = BinRead.GetSingle(nfile)
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     itemCode = BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

@@ -1192,7 +1192,7 @@ Public Class FibersTemplate
                 Case BFILE_CLT_b_Cacovic
                     CLT_b_Cacovic = BinRead.GetSingle(nfile)
                 ' Code 253 ends this block, and one further code is read before the loop is left.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

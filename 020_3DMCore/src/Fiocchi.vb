@@ -58,7 +58,7 @@ Public Class Fiocchi
         Do
             Select Case BinRead.GetCode(nfile)
                 ' On 253 the loop ends, and the line after the loop consumes the closing code.
-                Case 253 'Parentesi aperto solo all'INIZIO
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE 'Parentesi aperto solo all'INIZIO
                     Exit Do
                 Case BFILE_phi_fiocco
                     phi_fiocco = BinRead.GetSingle(nfile)

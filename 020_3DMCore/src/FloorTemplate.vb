@@ -151,7 +151,7 @@ Public Class FloorTemplate
                     OwnWeight = BinRead.GetSingle(nfile)
                 ' Tag 253 ends the record: one further code is read and the loop exits. The name
                 ' check below therefore runs only after all other tags have been read.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     'change name if already present in the list
                     For Each WalType As FloorTemplate In Model.Elements.FloorTemplates

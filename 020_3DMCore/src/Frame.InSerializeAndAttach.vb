@@ -153,7 +153,7 @@ Partial Public Class Frame
                     SectionOrientation = CType(BinRead.GetInteger(nfile), Frame.SectionOrientationEnum)
                 Case BFILE_BIAS
                     SectionBiasAngle = BinRead.GetSingle(nfile)
-                Case 251
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
                     sectionsURI = CType(model.Elements.FrameSections.PastableFormatCollection(BinRead.GetInteger(nfile)), Section).Name
                     inSerializeOrient(nfile)
                 Case BFILE_LOAD

@@ -302,7 +302,7 @@ Public Class FrameTemplate
                     IgnoreInteraction = BinRead.GetBoolean(nfile)
                 ' Code 253 ends this template's block. The name check runs here because Name is
                 ' only known once the base class and all tags have been read.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile) 'check resets section
 
                     'ricerca eventuale nome_ duplicato

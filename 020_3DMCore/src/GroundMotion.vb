@@ -80,7 +80,7 @@ Public Class GroundMotion
       Select Case cd
         Case BFILE_DT : DT = GetSingle(nfile)
         Case BFILE_VALUES : Values = GetNumericList(nfile)
-        Case 253 : GetCode(nfile) : GoTo out
+        Case FileUtilities.BDATAFILE_BRACKET_CLOSE : GetCode(nfile) : GoTo out
         Case Else : Error 200
       End Select
       cd = GetCode(nfile)

@@ -61,7 +61,7 @@ Public Class HLEMaterial
                 Case BFILE_NI : ni = BinRead.GetSingle(nfile)
                 ' 253 closes this object's record; consuming it leaves the stream at the next
                 ' object.
-                Case 253 : BinRead.GetCode(nfile) : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : BinRead.GetCode(nfile) : Exit Do
                 Case Else
                     ' Unknown tags stop the load, so every tag written must also be handled here.
                     Error 200

@@ -46,7 +46,7 @@ Public Class KinematicsChecker
         BFileCheckAdd(nfile)
         Do
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
                 Case BFILE_TRACE

@@ -761,7 +761,7 @@ Public Class LineFoundation
                 Case BFILE_THIRDPARTYDATA
                     GoTo L1
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
 
                 Case BFILE_ID

@@ -99,7 +99,7 @@ Public Class LoadCondition
         ' discarded.
         While True
             Select Case GetCode(nfile)
-                Case 253
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_NAME
                     Name = GetString(nfile, False)

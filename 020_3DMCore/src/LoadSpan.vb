@@ -79,7 +79,7 @@ Public Class LoadSpan : Inherits PastableFormat
                         Me.Items.Add(ULSI)
                         ULSI.inSerialize(nfile)
                     Next
-                Case 253 : BinRead.GetCode(nfile) : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : BinRead.GetCode(nfile) : Exit Do
                 ' Any unrecognised code raises error 200, so a file with an unknown section cannot
                 ' be loaded.
                 Case Else : Error 200

@@ -281,7 +281,7 @@ Public Class LongitudinalCustomReinforcement
         BFileCheckAdd(nfile)
 
 Start: Select Case BaseLyr.BinRead.GetCode(nfile)
-            Case 253
+            Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                 GoTo EndReading
             Case BFILE_SEGMENTSTART
                 start_ = BaseLyr.BinRead.GetSingle(nfile)

@@ -113,7 +113,7 @@ Public Class MasonryWallTemplate
                 ' After the end code, a case-insensitive name clash with another panel template
                 ' renames this one, e.g. a loaded "wall" clashing with "WALL" becomes
                 ' "WALL_rinominato".
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BaseLyr.BinRead.GetCode(nfile)
                     Dim pf As MasonryWallTemplate
                     For Each pf In Model.Elements.PanelTemplates

@@ -236,7 +236,7 @@ Public Class ModelPoint
       While True
          k = BinRead.GetCode(nfile)
          Select Case k
-            Case 253 : Exit While
+            Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit While
             Case BFILE_NAME
                Name = BinRead.GetString(nfile, False)
             Case BFILE_MASS

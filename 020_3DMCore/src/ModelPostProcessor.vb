@@ -801,7 +801,7 @@ Public Class ModelPostProcessor
         ' here as well as a write there.
         While 1 = 1
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
 
                 Case BFILE_VULN_DEFAULT_CONTROLPOINT

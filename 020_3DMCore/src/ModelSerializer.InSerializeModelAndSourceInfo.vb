@@ -49,7 +49,7 @@ Partial Public Class ModelSerializer
                     Error 200
                 Case 87 'model.comment_author
                     Error 200
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_NAME 'model.name
                     model.Name = BinRead.GetString(nfile)

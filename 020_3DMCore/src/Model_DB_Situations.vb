@@ -154,7 +154,7 @@ Public Class TDBMeshDividerLine
             ' Reads tagged values until code 253 ends the record. A point is rebuilt only when its
             ' Y code arrives, so each X must come before its Y. Any unknown code raises error 200.
             Select Case GetCode(nfile)
-                Case 253 : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit Do
                 Case BFILE_POINT0_X : x0 = GetSingle(nfile)
                 Case BFILE_POINT0_Y : y0 = GetSingle(nfile)
                     p0 = New TDBPoint(x0, y0)

@@ -87,7 +87,7 @@ Public Class Modes
                 Select Case cd
                     Case BFILE_ANSTEP
                         AnStep = BaseLyr.BinRead.GetInteger(nfile)
-                    Case 253
+                    Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                         i = BaseLyr.BinRead.GetCode(nfile) : Exit Sub
                     Case Else
                         Error 200

@@ -645,8 +645,8 @@ Public Class NLink
                     If n <> 2 Then Error 200
                 ' Record 251 carries an integer that is read and dropped before the orientation
                 ' data. Record 253 ends the element. No BFILE_ code may take either value.
-                Case 251 : BinRead.GetInteger(nfile) : inSerializeOrient(nfile)
-                Case 253
+                Case FileUtilities.BFILE_ELEMENTORIENTATION : BinRead.GetInteger(nfile) : inSerializeOrient(nfile)
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                 Case Else
                     Error 200
             End Select

@@ -186,7 +186,7 @@ Public Class NLinkTemplate
                     If BinRead.GetBoolean(nFile) Then Model.Elements.DefaultNLinkTemplate = Me
 
                 ' Code 253 ends the record and the loop.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nFile)
                     Exit Do
                 Case Else

@@ -1151,7 +1151,7 @@ Public Class NationalAnnex
 		Do
 			bcode = BinRead.GetCode(nfile)
 			Select Case bcode
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					bend = True
 
 					'ag_r

@@ -550,7 +550,7 @@ Public Class Node
                 ' unknown codes.
                 Case 16, 17
                     Error 200
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
 
                 Case BFILE_ID
@@ -1304,7 +1304,7 @@ Public Class Node
 
                 Select Case code
 
-                    Case 253
+                    Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                         Exit While
 
                     Case BFILE_f_fd

@@ -37,7 +37,7 @@ Public Class NumericSpectrum
         Do
             code = BinRead.GetCode(nfile)
             Select Case code
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Call BinRead.GetCode(nfile)
                     Exit Sub
                 Case BFILE_CUSTOMTC

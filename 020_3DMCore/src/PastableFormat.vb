@@ -225,7 +225,7 @@ Public Class FRPtextureProperty
                 Case BFILE_NumStrati : Me.NumStrati = GetInteger(nfile)
                 Case BFILE_AngoloInclinazione : Me.AngoloInclinazione = GetSingle(nfile)
                 ' After the 253 end marker, one more code byte is read and discarded.
-                Case 253 : GetCode(nfile) : GoTo fine
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE : GetCode(nfile) : GoTo fine
                 Case Else : GoTo errore
             End Select
             bb = GetCode(nfile)

@@ -84,7 +84,7 @@ Public Class Pilaster
 		Do
 			nCode = BinRead.GetCode(nfile)
 			Select Case nCode
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					GoTo Fine
 				Case BFILE_POSITIONX
 					Position.x = BinRead.GetSingle(nfile)

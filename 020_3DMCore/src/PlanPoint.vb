@@ -77,7 +77,7 @@ Public Class PlanPoint
             code = BinRead.GetCode(nfile)
             Select Case code
                 ' Code 253 ends the loop. Any code not listed here raises error 200.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                 Case BFILE_X
                     Point.x = BinRead.GetSingle(nfile)
                 Case BFILE_Y

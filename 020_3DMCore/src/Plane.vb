@@ -461,7 +461,7 @@ Public Class Plane
 			Dim fCode As Byte = BinRead.GetCode(nfile)
 
 			Select Case fCode
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					Exit While
 				Case BFILE_NAME
 					Name = BinRead.GetString(nfile)

@@ -146,7 +146,7 @@ Public Class PointLoad
         While True
             Dim code As Byte = BinRead.GetCode(nfile)
             Select Case code
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_XVALUE
                     XValue = BinRead.GetSingle(nfile)

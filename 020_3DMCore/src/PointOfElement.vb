@@ -130,7 +130,7 @@ Public Class PointOfElement
 		While True
 			Dim fCode As Byte = BinRead.GetCode(nfile)
 			Select Case fCode
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					Exit While
 				Case BFILE_POINT
 					pt = BinRead.GetInteger(nfile)

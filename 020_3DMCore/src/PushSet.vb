@@ -2045,7 +2045,7 @@ ciclofinito:
             Select Case code
                 ' 253 ends the block. An unknown tag raises error 200, so every tag that is
                 ' written must be handled here.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case BFILE_NAME
                     Name = BinRead.GetString(nfile)

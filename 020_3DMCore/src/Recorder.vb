@@ -160,7 +160,7 @@ Public Class Recorder
         While True
             Dim cb As Byte = BinRead.GetCode(nfile)
             Select Case cb
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_NAME
                     Name = BinRead.GetString(nfile, False)

@@ -407,7 +407,7 @@ next1:
                 End If
             ' Code 253 ends the block, and the code after it is read and discarded. Any unknown
             ' code raises runtime error 200.
-            Case 253
+            Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                 BaseLyr.BinRead.GetCode(nfile)
                 Exit Sub
             Case Else
@@ -426,7 +426,7 @@ next1:
 
         ' Id fields may arrive in any order. A field that is missing stays 0.
         Select Case s
-            Case 253
+            Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                 BaseLyr.BinRead.GetCode(nfile)
                 inSerializeId = model.Finder.FindReferenceSystem(coll, collspec, idx)
                 Exit Function

@@ -457,7 +457,7 @@ Public Class RegulationITA05
 dataelement:
         b_id = GetCode(nfile)
         Select Case b_id
-            Case 253
+            Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                 GoTo datafileend
             Case BFILE_NEWBUILDING : Me.NewBuilding = GetBoolean(nfile)
             Case BFILE_SOIL : Me.Soil = GetInteger(nfile)

@@ -1313,7 +1313,7 @@ Public Class RegulationITA08
         Do
             code = BinRead.GetCode(nfile)
             Select Case code
-                Case 253 ' fine blocco
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE ' fine blocco
                     Exit Do
                 Case BFILE_NEWBUILDING : Me.NewBuilding = BinRead.GetBoolean(nfile)
                 Case BFILE_SOIL : Me.Soil = CType(BinRead.GetInteger(nfile), SoilType)

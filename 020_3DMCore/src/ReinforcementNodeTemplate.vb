@@ -310,7 +310,7 @@ Public Class ReinforcementNodeTemplate
                     FiocchiSettings = New Fiocchi
                     FiocchiSettings.inSerialize(nfile)
                 ' Consumes the code after the closing 253 before leaving.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

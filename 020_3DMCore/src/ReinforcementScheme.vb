@@ -155,7 +155,7 @@ Public Class ReinforcementScheme
 		Do
 			nCode = BaseLyr.BinRead.GetCode(nfile)
 			Select Case nCode
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					GoTo Fine
 				Case BFILE_NAME
 					Name = BaseLyr.BinRead.GetString(nfile)

@@ -56,7 +56,7 @@ Public Class RestraintDOF
         Do
             temp = BinRead.GetCode(nfile)
             Select Case temp
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case BFILE_TYPE
                     RestraintType = CType(BinRead.GetInteger(nfile), RestraintTypeEnum)

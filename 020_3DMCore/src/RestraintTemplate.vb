@@ -55,7 +55,7 @@ Public Class RestraintTemplate
                 Case BFILE_RYSTIFFNESS : val_out = BinRead.GetSingle(nfile)
                 Case BFILE_RZSTIFFNESS : val_out = BinRead.GetSingle(nfile)
                 ' The end code is consumed so the next object starts at the right byte.
-                Case 253 : BinRead.GetCode(nfile) : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : BinRead.GetCode(nfile) : Exit Do
                 ' Any tag not listed stops the load, so tags must match what was written.
                 Case Else : Error 200
             End Select

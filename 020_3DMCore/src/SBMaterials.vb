@@ -664,7 +664,7 @@ Public Class SBHLEMat
         BFileCheckAdd(nfile)
         Do While True
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Me.post_init_set()
                     Exit Sub

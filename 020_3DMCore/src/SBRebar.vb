@@ -135,7 +135,7 @@ Public Class SBRebar
             code = BinRead.GetCode(nfile)
             Select Case code
                 ' 253 ends the record; the following code byte is consumed before returning.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Sub
                 Case BFILE_X

@@ -300,7 +300,7 @@ Public Class SBRegion
         Do
             a = BinRead.GetCode(nfile)
             Select Case a
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Sub
                 Case BFILE_NAME

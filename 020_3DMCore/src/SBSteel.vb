@@ -123,7 +123,7 @@ Public Class SBSteel
         Do Until d = 253
             d = BinRead.GetCode(nfile)
             Select Case d
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                 Case BFILE_ID
                     id = BinRead.GetString(nfile, False)
                 Case BFILE_FYK

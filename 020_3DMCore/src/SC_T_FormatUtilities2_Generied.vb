@@ -482,7 +482,7 @@ Public Class FloorSection
                     ni = BaseLyr.BinRead.GetSingle(nfile)
                 Case BFILE_s_eq
                     s_eq = BaseLyr.BinRead.GetSingle(nfile)
-                Case 253
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BaseLyr.BinRead.GetCode(nfile)
                     If MaterialLoaded Then ThemeManagementUI.ShowMessage.ShowMsg(lang3dm.Language.GetFromDictionary("FloorSection", "FloorSection_Msg002") & vbCrLf & vbCrLf & lang3dm.Language.GetFromDictionary("FloorSection", "FloorSection_Msg003"))
                     ' Recomputes the derived constants from the loaded dimensions. This overwrites

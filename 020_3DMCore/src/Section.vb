@@ -1360,7 +1360,7 @@ Fine:
                 ' Code 253 ends this section's block, and the order of the steps matters. Regions
                 ' and rebar sets are rebuilt from the shape and dimensions first. Then the
                 ' buffered rebar strings and fiber data are applied to those fresh sets.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Me.UpdateRegions()
                     ' NewShapeScheme is True only when at least one stirrup set was read. Files

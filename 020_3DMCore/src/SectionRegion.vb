@@ -115,7 +115,7 @@ Public Class SectionRegion
       Do
          Select Case BinRead.GetCode(nfile)
             ' Code 253 ends the loop; any unknown code raises error 200.
-            Case 253 : Exit Do
+            Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit Do
             Case BFILE_MATERIAL : Me.Material = Me.Section.Model.Finder.FindSectionMaterial(BinRead.GetString(nfile, False))
             Case BFILE_POINT : Me.Points.Add(BinRead.GetTDBPoint(nfile))
             Case Else : Error 200

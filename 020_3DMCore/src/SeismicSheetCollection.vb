@@ -129,7 +129,7 @@ Public Class SeismicSheetLimitState
         Do
             Select Case BinRead.GetCode(nfile)
                 ' Code 253 ends this block. Any code other than 1 to 15 raises error 200.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
 
                 Case BFILE_PVR

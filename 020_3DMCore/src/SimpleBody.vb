@@ -1267,7 +1267,7 @@ Public Class SimpleBody
 
                 ' Tag 251 hands the orientation block to inSerializeOrient after its leading
                 ' integer is consumed.
-                Case 251
+                Case FileUtilities.BFILE_ELEMENTORIENTATION
                     j = BinRead.GetInteger(nfile)
                     inSerializeOrient(nfile)
 
@@ -1385,7 +1385,7 @@ Public Class SimpleBody
 
                 ' Tag 253 closes the block. Any tag not listed aborts with error 200, so a new tag
                 ' must be handled here before files carrying it are written.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     'codice exit
                     Exit Do
 
@@ -1449,7 +1449,7 @@ Public Class SimpleBody
                         Next
                     End If
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     'codice exit
                     Exit Do
 

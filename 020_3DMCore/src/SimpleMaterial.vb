@@ -267,7 +267,7 @@ Public Class SimpleMaterial
             IDcode = BinRead.GetCode(nfile)
             Select Case IDcode
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     leggi = True
                 Case BFILE_NAME
                     Name = BinRead.GetString(nfile, False)

@@ -189,7 +189,7 @@ Public Class StaticAnalysis
             Else
                 Select Case code
 
-                    Case 253
+                    Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                         Exit Do
 
                     Case BFILE_LOAD

@@ -172,7 +172,7 @@ Public Class SteelMaterial
                     ' This goes through the Gamma setter, so a stored value of 0 or less shows a
                     ' warning and is replaced by the current regulation's default.
                     Gamma = BinRead.GetSingle(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     itemCode = BinRead.GetCode(nfile)
                     Exit Do
 

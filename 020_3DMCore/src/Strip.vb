@@ -93,7 +93,7 @@ Public Class Strip
         Do
             bcode = BinRead.GetCode(nfile)
             Select Case bcode
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case BFILE_WALL
                     ' The wall code has to come before the trace list because trace indices are

@@ -71,7 +71,7 @@ Public Class StripLink
         Do
             bcode = BinRead.GetCode(nfile)
             Select Case bcode
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case BFILE_WALL
                     ' The wall index is resolved through model, so the object must be built with a

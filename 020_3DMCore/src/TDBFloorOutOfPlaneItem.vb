@@ -203,7 +203,7 @@ Public Class TDBFloorOutOfPlaneItem
         Dim ok As Boolean = False
         Do While Not ok
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     ok = True
                 Case BFILE_SIMPLEBODY
                     Dim lng As Integer = BinRead.GetInteger(nfile)

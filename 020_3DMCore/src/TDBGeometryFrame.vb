@@ -560,7 +560,7 @@ a1:
                     PointLoad(1).inSerialize(nfile)
 
                 ' Code 253 ends this element's block. One more code is consumed before returning.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
 
                     Exit Sub

@@ -1230,7 +1230,7 @@ Public Class TDBGeometryRegion
 
                 ' 253 closes the record. One more code byte is read and discarded before leaving,
                 ' so no BFILE_ constant may take the value 253.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     GetCode(nfile)
                     Exit While
 

@@ -404,7 +404,7 @@ Public Class TDBGuideLine
     Do
       code = BaseLyr.BinRead.GetCode(nfile)
       Select Case code
-        Case 253
+        Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
           ' Consumes the byte that follows the 253 end marker before leaving.
           BaseLyr.BinRead.GetCode(nfile)
           Exit Do

@@ -158,7 +158,7 @@ Public Class TDBAdvancedIntersection
 TryNext:
     bc = BinRead.GetCode(fs)
     Select Case bc
-      Case 253
+      Case FileUtilities.BDATAFILE_BRACKET_CLOSE
         bc = BinRead.GetCode(fs)   ' reads BDEF_BDATAFILE_BRACKET_CLOSE
         Exit Sub
 
@@ -350,7 +350,7 @@ TryNext:
     Select Case bc
       ' Point and Ammors may have changed while reading, so the outlines are rebuilt before
       ' returning.
-      Case 253
+      Case FileUtilities.BDATAFILE_BRACKET_CLOSE
         bc = BinRead.GetCode(fs)   ' reads BDEF_BDATAFILE_BRACKET_CLOSE
         UpdatePoints()
         Exit Sub

@@ -148,7 +148,7 @@ Public Class TDBLineLoad
             c = BinRead.GetCode(nfile)
             Select Case c
 
-                Case 253 : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit Do
 
                 Case BFILE_POINT0_X : x0 = BinRead.GetSingle(nfile)
 

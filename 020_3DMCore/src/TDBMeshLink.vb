@@ -142,7 +142,7 @@ Public Class TDBMeshLink
 
 
                 ' Code 253 ends the record. One more code is read after it before leaving.
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Sub
                 Case Else

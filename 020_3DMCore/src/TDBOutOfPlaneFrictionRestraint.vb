@@ -43,7 +43,7 @@ Public Class TDBOutOfPlaneFrictionRestraint
         While True
             Dim c As Byte = GetCode(nfile)
             Select Case c
-                Case 253 : Exit While
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit While
                 Case BFILE_Level : Level = GetSingle(nfile)
                 Case BFILE_Coefficient : Coefficient = GetSingle(nfile)
                 Case Else : Error 200

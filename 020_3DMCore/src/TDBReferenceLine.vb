@@ -88,7 +88,7 @@ Public Class TDBReferenceLine
         While True
             Dim c As Byte = GetCode(nfile)
             Select Case c
-                Case 253 : Exit While
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit While
                 Case BFILE_P0_X : p0.x = GetSingle(nfile)
                 Case BFILE_P0_Y : p0.y = GetSingle(nfile)
                 Case BFILE_P1_X : p1.x = GetSingle(nfile)

@@ -263,7 +263,7 @@ lblnext:
 			Case BFILE_ISPROFILE
 				IsProfile = BinRead.GetBoolean(nfile)
 
-			Case 253
+			Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 				BinRead.GetCode(nfile)
 				Exit Sub
 			Case Else

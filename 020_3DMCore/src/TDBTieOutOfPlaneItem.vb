@@ -184,7 +184,7 @@ Public Class TDBTieOutOfPlaneItem
         Dim ok As Boolean = False
         Do While Not ok
             Select Case BinRead.GetCode(nfile)
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     ok = True
                 Case BFILE_ID
                     Id = BinRead.GetInteger(nfile)

@@ -101,7 +101,7 @@ Public Class TerrainThrustTemplate
                 Case BFILE_Q
                     Me.q = BinRead.GetSingle(nfile)
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
 

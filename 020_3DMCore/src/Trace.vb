@@ -962,7 +962,7 @@ Public Class Trace
                     Next
                 Case BFILE_RHO : rho = BinRead.GetSingle(nfile)
                 ' End of the field list for this record.
-                Case 253 : Exit Do
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE : Exit Do
                 Case Else
                     Error 200
             End Select

@@ -222,7 +222,7 @@ Public Class TraceCap
         While (True)
             Dim cd As Byte = BinRead.GetCode(nfile)
             Select Case cd
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit While
                 Case BFILE_ITEMS
                     ' n is the last index. A count of 0 gives -1 and skips the loop.

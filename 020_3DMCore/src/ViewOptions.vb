@@ -567,7 +567,7 @@ Public Class ViewOptions
 					ShowAttach = BinRead.GetBoolean(nfile)
 
 				' 253 closes the record list.
-				Case 253
+				Case FileUtilities.BDATAFILE_BRACKET_CLOSE
 					Exit Do
 
 				' Any code without a Case raises error 200. A file containing a code this reader

@@ -126,7 +126,7 @@ Public Class RCWallTemplate
                         End If
                     End If
 
-                Case 253
+                Case FileUtilities.BDATAFILE_BRACKET_CLOSE
                     ' Consumes the code that follows the end marker before the name check.
                     BinRead.GetCode(nfile)
 
