@@ -1080,26 +1080,26 @@ Public Class TDBGeometryRegion
                     End Select
 
 
-                ' Tags 12 and 13 are matched by literal value, not by BFILE_INHERITTHICKNESS and
-                ' BFILE_INHERITMATERIAL. Their boolean is read only to keep the stream aligned.
-                Case 13
+                ' The booleans under BFILE_INHERITMATERIAL and BFILE_INHERITTHICKNESS are read only
+                ' to keep the stream aligned.
+                Case BFILE_INHERITMATERIAL
                     'INHERITMATERIAL
                     GetBoolean(nfile)
 
-                Case 12
+                Case BFILE_INHERITTHICKNESS
                     'INHERITTHICKNESS
                     GetBoolean(nfile)
 
                 ' Tags 14 and 15 are the old and new override encodings. Both rebuild
                 ' OverridingFeatures, and the integer after the tag is the bit code that Serialize
                 ' wrote with GetOverrideBitCode.
-                Case 14
+                Case BFILE_OVERRIDINGFEATURES_OLD
 
                     OverridingFeatures = New PanelOverridingFeatures(model)
                     Dim Level As Integer = GetInteger(nfile)
                     OverridingFeatures.InSerializeOld(nfile, model, Level)
 
-                Case 15
+                Case BFILE_OVERRIDINGFEATURES
 
                     OverridingFeatures = New PanelOverridingFeatures(model)
                     Dim Level As Integer = GetInteger(nfile)
