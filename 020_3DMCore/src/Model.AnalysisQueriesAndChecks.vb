@@ -562,10 +562,10 @@ Partial Public Class Model
         If Not solutionBoolean Then
             ' The listing only appears in debug mode. Outside it, bad bodies are passed on without
             ' any message.
-            If CBool(BaseMain.ExecutionMode = BaseMain.ExecutionModeType.Debug) Then ShowMessage.ShowMsg("Tutti gli scarichi dei solai risultano coerenti.", vbInformation, "Debug")
+            If BaseMain.ExecutionMode = BaseMain.ExecutionModeType.Debug Then ShowMessage.ShowMsg("Tutti gli scarichi dei solai risultano coerenti.", vbInformation, "Debug")
             Exit Sub
         Else
-            If CBool(BaseMain.ExecutionMode = BaseMain.ExecutionModeType.Debug) Then
+            If BaseMain.ExecutionMode = BaseMain.ExecutionModeType.Debug Then
                 ShowMessage.ShowMsg(solutionString(0), vbOKOnly, "Debug")
                 If solutionString(1) <> "" Then ShowMessage.ShowMsg(solutionString(1), vbOKOnly, "Debug")
                 If solutionString(2) <> "" Then ShowMessage.ShowMsg(solutionString(2), vbOKOnly, "Debug")
