@@ -8,7 +8,7 @@ Partial Public Module _3DOutFile
 #End Region
 
     Private Sub GetSLFrmD(An As Analysis, Wall As Surface, ByVal Frames As FrameCollection, ByVal SegmentStart As Integer, ByVal OnlyStep As Integer, ByVal AfterExecution As Boolean, Optional ByVal Envelope As Boolean = False, Optional ByVal UntilStep As Integer = -1)
-        Dim ii As Integer, Step_Renamed As Integer, I1 As Integer, i2 As Integer, I3 As Integer
+        Dim ii As Integer, stepsRead As Integer, I1 As Integer, i2 As Integer, I3 As Integer
         Dim AS1 As Single
         Dim FileName As String, ff As Integer, iFrame As Integer, ElemNo As Integer
         Dim StreamR As FileStream
@@ -60,7 +60,7 @@ Partial Public Module _3DOutFile
                 ' first file, and OnlyStep 0 reads from the start.
                 xSeek(StreamR, OnlyStep * ii * Len(AS1))
             End If
-            Step_Renamed = 0
+            stepsRead = 0
             ' A negative UntilStep means reading up to the analysis' total step count.
             If UntilStep < 0 Then UntilStep = An.nStep
             Do
@@ -68,7 +68,7 @@ Partial Public Module _3DOutFile
                 ' In envelope mode this reads up to NStepsInSegment steps from the current file
                 ' and stops at UntilStep, counted across all files. Otherwise it reads exactly one
                 ' step.
-                Do While (Envelope And ElemNo < An.NStepsInSegment And Step_Renamed < UntilStep) Or (Not Envelope And ElemNo = 0)
+                Do While (Envelope And ElemNo < An.NStepsInSegment And stepsRead < UntilStep) Or (Not Envelope And ElemNo = 0)
                     For iFrame = 0 To Frames.Count - 1
                         Frame = Frames(iFrame)
                         FrameResponse = Frame.FrameResponse
@@ -81,10 +81,10 @@ Partial Public Module _3DOutFile
                                 For ff = 0 To I1 - 1
                                     Fld(ff) = BinRead.GetSingle(StreamR)
                                 Next
-                                ' Step_Renamed is not reset between files, so only the very first
+                                ' stepsRead is not reset between files, so only the very first
                                 ' step read is stored with Add. Every later step, in this file or
                                 ' the next ones, is merged in with Envelope.
-                                If Step_Renamed = 0 Then
+                                If stepsRead = 0 Then
                                     FrameResponse.AddAxialParameters(I1, Fld)
                                 Else
                                     FrameResponse.EnvelopeAxialParameters(I1, Fld)
@@ -92,7 +92,7 @@ Partial Public Module _3DOutFile
                                 For ff = 0 To i2 - 1
                                     P(ff) = BinRead.GetSingle(StreamR)
                                 Next
-                                If Step_Renamed = 0 Then
+                                If stepsRead = 0 Then
                                     FrameResponse.AddFlexParameters(i2, P, Behaviour)
                                 Else
                                     FrameResponse.EnvelopeFlexParameters(i2, P, Behaviour)
@@ -103,7 +103,7 @@ Partial Public Module _3DOutFile
                                 For ff = 0 To I1 - 1
                                     Fld(ff) = BinRead.GetSingle(StreamR)
                                 Next
-                                If Step_Renamed = 0 Then
+                                If stepsRead = 0 Then
                                     FrameResponse.AddAxialParameters(I1, Fld)
                                 Else
                                     FrameResponse.EnvelopeAxialParameters(I1, Fld)
@@ -111,7 +111,7 @@ Partial Public Module _3DOutFile
                                 For ff = 0 To i2 - 1
                                     P(ff) = BinRead.GetSingle(StreamR)
                                 Next
-                                If Step_Renamed = 0 Then
+                                If stepsRead = 0 Then
                                     FrameResponse.AddFlexParameters(i2, P, Behaviour)
                                 Else
                                     FrameResponse.EnvelopeFlexParameters(i2, P, Behaviour)
@@ -120,7 +120,7 @@ Partial Public Module _3DOutFile
                                     For ff = 0 To 1
                                         Fli(ff) = BinRead.GetSingle(StreamR)
                                     Next
-                                    If Step_Renamed = 0 Then
+                                    If stepsRead = 0 Then
                                         FrameResponse.AddInternalParameters(FramePlaneEnum.XYPlane, Fli, ii)
                                     Else
                                         FrameResponse.EnvelopeInternalParameters(FramePlaneEnum.XYPlane, Fli, ii)
@@ -131,7 +131,7 @@ Partial Public Module _3DOutFile
                                         For ff = 0 To 1
                                             Fli(ff) = BinRead.GetSingle(StreamR)
                                         Next
-                                        If Step_Renamed = 0 Then
+                                        If stepsRead = 0 Then
                                             FrameResponse.AddInternalParameters(FramePlaneEnum.XZPlane, Fli, ii)
                                         Else
                                             FrameResponse.EnvelopeInternalParameters(FramePlaneEnum.XZPlane, Fli, ii)
@@ -141,7 +141,7 @@ Partial Public Module _3DOutFile
                         End Select
                     Next
                     ElemNo = ElemNo + 1
-                    Step_Renamed = Step_Renamed + 1
+                    stepsRead = stepsRead + 1
                 Loop
                 ' The current file is closed before the next one is opened.
                 StreamR.Close()
@@ -170,7 +170,7 @@ Partial Public Module _3DOutFile
         ' In simple mode, forces are neither rewound nor read, so stored forces are left as they
         ' are.
         If Wall.model.Response.IsSimpleMode(IgnoreSimplemode) Then Exit Sub
-        Dim ii As Integer, Step_Renamed As Integer, I1 As Integer, i2 As Integer, I3 As Integer
+        Dim ii As Integer, stepsRead As Integer, I1 As Integer, i2 As Integer, I3 As Integer
         Dim AS1 As Single
         Dim FileName As String, ff As Integer, iFrame As Integer, ElemNo As Integer
         Dim StreamR As FileStream
@@ -206,12 +206,12 @@ Partial Public Module _3DOutFile
                 Next
                 xSeek(StreamR, OnlyStep * ii * Len(AS1))
             End If
-            Step_Renamed = 0
+            stepsRead = 0
             ' A negative UntilStep means reading up to the analysis' total step count.
             If UntilStep < 0 Then UntilStep = An.nStep
             Do
                 ElemNo = 0
-                Do While (Envelope And ElemNo < An.NStepsInSegment And Step_Renamed < UntilStep) Or (Not Envelope And ElemNo = 0)
+                Do While (Envelope And ElemNo < An.NStepsInSegment And stepsRead < UntilStep) Or (Not Envelope And ElemNo = 0)
                     For iFrame = 0 To Frames.Count - 1
                         Frame = Frames(iFrame)
                         FrameResponse = Frame.FrameResponse
@@ -221,7 +221,7 @@ Partial Public Module _3DOutFile
                         Next
                         ' Only the very first step read across all files is stored with Add, and
                         ' later steps are merged with Envelope.
-                        If Step_Renamed = 0 Then
+                        If stepsRead = 0 Then
                             FrameResponse.AddAxialForceParameters(I1, Fld)
                         Else
                             FrameResponse.EnvelopeAxialForceParameters(I1, Fld)
@@ -230,7 +230,7 @@ Partial Public Module _3DOutFile
                             P(ff) = BinRead.GetSingle(StreamR)
                         Next
 
-                        If Step_Renamed = 0 Then
+                        If stepsRead = 0 Then
                             FrameResponse.AddFlexForceParameters(i2, P)
                         Else
                             FrameResponse.EnvelopeFlexForceParameters(i2, P)
@@ -241,7 +241,7 @@ Partial Public Module _3DOutFile
                             For ff = 0 To I3 - 1
                                 Fli(ff) = BinRead.GetSingle(StreamR)
                             Next
-                            If Step_Renamed = 0 Then
+                            If stepsRead = 0 Then
                                 FrameResponse.AddInternalForceParameters(I3, Fli, ii)
                             Else
                                 FrameResponse.EnvelopeInternalForceParameters(I3, Fli, ii)
@@ -249,7 +249,7 @@ Partial Public Module _3DOutFile
                         Next
                     Next
                     ElemNo = ElemNo + 1
-                    Step_Renamed = Step_Renamed + 1
+                    stepsRead = stepsRead + 1
                 Loop
                 StreamR.Close()
                 If Not Envelope Then Exit Do
