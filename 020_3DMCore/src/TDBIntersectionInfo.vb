@@ -138,9 +138,7 @@ Public Class TDBAdvancedIntersection
     Me.Trace = Nothing
   End Sub
   Shared Function ComputeAngle(ByVal v As Vector2F) As Single
-    Dim res As Single
-    res = UtilBase.AngleDeg(1.0F, 0.0F, v.x, v.y)
-    Return res
+    Return UtilBase.AngleDeg(1.0F, 0.0F, v.x, v.y)
   End Function
   Sub Serialize(ByVal fs As System.IO.FileStream)
     Call BDataFileBracketAdd(fs)
