@@ -35,7 +35,7 @@ Partial Public Module DataFile
                     ' With Behaviour 0, a panel's mass reaches X and Y only in proportion to the
                     ' wall's DirX components, while Z always gets all of it. With any other
                     ' Behaviour, every axis gets the full mass.
-                    If model.Behaviour = 0 Then
+                    If model.Behaviour = Model.BehaviourType.InPlane Then
                         mass.X += density * Math.Abs(masscombo.X)
                         mass.Y += density * Math.Abs(masscombo.Y)
                         mass.Z += density
@@ -48,7 +48,7 @@ Partial Public Module DataFile
                 For Each body As _3DMCore.Body In wall.Elements.Bodies
                     density = body.GetWeight / 980.7F * coeff5
                     body.SelfMass = density
-                    If model.Behaviour = 0 Then
+                    If model.Behaviour = Model.BehaviourType.InPlane Then
                         mass.X += density * Math.Abs(masscombo.X)
                         mass.Y += density * Math.Abs(masscombo.Y)
                         mass.Z += density
@@ -89,7 +89,7 @@ Partial Public Module DataFile
                     End If
                 Next
             Next
-            If model.Behaviour = 0 Then
+            If model.Behaviour = Model.BehaviourType.InPlane Then
                 For Each wall As Wall In model.Elements.Walls
                     masscombo = wall.GetReferenceSystem.DirZ
                     For Each panel As Panel In wall.Elements.Panels

@@ -373,7 +373,7 @@ ClickOnButtonMangiaPunto:
                         ' opposite corner and runs the selection. Shift keeps the existing
                         ' selection.
                         If Not SelectionWindow Then
-                            If model.BlockLevel = 0 Then
+                            If model.BlockLevel = Model.BlockLevels.None Then
                                 Obj.ElasticLine.Points.Add(p)
                                 SelectionWindow = True
                             End If
@@ -414,7 +414,7 @@ ClickOnButtonMangiaPunto:
                 Dim ShowNormalCM As Boolean = False
                 ' model is dereferenced here, in the window selection and in the coordinate
                 ' display whenever Obj is set, so SetObjects must receive both together.
-                If model.BlockLevel = 0 Then
+                If model.BlockLevel = Model.BlockLevels.None Then
                     Obj.ContextMenuEditChecks(CMEdit, ShowEditCM)
                     If Obj.MouseMode = TDB.TDBMouseMode.Normal And Obj.ElasticLine.Points.Count > 0 Then ShowNormalCM = True
                     If ShowNormalCM Then

@@ -1295,7 +1295,7 @@ Public Class MasonryMaterial
         If tmp2 = True Then
 
             'Alza messaggio su scala del modello
-            If Model.BlockLevel = 0 Then
+            If Model.BlockLevel = Model.BlockLevels.None Then
 
                 'Provvede ad assegnare tutto il materiale come se fosse un materiale da convertire
                 'in ITA18
@@ -1332,7 +1332,7 @@ Public Class MasonryMaterial
 
             ' When the model is blocked, the flags have already been cleared but the coefficients
             ' are not recomputed until the model is unblocked.
-            If Model.BlockLevel = 0 Then 'Se il modello non è bloccato alza il messaggio e provvede ad aggiornare il materiale
+            If Model.BlockLevel = Model.BlockLevels.None Then 'Se il modello non è bloccato alza il messaggio e provvede ad aggiornare il materiale
 
                 UpdateCorrectiveCoefficients()
                 UpdateComputingValues()

@@ -311,9 +311,9 @@ Partial Public Class Model
         ' never clears it.
         Me.SuspendRedraw = False
 
-        ' The field starts at -1. Only the desktop constructor sets 3, so a vulnerability-tool
+        ' The field starts at -1. Only the desktop constructor sets Modal, so a vulnerability-tool
         ' model keeps -1.
-        Me.PhiTypeDefault = 3
+        Me.PhiTypeDefault = PhiTypeEnum.Modal
 
         Me.AutomaticGroups = True
         Me.OnlySeismicLevelToPiers = False

@@ -126,7 +126,7 @@ Public Class PushSet
         'all'ultimo step del link model, con non lineare statico si usa la forma tangente
         'altrimenti(analisi lineari) in tutti gli step si utilizza la forma elastica
         '
-        If model.BlockLevel = 0 Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             PhiType = model.PhiTypeDefault
 
         Else

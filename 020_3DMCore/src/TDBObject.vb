@@ -369,7 +369,7 @@ Public Class TDBObject
                 If ao IsNot Nothing Then
                     AssociatedObjects.Add(ao)
                     ' The format correction runs only when model.BlockLevel is 0.
-                    If model.BlockLevel = 0 Then CheckFinishmentFormat(ao) 'as soon as associations are defined, corrects any changes of format done in minor revisions
+                    If model.BlockLevel = Model.BlockLevels.None Then CheckFinishmentFormat(ao) 'as soon as associations are defined, corrects any changes of format done in minor revisions
                 End If
             Next
         End If

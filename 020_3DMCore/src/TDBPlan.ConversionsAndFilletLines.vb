@@ -200,7 +200,7 @@ Partial Public Class TDBPlan
         MyBase.SetModified(DoNotRecalc, InACycle)
 
         ' Nothing beyond the base update happens while model.BlockLevel is nonzero.
-        If model.BlockLevel = 0 Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             If Not DoNotRecalc Then
                 'signal this as modified
                 If GetMyPurpose() = PlanPurpose.FromLines Then

@@ -1948,7 +1948,7 @@ Public Class Vertex
 
     Public Overrides Sub ComputeNodeOffset()
         ' At block level 0 all offsets are zero, and the interface offsets are left as they were.
-        If model.BlockLevel = 0 Then
+        If model.BlockLevel = Model.BlockLevels.None Then
             NodeOffset(0).Sett(0, 0, 0)
             NodeOffset(1).Sett(0, 0, 0)
             NodeOffset(2).Sett(0, 0, 0)
