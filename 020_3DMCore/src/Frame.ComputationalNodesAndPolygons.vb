@@ -463,13 +463,13 @@ Partial Public Class Frame
                             ' k1 must be computed before k0 is overwritten on the next line,
                             ' because it reads the old k0. Either way one profile gets factor 0
                             ' and stays on the reference line, and the other gets ±2.
-                            k1 = If(Me.Plumbing = 0 OrElse Me.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal, 0, k0 * 2)
-                            k0 = If(Me.Plumbing = 0 OrElse Me.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal, k0 * 2, 0)
+                            k1 = If(Me.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal OrElse Me.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal, 0, k0 * 2)
+                            k0 = If(Me.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal OrElse Me.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal, k0 * 2, 0)
 
                         Else
 
-                            k0 = If(Me.Plumbing = 0, 0, 2)
-                            k1 = If(Me.Plumbing = 0, 2, 0)
+                            k0 = If(Me.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal, 0, 2)
+                            k1 = If(Me.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal, 2, 0)
 
                         End If
 

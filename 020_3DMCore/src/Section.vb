@@ -2770,7 +2770,7 @@ Trovato:
 
     Public Function IsUsedAsBeam() As Boolean
         For Each ft As FrameTemplate In Me.Model.Elements.FrameTemplates
-            If ft.FrameType = 0 AndAlso ft.Section.Name = Me.Name Then Return True
+            If ft.FrameType = FrameTemplate.FrameTypeEnum.Beam2D AndAlso ft.Section.Name = Me.Name Then Return True
         Next
         Return False
     End Function

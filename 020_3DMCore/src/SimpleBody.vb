@@ -730,7 +730,7 @@ Public Class SimpleBody
         If model.ViewOptions.ShowElementThickness And Not model.ViewOptions.QuickRegen And Not model.ShowComputationalModel Then
             ' A template with a non-zero structural behaviour is drawn with the FeSlab material.
             ' No template, or behaviour 0, uses FalseFloor.
-            If Not Format Is Nothing AndAlso Format.StructuralBehaviour <> 0 Then
+            If Not Format Is Nothing AndAlso Format.StructuralBehaviour <> FloorTemplate.StructuralType.LoadArea Then
                 AttachedDrawings.Polygon(i).Update(disp_px, disp_py, disp_pz, dx1, dy1, vz, Nothing, DXiView.MaterialEnum.FeSlab, Nothing)
                 AttachedDrawings.Polygon(i + 1).Update(extr_px, extr_py, extr_pz, dx1, dy1, vzm, Nothing, DXiView.MaterialEnum.FeSlab, Nothing)
             Else

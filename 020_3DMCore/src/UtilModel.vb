@@ -1856,17 +1856,17 @@ continue_mj:
             kinematic = kc.KinematicsLeft(kc.KinematicsLeft.MinRSLV)
         End If
 
-        If (model.OutOfPlaneSLVStrategy = 0) Then
+        If (model.OutOfPlaneSLVStrategy = Model.OutOfPlaneSLVStrategyEnum.Linear) Then
             ' Strategy 0 takes the first demand when Collocation is 0, and otherwise the larger of
             ' the first two.
-            If kinematic.Collocation = 0 Then
+            If kinematic.Collocation = kBlock.BlockCollocationEnum.Ground Then
                 aget = kinematic.aDemandSLU(0) / 980.7F
             Else
                 aget = UtilBase.Max(kinematic.aDemandSLU(0), kinematic.aDemandSLU(1)) / 980.7F
             End If
 
         Else 'qui utilizziamo il valore di rcc massimo
-            If kinematic.Collocation = 0 Then
+            If kinematic.Collocation = kBlock.BlockCollocationEnum.Ground Then
                 aget = kinematic.aDemandSLU(0) / 980.7F
             Else
                 ' Other strategies take the acceleration at the position of the larger
