@@ -1,7 +1,7 @@
 ''' <summary>
-''' Stand-in for the reader of the old text formats (the .3dp model, the .3dg generated elements and
-''' the .ppa pushover attachments). Their layouts are not known here, so only the key/value line
-''' reader PPDGet does real work: a .3dp import reports failure, a .3dg is not processed (the user
+''' Reader of the old text formats (the .3dp model, the .3dg generated elements and the .ppa
+''' pushover attachments). Only the key/value line reader PPDGet does real work: a .3dp import
+''' reports failure, a .3dg is not processed (the user
 ''' is sent back to the old file) and there are no pushover attachments to read. The native .tdm
 ''' path calls GetAllPPAInfo too and loses nothing by it.
 ''' </summary>
