@@ -45,7 +45,7 @@ Partial Public Class ModelSerializer
         model.nCCPushsets = 0 'mettere nella struttura dei model
         ' The stream must open with 255 before the first section code. Anything else fails before
         ' any model data is touched.
-        If GetCode(nfile) <> 255 Then GoTo err_handl
+        If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
 
         ' The first code is read here, and each case reads the code of the section after it. So
         ' every branch except 12 must end by setting cCode, or the loop would run the same section
@@ -61,54 +61,54 @@ Partial Public Class ModelSerializer
             ' code with no case could not be stepped over anyway.
             Select Case cCode
 
-                Case 11
+                Case EnumBL.BDataTag.BSerialTag
                     cCode = inSerializeModel(nfile)
-                Case 21
+                Case EnumBL.BDataTag.BSerialViewOptions
                     cCode = model.ViewOptions.inSerialize(nfile)
-                Case 24
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialSavedViews
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim nn = model.UI.AddSavedView()
                         nn.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
 
                     cCode = GetCode(nfile)
-                Case 22
+                Case EnumBL.BDataTag.BSerialUICurrentView
                     model.UI.Camera.inSerialize(nfile)
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 20
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dd As New Plane("temp", model, 0, False)
                         dd.inSerialize(nfile)
                     Next i
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 23
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' Only the count is read in this section and no records follow it, so the 255
                     ' must come straight after.
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 64
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim ll = New LimitStateDefinition("", 0, 0, 0, 0, 0, 0, model, LimitStateDefinition.OutOfPlaneRoleEnum.DoNotVerify)
                         ' The index passed is 1-based, matching the loop counter.
                         ll.inSerialize(nfile, i)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 94
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialXGuides
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dd As New TDBGuideLine(model, True, 0, "temp", False, False)
@@ -116,10 +116,10 @@ Partial Public Class ModelSerializer
                         dd.inSerialize(nfile)
                         model.XGuideLines.Add(dd, False)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 95
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialYGuides
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dd As New TDBGuideLine(model, True, 0, "temp", False, False)
@@ -128,29 +128,29 @@ Partial Public Class ModelSerializer
                         model.YGuideLines.Add(dd, False)
                     Next i
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 134 'wind settings
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialWindSettings 'wind settings
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' A count is read, but exactly one settings object follows it, and it replaces
                     ' the model's wind settings.
                     model.WindSettings = New WindSettings(model)
                     model.WindSettings.inSerialize(nfile)
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 138 'ShearChecksOptions
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialShearChecksOptions 'ShearChecksOptions
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' As with wind settings, the count is read and one object replaces the
                     ' existing options.
                     model.ShearChecksOptions = New ShearChecksOptions
                     model.ShearChecksOptions.inSerialize(nfile)
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 1
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialNodes
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddNode.inSerialize(nfile)
@@ -165,10 +165,10 @@ Partial Public Class ModelSerializer
                             model.Elements.Nodes.NodeCollection(i - 1).AlignRestraint = ar
                         End If
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 96
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialComputationalNodes
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddComputationalNode().inSerialize(nfile)
@@ -187,139 +187,139 @@ Partial Public Class ModelSerializer
                         End If
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 2
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim mm = New SimpleMaterial(model, 0, "temp", model.MatTypeLinearElastic, Nothing)
                         mm.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 142
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialReinforcementNodesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim rn = New ReinforcementNodeTemplate(model, "temp", ReinforcementNodeTemplate.ReinforcementTypeEnum.None)
                         Elements.ReinforcementNodeTemplates.Add(rn)
                         rn.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 84
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialMRLinear
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim MRL = New FULinear("temp", model, True, "", "")
                         Elements.MRLinears.Add(MRL)
                         MRL.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 85
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialMRElastoPlastic
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim MRE = New FUElastoPlastic("temp", model, False, "", "")
                         Elements.MRElastoPlastics.Add(MRE)
                         MRE.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 82
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFULinear
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim LNL = New FULinear("temp", model, False, "", "")
                         Elements.FULinears.Add(LNL)
                         LNL.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 83
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFUElastoPlastic
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim LNA = New FUElastoPlastic("temp", model, False, "", "")
                         Elements.FUElastoPlastics.Add(LNA)
                         LNA.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 86
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialAccelerograph
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim GM = New GroundMotion(model, "temp")
                         Elements.GroundMotions.Add(GM)
                         GM.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 47
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialAccLeyes
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim hmm = New HLEMaterial("temp", model, "", "")
                         Elements.HLEMaterials.Add(hmm)
                         hmm.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 80
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialSteelMaterial
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim sm = New SteelMaterial("temp", model, "", "")
                         Elements.SteelMaterials.Add(sm)
                         sm.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 81
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialConcreteMAterial
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim cm As New ConcreteMaterial("temp", model, "", "")
                         Elements.ConcreteMaterials.Add(cm)
                         cm.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 41
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialMasonryMaterial
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim mm = New MasonryMaterial("temp", model, False)
                         Elements.MasonryMaterials.Add(mm)
                         mm.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 3
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialSections
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddFrameSection(CStr(0), 0, 0, 0, 0, 0, 0, 0).inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 102
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialCAMStripesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dcs = New CAMStripesTemplate("temp", model, "", "", False)
                         Elements.CAMStripes.Add(dcs)
                         dcs.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 131
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFibersList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     Dim blnArmox As Boolean = False
                     For i = 1 To cInteger
@@ -336,85 +336,85 @@ Partial Public Class ModelSerializer
                         Dim nFibers = New FibersTemplate("Armox1", model, Language.GetFromDictionary("Model", "Model_Msg021b"), "", False, FibersTemplate.ReinforceTypeEnum.Armox)
                         Elements.Fibers.Add(nFibers)
                     End If
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 48 'serialize
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFloorSections 'serialize
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dfs = New FloorSection("temp", model, "", "")
                         Elements.FloorSections.Add(dfs)
                         dfs.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 92 'serial load conditions
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialLoads 'serial load conditions
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dlc = New LoadCondition(model, "temp", LoadCondition.TypeCodeEnum.UserVariable)
                         Elements.LoadConditions.Add(dlc)
                         dlc.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 46 'AddFLArea
+                Case EnumBL.BDataTag.BSerialFloorLoadsSets 'AddFLArea
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dal = New FLArea("temp", model)
                         Elements.FloorLoadAreas.Add(dal)
                         dal.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 49
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialLoadSpan
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim ds = New LoadSpan("temp", model)
                         Elements.LoadSpans.Add(ds)
                         ds.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 130
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialLoadPoint
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dp = New LoadPoint("temp", model)
                         Elements.LoadPoints.Add(dp)
                         dp.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 42
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialMasonryWallTemplatesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dlt = New MasonryWallTemplate("temp", model, "", "", 0, False, False, False)
                         Elements.PanelTemplates.Add(dlt)
                         dlt.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 107
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialRCWallTemplatesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim dlt = New RCWallTemplate("temp", model, "", "")
                         Elements.RCWallTemplates.Add(dlt)
                         dlt.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 43
+                Case EnumBL.BDataTag.BSerialFrameTemplatesList
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim cf = New FrameTemplate("temp", model, "", "", True)
@@ -430,53 +430,53 @@ Partial Public Class ModelSerializer
                         End Select
 
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 44
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim cr = New RestraintTemplate("temp", model, "", "")
                         cr.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 105
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFoundationTemplatesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim ft = New FoundationTemplate("temp", model, "", "", True, FoundationTemplate.FoundationShapeEnum.Line)
                         Elements.FoundationTemplates.Add(ft)
                         ft.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 87
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialNLinkTemplatesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim nl = New NLinkTemplate("temp", model, "", "")
                         Elements.NLinkTemplates.Add(nl)
                         nl.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 45
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFloorTemplatesList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim fld = New FloorTemplate("temp", model, "", "")
                         Elements.FloorTemplates.Add(fld)
                         fld.inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 136 'terrainthrust
+                Case EnumBL.BDataTag.BSerialTerrainThrustTemplatesList 'terrainthrust
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim ttt = New TerrainThrustTemplate("temp", model, "", "")
@@ -486,12 +486,12 @@ Partial Public Class ModelSerializer
                     ' The terrain thrust load is set up once, after every template in the section
                     ' has been read.
                     model.InitTerrainThrustLoad()
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 139
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialThirdPartyModels
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     For i = 1 To cInteger
@@ -528,11 +528,11 @@ Partial Public Class ModelSerializer
                         End Select
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 98
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' j is reset here and counted up in section 99. The same variable is reused as
                     ' the loop counter in section 135.
@@ -541,10 +541,10 @@ Partial Public Class ModelSerializer
 
                     ' As in section 23, only the count is present and the 255 must follow it
                     ' directly.
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 99
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim lin = New TDBReferenceLine(model)
@@ -552,12 +552,12 @@ Partial Public Class ModelSerializer
                     Next i
                     j += 1
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 4
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialWalls
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddWall(0, True).inSerialize(nfile)
@@ -572,11 +572,11 @@ Partial Public Class ModelSerializer
                         Logger.Log("Modello corrotto privo di wall. Tentativo di apertura foirzata con aggiunta della sola wall 0.", DebugLevel.Warning, False)
                     End If
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 14
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     Dim a = GetInteger(nfile)
                     ' Makes wall a the current wall, as a 0-based index into WallCollection. The
                     ' wall-scoped sections after it (traces, regions, geometry frames,
@@ -584,11 +584,11 @@ Partial Public Class ModelSerializer
                     ' interfaces) all attach to this wall, so this section has to come before
                     ' them.
                     wall = Elements.Walls.WallCollection(a)
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 39
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
 
 
                     cInteger = GetInteger(nfile)
@@ -624,12 +624,12 @@ Partial Public Class ModelSerializer
                         wall.MainReferenceSystem.Sett(V0, New Vector3F(wall.Traces.TraceCollection(0).cs1.Point.Point, wall.Traces.TraceCollection(0).cs2.Point.Point).Normalize, New Vector3F(0, 0, 1), Nothing)
                     End If
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 113
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialStrips
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     ' Each time this section appears, any earlier strips are discarded. Traces
                     ' refer to strips by StripIndex, which is resolved after the whole file is
                     ' read.
@@ -643,10 +643,10 @@ Partial Public Class ModelSerializer
                         s.inSerialize(nfile)
                         model.Strips.Add(s)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 114
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' This loop reads the strip link records but adds nothing to a collection
@@ -654,10 +654,10 @@ Partial Public Class ModelSerializer
                         Dim s = New StripLink(model)
                         s.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
                 Case 40
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim gr = New TDBGeometryRegion(model)
@@ -667,11 +667,11 @@ Partial Public Class ModelSerializer
                         If wall.Traces.Count > 0 Then wall.Traces.TraceCollection(0).Regions.Add(gr, False, False)
                     Next i
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 28
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim gf = New TDBGeometryFrame(model)
@@ -681,13 +681,13 @@ Partial Public Class ModelSerializer
                         ' read and dropped on a wall with no traces.
                         If wall.Traces.Count > 0 Then wall.Traces.TraceCollection(0).GFrames.Add(gf)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
                 Case 29
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim clf = Elements.AddLineFoundation(wall)
@@ -718,12 +718,12 @@ Partial Public Class ModelSerializer
                     Next
 
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 129
+                Case EnumBL.BDataTag.BSerialPointFoundation
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim clf = Elements.AddPointFoundation()
@@ -737,11 +737,11 @@ Partial Public Class ModelSerializer
                     Next i
 
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 5
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim pa = Elements.AddPanel(wall)
@@ -755,12 +755,12 @@ Partial Public Class ModelSerializer
 
                         End If
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
                 Case 112
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     For i = 1 To cInteger
@@ -771,13 +771,13 @@ Partial Public Class ModelSerializer
                             wall.RemoveQuad(pa, False)
                         End If
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
 
                 Case 119
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim pa = Elements.AddVertex(wall)
@@ -789,12 +789,12 @@ Partial Public Class ModelSerializer
 
                     Next i
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 6
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim b As Body = Elements.AddBody(wall)
@@ -803,20 +803,20 @@ Partial Public Class ModelSerializer
                             wall.RemoveBody(b, False)
                         End If
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 27
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddCompoundBody(wall).inSerialize(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 7
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
 
                     cInteger = GetInteger(nfile)
 
@@ -835,12 +835,12 @@ Partial Public Class ModelSerializer
                             Next
                         Next
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
                 Case 8
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddRestraint(wall).inSerialize(nfile)
@@ -848,46 +848,46 @@ Partial Public Class ModelSerializer
 
                     ' Unlike most sections, a missing terminator here raises Error 200. That
                     ' leaves the function as an exception, with no error box from err_handl.
-                    If GetCode(nfile) <> 255 Then
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     cCode = GetCode(nfile)
 
                 Case 31
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddNLink(wall).inSerialize(nfile)
                     Next i
                     ' As in the restraint section, a missing terminator raises Error 200 instead
                     ' of returning False.
-                    If GetCode(nfile) <> 255 Then
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     cCode = GetCode(nfile)
 
                 Case 9
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' No record data is read for each item, so whatever the count, the 255
                     ' terminator must follow it directly.
                     For i = 1 To cInteger
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
 
                     cCode = GetCode(nfile)
 
-                Case 93
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialCornerStones
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim a = New CornerStone
                         a.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 101
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialComputationalCornerStones
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     For i = 1 To cInteger
@@ -895,12 +895,12 @@ Partial Public Class ModelSerializer
                         a.inSerialize(nfile)
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 103
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialPlanPoints
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     model.PlanPoints = New PlanPointCollection
 
 
@@ -910,11 +910,11 @@ Partial Public Class ModelSerializer
                         a.inSerialize(nfile)
                         model.PlanPoints.Add(a)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 141
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialPlanIntersections
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     model.PlanIntersections = New TDBIntersectionInfoCollection
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
@@ -922,11 +922,11 @@ Partial Public Class ModelSerializer
                         a.inSerialize(nfile)
                         model.PlanIntersections.Add(a)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 104
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialCBAggregates
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     model.Elements.CBAggregates = New CBAggregateCollection
 
 
@@ -936,21 +936,21 @@ Partial Public Class ModelSerializer
                         a.inSerialize(nfile)
                         model.Elements.CBAggregates.Add(a)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 10
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddInterface(wall).inSerialize(nfile)
                     Next i
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 52
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' The post-read pass reaches the current wall's compound bodies by 0-based
                     ' position. The count must not exceed the bodies read for that wall in section
@@ -958,105 +958,105 @@ Partial Public Class ModelSerializer
                     For i = 0 To cInteger - 1
                         wall.Elements.CBodies.CompoundBodyCollection(i).inSerializePost(nfile)
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 50
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' Each record of this section is a single 251 byte. Any other byte fails
                         ' the load.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 117
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' As in section 50, every record is one 251 byte.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
                 Case 118
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' As in section 50, every record is one 251 byte.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
                 Case 51
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' As in section 50, every record is one 251 byte.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
                 Case 53
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' As in section 50, every record is one 251 byte.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 54
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' As in section 50, every record is one 251 byte.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
                 Case 55
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         ' As in section 50, every record is one 251 byte.
                         If GetCode(nfile) <> 251 Then GoTo err_handl
                     Next i
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 15 '.LoadComb
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialLCombos '.LoadComb
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddLoadCombo("temp", False).inSerialize(nfile)
                     Next
                     ' The load string lists are rebuilt once, after all combinations are in.
                     Elements.RecompileStringListLoads()
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 18 '.ElemGr
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialElementGroups '.ElemGr
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddElementGroup("temp").inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 143
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFrameCheckNodes
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim rr As FrameCheckNodo
@@ -1064,35 +1064,35 @@ Partial Public Class ModelSerializer
                         Elements.FrameCheckNodes.Add(rr)
                         rr.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 17
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialRecorderList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddRecorder("temp").inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 97
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialTraceCaps
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Elements.AddTraceCap().inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 121
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialPilasters
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         model.Elements.AddPilaster.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 16
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialAnalysisList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim an As Analysis
@@ -1112,10 +1112,10 @@ Partial Public Class ModelSerializer
                     Next
                     ' The analysis combo is rebuilt once, after all analyses are in.
                     Elements.RecompileAnalysisCombo()
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 30
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialUserAnalysisStaticList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim auk As AUStatic
@@ -1124,10 +1124,10 @@ Partial Public Class ModelSerializer
                         Elements.AUStatics.Add(auk)
                         auk.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 120
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialUserAnalysisDynamicList
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim aul As AUDynamic
@@ -1136,10 +1136,10 @@ Partial Public Class ModelSerializer
                         Elements.AUDynamics.Add(aul)
                         aul.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 140
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialUserAnalysisModalItem
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     ' At most one modal case is read. Any positive count reads exactly one record,
                     ' and a zero count leaves Elements.AUModal as it was.
@@ -1151,21 +1151,21 @@ Partial Public Class ModelSerializer
                         Elements.AUModal.inSerialize(nfile)
 
                     End If
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 106
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialPushsetInfo
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
 
                     ' No count is read here; the pushset reader consumes the section up to its
                     ' 255.
                     model.PostProcessor.InSerializePushsets(nfile)
-                    If GetCode(nfile) <> 255 Then
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then
                         GoTo err_handl
                     End If
                     cCode = GetCode(nfile)
-                Case 100
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialTabOutput
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     For i = 1 To cInteger
@@ -1175,12 +1175,12 @@ Partial Public Class ModelSerializer
                         anstepref.inSerialize(nfile)
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 88
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialPBRefPoint
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     For i = 1 To cInteger
@@ -1190,10 +1190,10 @@ Partial Public Class ModelSerializer
                         pbRefPoint.inSerialize(nfile)
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 89
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialPBGuideline
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         BFileCheckAdd(nfile)
@@ -1202,10 +1202,10 @@ Partial Public Class ModelSerializer
                         pbGuideLine.inSerialize(nfile)
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 90
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialWBRefPoint
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     For i = 1 To cInteger
@@ -1215,10 +1215,10 @@ Partial Public Class ModelSerializer
                         wbRefPoint.inSerialize(nfile)
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 91
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialWBGuideline
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         BFileCheckAdd(nfile)
@@ -1227,26 +1227,26 @@ Partial Public Class ModelSerializer
                         wbGuideLine.inSerialize(nfile)
                     Next
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 108
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialComponentByWall
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     ' Selects the wall whose frame checkers follow in sections 109 to 111. It also
                     ' stays the current wall for any later wall-scoped section.
                     wall = model.Elements.Walls.WallCollection(GetInteger(nfile))
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 109
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFrameIndex
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     ' The frame index is 0-based within the current wall. Its checkers are reset,
                     ' so section 110 fills them from empty and needs this section first.
                     fr = wall.Elements.Frames.FrameCollection(GetInteger(nfile))
                     fr.Checkers = New CheckerCollection()
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 110 'serializza i checker di una frame
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFrameChecker 'serializza i checker di una frame
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim c = New Checker(fr)
@@ -1254,11 +1254,11 @@ Partial Public Class ModelSerializer
                         fr.Checkers.Add(c)
                         c.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 111 'serializza gli envelopecheker
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialFrameEnvelopeChecker 'serializza gli envelopecheker
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim ec = New Checker(fr)
@@ -1270,18 +1270,18 @@ Partial Public Class ModelSerializer
                         fr.EnvelopeCheckers.Add(ec)
                         ec.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 115
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialSurfaceKinemCheckerWallIndex
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     wall = model.Elements.Walls.WallCollection(GetInteger(nfile))
                     ' The wall is chosen and its kinematics checkers reset here, so section 116
                     ' must follow this one.
                     wall.KinematicsCheckers = New KinematicsCheckerCollection()
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 116
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialSurfaceKinemChecker
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim c = New KinematicsChecker(wall)
@@ -1289,17 +1289,17 @@ Partial Public Class ModelSerializer
                         wall.KinematicsCheckers.Add(c)
                         c.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 132
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialSurfaceOOPStressCheckerWallIndex
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     wall = model.Elements.Walls.WallCollection(GetInteger(nfile))
                     wall.OOPStressCheckers = New OOPStressCheckerSetCollection()
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 133
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialOOPStressCheckerScheme
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     ' The static case is picked by 0-based index, so the static-case section (code
                     ' 30) must be read before this one. The new set becomes h, which is the target
                     ' of section 135. It is added to the wall chosen by section 132.
@@ -1307,12 +1307,12 @@ Partial Public Class ModelSerializer
                     h = New OOPStressCheckerSet(aux, wall)
 
                     wall.OOPStressCheckers.Add(h)
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
 
-                Case 135
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                Case EnumBL.BDataTag.BSerialChecker
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     If cInteger > 0 Then
                         ' In this section i is the key of a slot in h.StressCheckers, not a loop
@@ -1332,23 +1332,23 @@ Partial Public Class ModelSerializer
                         Next j
                     End If
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 128
+                Case EnumBL.BDataTag.BSerialReinforcementSchemes
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
                     For i = 1 To cInteger
                         Dim rs = New ReinforcementScheme(model)
                         Elements.ReinforcementSchemes.Add(rs)
                         rs.inSerialize(nfile)
                     Next
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
 
-                Case 137
+                Case EnumBL.BDataTag.BSerialSeismicSheet
 
-                    If GetCode(nfile) <> 252 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_COUNT Then GoTo err_handl
                     cInteger = GetInteger(nfile)
 
                     ' As with wind settings, the count is read and one seismic sheet replaces any
@@ -1356,9 +1356,9 @@ Partial Public Class ModelSerializer
                     model.SeismicSheet = New SeismicSheet
                     model.SeismicSheet.inSerialize(nfile)
 
-                    If GetCode(nfile) <> 255 Then GoTo err_handl
+                    If GetCode(nfile) <> BDATAFILE_START_BLOCK Then GoTo err_handl
                     cCode = GetCode(nfile)
-                Case 12
+                Case EnumBL.BDataTag.BSerialPreviewImage
                     ' Code 12 ends the loop. No 252 or 255 marker is checked after it.
                     m_eof = True
                 Case Else
