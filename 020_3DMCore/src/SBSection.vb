@@ -2150,7 +2150,7 @@ Public Class SBSection
 
         Dim b As FileStream = FileUtilities.BDataFileOpenRead(file)
         Try
-        If BinRead.GetCode(b) <> 255 Then
+        If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
             Error 200
         End If
         code = BinRead.GetCode(b)
@@ -2159,14 +2159,14 @@ Public Class SBSection
             Select Case code
                 Case 32 'FILE DI CALCOLO
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)
 
                 Case 33 'MATERIALI
 
-                    If BinRead.GetCode(b) <> 252 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_COUNT Then
                         Error 200
                     End If
                     n = BinRead.GetInteger(b)
@@ -2174,13 +2174,13 @@ Public Class SBSection
                         AddSteelType().inSerialize(b)
                     Next
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)
 
                 Case 35 'FRMAT
-                    If BinRead.GetCode(b) <> 252 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_COUNT Then
                         Error 200
                     End If
                     n = BinRead.GetInteger(b)
@@ -2188,13 +2188,13 @@ Public Class SBSection
                         AddFRMatType().inSerialize(b)
                     Next
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)
 
                 Case 34 'CONCRETO
-                    If BinRead.GetCode(b) <> 252 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_COUNT Then
                         Error 200
                     End If
                     n = BinRead.GetInteger(b)
@@ -2202,14 +2202,14 @@ Public Class SBSection
                         AddConcreteType().inSerialize(b)
                     Next
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)
 
                 Case 37 'Rebars
 
-                    If BinRead.GetCode(b) <> 252 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_COUNT Then
                         Error 200
                     End If
                     n = BinRead.GetInteger(b)
@@ -2217,14 +2217,14 @@ Public Class SBSection
                         AddRebar(0, 0, 0).inSerialize(b, Me)
                     Next
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)
 
                 Case 38 'FRGROUPS
 
-                    If BinRead.GetCode(b) <> 252 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_COUNT Then
                         Error 200
                     End If
                     n = BinRead.GetInteger(b)
@@ -2232,13 +2232,13 @@ Public Class SBSection
                         AddFRGroup().inSerialize(b, Me)
                     Next
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)
                 Case 36 'REGIONI
 
-                    If BinRead.GetCode(b) <> 252 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_COUNT Then
                         Error 200
                     End If
                     n = BinRead.GetInteger(b)
@@ -2246,7 +2246,7 @@ Public Class SBSection
                         AddRegion("temp").inSerialize(b, Me)
                     Next
 
-                    If BinRead.GetCode(b) <> 255 Then
+                    If BinRead.GetCode(b) <> FileUtilities.BDATAFILE_START_BLOCK Then
                         Error 200
                     End If
                     code = BinRead.GetCode(b)

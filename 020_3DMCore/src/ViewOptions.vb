@@ -581,7 +581,7 @@ Public Class ViewOptions
 		' After the end marker, one byte is read and ignored, the next must be 255, and the byte
 		' after that is returned to the caller.
 		BinRead.GetCode(nfile)
-		If BinRead.GetCode(nfile) <> 255 Then Error 200
+		If BinRead.GetCode(nfile) <> FileUtilities.BDATAFILE_START_BLOCK Then Error 200
 		Return BinRead.GetCode(nfile)
 
 	End Function
