@@ -236,7 +236,7 @@ Public Class BarSection
 
                 ' 253 ends the field list. Fields may come in any order, and a missing field keeps
                 ' its current value.
-                Case Is = 253
+                Case Is = FileUtilities.BDATAFILE_BRACKET_CLOSE
                     Exit Do
                 Case Is = BFILE_TYPE
                     BarSectionType = BinRead.GetInteger(nfile)

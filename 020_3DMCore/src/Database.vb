@@ -201,7 +201,7 @@ Public Class TDBPointLoad
             q = BinRead.GetCode(nfile)
             ' Code 253 ends this record's fields. Any code not listed below raises error 200
             ' and aborts the load, because an unknown field has no length to skip by.
-            If q = 253 Then Exit Do
+            If q = FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
 
             Select Case q
 
@@ -565,7 +565,7 @@ Public Class TDBLateralLoad
         Dim q As Byte
         Do
             q = BinRead.GetCode(nfile)
-            If q = 253 Then Exit Do
+            If q = FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
 
             Select Case q
                 Case BFILE_LOAD

@@ -45,7 +45,7 @@ Public Class FULinear
     ''' </summary>
     Public Overloads Overrides Function inSerialize(ByVal nfile As FileStream) As Byte
         Dim itemCode As Byte = MyBase.inSerialize(nfile)
-        If itemCode = 253 Then
+        If itemCode = FileUtilities.BDATAFILE_BRACKET_CLOSE Then
             itemCode = BinRead.GetCode(nfile)
         Else
             Error 200

@@ -25,7 +25,7 @@ Partial Public Class Frame
         ncode = BinRead.GetCode(nfile)
         ' Records are read as tagged values until one of the three end codes. Any tag not listed
         ' below throws, so a new field needs its own case here or older readers fail.
-        Do Until ncode = 2 OrElse ncode = 29 OrElse ncode = 253 'TTS Code fine file Oppure TTS Code fine modello
+        Do Until ncode = 2 OrElse ncode = 29 OrElse ncode = FileUtilities.BDATAFILE_BRACKET_CLOSE 'TTS Code fine file Oppure TTS Code fine modello
             Select Case ncode
                 Case BFILE_ID
                     Me.Id = BinRead.GetInteger(nfile)

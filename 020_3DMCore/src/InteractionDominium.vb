@@ -544,7 +544,7 @@ Public Class InteractionDominium
     FileUtilities.BFileCheckAdd(nfile)
     Do
       b = BinRead.GetCode(nfile)
-      If b = 253 Then
+      If b = FileUtilities.BDATAFILE_BRACKET_CLOSE Then
         Exit Do
       End If
       Select Case b

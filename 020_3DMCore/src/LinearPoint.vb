@@ -190,7 +190,7 @@ Public Class LinearPoint
         file_code = BaseLyr.BinRead.GetCode(nfile)
         ' Code 253 closes the bracket. Fields may arrive in any order, a field that is missing
         ' keeps its current value, and an unknown code raises error 200.
-        While file_code <> 253
+        While file_code <> BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
 
             Select Case file_code
 

@@ -393,7 +393,7 @@ Public Class LoadCombo
         file_code = BaseLyr.BinRead.GetCode(nfile)
         ' Code 253 closes the bracket. Records may come in any order, and an unknown code raises
         ' error 200.
-        While file_code <> 253
+        While file_code <> BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
 
             Select Case file_code
 

@@ -247,7 +247,7 @@ Public Class LocalMesh
         Dim p As Integer
         Dim x, y As Single
         Dim diff As Integer
-        Do While tb <> 253 'end of file
+        Do While tb <> FileUtilities.BDATAFILE_BRACKET_CLOSE 'end of file
             Select Case tb
                 Case BFILE_PURPOSE
                     Purpose = BinRead.GetInteger(nfile)

@@ -419,7 +419,7 @@ Partial Public Class ModelSerializer
         ' returned to the caller.
         code = BinRead.GetCode(nfile)
         code = BinRead.GetCode(nfile)
-        If code <> 255 Then
+        If code <> FileUtilities.BDATAFILE_START_BLOCK Then
             Error 200
         End If
         Return BinRead.GetCode(nfile)

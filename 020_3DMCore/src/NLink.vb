@@ -650,7 +650,7 @@ Public Class NLink
                 Case Else
                     Error 200
             End Select
-        Loop Until Code = 253
+        Loop Until Code = FileUtilities.BDATAFILE_BRACKET_CLOSE
 
         '.....chiusura contesto dell'elemento
         BinRead.GetCode(nfile)

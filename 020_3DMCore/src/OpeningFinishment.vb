@@ -165,7 +165,7 @@ Public Class OpeningFinishment
         While True
             fileCode = GetCode(nfile)
             ' The code 253 ends the tag list.
-            If fileCode = 253 Then Exit While
+            If fileCode = BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit While
             Select Case fileCode
                 Case BFILE_FINISHMENT
                     ' The value is not range-checked, so an unknown value reaches the Case

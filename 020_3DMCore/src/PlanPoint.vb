@@ -97,7 +97,7 @@ Public Class PlanPoint
                     Err.Raise(200)
 
             End Select
-        Loop Until code = 253
+        Loop Until code = FileUtilities.BDATAFILE_BRACKET_CLOSE
         BinRead.GetCode(nfile)
     End Sub
 

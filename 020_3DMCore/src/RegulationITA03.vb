@@ -638,7 +638,7 @@ Public Class RegulationITA03
         While True
             xcode = GetCode(nfile)
             ' 253 ends the block, so no BFILE_ tag may ever take that value.
-            If xcode = 253 Then Exit While
+            If xcode = BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit While
             Select Case xcode
                 Case BFILE_NEWBUILDING
                     NewBuilding = GetBoolean(nfile)

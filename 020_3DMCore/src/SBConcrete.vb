@@ -332,7 +332,7 @@ Public Class SBConcrete
         BFileCheckAdd(nfile)
         Do
             icode = BinRead.GetCode(nfile)
-            If icode = 253 Then Exit Do
+            If icode = FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
             Select Case icode
                 Case BFILE_ID
                     id = BinRead.GetString(nfile, False)

@@ -127,7 +127,7 @@ Public Class SBFR
         BFileCheckAdd(nfile)
         Do
             icode = BinRead.GetCode(nfile)
-            If icode = 253 Then Exit Do
+            If icode = FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
             Select Case icode
                 Case BFILE_X
                     x = BinRead.GetSingle(nfile)
@@ -319,7 +319,7 @@ Public Class SBFRGroup
         BFileCheckAdd(nfile)
         Do
             icode = BinRead.GetCode(nfile)
-            If icode = 253 Then Exit Do
+            If icode = FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
             Select Case icode
                 Case BFILE_NAME
                     Name = BinRead.GetString(nfile, False)
@@ -452,7 +452,7 @@ Public Class SBFRMat
         BFileCheckAdd(nfile)
         Do
             icode = BinRead.GetCode(nfile)
-            If icode = 253 Then Exit Do
+            If icode = FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
             Select Case icode
                 Case BFILE_ID
                     id = BinRead.GetString(nfile, False)

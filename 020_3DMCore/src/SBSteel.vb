@@ -120,7 +120,7 @@ Public Class SBSteel
 
         d = 0
         ' Code 253 ends the record; any unknown code raises error 200.
-        Do Until d = 253
+        Do Until d = FileUtilities.BDATAFILE_BRACKET_CLOSE
             d = BinRead.GetCode(nfile)
             Select Case d
                 Case FileUtilities.BDATAFILE_BRACKET_CLOSE

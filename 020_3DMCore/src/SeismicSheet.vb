@@ -1397,7 +1397,7 @@ Public Class SeismicSheet
             If (vs = BFILE_BASE) Then
                 ver = BinRead.GetCode(nfile)
                 Continue While
-            ElseIf (vs = 253) Then
+            ElseIf (vs = FileUtilities.BDATAFILE_BRACKET_CLOSE) Then
                 ' Code 253 ends the sheet. The byte after it is read and dropped before leaving
                 ' the loop, so the caller continues just past that pair. Because the reader gives
                 ' 0 and 253 these special meanings, no field tag in either block may use either

@@ -53,7 +53,7 @@ Public Class ShearChecksOptions
         Do
             Dim nCode As Byte = GetCode(nfile)
             ' Code 253 ends this block. Any other code not listed below raises error 200.
-            If nCode = 253 Then Exit Do
+            If nCode = BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE Then Exit Do
             Select Case nCode
                 Case BFILE_UNSTIRRUP : DoNotCheckUnstirrupSections = GetBoolean(nfile)
                 Case BFILE_BEAMS : DoNotCheckBeams = GetBoolean(nfile)

@@ -2314,7 +2314,7 @@ qui:
         FileUtilities.BFileCheckAdd(nfile)
 
         Dim code As Byte = BinRead.GetCode(nfile)
-        Do While code <> 253
+        Do While code <> FileUtilities.BDATAFILE_BRACKET_CLOSE
             Select Case code
 
                 Case BFILE_ID

@@ -93,7 +93,7 @@ Public Class TympanumGeometry
 nextbline:
         key = BaseLyr.BinRead.GetCode(nfile)
         ' The byte after the marker is read and discarded, so the stream is left past the block.
-        If key = 253 Then
+        If key = BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE Then
             n = BaseLyr.BinRead.GetCode(nfile)
             Exit Sub
         End If

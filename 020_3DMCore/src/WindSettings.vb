@@ -363,7 +363,7 @@ Public Class WindSettings
         ' Fields may arrive in any order, and any that are absent keep their current value. An
         ' unknown code jumps to Error 200, which raises a runtime error and skips
         ' UpdateParameters.
-        While Not Code = 253
+        While Not Code = FileUtilities.BDATAFILE_BRACKET_CLOSE
             Select Case Code
                 Case BFILE_ENABLED 'benabled
                     Enabled = BinRead.GetBoolean(nfile)
