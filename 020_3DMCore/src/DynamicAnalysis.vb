@@ -68,7 +68,7 @@ Public Class DynamicAnalysis
     End Sub
 
     Public Overrides Function type() As Integer
-        Return 2
+        Return Model.anDynamic
     End Function
     ' setting analysis--------------------------------------------------
     Public Sub Sett(ByVal na As String, ByVal nic As String, ByVal n_acc As Integer, ByVal acc_dt As Single, ByVal dt_sub As Single, _
@@ -148,8 +148,8 @@ Public Class DynamicAnalysis
         ' multiplier.
         BDataFileBracketAdd(nfile)
 
-        ' Serialization Version
-        BinaryWrite(nfile, CByte(1), 2)
+        ' Analysis type
+        BinaryWrite(nfile, BFILE_TYPE, Model.anDynamic)
 
         MyBase.BaseSerialize(nfile)
 

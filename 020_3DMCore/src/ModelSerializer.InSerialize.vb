@@ -1099,13 +1099,13 @@ Partial Public Class ModelSerializer
                         BFileCheckAdd(nfile)
                         ' Each analysis record starts with code 1 and then a type: 1 is static, 2
                         ' is dynamic, 4 is modes.
-                        If GetCode(nfile) <> 1 Then GoTo err_handl
+                        If GetCode(nfile) <> Analysis.BFILE_TYPE Then GoTo err_handl
                         Select Case GetInteger(nfile)
-                            Case 1
+                            Case Model.anStatic
                                 an = Elements.AddStaticAn("temp")
-                            Case 2
+                            Case Model.anDynamic
                                 an = Elements.AddDynamicAn("temp")
-                            Case 4
+                            Case Model.anModes
                                 an = Elements.AddModesAn("temp")
                         End Select
                         an.inSerialize(nfile)

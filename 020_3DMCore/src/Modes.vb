@@ -51,8 +51,8 @@ Public Class Modes
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overrides Function type() As Integer
-        ' Must stay equal to the value Serialize writes under code 1.
-        Return 4
+        ' Must stay equal to the value Serialize writes under BFILE_TYPE.
+        Return Model.anModes
     End Function
     ''' <summary>
     ''' Serialize method
@@ -61,8 +61,8 @@ Public Class Modes
     ''' <remarks></remarks>
     Public Overrides Sub Serialize(ByVal nfile As System.IO.FileStream)
         BaseLyr.FileUtilities.BDataFileBracketAdd(nfile)
-        ' Writes 4 under code 1, the same value type() returns.
-        BaseLyr.FileUtilities.BinaryWrite(nfile, CByte(1), 4)
+        ' Writes anModes under BFILE_TYPE, the same value type() returns.
+        BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_TYPE, Model.anModes)
         MyBase.BaseSerialize(nfile)
         ' Own fields use codes of 100 or more, because inSerialize sends every code below 100 to
         ' the base reader.

@@ -84,7 +84,7 @@ Public Class StaticAnalysis
 #End Region
 
     Public Overrides Function type() As Integer
-        Return 1
+        Return Model.anStatic
     End Function
 
     ''' <summary>
@@ -153,7 +153,7 @@ Public Class StaticAnalysis
         FileUtilities.BDataFileBracketAdd(nfile)
 
         'NASTY: type is not 0 to mark an analysis!
-        FileUtilities.BinaryWrite(nfile, CByte(1), 1)
+        FileUtilities.BinaryWrite(nfile, BFILE_TYPE, Model.anStatic)
         MyBase.BaseSerialize(nfile)
 
         'standard analysis specific part
