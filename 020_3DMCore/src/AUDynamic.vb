@@ -319,6 +319,6 @@ EndSub:
         If ct = 0 Then Return lang3dm.Language.GetFromDictionary("AUDynamic", "AUDynamic_Msg007") Else Return lang3dm.Language.GetFromDictionary("AUDynamic", "AUDynamic_Msg008")
     End Function
     Public Overrides Function type() As Integer
-        Return 11
+        Return Model.anUserDynamic
     End Function
 End Class

@@ -956,7 +956,7 @@ Public Class AUStatic
     End Function
 
     Public Overrides Function type() As Integer
-        Return 10
+        Return Model.anUserPushover
     End Function
 
     ''' <summary>
