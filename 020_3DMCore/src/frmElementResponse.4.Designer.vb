@@ -1,4 +1,0 @@
-Partial Class frmElementResponse
-    Inherits ThemeManagementUI.FormBase
-
-End Class

@@ -1,6 +1,0 @@
-Imports BaseLyr
-Imports ThemeManagementUI
-Partial Class frmElementResponse
-    Inherits ThemeManagementUI.FormBase
-
-End Class
