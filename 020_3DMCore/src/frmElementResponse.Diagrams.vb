@@ -222,9 +222,9 @@ Partial Public Class frmElementResponse
         Next
 
 
-        ' Diagrams are rebuilt only when the current element's Type is 6. Otherwise erf's old
+        ' Diagrams are rebuilt only when the current element is a frame. Otherwise erf's old
         ' diagrams are removed and nothing replaces them.
-        If CurrentElement.Type = 6 Then
+        If CurrentElement.Type = ElementType.Frame Then
             Dim f As Frame = erf.Frame
 
             ' The diagram runs along the line from UniPoints(0) to UniPoints(1).

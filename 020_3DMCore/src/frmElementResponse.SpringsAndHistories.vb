@@ -553,11 +553,11 @@ Partial Public Class frmElementResponse
             ' window is already in Elements mode.
             If MouseMode = Mode And e.Button = MouseButtons.Right AndAlso CurrentElement IsNot Nothing Then
                 Select Case CurrentElement.Type
-                    ' Type 1 opens the panel menu and type 6 opens the frame menu. Other types
+                    ' A panel opens the panel menu and a frame opens the frame menu. Other types
                     ' get no menu.
-                    Case 1
+                    Case ElementType.Panel
                         ContextMenuPanel.Show(PictureBox1, e.X, e.Y)
-                    Case 6
+                    Case ElementType.Frame
                         ContextMenuFrame.Show(PictureBox1, e.X, e.Y)
                 End Select
             End If

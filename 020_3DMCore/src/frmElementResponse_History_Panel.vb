@@ -29,23 +29,23 @@ Partial Public Class frmElementResponse
             Next
             Dim nV As New NumericList("V", 0, 0, nd0.NumOfData)
             For i = 0 To SelectedElements.Count - 1
-                ' Only items of Type 0 are treated as panels; any other selected item adds nothing
+                ' Only panel items are read; any other selected item adds nothing
                 ' to the sum.
-                If SelectedElements.ERObjectCollection(i).Type = 0 Then
+                If SelectedElements.ERObjectCollection(i).Type = ERObject.ERType.Panel Then
                     Dim Pan As ERPanelRegion = CType(SelectedElements.ERObjectCollection(i), ERPanelRegion)
                     Dim interf As InterfaceEdge = Nothing
                     Dim rest As Restraint = Nothing
                     For Each itf As InterfaceEdge In Pan.Panel.Interfaces
                         If itf.Interf.Element(0) Is Pan.Panel Then
-                            ' The interface partner of Type 4 is taken as the restraint. The first
+                            ' The interface partner that is a restraint is taken. The first
                             ' such interface found is the only one used for the panel.
-                            If itf.Interf.Element(1).Type = 4 Then
+                            If itf.Interf.Element(1).Type = ElementType.Restraint Then
                                 interf = itf
                                 rest = itf.Interf.Element(1)
                                 Exit For
                             End If
                         Else
-                            If itf.Interf.Element(0).Type = 4 Then
+                            If itf.Interf.Element(0).Type = ElementType.Restraint Then
                                 interf = itf
                                 rest = itf.Interf.Element(0)
                                 Exit For

@@ -565,7 +565,7 @@ Partial Public Class frmModelSettings
 
             CGraph1.Prepare(model, Color.White, "T (s)", "Se (g)", False, True)
 
-            If bkRegulations.RegulationCollection(bkCurrentRegulation).Type = 0 Then
+            If bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA03 Then
                 CGraph1.Area.Title = Language.GetFromDictionary("frmModelSettings", "frmModelSettings_Msg031")
             ElseIf bkRegulations.RegulationCollection(bkCurrentRegulation).Type = Regulation.RegulationType.ITA05 Then
                 CGraph1.Area.Title = Language.GetFromDictionary("frmModelSettings", "frmModelSettings_Msg032")
