@@ -102,11 +102,9 @@ Partial Public Class frmElementResponse
                 ShowMessage.ShowMsg(ex.Message)
             End Try
             'EXCEL
-            Dim num0 = nd0
-            Dim num1 = nV
 
             'inizio blocco di script Excel
-            Dim colNum As Integer = Min(num0.Data.Count, num1.Data.Count)
+            Dim colNum As Integer = Min(nd0.Data.Count, nV.Data.Count)
             Dim myExcel As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
 
             Dim myBook As Microsoft.Office.Interop.Excel.Workbook = myExcel.Workbooks.Add()
@@ -137,8 +135,8 @@ Partial Public Class frmElementResponse
             Dim arr0(colNum - 1, 1) As Object
             For i = 0 To colNum - 1
 
-                arr0(i, 0) = num0.NumericList(i)
-                arr0(i, 1) = -num1.NumericList(i)
+                arr0(i, 0) = nd0.NumericList(i)
+                arr0(i, 1) = -nV.NumericList(i)
             Next
             Dim oRange As Microsoft.Office.Interop.Excel.Range = MySheet.Range("A2", "B" + (colNum + 1).ToString)
             oRange.Value = arr0
@@ -291,11 +289,9 @@ Partial Public Class frmElementResponse
             ShowMessage.ShowMsg(ex.Message)
         End Try
         'EXCEL
-        Dim num0 = nd0
-        Dim num1 = nV
 
         'inizio blocco di script Excel
-        Dim colNum As Integer = Min(num0.Data.Count, num1.Data.Count)
+        Dim colNum As Integer = Min(nd0.Data.Count, nV.Data.Count)
         Dim myExcel As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
 
         Dim myBook As Microsoft.Office.Interop.Excel.Workbook = myExcel.Workbooks.Add()
@@ -324,9 +320,9 @@ Partial Public Class frmElementResponse
         Dim arr0(colNum - 1, 1) As Object
         For i = 0 To colNum - 1
 
-            arr0(i, 0) = num0.NumericList(i)
+            arr0(i, 0) = nd0.NumericList(i)
             ' Column B is the negated interface shear read from p0's side.
-            arr0(i, 1) = -num1.NumericList(i)
+            arr0(i, 1) = -nV.NumericList(i)
         Next
         Dim oRange As Microsoft.Office.Interop.Excel.Range = MySheet.Range("A2", "B" + (colNum + 1).ToString)
         oRange.Value = arr0
