@@ -1579,7 +1579,7 @@ NxtLSD:
                 ' NodeSize(1). The full node size is excluded at the end whose node is higher and
                 ' none at the lower end. In every other case, half of each node size is excluded
                 ' at both ends.
-                If CType(f.ComputationalNode(0).z > f.ComputationalNode(1).z, Boolean) Then
+                If f.ComputationalNode(0).z > f.ComputationalNode(1).z Then
                     lenev = coeff_elen1
                     leneh = coeff_elen2
                 Else

@@ -241,7 +241,7 @@ skip:
                             If Not f Is Nothing Then
                                 ' Behaviour code: Tie 1D, Beam2D 2D, Beam3D 3D, Column PMM. A
                                 ' section with no frame template gets an empty field.
-                                Select Case CType(f, FrameTemplate).FrameType
+                                Select Case f.FrameType
                                     Case FrameTemplate.FrameTypeEnum.Tie
                                         txt = txt & "1D" & ";"
                                     Case FrameTemplate.FrameTypeEnum.Beam2D
