@@ -203,7 +203,7 @@ Partial Public Class frmAUPushoverSet
                             Next
                         Case ColumnEnum.Control
                             ' Item 0 always means Force. Any other item gives ForceAndDisplacement
-                            ' only for seismic analyses. A type with numeric value 0 gets a
+                            ' only for seismic analyses. A not-seismic type gets a
                             ' message and falls back to Force, and other types keep their current
                             ' control.
                             If cell.Value = CType(cell, DataGridViewComboBoxCell).Items(0) Then
@@ -211,7 +211,7 @@ Partial Public Class frmAUPushoverSet
                             Else
                                 If mNewUSStatic.AUAnalysisType = AUAnalysisTypeEnum.SeismicOrDynamic Then 'sismico
                                     mNewUSStatic.Control = AUStatic.ControlType.ForceAndDisplacement
-                                ElseIf mNewUSStatic.AUAnalysisType = 0 Then
+                                ElseIf mNewUSStatic.AUAnalysisType = AUAnalysisTypeEnum.NotSeismic Then
                                     Dim mIsCancelled As Boolean = False
                                     ThemeManagementUI.ShowMessage.ShowMsg(GetFromDictionary("frmAUPushoverSet", "frmAUPushoverSet_Msg032"), MsgBoxStyle.Information, "3DMacro", mIsCancelled, False, -1)
                                     mNewUSStatic.Control = AUStatic.ControlType.Force

@@ -156,7 +156,7 @@ Public Class frmChecks
             For Each aus As AUStatic In m.Elements.AUStatics
                 ' Only analyses with CurrentState 1 or 2 are offered.
                 ' ComboBox1_SelectedIndexChanged uses the same filter.
-                If aus.CurrentState = 2 Or aus.CurrentState = 1 Then
+                If aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anIncomplete Then
                     ComboBox1.Items.Add(aus)
                 End If
             Next
@@ -241,7 +241,7 @@ Public Class frmChecks
             ComboBox2.Enabled = True
             For Each LSD As LimitStateDefinition In model.Regulations.RegulationCollection(model.CurrentRegulation).LimitStateDefinitions
                 For Each aus As AUStatic In model.Elements.AUStatics
-                    If aus.CurrentState = 2 Or aus.CurrentState = 1 Then
+                    If aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anIncomplete Then
                         If Not aus.LimitStates Is Nothing Then
                             For Each AS_ As AnalysisLimitStateStep In aus.LimitStates
                                 If AS_.LimitState.LSD Is LSD Then
@@ -466,7 +466,7 @@ NxtLSD:
                 ' Stp2 and Stp3 are 0-based history indices, while the analysis order takes a
                 ' 1-based step. For behaviour 3 the step of the direction with the lower ratio is
                 ' used, and direction 3 on a tie.
-                If frm.GetBehaviour() <> 3 Then
+                If frm.GetBehaviour() <> FrameTemplate.BehaviourType.F3D Then
                     nStp = tag.Stp2 + 1
                 Else
                     nStp = If(tag.SafetyRatio2 < tag.SafetyRatio3, tag.Stp2 + 1, tag.Stp3 + 1)
@@ -1710,7 +1710,7 @@ NxtLSD:
 
                     ' Behaviour 3 also checks direction 3, using Z shear and Y bending, with its
                     ' own minimum search and recompute.
-                    If frames.FrameCollection(nf).GetBehaviour() = 3 Then
+                    If frames.FrameCollection(nf).GetBehaviour() = FrameTemplate.BehaviourType.F3D Then
 
 
                         nst = 0
@@ -1855,7 +1855,7 @@ NxtLSD:
                     Mu = Single.PositiveInfinity
                     nStepMu = 0
 
-                    If frames.FrameCollection(nf).GetBehaviour() = 3 Then
+                    If frames.FrameCollection(nf).GetBehaviour() = FrameTemplate.BehaviourType.F3D Then
 
                         nst = 0
                         If Not progressive Then nst = nStep - 1
@@ -2222,12 +2222,12 @@ NextFrame:
                 If Not frame.Checkers Is Nothing Then
                     For Each chk As Checker In frame.Checkers
 
-                        If frame.GetBehaviour = 2 Then
+                        If frame.GetBehaviour = FrameTemplate.BehaviourType.BH Then
                             If minSafetyFactor > chk.SafetyRatio2 Then
                                 minchk = chk
                                 minSafetyFactor = chk.SafetyRatio2
                             End If
-                        ElseIf frame.GetBehaviour = 3 Then
+                        ElseIf frame.GetBehaviour = FrameTemplate.BehaviourType.F3D Then
                             If minSafetyFactor > Min(chk.SafetyRatio2, chk.SafetyRatio3) Then
                                 minchk = chk
                                 minSafetyFactor = Min(chk.SafetyRatio2, chk.SafetyRatio3)

@@ -129,7 +129,7 @@ Partial Public Class frmDetailsOnFiberTemplates
         ' the read-only toggles. No other handler here tests it.
         FromSetReadOnly = True
         If CurrentFormat Is Nothing Then Exit Sub
-        If CType(CurrentFormat, FibersTemplate).ReinforceType = 0 Then
+        If CType(CurrentFormat, FibersTemplate).ReinforceType = FibersTemplate.ReinforceTypeEnum.Drape Then
             Me.UnitsControl1.SetReadOnly(yes, False)
             Me.UnitsControl4.SetReadOnly(yes, False)
             UnitsControl5.SetReadOnly(yes, False)

@@ -151,7 +151,7 @@ Public Class frmInPlaneStressChecker2
         ComboBox1.SelectedIndex = 0
         For Each aus As AUStatic In _model.Elements.AUStatics
             ' Analyses in state 1 or 2 are listed. WriteAnalysesCSV only writes those in state 2.
-            If (aus.CurrentState = 2) Or (aus.CurrentState = 1) Then
+            If (aus.CurrentState = Analysis.anExec) Or (aus.CurrentState = Analysis.anIncomplete) Then
                 ComboBox1.Items.Add(aus)
             End If
         Next aus
@@ -304,7 +304,7 @@ Public Class frmInPlaneStressChecker2
         Dim count As Integer = 1
 
         For Each aus As AUStatic In _model.Elements.AUStatics
-            If aus.IsStaticSLUSLE AndAlso (aus.CurrentState = 2) Then
+            If aus.IsStaticSLUSLE AndAlso (aus.CurrentState = Analysis.anExec) Then
                 If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic Then
                     ' Static analyses use the last step of the force analysis.
                     sso.Write_AnalysisLimitStateStep_on_AnalysisCSV(New AnalysisLimitStateStep(aus.ForceAnalysis.nStep, aus))
@@ -750,7 +750,7 @@ Public Class frmInPlaneStressChecker2
             For Each lsd As LimitStateDefinition In _model.Regulations.RegulationCollection(_model.CurrentRegulation).LimitStateDefinitions
                 Dim found As Boolean = False
                 For Each aus As AUStatic In _model.Elements.AUStatics
-                    If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso (aus.CurrentState = 2 Or aus.CurrentState = 1) Then
+                    If aus.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic AndAlso (aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anIncomplete) Then
                         If aus.LimitStates IsNot Nothing Then
                             For Each als As AnalysisLimitStateStep In aus.LimitStates
                                 If als.LimitState.LSD Is lsd Then
