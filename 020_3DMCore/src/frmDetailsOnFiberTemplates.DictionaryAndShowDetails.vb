@@ -189,15 +189,15 @@ Partial Public Class frmDetailsOnFiberTemplates
     ''' </summary>
     Private Sub SetSelecteTabpage(ByVal i As Integer)
         Select Case i
-            Case 0
+            Case FibersTemplate.ReinforceTypeEnum.Drape
                 Me.TabControl2.SelectedTab = TabPage1
-            Case 1
+            Case FibersTemplate.ReinforceTypeEnum.Strip
                 Me.TabControl2.SelectedTab = TabPage2
-            Case 2
+            Case FibersTemplate.ReinforceTypeEnum.MuraturaArmata
                 Me.TabControl2.SelectedTab = TabPage3
-            Case 3
+            Case FibersTemplate.ReinforceTypeEnum.DalterenIntonacoArmato
                 Me.TabControl2.SelectedTab = TabPage4
-            Case 4
+            Case FibersTemplate.ReinforceTypeEnum.Armox
                 Me.TabControl2.SelectedTab = TabPage5
         End Select
     End Sub
