@@ -199,14 +199,14 @@ Partial Public Class frmDetailsOnCAMTemplates
         ' The theme is applied after InitDictionary, so every caption is already translated when
         ' it runs. It is then applied again to each UnitsControl and cFormatInput found by GetAll
         ' under the form.
-        ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, RightClickMenuRemoveGive.Enabled, UseBoldFont)
+        ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, SkipDataGridViewsItem.Enabled, SkipListViews)
 
         For Each uc As UnitsControl In BaseLyr.UtilBase.GetAll(Me, GetType(UnitsControl))
-            ThemeManagementUI.ColorManagement.ApplyThemeToControl(uc, RightClickMenuRemoveGive.Enabled, UseBoldFont)
+            ThemeManagementUI.ColorManagement.ApplyThemeToControl(uc, SkipDataGridViewsItem.Enabled, SkipListViews)
         Next
 
         For Each cf As cFormatInput In BaseLyr.UtilBase.GetAll(Me, GetType(cFormatInput))
-            ThemeManagementUI.ColorManagement.ApplyThemeToControl(cf, RightClickMenuRemoveGive.Enabled, UseBoldFont)
+            ThemeManagementUI.ColorManagement.ApplyThemeToControl(cf, SkipDataGridViewsItem.Enabled, SkipListViews)
         Next
 
     End Sub

@@ -9,14 +9,14 @@ Partial Public Class frmDetailsOnCAMTemplates
     End Enum
 
     ''' <summary>
-    ''' Right-click menu entry whose Enabled state Prepare hands to the theme as "skip the
+    ''' Menu item whose Enabled state Prepare hands to the theme as "skip the
     ''' DataGridViews"; it is never enabled, so the grids are themed too.
     ''' </summary>
-    Private ReadOnly RightClickMenuRemoveGive As New ToolStripMenuItem() With {.Enabled = False}
+    Private ReadOnly SkipDataGridViewsItem As New ToolStripMenuItem() With {.Enabled = False}
 
     ''' <summary>
     ''' Handed to the theme as "skip the ListViews"; left False, so the lists are themed too.
     ''' </summary>
-    Private UseBoldFont As Boolean = False
+    Private SkipListViews As Boolean = False
 
 End Class
