@@ -20,7 +20,7 @@ Partial Class frmDetailsOnElementTemplates
         Prepare(m, reps, CaseToPrepare)
     End Sub
 
-    ' Fields that InitializeComponent fills and no other piece of the form declares.
+    ' Fields that InitializeComponent fills.
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
     Private components As System.ComponentModel.IContainer
     Friend WithEvents DataGridViewTextBoxColumn100 As System.Windows.Forms.DataGridViewTextBoxColumn
