@@ -431,12 +431,12 @@ Partial Public Class frmDetailsOnFiberTemplates
                 SetArmComboBox_phi(p.ARM_phi)
                 ' Suggested parameters are active whenever TipoArmox is nonzero. The read-only
                 ' state and the check box come from the same test so that they always agree.
-                SetReadOnlyUC_Armox(p.TipoArmox <> 0)
+                SetReadOnlyUC_Armox(p.TipoArmox <> FibersTemplate.TipoArmoxEnum.Personalizzato)
                 ARM_CB_Barre.Checked = p.ARM_ActiveAnchor
                 ' The bar count and diameter can be edited only while bar anchoring is active.
                 ArmUnitsControl_nbr.Enabled = p.ARM_ActiveAnchor
                 ArmComboBox_phi.Enabled = p.ARM_ActiveAnchor
-                UseSuggestedPar_CB.Checked = (p.TipoArmox <> 0)
+                UseSuggestedPar_CB.Checked = (p.TipoArmox <> FibersTemplate.TipoArmoxEnum.Personalizzato)
                 ARMCFormatInput_BarMaterial.SetFormat(p.ARM_BarMaterial, False)
                 CLT_check.Checked = p.IsCLT
 

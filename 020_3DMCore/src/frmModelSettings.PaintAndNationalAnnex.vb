@@ -397,7 +397,7 @@ Partial Public Class frmModelSettings
                 HideTopographicControl(True)
                 ComboBox5.Items.Clear()
                 reg.NAD.PopulateZones(reg, ComboBox5)
-                Panel18.Enabled = reg.Country <> 0
+                Panel18.Enabled = reg.Country <> RegulationEU.CountryEnum.EU
                 PictureBox3.Image = reg.NAD.ImportanceFactorTab
                 PictureBox_Flag.Image = reg.NAD.Flag
 

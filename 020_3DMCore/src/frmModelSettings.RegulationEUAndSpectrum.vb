@@ -281,13 +281,13 @@ Partial Public Class frmModelSettings
 
         ' The ag values can be typed only for country index 0; for other annexes they are
         ' read-only.
-        TextBox_SD.ReadOnly = rg.Country <> 0
-        TextBox_DL.ReadOnly = rg.Country <> 0
-        TextBox_NC.ReadOnly = rg.Country <> 0
+        TextBox_SD.ReadOnly = rg.Country <> RegulationEU.CountryEnum.EU
+        TextBox_DL.ReadOnly = rg.Country <> RegulationEU.CountryEnum.EU
+        TextBox_NC.ReadOnly = rg.Country <> RegulationEU.CountryEnum.EU
 
 
         ' Enabled only when the country is not index 0, the reverse of the ag boxes above.
-        Me.Panel18.Enabled = rg.Country <> 0
+        Me.Panel18.Enabled = rg.Country <> RegulationEU.CountryEnum.EU
 
 
 
