@@ -16,7 +16,7 @@ Partial Public Class frmAUPushoverSet
                     mNewUSStatic = CType(DataGridView1.Rows(e.RowIndex).Tag, AUStatic)
                     Select Case e.ColumnIndex
                         Case ColumnEnum.Name
-                            If CType(mNewUSStatic.Name, String) <> cell.Value Then
+                            If mNewUSStatic.Name <> cell.Value Then
                                 mNewUSStatic.Name = CType(cell.Value, String)
                             End If
                         Case ColumnEnum.type 'tipo di analisis: ralsalix o non ralsalix

@@ -257,7 +257,7 @@ Partial Public Class frmElementResponse
         If SelectedElements Is Nothing Then Exit Sub
         Dim _P As ERPanelRegion
 
-        Dim Disp = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ
+        Dim Disp = CAnalysisBar1.AUStatic.PushSet.Displ
 
         Dim Axis1History As NumericList
 

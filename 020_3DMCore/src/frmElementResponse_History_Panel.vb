@@ -21,9 +21,9 @@ Partial Public Class frmElementResponse
         If Not SelectedElements Is Nothing Then
             ' The last non-null entry of PushSet.Displ supplies the displacement column and fixes
             ' the length of nV.
-            For i = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ.Count - 1 To 0 Step -1
-                If Not CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i) Is Nothing Then
-                    nd0 = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i)
+            For i = CAnalysisBar1.AUStatic.PushSet.Displ.Count - 1 To 0 Step -1
+                If Not CAnalysisBar1.AUStatic.PushSet.Displ(i) Is Nothing Then
+                    nd0 = CAnalysisBar1.AUStatic.PushSet.Displ(i)
                     Exit For
                 End If
             Next
@@ -256,9 +256,9 @@ Partial Public Class frmElementResponse
             nd0 = New NumericList("D0", 0, 0, CAnalysisBar1.AUStatic.ForceAnalysis.nStep)
             nd0.SetAllProgressive(1)
         Else
-            For i = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ.Count - 1 To 0 Step -1
-                If Not CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i) Is Nothing Then
-                    nd0 = CType(CAnalysisBar1.AUStatic.PushSet, PushSet).Displ(i)
+            For i = CAnalysisBar1.AUStatic.PushSet.Displ.Count - 1 To 0 Step -1
+                If Not CAnalysisBar1.AUStatic.PushSet.Displ(i) Is Nothing Then
+                    nd0 = CAnalysisBar1.AUStatic.PushSet.Displ(i)
                     Exit For
                 End If
             Next
