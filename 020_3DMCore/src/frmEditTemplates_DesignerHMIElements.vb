@@ -1,4 +1,0 @@
-Partial Public Class frmEditTemplates
-    Inherits ThemeManagementUI.FormBase
-
-End Class
