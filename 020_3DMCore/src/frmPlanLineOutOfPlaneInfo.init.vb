@@ -2,7 +2,7 @@
 Partial Class frmPlanLineOutOfPlaneInfo
     Inherits ThemeManagementUI.FormBase
 
-    ' Controls the handlers use that no other piece declares.
+    ' Controls the handlers use.
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton

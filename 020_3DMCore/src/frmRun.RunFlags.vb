@@ -1,7 +1,7 @@
 Partial Public Class frmRun
     Inherits ThemeManagementUI.FormBase
 
-    ' Flags and values the frmRun pieces set and read but no piece declares.
+    ' Flags and values that several frmRun files set and read.
     Private SuspendAdvancedSettingsUpdate As Boolean
     Private ConfirmReExec As Boolean
     Private RemoteGroup As Object

@@ -1,6 +1,6 @@
 Partial Class frmSettingSeismicSheet
 
-    ' Controls that InitializeComponent and its Part2-6 pieces create but no piece declared.
+    ' Controls that InitializeComponent and InitializeComponentPart2 to Part6 create.
 
     Friend WithEvents CheckBox10 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox11 As System.Windows.Forms.CheckBox
