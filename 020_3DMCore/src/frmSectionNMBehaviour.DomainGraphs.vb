@@ -324,15 +324,15 @@ Partial Public Class frmSectionNMBehaviour
         If IsoM2 Then
             ' The axis vectors match the chart labels: 3D X is M3, Y is M2 and Z is N. The NM3
             ' chart maps its N axis to Z and its M3 axis to X.
-            CGraphNMM.AddSeries(CGraphNM3, New Vector3F(0, 0, 1), New Vector3F(1, 0, 0), False, True, 1, 1, CType(30, dxi.DXiView.MaterialEnum), -1, 1, 2)
+            CGraphNMM.AddSeries(CGraphNM3, New Vector3F(0, 0, 1), New Vector3F(1, 0, 0), False, True, 1, 1, dxi.DXiView.MaterialEnum.DarkGreenLine, -1, 1, 2)
         End If
 
         If IsoM3 Then
-            CGraphNMM.AddSeries(CGraphNM2, New Vector3F(0, 0, 1), New Vector3F(0, 1, 0), False, True, 1, 1, CType(28, dxi.DXiView.MaterialEnum), -1, 1, 2)
+            CGraphNMM.AddSeries(CGraphNM2, New Vector3F(0, 0, 1), New Vector3F(0, 1, 0), False, True, 1, 1, dxi.DXiView.MaterialEnum.BrownLine, -1, 1, 2)
         End If
 
         If IsoN Then
-            CGraphNMM.AddSeries(CGraphM3M2, New Vector3F(1, 0, 0), New Vector3F(0, 1, 0), False, False, 1, 1, CType(9, dxi.DXiView.MaterialEnum), -1, 1, 2)
+            CGraphNMM.AddSeries(CGraphM3M2, New Vector3F(1, 0, 0), New Vector3F(0, 1, 0), False, False, 1, 1, dxi.DXiView.MaterialEnum.BlueAxis, -1, 1, 2)
         End If
 
         If CGraphM3M2.Series.Count > 0 Then
@@ -369,9 +369,9 @@ Partial Public Class frmSectionNMBehaviour
         CGraphNMM.ScaleFit()
 
         If ShowPlanes Then
-            CGraphNMM.AddXYGrid(0, CType(27, dxi.DXiView.MaterialEnum))
-            CGraphNMM.AddXZGrid(0, CType(27, dxi.DXiView.MaterialEnum))
-            CGraphNMM.AddYZGrid(0, CType(27, dxi.DXiView.MaterialEnum))
+            CGraphNMM.AddXYGrid(0, dxi.DXiView.MaterialEnum.GrayLine)
+            CGraphNMM.AddXZGrid(0, dxi.DXiView.MaterialEnum.GrayLine)
+            CGraphNMM.AddYZGrid(0, dxi.DXiView.MaterialEnum.GrayLine)
         End If
 
         ' With NoZoom set, the current view is kept instead of fitting everything.
