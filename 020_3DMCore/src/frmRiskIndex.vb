@@ -161,7 +161,7 @@ Partial Public Class frmRiskIndex
             model.PanelLimitRotation.InitAnalysis()
             ' Only analyses in state 1 or 2 that have a push set with limit states contribute to
             ' the envelopes.
-            If AU.CurrentState = 2 Or AU.CurrentState = 1 Then
+            If AU.CurrentState = Analysis.anExec Or AU.CurrentState = Analysis.anIncomplete Then
                 If AU.PushSet IsNot Nothing AndAlso AU.PushSet.GetLimitStates IsNot Nothing Then
                     ls = AU.PushSet.GetLastLimitState
                     ' With no Events, FindEvents is skipped and the occurrence flags stay as

@@ -85,7 +85,7 @@ Partial Public Class frmRun
                         ' ticked too if that one's force phase is still at 0. FindInDataGrid
                         ' returns -1 when that analysis has no row, and then only a warning is
                         ' shown.
-                        If st.Initial IsNot Nothing AndAlso st.Initial.ForceAnalysis.CurrentState = 0 Then
+                        If st.Initial IsNot Nothing AndAlso st.Initial.ForceAnalysis.CurrentState = Analysis.anNotExec Then
 
                             ind = st.Initial.FindInDataGrid(DataGridView1)
                             If ind = -1 Then
@@ -115,7 +115,7 @@ Partial Public Class frmRun
                         If st.AUAnalysisType = Analysis.AUAnalysisTypeEnum.SeismicOrDynamic OrElse (st.Shape = AUStatic.ShapeType.Group1 And st.ShapeDetails = 1) Then
 
                             ind = aum.FindInDataGrid(DataGridView1)
-                            If aum.CurrentState = 0 Then
+                            If aum.CurrentState = Analysis.anNotExec Then
 
                                 DataGridView1(0, ind).Value = True
 
@@ -137,7 +137,7 @@ Partial Public Class frmRun
                                     If stm.IsInGroup AndAlso stm.GroupName = st.GroupName Then
                                         ind = stm.FindInDataGrid(DataGridView1)
 
-                                        If stm.CurrentState = 0 Then
+                                        If stm.CurrentState = Analysis.anNotExec Then
 
                                             ' SuspendCheckEvent2 brackets each member assignment
                                             ' so the nested change event for that row does not ask
@@ -197,7 +197,7 @@ Partial Public Class frmRun
                             For Each stm As AUStatic In model.Elements.AUStatics
                                 If stm.IsInGroup AndAlso stm.GroupName = st.GroupName Then
                                     ind = stm.FindInDataGrid(DataGridView1)
-                                    If stm.CurrentState = 0 Then
+                                    If stm.CurrentState = Analysis.anNotExec Then
                                         SuspendCheckEvent2 = True
                                         DataGridView1(0, ind).Value = False
                                         ShowAnalysisAsNotToBeExecuted(ind)
@@ -256,7 +256,7 @@ Partial Public Class frmRun
 
                                 Dim stat As AUStatic = CType(dyn.Initial, AUStatic)
 
-                                If stat.ForceAnalysis.CurrentState = 0 Then
+                                If stat.ForceAnalysis.CurrentState = Analysis.anNotExec Then
 
                                     ind = stat.FindInDataGrid(DataGridView1)
                                     If ind = -1 Then
@@ -318,7 +318,7 @@ Partial Public Class frmRun
 
                             ' For a modal analysis, the static initial analysis is ticked when its
                             ' force phase is at 0, or always when it is named "Vert".
-                            If stat.ForceAnalysis.CurrentState = 0 Or stat.Name = "Vert" Then
+                            If stat.ForceAnalysis.CurrentState = Analysis.anNotExec Or stat.Name = "Vert" Then
 
                                 ind = stat.FindInDataGrid(DataGridView1)
                                 If ind = -1 Then

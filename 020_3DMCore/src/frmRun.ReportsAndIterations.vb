@@ -234,7 +234,7 @@ Partial Public Class frmRun
                 If dr.Tag Is model.Elements.AUModal Then
                     ' The row is marked to run only when the box is checked and the modal's
                     ' CurrentState is 0. Only the first row tagged with the modal is touched.
-                    If CheckBox9.Checked AndAlso dr.Tag.CurrentState = 0 Then
+                    If CheckBox9.Checked AndAlso dr.Tag.CurrentState = Analysis.anNotExec Then
                         Me.ShowAnalysisAsToBeExecuted(dr.Index, True, False)
                     Else
                         Me.ShowAnalysisAsNotToBeExecuted(dr.Index)

@@ -124,7 +124,7 @@ Partial Public Class frmRun
                 If CheckBox2.Checked = True Then
                     IsVisible = True
                 Else
-                    If auStatic.CurrentState = 1 Or auStatic.CurrentState = 2 Then
+                    If auStatic.CurrentState = Analysis.anIncomplete Or auStatic.CurrentState = Analysis.anExec Then
                         IsVisible = False
                     Else
                         IsVisible = True
@@ -239,7 +239,7 @@ Partial Public Class frmRun
                             If CheckBox2.Checked = True Then
                                 IsVisible = True
                             Else
-                                If auStatic.Initial.CurrentState = 1 Or auStatic.Initial.CurrentState = 2 Then
+                                If auStatic.Initial.CurrentState = Analysis.anIncomplete Or auStatic.Initial.CurrentState = Analysis.anExec Then
                                     IsVisible = False
                                 Else
                                     IsVisible = True
@@ -291,11 +291,11 @@ Partial Public Class frmRun
                                                 End If
 
                                                 If Not auStaticChecked Is Nothing AndAlso auStaticChecked.Initial Is auStatic_run Then
-                                                    itemChecked = CBool(auStatic_run.CurrentState = 0)
+                                                    itemChecked = CBool(auStatic_run.CurrentState = Analysis.anNotExec)
                                                     Exit For
                                                 End If
                                                 If Not auModal Is Nothing AndAlso auModal.Initial Is auStatic_run Then
-                                                    itemChecked = CBool(auStatic_run.CurrentState = 0)
+                                                    itemChecked = CBool(auStatic_run.CurrentState = Analysis.anNotExec)
                                                     Exit For
                                                 End If
                                             End If
@@ -319,7 +319,7 @@ Partial Public Class frmRun
 
                 ' A modal row mirrors CheckBox9 only while its CurrentState is 0; rows in
                 ' other states keep their value.
-                If DataGridView1.Rows(I).Tag.CurrentState = 0 Then
+                If DataGridView1.Rows(I).Tag.CurrentState = Analysis.anNotExec Then
                     DataGridView1.Item(0, I).Value = CheckBox9.Checked
                 End If
 

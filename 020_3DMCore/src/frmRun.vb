@@ -521,11 +521,11 @@ Partial Public Class frmRun
                 ' analysis takes priority over the force analysis. N is left unchanged when the
                 ' state is 0 or there is no response, and set to 0 only when the static has
                 ' neither sub-analysis.
-                If staticwass.DisplacementAnalysis.CurrentState <> 0 And staticwass.DisplacementAnalysis.AnalysisResponse IsNot Nothing Then
+                If staticwass.DisplacementAnalysis.CurrentState <> Analysis.anNotExec And staticwass.DisplacementAnalysis.AnalysisResponse IsNot Nothing Then
                     staticwass.N = staticwass.DisplacementAnalysis.AnalysisResponse.Vz.LastData
                 End If
             ElseIf staticwass.ForceAnalysis IsNot Nothing Then
-                If staticwass.ForceAnalysis.CurrentState <> 0 And staticwass.ForceAnalysis.AnalysisResponse IsNot Nothing Then
+                If staticwass.ForceAnalysis.CurrentState <> Analysis.anNotExec And staticwass.ForceAnalysis.AnalysisResponse IsNot Nothing Then
                     staticwass.N = staticwass.ForceAnalysis.AnalysisResponse.Vz.LastData
                 End If
             Else
