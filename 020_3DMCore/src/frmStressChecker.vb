@@ -191,7 +191,7 @@ Public Class frmStressChecker
                     ' Only original PlaneStatic analyses are listed: those in state 1 or 2, or
                     ' with generated analyses. Generated analyses are reached through the step
                     ' combo.
-                    If AUAnalysis.CurrentState = 2 Or AUAnalysis.CurrentState = 1 OrElse AUAnalysis.HasGenerated(True) Then
+                    If AUAnalysis.CurrentState = Analysis.anExec Or AUAnalysis.CurrentState = Analysis.anIncomplete OrElse AUAnalysis.HasGenerated(True) Then
 
                         ToolStripComboBox1.Items.Add(AUAnalysis)
 
@@ -233,7 +233,7 @@ Public Class frmStressChecker
         ' PlaneStatic analysis.
         If aus_ Is Nothing Then
             For Each AUSt As AUStatic In model.Elements.AUStatics
-                If AUSt.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And (AUSt.CurrentState = 2 Or AUSt.CurrentState = 1) Then
+                If AUSt.AUAnalysisType = Analysis.AUAnalysisTypeEnum.NotSeismic And (AUSt.CurrentState = Analysis.anExec Or AUSt.CurrentState = Analysis.anIncomplete) Then
                     aus_ = AUSt
                     GoTo NOAUS
                 End If
@@ -471,7 +471,7 @@ SkipSectionCuts:
                             For Each dlE As DownloadElement In elementBody.Edge(i).DownloadElements
                                 ' Type 1 download elements are panels and type 7 are bodies, as
                                 ' the casts below show.
-                                If dlE.Element.Type = 1 Then
+                                If dlE.Element.Type = ElementType.Panel Then
                                     For Each sp As StressCheckerPanel In StripPanels
                                         If sp.Panel Is dlE.Element Then
                                             ' Each share is qtot times the element coefficient
@@ -491,7 +491,7 @@ SkipSectionCuts:
 ' Reached after a panel match or after none. The body test below never matches a type 1 element,
 ' so no share is added twice.
 NEXTDPNT:
-                                If dlE.Element.Type = 7 Then
+                                If dlE.Element.Type = ElementType.Body Then
                                     For Each sb As StressCheckerBody In StripBodies
                                         If sb.Body Is dlE.Element Then
                                             sb.FloorDownload += qtot * dlE.Coefficient * elementBody.Edge(i).DownloadCoefficient
