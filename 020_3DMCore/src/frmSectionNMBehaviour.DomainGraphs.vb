@@ -88,8 +88,8 @@ Partial Public Class frmSectionNMBehaviour
         Ch.ValuePoints = True
         Ch.ValuePointsOnly = True
         ' The same SecantNmin..SecantNmax window also limits which N contours feed the 3D surface.
-        CGraphNM3.AddThreshold(cGraphThreshold.ConditionEnum.AboveLimit, SecantNmin, 1)
-        CGraphNM3.AddThreshold(cGraphThreshold.ConditionEnum.BelowLimit, SecantNmax, 2)
+        CGraphNM3.AddThreshold(cGraphThreshold.ConditionEnum.AboveLimit, SecantNmin, ThresholdType.Nmin)
+        CGraphNM3.AddThreshold(cGraphThreshold.ConditionEnum.BelowLimit, SecantNmax, ThresholdType.Nmax)
 
 
         ' The filled area lies between cg1 and cg2, so both boundary series must be added before
@@ -142,8 +142,8 @@ Partial Public Class frmSectionNMBehaviour
             CCh.ValuePoints = True
             CCh.ValuePointsOnly = True
 
-            CGraphNM2.AddThreshold(cGraphThreshold.ConditionEnum.AboveLimit, SecantNmin, 1)
-            CGraphNM2.AddThreshold(cGraphThreshold.ConditionEnum.BelowLimit, SecantNmax, 2)
+            CGraphNM2.AddThreshold(cGraphThreshold.ConditionEnum.AboveLimit, SecantNmin, ThresholdType.Nmin)
+            CGraphNM2.AddThreshold(cGraphThreshold.ConditionEnum.BelowLimit, SecantNmax, ThresholdType.Nmax)
 
 
             CGraphNM2.AddPolygon(cg1, cg2, Color.FromArgb(100, Color.LightPink))

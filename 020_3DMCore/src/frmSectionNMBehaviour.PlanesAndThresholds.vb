@@ -492,20 +492,20 @@ Partial Public Class frmSectionNMBehaviour
         'Verifico quali soglie sono state posizionate
         For Each thr As cGraphThreshold In Me.CGraphNM2.ThresholdAreas
             Select Case thr.mark
-                Case 1 : Me.SecantNmin = thr.Threshold
-                Case 2 : Me.SecantNmax = thr.Threshold
+                Case ThresholdType.Nmin : Me.SecantNmin = thr.Threshold
+                Case ThresholdType.Nmax : Me.SecantNmax = thr.Threshold
             End Select
         Next
         For Each thr As cGraphThreshold In Me.CGraphNM3.ThresholdAreas
             Select Case thr.mark
-                Case 1 : Me.SecantNmin = thr.Threshold
-                Case 2 : Me.SecantNmax = thr.Threshold
+                Case ThresholdType.Nmin : Me.SecantNmin = thr.Threshold
+                Case ThresholdType.Nmax : Me.SecantNmax = thr.Threshold
             End Select
         Next
         For Each thr As cGraphThreshold In Me.CGraphM3M2.ThresholdAreas
             Select Case thr.mark
-                Case 1 : Me.SecantNmin = thr.Threshold
-                Case 2 : Me.SecantNmax = thr.Threshold
+                Case ThresholdType.Nmin : Me.SecantNmin = thr.Threshold
+                Case ThresholdType.Nmax : Me.SecantNmax = thr.Threshold
             End Select
         Next
 
