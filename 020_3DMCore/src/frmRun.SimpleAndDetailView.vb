@@ -291,11 +291,11 @@ Partial Public Class frmRun
                                                 End If
 
                                                 If Not auStaticChecked Is Nothing AndAlso auStaticChecked.Initial Is auStatic_run Then
-                                                    itemChecked = CBool(auStatic_run.CurrentState = Analysis.anNotExec)
+                                                    itemChecked = (auStatic_run.CurrentState = Analysis.anNotExec)
                                                     Exit For
                                                 End If
                                                 If Not auModal Is Nothing AndAlso auModal.Initial Is auStatic_run Then
-                                                    itemChecked = CBool(auStatic_run.CurrentState = Analysis.anNotExec)
+                                                    itemChecked = (auStatic_run.CurrentState = Analysis.anNotExec)
                                                     Exit For
                                                 End If
                                             End If

@@ -566,7 +566,7 @@ Partial Public Class frmRun
 
 
                 'Check Direction
-                Select Case CType(AnalysisToCheck, AUStatic).Direction
+                Select Case AnalysisToCheck.Direction
 
                     Case AUStatic.DirectionType.PositiveX
                         RadioButton2.Checked = True
@@ -583,7 +583,7 @@ Partial Public Class frmRun
                 End Select
 
                 'Check Shape
-                Select Case CType(AnalysisToCheck, AUStatic).Shape
+                Select Case AnalysisToCheck.Shape
 
                     Case AUStatic.ShapeType.Group2
                         RadioButton8.Checked = True

@@ -425,10 +425,10 @@ Partial Public Class frmSettingSeismicSheet
     ''' </summary>
     Private Sub UpdateParametersTab26_28(ByVal customize As Boolean)
         If model.Regulations(model.CurrentRegulation).Type = Regulation.RegulationType.ITA08 Then
-            CType(Me, frmSettingSeismicSheet).UpdateParametersTab26_28_NTC2008(customize)
+            Me.UpdateParametersTab26_28_NTC2008(customize)
         End If
         If model.Regulations(model.CurrentRegulation).Type = Regulation.RegulationType.ITA18 Then
-            CType(Me, frmSettingSeismicSheet).UpdateParametersTab26_28_NTC18(customize)
+            Me.UpdateParametersTab26_28_NTC18(customize)
         End If
     End Sub
 
