@@ -37,8 +37,8 @@ Partial Public Class frmRun
             'poi lo risetta a True prima dell'uscita dalla sub
 
             Dim cell As DataGridViewCell = DataGridView1(e.ColumnIndex, e.RowIndex)
-            Dim CurrentState As Integer
-            Dim NotExec As Integer
+            Dim MissingRunCount As Integer
+            Dim PresentRunCount As Integer
             Dim CurrentPhase As Analysis.AUExecutionStateType
             Dim ind As Integer
             ' Any tick or untick in column 0 sets this. Nothing in this file sets it back, and it
@@ -50,16 +50,16 @@ Partial Public Class frmRun
                 'caso statica
 
                 Dim aum As AUModal = model.Elements.AUModal
-                st.GetStatusString(CurrentState, NotExec, CurrentPhase)
+                st.GetStatusString(MissingRunCount, PresentRunCount, CurrentPhase)
 
 
                 If CBool(cell.Value) = True Then
 
-                    ' With CurrentState 0 only this row is marked. The displacement flag follows
+                    ' With MissingRunCount 0 only this row is marked. The displacement flag follows
                     ' st.Control.
-                    If CurrentState = 0 Then
+                    If MissingRunCount = 0 Then
 
-                        If NotExec = 1 Then
+                        If PresentRunCount = 1 Then
 
                             If st.Control = AUStatic.ControlType.ForceAndDisplacement Then
                                 ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)
@@ -81,7 +81,7 @@ Partial Public Class frmRun
 
                     Else 'current state <> 0
 
-                        ' When this analysis has a non-zero CurrentState, its initial analysis is
+                        ' When this analysis has a non-zero MissingRunCount, its initial analysis is
                         ' ticked too if that one's force phase is still at 0. FindInDataGrid
                         ' returns -1 when that analysis has no row, and then only a warning is
                         ' shown.
@@ -234,13 +234,13 @@ Partial Public Class frmRun
 
                 Dim dyn As AUDynamic = CType(DataGridView1.Rows(e.RowIndex).Tag, AUDynamic)
 
-                dyn.GetStatusString(CurrentState, NotExec, CurrentPhase)
+                dyn.GetStatusString(MissingRunCount, PresentRunCount, CurrentPhase)
 
                 If CBool(cell.Value) = True Then
 
-                    If CurrentState = 0 Then
+                    If MissingRunCount = 0 Then
 
-                        If NotExec = 1 Then
+                        If PresentRunCount = 1 Then
                             ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)
                         Else
                             ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)
@@ -296,13 +296,13 @@ Partial Public Class frmRun
 
                 Dim aum As AUModal = CType(DataGridView1.Rows(e.RowIndex).Tag, AUModal)
 
-                aum.GetStatusString(CurrentState, NotExec, CurrentPhase)
+                aum.GetStatusString(MissingRunCount, PresentRunCount, CurrentPhase)
 
                 If CBool(cell.Value) = True Then
 
-                    If CurrentState = 0 Then
+                    If MissingRunCount = 0 Then
 
-                        If NotExec = 1 Then
+                        If PresentRunCount = 1 Then
                             ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)
                         Else
                             ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)

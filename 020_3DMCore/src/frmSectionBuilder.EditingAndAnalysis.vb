@@ -92,10 +92,10 @@ Partial Public Class frmSectionBuilder
     End Sub
 
     Private Sub ProprietàToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProprietàToolStripMenuItem.Click
-        Dim ffff As New frmShowData
+        Dim ShowDataForm As New frmShowData
         ' The index is valid only while the collection matches the order it had when the menu
         ' opened.
-        ffff.ShowConcrete(Section.ConcreteTypes.SBConcreteCollection(ToolStripComboBox1.SelectedIndex))
+        ShowDataForm.ShowConcrete(Section.ConcreteTypes.SBConcreteCollection(ToolStripComboBox1.SelectedIndex))
     End Sub
 
     Private Sub CorrenteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CorrenteToolStripMenuItem.Click
@@ -142,8 +142,8 @@ Partial Public Class frmSectionBuilder
     End Sub
 
     Private Sub ProprietàToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProprietàToolStripMenuItem1.Click
-        Dim ffff As New frmShowData
-        ffff.ShowSteel(Section.SteelTypes.SBSteelCollection(ToolStripComboBox2.SelectedIndex))
+        Dim ShowDataForm As New frmShowData
+        ShowDataForm.ShowSteel(Section.SteelTypes.SBSteelCollection(ToolStripComboBox2.SelectedIndex))
     End Sub
 
     Private Sub CorrenteToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CorrenteToolStripMenuItem1.Click
@@ -190,8 +190,8 @@ Partial Public Class frmSectionBuilder
     End Sub
 
     Private Sub ProprietàToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProprietàToolStripMenuItem2.Click
-        Dim ffff As New frmShowData
-        ffff.ShowFRMat(Section.FRMatTypes.SBFRMatCollection(ToolStripComboBox3.SelectedIndex))
+        Dim ShowDataForm As New frmShowData
+        ShowDataForm.ShowFRMat(Section.FRMatTypes.SBFRMatCollection(ToolStripComboBox3.SelectedIndex))
     End Sub
     ''' <summary>
     ''' Remove the material type
@@ -379,9 +379,9 @@ Partial Public Class frmSectionBuilder
 
         Section.BilateralMCurvatureX(False)
         Section.BilateralMCurvatureX(True)
-        Dim ZooZ As New frmShowData
+        Dim ShowDataForm As New frmShowData
         Refresh()
-        ZooZ.ShowBilateralMCurvatureData(Section)
+        ShowDataForm.ShowBilateralMCurvatureData(Section)
     End Sub
     ''' <summary>
     ''' Delete the section and the material types
@@ -540,17 +540,17 @@ Partial Public Class frmSectionBuilder
                 Dim Phi As Single = 2 * Sqrt(s.GetAreaAng * s.Aeff / 100 / 3.141592653589793)
                 ' The yield strength comes from the section, while the stiffness and strain come
                 ' from MatS.
-                Dim sss As SBSteel = New SBSteel("S", s.fya, MatS.E, MatS.epss, Section)
+                Dim AngleSteel As SBSteel = New SBSteel("S", s.fya, MatS.E, MatS.epss, Section)
                 ' Bars go at the corners (±B/2, ±H/2). With WithoutAngSup, only the two at -H/2
                 ' are added.
                 If s.WithoutAngSup Then
-                    Section.AddRebar(Phi, s.GetB / 2, -s.GetH / 2, sss)
-                    Section.AddRebar(Phi, -s.GetB / 2, -s.GetH / 2, sss)
+                    Section.AddRebar(Phi, s.GetB / 2, -s.GetH / 2, AngleSteel)
+                    Section.AddRebar(Phi, -s.GetB / 2, -s.GetH / 2, AngleSteel)
                 Else
-                    Section.AddRebar(Phi, s.GetB() / 2, s.GetH() / 2, sss)
-                    Section.AddRebar(Phi, -s.GetB() / 2, s.GetH() / 2, sss)
-                    Section.AddRebar(Phi, s.GetB() / 2, -s.GetH() / 2, sss)
-                    Section.AddRebar(Phi, -s.GetB() / 2, -s.GetH() / 2, sss)
+                    Section.AddRebar(Phi, s.GetB() / 2, s.GetH() / 2, AngleSteel)
+                    Section.AddRebar(Phi, -s.GetB() / 2, s.GetH() / 2, AngleSteel)
+                    Section.AddRebar(Phi, s.GetB() / 2, -s.GetH() / 2, AngleSteel)
+                    Section.AddRebar(Phi, -s.GetB() / 2, -s.GetH() / 2, AngleSteel)
                 End If
             End If
         End If
