@@ -71,7 +71,7 @@ Partial Public Class frmRun
 
                         Else 'Calcoli solo in traiettoria
 
-                            If st.Control = 0 Then
+                            If st.Control = AUStatic.ControlType.Force Then
                                 ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)
                             Else
                                 ShowAnalysisAsToBeExecuted(e.RowIndex, True, True)
@@ -98,7 +98,7 @@ Partial Public Class frmRun
                                 DataGridView1(0, ind).Value = True
                                 'forse qui va bene
 
-                                If st.Initial.Control = 0 Then
+                                If st.Initial.Control = AUStatic.ControlType.Force Then
                                     ShowAnalysisAsToBeExecuted(ind, True, False)
                                 Else
                                     ShowAnalysisAsToBeExecuted(ind, True, True)
@@ -145,7 +145,7 @@ Partial Public Class frmRun
                                             SuspendCheckEvent2 = True
                                             DataGridView1(0, ind).Value = True
 
-                                            If stm.Control = 0 Then
+                                            If stm.Control = AUStatic.ControlType.Force Then
                                                 ShowAnalysisAsToBeExecuted(ind, True, False)
                                             Else
                                                 ShowAnalysisAsToBeExecuted(ind, True, True)
@@ -178,7 +178,7 @@ Partial Public Class frmRun
 
                         End If
 
-                        If st.Control = 0 Then
+                        If st.Control = AUStatic.ControlType.Force Then
                             ShowAnalysisAsToBeExecuted(e.RowIndex, True, False)
 
                         Else
@@ -265,7 +265,7 @@ Partial Public Class frmRun
                                         DataGridView1(0, ind).Value = True
                                         'forse qui va bene
 
-                                        If stat.Control = 0 Then
+                                        If stat.Control = AUStatic.ControlType.Force Then
                                             ShowAnalysisAsToBeExecuted(ind, True, False)
                                         Else
                                             ShowAnalysisAsToBeExecuted(ind, True, True)
@@ -328,7 +328,7 @@ Partial Public Class frmRun
                                     DataGridView1(0, ind).Value = True
                                     'forse qui va bene
 
-                                    If stat.Control = 0 Then
+                                    If stat.Control = AUStatic.ControlType.Force Then
                                         ShowAnalysisAsToBeExecuted(ind, True, False)
                                     Else
                                         ShowAnalysisAsToBeExecuted(ind, True, True)

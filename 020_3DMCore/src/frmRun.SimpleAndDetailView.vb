@@ -342,7 +342,7 @@ Partial Public Class frmRun
                                         End If
 
                                         If Not auStaticChecked Is Nothing AndAlso auStaticChecked.Initial Is auStatic_run Then
-                                            If DataGridView1.Rows(II).Tag.currentstate = 1 Or DataGridView1.Rows(II).Tag.currentstate = 2 Then
+                                            If DataGridView1.Rows(II).Tag.currentstate = Analysis.anIncomplete Or DataGridView1.Rows(II).Tag.currentstate = Analysis.anExec Then
                                                 IsModalfor = False
                                             Else
                                                 IsModalfor = True
