@@ -260,7 +260,7 @@ Partial Public Class frmSectionNMBehaviour
             If Me.CurrentPlane = PMMPlane.PlaneNM2 Then
                 Me.ToolStripButton16.Text = Language.GetFromDictionary("frmSectionNMBehaviour", "frmSectionNMBehaviour_Msg034")
                 Me.ToolStripButton15.Text = Language.GetFromDictionary("frmSectionNMBehaviour", "frmSectionNMBehaviour_Msg035")
-            ElseIf Me.CurrentPlane = 0 Then
+            ElseIf Me.CurrentPlane = PMMPlane.ThreeDimensional Then
                 Me.ToolStripButton16.Text = Language.GetFromDictionary("frmSectionNMBehaviour", "frmSectionNMBehaviour_Msg036")
                 Me.ToolStripButton15.Text = Language.GetFromDictionary("frmSectionNMBehaviour", "frmSectionNMBehaviour_Msg037")
             Else
