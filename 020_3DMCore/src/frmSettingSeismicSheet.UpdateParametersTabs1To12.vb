@@ -130,7 +130,7 @@ Partial Class frmSettingSeismicSheet
 
             ' A non-zero location type cannot be mapped onto the region, province and town lists.
             ' The user is warned and all three lists are cleared.
-            If Me.model.LocationData.Type <> 0 Then
+            If Me.model.LocationData.Type <> LocationData.LocationType.Town Then
 
                 ThemeManagementUI.ShowMessage.ShowMsg(lang3dm.Language.GetFromDictionary("frmSettingSeismicSheet", "frmSettingSeismicSheet_Msg053"), MsgBoxStyle.Exclamation, "3DMacro")
                 Me.ComboBox1.SelectedIndex = -1
