@@ -25,7 +25,6 @@ Partial Public Class frmRun
         ' modal rows are handled, and the CheckBox9 decisions further down must still see what
         ' the caller passed.
         Dim bIsModalfor As Boolean = IsModalfor
-        Dim bRB1_click As Boolean = RB1_click
         Dim bOnXPos As Boolean = True
         Label25.Visible = False
         ' Under ITA18, bOnXPos starts False, so plain X/Y rows are selected only when
@@ -94,7 +93,7 @@ Partial Public Class frmRun
         ' seismic static row ends up checked. Modal rows read CheckBox9 when the loop reaches
         ' them, so they only see rows that come earlier in the grid.
         If bIsModalfor = False Then
-            If bRB1_click = True Then CheckBox9.Checked = False
+            If RB1_click = True Then CheckBox9.Checked = False
         End If
 
 
