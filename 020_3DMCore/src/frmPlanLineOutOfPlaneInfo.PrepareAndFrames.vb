@@ -75,7 +75,7 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
     ''' Pre-assegnazioni d'uso immediato per le linee di piano richieste
     ''' </summary>
     ''' <remarks>Se KeepContext e' true allora si mantiene la vista corrente delle sezioni</remarks>
-    Public Sub Prepare(ByVal pls As TDBPlanLineCollection, Optional ByVal KeepCurrentKinematics_ As Boolean = False, Optional ByVal PlanLineClassification As PlanLineClassificationEnum = -1,
+    Public Sub Prepare(ByVal pls As TDBPlanLineCollection, Optional ByVal KeepCurrentKinematics_ As Boolean = False, Optional ByVal PlanLineClassification As PlanLineClassificationEnum = PlanLineClassificationEnum.DoNotModify,
                        Optional ByVal Silent As Boolean = False, Optional ByVal NoUi As Boolean = False, Optional aus As AUStatic = Nothing)
 
         Try
@@ -320,9 +320,9 @@ Partial Public Class frmPlanLineOutOfPlaneInfo
 
             Me.NoRestraint = False
 
-            ' -1 means no classification was given. Then LineClassification, the two buttons and
+            ' DoNotModify means no classification was given. Then LineClassification, the two buttons and
             ' the label stay as they were.
-            If PlanLineClassification <> -1 Then
+            If PlanLineClassification <> PlanLineClassificationEnum.DoNotModify Then
                 Dim NewText As String
                 NewText = Language.GetFromDictionary("frmPlanLineOutOfPlaneInfo", "frmPlanLineOutOfPlaneInfo_Msg006")
 
