@@ -638,11 +638,11 @@ Public Class DXModelView
     ''' unchanged. A texture of -1 means no texture is bound here. Alpha is applied only when
     ''' below 255.
     ''' </summary>
-    Public Sub drawPolygon(ByVal polygon As Polygon, ByVal shift As BaseLyr.Vector3F, Optional ByVal Material As MaterialEnum = MaterialEnum.Ferro, Optional ByVal texture As TextureEnum = -1, Optional ByVal alpha As Integer = 255)
+    Public Sub drawPolygon(ByVal polygon As Polygon, ByVal shift As BaseLyr.Vector3F, Optional ByVal Material As MaterialEnum = MaterialEnum.Ferro, Optional ByVal texture As TextureEnum = TextureEnum.None, Optional ByVal alpha As Integer = 255)
         device.VertexFormat = CustomVertex.PositionNormalTextured.Format
         device.Material = materials(Material)
 
-        If CInt(texture) <> -1 Then
+        If texture <> TextureEnum.None Then
             device.SetTexture(0, textures(texture).Texture)
             device.SetTextureStageState(0, TextureStageStates.ColorOperation, TextureOperation.Modulate)
             device.SetTextureStageState(0, TextureStageStates.ColorArgument1, TextureArgument.TextureColor)
