@@ -1,4 +1,4 @@
-' InitializeComponent of frmPOvr18 (frmPOvr18.5.vb calls it), written from the WithEvents fields of
+' InitializeComponent of frmPOvr18 (frmPOvr18.CustomGraphsAndExternalData.vb calls it), written from the WithEvents fields of
 ' frmPOvr18.vb and frmPOvr18*.Designer.vb and from frmPOvr's designer, whose layout frmPOvr18 follows:
 ' the guide panel of the stand-alone vulnerability program (SplitContainer5.Panel1, with the capacity
 ' curve import group), the curve graphs on the left (TabControl2), the assessment steps on the right
