@@ -1,4 +1,4 @@
-' Gap piece: the assign form (002 frmAssegnaGeotecnica) edits a copy of the data and writes it
+' The assign form (002 frmAssegnaGeotecnica) edits a copy of the data and writes it
 ' back to every selected foundation through CopyFrom.
 Partial Public Class DatiFondazione
 
