@@ -61,7 +61,7 @@ Partial Public Class frmEventLog
             ListViewItem1.SubItems.Add("")
             ' nStepCapacity is 0-based while GetCb takes a 1-based step, so capacity step 9 reads
             ' Cb at step 10.
-            D = CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Find(aus).GetCb(als.nStepCapacity + 1, PushSetBase.CbContextEnum.RealCurve)
+            D = model.PostProcessor.UserPushSets.Find(aus).GetCb(als.nStepCapacity + 1, PushSetBase.CbContextEnum.RealCurve)
             ListViewItem1.SubItems.Add(UtilBase.Format(D, 3, 0, False, False, False))
 
             ListViewItem1.ForeColor = Color.Black
@@ -241,7 +241,7 @@ Partial Public Class frmEventLog
             If (Not aus.PushSet.GetLimitStates Is Nothing) Then
                 ' The graph curve is cut at the capacity step of the last limit state of the push
                 ' set, then rescaled to fit.
-                Dim ls As LimitState = CType(aus.PushSet, PushSet).LimitStates.LimitStateCollection(CType(aus.PushSet, PushSet).LimitStates.Count - 1)
+                Dim ls As LimitState = aus.PushSet.LimitStates.LimitStateCollection(aus.PushSet.LimitStates.Count - 1)
                 CGraph1.Series.OutputPlotSeriesCollection(0).XData.RestrictValidityUntil(ls.nStepCapacity)
                 CGraph1.Series.OutputPlotSeriesCollection(0).YData.RestrictValidityUntil(ls.nStepCapacity)
                 CGraph1.ScaleFit()
@@ -412,11 +412,11 @@ Partial Public Class frmEventLog
             child.Dispose()
 
             als.LimitState.CustomizedCapacity = False
-            For Each userPushSet In CType(model.PostProcessor, ModelPostProcessor).UserPushSets
+            For Each userPushSet In model.PostProcessor.UserPushSets
                 AUStatic = userPushSet.AUStatic
                 Dim x As Integer
                 Dim x1 As Single
-                Dim x2 As Single = CType(AUStatic.PushSet, PushSet).Reduced.Displ.Data(CType(AUStatic.PushSet, PushSet).LimitStates.LimitStateCollection(CType(AUStatic.PushSet, PushSet).LimitStates.Count - 1).nStepCapacity)
+                Dim x2 As Single = AUStatic.PushSet.Reduced.Displ.Data(AUStatic.PushSet.LimitStates.LimitStateCollection(AUStatic.PushSet.LimitStates.Count - 1).nStepCapacity)
                 ' Last to first, as in the recompute after a step edit.
                 For x = AUStatic.LimitStates.Count - 1 To 0 Step -1
                     alsStep = AUStatic.LimitStates.AnalysisLimitStateCollection(x)
@@ -455,7 +455,7 @@ Partial Public Class frmEventLog
         child.Dispose()
 
         Dim userPushSet As PushSet
-        For Each userPushSet In CType(model.PostProcessor, ModelPostProcessor).UserPushSets
+        For Each userPushSet In model.PostProcessor.UserPushSets
             ' The last limit state of each push set is recomputed first. The per-analysis limit
             ' state steps below are then recomputed from last to first.
             SetCapacityByCriteria(userPushSet.LimitStates.LimitStateCollection(userPushSet.LimitStates.Count - 1))
@@ -464,11 +464,11 @@ Partial Public Class frmEventLog
         Dim AUStatic As AUStatic
         Dim als As AnalysisLimitStateStep
 
-        For Each userPushSet In CType(model.PostProcessor, ModelPostProcessor).UserPushSets
+        For Each userPushSet In model.PostProcessor.UserPushSets
             AUStatic = userPushSet.AUStatic
             Dim x As Integer
             Dim x1 As Single
-            Dim x2 As Single = CType(AUStatic.PushSet, PushSet).Reduced.Displ.Data(CType(AUStatic.PushSet, PushSet).LimitStates.LimitStateCollection(CType(AUStatic.PushSet, PushSet).LimitStates.Count - 1).nStepCapacity)
+            Dim x2 As Single = AUStatic.PushSet.Reduced.Displ.Data(AUStatic.PushSet.LimitStates.LimitStateCollection(AUStatic.PushSet.LimitStates.Count - 1).nStepCapacity)
             For x = AUStatic.LimitStates.Count - 1 To 0 Step -1
                 als = AUStatic.LimitStates.AnalysisLimitStateCollection(x)
                 ls = als.LimitState

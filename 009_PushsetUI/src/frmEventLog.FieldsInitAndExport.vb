@@ -203,13 +203,13 @@ Partial Public Class frmEventLog
                 ' analysis has displacement series. For example, GetLastValid = 20 writes rows 0
                 ' to 19, or 0 to 20 when kept.
                 Dim NRowCorrection As Integer = 1
-                If Not CType(efs.PushSet, PushSet).AUStatic.DisplacementAnalysis Is Nothing AndAlso CType(CType(efs.PushSet, PushSet).AUStatic.DisplacementAnalysis, _3DMcore.Analysis).AnalysisResponse.mjDisp.Count > 0 Then
+                If Not efs.PushSet.AUStatic.DisplacementAnalysis Is Nothing AndAlso CType(efs.PushSet.AUStatic.DisplacementAnalysis, _3DMcore.Analysis).AnalysisResponse.mjDisp.Count > 0 Then
                     NRowCorrection = 0
                 End If
-                For i = 0 To CType(efs.PushSet, PushSet).Vb.GetLastValid - (NRowCorrection)
+                For i = 0 To efs.PushSet.Vb.GetLastValid - (NRowCorrection)
                     'Stampa lo fa riga per riga invece il write per le colonne
-                    Print(flag, Str(CType(efs.PushSet, PushSet).Vb.Data(i) / efs.Weight)) 'Colonna di Vb
-                    Print(flag, Str(CType(efs.PushSet, PushSet).CPDispl.Data(i))) 'Colonna di Spostamento reale
+                    Print(flag, Str(efs.PushSet.Vb.Data(i) / efs.Weight)) 'Colonna di Vb
+                    Print(flag, Str(efs.PushSet.CPDispl.Data(i))) 'Colonna di Spostamento reale
                     PrintLine(flag, " ") 'Nuova riga
                 Next i
             Else
@@ -243,13 +243,13 @@ Partial Public Class frmEventLog
         Select Case aus.Direction
             Case _3DMcore.AUStatic.DirectionType.PositiveX, _3DMcore.AUStatic.DirectionType.NegativeX
                 LoadData.Add(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.Vx)
-                LoadData.Multiply(CType(aus, _3DMcore.AUStatic).DirectionVector.x)
+                LoadData.Multiply(aus.DirectionVector.x)
             Case _3DMcore.AUStatic.DirectionType.PositiveY, _3DMcore.AUStatic.DirectionType.NegativeY
                 LoadData.Add(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.Vy)
-                LoadData.Multiply(CType(aus, _3DMcore.AUStatic).DirectionVector.y)
+                LoadData.Multiply(aus.DirectionVector.y)
             Case _3DMcore.AUStatic.DirectionType.NegativeZ
                 LoadData.Add(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.Vz)
-                LoadData.Multiply(CType(aus, _3DMcore.AUStatic).DirectionVector.z)
+                LoadData.Multiply(aus.DirectionVector.z)
             Case Else
                 MsgBox("Curva non esportabile.", , "Debug")
         End Select
@@ -258,7 +258,7 @@ Partial Public Class frmEventLog
         ' d1, d2".
         For i = 0 To CType(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.mjDisp(nRows - 1), DataList).NumOfData - 1
 
-            Print(nFile, Str(LoadData.Data(i) / CType(aus, _3DMcore.AUStatic).Weight) & sep1)
+            Print(nFile, Str(LoadData.Data(i) / aus.Weight) & sep1)
             For j = 0 To nRows - 1
                 If j < nRows - 1 Then sep2 = sep1 Else sep2 = ""
                 Print(1, Str(CType(CType(aus.ForceAnalysis, _3DMcore.Analysis).AnalysisResponse.mjDisp(j), DataList).Data(i)) & sep2)

@@ -314,11 +314,11 @@ Partial Public Class frmEventLog
             Exit Sub
         End If
         ' When the push set has no limit states, the reset stops without a message.
-        If CType(aupushset.PushSet, PushSet).LimitStates Is Nothing Then Exit Sub
+        If aupushset.PushSet.LimitStates Is Nothing Then Exit Sub
         Dim nCustomizedCapacity As Integer = 0
         Dim msg As String = ""
         'take ULS
-        Dim ULS As LimitState = CType(aupushset.PushSet, PushSet).LimitStates.LimitStateCollection(CType(aupushset.PushSet, PushSet).LimitStates.Count - 1)
+        Dim ULS As LimitState = aupushset.PushSet.LimitStates.LimitStateCollection(aupushset.PushSet.LimitStates.Count - 1)
         If ULS.CustomizedCapacity Then
             nCustomizedCapacity += 1
             msg = msg & ULS.Name & Language.GetFromDictionary("frmEventLog", "frmEventLog_Msg037") & ULS.nStepCapacity & "), "

@@ -100,8 +100,8 @@ Partial Public Class frmPOvr
     ''' here, so this call must come first.
     ''' </summary>
     Public Sub AddPushsetExt(Name As String, n As Integer, ncp As Integer)
-        CType(model.PostProcessor, ModelPostProcessor).AddUserPushset(Name)
-        CurrentPushSet = CType(model.PostProcessor, ModelPostProcessor).UserPushSets.PushSetCollection(CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Count - 1)
+        model.PostProcessor.AddUserPushset(Name)
+        CurrentPushSet = model.PostProcessor.UserPushSets.PushSetCollection(model.PostProcessor.UserPushSets.Count - 1)
         CurrentPushSet.ModelPoints = New ModelPointCollection
         UpdatePushOverList()
         CurrentPushSet.Sett(ncp, n)

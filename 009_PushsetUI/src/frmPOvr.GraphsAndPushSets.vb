@@ -334,13 +334,13 @@ Partial Public Class frmPOvr
 
                 CGraph1.Focus()
                 ' Only the upper bound of SelectedIndex is checked here.
-                If CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Count - 1 >= ToolStripComboBox1.SelectedIndex Then
+                If model.PostProcessor.UserPushSets.Count - 1 >= ToolStripComboBox1.SelectedIndex Then
                     ' Both branches call SwitchToPush, so selecting the current analysis again
                     ' reloads it.
-                    If CType(model.PostProcessor, ModelPostProcessor).UserPushSets.PushSetCollection(ToolStripComboBox1.SelectedIndex) IsNot CurrentPushSet Then
-                        SwitchToPush(CType(model.PostProcessor, ModelPostProcessor).UserPushSets.PushSetCollection(ToolStripComboBox1.SelectedIndex))
+                    If model.PostProcessor.UserPushSets.PushSetCollection(ToolStripComboBox1.SelectedIndex) IsNot CurrentPushSet Then
+                        SwitchToPush(model.PostProcessor.UserPushSets.PushSetCollection(ToolStripComboBox1.SelectedIndex))
                     Else
-                        SwitchToPush(CType(model.PostProcessor, ModelPostProcessor).UserPushSets.PushSetCollection(ToolStripComboBox1.SelectedIndex))
+                        SwitchToPush(model.PostProcessor.UserPushSets.PushSetCollection(ToolStripComboBox1.SelectedIndex))
                     End If
 
                     ' The control-point and wall combos are filled only for SoftwareEnum.Plus.

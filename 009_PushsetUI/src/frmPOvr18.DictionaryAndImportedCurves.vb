@@ -246,11 +246,11 @@ Partial Public Class frmPOvr18
         CurrentPushSet.PhiType = _3DMCore.Model.PhiTypeEnum.MassUser
         CurrentPushSet.SetControlPoint(1, ncp - 1)
 
-        PrepareForPush(CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Count - 1, False)
+        PrepareForPush(model.PostProcessor.UserPushSets.Count - 1, False)
     End Sub
 
     Private Sub DeleteBtn_Click(sender As Object, e As EventArgs) Handles DeleteBtn.Click
-        Dim pp As ModelPostProcessor = CType(model.PostProcessor, ModelPostProcessor)
+        Dim pp As ModelPostProcessor = model.PostProcessor
         If pp.UserPushSets.Count = 0 Then Exit Sub
         ' curremtRB removes the curve shown, allRB every curve.
         If allRB.Checked Then
@@ -283,7 +283,7 @@ Partial Public Class frmPOvr18
     ''' </summary>
     Public Sub UpdateEstimation()
         If allRB.Checked Then
-            For Each p As PushSet In CType(model.PostProcessor, ModelPostProcessor).UserPushSets
+            For Each p As PushSet In model.PostProcessor.UserPushSets
                 If p IsNot CurrentPushSet Then p.AssessmentProcessNTC18(True)
             Next
         End If

@@ -242,7 +242,7 @@ Partial Public Class frmPOvr18
     Public Function DoPushoverDataSet(ByVal force As BaseLyr.NumericList, ByVal force2 As BaseLyr.NumericList, ByVal cpListView As ListView, ByVal pb As ProgressBar, ByVal An1 As _3DMCore.StaticAnalysis, ByVal An2 As _3DMCore.StaticAnalysis, Optional ByVal tspb As ToolStripProgressBar = Nothing) As _3DMCore.PushSet
         ' The post processor fills CurrentPushSet in place, and the same object is returned. The
         ' graphs and the combo are then refreshed from it.
-        CType(model.PostProcessor, ModelPostProcessor).PushOverDataSet(CurrentPushSet, force, force2, cpListView, pb, An1, An2, tspb)
+        model.PostProcessor.PushOverDataSet(CurrentPushSet, force, force2, cpListView, pb, An1, An2, tspb)
         ShowPushoverInGraph()
         CGraph1.AutoScale()
         UpdatePushOverList()
@@ -320,7 +320,7 @@ Partial Public Class frmPOvr18
         pushsetTSCombo.Items.Clear()
         ' With no stored push sets the combo stays empty and disabled, and the selection is not
         ' touched.
-        If CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Count = 0 Then
+        If model.PostProcessor.UserPushSets.Count = 0 Then
             pushsetTSCombo.Enabled = False
 
             Return
@@ -328,8 +328,8 @@ Partial Public Class frmPOvr18
 
         pushsetTSCombo.Enabled = True
         Dim i As Integer = -1
-        For j As Integer = 0 To CType(model.PostProcessor, ModelPostProcessor).UserPushSets.Count - 1
-            Dim newPushset As PushSet = CType(model.PostProcessor, ModelPostProcessor).UserPushSets.PushSetCollection(j)
+        For j As Integer = 0 To model.PostProcessor.UserPushSets.Count - 1
+            Dim newPushset As PushSet = model.PostProcessor.UserPushSets.PushSetCollection(j)
             pushsetTSCombo.Items.Add(newPushset)
             ' The match is by reference, so a CurrentPushSet that is not in UserPushSets leaves
             ' the combo with no selection after Clear.
