@@ -194,10 +194,10 @@ Partial Public Class frmEventLog
         ' Nothing is written unless a push set exists or the analysis is a displacement one.
         If Not efs.PushSet Is Nothing OrElse efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Displacement Then
 
-            Dim flag As Integer = 1
+            Dim fileNumber As Integer = 1
 
             ' OpenMode.Output creates the file or overwrites an existing one.
-            FileOpen(flag, FileName, OpenMode.Output)
+            FileOpen(fileNumber, FileName, OpenMode.Output)
             If Not efs.AUAnalysisType = _3DMcore.Analysis.AUAnalysisTypeEnum.Displacement Then
                 ' By default the last valid row is dropped. It is kept only when the displacement
                 ' analysis has displacement series. For example, GetLastValid = 20 writes rows 0
@@ -208,18 +208,18 @@ Partial Public Class frmEventLog
                 End If
                 For i = 0 To efs.PushSet.Vb.GetLastValid - (NRowCorrection)
                     'Stampa lo fa riga per riga invece il write per le colonne
-                    Print(flag, Str(efs.PushSet.Vb.Data(i) / efs.Weight)) 'Colonna di Vb
-                    Print(flag, Str(efs.PushSet.CPDispl.Data(i))) 'Colonna di Spostamento reale
-                    PrintLine(flag, " ") 'Nuova riga
+                    Print(fileNumber, Str(efs.PushSet.Vb.Data(i) / efs.Weight)) 'Colonna di Vb
+                    Print(fileNumber, Str(efs.PushSet.CPDispl.Data(i))) 'Colonna di Spostamento reale
+                    PrintLine(fileNumber, " ") 'Nuova riga
                 Next i
             Else
                 ' Displacement analyses write all model point displacements through the same open
                 ' file number.
-                ExportAUSDisp(efs, flag)
+                ExportAUSDisp(efs, fileNumber)
             End If
             ' The file is closed before asking to open it, so the associated program can read the
             ' finished file.
-            FileClose(flag)
+            FileClose(fileNumber)
 
             If MsgBox("Il grafico è stato salvato correttamente in: " & FileName & ". Vuoi aprire il file?", MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.Yes Then
                 ' Opens the file with whatever program the shell associates with its extension.

@@ -485,7 +485,7 @@ Partial Public Class frmEventLog
         RefreshEvents()
     End Sub
 
-    Private Sub ToolStripComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ControlPointComboB.SelectedIndexChanged
+    Private Sub ControlPointComboB_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ControlPointComboB.SelectedIndexChanged
         ' Set while the analysis handler picks the default control point, so this handler does not
         ' add curves then.
         If SuspendRefreshEvents Then Exit Sub

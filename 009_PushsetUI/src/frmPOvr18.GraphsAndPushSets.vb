@@ -382,7 +382,7 @@ Partial Public Class frmPOvr18
         AssessmentProcess(True)
     End Sub
 
-    Private Sub ToolStripComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pushsetTSCombo.SelectedIndexChanged
+    Private Sub pushsetTSCombo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pushsetTSCombo.SelectedIndexChanged
         ' The intermediate -1 selection set by PrepareForPush is ignored here, so only the final
         ' index triggers a switch.
         If pushsetTSCombo.SelectedIndex > -1 Then

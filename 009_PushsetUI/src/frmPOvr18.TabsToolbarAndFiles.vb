@@ -283,7 +283,7 @@ Partial Public Class frmPOvr18
         Me.CurrentPushSet.ExportPushover(SaveFileDialog5.FileName)
     End Sub
 
-    Private Sub frmPOvr_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub frmPOvr18_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         ' Closing this form sets mQuit only when the model's software is Vulnerability.
         If Me.model.Software = SoftwareEnum.Vulnerability Then
             mQuit = True
