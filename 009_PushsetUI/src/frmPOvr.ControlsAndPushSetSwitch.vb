@@ -244,7 +244,7 @@ Partial Public Class frmPOvr
         If SuspendEvaluationEvents OrElse CurrentPushSet Is Nothing Then Exit Sub
         ' The mode selector applies only to PhiType 3 with a completed modal analysis
         ' (CurrentState 2).
-        If CurrentPushSet.PhiType <> 3 Then Exit Sub
+        If CurrentPushSet.PhiType <> _3DMCore.Model.PhiTypeEnum.Modal Then Exit Sub
         If model.Elements.AUModal.CurrentState <> 2 Then Exit Sub
         If model.Elements.AUModal.T Is Nothing Then Exit Sub
         Dim numModes As Integer = model.Elements.AUModal.GetNumModes
@@ -320,7 +320,7 @@ Partial Public Class frmPOvr
         End If
 
         ' autovalore combinato, con analisi modale correttamente effettuata
-        If (Not CurrentPushSet Is Nothing) AndAlso CurrentPushSet.PhiType = 3 AndAlso model.Elements.AUModal.CurrentState = 2 AndAlso Not (model.Elements.AUModal.T Is Nothing) Then
+        If (Not CurrentPushSet Is Nothing) AndAlso CurrentPushSet.PhiType = _3DMCore.Model.PhiTypeEnum.Modal AndAlso model.Elements.AUModal.CurrentState = 2 AndAlso Not (model.Elements.AUModal.T Is Nothing) Then
             ComboBoxModoVibrare.Enabled = True
             ComboBoxModoVibrare.Items.Clear()
             Dim numModes As Integer = model.Elements.AUModal.GetNumModes
