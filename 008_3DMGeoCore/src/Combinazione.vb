@@ -155,7 +155,7 @@ Public Class Combinazione
                     PGA = BinRead.GetSingle(nfile)
                 Case BFILE_S
                     S = BinRead.GetSingle(nfile)
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

@@ -74,7 +74,7 @@ Public Class DatiFondazione
                     alpha = BinRead.GetSingle(fs)
                 Case BFILE_TYPEFOUNDATION
                     TypeFoundation = CType(BinRead.GetInteger(fs), ModelGeo.TypeFoundationEnum)
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(fs)
                     Exit Do
                 Case Else

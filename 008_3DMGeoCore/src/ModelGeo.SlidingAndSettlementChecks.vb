@@ -71,7 +71,7 @@ Partial Public Class ModelGeo
         If ralsalix Then
             Dim khk As Single = KhkFunction(CatSuolo, PGA, S)
             ' A teoria value other than 0, 1 or 2 leaves the factor at 1.
-            If teoria = 0 Then
+            If teoria = CalcoloCapPortRalsalixEnum.PaolucciPecker1 Then
                 ' When khk > tan(phi), 1 − khk/tan(phi) is negative, and a fractional power of
                 ' it would not be a real number, so the factor is set to 0 first. Example: khk
                 ' = 0.1, phi = 30°: 1 − 0.1/0.577 = 0.827, and 0.827^0.35 ≈ 0.936.
@@ -80,7 +80,7 @@ Partial Public Class ModelGeo
                 Else
                     coeff = CSng(Math.Pow(1 - khk / Math.Tan(phi), 0.35))
                 End If
-            ElseIf teoria = 1 Then
+            ElseIf teoria = CalcoloCapPortRalsalixEnum.PaolucciPecker2 Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 ElseIf c > 0 Then
@@ -88,7 +88,7 @@ Partial Public Class ModelGeo
                 Else
                     coeff = PaolucciPeckerNoCoesione(N, V, M, CatSuolo, PGA, S, phi, B)
                 End If
-            ElseIf teoria = 2 Then
+            ElseIf teoria = CalcoloCapPortRalsalixEnum.CasconeMaugeri Then
                 coeff = 1
             End If
         End If
@@ -107,13 +107,13 @@ Partial Public Class ModelGeo
         If ralsalix Then
             Dim khk As Single = KhkFunction(CatSuolo, PGA, S)
             Dim khi As Single = KhiFunction(V, N)
-            If teoria = 0 Then
+            If teoria = CalcoloCapPortRalsalixEnum.PaolucciPecker1 Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 Else
                     coeff = CSng(Math.Pow(1 - khk / Math.Tan(phi), 0.35))
                 End If
-            ElseIf teoria = 1 Then
+            ElseIf teoria = CalcoloCapPortRalsalixEnum.PaolucciPecker2 Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 ElseIf c > 0 Then
@@ -121,7 +121,7 @@ Partial Public Class ModelGeo
                 Else
                     coeff = PaolucciPeckerNoCoesione(N, V, M, CatSuolo, PGA, S, phi, B)
                 End If
-            ElseIf teoria = 2 Then
+            ElseIf teoria = CalcoloCapPortRalsalixEnum.CasconeMaugeri Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 Else
@@ -144,14 +144,14 @@ Partial Public Class ModelGeo
         Dim coeff As Single = 1
         If ralsalix Then
             Dim khk As Single = KhkFunction(CatSuolo, PGA, S)
-            If teoria = 0 Then
+            If teoria = CalcoloCapPortRalsalixEnum.PaolucciPecker1 Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 Else
                     ' Example: khk = 0.1 gives 1 − 0.032 = 0.968.
                     coeff = CSng(1 - 0.32 * khk)
                 End If
-            ElseIf teoria = 1 Then
+            ElseIf teoria = CalcoloCapPortRalsalixEnum.PaolucciPecker2 Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 ElseIf c > 0 Then
@@ -159,7 +159,7 @@ Partial Public Class ModelGeo
                 Else
                     coeff = PaolucciPeckerNoCoesione(N, V, M, CatSuolo, PGA, S, phi, B)
                 End If
-            ElseIf teoria = 2 Then
+            ElseIf teoria = CalcoloCapPortRalsalixEnum.CasconeMaugeri Then
                 If khk > Math.Tan(phi) Then
                     coeff = 0
                 Else

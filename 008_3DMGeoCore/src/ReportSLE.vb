@@ -741,7 +741,7 @@ Public Class ReportSLE
 
                 ' Tag 253 ends this object's block. One more code is consumed before leaving,
                 ' so the stream is positioned past this block for whatever reads next.
-                Case 253
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BaseLyr.BinRead.GetCode(nfile)
                     Exit Do
                 ' Error 200 stops the load at the first tag this class does not know. Any

@@ -577,7 +577,7 @@ Public Class ReportSLUgeoA
 
                 ' 253 ends the record; one more code is consumed before leaving, so the stream
                 ' is positioned after it.
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit While
                 Case Else

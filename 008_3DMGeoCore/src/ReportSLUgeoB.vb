@@ -234,7 +234,7 @@ Public Class ReportSLUgeoB
 
                 ' Code 253 is the only way out of the loop. One more code is read past it
                 ' before leaving.
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

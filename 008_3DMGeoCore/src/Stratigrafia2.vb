@@ -213,7 +213,7 @@ Public Class Stratigrafia
                 Case BFILE_SONDAGGIO
                     Sondaggio = BinRead.GetString(nfile, False)
 
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     b = BinRead.GetCode(nfile)
                     Exit Do
                 Case Else
@@ -329,7 +329,7 @@ Public Class Strato
                         ShowMessage.ShowMsg(msg, vbExclamation + vbOKOnly, "3DMacro", False, False, -1)
                         Terreno = Me.ModelGeo.Terreni(Me.ModelGeo.Terreni.Count - 1)
                     End If
-                Case 253
+                Case BDATAFILE_BRACKET_CLOSE
                     b = BinRead.GetCode(nfile)
                     Exit Do
                 Case Else

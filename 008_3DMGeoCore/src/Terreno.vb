@@ -339,7 +339,7 @@ Public Class Terreno
                 Case BFILE_TypeSoilEC8
                     TypeSoilEC8 = CType(BaseLyr.BinRead.GetInteger(nfile), ModelGeo.TypeSoilEC8Enum)
                 ' 253 ends this object's block.
-                Case 253
+                Case BaseLyr.FileUtilities.BDATAFILE_BRACKET_CLOSE
                     BaseLyr.BinRead.GetCode(nfile)
                     Exit Do
                 ' An unknown tag raises runtime error 200 and stops the load. Every new tag
