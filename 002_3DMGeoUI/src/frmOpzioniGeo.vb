@@ -198,7 +198,7 @@ Public Class frmOpzioniGeo
 
     End Sub
 
-    Private Sub CheckBoxCD_SLU_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbCD_SLUgeoA.CheckedChanged
+    Private Sub cbCD_SLUgeoA_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbCD_SLUgeoA.CheckedChanged
 
         If suspendupdate Then Exit Sub
 
@@ -206,7 +206,7 @@ Public Class frmOpzioniGeo
 
     End Sub
 
-    Private Sub CheckBoxCND_SLU_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbCND_SLUgeoA.CheckedChanged
+    Private Sub cbCND_SLUgeoA_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbCND_SLUgeoA.CheckedChanged
 
         If suspendupdate Then Exit Sub
 

@@ -528,7 +528,7 @@ Public Class frmParametri_CD_SLE_Terreno
         End If
     End Sub
 
-    Private Sub CheckBoxCalcolaEu_CD_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcolaEu.CheckedChanged
+    Private Sub cbCalcolaEu_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcolaEu.CheckedChanged
         If Not suspendevents Then
             TerrenoTemp.CalcolaEu = cbCalcolaEu.Checked
             TerrenoTemp.AggiornaParametri()

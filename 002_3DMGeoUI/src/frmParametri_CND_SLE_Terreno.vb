@@ -245,7 +245,7 @@ Public Class frmParametri_CND_SLE_Terreno
     ''' Every handler follows the same order: write the value to the copy, recompute parameters,
     ''' then refresh the UI.
     ''' </summary>
-    Private Sub CheckBoxCalcolaEu_CD_CheckedChanged(sender As Object, e As EventArgs) Handles cbCalcolaEu.CheckedChanged
+    Private Sub cbCalcolaEu_CheckedChanged(sender As Object, e As EventArgs) Handles cbCalcolaEu.CheckedChanged
         'Cambia il tipo di calcolo
         If suspendevents = True Then Return
 

@@ -321,7 +321,7 @@ Partial Public Class frmSchedaTerreno
     ''' The SLU group box's Enabled state and terreno.CD_SLU are set together. Outside a suspended
     ''' update, the box is usable exactly when the drained ULS check is on.
     ''' </summary>
-    Private Sub CheckBoxCD_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCD_SLU.CheckedChanged
+    Private Sub cbCD_SLU_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCD_SLU.CheckedChanged
         If (Not suspendupdate) Then
             If cbCD_SLU.Checked Then
                 ' The group box is enabled or disabled only here. When the checkbox is set from
@@ -339,10 +339,10 @@ Partial Public Class frmSchedaTerreno
     End Sub
 
     ''' <summary>
-    ''' The undrained counterpart of CheckBoxCD_CheckedChanged. GroupBox_CND_SLU is kept enabled
+    ''' The undrained counterpart of cbCD_SLU_CheckedChanged. GroupBox_CND_SLU is kept enabled
     ''' only while terreno.CND_SLU is True.
     ''' </summary>
-    Private Sub CheckBoxCND_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCND_SLU.CheckedChanged
+    Private Sub cbCND_SLU_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCND_SLU.CheckedChanged
         If (Not suspendupdate) Then
             If cbCND_SLU.Checked Then
                 GroupBox_CND_SLU.Enabled = True
@@ -378,7 +378,7 @@ Partial Public Class frmSchedaTerreno
     ''' The handler name does not match the control it serves. It runs for
     ''' ButtonAltriParametri.Click.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonAltriParametri.Click
+    Private Sub ButtonAltriParametri_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonAltriParametri.Click
         If (Not suspendupdate) Then
             ' The dialog receives this same terreno instance, not a separate one.
             Dim f As New frmDettagliParametriTerreno(terreno)
