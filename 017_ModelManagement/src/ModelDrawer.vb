@@ -1693,13 +1693,13 @@ Public NotInheritable Class ModelDrawer
 
                 'draw Traccia della fondazioni al tratto subposto
                 If model.ShowFondazioni Then
-                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, CType(DrawLevelEnum.down, DrawLevelEnum), colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, DrawLevelEnum.down, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
                 End If
 
                 '30/07/2012
                 If model.ShowLineeDiPianta Then
                     'draw traces
-                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, CType(DrawLevelEnum.down, DrawLevelEnum), ShowLevels, colorCriteria)
+                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, DrawLevelEnum.down, ShowLevels, colorCriteria)
                 End If
 
                 If model.ShowLineeDiPianta Then
@@ -1730,7 +1730,7 @@ Public NotInheritable Class ModelDrawer
                 End If
 
                 'draw frame
-                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(DrawLevelEnum.down, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, DrawLevelEnum.down, drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
 
                 If model.ShowAmmorsamenti Then
                     'draw corners
@@ -1784,7 +1784,7 @@ Public NotInheritable Class ModelDrawer
                 End If
 
                 'draw frame
-                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(DrawLevelEnum.down, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, DrawLevelEnum.down, drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
 
                 'draw Traccia della fondazione al tratto corrente
                 If model.ShowFondazioni Then

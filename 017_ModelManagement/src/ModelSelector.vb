@@ -181,7 +181,7 @@ Public Class ModelSelector
             End If
 
             ' wl is Nothing when no wall is selected, which skips the mesh and trace tests.
-            Dim wl = TryCast(WallSelected, _3DMCore.Wall)
+            Dim wl = WallSelected
 
             If wl IsNot Nothing Then
                 ' With the computational mesh shown, only mesh links are hittable on the wall.
