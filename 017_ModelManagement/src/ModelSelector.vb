@@ -19,7 +19,7 @@ Public Class ModelSelector
     ''' first. The result is True whenever the list is non-empty, which includes entries that were
     ''' there before the call.
     ''' </summary>
-    Public Shared Function FindElementsSelectable(ByRef model As _3DMCore.Model, ByRef p As _3DMCore.TDBPoint, ByRef WallSelected As _3DMCore.Wall, ByRef level As _3DMCore.TDBFloorLevel, ByRef _elementsSelectable As List(Of Object), ViewingXMin As Single, ViewingXMax As Single, ViewingYMin As Single, ViewingYMax As Single, ScaleFactor As Single, Optional _PreFilterContext As BaseLyr.BaseMain.PreFilterContextEnum = 1, Optional _modeOfUseCurrent As BaseLyr.ModeOfUseEnum = 1) As Boolean
+    Public Shared Function FindElementsSelectable(ByRef model As _3DMCore.Model, ByRef p As _3DMCore.TDBPoint, ByRef WallSelected As _3DMCore.Wall, ByRef level As _3DMCore.TDBFloorLevel, ByRef _elementsSelectable As List(Of Object), ViewingXMin As Single, ViewingXMax As Single, ViewingYMin As Single, ViewingYMax As Single, ScaleFactor As Single, Optional _PreFilterContext As BaseLyr.BaseMain.PreFilterContextEnum = 1, Optional _modeOfUseCurrent As BaseLyr.ModeOfUseEnum = BaseLyr.ModeOfUseEnum.SelectByClick) As Boolean
 
         Dim element As Object = Nothing
         ' Context 1 runs the level-wide search. Any other context runs the per-wall search in the
@@ -507,7 +507,7 @@ Public Class ModelSelector
         Next
         Return Nothing
     End Function
-    Public Shared Sub SelectByClick(ByRef model As _3DMCore.Model, ByRef p As _3DMCore.TDBPoint, ByRef level As _3DMCore.TDBFloorLevel, ViewingXMin As Single, ViewingXMax As Single, ViewingYMin As Single, ViewingYMax As Single, ScaleFactor As Single, AddInSelection As Boolean, _PreFilterContext As BaseLyr.BaseMain.PreFilterContextEnum, ByRef WallSelected As _3DMCore.Wall, Optional _modeOfUseCurrent As BaseLyr.ModeOfUseEnum = 1)
+    Public Shared Sub SelectByClick(ByRef model As _3DMCore.Model, ByRef p As _3DMCore.TDBPoint, ByRef level As _3DMCore.TDBFloorLevel, ViewingXMin As Single, ViewingXMax As Single, ViewingYMin As Single, ViewingYMax As Single, ScaleFactor As Single, AddInSelection As Boolean, _PreFilterContext As BaseLyr.BaseMain.PreFilterContextEnum, ByRef WallSelected As _3DMCore.Wall, Optional _modeOfUseCurrent As BaseLyr.ModeOfUseEnum = BaseLyr.ModeOfUseEnum.SelectByClick)
         ' Context 1 always starts a click with no wall, and the wall is then taken from what is
         ' hit.
         If _PreFilterContext = 1 Then WallSelected = Nothing
