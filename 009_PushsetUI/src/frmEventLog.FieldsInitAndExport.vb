@@ -373,7 +373,7 @@ Partial Public Class frmEventLog
                 End If
 
                 ' Assessment runs only for states 1 and 2, and only when a push set was rebuilt.
-                If (CurAus.CurrentState = 2 Or CurAus.CurrentState = 1) AndAlso Not CurAus.PushSet Is Nothing Then
+                If (CurAus.CurrentState = Analysis.anExec Or CurAus.CurrentState = Analysis.anIncomplete) AndAlso Not CurAus.PushSet Is Nothing Then
                     ' NTC18 regulations use their own assessment routine; every other regulation
                     ' type uses AssessmentProcess.
                     If model.Regulations.RegulationCollection(model.CurrentRegulation).Type <> _3DMcore.Regulation.RegulationType.ITA18 Then

@@ -245,7 +245,7 @@ Partial Public Class frmPOvr
         ' The mode selector applies only to PhiType 3 with a completed modal analysis
         ' (CurrentState 2).
         If CurrentPushSet.PhiType <> _3DMCore.Model.PhiTypeEnum.Modal Then Exit Sub
-        If model.Elements.AUModal.CurrentState <> 2 Then Exit Sub
+        If model.Elements.AUModal.CurrentState <> Analysis.anExec Then Exit Sub
         If model.Elements.AUModal.T Is Nothing Then Exit Sub
         Dim numModes As Integer = model.Elements.AUModal.GetNumModes
         ' SelectedIndex is zero-based and modes are one-based, so a cleared selection (-1) gives 0
@@ -266,7 +266,7 @@ Partial Public Class frmPOvr
             ' autovalore combinato
             'richiede prerequisiti per eseguire la ...
             'cerco se c'è analisi modale completata
-            If model.Elements.AUModal Is Nothing OrElse model.Elements.AUModal.CurrentState <> 2 Then
+            If model.Elements.AUModal Is Nothing OrElse model.Elements.AUModal.CurrentState <> Analysis.anExec Then
                 SuspendEvaluationEvents = True
                 ComboBox1.SelectedIndex = CurrentPushSet.PhiType
                 Dim msg As String = "Non è stata rilevata la presenza di un'analisi modale correttamente eseguita. Impossibile utilizzare l'opzione """ & ComboBox1.Items(3).ToString & """."
@@ -320,7 +320,7 @@ Partial Public Class frmPOvr
         End If
 
         ' autovalore combinato, con analisi modale correttamente effettuata
-        If (Not CurrentPushSet Is Nothing) AndAlso CurrentPushSet.PhiType = _3DMCore.Model.PhiTypeEnum.Modal AndAlso model.Elements.AUModal.CurrentState = 2 AndAlso Not (model.Elements.AUModal.T Is Nothing) Then
+        If (Not CurrentPushSet Is Nothing) AndAlso CurrentPushSet.PhiType = _3DMCore.Model.PhiTypeEnum.Modal AndAlso model.Elements.AUModal.CurrentState = Analysis.anExec AndAlso Not (model.Elements.AUModal.T Is Nothing) Then
             ComboBoxModoVibrare.Enabled = True
             ComboBoxModoVibrare.Items.Clear()
             Dim numModes As Integer = model.Elements.AUModal.GetNumModes
