@@ -127,7 +127,7 @@ Partial Public Class frmGEO
                         For Each a As AUStatic In modelGeo.model.Elements.AUStatics
                             ' Only states 1 and 2 are checked; a generated analysis in any other
                             ' state is skipped without a message.
-                            If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = 2 Or a.CurrentState = 1) Then
+                            If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = Analysis.anExec Or a.CurrentState = Analysis.anIncomplete) Then
                                 ' An SLU combination runs the four passes with doSLE False; the
                                 ' GEO block below runs the same four with doSLE True. A
                                 ' combination has a single type, so at most one of the two blocks
@@ -321,7 +321,7 @@ Partial Public Class frmGEO
                                 End If
                             End If
                         Next
-                    ElseIf aus.CurrentState = 2 Or aus.CurrentState = 1 Then
+                    ElseIf aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anIncomplete Then
                         ' These are the same passes as the generated SLU branch above, run on aus
                         ' itself; the two have to be kept in step.
                         If aus.LoadCombination.CombinationType = LoadCombination.CombinationTypeEnum.SLU Then
@@ -513,7 +513,7 @@ Partial Public Class frmGEO
                         For Each a As AUStatic In modelGeo.model.Elements.AUStatics
                             ' Unlike the static group, there is no SLU or GEO test here. Every
                             ' generated analysis in state 1 or 2 gets the service checks.
-                            If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = 2 Or a.CurrentState = 1) Then
+                            If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = Analysis.anExec Or a.CurrentState = Analysis.anIncomplete) Then
                                 'sleeee
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg067")
                                 Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg068")
@@ -578,7 +578,7 @@ Partial Public Class frmGEO
                             End If
                         Next
 
-                    ElseIf aus.CurrentState = 2 Or aus.CurrentState = 1 Then
+                    ElseIf aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anIncomplete Then
                         'sleeee
                         Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg082")
                         Elem2 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg083")
@@ -659,7 +659,7 @@ Partial Public Class frmGEO
                     Dim aus As AUStatic = gr.Tag
                     If aus.HasGenerated Then
                         For Each a As AUStatic In modelGeo.model.Elements.AUStatics
-                            If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = 2 Or a.CurrentState = 1) Then
+                            If a.IsGeneratedFrom(aus) AndAlso (a.CurrentState = Analysis.anExec Or a.CurrentState = Analysis.anIncomplete) Then
                                 'SISMAA
                                 doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
                                 Elem1 = Language.GetFromDictionary("frmGEO", "frmGEO_Msg097")
@@ -819,7 +819,7 @@ Partial Public Class frmGEO
                                 End If
                             End If
                         Next
-                    ElseIf aus.CurrentState = 2 Or aus.CurrentState = 1 Then
+                    ElseIf aus.CurrentState = Analysis.anExec Or aus.CurrentState = Analysis.anIncomplete Then
                         ' As in the generated branch, U is used only for the loads, and the
                         ' weighted passes get P through DoCheck.
                         doSL = _3DMGeoCore.ModelGeo.SLenum.SLUgeoA
