@@ -346,7 +346,7 @@ Partial Public Class ModelGeo
         Select Case tpmi.ID
             Case MenuItemID.ColoraInBaseAStratigrafia
                 Dim tdbpb As _3DMCore.TDBPlan = obj(0)
-                If tdbpb.ColorCriterion = 999 AndAlso tdbpb.ThirdPartyColorCriterionModel Is modelGeo_ AndAlso tdbpb.ThirdPartyColorCriterion = 0 Then
+                If tdbpb.ColorCriterion = TDB.ColorCriteria.ThirdParty AndAlso tdbpb.ThirdPartyColorCriterionModel Is modelGeo_ AndAlso tdbpb.ThirdPartyColorCriterion = MyColorCriteria.Stratigrafie Then
                     Return True
                 Else
                     Return False
