@@ -1492,7 +1492,7 @@ Public Class GFrameOperations
         ' PreFilteringContext 0 they must also be IsToDraw. Any afference wall flagged IsToUpdate
         ' forces the rebuild regardless.
         gframe.IsToUpdate = (gframe.AfferenceWalls.Count = 0)
-        If Not BaseMain.PreFilteringContext = 0 Then
+        If Not BaseMain.PreFilteringContext = BaseMain.PreFilterContextEnum.None Then
             gframe.IsToUpdate = (gframe.AfferenceWalls.Count = 0) And gframe.IsToDraw
         End If
 
