@@ -29,29 +29,29 @@ Partial Public Class frmEventLog
         End If
 
         Select Case ev.EventType
-            Case 3
+            Case EventRecord.EventTypeEnum.Frame_075UltimateRotation
                 Return ToolStripButton8.Checked And Not filtered
-            Case 2
+            Case EventRecord.EventTypeEnum.Frame_UltimateRotation
                 Return ToolStripButton9.Checked And Not filtered
-            Case 1
+            Case EventRecord.EventTypeEnum.Frame_YieldRotation
                 Return ToolStripButton7.Checked And Not filtered
-            Case 5
+            Case EventRecord.EventTypeEnum.Frame_Shear_Rupture
                 Return ToolStripButton28.Checked And Not filtered
-            Case 4
+            Case EventRecord.EventTypeEnum.Frame_OutN
                 Return ToolStripButton26.Checked And Not filtered
-            Case 10
+            Case EventRecord.EventTypeEnum.Panel_Plastic_Diagonal
                 Return ToolStripButton3.Checked
-            Case 12
+            Case EventRecord.EventTypeEnum.Panel_Rotation
                 Return ToolStripButton4.Checked
-            Case 11
+            Case EventRecord.EventTypeEnum.Panel_Rupture_Diagonal
                 Return ToolStripButton18.Checked
-            Case 22
+            Case EventRecord.EventTypeEnum.General_BaseShear_Reduction
                 Return ToolStripButton11.Checked
-            Case 20, 21, 23
+            Case EventRecord.EventTypeEnum.General_Negative_Energy, EventRecord.EventTypeEnum.General_Large_Displacement, EventRecord.EventTypeEnum.General_Lability
                 Return ToolStripButton17.Checked
-            Case 24, 25, 26
+            Case EventRecord.EventTypeEnum.General_MaxSteps, EventRecord.EventTypeEnum.General_MaxStepsRid, EventRecord.EventTypeEnum.General_MaxIter
                 Return ToolStripButton19.Checked
-            Case 13
+            Case EventRecord.EventTypeEnum.Panel_Plastic_Bending
                 Return ToolStripButton27.Checked
             Case Else
                 Return True
