@@ -20,7 +20,7 @@ Public Class MeshDividerLineOperations
         ' below with its normal, selected or error pen on top.
         If mdl.Highlighted Then
             mdl.Adopt(MeshDividerLineHighlightedPen, MeshDividerLineHighlightedPenRW, False, scalefactor)
-            gr.DrawLine(mdl.Pen, CSng(mdl.p0.x), CSng(mdl.p0.y), CSng(mdl.p1.x), CSng(mdl.p1.y))
+            gr.DrawLine(mdl.Pen, mdl.p0.x, mdl.p0.y, mdl.p1.x, mdl.p1.y)
         End If
         If mdl.Selected Then
             mdl.Adopt(MeshDividerLineSelectedPen, MeshDividerLineSelectedPenRW, False, scalefactor)
@@ -35,7 +35,7 @@ Public Class MeshDividerLineOperations
             ' at normal thickness even when selected.
             mdl.Adopt(MeshDividerLineErrorPen, MeshDividerLineNormalPenRW, False, scalefactor)
         End If
-        If Not mdl.Pen Is Nothing Then gr.DrawLine(mdl.Pen, CSng(mdl.p0.x), CSng(mdl.p0.y), CSng(mdl.p1.x), CSng(mdl.p1.y))
+        If Not mdl.Pen Is Nothing Then gr.DrawLine(mdl.Pen, mdl.p0.x, mdl.p0.y, mdl.p1.x, mdl.p1.y)
     End Sub
 
     Public Shared Function FindElementsSelectable(ByRef mdl As TDBMeshDividerLine, ByRef p As TDBPoint, ByRef elementSelectable As Object, ScaleFactor As Single) As Boolean

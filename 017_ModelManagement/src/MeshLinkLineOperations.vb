@@ -40,7 +40,7 @@ Public Class MeshLinkLineOperations
         ' it.
         If mdl.Highlighted Then
             mdl.Adopt(MeshLinkLineHighlightedPen, MeshLinkLineHighlightedPenRW, False, scalefactor)
-            gr.DrawLine(mdl.Pen, CSng(mdl.p0.x), CSng(mdl.p0.y), CSng(mdl.p1.x), CSng(mdl.p1.y))
+            gr.DrawLine(mdl.Pen, mdl.p0.x, mdl.p0.y, mdl.p1.x, mdl.p1.y)
         End If
 
         If mdl.Selected Then
@@ -51,7 +51,7 @@ Public Class MeshLinkLineOperations
         End If
 
         If Not mdl.Pen Is Nothing Then
-            gr.DrawLine(mdl.Pen, CSng(mdl.p0.x), CSng(mdl.p0.y), CSng(mdl.p1.x), CSng(mdl.p1.y))
+            gr.DrawLine(mdl.Pen, mdl.p0.x, mdl.p0.y, mdl.p1.x, mdl.p1.y)
         End If
 
 

@@ -1448,9 +1448,9 @@ Public NotInheritable Class ModelDrawer
         line1 = New Pen(Brushes.Red, 3 / ScaleFactor)
 
         pts(0).X = CType(p.x - 1.4 * lineWall, Single)
-        pts(0).Y = CType(p.y, Single)
+        pts(0).Y = p.y
         pts(1).X = CType(p.x + 1.4 * lineWall, Single)
-        pts(1).Y = CType(p.y, Single)
+        pts(1).Y = p.y
         gr.DrawLine(line1, pts(0), pts(1))
 
         pts = Nothing
@@ -1675,16 +1675,16 @@ Public NotInheritable Class ModelDrawer
                 'aggiorna la lista degli elementi selezionabili, lineeFondazione,lineeTratto (lineeSx,Dx e assi),lineedestinazione (assi e fori), bodyposati,traccia e apertura della parete corrente
                 'draw foundationlines
                 If model.ShowFondazioni Then
-                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, CType(DrawLevelEnum.middle, DrawLevelEnum), colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                    LineFoundationOperations.Draw(gr, model, level, ScaleFactor, PreFilterContext, DrawLevelEnum.middle, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
                 End If
 
                 If model.ShowLineeDiPianta Then
                     'draw traces
-                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, CType(DrawLevelEnum.middle, DrawLevelEnum), ShowLevels, colorCriteria:=colorCriteria)
+                    TraceOperations.DrawTrace(gr, model, ScaleFactor, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax, PreFilterContext, drawunderLevel, DrawLevelEnum.middle, ShowLevels, colorCriteria:=colorCriteria)
                 End If
 
                 'draw frame
-                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, CType(DrawLevelEnum.middle, DrawLevelEnum), drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
+                GFrameOperations.Draw(gr, model, wall, ScaleFactor, PreFilterContext, level, DrawLevelEnum.middle, drawunderLevel, ShowLevels, colorCriteria, ViewingXMin, ViewingXMax, ViewingYMin, ViewingYMax)
 
                 If model.ShowSolai Then
                     'draw simplebody

@@ -48,7 +48,7 @@ Public Class SimpleBodyOperations
                     'Check end points
                     If ModelDesigner.SnapSetting.EndPoint Then
                         If nodeA1.Subtracted(p1).Abs < toll Then
-                            p.Assign(CSng(nodeA1.x), CSng(nodeA1.y))
+                            p.Assign(nodeA1.x, nodeA1.y)
                             snap.SetSnap(SnapTypeEnum.ENDPOINT, p)
                             FindSnap = True
                             Exit Function
@@ -61,7 +61,7 @@ Public Class SimpleBodyOperations
                     midlePoint = nodeA2.SummedWith(nodeA1).MultipliedBy(0.5F)
                     If ModelDesigner.SnapSetting.MidlePoint Then
                         If midlePoint.Subtracted(p1).Abs < toll Then
-                            p.Assign(CSng(midlePoint.x), CSng(midlePoint.y))
+                            p.Assign(midlePoint.x, midlePoint.y)
                             snap.SetSnap(SnapTypeEnum.MidlePoint, p)
                             FindSnap = True
                             Exit Function
@@ -599,25 +599,25 @@ Public Class SimpleBodyOperations
             shift.RotateAbout(Vector3F.AxisSpecification.z, UtilBase.ToRad(150))
         End If
 
-        pts(0) = New PointF(CSng(sb.G.x), CSng(sb.G.y))
+        pts(0) = New PointF(sb.G.x, sb.G.y)
         With pts(0)
             .X += CSng((v.x + shift.x) / 1)
             .Y += CSng((v.y + shift.y) / 1)
         End With
 
-        pts(1) = New PointF(CSng(sb.G.x), CSng(sb.G.y))
+        pts(1) = New PointF(sb.G.x, sb.G.y)
         With pts(1)
             .X += CSng((v.x) / 1)
             .Y += CSng((v.y) / 1)
         End With
 
-        pts(2) = New PointF(CSng(sb.G.x), CSng(sb.G.y))
+        pts(2) = New PointF(sb.G.x, sb.G.y)
         With pts(2)
             .X -= CSng((v.x) / 1)
             .Y -= CSng((v.y) / 1)
         End With
 
-        pts(3) = New PointF(CSng(sb.G.x), CSng(sb.G.y))
+        pts(3) = New PointF(sb.G.x, sb.G.y)
         With pts(3)
             .X -= CSng((v.x + shift.x) / 1)
             .Y -= CSng((v.y + shift.y) / 1)

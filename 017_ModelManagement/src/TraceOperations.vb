@@ -563,7 +563,7 @@ Public NotInheritable Class TraceOperations
             End If
         End If
 
-        gr.DrawLine(pengrey, CSng(pt1.x), CSng(pt1.y), CSng(pt2.x), CSng(pt2.y))
+        gr.DrawLine(pengrey, pt1.x, pt1.y, pt2.x, pt2.y)
         Dim strid As String = Trim(Str(trace.wall.Id))
         Dim font As Font = New Font("Segoe UI", 14, FontStyle.Bold, GraphicsUnit.Pixel, 0)
         Dim stringsize1 As SizeF = gr.MeasureString(strid, font, 500, BaseMain.sfCenter)
@@ -2319,11 +2319,11 @@ Public NotInheritable Class TraceOperations
         Dim r As Single = 25 / ScaleFactor
         If IsOnColumn Then r = 0.5 * r
         ' Quarters 90-180 and 270-360 are white, 0-90 and 180-270 black.
-        gr.FillPie(Brushes.White, CSng(x0 - r / 2), CSng(y0 - r / 2), CSng(r), CSng(r), 90, 90)
-        gr.FillPie(Brushes.White, CSng(x0 - r / 2), CSng(y0 - r / 2), CSng(r), CSng(r), 270, 90)
-        gr.FillPie(_Brush, CSng(x0 - r / 2), CSng(y0 - r / 2), CSng(r), CSng(r), 0, 90)
-        gr.FillPie(_Brush, CSng(x0 - r / 2), CSng(y0 - r / 2), CSng(r), CSng(r), 180, 90)
-        gr.DrawEllipse(_Pen, CSng(x0 - r / 2), CSng(y0 - r / 2), CSng(r), CSng(r))
+        gr.FillPie(Brushes.White, CSng(x0 - r / 2), CSng(y0 - r / 2), r, r, 90, 90)
+        gr.FillPie(Brushes.White, CSng(x0 - r / 2), CSng(y0 - r / 2), r, r, 270, 90)
+        gr.FillPie(_Brush, CSng(x0 - r / 2), CSng(y0 - r / 2), r, r, 0, 90)
+        gr.FillPie(_Brush, CSng(x0 - r / 2), CSng(y0 - r / 2), r, r, 180, 90)
+        gr.DrawEllipse(_Pen, CSng(x0 - r / 2), CSng(y0 - r / 2), r, r)
         gr.DrawLine(_Pen, x0, y0 - r / 2, x0, y0 + r / 2)
         Dim _str As String = Trim(UtilBase.FormatStd(lev0)) & " cm"
         Dim deltax As Single = x0 + r / 2 + r * 0.1
