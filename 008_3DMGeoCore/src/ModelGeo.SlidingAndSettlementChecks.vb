@@ -226,7 +226,7 @@ Partial Public Class ModelGeo
         report.phi = CSng(phiRad / Math.PI * 180)
         Dim vrd As Single
         If DoVerifica And SollIsValid Then
-            report.NStep = CInt(Combinazione.NStep)
+            report.NStep = Combinazione.NStep
             vrd = ResistenzaScorrimento(fond.B, fond.L, coesione, phiRad, Combinazione.N, Combinazione.Mb, Combinazione.Ml, report) / gammaR
         Else
             report.NStep = 0
@@ -449,7 +449,7 @@ Partial Public Class ModelGeo
             rE.L = Combinazione.Fondazione.L
             rE.D = Combinazione.Fondazione.D
             rE.A = Combinazione.Fondazione.B * Combinazione.Fondazione.L
-            rE.NStep = CInt(Combinazione.NStep)
+            rE.NStep = Combinazione.NStep
             rE.Nsd = Combinazione.N
             rE.Vb = Combinazione.Vb
             rE.Vl = Combinazione.Vl
