@@ -102,7 +102,7 @@ Partial Public Class frmPOvr18
 
         ' Wall shears are computed on demand the first time they are missing.
         If CurrentPushSet.AUStatic.ForceAnalysis.AnalysisResponse.VxWall Is Nothing Then _3DOutFile.ProcessAllAnalyses3DJ(CurrentPushSet.model, False, True)
-        Dim Vxw As New NumericList(CInt(CurrentPushSet.Vb.NumOfData), False)
+        Dim Vxw As New NumericList(CurrentPushSet.Vb.NumOfData, False)
 
         With CurrentPushSet.AUStatic
 
