@@ -26,7 +26,7 @@ Public Class ModelSelector
         ' Else branch.
         If _PreFilterContext = 1 Then
 
-            ' Corners are tested first and never end the search, even in mode 3.
+            ' Corners are tested first and never end the search, even in EditObject mode.
             If CornerOperations.FindElementsSelectable(model, p, element, _PreFilterContext) Then
                 _elementsSelectable.Add(element)
             End If
@@ -39,7 +39,7 @@ Public Class ModelSelector
 
                         If trc.ContainsLevel(level.Level) Then
 
-                            ' A foundation hit also never ends the search, so with mode 3 it can
+                            ' A foundation hit also never ends the search, so with EditObject it can
                             ' sit in the list beside the one returning hit.
                             If LineFoundationOperations.FindElementsSelectable(model, trc.Foundation, p, element, _PreFilterContext) Then
                                 _elementsSelectable.Add(element)
@@ -47,7 +47,7 @@ Public Class ModelSelector
                         End If
                     End If
 
-                    ' Columns are scanned before beams, so in mode 3 a column on a trace wins over
+                    ' Columns are scanned before beams, so in EditObject mode a column on a trace wins over
                     ' a beam at the same point.
                     For Each gframe As TDBGeometryFrame In trc.GFrames
 
@@ -58,9 +58,9 @@ Public Class ModelSelector
 
                             If GFrameOperations.FindElementsSelectable(model, gframe, p, element, _PreFilterContext, level, WallSelected) Then
                                 _elementsSelectable.Add(element)
-                                ' Mode 3 stops at the first frame, opening, damage, trace or body
+                                ' EditObject stops at the first frame, opening, damage, trace or body
                                 ' hit.
-                                If _modeOfUseCurrent = 3 Then
+                                If _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.EditObject Then
                                     Return True
                                 End If
 
@@ -75,7 +75,7 @@ Public Class ModelSelector
 
                             If GFrameOperations.FindElementsSelectable(model, gframe, p, element, _PreFilterContext, level, WallSelected) Then
                                 _elementsSelectable.Add(element)
-                                If _modeOfUseCurrent = 3 Then
+                                If _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.EditObject Then
                                     Return True
                                 End If
                             End If
@@ -89,21 +89,21 @@ Public Class ModelSelector
                         If trc.ContainsLevel(level.Level) Then
                             If OpeningOperations.FindElementsSelectable(model, trc, p, element, _PreFilterContext) Then
                                 _elementsSelectable.Add(element)
-                                If _modeOfUseCurrent = 3 Then
+                                If _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.EditObject Then
                                     Return True
                                 End If
                             End If
 
                             If ReinforceDamageOperations.FindElementsSelectable(model, trc, p, element, _PreFilterContext) Then
                                 _elementsSelectable.Add(element)
-                                If _modeOfUseCurrent = 3 Then
+                                If _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.EditObject Then
                                     Return True
                                 End If
                             End If
 
                             If TraceOperations.FindElementsSelectable(model, trc, p, element, _PreFilterContext) Then
                                 _elementsSelectable.Add(element)
-                                If _modeOfUseCurrent = 3 Then
+                                If _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.EditObject Then
                                     Return True
                                 End If
                             End If
@@ -123,7 +123,7 @@ Public Class ModelSelector
 
                         If SimpleBodyOperations.FindElementsSelectable(model, c, p, element, _PreFilterContext) Then
                             _elementsSelectable.Add(element)
-                            If _modeOfUseCurrent = 3 Then
+                            If _modeOfUseCurrent = BaseLyr.ModeOfUseEnum.EditObject Then
                                 Return True
                             End If
                         End If
