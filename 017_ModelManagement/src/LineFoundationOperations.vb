@@ -97,14 +97,14 @@ Public Class LineFoundationOperations
                         foundBrush = Track(New HatchBrush(CType(h, HatchStyle), Color.DarkBlue, Color.FromArgb(255, 153, 0, 0)), owned)
                     End If
                     ' Precedence is selection (purple), then highlight (yellow), then the format
-                    ' brush when colorCriteria is 1. Only when none of these applies does the
+                    ' brush when colorCriteria is Format. Only when none of these applies does the
                     ' hatch or the default dark red remain.
                     If trace.Foundation.Selected Then
                         foundBrush = Track(New System.Drawing.SolidBrush(Color.Purple), owned)
                     ElseIf highlight Then
                         foundBrush = Brushes.Yellow
                     Else 'normal
-                        If colorCriteria = 1 Then
+                        If colorCriteria = TDB.ColorCriteria.Format Then
                             foundBrush = trace.Foundation.Format.ObjectBrush
                         End If
                     End If
@@ -165,7 +165,7 @@ Public Class LineFoundationOperations
             ElseIf highlight Then
                 foundBrush = Brushes.Yellow
             Else 'normal
-                If colorCriteria = 1 Then
+                If colorCriteria = TDB.ColorCriteria.Format Then
                     foundBrush = trace.Foundation.Format.ObjectBrush
                 End If
             End If
