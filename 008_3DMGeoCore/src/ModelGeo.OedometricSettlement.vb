@@ -947,9 +947,9 @@ Partial Public Class ModelGeo
         Dim Result0, Result1, Result2, Result3, Result4 As Single
 
 
-        ' Any TypeFound other than 0 takes the strip set, which differs from the rectangular one
+        ' Any TypeFound other than Rigido takes the strip set, which differs from the rectangular one
         ' only in the first two lines.
-        If TypeFound = 0 Then
+        If TypeFound = TypeFoundationEnum.Rigido Then
 
             A0 = 0.2
             A1 = 0.8
