@@ -1,7 +1,7 @@
 Imports _3DMCore
 Imports BaseLyr
 
-' The members of the coordinate panel that the plan editor calls and no piece held: the values
+' The members of the coordinate panel that the plan editor calls: the values
 ' the drawing tools take (GetProperties), the slab-texture and alignment strips, the reinforcement
 ' and opening pages.
 Partial Public Class CoordinateContainerControl2
