@@ -362,7 +362,7 @@ Module Main
                 Application.DoEvents()
             Catch ex As Microsoft.DirectX.Direct3D.DeviceLostException
                 Logger.Log(ex, "", DebugLevel.Level2, False)
-                CType(frmMain.model.UI.DXView, dxi.DXiView).DeviceIsLost()
+                frmMain.model.UI.DXView.DeviceIsLost()
             End Try
             ' Sleep(1) yields between passes so polling does not occupy a full core.
             Thread.Sleep(1)

@@ -519,15 +519,15 @@ Partial Public Class MainForm
                 Case _3DMCore.UIOrders.UIOrdersEnum.SetModel
                     ' Replaces the form's model reference, and every order handled after this one
                     ' uses the new model.
-                    Me.model = CType(CType(NextOrder.Arguments, System.Array).GetValue(0), Model)
+                    Me.model = CType(NextOrder.Arguments.GetValue(0), Model)
 
                 Case UIOrders.UIOrdersEnum.RegenAll
                     Me.RigeneraTutto(model.ShowfrmwaitRegenAll, model.UpdateControl)
 
                 Case UIOrders.UIOrdersEnum.InitSlider
-                    Me.StepSlider2.VoidModel(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), _3DMCore.Model), Me, Me.FormatRepositories, StepSlider.BehaviourType.MainFormTimerDriven)
+                    Me.StepSlider2.VoidModel(CType(NextOrder.Arguments.GetValue(0), _3DMCore.Model), Me, Me.FormatRepositories, StepSlider.BehaviourType.MainFormTimerDriven)
                 Case UIOrders.UIOrdersEnum.AddAnalysis
-                    Me.StepSlider2.AddAnalysis(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), String), CType(CType(NextOrder.Arguments, System.Array).GetValue(1), Analysis), CType(CType(NextOrder.Arguments, System.Array).GetValue(2), System.Drawing.Image))
+                    Me.StepSlider2.AddAnalysis(CType(NextOrder.Arguments.GetValue(0), String), CType(NextOrder.Arguments.GetValue(1), Analysis), CType(NextOrder.Arguments.GetValue(2), System.Drawing.Image))
                 Case UIOrders.UIOrdersEnum.SetAnalysis
                     ' Switches to the Response tab before the analysis is loaded into the step
                     ' slider.
@@ -539,8 +539,8 @@ Partial Public Class MainForm
                 Case UIOrders.UIOrdersEnum.SetCurrentPointInGraph
                     Dim iRes As Integer
                     Dim iStep As Integer
-                    iRes = CInt(CType(NextOrder.Arguments, System.Array).GetValue(0))
-                    iStep = CInt(CType(NextOrder.Arguments, System.Array).GetValue(1))
+                    iRes = CInt(NextOrder.Arguments.GetValue(0))
+                    iStep = CInt(NextOrder.Arguments.GetValue(1))
                     ' The point goes to the pushover graph when it is visible, otherwise to the
                     ' dynamic graph. If neither is visible the order is consumed and does nothing.
                     If Me.CGraph1.Visible = True Then
@@ -553,7 +553,7 @@ Partial Public Class MainForm
                     ' When AddWarning returns True, every other AddWarning order still queued is
                     ' discarded, which collapses a burst of warnings into one pass. When it
                     ' returns False, the other queued warnings stay.
-                    If AddWarning(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), String)) = True Then
+                    If AddWarning(CType(NextOrder.Arguments.GetValue(0), String)) = True Then
                         Dim ic As Integer
                         ic = MainUISettings.UIOrders.Orders.Count - 1
                         ' Walks from the end towards index 0, so RemoveAt only shifts entries that
@@ -580,7 +580,7 @@ Partial Public Class MainForm
                 Case UIOrders.UIOrdersEnum.UpdatePropertyBoxForTreeView
                     UpdatePropertyBoxForTreeView()
                 Case UIOrders.UIOrdersEnum.UpdatePropertyBox
-                    UpdatePropertyBox(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), TreeNode))
+                    UpdatePropertyBox(CType(NextOrder.Arguments.GetValue(0), TreeNode))
 
                 Case UIOrders.UIOrdersEnum.UpdateControlsForExecutionMode
                     UpdateControlsForExecutionMode()
@@ -597,7 +597,7 @@ Partial Public Class MainForm
                     ' This is the only case that casts Arguments to Object() instead of
                     ' System.Array, so the sender must queue a real Object array with at least
                     ' three items.
-                    ShowContextMenu(CType(NextOrder.Arguments, Object())(0), CType(NextOrder.Arguments, Object())(1), CType(NextOrder.Arguments, Object())(2))
+                    ShowContextMenu(NextOrder.Arguments(0), NextOrder.Arguments(1), NextOrder.Arguments(2))
 
                 Case UIOrders.UIOrdersEnum.UpdateModelByWallBuilder
                     ' The update flag is set before UpdateModel runs.
@@ -610,13 +610,13 @@ Partial Public Class MainForm
                     ShowCurrentElementPath()
 
                 Case UIOrders.UIOrdersEnum.ProcessThirdPartyMenuItem
-                    ProcessThirdPartyMenuItem(CType(CType(NextOrder.Arguments, System.Array).GetValue(0), ThirdPartyModel), CType(CType(NextOrder.Arguments, System.Array).GetValue(1), ThirdPartyMenuItem), CType(CType(NextOrder.Arguments, System.Array).GetValue(2), ThirdPartyData()), CType(CType(NextOrder.Arguments, System.Array).GetValue(3), Object()))
+                    ProcessThirdPartyMenuItem(CType(NextOrder.Arguments.GetValue(0), ThirdPartyModel), CType(NextOrder.Arguments.GetValue(1), ThirdPartyMenuItem), CType(NextOrder.Arguments.GetValue(2), ThirdPartyData()), CType(NextOrder.Arguments.GetValue(3), Object()))
 
                 Case UIOrders.UIOrdersEnum.CreateGeoModel
                     Model.ThirdPartyModels.Add(_3DMGeoUI.Main.CreateModel(Model, CBool(CType(NextOrder.Arguments, System.Array).GetValue(0))))
 
                 Case UIOrders.UIOrdersEnum.CreateModelPostProcessor
-                    Dim modello As Model = CType(CType(NextOrder.Arguments, System.Array).GetValue(0), Model)
+                    Dim modello As Model = CType(NextOrder.Arguments.GetValue(0), Model)
 
                     modello.PostProcessor = MainPushSetUI.CreateModelPostProcessor(modello)
 
@@ -671,7 +671,7 @@ Partial Public Class MainForm
     ''' of 300 or more gets its own message, followed by one closing message.
     ''' </summary>
     Private Sub TrovaFrames300ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem30.Click
-        For Each f As Frame In CType(Me.model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.Frames
+        For Each f As Frame In Me.model.Elements.Walls.WallCollection(0).Elements.Frames
             If f.Len >= 300 Then ShowMessage.ShowMsg(f.ElementName(False), 0, "3DMacro")
         Next
         ShowMessage.ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg153"), 0, "3DMacro")

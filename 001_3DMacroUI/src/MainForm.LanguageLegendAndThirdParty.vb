@@ -55,7 +55,7 @@ Partial Public Class MainForm
         model.InfoProvider.InitDictionary()
         ' This assumes WallCollection holds at least one item and that item 0 is a Surface.
         ' Otherwise the cast or the index throws.
-        For Each f As Frame In CType(model.Elements.Walls.WallCollection(0), Surface).Elements.Frames
+        For Each f As Frame In model.Elements.Walls.WallCollection(0).Elements.Frames
             f.InitMsgFromDictionary()
         Next
     End Sub
@@ -144,13 +144,13 @@ Partial Public Class MainForm
             If TypeOf ttag.Tag Is WallElement Then
                 ' The group key is the wall's Id as text, so elements of the same wall share one
                 ' group. A wall with ModelIndex 0 is labelled as the current model.
-                key = Trim(Str(CType(CType(ttag.Tag, WallElement).Wall, StructuralElement).Id))
+                key = Trim(Str(CType(ttag.Tag, WallElement).Wall.Id))
                 g = ListView1.Groups(key)
                 If g Is Nothing Then
-                    If CType(CType(ttag.Tag, WallElement).Wall, ModelElement).ModelIndex = 0 Then
+                    If CType(ttag.Tag, WallElement).Wall.ModelIndex = 0 Then
                         g = ListView1.Groups.Add(key, LM.GetFromDictionary("MainForm", "MainForm_Msg080")) 'MODELLO CORRENTE
                     Else
-                        g = ListView1.Groups.Add(key, CType(CType(ttag.Tag, WallElement).Wall, Element).ElementName(False))
+                        g = ListView1.Groups.Add(key, CType(ttag.Tag, WallElement).Wall.ElementName(False))
                     End If
                 End If
             Else
@@ -178,7 +178,7 @@ Partial Public Class MainForm
     End Sub
 
     Sub ResetCursor()
-        CType(model.UI.MouseMgr, dxi.MouseModeManager).SetCursor()
+        model.UI.MouseMgr.SetCursor()
     End Sub
 
     Private Sub OutOfPlaneChecks()
@@ -221,7 +221,7 @@ Partial Public Class MainForm
         Else
             Modeller = CType(model.Modeller, Modeller3DM)
         End If
-        CType(model.UI.MouseMgr, dxi.MouseModeManager).SetModeller(Modeller)
+        model.UI.MouseMgr.SetModeller(Modeller)
         Modeller.Start(CType(model.UI.MouseMgr, dxi.MouseModeManager))
     End Sub
 

@@ -267,57 +267,57 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub ContextMenuStripPanel_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStripPanel.Opening
         PannelloToolStripMenuItem.Text = Language.GetFromDictionary(Me.Name, "ContextMenuStripPanel_OpeningMsg01") & " " & Trim(Str(Model.Selector.Selection.GetAsPanel.Id))
-        PareteToolStripMenuItem.Text = Language.GetFromDictionary(Me.Name, "ContextMenuStripPanel_OpeningMsg02") & " " & CType(Model.Selector.Selection.GetAsPanel, WallElement).Wall.GetNameQ & "..."
+        PareteToolStripMenuItem.Text = Language.GetFromDictionary(Me.Name, "ContextMenuStripPanel_OpeningMsg02") & " " & Model.Selector.Selection.GetAsPanel.Wall.GetNameQ & "..."
         ' RigeneraTutto runs first when the computational nodes are missing, because the loop
         ' below indexes them.
-        If CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode Is Nothing Then
+        If Model.Selector.Selection.GetAsPanel.ComputationalNode Is Nothing Then
             RigeneraTutto(False, True)
         End If
         ImpostaNodoDiControlloToolStripMenuItem.DropDownItems.Clear()
         For i As Integer = 0 To 3
-            With CType(ImpostaNodoDiControlloToolStripMenuItem.DropDownItems.Add(CType(Model.Selector.Selection.GetAsPanel, WallElement).Node(i).ElementName(False) & " (" & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(i).Id & ")" & " - " & CType(Model.Selector.Selection.GetAsPanel, WallElement).Node(i).GetAsVector3F.GetString(False, False), CType(Model.Selector.Selection.GetAsPanel, WallElement).Node(i).Icon, evtPanelControlNode), ToolStripMenuItem)
+            With CType(ImpostaNodoDiControlloToolStripMenuItem.DropDownItems.Add(Model.Selector.Selection.GetAsPanel.Node(i).ElementName(False) & " (" & Model.Selector.Selection.GetAsPanel.ComputationalNode(i).Id & ")" & " - " & Model.Selector.Selection.GetAsPanel.Node(i).GetAsVector3F.GetString(False, False), Model.Selector.Selection.GetAsPanel.Node(i).Icon, evtPanelControlNode), ToolStripMenuItem)
                 .ImageTransparentColor = Color.Magenta
                 .ImageScaling = ToolStripItemImageScaling.None
-                .Checked = CType(Model.Selector.Selection.GetAsPanel, WallElement).UserControlNode(i)
+                .Checked = Model.Selector.Selection.GetAsPanel.UserControlNode(i)
                 ' The tag carries the node and panel to ClickOnPanelControlNode, which reads it
                 ' back through late binding.
-                .Tag = New PointOfElement(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(i), CType(Model.Selector.Selection.GetAsPanel, WallElement))
+                .Tag = New PointOfElement(Model.Selector.Selection.GetAsPanel.ComputationalNode(i), Model.Selector.Selection.GetAsPanel)
             End With
         Next
 
         ' Formato facciate
-        If CType(Model.Selector.Selection.GetAsPanel, FaceElement).Format Is Nothing Then
+        If Model.Selector.Selection.GetAsPanel.Format Is Nothing Then
             EditaFormatoToolStripMenuItem.Text = Language.GetFromDictionary(Me.Name, "ContextMenuStripPanel_OpeningMsg03") & "..."
             EditaFormatoToolStripMenuItem.Enabled = False
         Else
-            EditaFormatoToolStripMenuItem.Text = Language.GetFromDictionary(Me.Name, "ContextMenuStripPanel_OpeningMsg03") & " " & CType(CType(Model.Selector.Selection.GetAsPanel, FaceElement).Format, PastableFormat).Name & "..."
+            EditaFormatoToolStripMenuItem.Text = Language.GetFromDictionary(Me.Name, "ContextMenuStripPanel_OpeningMsg03") & " " & Model.Selector.Selection.GetAsPanel.Format.Name & "..."
             EditaFormatoToolStripMenuItem.Enabled = True
         End If
 
         ToolStripMenuItem35.Visible = (Not Modeller Is Nothing AndAlso Modeller.MouseModeManager.MouseMode = MouseModeManager.MouseModeType.ImpostaNodiSuPanello)
 
         ' The four edges are pairs of consecutive nodes, wrapping from 3 back to 0.
-        ToolStripMenuItem36.Text = "Nodi " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(0).Id.ToString & " - " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(1).Id.ToString
-        ToolStripMenuItem37.Text = "Nodi " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(1).Id.ToString & " - " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(2).Id.ToString
-        ToolStripMenuItem38.Text = "Nodi " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(2).Id.ToString & " - " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(3).Id.ToString
-        ToolStripMenuItem39.Text = "Nodi " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(3).Id.ToString & " - " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(0).Id.ToString
+        ToolStripMenuItem36.Text = "Nodi " & Model.Selector.Selection.GetAsPanel.ComputationalNode(0).Id.ToString & " - " & Model.Selector.Selection.GetAsPanel.ComputationalNode(1).Id.ToString
+        ToolStripMenuItem37.Text = "Nodi " & Model.Selector.Selection.GetAsPanel.ComputationalNode(1).Id.ToString & " - " & Model.Selector.Selection.GetAsPanel.ComputationalNode(2).Id.ToString
+        ToolStripMenuItem38.Text = "Nodi " & Model.Selector.Selection.GetAsPanel.ComputationalNode(2).Id.ToString & " - " & Model.Selector.Selection.GetAsPanel.ComputationalNode(3).Id.ToString
+        ToolStripMenuItem39.Text = "Nodi " & Model.Selector.Selection.GetAsPanel.ComputationalNode(3).Id.ToString & " - " & Model.Selector.Selection.GetAsPanel.ComputationalNode(0).Id.ToString
 
-        ToolStripTextBox2.ToolTipText = "Distanza relativa dal nodo " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(0).Id.ToString
-        ToolStripTextBox3.ToolTipText = "Distanza relativa dal nodo " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(1).Id.ToString
-        ToolStripTextBox4.ToolTipText = "Distanza relativa dal nodo " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(2).Id.ToString
-        ToolStripTextBox5.ToolTipText = "Distanza relativa dal nodo " & CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(3).Id.ToString
+        ToolStripTextBox2.ToolTipText = "Distanza relativa dal nodo " & Model.Selector.Selection.GetAsPanel.ComputationalNode(0).Id.ToString
+        ToolStripTextBox3.ToolTipText = "Distanza relativa dal nodo " & Model.Selector.Selection.GetAsPanel.ComputationalNode(1).Id.ToString
+        ToolStripTextBox4.ToolTipText = "Distanza relativa dal nodo " & Model.Selector.Selection.GetAsPanel.ComputationalNode(2).Id.ToString
+        ToolStripTextBox5.ToolTipText = "Distanza relativa dal nodo " & Model.Selector.Selection.GetAsPanel.ComputationalNode(3).Id.ToString
 
         Dim t As ToolStripTextBox
         ' Each edge textbox is cleared and its Tag set to a fresh collection holding that edge's
         ' two end nodes.
-        t = CType(ToolStripMenuItem36.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(0))
-        t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(1))
-        t = CType(ToolStripMenuItem37.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(1))
-        t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(2))
-        t = CType(ToolStripMenuItem38.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(2))
-        t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(3))
-        t = CType(ToolStripMenuItem39.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(3))
-        t.Tag.add(CType(Model.Selector.Selection.GetAsPanel, WallElement).ComputationalNode(0))
+        t = CType(ToolStripMenuItem36.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(0))
+        t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(1))
+        t = CType(ToolStripMenuItem37.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(1))
+        t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(2))
+        t = CType(ToolStripMenuItem38.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(2))
+        t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(3))
+        t = CType(ToolStripMenuItem39.DropDownItems(0), ToolStripTextBox) : t.Text = "" : t.Tag = New _3DMCore.NodeCollection : t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(3))
+        t.Tag.add(Model.Selector.Selection.GetAsPanel.ComputationalNode(0))
         ' Element response is offered only at the Response block level with a current analysis.
         If Model.BlockLevel = Model.BlockLevels.Results And Not (Model.CurrentAn Is Nothing) Then
             RispostaDellelementoSelezionatoToolStripMenuItem.Enabled = True

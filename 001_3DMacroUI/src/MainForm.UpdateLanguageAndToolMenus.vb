@@ -63,7 +63,7 @@ Partial Public Class MainForm
     Private Sub RispristinaNormativaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RispristinaNormativaToolStripMenuItem.Click
         ' Does nothing when no model is loaded. The device comes from the model's DirectX view.
         If Not Model Is Nothing Then
-            Model.CreateRegulationCollection(CType(Model.UI.DXView, DXiView).device, False)
+            Model.CreateRegulationCollection(Model.UI.DXView.device, False)
         End If
     End Sub
 
@@ -360,7 +360,7 @@ Partial Public Class MainForm
         ' Visits the GFrames of the first trace of the wall at index 0. With no wall selected,
         ' every one of them is cleared. Otherwise only the frames whose afference walls include
         ' the selected wall are cleared.
-        For Each gFrame As TDBGeometryFrame In CType(Model.Elements.Walls.WallCollection(0), Surface).Traces.TraceCollection(0).GFrames
+        For Each gFrame As TDBGeometryFrame In Model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
             If gFrame IsNot Nothing Then
                 If wall Is Nothing OrElse gFrame.AfferenceWalls.Contains(wall) Then
                     gFrame.StirrupCustomReinforcement = Nothing
@@ -461,8 +461,8 @@ Partial Public Class MainForm
         Dim ShowMessage = ShowMsg(Language.GetFromDictionary("MainForm", "MainForm_Msg090"), MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, Language.GetFromDictionary("MainForm", "MainForm_Msg091"))
         If ShowMessage = MsgBoxResult.No Then Exit Sub
         ' Walks backwards because RemoveFrame shrinks the same collection being indexed.
-        For f = CType(Model.Elements.Walls.WallCollection(0), Surface).Elements.Frames.Count - 1 To 0 Step -1
-            CType(Model.Elements.Walls.WallCollection(0), Surface).RemoveFrame(CType(Model.Elements.Walls.WallCollection(0), Surface).Elements.Frames.FrameCollection(f), True, False, False)
+        For f = Model.Elements.Walls.WallCollection(0).Elements.Frames.Count - 1 To 0 Step -1
+            Model.Elements.Walls.WallCollection(0).RemoveFrame(Model.Elements.Walls.WallCollection(0).Elements.Frames.FrameCollection(f), True, False, False)
         Next
 
         'Delete all GFrames relarive to the wall 0
@@ -483,7 +483,7 @@ Partial Public Class MainForm
                         t.GFrames.RemoveAt(x)
                         Continue For
                     End If
-                    If CType(t.GFrames.TDBGeometryFrameCollection(x).Mesh.TDBMeshFrameCollection(0).Frame, WallElement).Wall.ModelIndex = 0 Then
+                    If t.GFrames.TDBGeometryFrameCollection(x).Mesh.TDBMeshFrameCollection(0).Frame.Wall.ModelIndex = 0 Then
                         Logger.Log("MainForm>EliminaFramesEGFramesDelWall0ToolStripMenuItem_Click>Case3: remove GFrame (" & x.ToString & ", " & t.GFrames.TDBGeometryFrameCollection(x).ToString & ") in wall(" & w.Id.ToString & ") trace (" & t.Index.ToString & ")", DebugLevel.Developer, True)
                         t.GFrames.RemoveAt(x)
                     End If

@@ -620,7 +620,7 @@ Partial Public Class MainForm
         If Not (Integer.TryParse(numbers(0), a) AndAlso Integer.TryParse(numbers(1), b) AndAlso Integer.TryParse(numbers(2), c)) Then Return 0
         Dim mrel As Long = CLng(a) * 10000 + CLng(b) * 100 + c
         If mrel < Integer.MinValue OrElse mrel > Integer.MaxValue Then Return 0
-        Return CInt(mrel)
+        Return mrel
     End Function
 
     Private Sub ToggleAutoUpdates()

@@ -384,7 +384,7 @@ Partial Public Class MainForm
         Dim IdSbString As String = ""
         Dim NewSBRef As New Generic.List(Of _3DMCore.SimpleBody)
 
-        For Each cmp As _3DMCore.CompoundBody In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.CBodies
+        For Each cmp As _3DMCore.CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
             For Each sb As _3DMCore.SimpleBody In cmp.Elements
                 If Not ListCheck.Contains(sb.Id) Then
                     ListCheck.Add(sb.Id)
@@ -436,7 +436,7 @@ Partial Public Class MainForm
         'controllo se più intersezioni si trovano sullo stesso punto del pilastro
         Dim NIntersections As Integer = 0
         For Each LowestPlanIntersection As _3DMCore.TDBIntersectionInfo In model.PlanIntersections
-            For Each ColumnCanvasTrace As _3DMCore.TDBGeometryFrame In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Traces.TraceCollection(0).GFrames
+            For Each ColumnCanvasTrace As _3DMCore.TDBGeometryFrame In model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
                 If ColumnCanvasTrace.Column AndAlso LowestPlanIntersection.Point.IsCoincidentWith(New _3DMCore.TDBPoint(ColumnCanvasTrace.V0), 0.01F) Then
                     NIntersections = NIntersections + 1
                     GoTo Loop_for_ColumnCanvasTrace

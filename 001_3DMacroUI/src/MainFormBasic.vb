@@ -236,7 +236,7 @@ Partial Public Class MainForm
         Dim fmt As _3DMCore.FrameTemplate
         ' Assumes the current selection is a frame with a FrameTemplate format. The repository is
         ' rebuilt first so the editor lists current formats.
-        fmt = CType(model.Selector.Selection.GetAsFrame.Format, FrameTemplate)
+        fmt = model.Selector.Selection.GetAsFrame.Format
 
         Dim frmEdit As New frmEditTemplates
 
@@ -568,7 +568,7 @@ Partial Public Class MainForm
             MsgBoxStyle.YesNo + MsgBoxStyle.Question,
             Language.GetFromDictionary("MainForm", "MainForm_Msg043"), False, False, -1) <> MsgBoxResult.No Then
 
-            For Each wcb As CompoundBody In CType(model.Elements.Walls.WallCollection(0), Surface).Elements.CBodies
+            For Each wcb As CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
                 For Each wsb As SimpleBody In wcb.Elements
                     For iEdge As Integer = 0 To wsb.nNodes - 1
                         If wsb.Edge(iEdge).MeshNodes.Count > 0 Then

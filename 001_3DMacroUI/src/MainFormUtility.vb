@@ -13,7 +13,7 @@ Public Class MainFormUtility
 
         ' Floor bodies are read from the first entry of the wall collection, cast to Surface. The
         ' cast throws if that entry is not a Surface.
-        For Each cb As _3DMCore.CompoundBody In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.CBodies
+        For Each cb As _3DMCore.CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
             For Each sb As _3DMCore.SimpleBody In cb.Elements
                 If sb.ErrorState > 0 Then
                     ErrorString = ErrorString & sb.Id.ToString & "; "
@@ -49,7 +49,7 @@ Public Class MainFormUtility
 
         ' Visits every edge of every floor body that passes load down. Each download element with
         ' a positive coefficient must share its line with the edge.
-        For Each cb As _3DMCore.CompoundBody In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.CBodies
+        For Each cb As _3DMCore.CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
             For Each sb As _3DMCore.SimpleBody In cb.Elements
                 For tIndex As Integer = 0 To sb.Edge.Count - 1
                     Dim t As _3DMCore.SimpleBodyEdge = sb.Edge(tIndex)
@@ -137,12 +137,12 @@ Public Class MainFormUtility
         Dim ErrorString As String = ""
         model = frmMain.model
 
-        For Each cb As _3DMCore.CompoundBody In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.CBodies
+        For Each cb As _3DMCore.CompoundBody In model.Elements.Walls.WallCollection(0).Elements.CBodies
             For Each sb As _3DMCore.SimpleBody In cb.Elements
                 ' Bodies without a statics role, or with behaviour -1, are not checked for unused
                 ' nodes.
                 If sb.Format.StructuralBehaviour <> _3DMCore.FloorTemplate.StructuralType.Undefined And CInt(sb.Format.StructuralBehaviour) <> -1 Then
-                    For Each n As _3DMCore.Node In CType(sb, _3DMCore.WallElement).Node
+                    For Each n As _3DMCore.Node In sb.Node
                         If Not model.InfoProvider.IsNodeUsed(n, cb) Then
                             ErrorString = n.Id.ToString & Language.GetFromDictionary("Messages", "SimpleBodyErrorNode1") & sb.Id.ToString
                             ' Yes and No end the check at once. Cancel moves on to the next unused
@@ -181,7 +181,7 @@ Public Class MainFormUtility
         If r.Type = _3DMCore.Regulation.RegulationType.ITA18 Then
 
             Dim SLDCriteria As _3DMCore.LimitStateDefinition
-            SLDCriteria = CType(r.LimitStateDefinitions.FindLimitState("SLD"), _3DMCore.LimitStateDefinition)
+            SLDCriteria = r.LimitStateDefinitions.FindLimitState("SLD")
             If SLDCriteria.Enabled Then
                 If SLDCriteria.Auto Then
                     ' Piers count as present only if automatic grouping is on for the model and
@@ -219,7 +219,7 @@ Public Class MainFormUtility
 
 
             Dim SLCCriteria As _3DMCore.LimitStateDefinition
-            SLCCriteria = CType(r.LimitStateDefinitions.FindLimitState("SLC"), _3DMCore.LimitStateDefinition)
+            SLCCriteria = r.LimitStateDefinitions.FindLimitState("SLC")
             If SLCCriteria.Enabled Then
                 If SLCCriteria.Auto Then
                     If Not (model.AutomaticGroups AndAlso model.Elements.SomeWallsHasAutoGroups) Then
@@ -589,9 +589,9 @@ Public Class MainFormUtility
     Public Sub ActivateRotateViewFreeOrElementSelection(ByRef selectTSB As ToolStripButton, ByRef rotateTSB As ToolStripButton, ByVal selectmode As Boolean)
         model = frmMain.model
         If selectmode Then
-            CType(model.UI.MouseMgr, dxi.MouseModeManager).ActivateElementSelection(True)
+            model.UI.MouseMgr.ActivateElementSelection(True)
         Else
-            CType(model.UI.MouseMgr, dxi.MouseModeManager).ActivateRotateViewFree()
+            model.UI.MouseMgr.ActivateRotateViewFree()
         End If
 
 
@@ -636,7 +636,7 @@ Public Class MainFormUtility
         'Single One has to be sufficient
         Dim CheckersPresent As Boolean = False
         ' One frame with checkers is enough, so the scan stops at the first one.
-        For Each frame As _3DMCore.Frame In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.Frames
+        For Each frame As _3DMCore.Frame In model.Elements.Walls.WallCollection(0).Elements.Frames
             If Not frame.Checkers Is Nothing Then
                 If frame.Checkers.Count > 0 Then
                     CheckersPresent = True
@@ -651,7 +651,7 @@ Public Class MainFormUtility
             If model.GetModelRelease < 3 Then
                 ShowMessage.ShowMsg("Attenzione: a partire dalla release 4.7.0 3DMacro ha recepito le indicazioni delle nuove NTC18 sulle verifche a taglio delle aste in ca. " &
                                     "Pertanto le verifiche precedentemente salvate saranno eliminate e dovranno essere rieseguite.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "3DMacro", False)
-                For Each frame As _3DMCore.Frame In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Elements.Frames
+                For Each frame As _3DMCore.Frame In model.Elements.Walls.WallCollection(0).Elements.Frames
                     If Not frame.Checkers Is Nothing Then frame.Checkers.Clear()
                     frame.EnvelopeCheckers.Clear()
                 Next
@@ -726,9 +726,9 @@ Public Class MainFormUtility
             Return
         End If
         'Single One has to be sufficient
-        If Not CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface) Is Nothing AndAlso Not CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Traces.TraceCollection(0) Is Nothing Then
+        If Not model.Elements.Walls.WallCollection(0) Is Nothing AndAlso Not model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0) Is Nothing Then
             ' Both ends of every frame in the first trace of the first wall are reset to NoAttach.
-            For Each frame As _3DMCore.TDBGeometryFrame In CType(model.Elements.Walls.WallCollection(0), _3DMCore.Surface).Traces.TraceCollection(0).GFrames
+            For Each frame As _3DMCore.TDBGeometryFrame In model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
                 frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.None
                 frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.None
             Next
