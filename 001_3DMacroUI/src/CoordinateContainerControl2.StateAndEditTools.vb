@@ -277,7 +277,7 @@ Partial Public Class CoordinateContainerControl2
                     ' AndAlso skips the rectangle test unless there are exactly four nodes. 0.01
                     ' is the tolerance passed to IsRectangle. Alignment buttons appear only for
                     ' such rectangles.
-                    If CType(s, WallElement).nNodes = 4 AndAlso s.IsRectangle(0.01F) Then
+                    If s.nNodes = 4 AndAlso s.IsRectangle(0.01F) Then
                         ToolStripButtonAllineamentoSolaioX.Visible = True
                         ToolStripButtonAllineamentoSolaioY.Visible = True
                         ToolStripButtonAllineamentoDoppioX.Visible = True

@@ -459,13 +459,13 @@ Public Class ReinforcementToolUserControl2
                         msgFlag = False
                         ' The text of rinf is placed between Msg042 and Msg043, followed by the
                         ' existing reinforcement.
-                        ShowMessage.ShowMsg(Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg042") & rinf & Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg043") & DirectCast(testreg.OverridingFeatures.Fibers, PastableFormat).ToString & ".", MsgBoxStyle.Exclamation, "3DMacro",
+                        ShowMessage.ShowMsg(Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg042") & rinf & Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg043") & testreg.OverridingFeatures.Fibers.ToString & ".", MsgBoxStyle.Exclamation, "3DMacro",
                                    msgFlag, False, -1)
                         suspendevent = False
                         Return True
                     ElseIf testreg.OverridingFeatures.OverrideCAM Then
                         msgFlag = False
-                        ShowMessage.ShowMsg(Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg042") & rinf & Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg043") & DirectCast(testreg.OverridingFeatures.CAM, PastableFormat).ToString & ".", MsgBoxStyle.Exclamation, "3DMacro",
+                        ShowMessage.ShowMsg(Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg042") & rinf & Language.GetFromDictionary("frmAddMeshConditionerFeature", "frmAddMeshConditionerFeature_Msg043") & testreg.OverridingFeatures.CAM.ToString & ".", MsgBoxStyle.Exclamation, "3DMacro",
                                    msgFlag, False, -1)
                         suspendevent = False
                         Return True

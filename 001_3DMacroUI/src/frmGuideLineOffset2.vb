@@ -97,7 +97,7 @@ Public Class frmGuideLineOffset2
     Private Sub PreparePlanLine(ByVal tr As Trace)
         GroupBox3.Text = Language.GetFromDictionary("frmGuideLineOffset", "GroupBox3_tr", "Text", "Controls")
         ' The label shows the wall id and the two trace endpoints, replacing the dictionary text.
-        Label2.Text = "Parete " & CType(tr.wall, StructuralElement).Id.ToString & " - p0 = (" & tr.cs1.Point.x.ToString & "," & tr.cs1.Point.y.ToString & "); p1 = (" & tr.cs2.Point.x.ToString & "," & tr.cs2.Point.y.ToString & ")"
+        Label2.Text = "Parete " & tr.wall.Id.ToString & " - p0 = (" & tr.cs1.Point.x.ToString & "," & tr.cs1.Point.y.ToString & "); p1 = (" & tr.cs2.Point.x.ToString & "," & tr.cs2.Point.y.ToString & ")"
         Button1.Text = Language.GetFromDictionary("frmGuideLineOffset", "frmGuideLineOffset_Msg024")
         Button2.Text = Language.GetFromDictionary("frmGuideLineOffset", "frmGuideLineOffset_Msg025")
     End Sub

@@ -67,7 +67,7 @@ Partial Public Class frmPlanBuilder2
         For i = model.Elements.Walls.Count - 1 To 0 Step -1
             Dim w As Wall
             w = model.Elements.Walls.WallCollection(i)
-            If CType(w, _3DMCore.Surface).Traces.Count = 0 Then model.Elements.Walls.RemoveObj(w)
+            If w.Traces.Count = 0 Then model.Elements.Walls.RemoveObj(w)
         Next
     End Sub
 
@@ -156,7 +156,7 @@ Partial Public Class frmPlanBuilder2
                 ElseIf utility._PreFilterContext = BaseLyr.BaseMain.PreFilterContextEnum.PreFilterContextWall Then
                     ' The wall context requires a selected wall, since the cast and Clear run on
                     ' utility.WallSelected.
-                    CType(utility.WallSelected, _3DMCore.Surface).ReferenceLines.Clear()
+                    utility.WallSelected.ReferenceLines.Clear()
                 End If
             End If
         End If
@@ -221,7 +221,7 @@ Partial Public Class frmPlanBuilder2
     Private Sub WB_PiersButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WB_PiersButton.Click, PiersToolStripMenuItem.Click
         ' OrElse stops the cast from running when no wall is selected. The same message is shown
         ' both when no wall is selected and when automatic pier generation is on.
-        If utility.WallSelected Is Nothing OrElse CType(utility.WallSelected, _3DMCore.Surface).AutomaticGroups = True Then
+        If utility.WallSelected Is Nothing OrElse utility.WallSelected.AutomaticGroups = True Then
             ThemeManagementUI.ShowMessage.ShowMsg("Impossibile utilizzare lo strumento disegna Maschi murari, perchè è attiva la generazione automatica dei maschi.", MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, "Debug", False, False, -1)
         Else
 

@@ -224,7 +224,7 @@ Partial Public Class frmPlanBuilder2
 
         ' AndAlso keeps the Surface cast from running when nothing is selected. A selected object
         ' that is not a Surface makes CType throw.
-        GeneraMaschiToolStripMenuItem.Enabled = (Not utility.WallSelected Is Nothing) AndAlso CType(utility.WallSelected, Surface).AutomaticGroups
+        GeneraMaschiToolStripMenuItem.Enabled = (Not utility.WallSelected Is Nothing) AndAlso utility.WallSelected.AutomaticGroups
 
     End Sub
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click

@@ -121,7 +121,7 @@ Partial Public Class frmPlanBuilder2Utility
             For Each f As TDBGeometryFrame In _frm.model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
                 If PreFilterContext = PreFilterContextEnum.Level Then
                     ' The level of a frame is read through its TDBObjectLine view.
-                    If f.Column = False AndAlso TryCast(f, TDBObjectLine).Level = _level.Level Then
+                    If f.Column = False AndAlso f.Level = _level.Level Then
                         Legend.AddIfNotPresent(f.Format.MyColor, f.Format.Name, VLegendBaseItem.FormatTypeEnum.TextureItem)
                     End If
                 ElseIf PreFilterContext = PreFilterContextEnum.Wall AndAlso f.Column = False Then
@@ -139,7 +139,7 @@ Partial Public Class frmPlanBuilder2Utility
             Legend.AddSubTitle(Language.GetFromDictionary("TDBPlan", "TDBPlan_Msg124"))
             For Each f As TDBGeometryFrame In _frm.model.Elements.Walls.WallCollection(0).Traces.TraceCollection(0).GFrames
                 If PreFilterContext = PreFilterContextEnum.Level Then
-                    If f.Column AndAlso TryCast(f, TDBObjectLine).Level = _level.Level Then
+                    If f.Column AndAlso f.Level = _level.Level Then
                         Legend.AddIfNotPresent(f.Format.MyColor, f.Format.Name, VLegendBaseItem.FormatTypeEnum.TextureItem)
                     End If
                 ElseIf PreFilterContext = PreFilterContextEnum.Wall AndAlso f.Column Then

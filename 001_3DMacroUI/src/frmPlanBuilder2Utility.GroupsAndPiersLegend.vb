@@ -225,7 +225,7 @@ Partial Public Class frmPlanBuilder2Utility
                 Legend.SetTitle(Language.GetFromDictionary("frmPlanBuilder", "Legend_Gruppi", "Text", "Messages"))
                 ' The notes text depends on whether the selected wall, cast to Surface, uses
                 ' automatic groups.
-                VisualizationNotes = If(CType(WallSelected, Surface).AutomaticGroups, Language.GetFromDictionary("frmPlanBuilder", "Legend_AutoColor", "Text", "Messages"), Language.GetFromDictionary("frmPlanBuilder", "Legend_ManualColor", "Text", "Messages"))
+                VisualizationNotes = If(WallSelected.AutomaticGroups, Language.GetFromDictionary("frmPlanBuilder", "Legend_AutoColor", "Text", "Messages"), Language.GetFromDictionary("frmPlanBuilder", "Legend_ManualColor", "Text", "Messages"))
                 If _PreFilterContext = BaseMain.PreFilterContextEnum.ModelOnWalls Then
                     If m.ShowMaschi Then
                         If maschiExist Then

@@ -71,7 +71,7 @@ Partial Public Class frmPlanBuilder2Utility
                 If mod0.ShowRefLines AndAlso RefLine.Level = _level.GetLevelDown Then view.Extension.Include(RefLine, True)
             Next
         ElseIf _PreFilterContext = PBCurrentSurface Then
-            For Each RefLine As TDBReferenceLine In DirectCast(WallSelected, Surface).ReferenceLines
+            For Each RefLine As TDBReferenceLine In WallSelected.ReferenceLines
                 If mod0.ShowRefLines Then view.Extension.Include(RefLine, True)
             Next
         End If
@@ -87,7 +87,7 @@ Partial Public Class frmPlanBuilder2Utility
                     view.Extension.Include(maximumX, maximumY)
                 ElseIf _PreFilterContext = PBCurrentSurface Then
                     If wall.Id = WallSelected.Id Then
-                        Dim ext As TDBExtension = DirectCast(wall, Surface).GetExtension()
+                        Dim ext As TDBExtension = wall.GetExtension()
                         ' A surface with no geometry has no Minimum, and then the bounds are not
                         ' overwritten.
                         If Not ext.Minimum Is Nothing Then
@@ -115,10 +115,10 @@ Partial Public Class frmPlanBuilder2Utility
                         ' wall.
                         Dim p3d1 As Vector3F = Frame.Node(0).GetAsVector3F()
                         If WallSelected IsNot Nothing Then
-                            p3d1 = DirectCast(WallSelected, _3DMCore.Element).GetReferenceSystem.ConvertFromGlobal(p3d1)
+                            p3d1 = WallSelected.GetReferenceSystem.ConvertFromGlobal(p3d1)
                             view.Extension.Include(p3d1.x, p3d1.y)
                             p3d1 = Frame.Node(1).GetAsVector3F()
-                            p3d1 = DirectCast(WallSelected, _3DMCore.Element).GetReferenceSystem.ConvertFromGlobal(p3d1)
+                            p3d1 = WallSelected.GetReferenceSystem.ConvertFromGlobal(p3d1)
                             view.Extension.Include(p3d1.x, p3d1.y)
                         End If
                     End If
@@ -126,7 +126,7 @@ Partial Public Class frmPlanBuilder2Utility
                 If _PreFilterContext = CurrentLevel Then
                     ' Compound bodies are included only on the floor level they belong to, and
                     ' only in the level context.
-                    For Each cb As _3DMCore.CompoundBody In DirectCast(wall, _3DMCore.Surface).Elements.CBodies
+                    For Each cb As _3DMCore.CompoundBody In wall.Elements.CBodies
                         'far vedere i pilastri solo nel piano di appartenenza
                         If cb.FloorLevel Is _level Then
                             CompoundBodyOperations.GetExtension(cb, view.Extension)
@@ -147,10 +147,10 @@ Partial Public Class frmPlanBuilder2Utility
                     Else
                         Dim p3d1 As Vector3F = frame.Node(0).GetAsVector3F()
                         If WallSelected IsNot Nothing Then
-                            p3d1 = DirectCast(WallSelected, _3DMCore.Element).GetReferenceSystem.ConvertFromGlobal(p3d1)
+                            p3d1 = WallSelected.GetReferenceSystem.ConvertFromGlobal(p3d1)
                             view.Extension.Include(p3d1.x, p3d1.y)
                             p3d1 = frame.Node(1).GetAsVector3F()
-                            p3d1 = DirectCast(WallSelected, _3DMCore.Element).GetReferenceSystem.ConvertFromGlobal(p3d1)
+                            p3d1 = WallSelected.GetReferenceSystem.ConvertFromGlobal(p3d1)
                             view.Extension.Include(p3d1.x, p3d1.y)
                         End If
                     End If

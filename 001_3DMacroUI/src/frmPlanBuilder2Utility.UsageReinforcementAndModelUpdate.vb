@@ -43,7 +43,7 @@ Partial Public Class frmPlanBuilder2Utility
                             ' The column's level comes from its geometry line. A column
                             ' without a geometry frame falls back to an exact Single
                             ' comparison of its top z with the level elevation.
-                            If f.model.Levels.TDBFloorLevelCollection(f.model.Levels.FindLevel(CType(f.GeometryFrame, TDBObjectLine).Level, False)) Is _level Then
+                            If f.model.Levels.TDBFloorLevelCollection(f.model.Levels.FindLevel(f.GeometryFrame.Level, False)) Is _level Then
                                 Return True
                             End If
                         Else
@@ -69,7 +69,7 @@ Partial Public Class frmPlanBuilder2Utility
                             ' The level comes from the column's geometry line. Without a
                             ' geometry frame, the top z must equal the level elevation
                             ' exactly.
-                            If fr.model.Levels.TDBFloorLevelCollection(fr.model.Levels.FindLevel(CType(fr.GeometryFrame, TDBObjectLine).Level, False)) Is _level Then
+                            If fr.model.Levels.TDBFloorLevelCollection(fr.model.Levels.FindLevel(fr.GeometryFrame.Level, False)) Is _level Then
                                 Return True
                             End If
                         Else
@@ -369,11 +369,11 @@ Partial Public Class frmPlanBuilder2Utility
                 If Not (r1.OverridingFeatures Is Nothing) Then
                     If RegionOperations.IsRegionSuperposition(r1, r, False) Then
                         If r1.OverridingFeatures.OverrideFibers Then
-                            Dim msg As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg006") & rinf & Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg007") & CType(r1.OverridingFeatures.Fibers, FibersTemplate).ToString() & "."
+                            Dim msg As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg006") & rinf & Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg007") & r1.OverridingFeatures.Fibers.ToString() & "."
                             ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
                             Return True
                         ElseIf r1.OverridingFeatures.OverrideCAM Then
-                            Dim msg As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg006") & rinf & Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg007") & CType(r1.OverridingFeatures.CAM, PastableFormat).ToString() & "."
+                            Dim msg As String = Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg006") & rinf & Language.GetFromDictionary("frmPlanBuilder", "frmPlanBuilder2Utility_Msg007") & r1.OverridingFeatures.CAM.ToString() & "."
                             ShowMessage.ShowMsg(msg, MsgBoxStyle.Exclamation, "3DMacro", False, False, -1)
                             Return True
                         End If

@@ -383,7 +383,7 @@ Partial Public Class frmPlanBuilder2Utility
             _frm.ToolStripButton16.PerformClick()
         ElseIf IsDesign Then
             ' A design command is repeated by clicking the split button's default item.
-            CType(_frm.ToolStripSplitButton1, ToolStripSplitButton).DefaultItem.PerformClick()
+            _frm.ToolStripSplitButton1.DefaultItem.PerformClick()
         End If
     End Sub
     Friend Function MouseMove(ByVal p As TDBPoint) As Boolean
