@@ -443,7 +443,7 @@ Partial Public Class ExcelOutputManager
 
         indexp = 0
         For Each pan As _3DMCore.Panel In pMaxX
-            If CType(pan, _3DMCore.WallElement).Zmax = ZpMax Then
+            If pan.Zmax = ZpMax Then
                 YpMax = YpMax + pan.CurrentYLocalDeformation(2) ' pdy
                 indexp = indexp + 1
             End If
@@ -458,7 +458,7 @@ Partial Public Class ExcelOutputManager
         Dim pMinX = From p As _3DMCore.Panel In group.Panels Where p.IsAtX(XMin, refSys) Select p
         indexp = 0
         For Each pan As _3DMCore.Panel In pMinX
-            If CType(pan, _3DMCore.WallElement).Zmax = ZpMax Then
+            If pan.Zmax = ZpMax Then
                 YpMin = YpMin + pan.CurrentYLocalDeformation(3) ' pdy
                 indexp = indexp + 1
             End If
@@ -521,7 +521,7 @@ Partial Public Class ExcelOutputManager
         If indexp > 0 Then
             For Each pan As _3DMCore.Panel In pMinZ
 
-                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(CType(pan, _3DMCore.WallElement).Wall.ModelIndex).PanelResponses(CType(pan, _3DMCore.WallElement).WallIndex)
+                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(pan.Wall.ModelIndex).PanelResponses(pan.WallIndex)
 
                 XpMin = XpMin + pr.ugdl(0).Data(0)
             Next
@@ -539,7 +539,7 @@ Partial Public Class ExcelOutputManager
 
             For Each pan As _3DMCore.Panel In pMaxZ
 
-                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(CType(pan, _3DMCore.WallElement).Wall.ModelIndex).PanelResponses(CType(pan, _3DMCore.WallElement).WallIndex)
+                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(pan.Wall.ModelIndex).PanelResponses(pan.WallIndex)
 
 
                 XpMax = XpMax + pr.ugdl(2).Data(0)
@@ -558,7 +558,7 @@ Partial Public Class ExcelOutputManager
         If indexp > 0 Then
             For Each pan As _3DMCore.Panel In pMaxX
 
-                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(CType(pan, _3DMCore.WallElement).Wall.ModelIndex).PanelResponses(CType(pan, _3DMCore.WallElement).WallIndex)
+                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(pan.Wall.ModelIndex).PanelResponses(pan.WallIndex)
 
                 YpMax = YpMax + pr.ugdl(1).Data(0)
             Next
@@ -574,7 +574,7 @@ Partial Public Class ExcelOutputManager
         If indexp > 0 Then
 
             For Each pan As _3DMCore.Panel In pMinX
-                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(CType(pan, _3DMCore.WallElement).Wall.ModelIndex).PanelResponses(CType(pan, _3DMCore.WallElement).WallIndex)
+                Dim pr As _3DMCore.PanelResponse = Me.model.Response.WallResponses(pan.Wall.ModelIndex).PanelResponses(pan.WallIndex)
                 YpMin = YpMin + pr.ugdl(3).Data(0)
             Next
             YpMin = YpMin / indexp
@@ -646,7 +646,7 @@ Partial Public Class ExcelOutputManager
                 N0 = pNodeH(0).GetAsVector3F()
                 N1 = pNodeH(1).GetAsVector3F()
 
-                Dim theIE = (From ie As _3DMCore.InterfaceEdge In CType(pan, _3DMCore.WallElement).Interfaces
+                Dim theIE = (From ie As _3DMCore.InterfaceEdge In pan.Interfaces
                              Where CheckInterface(ie, N0, N1)
                              Select ie)
 
@@ -679,7 +679,7 @@ Partial Public Class ExcelOutputManager
                 N0 = pNodeH(0).GetAsVector3F()
                 N1 = pNodeH(1).GetAsVector3F()
 
-                Dim theIE = (From ie As _3DMCore.InterfaceEdge In CType(pan, _3DMCore.WallElement).Interfaces
+                Dim theIE = (From ie As _3DMCore.InterfaceEdge In pan.Interfaces
                              Where CheckInterface(ie, N0, N1)
                              Select ie)
 
@@ -712,7 +712,7 @@ Partial Public Class ExcelOutputManager
                 N0 = pNodeH(0).GetAsVector3F()
                 N1 = pNodeH(1).GetAsVector3F()
 
-                Dim theIE = (From ie As _3DMCore.InterfaceEdge In CType(pan, _3DMCore.WallElement).Interfaces
+                Dim theIE = (From ie As _3DMCore.InterfaceEdge In pan.Interfaces
                              Where CheckInterface(ie, N0, N1)
                              Select ie)
 
@@ -744,7 +744,7 @@ Partial Public Class ExcelOutputManager
                 pNodeH = pan.GetNodeAtX(XMax, refSys)
                 N0 = pNodeH(0).GetAsVector3F()
                 N1 = pNodeH(1).GetAsVector3F()
-                Dim theIE = (From ie As _3DMCore.InterfaceEdge In CType(pan, _3DMCore.WallElement).Interfaces
+                Dim theIE = (From ie As _3DMCore.InterfaceEdge In pan.Interfaces
                              Where CheckInterface(ie, N0, N1)
                              Select ie)
 
@@ -799,7 +799,7 @@ Partial Public Class ExcelOutputManager
                     N0 = pNodeH(0).GetAsVector3F()
                     N1 = pNodeH(1).GetAsVector3F()
 
-                    Dim theIE = (From ie As _3DMCore.InterfaceEdge In CType(pan, _3DMCore.WallElement).Interfaces
+                    Dim theIE = (From ie As _3DMCore.InterfaceEdge In pan.Interfaces
                                  Where CheckInterface(ie, N0, N1)
                                  Select ie)
 
@@ -837,8 +837,8 @@ Partial Public Class ExcelOutputManager
         Dim P11 As BaseLyr.Vector3F
         Dim rc As Integer
 
-        P00 = CType(ie.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F()
-        P01 = CType(ie.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F()
+        P00 = ie.Interf.Node(0).GetAsVector3F()
+        P01 = ie.Interf.Node(1).GetAsVector3F()
         P10 = n0
         P11 = n1
 
@@ -1004,22 +1004,22 @@ Partial Public Class ExcelOutputManager
                 ' nodes of the first and last interfaces, whatever the node order of each.
                 ' Example: first nodes at 0 and 50, last nodes at 150 and 200. The pairings
                 ' give 200, 150, 100 and 150, so lenEdge = 200.
-                lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
 
-                If lenEdge < (CType(iESt.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F().Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F())).Abs()) Then
+                If lenEdge < (iESt.Interf.Node(0).GetAsVector3F().Subtr((iEEnd.Interf.Node(0).GetAsVector3F())).Abs()) Then
                     i1 = 0
                     i2 = 0
-                    lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                    lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
                 End If
-                If lenEdge < (CType(iESt.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F().Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F())).Abs()) Then
+                If lenEdge < (iESt.Interf.Node(1).GetAsVector3F().Subtr((iEEnd.Interf.Node(0).GetAsVector3F())).Abs()) Then
                     i1 = 1
                     i2 = 0
-                    lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                    lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
                 End If
-                If lenEdge < (CType(iESt.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F().Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F())).Abs()) Then
+                If lenEdge < (iESt.Interf.Node(1).GetAsVector3F().Subtr((iEEnd.Interf.Node(1).GetAsVector3F())).Abs()) Then
                     i1 = 1
                     i2 = 1
-                    lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                    lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
                 End If
 
                 ' Moments are taken about the midpoint of the side, found from the same
@@ -1043,11 +1043,11 @@ Partial Public Class ExcelOutputManager
                     pr = Me.model.Response.WallResponses([interface].Owner.Wall.ModelIndex).InterfaceResponses([interface].Interf.WallIndex)
 
                     I = 0
-                    savePan = CType([interface].Interf.Element(I), _3DMCore.WallElement)
+                    savePan = [interface].Interf.Element(I)
 
                     If Not savePan.IsMasonryElement Then
                         I = 1
-                        savePan = CType([interface].Interf.Element(I), _3DMCore.WallElement)
+                        savePan = [interface].Interf.Element(I)
                         If Not savePan.IsMasonryElement Then Continue For
 
                     End If
@@ -1168,22 +1168,22 @@ Partial Public Class ExcelOutputManager
                 ' End Station
                 i2 = 1
 
-                lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
 
-                If lenEdge < (CType(iESt.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F().Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F())).Abs()) Then
+                If lenEdge < (iESt.Interf.Node(0).GetAsVector3F().Subtr((iEEnd.Interf.Node(0).GetAsVector3F())).Abs()) Then
                     i1 = 0
                     i2 = 0
-                    lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                    lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
                 End If
-                If lenEdge < (CType(iESt.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F().Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F())).Abs()) Then
+                If lenEdge < (iESt.Interf.Node(1).GetAsVector3F().Subtr((iEEnd.Interf.Node(0).GetAsVector3F())).Abs()) Then
                     i1 = 1
                     i2 = 0
-                    lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                    lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
                 End If
-                If lenEdge < (CType(iESt.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F().Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F())).Abs()) Then
+                If lenEdge < (iESt.Interf.Node(1).GetAsVector3F().Subtr((iEEnd.Interf.Node(1).GetAsVector3F())).Abs()) Then
                     i1 = 1
                     i2 = 1
-                    lenEdge = (CType(iESt.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(iEEnd.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+                    lenEdge = (iESt.Interf.Node(i1).GetAsVector3F()).Subtr((iEEnd.Interf.Node(i2).GetAsVector3F())).Abs()
                 End If
 
 
@@ -1197,11 +1197,11 @@ Partial Public Class ExcelOutputManager
                     pr = Me.model.Response.WallResponses([interface].Owner.Wall.ModelIndex).InterfaceResponses([interface].Interf.WallIndex)
 
                     I = 0
-                    savePan = CType([interface].Interf.Element(I), _3DMCore.WallElement)
+                    savePan = [interface].Interf.Element(I)
 
                     If Not savePan.IsMasonryElement Then
                         I = 1
-                        savePan = CType([interface].Interf.Element(I), _3DMCore.WallElement)
+                        savePan = [interface].Interf.Element(I)
                         If Not savePan.IsMasonryElement Then Continue For
 
                     End If
@@ -1686,7 +1686,7 @@ Partial Public Class ExcelOutputManager
 
         Dim nStatus As Integer = 0
         For Each pan In group.Panels
-            Dim pr As _3DMCore.PanelResponse = model.Response.WallResponses(CType(pan, _3DMCore.WallElement).Wall.ModelIndex).PanelResponses(CType(pan, _3DMCore.WallElement).WallIndex)
+            Dim pr As _3DMCore.PanelResponse = model.Response.WallResponses(pan.Wall.ModelIndex).PanelResponses(pan.WallIndex)
             Select Case CInt(pan.SpringsDiagonal(0).CurrentState)
                 Case _3DMCore.SpringState.SPRING_UNDEFINED, _3DMCore.SpringState.SPRING_EMPTY, _3DMCore.SpringState.SPRING_ELASTIC, _3DMCore.SpringState.SPRING_ELASTIC_MAXFORCE
                     nStatus = Math.Max(nStatus, 0)
@@ -1736,26 +1736,26 @@ Partial Public Class ExcelOutputManager
 
         Dim lenEdge As Single
 
-        lenEdge = (CType(first.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(last.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+        lenEdge = (first.Interf.Node(i1).GetAsVector3F()).Subtr((last.Interf.Node(i2).GetAsVector3F())).Abs()
 
-        If lenEdge < (CType(first.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F().Subtr((CType(last.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F())).Abs()) Then
+        If lenEdge < (first.Interf.Node(0).GetAsVector3F().Subtr((last.Interf.Node(0).GetAsVector3F())).Abs()) Then
             i1 = 0
             i2 = 0
-            lenEdge = (CType(first.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(last.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+            lenEdge = (first.Interf.Node(i1).GetAsVector3F()).Subtr((last.Interf.Node(i2).GetAsVector3F())).Abs()
         End If
-        If lenEdge < (CType(first.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F().Subtr((CType(last.Interf, _3DMCore.WallElement).Node(0).GetAsVector3F())).Abs()) Then
+        If lenEdge < (first.Interf.Node(1).GetAsVector3F().Subtr((last.Interf.Node(0).GetAsVector3F())).Abs()) Then
             i1 = 1
             i2 = 0
-            lenEdge = (CType(first.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(last.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+            lenEdge = (first.Interf.Node(i1).GetAsVector3F()).Subtr((last.Interf.Node(i2).GetAsVector3F())).Abs()
         End If
-        If lenEdge < (CType(first.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F().Subtr((CType(last.Interf, _3DMCore.WallElement).Node(1).GetAsVector3F())).Abs()) Then
+        If lenEdge < (first.Interf.Node(1).GetAsVector3F().Subtr((last.Interf.Node(1).GetAsVector3F())).Abs()) Then
             i1 = 1
             i2 = 1
-            lenEdge = (CType(first.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr((CType(last.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())).Abs()
+            lenEdge = (first.Interf.Node(i1).GetAsVector3F()).Subtr((last.Interf.Node(i2).GetAsVector3F())).Abs()
         End If
 
 
-        _3DMCore.UtilModel.AssignVectorToMidPoint(centerBariPoint, CType(first.Interf, _3DMCore.WallElement).Node(i1), CType(last.Interf, _3DMCore.WallElement).Node(i2), 0.5)
+        _3DMCore.UtilModel.AssignVectorToMidPoint(centerBariPoint, first.Interf.Node(i1), last.Interf.Node(i2), 0.5)
 
         If BaricentricPoint Then
             Return centerBariPoint
@@ -1786,7 +1786,7 @@ Partial Public Class ExcelOutputManager
         N0 = 0
         M = 0
 
-        N1 = (CType(first.Interf, _3DMCore.WallElement).Node(i1).GetAsVector3F()).Subtr(CType(last.Interf, _3DMCore.WallElement).Node(i2).GetAsVector3F())
+        N1 = (first.Interf.Node(i1).GetAsVector3F()).Subtr(last.Interf.Node(i2).GetAsVector3F())
         N1.Normalize()
 
         safeCounter = 0
@@ -1799,11 +1799,11 @@ Partial Public Class ExcelOutputManager
                 pr = Me.model.Response.WallResponses([interface].Owner.Wall.ModelIndex).InterfaceResponses([interface].Interf.WallIndex)
 
                 i3 = 0
-                savePan = CType([interface].Interf.Element(i3), _3DMCore.WallElement)
+                savePan = [interface].Interf.Element(i3)
 
                 If Not savePan.IsMasonryElement Then
                     i3 = 1
-                    savePan = CType([interface].Interf.Element(i3), _3DMCore.WallElement)
+                    savePan = [interface].Interf.Element(i3)
                     If Not savePan.IsMasonryElement Then Continue For
 
                 End If
@@ -2091,7 +2091,7 @@ Partial Public Class ExcelOutputManager
                                         ' width stays 16 in every case.
                                         If frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.F3D Then
                                             Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
-                                                            frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
+                                                            frame.Id, frame.ComputationalNode(i).Id,
                                                             frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), frame.CurrentZShearingExternal(i),
                                                             frame.CurrentYBendingExternal(i), frame.CurrentZBendingExternal(i),
                                                             frame.CurrentForceXAxialExternal(i), frame.CurrentForceYShearingExternal(i), frame.CurrentForceZShearingExternal(i),
@@ -2100,7 +2100,7 @@ Partial Public Class ExcelOutputManager
 
                                         ElseIf frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.BH Then
                                             Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
-                                                            frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
+                                                            frame.Id, frame.ComputationalNode(i).Id,
                                                             frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), "-",
                                                             "-", frame.CurrentZBendingExternal(i),
                                                             frame.CurrentForceXAxialExternal(i), frame.CurrentForceYShearingExternal(i), "-",
@@ -2110,7 +2110,7 @@ Partial Public Class ExcelOutputManager
                                         Else
 
                                             Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
-                                                            frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
+                                                            frame.Id, frame.ComputationalNode(i).Id,
                                                             frame.CurrentXAxialExternal(i), "-", "-",
                                                             "-", "-",
                                                             frame.CurrentForceXAxialExternal(i), "-", "-",
@@ -2184,7 +2184,7 @@ Partial Public Class ExcelOutputManager
 
                                             If frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.F3D Then
                                                 Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
-                                                                frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
+                                                                frame.Id, frame.ComputationalNode(i).Id,
                                                                 frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), frame.CurrentZShearingExternal(i),
                                                                 frame.CurrentYBendingExternal(i), frame.CurrentZBendingExternal(i),
                                                                 frame.CurrentForceXAxialExternal(i), frame.CurrentForceYShearingExternal(i), frame.CurrentForceZShearingExternal(i),
@@ -2193,7 +2193,7 @@ Partial Public Class ExcelOutputManager
 
                                             ElseIf frame.GetBehaviour() = _3DMCore.FrameTemplate.BehaviourType.BH Then
                                                 Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
-                                                                frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
+                                                                frame.Id, frame.ComputationalNode(i).Id,
                                                                 frame.CurrentXAxialExternal(i), frame.CurrentYShearingExternal(i), "-",
                                                                 "-", frame.CurrentZBendingExternal(i),
                                                                 frame.CurrentForceXAxialExternal(i), frame.CurrentForceYShearingExternal(i), "-",
@@ -2203,7 +2203,7 @@ Partial Public Class ExcelOutputManager
                                             Else
 
                                                 Me.AddRowData(ws, riga, it.Analysis.Name, it.StepAnalysis, group.Name,
-                                                                frame.Id, CType(frame.ComputationalNode(i), _3DMCore.StructuralElement).Id,
+                                                                frame.Id, frame.ComputationalNode(i).Id,
                                                                 frame.CurrentXAxialExternal(i), "-", "-",
                                                                 "-", "-",
                                                                 frame.CurrentForceXAxialExternal(i), "-", "-",

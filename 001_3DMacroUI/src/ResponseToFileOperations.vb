@@ -21,7 +21,7 @@ Public Class ResponseToFileOperations
     Public Shared Sub ForzaInternaDiagonale(ByRef file As StreamWriter, p As Panel, nstep As Integer)
         ' The panel response must be an ElementResponseWithSprings, or CType throws. The value
         ' is the first data item of spring 0 in spring group 1.
-        Dim forzaDiag As Single = CType(p.model.Response.WallResponses(p.Wall.ModelIndex).PanelResponses(p.WallIndex), ElementResponseWithSprings).SpringGroupResponses(1).SpringResponses(0).Strength.Data(0)
+        Dim forzaDiag As Single = p.model.Response.WallResponses(p.Wall.ModelIndex).PanelResponses(p.WallIndex).SpringGroupResponses(1).SpringResponses(0).Strength.Data(0)
         ' Shear from the diagonal spring force: twice the horizontal component of that force.
         ' For example, B=3, H=4 gives a diagonal of 5, so a force of 10 yields 2*10*3/5 = 12.
         Dim taglio As Single = 2 * Math.Abs(forzaDiag) * p.B / Math.Sqrt(p.B ^ 2 + p.H ^ 2)
@@ -153,7 +153,7 @@ lMD1:
                                 file.Write(p.Id.ToString + ";")
                                 ' The "*" prefix and interface node ids mark per-interface
                                 ' rows apart from edge rows.
-                                file.Write("*" + CType(Sp.Interf.Node(0), StructuralElement).Id.ToString + "-" + CType(Sp.Interf.Node(1), StructuralElement).Id.ToString + ";")
+                                file.Write("*" + Sp.Interf.Node(0).Id.ToString + "-" + Sp.Interf.Node(1).Id.ToString + ";")
                                 file.Write(Vdx.ToString + ";")
                                 file.Write(Vdy.ToString + ";")
                                 file.Write(Vn.ToString + ";")
@@ -188,7 +188,7 @@ lMD1:
                     If MD Then
                         file.Write(nstep.ToString + ";")
                         file.Write(p.Id.ToString + ";")
-                        file.Write(CType(p.ComputationalNode(iEdge), StructuralElement).Id.ToString & "-" & CType(p.ComputationalNode(ie), StructuralElement).Id.ToString + ";")
+                        file.Write(p.ComputationalNode(iEdge).Id.ToString & "-" & p.ComputationalNode(ie).Id.ToString + ";")
                         file.Write(vamed.ToString + ";")
                         file.Write(Nedge.ToString + ";")
                         file.Write(nmed.ToString + ";")
@@ -202,7 +202,7 @@ lMD1:
                     Else
                         file.Write(nstep.ToString + ";")
                         file.Write(p.Id.ToString + ";")
-                        file.Write(CType(p.ComputationalNode(iEdge), StructuralElement).Id.ToString & "-" & CType(p.ComputationalNode(ie), StructuralElement).Id.ToString + ";")
+                        file.Write(p.ComputationalNode(iEdge).Id.ToString & "-" & p.ComputationalNode(ie).Id.ToString + ";")
                         '''stampo le forze interne
                         file.Write(vamed.ToString + ";")
                         file.Write(Nedge.ToString + ";")

@@ -69,9 +69,9 @@ Public Class frmNodeResponse
     Private Sub GetFrameList()
         Dim cn As Node = NodeResponse.CNode
         ' Only concrete frames of the first wall that touch this computational node are listed.
-        For Each f As Frame In CType(model.Elements.Walls.WallCollection(0), Surface).Elements.Frames
+        For Each f As Frame In model.Elements.Walls.WallCollection(0).Elements.Frames
             If TypeOf f.GetSection.Material Is ConcreteMaterial Then
-                If (CType(f, WallElement).ComputationalNode.Contains(cn)) Then
+                If (f.ComputationalNode.Contains(cn)) Then
                     NodeResponse.Frames.Add(f)
                 End If
             End If
@@ -98,8 +98,8 @@ Public Class frmNodeResponse
         Dim fensalix As Integer = 0
         For i = 0 To model.Elements.AUStatics.Count - 1
             Dim taula As AUStatic = model.Elements.AUStatics.AUStaticCollection(i)
-            If ListaAnalisi.ContainsKey(CType(taula, Analysis).Name) Then
-                If ListaAnalisi(CType(taula, Analysis).Name) Then
+            If ListaAnalisi.ContainsKey(taula.Name) Then
+                If ListaAnalisi(taula.Name) Then
                     'Carica della massima capacità/domanda delle aste della taula per lo stato limite selezionato.
                     'Assegna il passso di analisi all'array che verrà utilizzato per caricare la progressiva forza normale e taglio.
 
@@ -126,19 +126,19 @@ Public Class frmNodeResponse
                                     End If
                                     If CurrentStep >= 0 Then
                                         gf = True
-                                        _3DMCore._3DOutFile.GetFramesForcesEnvelope(CType(taula, AUStatic), model.Elements.Walls.WallCollection(0), CurrentStep)
+                                        _3DMCore._3DOutFile.GetFramesForcesEnvelope(taula, model.Elements.Walls.WallCollection(0), CurrentStep)
                                         ' If loading wall 0 left this frame without a response,
                                         ' its forces are read from its first afference wall
                                         ' instead.
                                         If f.FrameResponse Is Nothing AndAlso f.GeometryFrame IsNot Nothing AndAlso f.GeometryFrame.AfferenceWalls.Count > 0 Then
-                                            _3DMCore._3DOutFile.GetFramesForcesEnvelope(CType(taula, AUStatic), f.GeometryFrame.AfferenceWalls.WallCollection(0), CurrentStep)
+                                            _3DMCore._3DOutFile.GetFramesForcesEnvelope(taula, f.GeometryFrame.AfferenceWalls.WallCollection(0), CurrentStep)
                                         End If
 
                                         Dim j As Integer = 0
                                         ' The end of the frame is index 1 when its second
                                         ' computational node is this node, otherwise index 0, the
                                         ' first end.
-                                        If CType(f, WallElement).ComputationalNode(1).Id = CType(NodeResponse.CNode, StructuralElement).Id Then
+                                        If f.ComputationalNode(1).Id = NodeResponse.CNode.Id Then
                                             j = 1
                                         End If
 
@@ -162,7 +162,7 @@ Public Class frmNodeResponse
                             _3DMCore._3DOutFile.GetFramesForcesEnvelope(taula, model.Elements.Walls.WallCollection(0), CurrentStep)
 
                             Dim j As Integer = 0
-                            If CType(f, WallElement).ComputationalNode(1).Id = CType(NodeResponse.CNode, StructuralElement).Id Then
+                            If f.ComputationalNode(1).Id = NodeResponse.CNode.Id Then
                                 j = 1
                             End If
 
@@ -180,7 +180,7 @@ Public Class frmNodeResponse
         ' scaled.
         EnvelopeMx.Multiply(0.01F)
         If gf Then
-            DataGridView1.Rows.Add(CType(f, StructuralElement).Id.ToString, EnvelopeFx.x.ToString, EnvelopeFx.y.ToString, EnvelopeFx.z.ToString, EnvelopeMx.y.ToString, EnvelopeMx.z.ToString)
+            DataGridView1.Rows.Add(f.Id.ToString, EnvelopeFx.x.ToString, EnvelopeFx.y.ToString, EnvelopeFx.z.ToString, EnvelopeMx.y.ToString, EnvelopeMx.z.ToString)
         Else
             ' The warning fills only the first two columns of its row.
             DataGridView1.Rows.Add("Attenzione", "Nessuna analisi eseguita per lo stato limite selezionato")
