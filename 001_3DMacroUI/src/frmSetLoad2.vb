@@ -116,9 +116,9 @@ EndInternalVar:
         End If
         Select Case LoadType
             Case LoadTypeEnum.Area
-                For Each obj2 In Floors
-                    obj2.Load = CFormatInput1.GetFormat
-                    obj2.IsToUpdate = True
+                For Each flr In Floors
+                    flr.Load = CFormatInput1.GetFormat
+                    flr.IsToUpdate = True
                 Next
             Case LoadTypeEnum.LineFrame
                 ' Frame Loads
