@@ -329,9 +329,9 @@ Partial Public Class MainForm
 
             Dim sp As Frame = Nothing
             If Not IsNothing(model.Selector.Selection) Then
-                ' Only a selection of Type 6 is cast to Frame and passed to Prepare. Anything else
+                ' Only a frame selection is cast to Frame and passed to Prepare. Anything else
                 ' passes Nothing.
-                If model.Selector.Selection.Type = 6 Then
+                If model.Selector.Selection.Type = ElementTypeCode.Frame Then
                     sp = CType(model.Selector.Selection, Frame)
                 End If
             End If
@@ -630,7 +630,7 @@ Partial Public Class MainForm
         Dim frTemp As FrameTemplate = mTool.CurrentFormat
         ' When a frame is selected, its format replaces the tool's current format as the starting
         ' value.
-        If Not model.Selector.Selection Is Nothing AndAlso model.Selector.Selection.Type = 6 Then
+        If Not model.Selector.Selection Is Nothing AndAlso model.Selector.Selection.Type = ElementTypeCode.Frame Then
             frTemp = model.Selector.Selection.GetAsFrame.Format
         End If
         CFormatInput1.PrepareFIL(Modeller.model, formatType.eTFrame, frTemp, "")

@@ -434,17 +434,17 @@ Partial Public Class MainForm
             ShowDefaultContextMenu(x, y)
         Else
             Select Case Element.Type
-                Case 1
+                Case ElementTypeCode.Panel
                     ShowPanelContextMenu(x, y)
-                Case 7
+                Case ElementTypeCode.Body
                     ShowBodyContextMenu(x, y)
-                Case 6
+                Case ElementTypeCode.Frame
                     ShowFrameContextMenu(x, y)
-                Case 151
+                Case ElementTypeCode.SimpleBody
                     ShowFloorContextMenu(x, y)
-                Case 252
+                Case ElementTypeCode.FoundationSimBeam
                     ShowGRestraintContextMenu(x, y)
-                Case 251
+                Case ElementTypeCode.LineLoad
                     ShowLineLoadContextMenu(x, y)
             End Select
         End If

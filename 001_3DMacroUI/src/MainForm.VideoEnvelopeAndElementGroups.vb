@@ -142,7 +142,7 @@ Partial Public Class MainForm
 
         Dim MeshConditioner As _3DMCore.TDBGeometryRegion
         Dim face As _3DMCore.FaceElement
-        If model.Selector.Selection.Type = 7 Then
+        If model.Selector.Selection.Type = ElementTypeCode.Body Then
             face = model.Selector.Selection.GetAsBody
             If model.Selector.Selection.GetAsBody.MeshConditioner IsNot Nothing Then
                 MeshConditioner = model.Selector.Selection.GetAsBody.MeshConditioner
@@ -195,7 +195,7 @@ Partial Public Class MainForm
 
         If Me.model.Selector.Selection IsNot Nothing Then
             Select Case Me.model.Selector.Selection.Type
-                Case 6
+                Case ElementTypeCode.Frame
                     fr = Me.model.Selector.Selection.GetAsFrame
                     Dim frm As New EnvelopeFrameForm
                     frm.Init(fr)
