@@ -144,17 +144,17 @@ Public Class frmFrameAttach2
 
         ' Type 3 ticks the simple box and types 1 and 2 set it to Indeterminate here, because
         ' suspendEvents stops AdvancedChanged from doing so while the radios are loaded.
-        If f.AttachTypeNode0 = 3 Then
+        If f.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both Then
             CheckBox0Simple.Checked = True
-        ElseIf f.AttachTypeNode0 = 1 OrElse f.AttachTypeNode0 = 2 Then
+        ElseIf f.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane OrElse f.AttachTypeNode0 = _3DMCore.Frame.AttachType.OutOfPlane Then
             CheckBox0Simple.CheckState = CheckState.Indeterminate
         Else
             CheckBox0Simple.Checked = False
         End If
-        If f.AttachTypeNode1 = 3 Then
+        If f.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both Then
             CheckBox1Simple.Checked = True
             RadioP1Both.Checked = True
-        ElseIf f.AttachTypeNode1 = 1 OrElse f.AttachTypeNode1 = 2 Then
+        ElseIf f.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane OrElse f.AttachTypeNode1 = _3DMCore.Frame.AttachType.OutOfPlane Then
             CheckBox1Simple.CheckState = CheckState.Indeterminate
         Else
             CheckBox1Simple.Checked = False
@@ -163,29 +163,29 @@ Public Class frmFrameAttach2
         'Pooning vincoli interni nodi avanzato
         Select Case f.AttachTypeNode0
             ' A type outside 0 to 3 leaves every radio of that node unchecked.
-            Case 1
+            Case _3DMCore.Frame.AttachType.InPlane
                 RadioP0InPlane.Checked = True
                 CheckBoxSimple = True
-            Case 2
+            Case _3DMCore.Frame.AttachType.OutOfPlane
                 RadioP0OutPlane.Checked = True
                 CheckBoxSimple = True
-            Case 3
+            Case _3DMCore.Frame.AttachType.Both
                 RadioP0Both.Checked = True
-            Case 0
+            Case _3DMCore.Frame.AttachType.None
                 RadioP0None.Checked = True
         End Select
 
 
         Select Case f.AttachTypeNode1
-            Case 1
+            Case _3DMCore.Frame.AttachType.InPlane
                 RadioP1InPlane.Checked = True
                 CheckBoxSimple = True
-            Case 2
+            Case _3DMCore.Frame.AttachType.OutOfPlane
                 RadioP1OutPlane.Checked = True
                 CheckBoxSimple = True
-            Case 3
+            Case _3DMCore.Frame.AttachType.Both
                 RadioP1Both.Checked = True
-            Case 0
+            Case _3DMCore.Frame.AttachType.None
                 RadioP1None.Checked = True
         End Select
         TabControl1.SelectedIndex = 0
@@ -294,7 +294,7 @@ Public Class frmFrameAttach2
             ' False. One-sided types 1 and 2 count as attached.
             For Each frame As TDBGeometryFrame In gfs
                 checkBoxSimple0 = False
-                If frame.AttachTypeNode0 <> 0 Then
+                If frame.AttachTypeNode0 <> _3DMCore.Frame.AttachType.None Then
                     checkBoxSimple0 = True
                     Exit For
                 End If
@@ -303,7 +303,7 @@ Public Class frmFrameAttach2
             Dim checkBoxSimple1 As Boolean
             For Each frame As TDBGeometryFrame In gfs
                 checkBoxSimple1 = False
-                If frame.AttachTypeNode1 <> 0 Then
+                If frame.AttachTypeNode1 <> _3DMCore.Frame.AttachType.None Then
                     checkBoxSimple1 = True
                     Exit For
                 End If
@@ -611,17 +611,17 @@ Public Class frmFrameAttach2
         If CurrentFrames Is Nothing Then
 
             ' Reset first, so a node with no matching choice ends at 0.
-            CurrentFrame.AttachTypeNode0 = 0
-            CurrentFrame.AttachTypeNode1 = 0
+            CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.None
+            CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.None
 
             ' In 2D only type 1 exists, and a tick in either view maps to it.
             If (CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1) Then
                 '2d collegamento incastro
                 If CheckBox0Simple.Checked OrElse RadioP0InPlane.Checked Then
-                    CurrentFrame.AttachTypeNode0 = 1
+                    CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
                 End If
                 If CheckBox1Simple.Checked OrElse RadioP1InPlane.Checked Then
-                    CurrentFrame.AttachTypeNode1 = 1
+                    CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
                 End If
             Else
                 'Collegamento incastro 3d
@@ -630,43 +630,43 @@ Public Class frmFrameAttach2
                     ' choice, so they decide; a plain tick means both sides.
                     If CheckBox0Simple.CheckState = CheckState.Indeterminate Then
                         If RadioP0Both.Checked Then
-                            CurrentFrame.AttachTypeNode0 = 3
+                            CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
                         ElseIf RadioP0InPlane.Checked Then
-                            CurrentFrame.AttachTypeNode0 = 1
+                            CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
                         ElseIf RadioP0OutPlane.Checked Then
-                            CurrentFrame.AttachTypeNode0 = 2
+                            CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.OutOfPlane
                         End If
                     ElseIf CheckBox0Simple.Checked Then
-                        CurrentFrame.AttachTypeNode0 = 3
+                        CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
                     End If
                     If CheckBox1Simple.CheckState = CheckState.Indeterminate Then
                         If RadioP1Both.Checked Then
-                            CurrentFrame.AttachTypeNode1 = 3
+                            CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
                         ElseIf RadioP1InPlane.Checked Then
-                            CurrentFrame.AttachTypeNode1 = 1
+                            CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
                         ElseIf RadioP1OutPlane.Checked Then
-                            CurrentFrame.AttachTypeNode1 = 2
+                            CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.OutOfPlane
                         End If
                     ElseIf CheckBox1Simple.Checked Then
-                        CurrentFrame.AttachTypeNode1 = 3
+                        CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
                     End If
 
                 Else
 
                     ' Advanced view shown: the radios decide directly and None leaves 0.
                     If RadioP0Both.Checked Then
-                        CurrentFrame.AttachTypeNode0 = 3
+                        CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
                     ElseIf RadioP0InPlane.Checked Then
-                        CurrentFrame.AttachTypeNode0 = 1
+                        CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
                     ElseIf RadioP0OutPlane.Checked Then
-                        CurrentFrame.AttachTypeNode0 = 2
+                        CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.OutOfPlane
                     End If
                     If RadioP1Both.Checked Then
-                        CurrentFrame.AttachTypeNode1 = 3
+                        CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
                     ElseIf RadioP1InPlane.Checked Then
-                        CurrentFrame.AttachTypeNode1 = 1
+                        CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
                     ElseIf RadioP1OutPlane.Checked Then
-                        CurrentFrame.AttachTypeNode1 = 2
+                        CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.OutOfPlane
                     End If
 
                 End If
@@ -683,21 +683,21 @@ Public Class frmFrameAttach2
                 ' decided per beam by the same 2D test.
                 If CheckBox0Simple.Checked Then
                     If frame.model.Behaviour = 0 AndAlso CType(frame.Format, FrameTemplate).FrameType = 1 Then
-                        frame.AttachTypeNode0 = 1
+                        frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
                     Else
-                        frame.AttachTypeNode0 = 3
+                        frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
                     End If
                 Else
-                    frame.AttachTypeNode0 = 0
+                    frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.None
                 End If
                 If CheckBox1Simple.Checked Then
                     If frame.model.Behaviour = 0 AndAlso CType(frame.Format, FrameTemplate).FrameType = 1 Then
-                        frame.AttachTypeNode1 = 1
+                        frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
                     Else
-                        frame.AttachTypeNode1 = 3
+                        frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
                     End If
                 Else
-                    frame.AttachTypeNode1 = 0
+                    frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.None
                 End If
 
                 'Set dei carichi
@@ -746,45 +746,45 @@ Public Class frmFrameAttach2
     Private Sub SetSingleFrame(f As TDBGeometryFrame)
 
         'Collegamento incastro asta semplice a singolo frame 3d
-        f.AttachTypeNode0 = 0
-        f.AttachTypeNode1 = 0
+        f.AttachTypeNode0 = _3DMCore.Frame.AttachType.None
+        f.AttachTypeNode1 = _3DMCore.Frame.AttachType.None
         If SplitContainer1.Panel2Collapsed Then
             If CheckBox0Simple.CheckState = CheckState.Indeterminate Then
                 If RadioP0Both.Checked Then
-                    f.AttachTypeNode0 = 3
+                    f.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
                 ElseIf RadioP0InPlane.Checked Then
-                    f.AttachTypeNode0 = 1
+                    f.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
                 ElseIf RadioP0OutPlane.Checked Then
-                    f.AttachTypeNode0 = 2
+                    f.AttachTypeNode0 = _3DMCore.Frame.AttachType.OutOfPlane
                 End If
             ElseIf CheckBox0Simple.Checked Then
-                f.AttachTypeNode0 = 3
+                f.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
             End If
             If CheckBox1Simple.CheckState = CheckState.Indeterminate Then
                 If RadioP1Both.Checked Then
-                    f.AttachTypeNode1 = 3
+                    f.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
                 ElseIf RadioP1InPlane.Checked Then
-                    f.AttachTypeNode1 = 1
+                    f.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
                 ElseIf RadioP1OutPlane.Checked Then
-                    f.AttachTypeNode1 = 2
+                    f.AttachTypeNode1 = _3DMCore.Frame.AttachType.OutOfPlane
                 End If
             ElseIf CheckBox1Simple.Checked Then
-                f.AttachTypeNode1 = 3
+                f.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
             End If
         Else
             If RadioP0Both.Checked Then
-                f.AttachTypeNode0 = 3
+                f.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
             ElseIf RadioP0InPlane.Checked Then
-                f.AttachTypeNode0 = 1
+                f.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
             ElseIf RadioP0OutPlane.Checked Then
-                f.AttachTypeNode0 = 2
+                f.AttachTypeNode0 = _3DMCore.Frame.AttachType.OutOfPlane
             End If
             If RadioP1Both.Checked Then
-                f.AttachTypeNode1 = 3
+                f.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
             ElseIf RadioP1InPlane.Checked Then
-                f.AttachTypeNode1 = 1
+                f.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
             ElseIf RadioP1OutPlane.Checked Then
-                f.AttachTypeNode1 = 2
+                f.AttachTypeNode1 = _3DMCore.Frame.AttachType.OutOfPlane
             End If
         End If
         f.ModifiedState.SetModifiedFormat()
