@@ -25,7 +25,7 @@ Partial Public Class MainForm
     Public Sub LaunchFormRun(Optional AnalysisToCheck As AUStatic = Nothing, Optional AutoRun As Boolean = False)
         ' A nonzero BlockLevel skips the update, so the run can start while NeedsUpdating is still
         ' set.
-        If model.BlockLevel = 0 AndAlso model.NeedsUpdating Then
+        If model.BlockLevel = _3DMCore.Model.BlockLevels.None AndAlso model.NeedsUpdating Then
             model.IsToUpdate = True
             UpdateModel()
         End If

@@ -115,7 +115,7 @@ Partial Public Class MainForm
         If model Is Nothing OrElse Me.model.UI.DXView.Parent Is Nothing Then Exit Sub
 
         'Aggiorno il frame 
-        If ShowComputationalModel = False And model.BlockLevel = 0 Then
+        If ShowComputationalModel = False And model.BlockLevel = _3DMCore.Model.BlockLevels.None Then
             For Each f As _3DMCore.Section In model.Elements.FrameSections
                 f.UpdateVertices()
             Next

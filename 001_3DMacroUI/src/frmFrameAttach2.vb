@@ -199,7 +199,7 @@ Public Class frmFrameAttach2
         End If
 
         'radio button 3d disabilitati in 2d
-        If CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
+        If CurrentFrame.model.Behaviour = _3DMCore.Model.BehaviourType.InPlane AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Tie Then
             RadioP0OutPlane.Enabled = False
             RadioP1OutPlane.Enabled = False
             RadioP0Both.Enabled = False
@@ -615,7 +615,7 @@ Public Class frmFrameAttach2
             CurrentFrame.AttachTypeNode1 = _3DMCore.Frame.AttachType.None
 
             ' In 2D only type 1 exists, and a tick in either view maps to it.
-            If (CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1) Then
+            If (CurrentFrame.model.Behaviour = _3DMCore.Model.BehaviourType.InPlane AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Tie) Then
                 '2d collegamento incastro
                 If CheckBox0Simple.Checked OrElse RadioP0InPlane.Checked Then
                     CurrentFrame.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
@@ -682,7 +682,7 @@ Public Class frmFrameAttach2
                 ' Every beam in the set gets the same choice; whether a tick means 1 or 3 is
                 ' decided per beam by the same 2D test.
                 If CheckBox0Simple.Checked Then
-                    If frame.model.Behaviour = 0 AndAlso CType(frame.Format, FrameTemplate).FrameType = 1 Then
+                    If frame.model.Behaviour = _3DMCore.Model.BehaviourType.InPlane AndAlso CType(frame.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Tie Then
                         frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.InPlane
                     Else
                         frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.Both
@@ -691,7 +691,7 @@ Public Class frmFrameAttach2
                     frame.AttachTypeNode0 = _3DMCore.Frame.AttachType.None
                 End If
                 If CheckBox1Simple.Checked Then
-                    If frame.model.Behaviour = 0 AndAlso CType(frame.Format, FrameTemplate).FrameType = 1 Then
+                    If frame.model.Behaviour = _3DMCore.Model.BehaviourType.InPlane AndAlso CType(frame.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Tie Then
                         frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.InPlane
                     Else
                         frame.AttachTypeNode1 = _3DMCore.Frame.AttachType.Both
@@ -830,7 +830,7 @@ Public Class frmFrameAttach2
             If Not SplitContainer1.Panel1Collapsed Then
 
                 If CheckBox0Simple.CheckState = CheckState.Checked Then
-                    If CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
+                    If CurrentFrame.model.Behaviour = _3DMCore.Model.BehaviourType.InPlane AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Tie Then
                         RadioP0InPlane.Checked = True
                     Else
                         RadioP0Both.Checked = True
@@ -841,7 +841,7 @@ Public Class frmFrameAttach2
                 End If
 
                 If CheckBox1Simple.CheckState = CheckState.Checked Then
-                    If CurrentFrame.model.Behaviour = 0 AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = 1 Then
+                    If CurrentFrame.model.Behaviour = _3DMCore.Model.BehaviourType.InPlane AndAlso CType(CurrentFrame.Format, FrameTemplate).FrameType = FrameTemplate.FrameTypeEnum.Tie Then
                         RadioP1InPlane.Checked = True
                     Else
                         RadioP1Both.Checked = True

@@ -95,7 +95,7 @@ Public Class frmImposedFoundationDisplacement2
                 Me.ComboBox2.Items.Clear()
                 For Each lc As _3DMCore.LoadCondition In model_.Elements.LoadConditions
                     ' Only load conditions of type 9 or 10 are offered.
-                    If lc.ConditionType = 9 Or lc.ConditionType = 10 Then
+                    If lc.ConditionType = _3DMCore.LoadCondition.TypeCodeEnum.Displacement Or lc.ConditionType = _3DMCore.LoadCondition.TypeCodeEnum.UserDisplacement Then
                         Me.ComboBox2.Items.Add(lc)
                     End If
                 Next
