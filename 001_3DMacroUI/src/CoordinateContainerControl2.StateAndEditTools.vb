@@ -15,7 +15,7 @@ Partial Public Class CoordinateContainerControl2
         CFormatInput1.Enabled = True
         ToolStripAllineamentiPilastro.Enabled = True
         ToolStripAllineamentiTrave.Enabled = True
-        Dim flg As Boolean = False
+        Dim mixedFormats As Boolean = False
         If objs IsNot Nothing Then
             ' First() throws InvalidOperationException on an empty list, so callers must pass
             ' Nothing rather than an empty list.
@@ -24,7 +24,7 @@ Partial Public Class CoordinateContainerControl2
                 ' Formats are compared by reference. Two distinct format objects with equal
                 ' settings still count as mixed and show the "various" state.
                 If c.Format IsNot fc Then
-                    flg = True
+                    mixedFormats = True
                     Exit For
                 End If
             Next
@@ -32,19 +32,19 @@ Partial Public Class CoordinateContainerControl2
             ' The type tests use exact GetType equality, so a subclass of these types matches no
             ' branch and no format is loaded.
             If objs.First().GetType() Is GetType(Trace) Then
-                If flg = False Then
+                If mixedFormats = False Then
                     SetFormatFromFilter(_3DMCore.formatType.Trace, fc, False, False, False, False)
                 Else
                     SetFormatVariuos(_3DMCore.formatType.Trace)
                 End If
             ElseIf objs.First().GetType Is GetType(SimpleBody) Then
-                If flg = False Then
+                If mixedFormats = False Then
                     SetFormatFromFilter(_3DMCore.formatType.SIMPLEBODY, fc, False, False, False, False)
                 Else
                     SetFormatVariuos(_3DMCore.formatType.SIMPLEBODY)
                 End If
             ElseIf objs.First().GetType Is GetType(TDBGeometryFrame) Then
-                If flg = False Then
+                If mixedFormats = False Then
                     ' The Column flag of the first frame decides column or beam for the whole
                     ' selection, even if beams and columns are mixed.
                     If objs.First().Column Then
@@ -60,7 +60,7 @@ Partial Public Class CoordinateContainerControl2
                     End If
                 End If
             ElseIf objs.First().GetType Is GetType(TDBPointLoad) Then
-                If flg = False Then
+                If mixedFormats = False Then
                     ' A displacement point load with a single shared format loads nothing here.
                     ' ShowControlForPointDisp shows the displacement editor for it instead.
                     If Not CType(objs.First(), TDBPointLoad).IsDisp() Then
@@ -71,7 +71,7 @@ Partial Public Class CoordinateContainerControl2
                 End If
             ElseIf objs.First().GetType Is GetType(TDBGeometryRegion) Then
                 ' Regions share the Trace format category with wall traces.
-                If flg = False Then
+                If mixedFormats = False Then
                     SetFormatFromFilter(_3DMCore.formatType.Trace, fc, False, False, False, False)
                 Else
                     SetFormatVariuos(_3DMCore.formatType.Trace)

@@ -307,14 +307,14 @@ Partial Public Class MainForm
             ' Each unit set gets a menu item whose Tag holds the UnitSet, for use by
             ' evtClickOnUnits.
             For Each us In Model.UnitSets
-                Dim TBD As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(us.Name, Nothing, evtClickOnUnits)
-                TBD.Image = unita
-                TBD.ImageScaling = ToolStripItemImageScaling.None
-                TBD.ImageTransparentColor = Color.Magenta
-                TBD.Tag = us
+                Dim unitItem As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(us.Name, Nothing, evtClickOnUnits)
+                unitItem.Image = unita
+                unitItem.ImageScaling = ToolStripItemImageScaling.None
+                unitItem.ImageTransparentColor = Color.Magenta
+                unitItem.Tag = us
             Next
             ToolStripDropDownButton1.DropDownItems.Add(New ToolStripSeparator())
-            Dim TBD2 As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(lang3dm.Language.GetFromDictionary(Name, "LoadMsg02"), Nothing, evtClickOnUnitsOptions)
+            Dim optionsItem As ToolStripDropDownItem = ToolStripDropDownButton1.DropDownItems.Add(lang3dm.Language.GetFromDictionary(Name, "LoadMsg02"), Nothing, evtClickOnUnitsOptions)
             ' The button caption shows the units the model is using now.
             ToolStripDropDownButton1.Text = Model.CurrentUnits.Name
             Logger.Log("Form1_Load_38", DebugLevel.NORMAL)

@@ -168,8 +168,8 @@ Partial Public Class MainForm
         Dim ris As _3DMCore.MasonryMaterial = model.Elements.preview_MasonryMaterial(face, materialESchede, tickness, percOffset, Nothing)
 
         If ris IsNot Nothing Then
-            Dim ABC As New MaterialPropertiesForm2(ris, materialESchede, tickness, percOffset, MeshConditioner.OverridingFeatures)
-            ABC.Show()
+            Dim materialForm As New MaterialPropertiesForm2(ris, materialESchede, tickness, percOffset, MeshConditioner.OverridingFeatures)
+            materialForm.Show()
 
         End If
 

@@ -313,20 +313,20 @@ Partial Public Class frmPlanBuilder2
 
         ' The item shows as checked only when every selected trace is restrained; with nothing
         ' selected it stays True.
-        Dim checczb As Boolean = True
+        Dim allRestrained As Boolean = True
 
         For Each t As Trace In ModelManagement.ModelSelector.GetSelectedTraces
             If t.OutOfPlaneRestraint = False Then
-                checczb = False
+                allRestrained = False
                 Exit For
             End If
         Next
 
-        ToolStripMenuItem41.Checked = checczb
+        ToolStripMenuItem41.Checked = allRestrained
         ToolStripMenuItem41.ImageScaling = ToolStripItemImageScaling.None
         ToolStripMenuItem41.ImageTransparentColor = Color.Magenta
 
-        If checczb Then
+        If allRestrained Then
             ToolStripMenuItem41.Image = OutOfPlaneRestraintImageYES
             ToolStripMenuItem41.Text = lang3dm.Language.GetFromDictionary("frmPlanBuilder", "ToolStripMenuItem41", "Text", "Controls")
         Else

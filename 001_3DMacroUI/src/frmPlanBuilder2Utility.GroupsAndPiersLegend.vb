@@ -159,22 +159,22 @@ Partial Public Class frmPlanBuilder2Utility
     ''' outputs change.
     ''' </summary>
     Public Sub CheckGroupElementItem(ByRef CheckNone As Boolean, ByRef CheckItem As ElementGroup, ByRef notHomogeneous As Boolean)
-        Dim bool As Boolean = True
+        Dim notInGroup As Boolean = True
         Dim groupItem As ElementGroup = Nothing
         Dim notFirst As Boolean = True
         For Each item As Panel In ModelManagement.ModelSelector.GetListOfElementsSelected(GetType(Panel), False, False)
             Dim group As ElementGroup = Nothing
             If PanelOperations.BelowToGroup(group, item) Then
-                bool = False
+                notInGroup = False
                 groupItem = group
             Else
-                bool = True
+                notInGroup = True
             End If
             If notFirst Then
-                CheckNone = bool
+                CheckNone = notInGroup
                 CheckItem = groupItem
                 notFirst = False
-            ElseIf Not ((CheckNone = bool) And (CheckItem Is groupItem)) Then
+            ElseIf Not ((CheckNone = notInGroup) And (CheckItem Is groupItem)) Then
                 notHomogeneous = True
                 Exit Sub
             End If
