@@ -147,7 +147,7 @@ Partial Public Class frmPlanBuilder2Utility
                     _frm.SetModelBlockMode(True)
                 End If
             Else
-                ' A successful add switches the block level to Some.
+                ' A successful add switches the block level to FreezeEditing.
                 _frm.model.BlockLevel = _3DMCore.Model.BlockLevels.FreezeEditing
                 _frm.SetModelBlockMode(False)
             End If
