@@ -18,7 +18,7 @@ Public Class frmNodeResponse
         suspendEvents = True
         Me.model = m
         Me.NodeResponse = New _3DMCore.NodeResponse(n, n.CorrespondingComputationalNodes.NodeCollection(0))
-        Text = "Risposta del Nodo" & CStr(CType(n, StructuralElement).Id)
+        Text = "Risposta del Nodo" & CStr(n.Id)
         Dim reg As Regulation = model.Regulations.RegulationCollection(model.CurrentRegulation)
 
         Me.LimitStateComboBox1.Items.Clear()
