@@ -7,7 +7,7 @@ namespace _3DMacroStarter
 {
     /// <summary>
     /// Downloads one setup file while showing its progress, then closes; IsCompleted tells whether the whole
-    /// file arrived. No file of the first commit held it; written from MainWindow's calls.
+    /// file arrived.
     /// </summary>
     public partial class DownloadWindow : Window
     {

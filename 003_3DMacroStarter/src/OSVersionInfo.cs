@@ -3,8 +3,7 @@ using System;
 namespace _3DMacroStarter
 {
     /// <summary>
-    /// The Windows version and bitness the installer chooses its prerequisite packages by. No file of the first
-    /// commit held it; written from its callers in MainWindow and Utility.
+    /// The Windows version and bitness the installer chooses its prerequisite packages by.
     /// </summary>
     public static class OSVersionInfo
     {

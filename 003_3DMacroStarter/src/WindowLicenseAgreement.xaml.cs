@@ -5,8 +5,7 @@ using System.Windows;
 namespace _3DMacroStarter
 {
     /// <summary>
-    /// Shows the licence agreement file; DialogResult is true only when the user accepts it. No file of the
-    /// first commit held it; written from MainWindow's call, like WindowInfoVersion beside it.
+    /// Shows the licence agreement file; DialogResult is true only when the user accepts it.
     /// </summary>
     public partial class WindowLicenseAgreement : Window
     {

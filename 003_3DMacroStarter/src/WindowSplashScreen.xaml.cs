@@ -4,7 +4,7 @@ namespace _3DMacroStarter
 {
     /// <summary>
     /// The splash window MainWindow shows on its own thread while it starts, and closes through the window's
-    /// Dispatcher with ElapsedThread. No file of the first commit held it; written from MainWindow's calls.
+    /// Dispatcher with ElapsedThread.
     /// </summary>
     public partial class WindowSplashScreen : Window
     {

@@ -1,5 +1,5 @@
-' InitializeComponent of frmEventLog (frmEventLog.FieldsInitAndExport.vb calls it), written from the WithEvents fields of
-' frmEventLog.Designer.vb and frmEventLog.FieldsInitAndExport.vb and from what the form's code does with them: a main
+' InitializeComponent of frmEventLog (frmEventLog.FieldsInitAndExport.vb calls it), laying out the WithEvents fields of
+' frmEventLog.Designer.vb and frmEventLog.FieldsInitAndExport.vb as the form's code uses them: a main
 ' toolbar (analysis, control point, update, save, work path, filters, mini form, close), three filter
 ' bars shown by ToolStripButton13, the event sequencer over the event list, the limit state capacity
 ' editor beside the list (SplitContainer1.Panel2) and the pushover curve with its gauge on the right.

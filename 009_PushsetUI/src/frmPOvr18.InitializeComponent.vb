@@ -1,5 +1,5 @@
-' InitializeComponent of frmPOvr18 (frmPOvr18.CustomGraphsAndExternalData.vb calls it), written from the WithEvents fields of
-' frmPOvr18.vb and frmPOvr18*.Designer.vb and from frmPOvr's designer, whose layout frmPOvr18 follows:
+' InitializeComponent of frmPOvr18 (frmPOvr18.CustomGraphsAndExternalData.vb calls it), laying out the WithEvents fields of
+' frmPOvr18.vb and frmPOvr18*.Designer.vb as frmPOvr's designer lays out its own, which frmPOvr18 follows:
 ' the guide panel of the stand-alone vulnerability program (SplitContainer5.Panel1, with the capacity
 ' curve import group), the curve graphs on the left (TabControl2), the assessment steps on the right
 ' (TabControl1, one tab per ToolStrip3 button) and the Q* graph (CGraph4) on the vulnerability tab.

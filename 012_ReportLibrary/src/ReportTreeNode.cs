@@ -1,4 +1,4 @@
-// A node of the report trees of frmTab2, which no file held: its caption, the report table it
+// A node of the report trees of frmTab2: its caption, the report table it
 // stands for, whether it is ticked and whether it is offered, and the nodes under it.
 using System.Collections.Generic;
 

@@ -1,5 +1,5 @@
 // The tree control the designer of frmTab2 places for its chapter, table, analysis and envelope
-// lists, which no file held: a plain TreeView.
+// lists: a plain TreeView.
 using System.Windows.Forms;
 
 namespace ReportLibrary

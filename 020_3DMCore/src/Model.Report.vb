@@ -1,4 +1,4 @@
-' Members of Model that the report (012, Report3DMacro) reads and no file held. The figure lists and
+' Members of Model that the report (012, Report3DMacro) reads. The figure lists and
 ' flags below are filled by nothing else in this program: a template section that asks for them
 ' finds them empty and leaves its figures out.
 Imports System.Collections.Generic

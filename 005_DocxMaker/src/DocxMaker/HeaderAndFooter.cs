@@ -1,4 +1,4 @@
-// No file of the first commit holds HeaderAndFooter; written from its one caller, MainWindow.Run, which
+// The header and footer of the finished document; its one caller, MainWindow.Run,
 // puts "user (Licenza: serial)" in the header of the finished document.
 using System.Linq;
 using DocumentFormat.OpenXml;
