@@ -6,7 +6,7 @@ Imports _3DMCore
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Plays MainForm for the tests: the desktop model constructor queues UI orders and waits until
-' MainForm's order timer takes them, one per tick, last first (MainForm.17.vb tmrOrder_Tick). The
+' MainForm's order timer takes them, one per tick, last first (MainForm.ElementCreationLoadsAndNotifyIcon.vb tmrOrder_Tick). The
 ' model's own ModelPostProcessor stands for the one PushsetUI would create.
 Friend Module TestHost
 

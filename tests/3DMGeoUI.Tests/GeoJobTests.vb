@@ -121,7 +121,7 @@ Public Class GeoJobTests
     End Sub
 
     ' Under the EC8 bearing formula the soil sheet offers the EC8 soil categories that fit the
-    ' soil type (frmSchedaTerreno.4 ImpostaUI) and stores the one picked (frmSchedaTerreno.3):
+    ' soil type (frmSchedaTerreno.ValuesAndButtons ImpostaUI) and stores the one picked (frmSchedaTerreno.DictionaryAndOptionHandlers):
     ' each pick must read back as the same entry. Closing the editor without OK keeps no soil.
     <Fact>
     Public Sub EachEC8SoilCategoryPickedReadsBackAndCancelKeepsNoSoil()
@@ -155,7 +155,7 @@ Public Class GeoJobTests
         End Using
     End Sub
 
-    ' The stress window (FrmGeo.6 opens it with H = 30 B and Bext = 20 B) draws its map in pixels:
+    ' The stress window (frmGEO.DetailsAndResultFilters opens it with H = 30 B and Bext = 20 B) draws its map in pixels:
     ' each cell must hold the stress increase at its point in centimetres, as the click readout
     ' gives it. Cell (i, j) lies at x = -Bext/2 + Bext i/(W-1) and z = (H-D) j/(N-1) cm.
     <Fact>

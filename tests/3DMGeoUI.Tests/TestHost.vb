@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports _3DMCore
 
 ' Plays MainForm and the user: the model constructor queues UI orders and waits until MainForm's
-' order timer takes them (MainForm.17.vb tmrOrder_Tick); the town tables (res/geo) and textures
+' order timer takes them (MainForm.ElementCreationLoadsAndNotifyIcon.vb tmrOrder_Tick); the town tables (res/geo) and textures
 ' are not shipped, so a one-town region file stands for the first, and the messages about the
 ' missing textures are closed as the user would; their text is kept.
 Friend Module TestHost
