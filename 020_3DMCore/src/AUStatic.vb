@@ -2101,7 +2101,7 @@ Public Class AUStatic
         ExecutionState = AUExecutionStateType.NoneIsMissing
         If Not Initial Is Nothing Then
             ct0 += 1 'Initial must be executed
-            If Initial.ForceAnalysis Is Nothing OrElse Initial.ForceAnalysis.CurrentState = 0 Then
+            If Initial.ForceAnalysis Is Nothing OrElse Initial.ForceAnalysis.CurrentState = Analysis.anNotExec Then
                 ct += 1
                 ExecutionState += 1
             End If
@@ -2109,7 +2109,7 @@ Public Class AUStatic
 
         If Not ForceAnalysis Is Nothing Then
             ct0 += 1
-            If ForceAnalysis.CurrentState = 0 Then
+            If ForceAnalysis.CurrentState = Analysis.anNotExec Then
                 ExecutionState += 2
                 ct += 1
             End If
@@ -2117,7 +2117,7 @@ Public Class AUStatic
 
         If Not DisplacementAnalysis Is Nothing Then
             ct0 += 1
-            If DisplacementAnalysis.CurrentState = 0 Then
+            If DisplacementAnalysis.CurrentState = Analysis.anNotExec Then
                 ExecutionState += 4
                 ct += 1
             End If
@@ -2270,11 +2270,11 @@ Public Class AUStatic
     ''' CurrentState 0 means not run; any other state counts as locked.
     ''' </summary>
     Public Function LockedForce() As Boolean
-        If ForceAnalysis Is Nothing OrElse ForceAnalysis.CurrentState = 0 Then Return False
+        If ForceAnalysis Is Nothing OrElse ForceAnalysis.CurrentState = Analysis.anNotExec Then Return False
         Return True
     End Function
     Public Function LockedDisplacement() As Boolean
-        If DisplacementAnalysis Is Nothing OrElse DisplacementAnalysis.CurrentState = 0 Then Return False
+        If DisplacementAnalysis Is Nothing OrElse DisplacementAnalysis.CurrentState = Analysis.anNotExec Then Return False
         Return True
     End Function
     Public Overrides Sub RemoveResults(Optional ByVal RemoveFiles As Boolean = True)
@@ -2282,13 +2282,13 @@ Public Class AUStatic
             If RemoveFiles Then
                 ForceAnalysis.RemoveResults(True)
             End If
-            ForceAnalysis.CurrentState = 0 'NotExecuted
+            ForceAnalysis.CurrentState = Analysis.anNotExec 'NotExecuted
         End If
         If Not DisplacementAnalysis Is Nothing Then
             If RemoveFiles Then
                 DisplacementAnalysis.RemoveResults(True)
             End If
-            DisplacementAnalysis.CurrentState = 0 'NotExecuted
+            DisplacementAnalysis.CurrentState = Analysis.anNotExec 'NotExecuted
         End If
         ' Both end codes go back to -2 along with the states.
         ForceSolverEndCode = -2
@@ -2297,7 +2297,7 @@ Public Class AUStatic
             model.PostProcessor.RemovePushSet(PushSet)
             PushSet = Nothing
         End If
-        CurrentState = 0
+        CurrentState = Analysis.anNotExec
         If ModelPoints Is Nothing Then
         Else
             ModelPoints.Clear()
@@ -2310,28 +2310,28 @@ Public Class AUStatic
     ''' </summary>
     Public Sub SetAUStaticExecInfo()
         If Not ForceAnalysis Is Nothing Then
-            If ForceAnalysis.CurrentState = 0 Then
-                CurrentState = 0
+            If ForceAnalysis.CurrentState = Analysis.anNotExec Then
+                CurrentState = Analysis.anNotExec
             Else
                 If Control = ControlType.Force Then
                     CurrentState = ForceAnalysis.CurrentState
                 Else
                     If DisplacementAnalysis Is Nothing Then
                         'Da iniziare
-                        CurrentState = 1
+                        CurrentState = Analysis.anIncomplete
                     Else
-                        If DisplacementAnalysis.CurrentState = 2 Then
+                        If DisplacementAnalysis.CurrentState = Analysis.anExec Then
                             'Completed
-                            CurrentState = 2
+                            CurrentState = Analysis.anExec
                         Else
                             'Going on
-                            CurrentState = 1
+                            CurrentState = Analysis.anIncomplete
                         End If
                     End If
                 End If
             End If
         Else
-            CurrentState = 0
+            CurrentState = Analysis.anNotExec
         End If
     End Sub
     ''' <summary>

@@ -167,7 +167,7 @@ Public Class Analysis
         Dim enCode As SolverStatusEndCode
 
         ' State 0 (anNotExec) wins over any stored end code.
-        If Me.CurrentState = 0 Then
+        If Me.CurrentState = Analysis.anNotExec Then
             enCode = SolverStatusEndCode.NonEseguita
         Else
             Select Case Me.SolverEndCode

@@ -619,7 +619,7 @@ Partial Public Module DataFile
           Else
             doExecute = False
           End If
-          If p.CurrentState = 2 Then
+          If p.CurrentState = Analysis.anExec Then
             doExecute = False
           End If
           write_static_analysis(p.ForceAnalysis, nfile, p, doExecute, model, first)

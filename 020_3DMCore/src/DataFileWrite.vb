@@ -282,7 +282,7 @@ Partial Public Module DataFile
         DataFileAssign(nfile, "autosavestep", ans.AutoSaveStep.ToString())
 
         ' Only an analysis in state 2 that is not being rerun is flagged as already executed.
-        If ans.CurrentState = 2 AndAlso Not ans.ToBeExecuted Then
+        If ans.CurrentState = Analysis.anExec AndAlso Not ans.ToBeExecuted Then
             DataFileAssign(nfile, "AnalysisExecuted", "1")
         Else
             DataFileAssign(nfile, "AnalysisExecuted", "0")

@@ -95,7 +95,7 @@ Public Class DynamicAnalysis
 
         CurrentState = stato
         ' A nonzero state prepares results for nStep steps; state 0 discards them.
-        If CurrentState <> 0 Then
+        If CurrentState <> Analysis.anNotExec Then
             If AnalysisResponse Is Nothing Then
                 AnalysisResponse = New AnalysisResponse()
             End If

@@ -1135,7 +1135,7 @@ Public Class Kinematics
             Select Case model.OutOfPlaneNTC18
                 Case Model.OutOfPlaneNTC18Enum.B, Model.OutOfPlaneNTC18Enum.C
                     If model.Elements.AUModal IsNot Nothing Then
-                        If model.Elements.AUModal.CurrentState = 2 Then
+                        If model.Elements.AUModal.CurrentState = Analysis.anExec Then
                             aon = model.Elements.AUModal.GetNumModes > 0
                         Else
                             aon = False

@@ -357,14 +357,14 @@ Partial Public Class Model
                     CheckAnalysesLastState = 2
                 Case MsgBoxResult.No
                     For Each a In Elements.Analyses
-                        If a.CheckLastState() Then a.CurrentState = 2
+                        If a.CheckLastState() Then a.CurrentState = Analysis.anExec
                     Next
                     For Each a In Elements.AUStatics
                         If (CType(a, AUStatic).ForceAnalysis IsNot Nothing) Then
-                            If (CType(a, AUStatic).ForceAnalysis.CheckLastState()) Then CType(a, AUStatic).ForceAnalysis.CurrentState = 2
+                            If (CType(a, AUStatic).ForceAnalysis.CheckLastState()) Then CType(a, AUStatic).ForceAnalysis.CurrentState = Analysis.anExec
                         End If
                         If (CType(a, AUStatic).DisplacementAnalysis IsNot Nothing) Then
-                            If (CType(a, AUStatic).DisplacementAnalysis.CheckLastState()) Then CType(a, AUStatic).DisplacementAnalysis.CurrentState = 2
+                            If (CType(a, AUStatic).DisplacementAnalysis.CheckLastState()) Then CType(a, AUStatic).DisplacementAnalysis.CurrentState = Analysis.anExec
                         End If
                     Next
                     CheckAnalysesLastState = 3

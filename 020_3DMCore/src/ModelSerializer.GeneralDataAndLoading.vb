@@ -360,7 +360,7 @@ Partial Public Class ModelSerializer
                     ' When the ModP output file of AUModal is absent from disk, its state is reset
                     ' to 0.
                     If Not model.Elements Is Nothing AndAlso Not model.Elements.AUModal Is Nothing AndAlso Not FileExists(_3DOutFile.GetFileName(model.Elements.AUModal, "ModP", -1)) Then
-                        model.Elements.AUModal.CurrentState = 0
+                        model.Elements.AUModal.CurrentState = Analysis.anNotExec
                     End If
                     Return True
                 Else

@@ -12,7 +12,7 @@ Public Class Modes
         MyBase.New()
         Name = "MODES"
         nStep = 0
-        CurrentState = 0
+        CurrentState = Analysis.anNotExec
         AnalysisResponse = Nothing
         Recorder = Nothing
     End Sub
@@ -36,7 +36,7 @@ Public Class Modes
         CurrentState = state
         Recorder = rec
         ' A response set exists only for a nonzero state; state 0 drops any existing one.
-        If CurrentState <> 0 Then
+        If CurrentState <> Analysis.anNotExec Then
             ' An existing response object is reused and reinitialised rather than replaced.
             If AnalysisResponse Is Nothing Then AnalysisResponse = New AnalysisResponse
             AnalysisResponse.Init(model, Me, nStep, False)     ' grp Responses

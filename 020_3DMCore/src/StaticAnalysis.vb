@@ -121,7 +121,7 @@ Public Class StaticAnalysis
 
         ' Any non-zero stato ends in error 200 after the response is initialised. Only 0 reaches
         ' the line that clears AnalysisResponse.
-        If CurrentState <> 0 Then
+        If CurrentState <> Analysis.anNotExec Then
 
             If Me.AnalysisResponse Is Nothing Then
                 Me.AnalysisResponse = New AnalysisResponse()

@@ -237,10 +237,10 @@ End Sub
 
                 ' A sub-analysis whose CurrentState is 0 contributes no steps, so its nStep is
                 ' zeroed before the slider range is built.
-                If Not tc.ForceAnalysis Is Nothing AndAlso tc.ForceAnalysis.CurrentState = 0 Then
+                If Not tc.ForceAnalysis Is Nothing AndAlso tc.ForceAnalysis.CurrentState = Analysis.anNotExec Then
                     tc.ForceAnalysis.nStep = 0
                 End If
-                If Not tc.DisplacementAnalysis Is Nothing AndAlso tc.DisplacementAnalysis.CurrentState = 0 Then
+                If Not tc.DisplacementAnalysis Is Nothing AndAlso tc.DisplacementAnalysis.CurrentState = Analysis.anNotExec Then
                     tc.DisplacementAnalysis.nStep = 0
                 End If
                 TrackBar1.Minimum = 1

@@ -1052,7 +1052,7 @@ Public Module UtilModel
         If SetIf = 0 Then
             If Not Executed Then Exit Sub
         ElseIf SetIf = Analysis.SetIfEnum.Executed Then
-            If Not (CurrentState = 2 Or CurrentState = 1) Then Exit Sub
+            If Not (CurrentState = Analysis.anExec Or CurrentState = Analysis.anIncomplete) Then Exit Sub
         End If
 
         Dim DirectionVectorLoc As Vector3F

@@ -212,7 +212,7 @@ Partial Public Module _3DOutFile
 						Try
 							If au.ForceAnalysis IsNot Nothing Then
 								a1 = au.ForceAnalysis
-								If a1.CurrentState <> 0 Then
+								If a1.CurrentState <> Analysis.anNotExec Then
 									If Not ExecutedNow Or a1.ExecutedNow Then
 										
 										' Init must come before the reads, because the lists
@@ -351,7 +351,7 @@ Partial Public Module _3DOutFile
 							
 							If au.DisplacementAnalysis IsNot Nothing Then
 								a1 = au.DisplacementAnalysis
-								If a1.CurrentState <> 0 Then
+								If a1.CurrentState <> Analysis.anNotExec Then
 									If Not ExecutedNow Or a1.ExecutedNow Then
 										
 										a1.AnalysisResponse.Init(model, a1, a1.nStep, ProcessSingleWalls)
@@ -361,7 +361,7 @@ Partial Public Module _3DOutFile
 										' marks the analysis as without results and moves on to
 										' the next unit.
 										If Not File.Exists(s) Then
-											a1.CurrentState = 0
+											a1.CurrentState = Analysis.anNotExec
 											Continue For
 										End If
 										f1 = New System.IO.FileStream(s, FileMode.Open, FileAccess.Read)
@@ -497,12 +497,12 @@ Partial Public Module _3DOutFile
 							' Whatever the answer, the states are zeroed so the unit counts as
 							' having no results, and the loop moves on to the next unit.
 							If au.ForceAnalysis IsNot Nothing Then
-								au.ForceAnalysis.CurrentState = 0
+								au.ForceAnalysis.CurrentState = Analysis.anNotExec
 							End If
 							If au.DisplacementAnalysis IsNot Nothing Then
-								au.DisplacementAnalysis.CurrentState = 0
+								au.DisplacementAnalysis.CurrentState = Analysis.anNotExec
 							End If
-							au.CurrentState = 0
+							au.CurrentState = Analysis.anNotExec
 							Continue For
 						End Try
 						
@@ -541,7 +541,7 @@ Partial Public Module _3DOutFile
 									' 4.0.
 									For j = 0 To au.ForceAnalysis.nStep - 1
 										rdMassa = 0
-										If au.ForceAnalysis.AnalysisResponse.mjDisp IsNot Nothing AndAlso au.ForceAnalysis.CurrentState <> 0 Then
+										If au.ForceAnalysis.AnalysisResponse.mjDisp IsNot Nothing AndAlso au.ForceAnalysis.CurrentState <> Analysis.anNotExec Then
 											For Each mj In au.ModelPoints.FLNamedCollection(i).VirtualList
 												' mj.Index maps each member to its own slot in
 												' mjDisp.
@@ -550,7 +550,7 @@ Partial Public Module _3DOutFile
 											au.ForceAnalysis.AnalysisResponse.mjDisp(i).Add(rdMassa / au.ModelPoints.FLNamedCollection(i).VirtualList.Count)
 										End If
 									Next
-									If au.DisplacementAnalysis IsNot Nothing AndAlso au.DisplacementAnalysis.AnalysisResponse IsNot Nothing AndAlso au.DisplacementAnalysis.CurrentState <> 0 Then
+									If au.DisplacementAnalysis IsNot Nothing AndAlso au.DisplacementAnalysis.AnalysisResponse IsNot Nothing AndAlso au.DisplacementAnalysis.CurrentState <> Analysis.anNotExec Then
 										If au.DisplacementAnalysis.AnalysisResponse.mjDisp IsNot Nothing Then
 											For j = 0 To au.DisplacementAnalysis.nStep - 1
 												rdMassa = 0
@@ -576,7 +576,7 @@ Partial Public Module _3DOutFile
 				If Not ExecutedNow Or au.ExecutedNow Then
 					Try
 						
-						If au.CurrentState <> 0 Then
+						If au.CurrentState <> Analysis.anNotExec Then
 							If Not ExecutedNow Or au.ExecutedNow Then
 								
 								au.AnalysisResponse.Init(model, au, au.nStep, ProcessSingleWalls)
@@ -694,7 +694,7 @@ Partial Public Module _3DOutFile
 							End Try
 						End If
 						' The state is zeroed whether or not the results were discarded.
-						au.CurrentState = 0
+						au.CurrentState = Analysis.anNotExec
 						Continue For
 					End Try
 					
