@@ -13,8 +13,8 @@ namespace ReportLibrary
     {
         /// <summary>
         /// Lazily yields one report table per selected, non-empty template group, in a fixed order.
-        /// Because this is an iterator, nothing runs until enumeration, and the shared fields nrow,
-        /// totalColumns and legenda are reused by every table, so two enumerations must not
+        /// Because this is an iterator, nothing runs until enumeration, and the shared fields col,
+        /// cells and units are reused by every table, so two enumerations must not
         /// overlap.
         /// </summary>
         public IEnumerable<Table> GetComputedTableSet
@@ -23,36 +23,36 @@ namespace ReportLibrary
             {
                 // Resets the shared row counter and column/legend state so a second enumeration
                 // starts clean instead of continuing from the last table of the previous one.
-                nrow = 0;
-                totalColumns = null;
-                legenda = null;
+                col = 0;
+                cells = null;
+                units = null;
                 if (tableselected.Contains(ReportTableEnum.MasonryTemplate) && _model.Elements.PanelTemplates.Count > 0)
                 {
                     // InitArray is handed the count of leaf columns, which has to match the number
                     // of AddColumn calls below and the number of SetRow calls per template; a
                     // mismatch shifts every later cell into the wrong column.
-                    Table textarimatab = InitArray(ref legenda, ref totalColumns, 4);
+                    Table textarimatab = InitArray(ref units, ref cells, 4);
                     // ww is a running message index that SetProgressiveMessagges(ref ww) advances
                     // on each call, so the four headers below take consecutive messages starting
                     // here; reordering or inserting a call shifts every later caption.
                     ww = 316;
-                    AddMainColumn(ref textarimatab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref textarimatab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref textarimatab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref textarimatab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref textarimatab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref textarimatab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref textarimatab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref textarimatab, ref cells, ref col, SetProgressiveMessagges(ref ww));
                     // Leaf columns are added in the same order as the main headers above; only the
                     // thickness column carries a length unit.
-                    AddColumn(ref textarimatab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref textarimatab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref textarimatab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref textarimatab, ref totalColumns, ref nrow, "", ref legenda);
+                    AddColumn(ref textarimatab, ref cells, ref col, "", ref units);
+                    AddColumn(ref textarimatab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref textarimatab, ref cells, ref col, "", ref units);
+                    AddColumn(ref textarimatab, ref cells, ref col, "", ref units);
                     // Each template emits exactly four cells: name, thickness, material name and
                     // image path (or "n/d").
                     foreach (MasonryWallTemplate panelTemplate in _model.Elements.PanelTemplates)
                     {
-                        SetRow(ref textarimatab, ref totalColumns, ref nrow, panelTemplate.Name);
-                        SetRow(ref textarimatab, ref totalColumns, ref nrow, panelTemplate.Thickness, 1, 1, 2);
-                        SetRow(ref textarimatab, ref totalColumns, ref nrow, panelTemplate.MasonryMaterial.Name);
+                        SetRow(ref textarimatab, ref cells, ref col, panelTemplate.Name);
+                        SetRow(ref textarimatab, ref cells, ref col, panelTemplate.Thickness, 1, 1, 2);
+                        SetRow(ref textarimatab, ref cells, ref col, panelTemplate.MasonryMaterial.Name);
                         // The image file name is built from the material name, so two templates
                         // with the same material write to and point at the same file.
                         String nameF = "img_" + panelTemplate.MasonryMaterial.Name + ".jpg";
@@ -69,14 +69,14 @@ namespace ReportLibrary
 	                        catch (Exception ex)
 	                        {
 	                            Logger.Log(ex);
-	                            SetRow(ref textarimatab, ref totalColumns, ref nrow, "n/d");
+	                            SetRow(ref textarimatab, ref cells, ref col, "n/d");
 	                            continue;
 	                        }
-                            SetRow(ref textarimatab, ref totalColumns, ref nrow, BaseMain.ReportFolder + nameF);
+                            SetRow(ref textarimatab, ref cells, ref col, BaseMain.ReportFolder + nameF);
                         }
                         else
                         {
-                            SetRow(ref textarimatab, ref totalColumns, ref nrow, "n/d");
+                            SetRow(ref textarimatab, ref cells, ref col, "n/d");
                         }
                     }
                     // The null check only guards the caption and legend; the multiColumns
@@ -98,42 +98,42 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.RCWallTemplate) && _model.Elements.RCWallTemplates.Count > 0)
                 {
-                    Table calcestab = InitArray(ref legenda, ref totalColumns, 8);
+                    Table calcestab = InitArray(ref units, ref cells, 8);
                     ww = 334;
-                    AddMainColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww));
                     // The trailing argument is the number of leaf columns the header spans; the
                     // three 2-wide headers plus two single ones give the 8 columns passed to
                     // InitArray.
-                    AddMainColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddMainColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddColumn(ref calcestab, ref cells, ref col, "", ref units);
+                    AddColumn(ref calcestab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
                     // ww continues from the main headers, so these sub-column captions use the
                     // messages right after the five headers.
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
+                    AddColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
+                    AddColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
                     // Message 1859 is used for both spacing-group captions and does not advance
                     // ww.
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(1859), ref legenda);
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(1859), ref legenda);
-                    AddColumn(ref calcestab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(1859), ref units);
+                    AddColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(1859), ref units);
+                    AddColumn(ref calcestab, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
                     foreach (RCWallTemplate rCWallTemplate in _model.Elements.RCWallTemplates)
                     {
                         // Each RC wall template fills exactly eight cells, in the order of the
                         // columns declared above.
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.Name, 1, 1);
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.Thickness, 1, 1, 2);
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.ConcreteMaterial.Name, 1, 1);
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.ReinforcementMaterial.Name, 1, 1);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.Name, 1, 1);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.Thickness, 1, 1, 2);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.ConcreteMaterial.Name, 1, 1);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.ReinforcementMaterial.Name, 1, 1);
                         // The rebar description is passed as HTML, unlike the plain names in the
                         // other cells.
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.HRebars.ToHTML(true), 1, 1);
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.HStep, 1, 1, 2);
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.VRebars.ToHTML(true), 1, 1);
-                        SetRow(ref calcestab, ref totalColumns, ref nrow, rCWallTemplate.VStep, 1, 1, 2);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.HRebars.ToHTML(true), 1, 1);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.HStep, 1, 1, 2);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.VRebars.ToHTML(true), 1, 1);
+                        SetRow(ref calcestab, ref cells, ref col, rCWallTemplate.VStep, 1, 1, 2);
                     }
                     if (calcestab!=null)
                     {
@@ -158,78 +158,78 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.BeamSectionTemplateGeneral) && _model.Elements.FrameSections.Count>0)
                 {
-                    Table tabfasimat = InitArray(ref legenda, ref totalColumns, 11);
+                    Table tabfasimat = InitArray(ref units, ref cells, 11);
                     ww = 355;
                     // These headers come from the frmTab dictionary instead of progressive
                     // messages, so ww set above is not used by this table's headers.
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2523"));
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2524"));
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2525"));
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2526"));
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2527"));
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2528"));
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2523"));
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2524"));
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2525"));
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2526"));
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2527"));
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2528"));
                     // This header spans the five stirrup columns.
-                    AddMainColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab07"), 5);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, "", ref legenda);
+                    AddMainColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab07"), 5);
+                    AddColumn(ref tabfasimat, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, "", ref units);
                     // Stirrup diameter is in millimetres while step is in centimetres; the two
                     // unit choices differ on purpose per column.
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab01"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab02"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab03"), ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab04"), ref legenda);
-                    AddColumn(ref tabfasimat, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab05"), ref legenda);
+                    AddColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab01"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab02"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab03"), ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab04"), ref units);
+                    AddColumn(ref tabfasimat, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab05"), ref units);
                     // Each section fills exactly eleven cells; every branch below emits the same
                     // count so rows stay aligned.
                     foreach (Section section in _model.Elements.FrameSections)
                     {
-                        SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.Name);
-                        SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.GetDescription(0));
-                        SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.GetDescription(1, false, "", "-"));
-                        SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.Material.Name);
+                        SetRow(ref tabfasimat, ref cells, ref col, section.Name);
+                        SetRow(ref tabfasimat, ref cells, ref col, section.GetDescription(0));
+                        SetRow(ref tabfasimat, ref cells, ref col, section.GetDescription(1, false, "", "-"));
+                        SetRow(ref tabfasimat, ref cells, ref col, section.Material.Name);
                         // The reinforcement material is shown only for composite sections that
                         // actually have one; otherwise a dash keeps the column filled.
                         if (section.Composite && section.MaterialReinforcement!=null)
                         {
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.MaterialReinforcement.Name);
+                            SetRow(ref tabfasimat, ref cells, ref col, section.MaterialReinforcement.Name);
                         }
                         else
                         {
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
                         }
                         if (section.Composite)
                         {
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.GetDescription(3, true, "", "", false));
+                            SetRow(ref tabfasimat, ref cells, ref col, section.GetDescription(3, true, "", "", false));
                         }
                         else
                         {
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
                         }
                         // The first stirrup set is the only one reported. A null or empty list, or
                         // a first set with stirrups disabled, puts dashes in all five stirrup
                         // cells.
                         if (section.StirrupSets == null || section.StirrupSets.Count == 0 || !section.StirrupSets[0].StirrupYes)
                         {
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, "-");
                         }
                         else
                         {
                             // Only the first diameter of the first stirrup set is shown.
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.StirrupSets[0].Diameter[0]);
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.StirrupSets[0].StirrupStep, 1, 1, 2);
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.StirrupSets[0].StirrupNrV);
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.StirrupSets[0].StirrupNrH);
+                            SetRow(ref tabfasimat, ref cells, ref col, section.StirrupSets[0].Diameter[0]);
+                            SetRow(ref tabfasimat, ref cells, ref col, section.StirrupSets[0].StirrupStep, 1, 1, 2);
+                            SetRow(ref tabfasimat, ref cells, ref col, section.StirrupSets[0].StirrupNrV);
+                            SetRow(ref tabfasimat, ref cells, ref col, section.StirrupSets[0].StirrupNrH);
                             // "X" marks sections where CBX14IsChecked is set; the flag is reported
                             // as is.
-                            SetRow(ref tabfasimat, ref totalColumns, ref nrow, section.CBX14IsChecked ? "X" : "-");
+                            SetRow(ref tabfasimat, ref cells, ref col, section.CBX14IsChecked ? "X" : "-");
                         }
                     }
                     if (tabfasimat!=null)
@@ -256,36 +256,36 @@ namespace ReportLibrary
                 {
                     // Ten columns: name, area, then an inertia and three modulus values for each
                     // of the two axes.
-                    Table oeometriaAreaWperncm = InitArray(ref legenda, ref totalColumns, 10);
+                    Table oeometriaAreaWperncm = InitArray(ref units, ref cells, 10);
                     ww = 355;
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2523"));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "A");
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2523"));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "A");
                     // Each progressive message here is appended to a fixed symbol letter, so the
                     // message only supplies the subscript or suffix.
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "I" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "W" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "W" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "W" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "I" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "W" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "W" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "W" + SetProgressiveMessagges(ref ww));
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfArea, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfInertiaMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfInertiaMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
-                    AddColumn(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "I" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "W" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "W" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "W" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "I" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "W" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "W" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref oeometriaAreaWperncm, ref cells, ref col, "W" + SetProgressiveMessagges(ref ww));
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfArea, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfInertiaMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfInertiaMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
+                    AddColumn(ref oeometriaAreaWperncm, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfStaticMoment, UnitsNcm);
                     foreach (Section section2 in _model.Elements.FrameSections)
                     {
-                        SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Name);
+                        SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Name);
                         // Geometric values are printed with zero decimals.
-                        SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Area(), 1, 1, 0);
-                        SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I2(), 1, 1, 0);
+                        SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Area(), 1, 1, 0);
+                        SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I2(), 1, 1, 0);
                         // For imported sections the set of values and the meaning of the axis-3
                         // cells depend on ImortedCode. Every branch still writes exactly seven
                         // cells after the area.
@@ -293,24 +293,24 @@ namespace ReportLibrary
                         {
                             // Imported sections have no separate negative-side modulus here, so
                             // the positive value fills both modulus columns.
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z2Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z2Pos(), 1, 1, 0);
                             if (section2.ImortedCode == 0)
                             {
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I3(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Pos(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Pos(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z3Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I3(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z3Pos(), 1, 1, 0);
                             }
                             else if (section2.ImortedCode == 1)
                             {
                                 // With code 1 the axis-2 values are repeated in the axis-3
                                 // columns.
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I2(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z2Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I2(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z2Pos(), 1, 1, 0);
                             }
                             else if (section2.ImortedCode == 3)
                             {
@@ -318,40 +318,40 @@ namespace ReportLibrary
                                 // values for axis 3; otherwise the axis-3 values are shown.
                                 if (section2.Dimensions[0] == section2.Dimensions[1])
                                 {
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I2(), 1, 1, 0);
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z2Pos(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I2(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z2Pos(), 1, 1, 0);
                                 }
                                 else
                                 {
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I3(), 1, 1, 0);
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Pos(), 1, 1, 0);
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Pos(), 1, 1, 0);
-                                    SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z3Pos(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I3(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Pos(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Pos(), 1, 1, 0);
+                                    SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z3Pos(), 1, 1, 0);
                                 }
                             }
                             else
                             {
                                 // Any other code leaves the second axis-3 modulus column as a
                                 // dash.
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I3(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, "-");
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Pos(), 1, 1, 0);
-                                SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z3Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I3(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, "-");
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Pos(), 1, 1, 0);
+                                SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z3Pos(), 1, 1, 0);
                             }
                         }
                         else
                         {
                             // Sections that are not imported report distinct positive and negative
                             // moduli for both axes.
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Pos(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W2Neg(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z2Pos(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.I3(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Pos(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.W3Neg(), 1, 1, 0);
-                            SetRow(ref oeometriaAreaWperncm, ref totalColumns, ref nrow, section2.Z3Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W2Neg(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z2Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.I3(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Pos(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.W3Neg(), 1, 1, 0);
+                            SetRow(ref oeometriaAreaWperncm, ref cells, ref col, section2.Z3Pos(), 1, 1, 0);
                         }
                     }
                     if (oeometriaAreaWperncm!=null)
@@ -377,58 +377,58 @@ namespace ReportLibrary
                 {
                     // Fifteen columns: name, two axial capacities, four moments and eight
                     // curvatures.
-                    Table ettaggistab = InitArray(ref legenda, ref totalColumns, 15);
+                    Table ettaggistab = InitArray(ref units, ref cells, 15);
                     ww = 401;
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2523"));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "N" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "N" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "M" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "M" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "M" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "M" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref ettaggistab, ref totalColumns, ref nrow, "χ" + SetProgressiveMessagges(ref ww));
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfForce, UnitsNmm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfForce, UnitsNmm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfMoment, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfMoment, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfMoment, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfMoment, UnitsNm);
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2523"));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "N" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "N" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref ettaggistab, ref cells, ref col, "χ" + SetProgressiveMessagges(ref ww));
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsNmm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsNmm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment, UnitsNm);
                     // Curvature columns are declared with the dfCurvature figure in metre-based
                     // units.
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
-                    AddColumn(ref ettaggistab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
+                    AddColumn(ref ettaggistab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfCurvature, UnitsNm);
                     foreach (Section section3 in _model.Elements.FrameSections)
                     {
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.Name);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetPlasticNormalPos(), 1, 1, 0);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetPlasticNormalNeg(), 1, 1, 0);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetPlasticMoment2Pos(), 1, 1, 0);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetPlasticMoment2Neg(), 1, 1, 0);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetPlasticMoment3Pos(), 1, 1, 0);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetPlasticMoment3Neg(), 1, 1, 0);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.Name);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetPlasticNormalPos(), 1, 1, 0);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetPlasticNormalNeg(), 1, 1, 0);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetPlasticMoment2Pos(), 1, 1, 0);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetPlasticMoment2Neg(), 1, 1, 0);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetPlasticMoment3Pos(), 1, 1, 0);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetPlasticMoment3Neg(), 1, 1, 0);
                         // Curvatures use four decimals, while forces and moments use zero.
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiY2Pos(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiY2Neg(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiY3Pos(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiY3Neg(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiU2Pos(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiU2Neg(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiU3Pos(), 1, 1, 4);
-                        SetRow(ref ettaggistab, ref totalColumns, ref nrow, section3.GetChiU3Neg(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiY2Pos(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiY2Neg(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiY3Pos(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiY3Neg(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiU2Pos(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiU2Neg(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiU3Pos(), 1, 1, 4);
+                        SetRow(ref ettaggistab, ref cells, ref col, section3.GetChiU3Neg(), 1, 1, 4);
                     }
                     if (ettaggistab!=null)
                     {
@@ -462,36 +462,36 @@ namespace ReportLibrary
                     {
                         // Eighteen leaf columns; the 7- and 8-wide headers below cover the
                         // fiber-set and shear-wrap groups.
-                        Table enfiqeqtab = InitArray(ref legenda, ref totalColumns, 18);
+                        Table enfiqeqtab = InitArray(ref units, ref cells, 18);
                         ww = 1830;
-                        AddMainColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                        AddMainColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                        AddMainColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                        AddMainColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 7);
-                        AddMainColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 8);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "", ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "", ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "", ref legenda);
+                        AddMainColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                        AddMainColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                        AddMainColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                        AddMainColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 7);
+                        AddMainColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 8);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "", ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "", ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "", ref units);
                         // The non-ref overload reads ww without advancing it, so this caption
                         // reuses the message right after the last header.
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ww), ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "Ls", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "ns", ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "n", ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "tf", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "fd", ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "Af", ref legenda, DimensionalFiguresLibrary.dfArea, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "wf", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "pf", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "tf", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "rc", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "n.ric", ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, "β", ref legenda, null, null, "°");
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ww), ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "Ls", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "ns", ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "n", ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "tf", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "fd", ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "Af", ref units, DimensionalFiguresLibrary.dfArea, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "wf", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "pf", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "tf", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "rc", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "n.ric", ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, "β", ref units, null, null, "°");
                         ww = 1837;
                         // Both the wrapping and configuration columns use message 1837, since the
                         // non-ref call does not advance ww.
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ww), ref legenda);
-                        AddColumn(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ww), ref legenda);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ww), ref units);
+                        AddColumn(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(ww), ref units);
                         foreach (Section section4 in _model.Elements.FrameSections)
                         {
                             if (section4.ReinforcementType == Section.ReinforcementTypeEnum.Fiber)
@@ -506,61 +506,61 @@ namespace ReportLibrary
                                         // The first row spans the section-level cells over four
                                         // rows (span argument 4). The three later rows put "@" in
                                         // those positions as placeholders for the spanned cells.
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.Name, 4);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.ReinforcementDescrition(), 4);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.MaterialName(section4.FiberTemplate.FiberType), 4);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].Description);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.Name, 4);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.ReinforcementDescrition(), 4);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.MaterialName(section4.FiberTemplate.FiberType), 4);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].Description);
                                         // DataFiber index 0 is not shown; indices 1 to 6 fill the
                                         // six per-set columns.
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[1], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[2], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[3], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[4], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[5], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[6], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[1], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[2], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[3], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[4], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[5], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[6], 1, 1, 2);
                                         // Shear-wrap fields are listed only when the template
                                         // declares a shear fiber; otherwise eight spanned "--"
                                         // cells keep the column count.
                                         if (section4.FiberTemplate.OnShearFiber)
                                         {
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.wf, 4, 1, 2);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.pf, 4, 1, 2);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.tf, 4, 1, 2);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.rc, 4, 1, 2);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.n, 4, 1, 2);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberTemplate.beta, 4, 1, 2);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.wf, 4, 1, 2);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.pf, 4, 1, 2);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.tf, 4, 1, 2);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.rc, 4, 1, 2);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.n, 4, 1, 2);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberTemplate.beta, 4, 1, 2);
                                             if (section4.FiberTemplate.UWrapping)
                                             {
-                                                SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "U", 4);
+                                                SetRow(ref enfiqeqtab, ref cells, ref col, "U", 4);
                                             }
                                             else
                                             {
-                                                SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(1839), 4);
+                                                SetRow(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(1839), 4);
                                             }
                                             // CBX15 takes precedence over CBX14 when both are set.
                                             if (section4.CBX15IsChecked)
                                             {
-                                                SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(1840), 4);
+                                                SetRow(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(1840), 4);
                                             }
                                             else if (section4.CBX14IsChecked)
                                             {
-                                                SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, SetProgressiveMessagges(1841), 4);
+                                                SetRow(ref enfiqeqtab, ref cells, ref col, SetProgressiveMessagges(1841), 4);
                                             }
                                             else
                                             {
-                                                SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
+                                                SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
                                             }
                                         }
                                         else
                                         {
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
-                                            SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
+                                            SetRow(ref enfiqeqtab, ref cells, ref col, "--", 4);
                                         }
                                     }
                                     else
@@ -568,26 +568,26 @@ namespace ReportLibrary
                                         // The three leading "@" cells sit under the name,
                                         // description and material cells spanned from the first
                                         // row.
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].Description);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[1], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[2], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[3], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[4], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[5], 1, 1, 2);
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, section4.FiberSets[l].DataFiber[6], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].Description);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[1], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[2], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[3], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[4], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[5], 1, 1, 2);
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, section4.FiberSets[l].DataFiber[6], 1, 1, 2);
                                         // These eight "@" cells match the eight shear-wrap cells
                                         // spanned from the first row.
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
-                                        SetRow(ref enfiqeqtab, ref totalColumns, ref nrow, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
+                                        SetRow(ref enfiqeqtab, ref cells, ref col, "@");
                                     }
                                 }
                             }
@@ -628,47 +628,47 @@ namespace ReportLibrary
                     {
                         // Only sections with CAM or Calastrellature reinforcement give rows here, so
                         // other kinds of reinforced sections are left out of this table.
-                        Table armatmatest = InitArray(ref legenda, ref totalColumns, 16);
+                        Table armatmatest = InitArray(ref units, ref cells, 16);
                         ww = 1843;
-                        AddMainColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                        AddMainColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                        AddMainColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 7);
-                        AddMainColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 7);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "", ref legenda);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "", ref legenda);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "La", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "ra", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfArea, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "dw", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "fy", ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "Lt", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "st", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "pt", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, "n.avv", ref legenda);
-                        AddColumn(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
+                        AddMainColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                        AddMainColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                        AddMainColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), 7);
+                        AddMainColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), 7);
+                        AddColumn(ref armatmatest, ref cells, ref col, "", ref units);
+                        AddColumn(ref armatmatest, ref cells, ref col, "", ref units);
+                        AddColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
+                        AddColumn(ref armatmatest, ref cells, ref col, "La", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, "ra", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfArea, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
+                        AddColumn(ref armatmatest, ref cells, ref col, "dw", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
+                        AddColumn(ref armatmatest, ref cells, ref col, "fy", ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, "Lt", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, "st", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, "pt", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref armatmatest, ref cells, ref col, "n.avv", ref units);
+                        AddColumn(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
                         foreach (Section section5 in _model.Elements.FrameSections)
                         {
                             if (section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM || section5.ReinforcementType == Section.ReinforcementTypeEnum.Calastrellature )
                             {
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.Name);
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.ReinforcementDescrition());
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.MaterialCAMDescrition(false));
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.La, 1, 1, 2);
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.sa, 1, 1, 2);
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.ra, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.Name);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.ReinforcementDescrition());
+                                SetRow(ref armatmatest, ref cells, ref col, section5.MaterialCAMDescrition(false));
+                                SetRow(ref armatmatest, ref cells, ref col, section5.La, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.sa, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.ra, 1, 1, 2);
                                 // The effective area is shown only for anchor sections; other
                                 // sections get a fixed message instead of a number.
                                 if (section5.IsAnch)
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.Aeff, 1, 1, 2);
+                                    SetRow(ref armatmatest, ref cells, ref col, section5.Aeff, 1, 1, 2);
                                 }
                                 else
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(1853));
+                                    SetRow(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(1853));
                                 }
                                 // The angle-support choice and dw2 apply only to rebar sections;
                                 // anchorage gets two "--" cells so the row keeps its width.
@@ -676,46 +676,46 @@ namespace ReportLibrary
                                 {
                                     if (section5.WithoutAngSup)
                                     {
-                                        SetRow(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(1854));
+                                        SetRow(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(1854));
                                     }
                                     else
                                     {
-                                        SetRow(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(1855));
+                                        SetRow(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(1855));
                                     }
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.dw2, 1, 1, 2);
+                                    SetRow(ref armatmatest, ref cells, ref col, section5.dw2, 1, 1, 2);
                                 }
                                 else
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, "--");
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, "--");
+                                    SetRow(ref armatmatest, ref cells, ref col, "--");
+                                    SetRow(ref armatmatest, ref cells, ref col, "--");
                                 }
                                 // The second argument chooses the rebar variant of the material
                                 // description when the section uses rebars.
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.MaterialCAMDescrition(false, section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM));
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.fyt, 1, 1, 2);
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.Lt, 1, 1, 2);
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.st, 1, 1, 2);
-                                SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.pt, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.MaterialCAMDescrition(false, section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM));
+                                SetRow(ref armatmatest, ref cells, ref col, section5.fyt, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.Lt, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.st, 1, 1, 2);
+                                SetRow(ref armatmatest, ref cells, ref col, section5.pt, 1, 1, 2);
                                 if (section5.ReinforcementType == Section.ReinforcementTypeEnum.CAM)
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, section5.nt);
+                                    SetRow(ref armatmatest, ref cells, ref col, section5.nt);
                                 }
                                 else
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, "--");
+                                    SetRow(ref armatmatest, ref cells, ref col, "--");
                                 }
                                 // CBX16 takes precedence over CBX14.
                                 if (section5.CBX16IsChecked)
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(1856));
+                                    SetRow(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(1856));
                                 }
                                 else if (section5.CBX14IsChecked)
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(1857));
+                                    SetRow(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(1857));
                                 }
                                 else
                                 {
-                                    SetRow(ref armatmatest, ref totalColumns, ref nrow, SetProgressiveMessagges(1858));
+                                    SetRow(ref armatmatest, ref cells, ref col, SetProgressiveMessagges(1858));
                                 }
                             }
                         }
@@ -751,35 +751,35 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.BeamTemplate) && _model.Elements.FrameTemplates.Count > 0)
                 {
-                    Table freamtab = InitArray(ref legenda, ref totalColumns, 3);
+                    Table freamtab = InitArray(ref units, ref cells, 3);
                     ww = 461;
-                    AddMainColumn(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddColumn(ref freamtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref freamtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref freamtab, ref totalColumns, ref nrow, "", ref legenda);
+                    AddMainColumn(ref freamtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref freamtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref freamtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddColumn(ref freamtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref freamtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref freamtab, ref cells, ref col, "", ref units);
                     foreach (FrameTemplate frame in _model.Elements.FrameTemplates)
                     {
-                        SetRow(ref freamtab, ref totalColumns, ref nrow, frame.Name);
+                        SetRow(ref freamtab, ref cells, ref col, frame.Name);
                         // Frame types not listed in the switch write no cell, which would shift
                         // the section name into the type column.
                         switch (frame.FrameType)
                         {
                             case FrameTemplate.FrameTypeEnum.Beam3D:
-                                SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(464));
+                                SetRow(ref freamtab, ref cells, ref col, SetProgressiveMessagges(464));
                                 break;
                             case FrameTemplate.FrameTypeEnum.Beam2D:
-                                SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(465));
+                                SetRow(ref freamtab, ref cells, ref col, SetProgressiveMessagges(465));
                                 break;
                             case FrameTemplate.FrameTypeEnum.Column:
-                                SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(466));
+                                SetRow(ref freamtab, ref cells, ref col, SetProgressiveMessagges(466));
                                 break;
                             case FrameTemplate.FrameTypeEnum.Tie:
-                                SetRow(ref freamtab, ref totalColumns, ref nrow, SetProgressiveMessagges(467));
+                                SetRow(ref freamtab, ref cells, ref col, SetProgressiveMessagges(467));
                                 break;
                         }
-                        SetRow(ref freamtab, ref totalColumns, ref nrow, frame.Section.Name);
+                        SetRow(ref freamtab, ref cells, ref col, frame.Section.Name);
                     }
                     if (freamtab!=null)
                     {
@@ -796,42 +796,42 @@ namespace ReportLibrary
                 {
                     // Fourteen columns; the last six are the restraint values per degree of
                     // freedom.
-                    Table fondazitab = InitArray(ref legenda, ref totalColumns, 14);
+                    Table fondazitab = InitArray(ref units, ref cells, 14);
                     ww = 479;
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2441"));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2442"));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, "k" + SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2437"), 6);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfForcePerVolume, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "Ux", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "Uy", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "Uz", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "Rx", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "Ry", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
-                    AddColumn(ref fondazitab, ref totalColumns, ref nrow, "Rz", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
+                    AddMainColumn(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2441"));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2442"));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, "k" + SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2437"), 6);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerVolume, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fondazitab, ref cells, ref col, "Ux", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "Uy", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "Uz", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "Rx", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "Ry", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
+                    AddColumn(ref fondazitab, ref cells, ref col, "Rz", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNcm);
                     foreach (FoundationTemplate fond in _model.Elements.FoundationTemplates)
                     {
-                        SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Name);
+                        SetRow(ref fondazitab, ref cells, ref col, fond.Name);
                         // Foundation types other than Rigid or Compliant write no type cell.
                         switch (fond.FoundationType)
                         {
                             case FoundationTemplate.FoundationTypeEnum.RigidRestraint:
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(485));
+                                SetRow(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(485));
                                 break;
                             case FoundationTemplate.FoundationTypeEnum.FoundationElement:
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, SetProgressiveMessagges(486));
+                                SetRow(ref fondazitab, ref cells, ref col, SetProgressiveMessagges(486));
                                 break;
                         }
                         // Rigid foundations have no soil or sub-foundation data. They fill those
@@ -839,94 +839,94 @@ namespace ReportLibrary
                         // the reverse.
                         if (fond.FoundationType == FoundationTemplate.FoundationTypeEnum.RigidRestraint)
                         {
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
                             // Only wall-shaped rigid foundations have a width to report.
                             if (fond.FoundationShape == FoundationTemplate.FoundationShapeEnum.Line)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.RigidFoundationWidth, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.RigidFoundationWidth, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fondazitab, ref cells, ref col, "-");
                             }
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
                             // Each of Res[0]..Res[5] must be exactly one of Free, Fixed or Spring.
                             // Any other type writes no cell and the row shifts, so Res needs at
                             // least six entries.
                             if (fond.Res[0].RestraintType == RestraintDOF.RestraintTypeEnum.Free)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
                             }
                             if (fond.Res[0].RestraintType == RestraintDOF.RestraintTypeEnum.Fixed)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
                             }
                             if (fond.Res[0].RestraintType == RestraintDOF.RestraintTypeEnum.Spring)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Res[0].Stiffness, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Res[0].Stiffness, 1, 1, 2);
                             }
                             if (fond.Res[1].RestraintType == RestraintDOF.RestraintTypeEnum.Free)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
                             }
                             if (fond.Res[1].RestraintType == RestraintDOF.RestraintTypeEnum.Fixed)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
                             }
                             if (fond.Res[1].RestraintType == RestraintDOF.RestraintTypeEnum.Spring)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Res[1].Stiffness, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Res[1].Stiffness, 1, 1, 2);
                             }
                             if (fond.Res[2].RestraintType == RestraintDOF.RestraintTypeEnum.Free)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
                             }
                             if (fond.Res[2].RestraintType == RestraintDOF.RestraintTypeEnum.Fixed)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
                             }
                             if (fond.Res[2].RestraintType == RestraintDOF.RestraintTypeEnum.Spring)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Res[2].Stiffness, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Res[2].Stiffness, 1, 1, 2);
                             }
                             if (fond.Res[3].RestraintType == RestraintDOF.RestraintTypeEnum.Free)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
                             }
                             if (fond.Res[3].RestraintType == RestraintDOF.RestraintTypeEnum.Fixed)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
                             }
                             if (fond.Res[3].RestraintType == RestraintDOF.RestraintTypeEnum.Spring)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Res[3].Stiffness, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Res[3].Stiffness, 1, 1, 2);
                             }
                             if (fond.Res[4].RestraintType == RestraintDOF.RestraintTypeEnum.Free)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
                             }
                             if (fond.Res[4].RestraintType == RestraintDOF.RestraintTypeEnum.Fixed)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
                             }
                             if (fond.Res[4].RestraintType == RestraintDOF.RestraintTypeEnum.Spring)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Res[4].Stiffness, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Res[4].Stiffness, 1, 1, 2);
                             }
                             if (fond.Res[5].RestraintType == RestraintDOF.RestraintTypeEnum.Free)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2443"));
                             }
                             if (fond.Res[5].RestraintType == RestraintDOF.RestraintTypeEnum.Fixed)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
+                                SetRow(ref fondazitab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg2444"));
                             }
                             if (fond.Res[5].RestraintType == RestraintDOF.RestraintTypeEnum.Spring)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Res[5].Stiffness, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Res[5].Stiffness, 1, 1, 2);
                             }
                         }
                         else
@@ -935,28 +935,28 @@ namespace ReportLibrary
                             // section's B dimension and there is no length.
                             if (fond.FoundationShape == FoundationTemplate.FoundationShapeEnum.Line)
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Section.Name);
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.SubFoundationExtraWidth, 1, 1, 2);
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.Section.GetB(), 1, 1, 2);
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Section.Name);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.SubFoundationExtraWidth, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.Section.GetB(), 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, "-");
                             }
                             else
                             {
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.SubFoundationExtraWidth, 1, 1, 2);
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.SubFoundationWidth, 1, 1, 2);
-                                SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.SubFoundationLength, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, "-");
+                                SetRow(ref fondazitab, ref cells, ref col, fond.SubFoundationExtraWidth, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.SubFoundationWidth, 1, 1, 2);
+                                SetRow(ref fondazitab, ref cells, ref col, fond.SubFoundationLength, 1, 1, 2);
                             }
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, fond.SoilK, 1, 1, 2);
+                            SetRow(ref fondazitab, ref cells, ref col, fond.SoilK, 1, 1, 2);
                             // Compliant foundations report "L" in the configuration column and
                             // leave all six restraint cells as dashes.
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "L");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
-                            SetRow(ref fondazitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "L");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
+                            SetRow(ref fondazitab, ref cells, ref col, "-");
                         }
                     }
                     if (fondazitab!=null)
@@ -985,106 +985,106 @@ namespace ReportLibrary
                 {
                     // Fourteen columns: name, slab type, seven geometry/material cells, then the
                     // five common elastic and weight values.
-                    Table moimpornt = InitArray(ref legenda, ref totalColumns, 14);
-                    AddMainColumn(ref moimpornt, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab13"));
-                    AddMainColumn(ref moimpornt, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab14"), 8);
-                    AddMainColumn(ref moimpornt, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab15"), 5);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab16"), ref legenda);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "h" + Sub("c") + lang3dm.Language.GetFromDictionary("frmTab", "InputTab17") + Sub("t"), ref legenda,
+                    Table moimpornt = InitArray(ref units, ref cells, 14);
+                    AddMainColumn(ref moimpornt, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab13"));
+                    AddMainColumn(ref moimpornt, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab14"), 8);
+                    AddMainColumn(ref moimpornt, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab15"), 5);
+                    AddColumn(ref moimpornt, ref cells, ref col, "", ref units);
+                    AddColumn(ref moimpornt, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab16"), ref units);
+                    AddColumn(ref moimpornt, ref cells, ref col, "h" + Sub("c") + lang3dm.Language.GetFromDictionary("frmTab", "InputTab17") + Sub("t"), ref units,
                               DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "l" + Sub("t"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "h" + Sub("s") + lang3dm.Language.GetFromDictionary("frmTab", "InputTab18") + Sub("t"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "i" + Sub("t"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "w" + Sub("l"), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "Mat" + Sub("cls"), ref legenda);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "Mat" + Sub("tav") + lang3dm.Language.GetFromDictionary("frmTab", "InputTab23"), ref legenda);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "Ex", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "Ey", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "G", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "s" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab26")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref moimpornt, ref totalColumns, ref nrow, "w", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "l" + Sub("t"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "h" + Sub("s") + lang3dm.Language.GetFromDictionary("frmTab", "InputTab18") + Sub("t"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "i" + Sub("t"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "w" + Sub("l"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "Mat" + Sub("cls"), ref units);
+                    AddColumn(ref moimpornt, ref cells, ref col, "Mat" + Sub("tav") + lang3dm.Language.GetFromDictionary("frmTab", "InputTab23"), ref units);
+                    AddColumn(ref moimpornt, ref cells, ref col, "Ex", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "Ey", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "G", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "s" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab26")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref moimpornt, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
                     foreach (FloorSection sciagnf in _model.Elements.FloorSections)
                     {
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Name);
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.Name);
                         // The slab type is printed via ToString(), so the enum member name itself
                         // appears in the report.
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Slab.ToString());
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.Slab.ToString());
                         // Every slab case writes exactly seven cells. Slab types not handled in
                         // the switch write none, which shifts the common values that follow.
                         switch (sciagnf.Slab)
                         {
                             case FloorSection.SlabType.LateroCemento:
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_hc, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_lt, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_hs, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_it, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_pignatte, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.LaCe_matCls.Name);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.LaCe_hc, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.LaCe_lt, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.LaCe_hs, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.LaCe_it, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.LaCe_pignatte, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.LaCe_matCls.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
                                 break;
                             case FloorSection.SlabType.SolettaPiena:
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.SoPi_hs, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.SoPi_matSol.Name);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.SoPi_hs, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.SoPi_matSol.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
                                 break;
                             case FloorSection.SlabType.Tavolato:
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tavo_st, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tavo_lt, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tavo_ht, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tavo_it, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tavo_matTavo.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tavo_st, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tavo_lt, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tavo_ht, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tavo_it, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tavo_matTavo.Name);
                                 break;
                             case FloorSection.SlabType.TavolatoESoletta:
                                 // The first cell for this slab type joins two values as text
                                 // without rounding, unlike the other numeric cells.
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_hc + " | " + sciagnf.TaSo_st);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_lt, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_ht, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_it, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_matSol.Name);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.TaSo_matTavo.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.TaSo_hc + " | " + sciagnf.TaSo_st);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.TaSo_lt, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.TaSo_ht, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.TaSo_it, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.TaSo_matSol.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.TaSo_matTavo.Name);
                                 break;
                             case FloorSection.SlabType.Tavelloni:
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_hc, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_it, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_tave, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_matSol.Name);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Tave_secPutr.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tave_hc, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tave_it, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tave_tave, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tave_matSol.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Tave_secPutr.Name);
                                 break;
                             case FloorSection.SlabType.Voltine:
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_sc, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_it, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_voltine, 1, 1, 2);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_matSol.Name);
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Volt_secPutr.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Volt_sc, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Volt_it, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Volt_voltine, 1, 1, 2);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Volt_matSol.Name);
+                                SetRow(ref moimpornt, ref cells, ref col, sciagnf.Volt_secPutr.Name);
                                 break;
                             case FloorSection.SlabType.Personalizzato:
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
-                                SetRow(ref moimpornt, ref totalColumns, ref nrow, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
+                                SetRow(ref moimpornt, ref cells, ref col, "-");
                                 break;
                         }
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Ex, 1, 1, 2);
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.Ey, 1, 1, 2);
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.G, 1, 1, 2);
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.s_eq, 1, 1, 2);
-                        SetRow(ref moimpornt, ref totalColumns, ref nrow, sciagnf.SWA, 1, 1, 2);
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.Ex, 1, 1, 2);
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.Ey, 1, 1, 2);
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.G, 1, 1, 2);
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.s_eq, 1, 1, 2);
+                        SetRow(ref moimpornt, ref cells, ref col, sciagnf.SWA, 1, 1, 2);
                     }
                     if (moimpornt!=null)
                     {
@@ -1115,53 +1115,53 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.FloorTemplate) && _model.Elements.FloorTemplates.Count > 0)
                 {
-                    Table floortab = InitArray(ref legenda, ref totalColumns, 4);
+                    Table floortab = InitArray(ref units, ref cells, 4);
                     ww = 495;
-                    AddMainColumn(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddColumn(ref floortab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref floortab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref floortab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref floortab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
+                    AddMainColumn(ref floortab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref floortab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref floortab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref floortab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddColumn(ref floortab, ref cells, ref col, "", ref units);
+                    AddColumn(ref floortab, ref cells, ref col, "", ref units);
+                    AddColumn(ref floortab, ref cells, ref col, "", ref units);
+                    AddColumn(ref floortab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNm);
                     foreach (FloorTemplate floor in _model.Elements.FloorTemplates)
                     {
-                        SetRow(ref floortab, ref totalColumns, ref nrow, floor.Name);
+                        SetRow(ref floortab, ref cells, ref col, floor.Name);
                         // Behaviour is switched on its integer value; -1 prints "ND", and any
                         // other value writes no cell and shifts the row.
                         switch ((int)floor.StructuralBehaviour)
                         {
                             case 1:
-                                SetRow(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(499));
+                                SetRow(ref floortab, ref cells, ref col, SetProgressiveMessagges(499));
                                 break;
                             case 0:
-                                SetRow(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(500));
+                                SetRow(ref floortab, ref cells, ref col, SetProgressiveMessagges(500));
                                 break;
                             case 2:
-                                SetRow(ref floortab, ref totalColumns, ref nrow, SetProgressiveMessagges(501));
+                                SetRow(ref floortab, ref cells, ref col, SetProgressiveMessagges(501));
                                 break;
                             case -1:
-                                SetRow(ref floortab, ref totalColumns, ref nrow, "ND");
+                                SetRow(ref floortab, ref cells, ref col, "ND");
                                 break;
                         }
                         if (floor.Section == null)
                         {
-                            SetRow(ref floortab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref floortab, ref cells, ref col, "-");
                         }
                         else
                         {
-                            SetRow(ref floortab, ref totalColumns, ref nrow, floor.Section.Name);
+                            SetRow(ref floortab, ref cells, ref col, floor.Section.Name);
                         }
                         // "(*)" flags a weight that is computed automatically; the legend entry
                         // InputTab52 presumably explains the mark.
                         if (floor.OwnWeightAuto)
                         {
-                            SetRow(ref floortab, ref totalColumns, ref nrow, floor.GetOwnWeight(), 1, 1, 2, "(*)");
+                            SetRow(ref floortab, ref cells, ref col, floor.GetOwnWeight(), 1, 1, 2, "(*)");
                         }
                         else
                         {
-                            SetRow(ref floortab, ref totalColumns, ref nrow, floor.GetOwnWeight(), 1, 1, 2);
+                            SetRow(ref floortab, ref cells, ref col, floor.GetOwnWeight(), 1, 1, 2);
                         }
                     }
                     if (floortab!=null)
@@ -1178,127 +1178,127 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.CamTemplate) && _model.Elements.CAMStripes.Count > 0)
                 {
-                    Table temtamitab = InitArray(ref legenda, ref totalColumns, 16);
+                    Table temtamitab = InitArray(ref units, ref cells, 16);
                     ww = 537;
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, "fy");
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, "E");
-                    AddMainColumn(ref temtamitab, ref totalColumns, ref nrow, "d");
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "P" + SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "P" + SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "P" + SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "N" + SetProgressiveMessagges(ref ww), ref legenda);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "N" + SetProgressiveMessagges(ref ww), ref legenda);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "N" + SetProgressiveMessagges(ref ww), ref legenda);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "σ" + SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "σ" + SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "σ" + SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfArea, UnitsNmm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref temtamitab, ref totalColumns, ref nrow, "", ref legenda);
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref temtamitab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref temtamitab, ref cells, ref col, "fy");
+                    AddMainColumn(ref temtamitab, ref cells, ref col, "E");
+                    AddMainColumn(ref temtamitab, ref cells, ref col, "d");
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units);
+                    AddColumn(ref temtamitab, ref cells, ref col, "P" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "P" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "P" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "N" + SetProgressiveMessagges(ref ww), ref units);
+                    AddColumn(ref temtamitab, ref cells, ref col, "N" + SetProgressiveMessagges(ref ww), ref units);
+                    AddColumn(ref temtamitab, ref cells, ref col, "N" + SetProgressiveMessagges(ref ww), ref units);
+                    AddColumn(ref temtamitab, ref cells, ref col, "σ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "σ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "σ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfArea, UnitsNmm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref temtamitab, ref cells, ref col, "", ref units);
                     foreach (CAMStripesTemplate camStripesTemplate in _model.Elements.CAMStripes)
                     {
-                        SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.Name);
-                        SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.Procedure);
+                        SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.Name);
+                        SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.Procedure);
                         // "#" marks the impregnated-tape placement; every other placement prints
                         // "x".
                         if (camStripesTemplate.Collocation == CAMStripesTemplate.CAMCollocationEnum.NastroImpregnatoSuSislanato)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "#");
+                            SetRow(ref temtamitab, ref cells, ref col, "#");
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "x");
+                            SetRow(ref temtamitab, ref cells, ref col, "x");
                         }
                         // Each direction's step, envelope and tension are shown only when that
                         // direction is enabled; disabled directions get dashes, so every row has
                         // sixteen cells.
                         if (camStripesTemplate.HCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.HStep, 1, 1, 2);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.HStep, 1, 1, 2);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.VCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.VStep, 1, 1, 2);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.VStep, 1, 1, 2);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.DCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.DStep, 1, 1, 2);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.DStep, 1, 1, 2);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.HCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.HEnvelop);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.HEnvelop);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.VCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.VEnvelop);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.VEnvelop);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.DCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.DEnvelop);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.DEnvelop);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.HCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.HTension, 1, 1, 2);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.HTension, 1, 1, 2);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.VCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.VTension, 1, 1, 2);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.VTension, 1, 1, 2);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
                         if (camStripesTemplate.DCheck)
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.DTension, 1, 1, 2);
+                            SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.DTension, 1, 1, 2);
                         }
                         else
                         {
-                            SetRow(ref temtamitab, ref totalColumns, ref nrow, "-");
+                            SetRow(ref temtamitab, ref cells, ref col, "-");
                         }
-                        SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.An, 1, 1, 2);
-                        SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.Fy, 1, 1, 2);
-                        SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.E, 1, 1, 2);
-                        SetRow(ref temtamitab, ref totalColumns, ref nrow, camStripesTemplate.Ductility, 1, 1, 2);
+                        SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.An, 1, 1, 2);
+                        SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.Fy, 1, 1, 2);
+                        SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.E, 1, 1, 2);
+                        SetRow(ref temtamitab, ref cells, ref col, camStripesTemplate.Ductility, 1, 1, 2);
                     }
                     if (temtamitab!=null)
                     {
@@ -1336,59 +1336,59 @@ namespace ReportLibrary
                 // are skipped.
                 if (tableselected.Contains(ReportTableEnum.FiberTemplate) && FiberCount > 0)
                 {
-                    Table fibrafogtab = InitArray(ref legenda, ref totalColumns, 19);
+                    Table fibrafogtab = InitArray(ref units, ref cells, 19);
                     ww = 584;
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 3);
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, "E");
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, "fy");
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, "ε");
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, "ρ");
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, "E");
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, "fy");
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, "ε");
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, "ρ");
                     ww = 592;
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww));
-                    AddMainColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), 2);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Gr_h", ref legenda, DimensionalFiguresLibrary.dfGrammar, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Gr_v", ref legenda, DimensionalFiguresLibrary.dfGrammar, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "A_h", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "A_v", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "L", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Ph", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Pv", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfTension, UnitsNmm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfPercent, UnitsNmm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfDensity, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(ref ww), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Fy_h", ref legenda, DimensionalFiguresLibrary.dfForcePerLen, UnitsNm);
-                    AddColumn(ref fibrafogtab, ref totalColumns, ref nrow, "Fy_v", ref legenda, DimensionalFiguresLibrary.dfForcePerLen, UnitsNm);
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww));
+                    AddMainColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "Gr_h", ref units, DimensionalFiguresLibrary.dfGrammar, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "Gr_v", ref units, DimensionalFiguresLibrary.dfGrammar, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "A_h", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "A_v", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "L", ref units, DimensionalFiguresLibrary.dfLen, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "Ph", ref units, DimensionalFiguresLibrary.dfLen, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "Pv", ref units, DimensionalFiguresLibrary.dfLen, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsNmm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, UnitsNmm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfDensity, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "Fy_h", ref units, DimensionalFiguresLibrary.dfForcePerLen, UnitsNm);
+                    AddColumn(ref fibrafogtab, ref cells, ref col, "Fy_v", ref units, DimensionalFiguresLibrary.dfForcePerLen, UnitsNm);
                     foreach (FibersTemplate fibrafog in _model.Elements.Fibers)
                     {
                         if (fibrafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip || fibrafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Drape)
                         {
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.Name);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.Name);
                             FibersTemplate.ReinforceTypeEnum reinforceType = fibrafog.ReinforceType;
                             // The default case cannot be reached, since the surrounding if lets
                             // only FRP and Strip through.
                             switch (reinforceType)
                             {
                                 case FibersTemplate.ReinforceTypeEnum.Drape:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(597));
+                                    SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(597));
                                     break;
                                 case FibersTemplate.ReinforceTypeEnum.Strip:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(598));
+                                    SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(598));
                                     break;
                                 default:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(599));
+                                    SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(599));
                                     break;
                             }
                             reinforceType = fibrafog.ReinforceType;
@@ -1398,80 +1398,80 @@ namespace ReportLibrary
                             switch (reinforceType )
                             {
                                 case FibersTemplate.ReinforceTypeEnum.Drape:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.MaterialName(fibrafog.FiberType));
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.grm_h, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.grm_v, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.A_h, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.A_v, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.E, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.sigma, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.MaterialName(fibrafog.FiberType));
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.grm_h, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.grm_v, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.A_h, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.A_v, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, "-");
+                                    SetRow(ref fibrafogtab, ref cells, ref col, "-");
+                                    SetRow(ref fibrafogtab, ref cells, ref col, "-");
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.E, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.sigma, 1, 1, 2);
                                     // Stored as a percentage and shown as a fraction: 0.8 becomes
                                     // 0.008.
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.epsilon / 100f, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.rho, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.epsilon / 100f, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.rho, 1, 1, 2);
                                     switch (fibrafog.AnchorType)
                                     {
                                         case FibersTemplate.AnchorTypeEnum.Present:
-                                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(600));
-                                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.AnchorLen, 1, 1, 2);
+                                            SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(600));
+                                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.AnchorLen, 1, 1, 2);
                                             break;
                                         case FibersTemplate.AnchorTypeEnum.Calculated:
-                                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(601));
-                                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
+                                            SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(601));
+                                            SetRow(ref fibrafogtab, ref cells, ref col, "-");
                                             break;
                                         case FibersTemplate.AnchorTypeEnum.NotMade:
-                                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(602));
-                                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
+                                            SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(602));
+                                            SetRow(ref fibrafogtab, ref cells, ref col, "-");
                                             break;
                                     }
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.intervent_th, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.fy_h, 1, 1, 2);
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.fy_v, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.intervent_th, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.fy_h, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.fy_v, 1, 1, 2);
                                     continue;
                                 case FibersTemplate.ReinforceTypeEnum.Strip:
                                     break;
                                 default:
                                     continue;
                             }
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.MaterialName(fibrafog.FiberType_strip));
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.grm_strip, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.grm_strip, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.MaterialName(fibrafog.FiberType_strip));
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.grm_strip, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.grm_strip, 1, 1, 2);
                             // The strip area is spread over the spacing to give a per-length
                             // value, e.g. 50 over 25 gives 2. A zero step yields infinity or NaN.
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.A_strip / fibrafog.step_h, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.A_strip / fibrafog.step_v, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.L, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.step_h, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.step_v, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.E_strip, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.sigma_strip, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.epsilon_strip / 100f, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.rho_strip, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.A_strip / fibrafog.step_h, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.A_strip / fibrafog.step_v, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.L, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.step_h, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.step_v, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.E_strip, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.sigma_strip, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.epsilon_strip / 100f, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.rho_strip, 1, 1, 2);
                             switch (fibrafog.AnchorType_strip)
                             {
                                 case FibersTemplate.AnchorTypeEnum.Present:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(603));
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.AnchorLen_strip, 1, 1, 2);
+                                    SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(603));
+                                    SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.AnchorLen_strip, 1, 1, 2);
                                     break;
                                 case FibersTemplate.AnchorTypeEnum.Calculated:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, SetProgressiveMessagges(604));
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
+                                    SetRow(ref fibrafogtab, ref cells, ref col, SetProgressiveMessagges(604));
+                                    SetRow(ref fibrafogtab, ref cells, ref col, "-");
                                     break;
                                 // With no anchorage, strips leave both the type and length cells
                                 // as dashes, while FRP prints a message for the type.
                                 case FibersTemplate.AnchorTypeEnum.NotMade:
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
-                                    SetRow(ref fibrafogtab, ref totalColumns, ref nrow, "-");
+                                    SetRow(ref fibrafogtab, ref cells, ref col, "-");
+                                    SetRow(ref fibrafogtab, ref cells, ref col, "-");
                                     break;
                             }
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.intervent_th_strip, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.intervent_th_strip, 1, 1, 2);
                             // Strength per unit length uses the same division by spacing as the
                             // areas above.
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.fy_strip / fibrafog.step_h, 1, 1, 2);
-                            SetRow(ref fibrafogtab, ref totalColumns, ref nrow, fibrafog.fy_strip / fibrafog.step_v, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.fy_strip / fibrafog.step_h, 1, 1, 2);
+                            SetRow(ref fibrafogtab, ref cells, ref col, fibrafog.fy_strip / fibrafog.step_v, 1, 1, 2);
                         }
                     }
                     if (fibrafogtab!=null)
@@ -1508,64 +1508,64 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.DalteRenTemplate) && DalterenCount > 0)
                 {
-                    Table fibrarettatab = InitArray(ref legenda, ref totalColumns, 17);
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab53"));
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab54"));
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab55"));
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab56"), 4);
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab57"), 5);
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab58"), 3);
-                    AddMainColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab59"), 2);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab60"), ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab61"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab62"), ref legenda, DimensionalFiguresLibrary.dfForce, UnitsNcm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab63"), ref legenda, DimensionalFiguresLibrary.dfForce, UnitsNcm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab64"), ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab65"), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab66"), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab67"), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab68"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab69"), ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, "φ" + lang3dm.Language.GetFromDictionary("frmTab", "InputTab70"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab71"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab72"), ref legenda);
-                    AddColumn(ref fibrarettatab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab73"), ref legenda);
+                    Table fibrarettatab = InitArray(ref units, ref cells, 17);
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab53"));
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab54"));
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab55"));
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab56"), 4);
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab57"), 5);
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab58"), 3);
+                    AddMainColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab59"), 2);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab60"), ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab61"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab62"), ref units, DimensionalFiguresLibrary.dfForce, UnitsNcm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab63"), ref units, DimensionalFiguresLibrary.dfForce, UnitsNcm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab64"), ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab65"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab66"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab67"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab68"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab69"), ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, "φ" + lang3dm.Language.GetFromDictionary("frmTab", "InputTab70"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab71"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab72"), ref units);
+                    AddColumn(ref fibrarettatab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab73"), ref units);
                     // Only Strip_sheets templates give rows in this table.
                     foreach (FibersTemplate fibrarettafog in _model.Elements.Fibers)
                     {
                         if (fibrarettafog.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip)
                         {
-                            SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.Name);
-                            SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_GetTipoIntervento());
-                            SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_GetTipoSemplificato());
+                            SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.Name);
+                            SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_GetTipoIntervento());
+                            SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_GetTipoSemplificato());
                             // Mesh and mortar data apply to every intervention type except
                             // distributed-anchor strands.
                             if (fibrarettafog.TipoDiIntervento != FibersTemplate.FBNET_TIPO_DI_INTERVENTO.TrefoliAncoraggiDistribuiti)
                             {
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Maglia_Name);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Maglia_Pr, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Maglia_Fr, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Maglia_EAr, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Malta_Name);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Malta_fcint, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Malta_ftint, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Malta_Eint, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Malta_tint, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Maglia_Name);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Maglia_Pr, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Maglia_Fr, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Maglia_EAr, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Malta_Name);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Malta_fcint, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Malta_ftint, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Malta_Eint, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Malta_tint, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
                             }
                             // Strand data applies to both strand intervention types. The
                             // non-short-circuit | has the same result here, since both sides are
@@ -1573,18 +1573,18 @@ namespace ReportLibrary
                             if (fibrarettafog.TipoDiIntervento == FibersTemplate.FBNET_TIPO_DI_INTERVENTO.TrefoliAncoraggiDistribuiti |
                                 fibrarettafog.TipoDiIntervento == FibersTemplate.FBNET_TIPO_DI_INTERVENTO.TrefoliAncoraggiRidotti)
                             {
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Trefoli_ntref);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Trefoli_fitref, 1, 1, 2);
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Trefoli_ptref, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Trefoli_ntref);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Trefoli_fitref, 1, 1, 2);
+                                SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Trefoli_ptref, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
-                                SetRow(ref fibrarettatab, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
+                                SetRow(ref fibrarettatab, ref cells, ref col, "-");
                             }
-                            SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_GetTipoConnettori());
-                            SetRow(ref fibrarettatab, ref totalColumns, ref nrow, fibrarettafog.FBNET_Connettori_nconn, 1, 1, 2);
+                            SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_GetTipoConnettori());
+                            SetRow(ref fibrarettatab, ref cells, ref col, fibrarettafog.FBNET_Connettori_nconn, 1, 1, 2);
                         }
                     }
                     if (fibrarettatab!=null)
@@ -1620,73 +1620,73 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.DalteRenTemplateAdv) && DalterenCount > 0)
                 {
-                    Table fibrarettatab2 = InitArray(ref legenda, ref totalColumns, 7);
-                    AddMainColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab100"));
-                    AddMainColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab101"), 3);
-                    AddMainColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab102"), 3);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab103"), ref legenda, DimensionalFiguresLibrary.dfPercent, UnitsNm);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab104"), ref legenda, DimensionalFiguresLibrary.dfPercent, UnitsNm);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab105"), ref legenda, DimensionalFiguresLibrary.dfPercent, UnitsNm);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab106"), ref legenda);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab107"), ref legenda);
-                    AddColumn(ref fibrarettatab2, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab108"), ref legenda);
+                    Table fibrarettatab2 = InitArray(ref units, ref cells, 7);
+                    AddMainColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab100"));
+                    AddMainColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab101"), 3);
+                    AddMainColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab102"), 3);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, "", ref units);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab103"), ref units, DimensionalFiguresLibrary.dfPercent, UnitsNm);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab104"), ref units, DimensionalFiguresLibrary.dfPercent, UnitsNm);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab105"), ref units, DimensionalFiguresLibrary.dfPercent, UnitsNm);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab106"), ref units);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab107"), ref units);
+                    AddColumn(ref fibrarettatab2, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab108"), ref units);
                     foreach (FibersTemplate fibrarettafog2 in _model.Elements.Fibers)
                     {
                         if (fibrarettafog2.ReinforceType == FibersTemplate.ReinforceTypeEnum.Strip)
                         {
-                            SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.Name);
+                            SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.Name);
                             if (fibrarettafog2.IsLimited_tau0)
                             {
                                 // Limits are stored as percentages and shown as fractions: 30
                                 // becomes 0.3.
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.Limited_tau0 / 100f, 1, 1, 2);
+                                SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.Limited_tau0 / 100f, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab2, ref cells, ref col, "-");
                             }
                             if (fibrarettafog2.IsLimited_fm)
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.Limited_fm / 100f, 1, 1, 2);
+                                SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.Limited_fm / 100f, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab2, ref cells, ref col, "-");
                             }
                             if (fibrarettafog2.IsLimited_fmt)
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.Limited_fmt / 100f, 1, 1, 2);
+                                SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.Limited_fmt / 100f, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab2, ref cells, ref col, "-");
                             }
                             if (fibrarettafog2.IsLimited_Ductility)
                             {
                                 // Ductility is printed with three decimals, the other limits with
                                 // two.
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.FBNET_Ductility, 1, 1, 3);
+                                SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.FBNET_Ductility, 1, 1, 3);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab2, ref cells, ref col, "-");
                             }
                             if (fibrarettafog2.IsLimited_DuctilityCompression)
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.FBNET_DuctilityCompression, 1, 1, 2);
+                                SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.FBNET_DuctilityCompression, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab2, ref cells, ref col, "-");
                             }
                             if (fibrarettafog2.IsLimited_DuctilityTraction)
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, fibrarettafog2.FBNET_DuctilityTraction, 1, 1, 2);
+                                SetRow(ref fibrarettatab2, ref cells, ref col, fibrarettafog2.FBNET_DuctilityTraction, 1, 1, 2);
                             }
                             else
                             {
-                                SetRow(ref fibrarettatab2, ref totalColumns, ref nrow, "-");
+                                SetRow(ref fibrarettatab2, ref cells, ref col, "-");
                             }
                         }
                     }
@@ -1707,29 +1707,29 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.ReinforcedMasonryTemplate) && ReinforcedmasonryCount > 0)
                 {
-                    Table muriturrinftab = InitArray(ref legenda, ref totalColumns, 7);
-                    AddMainColumn(ref muriturrinftab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab119"));
-                    AddMainColumn(ref muriturrinftab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab120"));
-                    AddMainColumn(ref muriturrinftab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab121"), 2);
-                    AddMainColumn(ref muriturrinftab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab122"), 3);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "i" + Sub("v"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "φ" + Sub("v"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "i" + Sub("o"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNcm);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "φ" + Sub("o"), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref muriturrinftab, ref totalColumns, ref nrow, "n" + Sub("o"), ref legenda);
+                    Table muriturrinftab = InitArray(ref units, ref cells, 7);
+                    AddMainColumn(ref muriturrinftab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab119"));
+                    AddMainColumn(ref muriturrinftab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab120"));
+                    AddMainColumn(ref muriturrinftab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab121"), 2);
+                    AddMainColumn(ref muriturrinftab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab122"), 3);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "", ref units);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "", ref units);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "i" + Sub("v"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "φ" + Sub("v"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "i" + Sub("o"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNcm);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "φ" + Sub("o"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref muriturrinftab, ref cells, ref col, "n" + Sub("o"), ref units);
                     foreach (FibersTemplate muriturrinf in _model.Elements.Fibers)
                     {
                         if (muriturrinf.ReinforceType == FibersTemplate.ReinforceTypeEnum.MuraturaArmata)
                         {
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.Name);
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.MaterialeArmatura.Name);
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.InterasseArmaturaVert, 1, 1, 2);
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.DiamArmaturaVert, 1, 1, 2);
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.InterasseArmaturaOr, 1, 1, 2);
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.DiamArmaturaOr, 1, 1, 2);
-                            SetRow(ref muriturrinftab, ref totalColumns, ref nrow, muriturrinf.NumFileArmaturaOr);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.Name);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.MaterialeArmatura.Name);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.InterasseArmaturaVert, 1, 1, 2);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.DiamArmaturaVert, 1, 1, 2);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.InterasseArmaturaOr, 1, 1, 2);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.DiamArmaturaOr, 1, 1, 2);
+                            SetRow(ref muriturrinftab, ref cells, ref col, muriturrinf.NumFileArmaturaOr);
                         }
                     }
                     if (muriturrinftab!=null)
@@ -1749,37 +1749,37 @@ namespace ReportLibrary
                 }
                 if (tableselected.Contains(ReportTableEnum.ArmoxTemplate) && ArmoxCount > 0)
                 {
-                    Table armoxtab = InitArray(ref legenda, ref totalColumns, 10);
-                    AddMainColumn(ref armoxtab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab133"));
-                    AddMainColumn(ref armoxtab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab134"));
-                    AddMainColumn(ref armoxtab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab135"), 5);
-                    AddMainColumn(ref armoxtab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab136"), 3);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "f" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab137")), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface,
+                    Table armoxtab = InitArray(ref units, ref cells, 10);
+                    AddMainColumn(ref armoxtab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab133"));
+                    AddMainColumn(ref armoxtab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab134"));
+                    AddMainColumn(ref armoxtab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab135"), 5);
+                    AddMainColumn(ref armoxtab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab136"), 3);
+                    AddColumn(ref armoxtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref armoxtab, ref cells, ref col, "", ref units);
+                    AddColumn(ref armoxtab, ref cells, ref col, "f" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab137")), ref units, DimensionalFiguresLibrary.dfForcePerSurface,
                              UnitsNmm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "f" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab138")), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface,
+                    AddColumn(ref armoxtab, ref cells, ref col, "f" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab138")), ref units, DimensionalFiguresLibrary.dfForcePerSurface,
                              UnitsNmm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "E", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "t" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab139")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "γ", ref legenda, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "n" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab140")), ref legenda, DimensionalFiguresLibrary.dfPure, UnitsNmm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, "φ" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab141")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref armoxtab, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab142"), ref legenda);
+                    AddColumn(ref armoxtab, ref cells, ref col, "E", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref armoxtab, ref cells, ref col, "t" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab139")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref armoxtab, ref cells, ref col, "γ", ref units, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
+                    AddColumn(ref armoxtab, ref cells, ref col, "n" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab140")), ref units, DimensionalFiguresLibrary.dfPure, UnitsNmm);
+                    AddColumn(ref armoxtab, ref cells, ref col, "φ" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab141")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref armoxtab, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab142"), ref units);
                     foreach (FibersTemplate armox in _model.Elements.Fibers)
                     {
                         if (armox.ReinforceType == FibersTemplate.ReinforceTypeEnum.Armox)
                         {
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.Name);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.TipoArmox.ToString());
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_fcd, 1, 1, 2);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_ftd, 1, 1, 2);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_E, 1, 1, 2);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_tint, 1, 1, 2);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_w, 1, 1, 2);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_nbr);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_phi, 1, 1, 2);
-                            SetRow(ref armoxtab, ref totalColumns, ref nrow, armox.ARM_BarMaterial.Name);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.Name);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.TipoArmox.ToString());
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_fcd, 1, 1, 2);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_ftd, 1, 1, 2);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_E, 1, 1, 2);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_tint, 1, 1, 2);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_w, 1, 1, 2);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_nbr);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_phi, 1, 1, 2);
+                            SetRow(ref armoxtab, ref cells, ref col, armox.ARM_BarMaterial.Name);
                         }
                     }
                     if (armoxtab!=null)
@@ -1805,42 +1805,42 @@ namespace ReportLibrary
                     // Set while the main node table is built so that the detail table below is
                     // produced only if at least one template has the extra settings.
                     bool hasFiocchi = false;
-                    Table tabpano = InitArray(ref legenda, ref totalColumns, 11);
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab161"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "E" + Sub("f"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "f" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab162")));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "ε" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab163")));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "t" + Sub("f"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "η" + Sub("a"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "γ" + Sub("f"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "n" + Sub("s"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "n" + Sub("l"));
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, "β");
-                    AddMainColumn(ref tabpano, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab164"));
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
-                    AddColumn(ref tabpano, ref totalColumns, ref nrow, "", ref legenda);
+                    Table tabpano = InitArray(ref units, ref cells, 11);
+                    AddMainColumn(ref tabpano, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab161"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "E" + Sub("f"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "f" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab162")));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "ε" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab163")));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "t" + Sub("f"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "η" + Sub("a"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "γ" + Sub("f"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "n" + Sub("s"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "n" + Sub("l"));
+                    AddMainColumn(ref tabpano, ref cells, ref col, "β");
+                    AddMainColumn(ref tabpano, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab164"));
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabpano, ref cells, ref col, "", ref units);
                     foreach (ReinforcementNodeTemplate reinforcementNodeTemplate in _model.Elements.ReinforcementNodeTemplates)
                     {
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.Name);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.Ef, 1, 1, 2);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.f_fk, 1, 1, 2);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.eps_fk, 1, 1, 3);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.tf, 1, 1, 2);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.eta_a, 1, 1, 2);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.gamma_f, 1, 1, 2);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.ns);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.nl);
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.GetFiberAngle());
-                        SetRow(ref tabpano, ref totalColumns, ref nrow, reinforcementNodeTemplate.FiocchiSettings != null ? "A" : "NA");
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.Name);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.Ef, 1, 1, 2);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.f_fk, 1, 1, 2);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.eps_fk, 1, 1, 3);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.tf, 1, 1, 2);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.eta_a, 1, 1, 2);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.gamma_f, 1, 1, 2);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.ns);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.nl);
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.GetFiberAngle());
+                        SetRow(ref tabpano, ref cells, ref col, reinforcementNodeTemplate.FiocchiSettings != null ? "A" : "NA");
                         // Logical | keeps the flag true once any template has settings.
                         hasFiocchi = ((reinforcementNodeTemplate.FiocchiSettings != null) | hasFiocchi);
                     }
@@ -1865,49 +1865,49 @@ namespace ReportLibrary
                     yield return tabpano;
                     if (hasFiocchi)
                     {
-                        Table tabfiocchi = InitArray(ref legenda, ref totalColumns, 15);
-                        AddMainColumn(ref tabfiocchi, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab181"));
-                        AddMainColumn(ref tabfiocchi, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab182"), 7);
-                        AddMainColumn(ref tabfiocchi, ref totalColumns, ref nrow, lang3dm.Language.GetFromDictionary("frmTab", "InputTab183"), 7);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "", ref legenda);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "φ" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab184")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab185")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab186")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "α" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab187")), ref legenda, null, UnitsNmm, "°");
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab188")), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "F" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab189")), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab190")), ref legenda, DimensionalFiguresLibrary.dfPercent, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "φ" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab191")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab192")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab193")), ref legenda, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "α" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab194")), ref legenda, null, UnitsNmm, "°");
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab195")), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "F" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab196")), ref legenda, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                        AddColumn(ref tabfiocchi, ref totalColumns, ref nrow, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab197")), ref legenda, DimensionalFiguresLibrary.dfPercent, UnitsNmm);
+                        Table tabfiocchi = InitArray(ref units, ref cells, 15);
+                        AddMainColumn(ref tabfiocchi, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab181"));
+                        AddMainColumn(ref tabfiocchi, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab182"), 7);
+                        AddMainColumn(ref tabfiocchi, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "InputTab183"), 7);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "", ref units);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "φ" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab184")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab185")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab186")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "α" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab187")), ref units, null, UnitsNmm, "°");
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab188")), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "F" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab189")), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab190")), ref units, DimensionalFiguresLibrary.dfPercent, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "φ" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab191")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab192")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "L" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab193")), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "α" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab194")), ref units, null, UnitsNmm, "°");
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab195")), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "F" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab196")), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                        AddColumn(ref tabfiocchi, ref cells, ref col, "V" + Sub(lang3dm.Language.GetFromDictionary("frmTab", "InputTab197")), ref units, DimensionalFiguresLibrary.dfPercent, UnitsNmm);
                         // Only templates with settings give rows, matching the hasFiocchi check.
                         foreach (ReinforcementNodeTemplate nodeTemplate in _model.Elements.ReinforcementNodeTemplates)
                         {
                             if (nodeTemplate.FiocchiSettings != null)
                             {
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.Name);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.Name);
                                 // The same seven values fill both seven-column groups, so the
                                 // second group repeats the first.
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.phi_fiocco, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.L_ingh, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.L_sfiocco, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.alpha_sfiocco, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.V_res, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.F_fu, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.phi_fiocco, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.L_ingh, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.L_sfiocco, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.alpha_sfiocco, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.V_res, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.F_fu, 1, 1, 2);
                                 // The fiber volume is stored as a percentage and shown as a
                                 // fraction.
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.V_fibre / 100f, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.phi_fiocco, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.L_ingh, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.L_sfiocco, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.alpha_sfiocco, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.V_res, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.F_fu, 1, 1, 2);
-                                SetRow(ref tabfiocchi, ref totalColumns, ref nrow, nodeTemplate.FiocchiSettings.V_fibre / 100f, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.V_fibre / 100f, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.phi_fiocco, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.L_ingh, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.L_sfiocco, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.alpha_sfiocco, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.V_res, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.F_fu, 1, 1, 2);
+                                SetRow(ref tabfiocchi, ref cells, ref col, nodeTemplate.FiocchiSettings.V_fibre / 100f, 1, 1, 2);
                             }
                         }
                         if (tabfiocchi != null)

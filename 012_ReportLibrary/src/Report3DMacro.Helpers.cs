@@ -12,9 +12,9 @@ namespace ReportLibrary
         /// Column cursor, header buffer and units buffer that GetComputedTableSet hands to
         /// InitArray, AddMainColumn, AddColumn and SetRow for every table it builds.
         /// </summary>
-        private int nrow;
-        private string[] totalColumns;
-        private string[] legenda;
+        private int col;
+        private string[] cells;
+        private string[] units;
 
         /// <summary>
         /// Indent of a legend line: n non-breaking spaces, so rient(4) sits under rient(2).
