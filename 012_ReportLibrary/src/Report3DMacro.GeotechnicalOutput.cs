@@ -21,10 +21,10 @@ namespace ReportLibrary
             //Definisco buffer di testo in cui scrivere, e riga corrente:
             int col = 0;
             // These buffers and the column cursor `col` are shared by every section. Each section
-            // starts with InitArray, which receives `proper` and `row` by reference, before it
+            // starts with InitArray, which receives `units` and `cells` by reference, before it
             // adds any column.
-            string[] row = null;
-            string[] proper = null;
+            string[] cells = null;
+            string[] units = null;
 
             //** SOLLECITAZIONI DI CALCOLO 
             if (tableselected.Contains(ReportTableEnum.Sollecitazioni) && _ModelGeo.Sollecitazioni.Count > 0)
@@ -34,46 +34,46 @@ namespace ReportLibrary
                 // The count passed to InitArray is the number of columns. It must equal the number
                 // of AddMainColumn calls, the number of AddColumn calls, and the number of SetRow
                 // calls per data row. Here that is 9 of each.
-                Sollecitazioni = InitArray(ref proper, ref row, 9);
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "Id");
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg287"));
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "N");
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "V" + Sub("B"));
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "V" + Sub("L"));
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "M" + Sub("B"));
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "M" + Sub("L"));
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "e" + Sub("B") + " = M" + Sub("L") + "/N");
-                AddMainColumn(ref Sollecitazioni, ref row, ref col, "e" + Sub("L") + " = M" + Sub("B") + "/N");
+                Sollecitazioni = InitArray(ref units, ref cells, 9);
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "Id");
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg287"));
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "N");
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "V" + Sub("B"));
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "V" + Sub("L"));
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "M" + Sub("B"));
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "M" + Sub("L"));
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "e" + Sub("B") + " = M" + Sub("L") + "/N");
+                AddMainColumn(ref Sollecitazioni, ref cells, ref col, "e" + Sub("L") + " = M" + Sub("B") + "/N");
                 // The second block of calls adds the unit sub-header, one entry per main column
                 // and in the same order. Columns with an empty dimensional figure are plain text
                 // or dimensionless.
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref Sollecitazioni, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref Sollecitazioni, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
 
                 foreach (Combinazione comb in _ModelGeo.Sollecitazioni)
                 {
                     // The foundation is looked up by the combination's Id, so the first column
                     // shows the foundation name rather than the raw Id.
                     LineFoundation fond = _model.Finder.FindLineFoundation(comb.Id);
-                    SetRow(ref Sollecitazioni, ref row, ref col, fond.GetNameFoundation());
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Name);
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.N);
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Vb);
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Vl);
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Mb);
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Ml);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, fond.GetNameFoundation());
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Name);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.N);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Vb);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Vl);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Mb);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Ml);
                     // The eccentricity along B comes from the moment about L, and the reverse for
                     // the next column. This matches the headers. Example: Ml = 50 and N = 500 give
                     // eB = 0.1.
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Ml / comb.N);
-                    SetRow(ref Sollecitazioni, ref row, ref col, comb.Mb / comb.N);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Ml / comb.N);
+                    SetRow(ref Sollecitazioni, ref cells, ref col, comb.Mb / comb.N);
                 }
                 // Title and legend are attached only to a table InitArray actually produced. The
                 // yield below passes the value on either way.
@@ -102,92 +102,92 @@ namespace ReportLibrary
             {
                 Table SLUgeoA;
                 // 21 columns: 21 headers, 21 unit entries and 21 cells per report row.
-                SLUgeoA = InitArray(ref proper, ref row, 21);
+                SLUgeoA = InitArray(ref units, ref cells, 21);
                 // FIRST COLUMN
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "Id");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg371"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "Coeff.Sic.");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg372"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "B");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "L");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "c'" + Sub("d"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "φ'" + Sub("d"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "γ'" + Sub("d"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "q");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "N" + Sub("γ"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "N" + Sub("q"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "N" + Sub("c"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "α" + Sub("γ"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "α" + Sub("q"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "α" + Sub("c"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "F");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "σ");
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "q" + Sub("lim"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "q" + Sub("Rd"));
-                AddMainColumn(ref SLUgeoA, ref row, ref col, "N" + Sub("Rd"));
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "Id");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg371"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "Coeff.Sic.");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg372"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "B");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "L");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "c'" + Sub("d"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "φ'" + Sub("d"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "γ'" + Sub("d"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "q");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "N" + Sub("γ"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "N" + Sub("q"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "N" + Sub("c"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "α" + Sub("γ"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "α" + Sub("q"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "α" + Sub("c"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "F");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "σ");
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "q" + Sub("lim"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "q" + Sub("Rd"));
+                AddMainColumn(ref SLUgeoA, ref cells, ref col, "N" + Sub("Rd"));
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
                 // Friction angles are shown in degrees through a literal unit, with no dimensional
                 // figure.
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, null, null, "deg");
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLUgeoA, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNcm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, null, null, "deg");
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerVolume, UnitsKNm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLUgeoA, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNcm);
 
                 foreach (ReportSLUgeoA i in _ModelGeo.ReportsSLUgeoA)
                 {
-                    SetRow(ref SLUgeoA, ref row, ref col, i.NomeFondazione);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.IdCombinazione);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.CoeffSic);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.NomeFondazione);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.IdCombinazione);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.CoeffSic);
                     // Drainage condition is written as the fixed label CD or CND, not taken from a
                     // dictionary.
                     if (i.CD)
                     {
-                        SetRow(ref SLUgeoA, ref row, ref col, "CD");
+                        SetRow(ref SLUgeoA, ref cells, ref col, "CD");
                     }
                     else
                     {
-                        SetRow(ref SLUgeoA, ref row, ref col, "CND");
+                        SetRow(ref SLUgeoA, ref cells, ref col, "CND");
                     }
                     // B1 and L1 are the dimensions shown in the table. The applied pressure below
                     // uses B and L.
-                    SetRow(ref SLUgeoA, ref row, ref col, i.B1);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.L1);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.c);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.phi);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.gamma);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.q);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Ng);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Nq);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Nc);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Ag());
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Aq());
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Ac());
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.B1);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.L1);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.c);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.phi);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.gamma);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.q);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Ng);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Nq);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Nc);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Ag());
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Aq());
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Ac());
                     // The formula code is written as a number with the extra formatting arguments.
                     // The same code, when equal to 9, keeps a report out of the correction-factor
                     // table.
-                    SetRow(ref SLUgeoA, ref row, ref col, (float)(i.formula), 1, 1, 0);
+                    SetRow(ref SLUgeoA, ref cells, ref col, (float)(i.formula), 1, 1, 0);
                     // The mean applied pressure is axial load over the footing area. Example: Nsd
                     // = 600 on B = 2 and L = 3 gives 100.
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Nsd / i.B / i.L);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.qlim);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.NrdTensione);
-                    SetRow(ref SLUgeoA, ref row, ref col, i.Nrd);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Nsd / i.B / i.L);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.qlim);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.NrdTensione);
+                    SetRow(ref SLUgeoA, ref cells, ref col, i.Nrd);
                 }
                 if (SLUgeoA != null)
                 {
@@ -234,64 +234,64 @@ namespace ReportLibrary
                 Table SLUgeoACorr;
                 // 28 columns: four identifying columns plus eight factor families of three (γ, q,
                 // c) each, 4 + 24 = 28.
-                SLUgeoACorr = InitArray(ref proper, ref row, 28);
+                SLUgeoACorr = InitArray(ref units, ref cells, 28);
                 // FIRST COLUMN
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "Id");
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg437"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "Coeff.Sic.");
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg438"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "s" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "s" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "s" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "d" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "d" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "d" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "i" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "i" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "i" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "g" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "g" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "g" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "b" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "b" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "b" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "p" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "p" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "p" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "z" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "z" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "z" + Sub("c"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "α" + Sub("γ"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "α" + Sub("q"));
-                AddMainColumn(ref SLUgeoACorr, ref row, ref col, "α" + Sub("c"));
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoACorr, ref row, ref col, "", ref proper);
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "Id");
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg437"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "Coeff.Sic.");
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg438"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "s" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "s" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "s" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "d" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "d" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "d" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "i" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "i" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "i" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "g" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "g" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "g" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "b" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "b" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "b" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "p" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "p" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "p" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "z" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "z" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "z" + Sub("c"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "α" + Sub("γ"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "α" + Sub("q"));
+                AddMainColumn(ref SLUgeoACorr, ref cells, ref col, "α" + Sub("c"));
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoACorr, ref cells, ref col, "", ref units);
 
                 foreach (ReportSLUgeoA i in _ModelGeo.ReportsSLUgeoA)
                 {
@@ -299,36 +299,36 @@ namespace ReportLibrary
                     // the bearing table.
                     if (i.formula != 9)
                     {
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.NomeFondazione);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.IdCombinazione);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.CoeffSic);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Condizione);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Sg);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Sq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Sc);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Dg);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Dq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Dc);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Ig);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Iq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Ic);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Gg);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Gq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Gc);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Bg);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Bq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Bc);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Pg);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Pq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Pc);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Zg);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Zq);
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Zc);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.NomeFondazione);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.IdCombinazione);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.CoeffSic);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Condizione);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Sg);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Sq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Sc);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Dg);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Dq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Dc);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Ig);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Iq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Ic);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Gg);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Gq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Gc);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Bg);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Bq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Bc);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Pg);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Pq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Pc);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Zg);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Zq);
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Zc);
                         // The α products are repeated from the bearing table so that each row can
                         // be read with its factors.
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Ag());
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Aq());
-                        SetRow(ref SLUgeoACorr, ref row, ref col, i.Ac());
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Ag());
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Aq());
+                        SetRow(ref SLUgeoACorr, ref cells, ref col, i.Ac());
                     }
                 }
                 if (SLUgeoACorr != null)
@@ -356,36 +356,36 @@ namespace ReportLibrary
             if (tableselected.Contains(ReportTableEnum.Scorrimento) && ((_ModelGeo.HasReportCD_SLUgeoB) | (_ModelGeo.HasReportCND_SLUgeoB)))
             {
                 Table SLUgeoScor;
-                SLUgeoScor = InitArray(ref proper, ref row, 8);
+                SLUgeoScor = InitArray(ref units, ref cells, 8);
                 // FIRST COLUMN
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, "Id");
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg509"));
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, "Coeff.Sic.");
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg510"));
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, "c'" + Sub("d"));
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, "φ'" + Sub("d"));
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, "A" + Sub("eff"));
-                AddMainColumn(ref SLUgeoScor, ref row, ref col, "V" + Sub("Rd"));
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper);
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper, null, null, "deg");
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfArea, UnitsKNm);
-                AddColumn(ref SLUgeoScor, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, "Id");
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg509"));
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, "Coeff.Sic.");
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg510"));
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, "c'" + Sub("d"));
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, "φ'" + Sub("d"));
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, "A" + Sub("eff"));
+                AddMainColumn(ref SLUgeoScor, ref cells, ref col, "V" + Sub("Rd"));
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units);
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units, null, null, "deg");
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfArea, UnitsKNm);
+                AddColumn(ref SLUgeoScor, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
 
                 foreach (ReportSLUgeoB i in _ModelGeo.ReportsSLUgeoB)
                 {
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.NomeFondazione);
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.IdCombinazione);
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.CoeffSic);
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.Condizione);
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.c);
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.phi);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.NomeFondazione);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.IdCombinazione);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.CoeffSic);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.Condizione);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.c);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.phi);
                     // The effective area is computed here as B * L. Example: 2 * 3 = 6.
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.B * i.L);
-                    SetRow(ref SLUgeoScor, ref row, ref col, i.Vrd);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.B * i.L);
+                    SetRow(ref SLUgeoScor, ref cells, ref col, i.Vrd);
                 }
                 if (SLUgeoScor != null)
                 {
@@ -409,47 +409,47 @@ namespace ReportLibrary
                 Table SLE;
                 // 19 columns. The 14 columns up to C2 are per-combination values, and the last
                 // five (Terr., Δz, E, Iz, w) are per layer.
-                SLE = InitArray(ref proper, ref row, 19);
+                SLE = InitArray(ref units, ref cells, 19);
                 // FIRST COLUMN
-                AddMainColumn(ref SLE, ref row, ref col, "Id");
-                AddMainColumn(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg571"));
-                AddMainColumn(ref SLE, ref row, ref col, "N");
-                AddMainColumn(ref SLE, ref row, ref col, "A");
-                AddMainColumn(ref SLE, ref row, ref col, "p");
-                AddMainColumn(ref SLE, ref row, ref col, "σ'" + Sub("vo"));
-                AddMainColumn(ref SLE, ref row, ref col, "σ'" + Sub("vp"));
-                AddMainColumn(ref SLE, ref row, ref col, "z" + Sub("p"));
-                AddMainColumn(ref SLE, ref row, ref col, "q");
-                AddMainColumn(ref SLE, ref row, ref col, "I" + Sub("z,max"));
-                AddMainColumn(ref SLE, ref row, ref col, "z" + Sub("max"));
-                AddMainColumn(ref SLE, ref row, ref col, "z" + Sub("min"));
-                AddMainColumn(ref SLE, ref row, ref col, "C" + Sub("1"));
-                AddMainColumn(ref SLE, ref row, ref col, "C" + Sub("2"));
-                AddMainColumn(ref SLE, ref row, ref col, "Terr.");
-                AddMainColumn(ref SLE, ref row, ref col, "Δz");
-                AddMainColumn(ref SLE, ref row, ref col, "E");
-                AddMainColumn(ref SLE, ref row, ref col, "I" + Sub("z"));
-                AddMainColumn(ref SLE, ref row, ref col, "w");
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfArea, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddMainColumn(ref SLE, ref cells, ref col, "Id");
+                AddMainColumn(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg571"));
+                AddMainColumn(ref SLE, ref cells, ref col, "N");
+                AddMainColumn(ref SLE, ref cells, ref col, "A");
+                AddMainColumn(ref SLE, ref cells, ref col, "p");
+                AddMainColumn(ref SLE, ref cells, ref col, "σ'" + Sub("vo"));
+                AddMainColumn(ref SLE, ref cells, ref col, "σ'" + Sub("vp"));
+                AddMainColumn(ref SLE, ref cells, ref col, "z" + Sub("p"));
+                AddMainColumn(ref SLE, ref cells, ref col, "q");
+                AddMainColumn(ref SLE, ref cells, ref col, "I" + Sub("z,max"));
+                AddMainColumn(ref SLE, ref cells, ref col, "z" + Sub("max"));
+                AddMainColumn(ref SLE, ref cells, ref col, "z" + Sub("min"));
+                AddMainColumn(ref SLE, ref cells, ref col, "C" + Sub("1"));
+                AddMainColumn(ref SLE, ref cells, ref col, "C" + Sub("2"));
+                AddMainColumn(ref SLE, ref cells, ref col, "Terr.");
+                AddMainColumn(ref SLE, ref cells, ref col, "Δz");
+                AddMainColumn(ref SLE, ref cells, ref col, "E");
+                AddMainColumn(ref SLE, ref cells, ref col, "I" + Sub("z"));
+                AddMainColumn(ref SLE, ref cells, ref col, "w");
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfArea, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
                 // E is reported in the N/mm based unit set, unlike the kg/cm pressures next to it.
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
 
                 foreach (ReportSLE i in _ModelGeo.ReportsSLE)
                 {
@@ -461,47 +461,47 @@ namespace ReportLibrary
                         // message and a zero total.
                         if (i.q <= 0)
                         {
-                            SetRow(ref SLE, ref row, ref col, i.NomeFondazione);
-                            SetRow(ref SLE, ref row, ref col, i.IdCombinazione);
-                            SetRow(ref SLE, ref row, ref col, i.Nsd);
-                            SetRow(ref SLE, ref row, ref col, i.A);
-                            SetRow(ref SLE, ref row, ref col, i.p);
-                            SetRow(ref SLE, ref row, ref col, i.SigmaVo);
-                            SetRow(ref SLE, ref row, ref col, i.SigmaVp);
-                            SetRow(ref SLE, ref row, ref col, i.Zp);
-                            SetRow(ref SLE, ref row, ref col, i.q);
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "-");
-                            SetRow(ref SLE, ref row, ref col, "0.00");
+                            SetRow(ref SLE, ref cells, ref col, i.NomeFondazione);
+                            SetRow(ref SLE, ref cells, ref col, i.IdCombinazione);
+                            SetRow(ref SLE, ref cells, ref col, i.Nsd);
+                            SetRow(ref SLE, ref cells, ref col, i.A);
+                            SetRow(ref SLE, ref cells, ref col, i.p);
+                            SetRow(ref SLE, ref cells, ref col, i.SigmaVo);
+                            SetRow(ref SLE, ref cells, ref col, i.SigmaVp);
+                            SetRow(ref SLE, ref cells, ref col, i.Zp);
+                            SetRow(ref SLE, ref cells, ref col, i.q);
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "-");
+                            SetRow(ref SLE, ref cells, ref col, "0.00");
                             // The message spans 18 cells. The 17 "@" that follow fill the slots it
                             // covers, and the final cell holds the total, so the row still has 19
                             // cells.
-                            SetRow(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg586"), 1, 18);
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "@");
-                            SetRow(ref SLE, ref row, ref col, "0.00");
+                            SetRow(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg586"), 1, 18);
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "@");
+                            SetRow(ref SLE, ref cells, ref col, "0.00");
                         }
                         else if (i.E != null)
                         {
@@ -515,74 +515,74 @@ namespace ReportLibrary
                                     // On the first layer row the 14 per-combination cells span
                                     // i.E.Count() rows. The following layer rows fill those slots
                                     // with "@".
-                                    SetRow(ref SLE, ref row, ref col, i.NomeFondazione, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.IdCombinazione, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.Nsd, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.A, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.p, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.SigmaVo, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.SigmaVp, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.Zp, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.q, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.IzMax, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.Zmax, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.Zmin, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.C1, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.C2, i.E.Count(), 1);
-                                    SetRow(ref SLE, ref row, ref col, i.StratoName[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.Dz[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.E[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.Iz[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.W_strato[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.NomeFondazione, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.IdCombinazione, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.Nsd, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.A, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.p, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.SigmaVo, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.SigmaVp, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.Zp, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.q, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.IzMax, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.Zmax, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.Zmin, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.C1, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.C2, i.E.Count(), 1);
+                                    SetRow(ref SLE, ref cells, ref col, i.StratoName[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Dz[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.E[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Iz[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.W_strato[j]);
                                 }
                                 else if (j <= i.E.Count() - 1)
                                 {
                                     // Each "@" stands in for a cell covered by the row span opened
                                     // on the first row. The trailing comments name the column it
                                     // replaces.
-                                    SetRow(ref SLE, ref row, ref col, "@"); // NomeFondazione
-                                    SetRow(ref SLE, ref row, ref col, "@"); // IdCombinazione
-                                    SetRow(ref SLE, ref row, ref col, "@"); // Nsd
-                                    SetRow(ref SLE, ref row, ref col, "@"); // A
-                                    SetRow(ref SLE, ref row, ref col, "@"); // p
-                                    SetRow(ref SLE, ref row, ref col, "@"); // SigmaVo
-                                    SetRow(ref SLE, ref row, ref col, "@"); // SigmaVp
-                                    SetRow(ref SLE, ref row, ref col, "@"); // Zp
-                                    SetRow(ref SLE, ref row, ref col, "@"); // q
-                                    SetRow(ref SLE, ref row, ref col, "@"); // IzMax
-                                    SetRow(ref SLE, ref row, ref col, "@"); // Zmax
-                                    SetRow(ref SLE, ref row, ref col, "@"); // Zmin
-                                    SetRow(ref SLE, ref row, ref col, "@"); // C1
-                                    SetRow(ref SLE, ref row, ref col, "@"); // C2
-                                    SetRow(ref SLE, ref row, ref col, i.StratoName[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.Dz[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.E[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.Iz[j]);
-                                    SetRow(ref SLE, ref row, ref col, i.W_strato[j]);
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // NomeFondazione
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // IdCombinazione
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // Nsd
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // A
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // p
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // SigmaVo
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // SigmaVp
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // Zp
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // q
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // IzMax
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // Zmax
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // Zmin
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // C1
+                                    SetRow(ref SLE, ref cells, ref col, "@"); // C2
+                                    SetRow(ref SLE, ref cells, ref col, i.StratoName[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Dz[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.E[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Iz[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.W_strato[j]);
                                 }
                                 else
                                 {
                                     // The total row's label spans the 18 leading columns, and the
                                     // summed settlement W goes in the last one.
-                                    SetRow(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg587"), 0, 18);
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, "@");
-                                    SetRow(ref SLE, ref row, ref col, i.W);
+                                    SetRow(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg587"), 0, 18);
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, i.W);
                                 }
                             }
                         }
@@ -639,58 +639,58 @@ namespace ReportLibrary
                     nCol = 9;
                 }
                 Table SLE;
-                SLE = InitArray(ref proper, ref row, nCol);
-                AddMainColumn(ref SLE, ref row, ref col, "Id");
-                AddMainColumn(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg669"));
-                AddMainColumn(ref SLE, ref row, ref col, "N");
-                AddMainColumn(ref SLE, ref row, ref col, "A");
-                AddMainColumn(ref SLE, ref row, ref col, "p");
-                AddMainColumn(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg670"));
-                AddMainColumn(ref SLE, ref row, ref col, "Δz");
+                SLE = InitArray(ref units, ref cells, nCol);
+                AddMainColumn(ref SLE, ref cells, ref col, "Id");
+                AddMainColumn(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg669"));
+                AddMainColumn(ref SLE, ref cells, ref col, "N");
+                AddMainColumn(ref SLE, ref cells, ref col, "A");
+                AddMainColumn(ref SLE, ref cells, ref col, "p");
+                AddMainColumn(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg670"));
+                AddMainColumn(ref SLE, ref cells, ref col, "Δz");
                 // The header, unit and cell branches all test the method with the same conditions
                 // in the same order. Changing one branch without the others breaks column
                 // alignment.
                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
-                    AddMainColumn(ref SLE, ref row, ref col, "E");
+                    AddMainColumn(ref SLE, ref cells, ref col, "E");
                 }
                 else
                 {
-                    AddMainColumn(ref SLE, ref row, ref col, "E" + Sub("u"));
+                    AddMainColumn(ref SLE, ref cells, ref col, "E" + Sub("u"));
                 }
                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
-                    AddMainColumn(ref SLE, ref row, ref col, "I" + Sub("z"));
+                    AddMainColumn(ref SLE, ref cells, ref col, "I" + Sub("z"));
                 }
                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
-                    AddMainColumn(ref SLE, ref row, ref col, "R" + Sub("0"));
+                    AddMainColumn(ref SLE, ref cells, ref col, "R" + Sub("0"));
                 }
                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                 {
-                    AddMainColumn(ref SLE, ref row, ref col, "w");
+                    AddMainColumn(ref SLE, ref cells, ref col, "w");
                 }
                 else
                 {
-                    AddMainColumn(ref SLE, ref row, ref col, "w" + Sub("0"));
+                    AddMainColumn(ref SLE, ref cells, ref col, "w" + Sub("0"));
                 }
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfArea, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfArea, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
-                    AddColumn(ref SLE, ref row, ref col, "", ref proper);
+                    AddColumn(ref SLE, ref cells, ref col, "", ref units);
                 }
                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                 {
-                    AddColumn(ref SLE, ref row, ref col, "", ref proper);
+                    AddColumn(ref SLE, ref cells, ref col, "", ref units);
                 }
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
 
                 // iSup is the index of the last layer counted before the first layer whose share
                 // of the total settlement drops below 1%.
@@ -717,70 +717,70 @@ namespace ReportLibrary
                             {
                                 // The identifying cells use iSup as their row span. The middle
                                 // rows fill those slots with "@".
-                                SetRow(ref SLE, ref row, ref col, i.NomeFondazione, iSup, 1);
-                                SetRow(ref SLE, ref row, ref col, i.IdCombinazione, iSup, 1);
-                                SetRow(ref SLE, ref row, ref col, i.Nsd, iSup, 1);
-                                SetRow(ref SLE, ref row, ref col, i.A, iSup, 1);
-                                SetRow(ref SLE, ref row, ref col, i.p, iSup, 1);
-                                SetRow(ref SLE, ref row, ref col, i.Posizione, iSup, 1);
-                                SetRow(ref SLE, ref row, ref col, i.Dz[j]);
+                                SetRow(ref SLE, ref cells, ref col, i.NomeFondazione, iSup, 1);
+                                SetRow(ref SLE, ref cells, ref col, i.IdCombinazione, iSup, 1);
+                                SetRow(ref SLE, ref cells, ref col, i.Nsd, iSup, 1);
+                                SetRow(ref SLE, ref cells, ref col, i.A, iSup, 1);
+                                SetRow(ref SLE, ref cells, ref col, i.p, iSup, 1);
+                                SetRow(ref SLE, ref cells, ref col, i.Posizione, iSup, 1);
+                                SetRow(ref SLE, ref cells, ref col, i.Dz[j]);
                                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.E[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.E[j]);
                                 }
                                 else
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.Eu[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Eu[j]);
                                 }
                                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.Iz[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Iz[j]);
                                 }
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.R0[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.R0[j]);
                                 }
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.W_strato[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.W_strato[j]);
                                 }
                                 else
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.W0_strato[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.W0_strato[j]);
                                 }
                             }
                             else if (j <= iSup - 1)
                             {
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, i.Dz[j]);
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, i.Dz[j]);
                                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.E[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.E[j]);
                                 }
                                 else
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.Eu[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Eu[j]);
                                 }
                                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.Iz[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.Iz[j]);
                                 }
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.R0[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.R0[j]);
                                 }
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.W_strato[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.W_strato[j]);
                                 }
                                 else
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.W0_strato[j]);
+                                    SetRow(ref SLE, ref cells, ref col, i.W0_strato[j]);
                                 }
                             }
                             else
@@ -789,37 +789,37 @@ namespace ReportLibrary
                                 {
                                     // In the standard method nCol is 10, so a span of 9 equals
                                     // nCol - 1 and leaves the last cell for the total.
-                                    SetRow(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg673"), 1, 9);
+                                    SetRow(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg673"), 1, 9);
                                 }
                                 else
                                 {
-                                    SetRow(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg720"), 1, nCol - 1);
+                                    SetRow(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg720"), 1, nCol - 1);
                                 }
                                 // The "@" count must match the cells covered by the label span. It
                                 // therefore varies with the method, in the same way the header
                                 // columns do.
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
-                                SetRow(ref SLE, ref row, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
+                                SetRow(ref SLE, ref cells, ref col, "@");
                                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
                                 }
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, "@");
+                                    SetRow(ref SLE, ref cells, ref col, "@");
                                 }
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.Edometrico)
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.W);
+                                    SetRow(ref SLE, ref cells, ref col, i.W);
                                 }
                                 else
                                 {
-                                    SetRow(ref SLE, ref row, ref col, i.W0);
+                                    SetRow(ref SLE, ref cells, ref col, i.W0);
                                 }
                             }
                             // This repeats the 1% test used to compute iSup.
@@ -899,35 +899,35 @@ namespace ReportLibrary
                     nCol = 9;
                 }
                 Table SLEC;
-                SLEC = InitArray(ref proper, ref row, nCol);
-                AddMainColumn(ref SLEC, ref row, ref col, "Id");
-                AddMainColumn(ref SLEC, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg802"));
-                AddMainColumn(ref SLEC, ref row, ref col, "N");
-                AddMainColumn(ref SLEC, ref row, ref col, "A");
-                AddMainColumn(ref SLEC, ref row, ref col, "p");
-                AddMainColumn(ref SLEC, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg803"));
-                AddMainColumn(ref SLEC, ref row, ref col, "Δz");
-                AddMainColumn(ref SLEC, ref row, ref col, "E" + Sub("ed"));
+                SLEC = InitArray(ref units, ref cells, nCol);
+                AddMainColumn(ref SLEC, ref cells, ref col, "Id");
+                AddMainColumn(ref SLEC, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg802"));
+                AddMainColumn(ref SLEC, ref cells, ref col, "N");
+                AddMainColumn(ref SLEC, ref cells, ref col, "A");
+                AddMainColumn(ref SLEC, ref cells, ref col, "p");
+                AddMainColumn(ref SLEC, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg803"));
+                AddMainColumn(ref SLEC, ref cells, ref col, "Δz");
+                AddMainColumn(ref SLEC, ref cells, ref col, "E" + Sub("ed"));
                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
-                    AddMainColumn(ref SLEC, ref row, ref col, "I" + Sub("z"));
-                    AddMainColumn(ref SLEC, ref row, ref col, "R" + Sub("c"));
+                    AddMainColumn(ref SLEC, ref cells, ref col, "I" + Sub("z"));
+                    AddMainColumn(ref SLEC, ref cells, ref col, "R" + Sub("c"));
                 }
-                AddMainColumn(ref SLEC, ref row, ref col, "w" + Sub("c"));
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfArea, UnitsKNm);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNm);
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                AddMainColumn(ref SLEC, ref cells, ref col, "w" + Sub("c"));
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfArea, UnitsKNm);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNm);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                 {
-                    AddColumn(ref SLEC, ref row, ref col, "", ref proper);
-                    AddColumn(ref SLEC, ref row, ref col, "", ref proper);
+                    AddColumn(ref SLEC, ref cells, ref col, "", ref units);
+                    AddColumn(ref SLEC, ref cells, ref col, "", ref units);
                 }
-                AddColumn(ref SLEC, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref SLEC, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
 
                 int iSup;
                 foreach (ReportSLE i in _ModelGeo.ReportsSLE)
@@ -946,57 +946,57 @@ namespace ReportLibrary
                         {
                             if (j == 0)
                             {
-                                SetRow(ref SLEC, ref row, ref col, i.NomeFondazione, iSup, 1);
-                                SetRow(ref SLEC, ref row, ref col, i.IdCombinazione, iSup, 1);
-                                SetRow(ref SLEC, ref row, ref col, i.Nsd, iSup, 1);
-                                SetRow(ref SLEC, ref row, ref col, i.A, iSup, 1);
+                                SetRow(ref SLEC, ref cells, ref col, i.NomeFondazione, iSup, 1);
+                                SetRow(ref SLEC, ref cells, ref col, i.IdCombinazione, iSup, 1);
+                                SetRow(ref SLEC, ref cells, ref col, i.Nsd, iSup, 1);
+                                SetRow(ref SLEC, ref cells, ref col, i.A, iSup, 1);
                                 // The fifth column shows q in this table.
-                                SetRow(ref SLEC, ref row, ref col, i.q, iSup, 1);
-                                SetRow(ref SLEC, ref row, ref col, i.Posizione, iSup, 1);
-                                SetRow(ref SLEC, ref row, ref col, i.Dz[j]);
-                                SetRow(ref SLEC, ref row, ref col, i.E[j]);
+                                SetRow(ref SLEC, ref cells, ref col, i.q, iSup, 1);
+                                SetRow(ref SLEC, ref cells, ref col, i.Posizione, iSup, 1);
+                                SetRow(ref SLEC, ref cells, ref col, i.Dz[j]);
+                                SetRow(ref SLEC, ref cells, ref col, i.E[j]);
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
-                                    SetRow(ref SLEC, ref row, ref col, i.Iz[j]);
-                                    SetRow(ref SLEC, ref row, ref col, i.Rc[j]);
+                                    SetRow(ref SLEC, ref cells, ref col, i.Iz[j]);
+                                    SetRow(ref SLEC, ref cells, ref col, i.Rc[j]);
                                 }
-                                SetRow(ref SLEC, ref row, ref col, i.Wc_strato[j]);
+                                SetRow(ref SLEC, ref cells, ref col, i.Wc_strato[j]);
                             }
                             else if (j <= iSup - 1)
                             {
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, i.Dz[j]);
-                                SetRow(ref SLEC, ref row, ref col, i.E[j]);
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, i.Dz[j]);
+                                SetRow(ref SLEC, ref cells, ref col, i.E[j]);
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
-                                    SetRow(ref SLEC, ref row, ref col, i.Iz[j]);
-                                    SetRow(ref SLEC, ref row, ref col, i.Rc[j]);
+                                    SetRow(ref SLEC, ref cells, ref col, i.Iz[j]);
+                                    SetRow(ref SLEC, ref cells, ref col, i.Rc[j]);
                                 }
-                                SetRow(ref SLEC, ref row, ref col, i.Wc_strato[j]);
+                                SetRow(ref SLEC, ref cells, ref col, i.Wc_strato[j]);
                             }
                             else
                             {
                                 // The label spans nCol - 1 cells, followed by that many "@" for
                                 // the current method, and the total Wc goes last.
-                                SetRow(ref SLEC, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg807"), 0, nCol - 1);
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
-                                SetRow(ref SLEC, ref row, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg807"), 0, nCol - 1);
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
+                                SetRow(ref SLEC, ref cells, ref col, "@");
                                 if (_ModelGeo.CalcoloCedCND == ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock)
                                 {
-                                    SetRow(ref SLEC, ref row, ref col, "@");
-                                    SetRow(ref SLEC, ref row, ref col, "@");
+                                    SetRow(ref SLEC, ref cells, ref col, "@");
+                                    SetRow(ref SLEC, ref cells, ref col, "@");
                                 }
-                                SetRow(ref SLEC, ref row, ref col, i.Wc);
+                                SetRow(ref SLEC, ref cells, ref col, i.Wc);
                             }
                             if (i.W_strato[j] / i.W < 0.01) { break; }
                         }
@@ -1043,39 +1043,39 @@ namespace ReportLibrary
                 Table SLE;
                 // Summary table with one row per undrained report and 8 columns. It has no
                 // per-layer rows and no spans.
-                SLE = InitArray(ref proper, ref row, 8);
-                AddMainColumn(ref SLE, ref row, ref col, "Id");
-                AddMainColumn(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg891"));
-                AddMainColumn(ref SLE, ref row, ref col, "N");
-                AddMainColumn(ref SLE, ref row, ref col, "p");
-                AddMainColumn(ref SLE, ref row, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg892"));
-                AddMainColumn(ref SLE, ref row, ref col, "w" + Sub("0"));
-                AddMainColumn(ref SLE, ref row, ref col, "w" + Sub("c"));
-                AddMainColumn(ref SLE, ref row, ref col, "w");
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
-                AddColumn(ref SLE, ref row, ref col, "", ref proper, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                SLE = InitArray(ref units, ref cells, 8);
+                AddMainColumn(ref SLE, ref cells, ref col, "Id");
+                AddMainColumn(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg891"));
+                AddMainColumn(ref SLE, ref cells, ref col, "N");
+                AddMainColumn(ref SLE, ref cells, ref col, "p");
+                AddMainColumn(ref SLE, ref cells, ref col, Language.GetFromDictionary("ModelGeo", "ModelGeo_Msg892"));
+                AddMainColumn(ref SLE, ref cells, ref col, "w" + Sub("0"));
+                AddMainColumn(ref SLE, ref cells, ref col, "w" + Sub("c"));
+                AddMainColumn(ref SLE, ref cells, ref col, "w");
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsKgcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref SLE, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
                 foreach (ReportSLE i in _ModelGeo.ReportsSLE)
                 {
                     // This table checks only the drainage condition. It does not test IsNotError
                     // or E as the layer tables do.
                     if (i.CD == false)
                     {
-                        SetRow(ref SLE, ref row, ref col, i.NomeFondazione);
-                        SetRow(ref SLE, ref row, ref col, i.IdCombinazione);
-                        SetRow(ref SLE, ref row, ref col, i.Nsd);
-                        SetRow(ref SLE, ref row, ref col, i.q * 100); // In questo test si stampi il valore percentuale di q
-                        SetRow(ref SLE, ref row, ref col, i.Posizione);
-                        SetRow(ref SLE, ref row, ref col, i.W0);
-                        SetRow(ref SLE, ref row, ref col, i.Wc);
+                        SetRow(ref SLE, ref cells, ref col, i.NomeFondazione);
+                        SetRow(ref SLE, ref cells, ref col, i.IdCombinazione);
+                        SetRow(ref SLE, ref cells, ref col, i.Nsd);
+                        SetRow(ref SLE, ref cells, ref col, i.q * 100); // In questo test si stampi il valore percentuale di q
+                        SetRow(ref SLE, ref cells, ref col, i.Posizione);
+                        SetRow(ref SLE, ref cells, ref col, i.W0);
+                        SetRow(ref SLE, ref cells, ref col, i.Wc);
                         // The three settlement columns are w0, wc and w, matching the headers
                         // above.
-                        SetRow(ref SLE, ref row, ref col, i.W);
+                        SetRow(ref SLE, ref cells, ref col, i.W);
                     }
                 }
 
