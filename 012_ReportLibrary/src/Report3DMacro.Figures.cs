@@ -25,13 +25,13 @@ namespace ReportLibrary
         /// </summary>
         private Table TableCheckOOPEnvelop()
         {
-            int j = 0;
-            string[] adhf = null; // adaptive column ids array
-            string[] adws = null; // adapive column widths array
+            int col = 0;
+            string[] units = null; // unit row
+            string[] cells = null; // cell row
             // The table is created for 12 columns. Both the header block and the unit block below
             // add exactly 12 entries, so a column added or removed here must be added or removed
             // in both blocks and in the per-row SetRow sequence.
-            Table t = InitArray(ref adhf, ref adws, 12);
+            Table t = InitArray(ref units, ref cells, 12);
 
             if (tableselected.Contains(ReportTableEnum.BucklingChecksOutOfPlaneEnv) &&
                 OOPStressCheckersCount > 0 && EnvelopeList != null)
@@ -41,36 +41,36 @@ namespace ReportLibrary
                 // header calls read consecutive message ids starting here. Reordering these lines
                 // reorders the header texts against the data columns.
                 ww = 1407;
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //0
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //1
-                AddMainColumn(ref t, ref adws, ref j, "N", 1, Alignment.Center, VerticalAlignment.Middle); // 2
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //3
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //4
-                AddMainColumn(ref t, ref adws, ref j, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.Center, VerticalAlignment.Middle); //5
-                AddMainColumn(ref t, ref adws, ref j, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.Center, VerticalAlignment.Middle); //6
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //7
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle);//8
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle);//9
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //0
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //1
+                AddMainColumn(ref t, ref cells, ref col, "N", 1, Alignment.Center, VerticalAlignment.Middle); // 2
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //3
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //4
+                AddMainColumn(ref t, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.Center, VerticalAlignment.Middle); //5
+                AddMainColumn(ref t, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww) + "", 1, Alignment.Center, VerticalAlignment.Middle); //6
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle); //7
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle);//8
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, Alignment.Center, VerticalAlignment.Middle);//9
                 // This call uses a fixed id and does not advance ww.
-                AddMainColumn(ref t, ref adws, ref j, SetProgressiveMessagges(1419), 1, Alignment.Center, VerticalAlignment.Middle); //10
-                AddMainColumn(ref t, ref adws, ref j, "CS", 1, Alignment.Center, VerticalAlignment.Middle); //11
+                AddMainColumn(ref t, ref cells, ref col, SetProgressiveMessagges(1419), 1, Alignment.Center, VerticalAlignment.Middle); //10
+                AddMainColumn(ref t, ref cells, ref col, "CS", 1, Alignment.Center, VerticalAlignment.Middle); //11
 
                 //row header
-                AddColumn(ref t, ref adws, ref j, "", ref adhf);
+                AddColumn(ref t, ref cells, ref col, "", ref units);
                 // Each unit entry lines up by position with the header column of the same index
                 // above, for example column 2 N in force units and columns 7 to 9 in tension
                 // units.
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfForce, UnitsKNm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfTension, UnitsKNm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfTension, UnitsKNm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf, DimensionalFiguresLibrary.dfTension, UnitsKNm);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf);
-                AddColumn(ref t, ref adws, ref j, "", ref adhf);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, UnitsKNcm);
+                AddColumn(ref t, ref cells, ref col, "", ref units);
+                AddColumn(ref t, ref cells, ref col, "", ref units);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsKNm);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsKNm);
+                AddColumn(ref t, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsKNm);
+                AddColumn(ref t, ref cells, ref col, "", ref units);
+                AddColumn(ref t, ref cells, ref col, "", ref units);
 
                 // trova il maschio maggiormente caricato
                 double MinSafeRatio = -1;
@@ -156,49 +156,49 @@ namespace ReportLibrary
                                                 if (OOPStressChecker.aus == CriticalAUS)
                                                 {
                                                     if (oldStripCheckKeyAus == OOPStressChecker.Strips[0].UserID)
-                                                        SetRow(ref t, ref adws, ref j, "@");
+                                                        SetRow(ref t, ref cells, ref col, "@");
                                                     else
                                                     {
                                                         oldStripCheckKeyAus = OOPStressChecker.Strips[0].UserID;
-                                                        SetRow(ref t, ref adws, ref j, oldStripCheckKeyAus, CheckCount(sch, j1, CriticalAUS));
+                                                        SetRow(ref t, ref cells, ref col, oldStripCheckKeyAus, CheckCount(sch, j1, CriticalAUS));
                                                     }
 
                                                     // BlockID is shown as a letter: 1 gives 'a', 2 gives
                                                     // 'b'. A BlockID of 0 gives the character just
                                                     // before 'a'.
-                                                    SetRow(ref t, ref adws, ref j, UtilBase.FormatStd(OOPStressChecker.Level, -1) + " (" + ((char)(96 + OOPStressChecker.BlockID)) + ")");
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.N, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, UtilBase.FormatStd(OOPStressChecker.Level, -1) + " (" + ((char)(96 + OOPStressChecker.BlockID)) + ")");
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.N, Halign: Alignment.Center);
 
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.eLong, Halign: Alignment.Center);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.eTransv, Halign: Alignment.Center);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.PhiLong, Halign: Alignment.Center);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.PhiTransv, Halign: Alignment.Center);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.fd, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.eLong, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.eTransv, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.PhiLong, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.PhiTransv, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.fd, Halign: Alignment.Center);
                                                     // This is the reduced strength fd'. For example, fd
                                                     // 2.0 with PhiLong 0.8 and PhiTransv 0.6 gives 0.96.
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.fd * OOPStressChecker.PhiLong * OOPStressChecker.PhiTransv, Halign: Alignment.Center);
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.p, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.fd * OOPStressChecker.PhiLong * OOPStressChecker.PhiTransv, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.p, Halign: Alignment.Center);
 
                                                     // When this condition holds, the row is marked "EX"
                                                     // and the result enum is ignored. Any enum value not
                                                     // listed in the switch adds no cell, which shifts
                                                     // the safety factor into the result column.
                                                     if (OOPStressChecker.aus.IgnoreLimit && !OOPStressChecker.ValidPhiLong || !OOPStressChecker.ValidPhiTranv)
-                                                        SetRow(ref t, ref adws, ref j, "EX");
+                                                        SetRow(ref t, ref cells, ref col, "EX");
                                                     else
                                                         switch (OOPStressChecker.Result.Result)
                                                         {
                                                             case OOPStressCheckResult.CheckResultEnum.Satisfied:
-                                                                SetRow(ref t, ref adws, ref j, "OK");
+                                                                SetRow(ref t, ref cells, ref col, "OK");
                                                                 break;
                                                             case OOPStressCheckResult.CheckResultEnum.NoForce:
-                                                                SetRow(ref t, ref adws, ref j, "NF");
+                                                                SetRow(ref t, ref cells, ref col, "NF");
                                                                 break;
                                                             case OOPStressCheckResult.CheckResultEnum.NotSatisfiedSlendernessAndExcentricity:
-                                                                SetRow(ref t, ref adws, ref j, "EX");
+                                                                SetRow(ref t, ref cells, ref col, "EX");
                                                                 break;
                                                             case OOPStressCheckResult.CheckResultEnum.NotSatisfied:
-                                                                SetRow(ref t, ref adws, ref j, "NO");
+                                                                SetRow(ref t, ref cells, ref col, "NO");
                                                                 break;
                                                         }
 
@@ -206,7 +206,7 @@ namespace ReportLibrary
 
                                                     // The safety factor is written last and always fills
                                                     // column 11, whatever result label came before.
-                                                    SetRow(ref t, ref adws, ref j, OOPStressChecker.Result.SafetyFactor, Halign: Alignment.Center);
+                                                    SetRow(ref t, ref cells, ref col, OOPStressChecker.Result.SafetyFactor, Halign: Alignment.Center);
                                                 }
 
                                     }

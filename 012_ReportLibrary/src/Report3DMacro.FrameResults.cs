@@ -16,54 +16,54 @@ namespace ReportLibrary
     {
         /// <summary>
         /// Iterator that yields up to five finished report tables, one per selected group, built
-        /// lazily as the caller enumerates. The locals res, matrix, colstyle and sizejl are shared
+        /// lazily as the caller enumerates. The locals res, cells, units and col are shared
         /// by every table, and each table restarts them through InitArray. Each table is yielded
         /// only after its caption and legend are set.
         /// </summary>
         public IEnumerable<Table> Execute()
         {
             Table res;
-            string[] matrix = null;
-            string[] colstyle = null;
-            int sizejl = 0;
+            string[] cells = null;
+            string[] units = null;
+            int col = 0;
 
             if (tableselected.Contains(ReportTableEnum.DispAndForceNodeBeams) && (this.FrameCount > 0))
             {
                 // Width 14 must equal both the main-column spans (1+1+1+5+5+1 = 14) and the number
                 // of sub-columns added below. Each frame-end row also fills 14 cells: 3 identity
                 // cells, 10 values and 1 hinge cell.
-                res = InitArray(ref colstyle, ref matrix, 14);
+                res = InitArray(ref units, ref cells, 14);
                 #region Columns configuration
                 // SetProgressiveMessagges(ref ww) takes its header text from the message id in ww
                 // and advances it. Every header and legend therefore depends on the order of these
                 // calls, and inserting or moving a call shifts all the texts that follow it.
                 ww = 1158;
-                AddMainColumn(ref res, ref matrix, ref sizejl, "Id", 1);
+                AddMainColumn(ref res, ref cells, ref col, "Id", 1);
 
                 // The fourth and fifth main headers span 5 sub-columns each, grouping u, v, w and
                 // the two rotations, then N, the two shears and the two moments.
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 5);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 5);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab01"), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 5);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 5);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab01"), 1);
 
                 // The empty sub-headers sit under single-span main columns whose caption is
                 // already given above them.
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "u", ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "v", ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "w", ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "φ" + SetProgressiveMessagges(ref ww), ref colstyle, DimensionalFiguresLibrary.dfPermill, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "φ" + SetProgressiveMessagges(ref ww), ref colstyle, DimensionalFiguresLibrary.dfPermill, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "N", ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "V" + SetProgressiveMessagges(ref ww), ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "V" + SetProgressiveMessagges(ref ww), ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "M" + SetProgressiveMessagges(ref ww), ref colstyle, DimensionalFiguresLibrary.dfMoment, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "M" + SetProgressiveMessagges(ref ww), ref colstyle, DimensionalFiguresLibrary.dfMoment, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "u", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "v", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "w", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfPermill, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfPermill, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "M" + SetProgressiveMessagges(ref ww), ref units, DimensionalFiguresLibrary.dfMoment, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
                 #endregion
                 #region Insert data
                 // Frames are reached through their wall, so a frame that belongs to no wall in
@@ -89,19 +89,19 @@ namespace ReportLibrary
                                     pl = item2.CreatePlasticHinge(0, vZero);
                                     // The first end carries the frame Id with the arguments 2, 1,
                                     // and the second end writes "@" in that cell with 1, 1.
-                                    SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)item2).Id, 2, 1);
+                                    SetRow(ref res, ref cells, ref col, ((StructuralElement)item2).Id, 2, 1);
                                 }
                                 else
                                 {
                                     pl = item2.CreatePlasticHinge(item2.nSegment - 1, vZero);
-                                    SetRow(ref res, ref matrix, ref sizejl, "@", 1, 1);
+                                    SetRow(ref res, ref cells, ref col, "@", 1, 1);
                                 }
-                                SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)((WallElement)item2).ComputationalNode[i]).Id, 1, 1);
+                                SetRow(ref res, ref cells, ref col, ((StructuralElement)((WallElement)item2).ComputationalNode[i]).Id, 1, 1);
                               
                                 if (item2.Format == null)
-                                    SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
+                                    SetRow(ref res, ref cells, ref col, "-", 1, 1);
                                 else
-                                    SetRow(ref res, ref matrix, ref sizejl, ((PastableFormat)item2.Format).Name, 1, 1);
+                                    SetRow(ref res, ref cells, ref col, ((PastableFormat)item2.Format).Name, 1, 1);
 
                                 // Behaviour 3 gets all ten values. Any other behaviour reports
                                 // only u, v, φ about z, N, the y shear and the z moment, and
@@ -109,43 +109,43 @@ namespace ReportLibrary
                                 // so the row still has 14 cells.
                                 if (item2.GetBehaviour() == 3)
                                 {
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentXAxialExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentYShearingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentZShearingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentYBendingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentZBendingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentXAxialExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentYShearingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentZShearingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentYBendingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentZBendingExternal(i), 1, 1, 2, "");
                                  
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentForceXAxialExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentForceYShearingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentForceZShearingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentMomentYBendingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentMomentZBendingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentForceXAxialExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentForceYShearingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentForceZShearingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentMomentYBendingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentMomentZBendingExternal(i), 1, 1, 2, "");
 
                                     // A missing hinge is printed as "0", so the last cell is never
                                     // empty.
                                     if (pl != null)                                 
-                                        SetRow(ref res, ref matrix, ref sizejl, pl.GetString(), 1, 1);
+                                        SetRow(ref res, ref cells, ref col, pl.GetString(), 1, 1);
                                     else
-                                        SetRow(ref res, ref matrix, ref sizejl, "0", 1, 1);
+                                        SetRow(ref res, ref cells, ref col, "0", 1, 1);
                                 }
                                 else
                                 {
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentXAxialExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentYShearingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                    SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentZBendingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentXAxialExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentYShearingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                    SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentZBendingExternal(i), 1, 1, 2, "");
 
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentForceXAxialExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentForceYShearingExternal(i), 1, 1, 2, "");
-                                    SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                    SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                    SetRow(ref res, ref matrix, ref sizejl, item2.CurrentMomentZBendingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentForceXAxialExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentForceYShearingExternal(i), 1, 1, 2, "");
+                                    SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                    SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                    SetRow(ref res, ref cells, ref col, item2.CurrentMomentZBendingExternal(i), 1, 1, 2, "");
 
                                     if (pl != null)
-                                        SetRow(ref res, ref matrix, ref sizejl, pl.GetString(), 1, 1);
+                                        SetRow(ref res, ref cells, ref col, pl.GetString(), 1, 1);
                                     else
-                                        SetRow(ref res, ref matrix, ref sizejl, "0", 1, 1);
+                                        SetRow(ref res, ref cells, ref col, "0", 1, 1);
                                 }
                             }
                         }
@@ -201,38 +201,38 @@ namespace ReportLibrary
             {
                 // Width 12 matches the main-column spans 1+2+1×9 = 12 and the 12 sub-columns
                 // below.
-                res = InitArray(ref colstyle, ref matrix, 12);
+                res = InitArray(ref units, ref cells, 12);
 
                 #region Columns configuration
 
                 // Header ids run from 1187. Sub-column labels keep drawing from the same ww
                 // sequence after the main headers (lines 184–185).
                 ww = 1187;
-                AddMainColumn(ref res, ref matrix, ref sizejl, "Id", 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 2);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, "V" + SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, "V" + SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, "V" + SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, "V" + SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, "Id", 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 2);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, "V" + SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
+                AddMainColumn(ref res, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
 
 
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "n" + SetProgressiveMessagges(ref ww), ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "n" + SetProgressiveMessagges(ref ww), ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "n" + SetProgressiveMessagges(ref ww), ref units);
+                AddColumn(ref res, ref cells, ref col, "n" + SetProgressiveMessagges(ref ww), ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
 
                 #endregion
 
@@ -300,7 +300,7 @@ namespace ReportLibrary
                     // using the frame stored on each kept checker.
                     foreach (Checker item3 in checkers)
                     {
-                        SetShearChecker(ref res, ref matrix, ref sizejl, item3.Frame, item3);
+                        SetShearChecker(ref res, ref cells, ref col, item3.Frame, item3);
                     }
                     #endregion
                 }
@@ -325,19 +325,19 @@ namespace ReportLibrary
                                         if (ch.nStep == ch.LimitState.nStepCapacity)
                                             d = AnalysisLimitStateStep.AnalysisLimitStateStepType.Capacity;
                                         if ((((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) & (_model.CurrentAn.IsLimitState(ch.LimitState, d))))
-                                        { SetShearChecker(ref res, ref matrix, ref sizejl, item3, ch); }
+                                        { SetShearChecker(ref res, ref cells, ref col, item3, ch); }
                                     }
                                     else
                                     {
                                         if (ch.Analysis.AUAnalysisType == Analysis.AUAnalysisTypeEnum.SeismicOrDynamic)
                                         {
                                             if (((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) && (_model.CurrentAn.AUStaticStep == ch.nStep))
-                                            { SetShearChecker(ref res, ref matrix, ref sizejl, item3, ch); }
+                                            { SetShearChecker(ref res, ref cells, ref col, item3, ch); }
                                         }
                                         else
                                         {
                                             if (((_model.CurrentAn.An as StaticAnalysis).ParentPush == ch.Analysis) && (_model.CurrentAn.AUStaticStep == ch.nStep))
-                                            { SetShearChecker(ref res, ref matrix, ref sizejl, item3, ch); }
+                                            { SetShearChecker(ref res, ref cells, ref col, item3, ch); }
                                         }
                                     }
                                 }
@@ -383,36 +383,36 @@ namespace ReportLibrary
             {
                 // Width 17 matches the spans 1+1+1+9+5 = 17 and the sub-columns: 3 identity, 9
                 // geometry and load, then 5 reinforcement columns.
-                res = InitArray(ref colstyle, ref matrix, 17);
+                res = InitArray(ref units, ref cells, 17);
 
                 #region Columns configuration
 
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab07"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab08"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab09"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab10"), 9);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab11"), 5);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab07"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab08"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab09"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab10"), 9);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab11"), 5);
 
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "h" + Sub("c"), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "b" + Sub("c"), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "h" + Sub("b"), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "b" + Sub("b"), ref colstyle, DimensionalFiguresLibrary.dfLen, UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "h" + Sub("jc"), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "b" + Sub("j"), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "A" + Sub("j"), ref colstyle, DimensionalFiguresLibrary.dfArea, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "N", ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, "V" + Sub("j"), ref colstyle, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
-                AddColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab12"), ref colstyle);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "h" + Sub("c"), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "b" + Sub("c"), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "h" + Sub("b"), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "b" + Sub("b"), ref units, DimensionalFiguresLibrary.dfLen, UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "h" + Sub("jc"), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "b" + Sub("j"), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "A" + Sub("j"), ref units, DimensionalFiguresLibrary.dfArea, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, "V" + Sub("j"), ref units, DimensionalFiguresLibrary.dfForce, this.UnitsKNm);
+                AddColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab12"), ref units);
 
-                AddColumn(ref res, ref matrix, ref sizejl, "A" + Sub("f"), ref colstyle, DimensionalFiguresLibrary.dfArea, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "A" + Sub("f"), ref units, DimensionalFiguresLibrary.dfArea, this.UnitsNmm);
                 // θ is labelled with a literal "°" unit instead of a dimensional figure, because
                 // the value is converted to degrees when written.
-                AddColumn(ref res, ref matrix, ref sizejl, "θ", ref colstyle, null, null, "°");
-                AddColumn(ref res, ref matrix, ref sizejl, "ε" + Sub("fd"), ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "p" + Sub("tf"), ref colstyle, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "θ", ref units, null, null, "°");
+                AddColumn(ref res, ref cells, ref col, "ε" + Sub("fd"), ref units);
+                AddColumn(ref res, ref cells, ref col, "p" + Sub("tf"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, UnitsNmm);
                 #endregion
                 #region Insert data
                 // The parent pushover and the current static step are read once and reused by all
@@ -424,44 +424,44 @@ namespace ReportLibrary
                 {
                     if (item3.Analysis == ga && item3.CurrentStep == gb)
                     {
-                        SetRow(ref res, ref matrix, ref sizejl, Node.GetCompleteName(item3.Nodo), 1, 1);
+                        SetRow(ref res, ref cells, ref col, Node.GetCompleteName(item3.Nodo), 1, 1);
 
                         // "I" marks an internal node and "E" any other node.
-                        SetRow(ref res, ref matrix, ref sizejl, (item3.InternalNode) ? "I" : "E", 1, 1);
-                        SetRow(ref res, ref matrix, ref sizejl, item3.GetDirection(), 1, 1);
+                        SetRow(ref res, ref cells, ref col, (item3.InternalNode) ? "I" : "E", 1, 1);
+                        SetRow(ref res, ref cells, ref col, item3.GetDirection(), 1, 1);
 
-                        SetRow(ref res, ref matrix, ref sizejl, item3.hc, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.bc, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.hb, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.bb, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.hjc, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.bj, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.hc, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.bc, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.hb, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.bb, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.hjc, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.bj, 1, 1, 2, "");
                         // A_j is derived as b_j × h_jc, for example 300 mm × 400 mm = 120000 mm²,
                         // rather than read from the record.
-                        SetRow(ref res, ref matrix, ref sizejl, item3.bj * item3.hjc, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.N, 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item3.Vj, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.bj * item3.hjc, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.N, 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item3.Vj, 1, 1, 2, "");
 
                         // Without reinforcement applied in this direction, the five reinforcement
                         // cells are filled with "-" so the row keeps 17 cells.
                         if (item3.Nodo.AppliedReinforcementNode(item3.DirIndex))
                         {
-                            SetRow(ref res, ref matrix, ref sizejl, ((PastableFormat)item3.ReinforcementNode).Name, 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, item3.ReinforcementNode.Af, 1, 1, 2, "");
+                            SetRow(ref res, ref cells, ref col, ((PastableFormat)item3.ReinforcementNode).Name, 1, 1);
+                            SetRow(ref res, ref cells, ref col, item3.ReinforcementNode.Af, 1, 1, 2, "");
                             // θ is stored in radians and printed in degrees, for example 0.7854 ×
                             // 180 / π ≈ 45°.
-                            SetRow(ref res, ref matrix, ref sizejl, item3.ReinforcementNode.theta * 180.0f / Math.PI, 1, 1, 2, "");
+                            SetRow(ref res, ref cells, ref col, item3.ReinforcementNode.theta * 180.0f / Math.PI, 1, 1, 2, "");
                             // ε_fd is printed with 3 decimals, one more than the other values.
-                            SetRow(ref res, ref matrix, ref sizejl, item3.ReinforcementNode.eps_fd, 1, 1, 3, "");
-                            SetRow(ref res, ref matrix, ref sizejl, item3.ptf, 1, 1, 2, "");
+                            SetRow(ref res, ref cells, ref col, item3.ReinforcementNode.eps_fd, 1, 1, 3, "");
+                            SetRow(ref res, ref cells, ref col, item3.ptf, 1, 1, 2, "");
                         }
                         else
                         {
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
                         }
                     }
                 }
@@ -497,67 +497,67 @@ namespace ReportLibrary
                 yield return res;
 
                 // Width 12 matches the spans 1+1+1+1+1+4+2+1 = 12 and the 12 sub-columns.
-                res = InitArray(ref colstyle, ref matrix, 12);
+                res = InitArray(ref units, ref cells, 12);
 
                 #region Columns configuration
 
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab39"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab40"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab41"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, "σ" + Sub(Language.GetFromDictionary("frmTab", "OutputTab42")), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, "σ" + Sub(Language.GetFromDictionary("frmTab", "OutputTab43")), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab44"), 4);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab45"), 2);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab46"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab39"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab40"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab41"), 1);
+                AddMainColumn(ref res, ref cells, ref col, "σ" + Sub(Language.GetFromDictionary("frmTab", "OutputTab42")), 1);
+                AddMainColumn(ref res, ref cells, ref col, "σ" + Sub(Language.GetFromDictionary("frmTab", "OutputTab43")), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab44"), 4);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab45"), 2);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab46"), 1);
 
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "σ" + Sub("jt,Rd"), ref colstyle, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "σ" + Sub("jc,Rd"), ref colstyle, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "FS" + Sub("t"), ref colstyle, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "FS" + Sub("c"), ref colstyle, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "σ" + Sub("jt,Rd"), ref colstyle, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "FS" + Sub("t"), ref colstyle, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "σ" + Sub("jt,Rd"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "σ" + Sub("jc,Rd"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "FS" + Sub("t"), ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "FS" + Sub("c"), ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "σ" + Sub("jt,Rd"), ref units, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "FS" + Sub("t"), ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNmm);
                 #endregion
                 #region Insert data
                 foreach (FrameCheckNodo item4 in _model.Elements.FrameCheckNodes)
                 {
                     if (item4.Analysis == ga && item4.CurrentStep == gb)
                     {
-                        SetRow(ref res, ref matrix, ref sizejl, Node.GetCompleteName(item4.Nodo), 1, 1);
-                        SetRow(ref res, ref matrix, ref sizejl, (item4.InternalNode) ? "I" : "E", 1, 1);
-                        SetRow(ref res, ref matrix, ref sizejl, item4.GetDirection(), 1, 1);
+                        SetRow(ref res, ref cells, ref col, Node.GetCompleteName(item4.Nodo), 1, 1);
+                        SetRow(ref res, ref cells, ref col, (item4.InternalNode) ? "I" : "E", 1, 1);
+                        SetRow(ref res, ref cells, ref col, item4.GetDirection(), 1, 1);
 
-                        SetRow(ref res, ref matrix, ref sizejl, item4.Sigma_jt, 1, 1, 3, "");
+                        SetRow(ref res, ref cells, ref col, item4.Sigma_jt, 1, 1, 3, "");
                         // When CheckCompressionNodeCheck is off, the compressive stress, its
                         // resistance and its ratio show "-". The cast to object lets both branches
                         // of the conditional share one type.
-                        SetRow(ref res, ref matrix, ref sizejl, item4.model.CheckCompressionNodeCheck ? (object)item4.Sigma_jc : "-", 1, 1, 3, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item4.Sigma_jt_Rd, 1, 1, 3, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item4.model.CheckCompressionNodeCheck ? (object)item4.Sigma_jc_Rd : "-", 1, 1, 3, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item4.SigmaNT_SafetyRatioUnReinf(), 1, 1, 2, "");
-                        SetRow(ref res, ref matrix, ref sizejl, item4.model.CheckCompressionNodeCheck ? (object)item4.SigmaNC_SafetyRatio() : "-", 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item4.model.CheckCompressionNodeCheck ? (object)item4.Sigma_jc : "-", 1, 1, 3, "");
+                        SetRow(ref res, ref cells, ref col, item4.Sigma_jt_Rd, 1, 1, 3, "");
+                        SetRow(ref res, ref cells, ref col, item4.model.CheckCompressionNodeCheck ? (object)item4.Sigma_jc_Rd : "-", 1, 1, 3, "");
+                        SetRow(ref res, ref cells, ref col, item4.SigmaNT_SafetyRatioUnReinf(), 1, 1, 2, "");
+                        SetRow(ref res, ref cells, ref col, item4.model.CheckCompressionNodeCheck ? (object)item4.SigmaNC_SafetyRatio() : "-", 1, 1, 2, "");
 
                         if (item4.Nodo.AppliedReinforcementNode(item4.DirIndex))
                         {
                             // The reinforced tensile resistance is the unreinforced σ_jt,Rd plus
                             // the wrap contribution p_tf, for example 1.2 + 0.8 = 2.0 in the
                             // stress unit.
-                            SetRow(ref res, ref matrix, ref sizejl, item4.Sigma_jt_Rd + item4.ptf, 1, 1, 3, "");
-                            SetRow(ref res, ref matrix, ref sizejl, item4.SigmaNT_SafetyRatioFRP(), 1, 1, 2, "");
+                            SetRow(ref res, ref cells, ref col, item4.Sigma_jt_Rd + item4.ptf, 1, 1, 3, "");
+                            SetRow(ref res, ref cells, ref col, item4.SigmaNT_SafetyRatioFRP(), 1, 1, 2, "");
                             // The capacity increase is divided by 100 to become a fraction before
                             // it goes into the dfPercent column, for example 25 becomes 0.25.
-                            SetRow(ref res, ref matrix, ref sizejl, item4.ComputeCapacityIncrease() / 100f, 1, 1, 2, "");
+                            SetRow(ref res, ref cells, ref col, item4.ComputeCapacityIncrease() / 100f, 1, 1, 2, "");
                         }
                         else
                         {
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                            SetRow(ref res, ref cells, ref col, "-", 1, 1);
                         }
                     }
                 }
@@ -582,24 +582,24 @@ namespace ReportLibrary
                 yield return res;
 
                 // Width 8 matches the spans 1+1+1+2+3 = 8 and the 8 sub-columns.
-                res = InitArray(ref colstyle, ref matrix, 8);
+                res = InitArray(ref units, ref cells, 8);
 
                 #region Columns configuration
 
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab69"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab70"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab71"), 1);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab72"), 2);
-                AddMainColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab73"), 3);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab69"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab70"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab71"), 1);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab72"), 2);
+                AddMainColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab73"), 3);
 
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "", ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab74"), ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab75"), ref colstyle);
-                AddColumn(ref res, ref matrix, ref sizejl, "W" + Sub(Language.GetFromDictionary("frmTab", "OutputTab76")), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, "W" + Sub(Language.GetFromDictionary("frmTab", "OutputTab77")), ref colstyle, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
-                AddColumn(ref res, ref matrix, ref sizejl, Language.GetFromDictionary("frmTab", "OutputTab78"), ref colstyle);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, "", ref units);
+                AddColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab74"), ref units);
+                AddColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab75"), ref units);
+                AddColumn(ref res, ref cells, ref col, "W" + Sub(Language.GetFromDictionary("frmTab", "OutputTab76")), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, "W" + Sub(Language.GetFromDictionary("frmTab", "OutputTab77")), ref units, DimensionalFiguresLibrary.dfLen, this.UnitsNmm);
+                AddColumn(ref res, ref cells, ref col, Language.GetFromDictionary("frmTab", "OutputTab78"), ref units);
                 #endregion
                 #region Insert data
                 foreach (FrameCheckNodo item5 in _model.Elements.FrameCheckNodes)
@@ -614,21 +614,21 @@ namespace ReportLibrary
                         // joint tables before it.
                         if (anchors || item5.Nodo.AppliedFRPOnNodeInteracting(item5.DirIndex))
                         {
-                            SetRow(ref res, ref matrix, ref sizejl, Node.GetCompleteName(item5.Nodo), 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, (item5.InternalNode) ? "I" : "E", 1, 1);
-                            SetRow(ref res, ref matrix, ref sizejl, item5.GetDirection(), 1, 1);
+                            SetRow(ref res, ref cells, ref col, Node.GetCompleteName(item5.Nodo), 1, 1);
+                            SetRow(ref res, ref cells, ref col, (item5.InternalNode) ? "I" : "E", 1, 1);
+                            SetRow(ref res, ref cells, ref col, item5.GetDirection(), 1, 1);
 
                             // Anchor counts and wrap values are filled independently, each with
                             // "-" when absent, so every written row has 8 cells.
                             if (anchors)
                             {
-                                SetRow(ref res, ref matrix, ref sizejl, item5.Num_anc_b, 1, 1);
-                                SetRow(ref res, ref matrix, ref sizejl, item5.Num_anc_c, 1, 1);
+                                SetRow(ref res, ref cells, ref col, item5.Num_anc_b, 1, 1);
+                                SetRow(ref res, ref cells, ref col, item5.Num_anc_c, 1, 1);
                             }
                             else
                             {
-                                SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
+                                SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                SetRow(ref res, ref cells, ref col, "-", 1, 1);
                             }
 
                             if (item5.Nodo.AppliedFRPOnNodeInteracting(item5.DirIndex))
@@ -636,15 +636,15 @@ namespace ReportLibrary
                                 // w_FRP and w_max are the two W values compared in the last legend
                                 // line, where the check is W_FRP ≤ W_max. GetTampChecker supplies
                                 // the printed outcome.
-                                SetRow(ref res, ref matrix, ref sizejl, item5.w_FRP, 1, 1, 2, "");
-                                SetRow(ref res, ref matrix, ref sizejl, item5.w_max, 1, 1, 2, "");
-                                SetRow(ref res, ref matrix, ref sizejl, item5.GetTampChecker(), 1, 1);
+                                SetRow(ref res, ref cells, ref col, item5.w_FRP, 1, 1, 2, "");
+                                SetRow(ref res, ref cells, ref col, item5.w_max, 1, 1, 2, "");
+                                SetRow(ref res, ref cells, ref col, item5.GetTampChecker(), 1, 1);
                             }
                             else
                             {
-                                SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
-                                SetRow(ref res, ref matrix, ref sizejl, "-", 1, 1);
+                                SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                SetRow(ref res, ref cells, ref col, "-", 1, 1);
+                                SetRow(ref res, ref cells, ref col, "-", 1, 1);
                             }
                         }
                     }
@@ -693,21 +693,21 @@ namespace ReportLibrary
         /// ratio and the outcome. A space frame (behaviour 3) reports the direction with the lower
         /// ratio, direction 3 on a tie, as the envelope table does.
         /// </summary>
-        private void SetShearChecker(ref Table res, ref string[] matrix, ref int sizejl, Frame frame, Checker ch)
+        private void SetShearChecker(ref Table res, ref string[] cells, ref int col, Frame frame, Checker ch)
         {
             bool dir2 = frame.GetBehaviour() != (int)FrameTemplate.BehaviourType.F3D || ch.SafetyRatio2 < ch.SafetyRatio3;
-            SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)frame).Id);
-            SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)((WallElement)frame).ComputationalNode[0]).Id);
-            SetRow(ref res, ref matrix, ref sizejl, ((StructuralElement)((WallElement)frame).ComputationalNode[1]).Id);
-            SetRow(ref res, ref matrix, ref sizejl, ch.FrameAbscissa, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Lv2 : ch.Lv3, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Duct2 : ch.Duct3, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vsd2 : ch.Vsd3, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vrsd2 : ch.Vrsd3, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vrcd2 : ch.Vrcd3, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.Vrd2 : ch.Vrd3, 1, 1, 2);
-            SetRow(ref res, ref matrix, ref sizejl, dir2 ? ch.SafetyRatio2 : ch.SafetyRatio3, 1, 1, 3);
-            SetRow(ref res, ref matrix, ref sizejl, (dir2 ? ch.check2 : ch.check3) ? "OK" : "NO");
+            SetRow(ref res, ref cells, ref col, ((StructuralElement)frame).Id);
+            SetRow(ref res, ref cells, ref col, ((StructuralElement)((WallElement)frame).ComputationalNode[0]).Id);
+            SetRow(ref res, ref cells, ref col, ((StructuralElement)((WallElement)frame).ComputationalNode[1]).Id);
+            SetRow(ref res, ref cells, ref col, ch.FrameAbscissa, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.Lv2 : ch.Lv3, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.Duct2 : ch.Duct3, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.Vsd2 : ch.Vsd3, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.Vrsd2 : ch.Vrsd3, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.Vrcd2 : ch.Vrcd3, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.Vrd2 : ch.Vrd3, 1, 1, 2);
+            SetRow(ref res, ref cells, ref col, dir2 ? ch.SafetyRatio2 : ch.SafetyRatio3, 1, 1, 3);
+            SetRow(ref res, ref cells, ref col, (dir2 ? ch.check2 : ch.check3) ? "OK" : "NO");
         }
     }
 }

@@ -14,10 +14,10 @@ namespace ReportLibrary
         private ReportBase.Table Table44DettagliAnalisiModale()
         {
 
-            Int32 numMain = 0;
-            string[] String_Main = null;
-            string[] String_Column = null;
-            ReportBase.Table Table_1 = this.InitArray(ref String_Column, ref String_Main, 12);
+            Int32 col = 0;
+            string[] cells = null;
+            string[] units = null;
+            ReportBase.Table Table_1 = this.InitArray(ref units, ref cells, 12);
             AUModal ModalMod = _model.Elements.AUModal;
             Int32 numModes = ModalMod.GetNumModes();
 
@@ -44,33 +44,33 @@ namespace ReportLibrary
                         // The twelve headers must stay in the same order as the AddColumn calls
                         // below and the SetRow calls in the loop. Each row fills the twelve cells
                         // in sequence.
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1, 0, VerticalAlignment.Middle);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "T", 1, 0, VerticalAlignment.Middle);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "w", 1, 0, VerticalAlignment.Middle);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab320"), 1, 0);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab321"), 1);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab322"), 1, 0);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab323"), 1);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab324"), 1, 0);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab325"), 1, 0);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "Γx", 1, 0);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "Γy", 1, 0);
-                        this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "Γz", 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1, 0, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "T", 1, 0, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "w", 1, 0, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab320"), 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab321"), 1);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab322"), 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab323"), 1);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab324"), 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab325"), 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γx", 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γy", 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γz", 1, 0);
 
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null, 0, 0);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfTime, this.UnitsKNm, null, 0);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, Language.GetFromDictionary("frmTab", "ReportTab326"));
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null, 0, 0);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTime, this.UnitsKNm, null, 0);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, Language.GetFromDictionary("frmTab", "ReportTab326"));
 
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
 
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-                        this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
 
                         {
                             // These are running totals of participating mass up to and including
@@ -80,13 +80,13 @@ namespace ReportLibrary
                             var ForLoopTo = numModes - 1;
                             for (Int32 ii = 0; ii <= ForLoopTo; ii++)
                             {
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, ii + 1, 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, ModalMod.T[ii].ToString(lang3dm.Language.GetFromDictionary("frmTab", "ReportTab327")), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, ii + 1, 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, ModalMod.T[ii].ToString(lang3dm.Language.GetFromDictionary("frmTab", "ReportTab327")), 1, 1);
                                 // Circular frequency is 2π / T. A period of 0.5 s gives 12.57.
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd((float)(2 * Math.PI) / ModalMod.T[ii], -2, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -3, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -3, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentZ[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd((float)(2 * Math.PI) / ModalMod.T[ii], -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentZ[ii], -3, showexp: false), 1, 1);
 
                                 // The totals are reset and rebuilt from mode 0 for every row. Each
                                 // row therefore depends only on the arrays, not on the previous
@@ -101,13 +101,13 @@ namespace ReportLibrary
                                     sumPaMaPercY = sumPaMaPercY + ModalMod.ParticipatingMassPercentY[j];
                                     sumPaMaPercZ = sumPaMaPercZ + ModalMod.ParticipatingMassPercentZ[j];
                                 }
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercX, -2, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercY, -2, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPercZ, -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(sumPaMaPercX, -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(sumPaMaPercY, -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(sumPaMaPercZ, -2, showexp: false), 1, 1);
 
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaX[ii], -3, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaY[ii], -3, showexp: false), 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.GammaZ[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.GammaX[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.GammaY[ii], -3, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.GammaZ[ii], -3, showexp: false), 1, 1);
                             }
                         }
                     }
@@ -129,9 +129,9 @@ namespace ReportLibrary
                 return null;
             }
 
-            Int32 numMain = 0;
-            string[] String_Main = null;
-            string[] String_Column = null;
+            Int32 col = 0;
+            string[] cells = null;
+            string[] units = null;
             // The counter starts at 2, not 0, so the value 2 below means no multimodal analysis
             // qualified.
             Int32 MulticaseNum = 2;
@@ -152,27 +152,27 @@ namespace ReportLibrary
 
             // The nine headers must match the nine AddColumn calls and the order of SetRow calls
             // for each mode.
-            var Table_1 = this.InitArray(ref String_Column, ref String_Main, 9);
+            var Table_1 = this.InitArray(ref units, ref cells, 9);
             {
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, Language.GetFromDictionary("frmTab", "frmTab_Msg2062"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, Language.GetFromDictionary("frmTab", "frmTab_Msg2432"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, Language.GetFromDictionary("frmTab", "frmTab_Msg2433"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab333"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab334"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg836"), 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, "M", 1);
-                this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, Language.GetFromDictionary("frmTab", "ReportTab336"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, Language.GetFromDictionary("frmTab", "frmTab_Msg2062"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, Language.GetFromDictionary("frmTab", "frmTab_Msg2432"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, Language.GetFromDictionary("frmTab", "frmTab_Msg2433"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab333"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab334"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg836"), 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, "M", 1);
+                this.AddMainColumn(ref Table_1, ref cells, ref col, Language.GetFromDictionary("frmTab", "ReportTab336"), 1);
 
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfAcceleration, this.UnitsKNcm);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
-                this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfAcceleration, this.UnitsKNcm);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
+                this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
 
                 AUModal ModalMod;
                 ModalMod = _model.Elements.AUModal;
@@ -191,16 +191,16 @@ namespace ReportLibrary
                         _3DOutFile.GetMultiMod(staticm);
                         // The name, the limit state and the minimum mass are written once per
                         // analysis, spanning nCombModes rows.
-                        this.SetRow(ref Table_1, ref String_Main, ref numMain, staticm.Name, staticm.nCombModes, 1);
+                        this.SetRow(ref Table_1, ref cells, ref col, staticm.Name, staticm.nCombModes, 1);
                         // The considered limit-state definitions are looked up again for each
                         // analysis. The spectrum name is then taken from the entry selected by
                         // staticm.LimitStateSpectra.
                         LimitStateSpectraDefinition = biblio.LimitStateConsidered(biblio.LimitStateDefinitions);
-                        this.SetRow(ref Table_1, ref String_Main, ref numMain, LimitStateSpectraDefinition.get_LimitStateDefinitionCollection(staticm.LimitStateSpectra).Name, staticm.nCombModes, 1);
+                        this.SetRow(ref Table_1, ref cells, ref col, LimitStateSpectraDefinition.get_LimitStateDefinitionCollection(staticm.LimitStateSpectra).Name, staticm.nCombModes, 1);
 
                         // The stored minimum participating mass is divided by 100 before it goes
                         // into the percent column, so 85 becomes 0.85.
-                        this.SetRow(ref Table_1, ref String_Main, ref numMain, staticm.MinimumPartecipatingMass / 100f, staticm.nCombModes, 1, 2);
+                        this.SetRow(ref Table_1, ref cells, ref col, staticm.MinimumPartecipatingMass / 100f, staticm.nCombModes, 1, 2);
 
                         float sumPaMaPer;
                         // Per-mode arrays a, d and z are indexed from 0 to nCombModes - 1. The
@@ -214,16 +214,16 @@ namespace ReportLibrary
                             // written once with a span above.
                             if (ii > 0)
                             {
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, "@", 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, "@", 1, 1);
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, "@", 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, "@", 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, "@", 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, "@", 1, 1);
                             }
 
                             // The mode number is shown 1-based.
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, ii + 1, 1, 1);
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.a[ii], -3, showexp: false), 1, 1);
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.d[ii], -3, showexp: false), 1, 1);
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(staticm.z[ii], -3, showexp: false), 1, 1);
+                            this.SetRow(ref Table_1, ref cells, ref col, ii + 1, 1, 1);
+                            this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(staticm.a[ii], -3, showexp: false), 1, 1);
+                            this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(staticm.d[ii], -3, showexp: false), 1, 1);
+                            this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(staticm.z[ii], -3, showexp: false), 1, 1);
 
                             // Only the mass share along the analysis direction is reported. X1/X2
                             // use the X shares and Y1/Y2 use the Y shares, each with its own
@@ -231,7 +231,7 @@ namespace ReportLibrary
                             sumPaMaPer = 0;
                             if (staticm.Direction == AUStatic.DirectionType.PositiveX | staticm.Direction == AUStatic.DirectionType.NegativeX)
                             {
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentX[ii], -2, showexp: false), 1, 1);
                                 var ForLoopTo1 = ii;
                                 for (Int32 jj = 0; jj <= ForLoopTo1; jj++)
                                 {
@@ -240,7 +240,7 @@ namespace ReportLibrary
                             }
                             else if (staticm.Direction == AUStatic.DirectionType.PositiveY | staticm.Direction == AUStatic.DirectionType.NegativeY)
                             {
-                                this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -2, showexp: false), 1, 1);
+                                this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(ModalMod.ParticipatingMassPercentY[ii], -2, showexp: false), 1, 1);
                                 var ForLoopTo2 = ii;
                                 for (Int32 jj = 0; jj <= ForLoopTo2; jj++)
                                 {
@@ -257,7 +257,7 @@ namespace ReportLibrary
 
                             // The running total is written after the direction branch, so it
                             // always follows the per-mode share in the row.
-                            this.SetRow(ref Table_1, ref String_Main, ref numMain, UtilBase.FormatStd(sumPaMaPer, -2, showexp: false), 1, 1);
+                            this.SetRow(ref Table_1, ref cells, ref col, UtilBase.FormatStd(sumPaMaPer, -2, showexp: false), 1, 1);
                         }
                     }
                 }
@@ -273,35 +273,35 @@ namespace ReportLibrary
         /// </summary>
         private ReportBase.Table Table46Pressionecinetica()
         {
-            Int32 numMain = 0;
-            string[] String_Main = null;
-            string[] String_Column = null;
-            var Table_1 = this.InitArray(ref String_Column, ref String_Main, 5);
+            Int32 col = 0;
+            string[] cells = null;
+            string[] units = null;
+            var Table_1 = this.InitArray(ref units, ref cells, 5);
 
-            this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab339"), 1);
-            this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab340"), 1);
-            this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab341"), 1);
-            this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab342"), 1);
-            this.AddMainColumn(ref Table_1, ref String_Main, ref numMain, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab343"), 1);
+            this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab339"), 1);
+            this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab340"), 1);
+            this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab341"), 1);
+            this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab342"), 1);
+            this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab343"), 1);
 
             // Columns one, four and five carry dimensions: velocity for the two speeds and force
             // per surface for the pressure. The return period and the coefficient stay
             // dimensionless.
-            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfVelocity, this.UnitsNm, null);
-            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, null, null, null);
-            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfVelocity, this.UnitsNm, null);
-            this.AddColumn(ref Table_1, ref String_Main, ref numMain, "", ref String_Column, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNm, null);
+            this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfVelocity, this.UnitsNm, null);
+            this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+            this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null);
+            this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfVelocity, this.UnitsNm, null);
+            this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNm, null);
 
 
             // The row is written in the same order as the headers: the base speed, the return
             // period, the alpha_r coefficient, then the reference speed and pressure taken from
             // zVals.
-            this.SetRow(ref Table_1, ref String_Main, ref numMain, _model.WindSettings.Vb0, 1, 1, 2);
-            this.SetRow(ref Table_1, ref String_Main, ref numMain, _model.WindSettings.Tr, 1, 1, 2);
-            this.SetRow(ref Table_1, ref String_Main, ref numMain, _model.WindSettings.alpha_r, 1, 1, 2);
-            this.SetRow(ref Table_1, ref String_Main, ref numMain, _model.WindSettings.zVals.Vb, 1, 1, 2);
-            this.SetRow(ref Table_1, ref String_Main, ref numMain, _model.WindSettings.zVals.qb, 1, 1, 2);
+            this.SetRow(ref Table_1, ref cells, ref col, _model.WindSettings.Vb0, 1, 1, 2);
+            this.SetRow(ref Table_1, ref cells, ref col, _model.WindSettings.Tr, 1, 1, 2);
+            this.SetRow(ref Table_1, ref cells, ref col, _model.WindSettings.alpha_r, 1, 1, 2);
+            this.SetRow(ref Table_1, ref cells, ref col, _model.WindSettings.zVals.Vb, 1, 1, 2);
+            this.SetRow(ref Table_1, ref cells, ref col, _model.WindSettings.zVals.qb, 1, 1, 2);
 
             if (Table_1 != null)
                 Table_1.text = lang3dm.Language.GetFromDictionary("frmTab", "ReportTab344");

@@ -17,7 +17,7 @@ namespace ReportLibrary
 		/// OutTable it writes the same figures as envelope values in columns 0..8. Rows that have
 		/// no N, T or M fill only columns 3..8.
 		/// </summary>
-		private void TabRestraints(ref ReportBase.Table _t, ref string[] row, ref int col, ref DataTable OutTable)
+		private void TabRestraints(ref ReportBase.Table _t, ref string[] cells, ref int col, ref DataTable OutTable)
 		{
 			bool hasOutTable = OutTable != null;
 			int outRow = 0;
@@ -237,48 +237,48 @@ namespace ReportLibrary
 										WallElement wallElement = restraint.FindElement(true);
 										if (wallElement == null)
 										{
-											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1811), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1811), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else if (((Element)wallElement).Type == Model.elemPanel)
 										{
-											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1812) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1812) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else
 										{
-											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1813) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1813) + ((StructuralElement)wallElement).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
-										this.SetRow(ref _t, ref row, ref col, normalForce, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, tangentialForce, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, bendingMoment, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, normalForce, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, tangentialForce, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, bendingMoment, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 									}
 									else
 									{
 										Frame restrainedFrame = this._model.Finder.FindFrame((Node)restraint.Node[0], true);
 										if (restrainedFrame == null)
 										{
-											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1814), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1814), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else
 										{
-											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1815) + ((StructuralElement)restrainedFrame).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1815) + ((StructuralElement)restrainedFrame).Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										// A non-surface restraint has no N, T or M, so those three
 										// cells show a dash.
-										this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-										this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+										this.SetRow(ref _t, ref cells, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 									}
 								}
 								else
@@ -393,16 +393,16 @@ namespace ReportLibrary
 									{
 										if (!hasOutTable)
 										{
-											this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1816) + column.Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-											this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1816) + column.Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+											this.SetRow(ref _t, ref cells, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 										}
 										else
 										{
@@ -482,16 +482,16 @@ namespace ReportLibrary
 										{
 											if (!hasOutTable)
 											{
-												this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1817) + freeColumn.Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-												this.SetRow(ref _t, ref row, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1817) + freeColumn.Id.ToString(), 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, forceX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, forceY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, forceZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, momentX, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, momentY, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+												this.SetRow(ref _t, ref cells, ref col, momentZ, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 											}
 											else
 											{
@@ -514,23 +514,23 @@ namespace ReportLibrary
 							{
 								// The subtotal label shows the wall id and its force centre (Gw)
 								// used for the moment transport.
-								this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1818) + wall.Id.ToString().Trim() + ", Gw = " + wall.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+								this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1818) + wall.Id.ToString().Trim() + ", Gw = " + wall.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 							}
 							else
 							{
-								this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1819), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+								this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1819), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 							}
 							// "@" fills the N, T and M cells of subtotal and total rows. The label
 							// before them spans four cells.
-							this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, wallFx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, wallFy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, wallFz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, wallMx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, wallMy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-							this.SetRow(ref _t, ref row, ref col, wallMz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, wallFx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, wallFy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, wallFz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, wallMx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, wallMy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+							this.SetRow(ref _t, ref cells, ref col, wallMz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 						}
 						else
 						{
@@ -562,16 +562,16 @@ namespace ReportLibrary
 			{
 				this.WriteFill(ref _t, this.SetProgressiveMessagges(1820));
 				// The total row shows the building force centre the total moments refer to.
-				this.SetRow(ref _t, ref row, ref col, this.SetProgressiveMessagges(1821) + this._model.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, totalFx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, totalFy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, totalFz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, totalMx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, totalMy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
-				this.SetRow(ref _t, ref row, ref col, totalMz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, this.SetProgressiveMessagges(1821) + this._model.ForceCentre.GetAsString(), 1, 4, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, "@", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, totalFx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, totalFy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, totalFz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, totalMx, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, totalMy, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref _t, ref cells, ref col, totalMz, 1, 1, 2, "", ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			else
 			{
@@ -617,20 +617,20 @@ namespace ReportLibrary
 		private IEnumerable<ReportBase.Table> TestTable()
 		{
 			int col = 0;
-			string[] row = null;
-			string[] headers = null;
-			ReportBase.Table table = this.InitArray(ref headers, ref row, 14);
+			string[] cells = null;
+			string[] units = null;
+			ReportBase.Table table = this.InitArray(ref units, ref cells, 14);
 			for (int i = 0; i < 14; i++)
 			{
-				this.AddMainColumn(ref table, ref row, ref col, "1", 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.AddMainColumn(ref table, ref cells, ref col, "1", 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i < 14; i++)
 			{
-				this.AddColumn(ref table, ref row, ref col, "", ref headers, null, null, null, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.AddColumn(ref table, ref cells, ref col, "", ref units, null, null, null, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i < 14; i++)
 			{
-				this.SetRow(ref table, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref table, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			if (table != null)
 			{
@@ -639,18 +639,18 @@ namespace ReportLibrary
 			// Being an iterator, the second table is built only if the caller asks for the next
 			// item.
 			yield return table;
-			table = this.InitArray(ref headers, ref row, 15);
+			table = this.InitArray(ref units, ref cells, 15);
 			for (int i = 0; i <= 14; i++)
 			{
-				this.AddMainColumn(ref table, ref row, ref col, "1", 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.AddMainColumn(ref table, ref cells, ref col, "1", 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i <= 14; i++)
 			{
-				this.AddColumn(ref table, ref row, ref col, "", ref headers, null, null, null, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.AddColumn(ref table, ref cells, ref col, "", ref units, null, null, null, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			for (int i = 0; i <= 14; i++)
 			{
-				this.SetRow(ref table, ref row, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
+				this.SetRow(ref table, ref cells, ref col, "-", 1, 1, ReportBase.Alignment.Left, ReportBase.VerticalAlignment.Middle);
 			}
 			if (table != null)
 			{

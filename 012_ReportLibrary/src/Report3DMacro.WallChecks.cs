@@ -19,10 +19,10 @@ namespace ReportLibrary
         /// </summary>
         public IEnumerable<Table> GetWallCheckTables()
         {
-            string[] UnitsKNcm = null;
-            string[] arr = null;
+            string[] units = null;
+            string[] cells = null;
             string strLine;
-            var c = 0;
+            var col = 0;
             var j = 0;
             // Inside this block, integer arithmetic such as the ww counter steps and iEdge + 1
             // throws OverflowException instead of wrapping.
@@ -33,30 +33,30 @@ namespace ReportLibrary
                 {
                     // InitArray with 8 gives the eight sub-columns added below: node, Nx, Ny, V,
                     // γ, Vu, Vu/V and the outcome.
-                    var w = InitArray(ref UnitsKNcm, ref arr, 8);
+                    var w = InitArray(ref units, ref cells, 8);
                     // Each SetProgressiveMessagges(ref ww) call takes the message at ww and moves
                     // on, so the order of these calls decides which caption each main column gets.
                     ww = 1341;
-                    AddMainColumn(ref w, ref arr, ref c, SetProgressiveMessagges(ref ww), 1);
+                    AddMainColumn(ref w, ref cells, ref col, SetProgressiveMessagges(ref ww), 1);
                     //Elemento
-                    AddMainColumn(ref w, ref arr, ref c, SetProgressiveMessagges(ref ww), 4);
+                    AddMainColumn(ref w, ref cells, ref col, SetProgressiveMessagges(ref ww), 4);
                     //Sollecitazioni
-                    AddMainColumn(ref w, ref arr, ref c, SetProgressiveMessagges(ref ww), 3);
+                    AddMainColumn(ref w, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
                     //verifica taglio
-                    AddColumn(ref w, ref arr, ref c, "", ref UnitsKNcm);
+                    AddColumn(ref w, ref cells, ref col, "", ref units);
                     //Nodo
-                    AddColumn(ref w, ref arr, ref c, "Nx", ref UnitsKNcm, DimensionalFiguresLibrary.dfForce,
+                    AddColumn(ref w, ref cells, ref col, "Nx", ref units, DimensionalFiguresLibrary.dfForce,
                         UnitsKNm);
-                    AddColumn(ref w, ref arr, ref c, "Ny", ref UnitsKNcm, DimensionalFiguresLibrary.dfForce,
+                    AddColumn(ref w, ref cells, ref col, "Ny", ref units, DimensionalFiguresLibrary.dfForce,
                         UnitsKNm);
-                    AddColumn(ref w, ref arr, ref c, "V", ref UnitsKNcm, DimensionalFiguresLibrary.dfForce,
+                    AddColumn(ref w, ref cells, ref col, "V", ref units, DimensionalFiguresLibrary.dfForce,
                         UnitsKNm);
-                    AddColumn(ref w, ref arr, ref c, "γ", ref UnitsKNcm, DimensionalFiguresLibrary.dfPercent,
+                    AddColumn(ref w, ref cells, ref col, "γ", ref units, DimensionalFiguresLibrary.dfPercent,
                         UnitsKNm);
-                    AddColumn(ref w, ref arr, ref c, "V<sub>u</sub>", ref UnitsKNcm, DimensionalFiguresLibrary.dfForce,
+                    AddColumn(ref w, ref cells, ref col, "V<sub>u</sub>", ref units, DimensionalFiguresLibrary.dfForce,
                         UnitsKNm);
-                    AddColumn(ref w, ref arr, ref c, "V<sub>u</sub>/V", ref UnitsKNcm);
-                    AddColumn(ref w, ref arr, ref c, SetProgressiveMessagges(1348), ref UnitsKNcm);
+                    AddColumn(ref w, ref cells, ref col, "V<sub>u</sub>/V", ref units);
+                    AddColumn(ref w, ref cells, ref col, SetProgressiveMessagges(1348), ref units);
 
                     using (var objReader = new StreamReader(op.fileNameShearChecker))
                     {
@@ -80,22 +80,22 @@ namespace ReportLibrary
                                 // row always get a heading, unless a wall id is itself -1.
                                 if (IPSTemp.Element.Wall.Id != oldwallid) WriteFill(ref w, IPSTemp.Element.Wall.ElementName());
                                 oldwallid = IPSTemp.Element.Wall.Id;
-                                SetRow(ref w, ref arr, ref c, IPSTemp.Element.Id);
-                                SetRow(ref w, ref arr, ref c, IPSTemp.Nx, 1, 1, 2);
-                                SetRow(ref w, ref arr, ref c, IPSTemp.Ny, 1, 1, 2);
-                                SetRow(ref w, ref arr, ref c, IPSTemp.Vg, 1, 1, 2);
-                                SetRow(ref w, ref arr, ref c, IPSTemp.gamma, 1, 1, 3);
-                                SetRow(ref w, ref arr, ref c, IPSTemp.Vu, 1, 1, 2);
+                                SetRow(ref w, ref cells, ref col, IPSTemp.Element.Id);
+                                SetRow(ref w, ref cells, ref col, IPSTemp.Nx, 1, 1, 2);
+                                SetRow(ref w, ref cells, ref col, IPSTemp.Ny, 1, 1, 2);
+                                SetRow(ref w, ref cells, ref col, IPSTemp.Vg, 1, 1, 2);
+                                SetRow(ref w, ref cells, ref col, IPSTemp.gamma, 1, 1, 3);
+                                SetRow(ref w, ref cells, ref col, IPSTemp.Vu, 1, 1, 2);
 
                                 // Ratios above 100000 print as "Inf" so that near-zero shear does
                                 // not show a huge number. The OK/NO outcome below compares Vg with
                                 // Vu directly, not through this ratio.
-                                if ((IPSTemp.Vu / IPSTemp.Vg) > 100000) SetRow(ref w, ref arr, ref c, "Inf");
-                                else SetRow(ref w, ref arr, ref c, IPSTemp.Vu / IPSTemp.Vg, 1, 1, 2);
+                                if ((IPSTemp.Vu / IPSTemp.Vg) > 100000) SetRow(ref w, ref cells, ref col, "Inf");
+                                else SetRow(ref w, ref cells, ref col, IPSTemp.Vu / IPSTemp.Vg, 1, 1, 2);
                                 // The test Vg ≤ Vu is the same as Vu/V ≥ 1 in the legend. Equality
                                 // counts as OK.
-                                if (IPSTemp.Vg <= IPSTemp.Vu) SetRow(ref w, ref arr, ref c, "OK");
-                                else SetRow(ref w, ref arr, ref c, "NO");
+                                if (IPSTemp.Vg <= IPSTemp.Vu) SetRow(ref w, ref cells, ref col, "OK");
+                                else SetRow(ref w, ref cells, ref col, "NO");
                             }
                         }
                     }
@@ -135,31 +135,31 @@ namespace ReportLibrary
 
                 if (tableselected.Contains(ReportTableEnum.BucklingChecksInPlane) && File.Exists(op.fileNamePM))
                 {
-                    var tabPM = InitArray(ref UnitsKNcm, ref arr, 8);
+                    var tabPM = InitArray(ref units, ref cells, 8);
                     // The flexural table starts its own message run at 1374. It is independent of
                     // the shear table's ww.
                     ww = 1374; //Verifica flessionale...
-                    AddMainColumn(ref tabPM, ref arr, ref c,
+                    AddMainColumn(ref tabPM, ref cells, ref col,
                         Language.GetFromDictionary("frmTab", "OutputTab95"), 1); //Maschio (parte)
-                    AddMainColumn(ref tabPM, ref arr, ref c,
+                    AddMainColumn(ref tabPM, ref cells, ref col,
                         Language.GetFromDictionary("frmTab", "OutputTab96"), 1); //Architrave (parte)
-                    AddMainColumn(ref tabPM, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); //Nodi
-                    AddMainColumn(ref tabPM, ref arr, ref c, SetProgressiveMessagges(ref ww), 2); //Materiali
-                    AddMainColumn(ref tabPM, ref arr, ref c, "Mrd", 1);
-                    AddMainColumn(ref tabPM, ref arr, ref c, "Mrd/M", 1);
-                    AddMainColumn(ref tabPM, ref arr, ref c,
+                    AddMainColumn(ref tabPM, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); //Nodi
+                    AddMainColumn(ref tabPM, ref cells, ref col, SetProgressiveMessagges(ref ww), 2); //Materiali
+                    AddMainColumn(ref tabPM, ref cells, ref col, "Mrd", 1);
+                    AddMainColumn(ref tabPM, ref cells, ref col, "Mrd/M", 1);
+                    AddMainColumn(ref tabPM, ref cells, ref col,
                         Language.GetFromDictionary("frmTab", "OutputTab97"), 1); //Es. Positivo
-                    AddColumn(ref tabPM, ref arr, ref c, "", ref UnitsKNcm);
-                    AddColumn(ref tabPM, ref arr, ref c, "", ref UnitsKNcm);
-                    AddColumn(ref tabPM, ref arr, ref c, "", ref UnitsKNcm);
-                    AddColumn(ref tabPM, ref arr, ref c, "N", ref UnitsKNcm, DimensionalFiguresLibrary.dfForce,
+                    AddColumn(ref tabPM, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabPM, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabPM, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabPM, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce,
                         UnitsKNm);
-                    AddColumn(ref tabPM, ref arr, ref c, "M", ref UnitsKNcm, DimensionalFiguresLibrary.dfMoment,
+                    AddColumn(ref tabPM, ref cells, ref col, "M", ref units, DimensionalFiguresLibrary.dfMoment,
                         UnitsKNm);
-                    AddColumn(ref tabPM, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfMoment,
+                    AddColumn(ref tabPM, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfMoment,
                         UnitsKNm);
-                    AddColumn(ref tabPM, ref arr, ref c, "", ref UnitsKNcm);
-                    AddColumn(ref tabPM, ref arr, ref c, "", ref UnitsKNcm);
+                    AddColumn(ref tabPM, ref cells, ref col, "", ref units);
+                    AddColumn(ref tabPM, ref cells, ref col, "", ref units);
 
                     using (var objReader = new StreamReader(op.fileNamePM))
                     {
@@ -205,27 +205,27 @@ namespace ReportLibrary
                                     if (MEtemp != null && iEdge2 > MEtemp.ComputationalNode.Count() - 1) iEdge2 = 0;
                                     if (MEtemp != null)
                                     {
-                                        SetRow(ref tabPM, ref arr, ref c, IPSTemp.Element.Id);
+                                        SetRow(ref tabPM, ref cells, ref col, IPSTemp.Element.Id);
                                         // Both element names are shown even though only one of
                                         // them supplied the nodes.
-                                        SetRow(ref tabPM, ref arr, ref c,
+                                        SetRow(ref tabPM, ref cells, ref col,
                                             ((_Interface)IPSTemp.Element).Element[0].ElementName() + " - " +
                                             ((_Interface)IPSTemp.Element).Element[1].ElementName());
-                                        SetRow(ref tabPM, ref arr, ref c,
+                                        SetRow(ref tabPM, ref cells, ref col,
                                             " " + UtilBase.Format(4, MEtemp.ComputationalNode[iEdge].Id) + " -" +
                                             UtilBase.Format(4, MEtemp.ComputationalNode[iEdge2].Id));
-                                        SetRow(ref tabPM, ref arr, ref c, IPSTemp.Ni, 1, 1, 2);
-                                        SetRow(ref tabPM, ref arr, ref c, IPSTemp.Mi, 1, 1, 2);
-                                        SetRow(ref tabPM, ref arr, ref c, IPSTemp.Mrd, 1, 1, 2);
+                                        SetRow(ref tabPM, ref cells, ref col, IPSTemp.Ni, 1, 1, 2);
+                                        SetRow(ref tabPM, ref cells, ref col, IPSTemp.Mi, 1, 1, 2);
+                                        SetRow(ref tabPM, ref cells, ref col, IPSTemp.Mrd, 1, 1, 2);
                                         // An infinite safety ratio prints as "inf". The check
                                         // below still rates it Ok, because infinity ≥ 1.
                                         if (float.IsInfinity(IPSTemp.CS))
-                                            SetRow(ref tabPM, ref arr, ref c, "inf");
+                                            SetRow(ref tabPM, ref cells, ref col, "inf");
                                         else
-                                            SetRow(ref tabPM, ref arr, ref c, IPSTemp.CS, 1, 1, 2);
+                                            SetRow(ref tabPM, ref cells, ref col, IPSTemp.CS, 1, 1, 2);
                                         // Equality counts as Ok, matching the legend Mrd/M ≥ 1.
-                                        if (IPSTemp.CS >= 1) SetRow(ref tabPM, ref arr, ref c, "Ok");
-                                        else SetRow(ref tabPM, ref arr, ref c, "No");
+                                        if (IPSTemp.CS >= 1) SetRow(ref tabPM, ref cells, ref col, "Ok");
+                                        else SetRow(ref tabPM, ref cells, ref col, "No");
                                     }
                                 }
                             }
@@ -270,36 +270,36 @@ namespace ReportLibrary
             if (TabInputOut.AUAnalysisType == Analysis.AUAnalysisTypeEnum.NotSeismic && tableselected.Contains(ReportTableEnum.BucklingChecksOutOfPlane) && OOPStressCheckersCount > 0)
             {
                 //ArchScorrimento
-                var tabOOP2A = InitArray(ref UnitsKNcm, ref arr, 12);
+                var tabOOP2A = InitArray(ref units, ref cells, 12);
 
                 // Twelve main columns, each one sub-column wide, must stay in step with the twelve
                 // AddColumn calls and the twelve SetRow calls per checker.
                 ww = 1407; //Verifica a Buckling fuori piano;
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // Maschio
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // Nodi
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, "N", 1); // N
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // Materiale
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // Area
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, "φ" + SetProgressiveMessagges(ref ww), 1); // φ long
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, "φ" + SetProgressiveMessagges(ref ww), 1); // φ transv
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // fd
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // φ·fd
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(ref ww), 1); // p
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, SetProgressiveMessagges(1419), 1); // fmax
-                AddMainColumn(ref tabOOP2A, ref arr, ref c, "CS", 1); //CS
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // Maschio
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // Nodi
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, "N", 1); // N
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // Materiale
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // Area
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), 1); // φ long
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, "φ" + SetProgressiveMessagges(ref ww), 1); // φ transv
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // fd
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // φ·fd
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(ref ww), 1); // p
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, SetProgressiveMessagges(1419), 1); // fmax
+                AddMainColumn(ref tabOOP2A, ref cells, ref col, "CS", 1); //CS
 
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm); // Maschio
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);// Nodi
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfForce, UnitsKNm);// N
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);// Area
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);// Materiale
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm); // φ long
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm); // φ transv
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfTension, UnitsKNm); // fd
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfTension, UnitsKNm); // φ·fd
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm, DimensionalFiguresLibrary.dfTension, UnitsKNm); // p
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm); // fmax
-                AddColumn(ref tabOOP2A, ref arr, ref c, "", ref UnitsKNcm); // CS
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units); // Maschio
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);// Nodi
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);// N
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);// Area
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfLen, this.UnitsKNcm);// Materiale
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units); // φ long
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units); // φ transv
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsKNm); // fd
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsKNm); // φ·fd
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTension, UnitsKNm); // p
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units); // fmax
+                AddColumn(ref tabOOP2A, ref cells, ref col, "", ref units); // CS
 
 
                 // LastUser is kept across walls and checker sets. A strip whose UserID equals the
@@ -321,57 +321,57 @@ namespace ReportLibrary
                                                 if (u.aus == TabInputOut)
                                                 {
                                                     if (LastUser == u.Strips[0].UserID)
-                                                        SetRow(ref tabOOP2A, ref arr, ref c, "@");
+                                                        SetRow(ref tabOOP2A, ref cells, ref col, "@");
                                                     else
                                                     {
                                                         LastUser = u.Strips[0].UserID;
                                                         // The first row of a strip carries its UserID, with
                                                         // CheckCount(sg, k, TabInputOut) passed as the
                                                         // second argument.
-                                                        SetRow(ref tabOOP2A, ref arr, ref c, LastUser, CheckCount(sg, k, TabInputOut));
+                                                        SetRow(ref tabOOP2A, ref cells, ref col, LastUser, CheckCount(sg, k, TabInputOut));
                                                     }
 
                                                     // The block number becomes a letter: 96 + 1 = 'a',
                                                     // 96 + 2 = 'b'. A level with BlockID 2 reads like
                                                     // "3.00 (b)".
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, UtilBase.FormatStd(u.Level) + " (" + ((char)(96 + u.BlockID)).ToString() + ")");
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.N, 1, 1, 2);
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.eLong, 1, 1, 2);
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.eTransv, 1, 1, 2);
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.PhiLong, 1, 1, 2);
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.PhiTransv, 1, 1, 2);
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.fd, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, UtilBase.FormatStd(u.Level) + " (" + ((char)(96 + u.BlockID)).ToString() + ")");
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.N, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.eLong, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.eTransv, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.PhiLong, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.PhiTransv, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.fd, 1, 1, 2);
                                                     // The reduced strength is shown as fd·φlong·φtransv.
                                                     // For example, fd 2.00 with φ values 0.80 and 0.90
                                                     // gives 1.44.
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.fd * u.PhiLong * u.PhiTransv, 1, 1, 2);
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.p, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.fd * u.PhiLong * u.PhiTransv, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.p, 1, 1, 2);
                                                     // "EX" marks an excluded check. Otherwise the stored
                                                     // result maps to OK, NO, NF or EX. Any other enum
                                                     // value writes no cell, which shifts the columns
                                                     // that follow.
                                                     if (u.aus.IgnoreLimit && !u.ValidPhiLong || !u.ValidPhiTranv)
-                                                        SetRow(ref tabOOP2A, ref arr, ref c, "EX");
+                                                        SetRow(ref tabOOP2A, ref cells, ref col, "EX");
                                                     else
                                                         switch (u.Result.Result)
                                                         {
                                                             case OOPStressCheckResult.CheckResultEnum.Satisfied:
-                                                                SetRow(ref tabOOP2A, ref arr, ref c, "OK");
+                                                                SetRow(ref tabOOP2A, ref cells, ref col, "OK");
                                                                 break;
                                                             case OOPStressCheckResult.CheckResultEnum.NotSatisfied:
-                                                                SetRow(ref tabOOP2A, ref arr, ref c, "NO");
+                                                                SetRow(ref tabOOP2A, ref cells, ref col, "NO");
                                                                 break;
                                                             case OOPStressCheckResult.CheckResultEnum.NoForce:
-                                                                SetRow(ref tabOOP2A, ref arr, ref c, "NF");
+                                                                SetRow(ref tabOOP2A, ref cells, ref col, "NF");
                                                                 break;
                                                             case OOPStressCheckResult.CheckResultEnum.NotSatisfiedSlendernessAndExcentricity:
-                                                                SetRow(ref tabOOP2A, ref arr, ref c, "EX");
+                                                                SetRow(ref tabOOP2A, ref cells, ref col, "EX");
                                                                 break;
                                                         }
 
                                                     // The safety factor is written for every outcome,
                                                     // including EX and NF.
-                                                    SetRow(ref tabOOP2A, ref arr, ref c, u.Result.SafetyFactor, 1, 1, 2);
+                                                    SetRow(ref tabOOP2A, ref cells, ref col, u.Result.SafetyFactor, 1, 1, 2);
                                                 }
                     }
 
