@@ -32,17 +32,17 @@ namespace ReportLibrary
 				// reinforcement text.
 				Table tpanels = this.InitArray(ref columnFormats, ref cells, 10);
 				this.ww = 619;
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, "Id", 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, "Id", 1, Alignment.Default, VerticalAlignment.Top);
 				// Each SetProgressiveMessagges(ref ww) call reads ww and passes it by ref,
 				// starting from the value set just above. So the order of these calls decides
 				// which text each heading and legend line gets. Adding, removing or moving one
 				// call shifts the text of every later call in the same run.
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 4, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, "H", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, "B", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 4, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, "H", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, "B", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tpanels, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tpanels, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tpanels, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tpanels, ref cells, ref cellIndex, "", ref columnFormats);
@@ -123,11 +123,11 @@ namespace ReportLibrary
 				// Each row has 13 cells: Id, material, reinforcement, then the ten values in the
 				// order of the columns below.
 				Table murfo = this.InitArray(ref columnFormats, ref cells, 13);
-				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab214"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab215"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab216"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab217"), 6, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab218"), 4, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab214"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab215"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab216"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab217"), 6, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref murfo, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab218"), 4, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref murfo, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref murfo, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref murfo, ref cells, ref cellIndex, "", ref columnFormats);
@@ -268,11 +268,11 @@ namespace ReportLibrary
 				// ", and the reinforcement text.
 				Table tbodies = this.InitArray(ref columnFormats, ref cells, 5);
 				this.ww = 619;
-				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, "Id", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, "Id", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tbodies, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tbodies, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tbodies, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tbodies, ref cells, ref cellIndex, "", ref columnFormats);
@@ -346,10 +346,10 @@ namespace ReportLibrary
 				// cells.
 				Table tLoadOnP = this.InitArray(ref columnFormats, ref cells, 14);
 				this.ww = 648;
-				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, "Id", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww) + "<br>" + SetProgressiveMessagges(ref ww), 6, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww) + "<br>" + SetProgressiveMessagges(ref ww), 6, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, "Id", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww) + "<br>" + SetProgressiveMessagges(ref ww), 6, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww) + "<br>" + SetProgressiveMessagges(ref ww), 6, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tLoadOnP, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tLoadOnP, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tLoadOnP, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), ref columnFormats);
@@ -702,14 +702,14 @@ namespace ReportLibrary
 				// cells.
 				Table tframe = this.InitArray(ref columnFormats, ref cells, 9);
 				this.ww = 684;
-				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, "Id", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 2, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, "Id", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 2, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
 				// These adjustments to ww set which messages later headings use. The column order
 				// and these adjustments must change together.
 				this.ww += 2;
-				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww) + "<br>" + SetProgressiveMessagges(ref ww), 4, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tframe, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww) + "<br>" + SetProgressiveMessagges(ref ww), 4, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tframe, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tframe, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tframe, ref cells, ref cellIndex, "n" + SetProgressiveMessagges(ref ww), ref columnFormats);
@@ -1019,12 +1019,12 @@ namespace ReportLibrary
 				// condition, position and value.
 				Table tfoundation = this.InitArray(ref columnFormats, ref cells, 9);
 				this.ww = 716;
-				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, "Id", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 2, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, "L", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, "B", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 3, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, "Id", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 2, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, "L", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, "B", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfoundation, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 3, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tfoundation, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tfoundation, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tfoundation, ref cells, ref cellIndex, "n" + SetProgressiveMessagges(ref ww), ref columnFormats);
@@ -1268,14 +1268,14 @@ namespace ReportLibrary
 				// texture, angle, load, nodes and edge nodes.
 				Table tfloor = this.InitArray(ref columnFormats, ref cells, 9);
 				this.ww = 745;
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, "Id", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 2, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, "Id", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 2, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tfloor, ref cells, ref cellIndex, SetProgressiveMessagges(ref ww), 1, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tfloor, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tfloor, ref cells, ref cellIndex, "", ref columnFormats, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNm);
 				this.AddColumn(ref tfloor, ref cells, ref cellIndex, "", ref columnFormats);
@@ -1473,14 +1473,14 @@ namespace ReportLibrary
 				// Each row has 9 cells. nTested is cleared here so that only this run of the loop
 				// decides whether the FRP table appears.
 				tTesteNodi = this.InitArray(ref columnFormats, ref cells, 9);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab238"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab239"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab240"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab241"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab242"), 2, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab243"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab244"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab245"), 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab238"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab239"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab240"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab241"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab242"), 2, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab243"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab244"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tTesteNodi, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab245"), 1, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tTesteNodi, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tTesteNodi, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tTesteNodi, ref cells, ref cellIndex, "", ref columnFormats);
@@ -1554,11 +1554,11 @@ namespace ReportLibrary
 					// Each row has 21 cells. These are the node name and direction, three common
 					// FRP values, and then eight values for each of the two sides of the node.
 					Table tFrpNodes = this.InitArray(ref columnFormats, ref cells, 21);
-					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab258"), 1, 0, VerticalAlignment.Top);
-					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab259"), 1, 0, VerticalAlignment.Top);
-					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab260"), 3, 0, VerticalAlignment.Top);
-					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab261"), 8, 0, VerticalAlignment.Top);
-					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab262"), 8, 0, VerticalAlignment.Top);
+					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab258"), 1, Alignment.Default, VerticalAlignment.Top);
+					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab259"), 1, Alignment.Default, VerticalAlignment.Top);
+					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab260"), 3, Alignment.Default, VerticalAlignment.Top);
+					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab261"), 8, Alignment.Default, VerticalAlignment.Top);
+					this.AddMainColumn(ref tFrpNodes, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab262"), 8, Alignment.Default, VerticalAlignment.Top);
 					this.AddColumn(ref tFrpNodes, ref cells, ref cellIndex, "", ref columnFormats);
 					this.AddColumn(ref tFrpNodes, ref cells, ref cellIndex, "", ref columnFormats);
 					this.AddColumn(ref tFrpNodes, ref cells, ref cellIndex, "f" + Sub(Language.GetFromDictionary("frmTab", "InputTab263")), ref columnFormats, BaseLyr.DimensionalFiguresLibrary.dfForcePerSurface, this.UnitsNmm);
@@ -1676,12 +1676,12 @@ namespace ReportLibrary
 				// Each row has 6 cells: group name, group type, level, B, H and the list of panel
 				// Ids.
 				Table tElementGroup = this.InitArray(ref columnFormats, ref cells, 6);
-				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab286"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab287"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab288"), 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, "B", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, "H", 1, 0, VerticalAlignment.Top);
-				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab289"), 1, 0, VerticalAlignment.Top);
+				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab286"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab287"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab288"), 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, "B", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, "H", 1, Alignment.Default, VerticalAlignment.Top);
+				this.AddMainColumn(ref tElementGroup, ref cells, ref cellIndex, Language.GetFromDictionary("frmTab", "InputTab289"), 1, Alignment.Default, VerticalAlignment.Top);
 				this.AddColumn(ref tElementGroup, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tElementGroup, ref cells, ref cellIndex, "", ref columnFormats);
 				this.AddColumn(ref tElementGroup, ref cells, ref cellIndex, "", ref columnFormats, BaseLyr.DimensionalFiguresLibrary.dfLen, this.UnitsNcm);

@@ -392,8 +392,8 @@ namespace ReportLibrary
                     SetMainColumn(ref t1, ref TableRow, SetProgressiveMessagges(ref ww), 3, Alignment.Center);   //3 misuro colonne di cui campo scritto su tre righe.
                     // The trailing 0 passed to these two calls selects an alignment value, unlike
                     // the three-column header written through t1, which is centered explicitly.
-                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3, 0);
-                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 2, 0);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3, Alignment.Default);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 2, Alignment.Default);
 
                     AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);//descrizione 
                     AddColumn(ref LoadCombinationsTable, ref cells, ref col, "N", ref units, DimensionalFiguresLibrary.dfForce, UnitsKNm);

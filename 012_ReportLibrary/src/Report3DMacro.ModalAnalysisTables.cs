@@ -44,21 +44,21 @@ namespace ReportLibrary
                         // The twelve headers must stay in the same order as the AddColumn calls
                         // below and the SetRow calls in the loop. Each row fills the twelve cells
                         // in sequence.
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1, 0, VerticalAlignment.Middle);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, "T", 1, 0, VerticalAlignment.Middle);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, "w", 1, 0, VerticalAlignment.Middle);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab320"), 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmModalParameters", "frmModalParameters_Msg001"), 1, Alignment.Default, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "T", 1, Alignment.Default, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "w", 1, Alignment.Default, VerticalAlignment.Middle);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab320"), 1, Alignment.Default);
                         this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab321"), 1);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab322"), 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab322"), 1, Alignment.Default);
                         this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab323"), 1);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab324"), 1, 0);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab325"), 1, 0);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γx", 1, 0);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γy", 1, 0);
-                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γz", 1, 0);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab324"), 1, Alignment.Default);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, lang3dm.Language.GetFromDictionary("frmTab", "ReportTab325"), 1, Alignment.Default);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γx", 1, Alignment.Default);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γy", 1, Alignment.Default);
+                        this.AddMainColumn(ref Table_1, ref cells, ref col, "Γz", 1, Alignment.Default);
 
-                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null, 0, 0);
-                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTime, this.UnitsKNm, null, 0);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, null, Alignment.Default, VerticalAlignment.Default);
+                        this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfTime, this.UnitsKNm, null, Alignment.Default);
                         this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, null, null, Language.GetFromDictionary("frmTab", "ReportTab326"));
 
                         this.AddColumn(ref Table_1, ref cells, ref col, "", ref units, DimensionalFiguresLibrary.dfPercent, this.UnitsNm, null);
