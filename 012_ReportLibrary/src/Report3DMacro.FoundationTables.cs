@@ -235,9 +235,9 @@ namespace ReportLibrary
                     AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);
                     AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 3);  //3 misuro colonne di cui campo scritto su tre righe.
 
-                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, (Alignment)1);  // scrivo la dicitura trave poi estendendo sulla colonna csuccessiva
-                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, (Alignment)1);
-                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, (Alignment)1);   //4 misuro colonne di cui campo scritto su tre righe.
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, Alignment.Left);  // scrivo la dicitura trave poi estendendo sulla colonna csuccessiva
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, Alignment.Left);
+                    AddMainColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 4, Alignment.Left);   //4 misuro colonne di cui campo scritto su tre righe.
 
                     AddColumn(ref LoadCombinationsTable, ref cells, ref col, "", ref units);//descrizione 
                     AddColumn(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww),ref units, BaseLyr.DimensionalFiguresLibrary.dfPermill);
@@ -253,38 +253,38 @@ namespace ReportLibrary
                     // These SetRow calls fill a fixed block of header text cells before any beam
                     // data. Each spans two columns, aligned left and top.
                     SetRow(ref LoadCombinationsTable, ref cells, ref col, "", 1, 1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
 
-                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
 
-                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
 
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
 
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
 
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                    SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref ww), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
                     // The counter is set to 591 so that the five labels below come from a fixed
                     // range, whatever the header block used before.
@@ -329,26 +329,26 @@ namespace ReportLibrary
                                             SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.FoundationDepth, 1, 1);
                                             // Two literal zeros fill these cells so that
                                             // DistYTorsional lands in its own column.
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, 0, 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.DistYTorsional(), 1, 2, Halign: (Alignment)1, Valign: (VerticalAlignment)1);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, 0, 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, 0, 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, currentTrave.DistYTorsional(), 1, 2, Halign: Alignment.Left, Valign: VerticalAlignment.Top);
 
                                             // The indices are read in the order 6, 7, 0, 1, 2, 3,
                                             // 4, 5 to match the column order. The last argument of
                                             // each SetRow call (1, 2 or 3) is the vertical
                                             // alignment (Top, Middle, Bottom).
                                             SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 6), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 7), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 7), 1, 1, Halign: Alignment.Left, Valign: VerticalAlignment.Middle);
 
                                             SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 0), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 1), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 1), 1, 1, Halign: Alignment.Left, Valign: VerticalAlignment.Middle);
 
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 2), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 2), 1, 1, Halign: Alignment.Left, Valign: VerticalAlignment.Middle);
 
                                             SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 3), 1, 1);
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 4), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)2);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 4), 1, 1, Halign: Alignment.Left, Valign: VerticalAlignment.Middle);
 
-                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 5), 1, 1, Halign: (Alignment)1, Valign: (VerticalAlignment)3);
+                                            SetRow(ref LoadCombinationsTable, ref cells, ref col, SetProgressiveMessagges(ref lvalore, 5), 1, 1, Halign: Alignment.Left, Valign: VerticalAlignment.Bottom);
                                 }
 
                             }
