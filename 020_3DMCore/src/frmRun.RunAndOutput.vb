@@ -77,7 +77,7 @@ Partial Public Class frmRun
 
             Me.GoToDetailedView()
             ' Everything the user could use to change the selection is disabled for the run.
-            ' AfterRun turns these back on, and so does the save-failure branch below.
+            ' AfterRun turns these back on, and so does ReenableRunControls when no analysis runs.
             Me.DataGridView1.Enabled = False
             Me.DataGridView1.ClearSelection()
             Me.ToolStripButton1.Enabled = False
@@ -94,13 +94,7 @@ Partial Public Class frmRun
             ' With OnlyPrepared the data file is the only output. The solver is not started and
             ' nothing is logged.
             If DataFile.CreateDataFile(Me, DataFileName, Model, Nothing) = False Then
-                Me.DataGridView1.Enabled = True
-                Me.ToolStripButton1.Enabled = True
-                Me.Button2.Enabled = True
-                Me.SplitContainer4.Panel1.Enabled = True
-                Me.SplitContainer4.Panel2.Enabled = True
-                Me.ToolStripButton12.Enabled = True
-                Me.ToolStrip4.Enabled = True
+                ReenableRunControls()
                 Return False
             End If
 
@@ -114,15 +108,7 @@ Partial Public Class frmRun
                 ' The model is saved before the solver starts. If the save fails, the controls are
                 ' re-enabled and no analysis runs.
                 If DataFile.xSaveToFile(Model, ModelFileName, True, False) = False Then
-                    Me.DataGridView1.Enabled = True
-                    Me.DataGridView1.ClearSelection()
-                    Me.ToolStripButton1.Enabled = True
-                    Me.Button2.Enabled = True
-
-                    Me.SplitContainer4.Panel1.Enabled = True
-                    Me.SplitContainer4.Panel2.Enabled = True
-                    Me.ToolStripButton12.Enabled = True
-                    Me.ToolStrip4.Enabled = True
+                    ReenableRunControls()
 
                 Else
 
@@ -379,6 +365,22 @@ Partial Public Class frmRun
         End If
 
     End Function
+
+    ''' <summary>
+    ''' Turns back on the controls RunSelected turns off before it writes the data file, when the
+    ''' data file or the model cannot be written and no analysis runs.
+    ''' </summary>
+    Private Sub ReenableRunControls()
+        Me.DataGridView1.Enabled = True
+        Me.DataGridView1.ClearSelection()
+        Me.ToolStripButton1.Enabled = True
+        Me.Button2.Enabled = True
+
+        Me.SplitContainer4.Panel1.Enabled = True
+        Me.SplitContainer4.Panel2.Enabled = True
+        Me.ToolStripButton12.Enabled = True
+        Me.ToolStrip4.Enabled = True
+    End Sub
 
     Private Sub DeleteResultFile(ByVal fileName As String, ByVal logger As StreamWriter)
         Try
