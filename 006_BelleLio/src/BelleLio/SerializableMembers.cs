@@ -22,8 +22,10 @@ namespace BelleLio
         internal static SerializableMembers Read(Type type, bool nameTable = true, bool createTable = false)
         {
             var key = new CacheKey { type = type, nameTable = nameTable, createTable = createTable };
-            // The first lookup runs without the lock; only a miss takes the lock.
-            var data = ReflectUti.GetOrDefault(cache, key, null);
+            // The lookup takes the lock too, as another thread may be writing the cache; only a
+            // miss builds the entry.
+            SerializableMembers data;
+            lock (threadSafe) data = ReflectUti.GetOrDefault(cache, key, null);
 
             // The inner check repeats the same local, so a thread that waited on the lock still
             // rebuilds and overwrites the entry another thread just stored.
@@ -102,9 +104,9 @@ namespace BelleLio
                         cache[key] = data;
                     }
 
-            // Reads the cache again, not the local, so the caller gets whatever entry is stored
-            // last.
-            return ReflectUti.GetOrDefault(cache, key, null);
+            // Reads the cache again, under the lock, not the local, so the caller gets whatever
+            // entry is stored last.
+            lock (threadSafe) return ReflectUti.GetOrDefault(cache, key, null);
         }
 
         internal class SerializableMember
