@@ -27,7 +27,7 @@ namespace TeltaZo
 
         /// <summary>
         /// Returns a new bitmap with each pixel scaled from NewColor by its brightness relative to
-        /// the centre pixel; alpha is kept.
+        /// the centre pixel (to full brightness when the centre is black); alpha is kept.
         /// </summary>
         public static Bitmap Recolor(this Image InputImage, Color NewColor)
         {
@@ -46,10 +46,12 @@ namespace TeltaZo
                     graphics.Dispose();
                 }
             }
-            // The centre pixel sets the reference brightness; if it is black, factor becomes
-            // infinity or NaN for every pixel.
+            // The centre pixel sets the reference brightness; a black or transparent centre (0)
+            // would give an infinite or NaN factor, so full brightness stands in for it.
             Color centerPixel = bitmap.GetPixel(bitmap.Width / 2, bitmap.Height / 2);
             baseBrightness = (double)centerPixel.GetBrightness();
+            if (baseBrightness == 0.0)
+                baseBrightness = 1.0;
             for (int i = 0; i < bitmap.Height; i++)
             {
                 for (int j = 0; j < bitmap.Width; j++)
