@@ -108,7 +108,8 @@ Public Class RegionSelector
 
     Public Sub ProcessPoint(p As Point)
         ' p is in this control's coordinates, and points on or outside the picture's edge are
-        ' ignored.
+        ' ignored, as are all points once the close button has disposed the control.
+        If IsDisposed Then Exit Sub
         Dim c_ = PictureBox1.PointToClient(Me.PointToScreen(p))
         If c_.X > 0 And c_.Y > 0 And c_.X < PictureBox1.ClientSize.Width And c_.Y < PictureBox1.ClientSize.Height Then
             CurrentRegion = FindRegion(New Point(c_.X, c_.Y))

@@ -58,4 +58,25 @@ Public Class GBoxTests
         box.ScrollMouseWheel(delta)
         Application.DoEvents()
     End Sub
+
+    ' A point on the model settings' map of Italy picks the nearest region; once the close button
+    ' has disposed the map, a point handed to it later does nothing.
+    <Fact>
+    Public Sub AClosedRegionMapIgnoresALaterPoint()
+        Using f As New Form, cb As New ComboBox
+            cb.Items.AddRange(Enumerable.Range(1, 20).Cast(Of Object).ToArray())
+            cb.SelectedIndex = 0
+            Dim map As New RegionSelector(cb)
+            f.Controls.AddRange({cb, map})
+            f.Show()
+            Dim Friends = Function(name As String) map.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map)
+            Dim p As Point = map.PointToClient(CType(Friends("PictureBox1"), PictureBox).PointToScreen(map.PointsList(14)))
+            map.ProcessPoint(p)
+            Assert.Equal(14, cb.SelectedIndex)
+            CType(Friends("ToolStripButton1"), ToolStripButton).PerformClick()
+            map.ProcessPoint(p)
+            Assert.True(map.IsDisposed)
+        End Using
+    End Sub
+
 End Class
