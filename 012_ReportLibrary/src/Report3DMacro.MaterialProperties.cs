@@ -223,10 +223,10 @@ namespace ReportLibrary
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(ref tmp), 1, 1);
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(ref tmp), 1, 1);
                             break;
-                        // This case does not set tmp first, so it continues from wherever tmp was
-                        // left. That is the mortar header numbering on the first row, or the
-                        // previous row's last case value.
+                        // Lightweight mortar starts at 157, the pair left free between the
+                        // analysis-type message (156) and GettoCls (159).
                         case MasonryMaterial.ElementTypeEnum.MalteAlleggerite:
+                            tmp = 157;
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(ref tmp), 1, 1);
                             this.SetRow(ref t, ref arrays, ref col, this.SetProgressiveMessagges(ref tmp), 1, 1);
                             break;

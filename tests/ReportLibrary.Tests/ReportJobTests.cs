@@ -175,6 +175,38 @@ namespace ReportLibrary.Tests
             }
         }
 
+        // The tables a template section (<$Tables:NAME$>) of the report asks for, as
+        // ReportBase reads them, of a report on the given tables.
+        static List<ReportBase.Table> SectionTables(Model m, string section, params ReportTableEnum[] tables)
+        {
+            Type report = typeof(frmTab2).Assembly.GetType("ReportLibrary.Report3DMacro");
+            string template = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "res", "report2", "it", "input.docx");
+            object r = Activator.CreateInstance(report, m, template, new Dictionary<string, object>(), tables.ToList(), false, null, -1, false);
+            return ((IEnumerable<ReportBase.Table>)Call(r, "OnTables", section)).ToList();
+        }
+
+        // Two new masonries of lightweight-mortar elements: each row names its element type by
+        // the same two messages (slots 158 and 159, keys frmTab_Msg212 and 213).
+        [Fact]
+        public void NewMasonriesOfLightweightMortarNameTheirElementsAlike()
+        {
+            using (var f = new Form())
+            {
+                Model m = null;
+                Answering(() => m = SmallModel(f));
+                foreach (string name in new[] { "Nuova A", "Nuova B" })
+                {
+                    var mat = new MasonryMaterial(name, m) { NewMaterial = true, ElementType = MasonryMaterial.ElementTypeEnum.MalteAlleggerite };
+                    m.Elements.MasonryMaterials.Add(mat);
+                }
+                var t = Assert.Single(SectionTables(m, "MATERIALI", ReportTableEnum.Newmasonry));
+                var rows = t.rows.Select(r => r.cells.Select(c => c.text).ToArray()).Where(r => r[0].StartsWith("Nuova")).ToList();
+                Assert.Equal(2, rows.Count);
+                string[] element = { lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg212"), lang3dm.Language.GetFromDictionary("frmTab", "frmTab_Msg213") };
+                Assert.All(rows, r => Assert.Equal(element, r.Skip(2).Take(2)));
+            }
+        }
+
         [Fact]
         public void ReportFolderThatCannotBeWrittenIsReportedAndNothingIsWritten()
         {
