@@ -590,7 +590,8 @@ namespace ReportLibrary
             regTa = (RegulationITA03)reg;
             SetRow(ref tb, ref cells, ref col, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
             SetRow(ref tb, ref cells, ref col, regTa.Zone.ToString(), 1, 1, Alignment.Left, VerticalAlignment.Top);
-            SetRow(ref tb, ref cells, ref col, regTa.Comune, 1, 1, Alignment.Left, VerticalAlignment.Top);
+            // Town, zone and the zone's PGA, as in the 2005 regulation's zone table.
+            SetRow(ref tb, ref cells, ref col, regTa.PGA, 1, 1, 2, "", Alignment.Left, VerticalAlignment.Top);
             if (tb != null) tb.text = Language.GetFromDictionary("frmTab", "ReportTab04"); ;
 
             return tb;
