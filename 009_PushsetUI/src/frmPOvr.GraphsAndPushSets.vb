@@ -195,11 +195,11 @@ Partial Public Class frmPOvr
                                 ' R exactly 1 takes the Else branch. GraphColor colours the demand
                                 ' marker, iR the demand vertical line and LSColor the demand bar.
                                 If Limit.R > 1 Then
-                                    GraphColor = cGraphColor.Red
+                                    GraphColor = cGraphColor.Green
                                     iR = 3
                                     LSColor = green
                                 Else
-                                    GraphColor = cGraphColor.Green
+                                    GraphColor = cGraphColor.Red
                                     iR = 1
                                     LSColor = red
                                 End If

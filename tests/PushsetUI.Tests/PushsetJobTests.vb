@@ -70,6 +70,29 @@ Public Class PushsetJobTests
         frm.Dispose()
     End Sub
 
+    ' The pushover window of 3DMacro, page 5: each limit state's demand marker takes the colour of
+    ' its demand line and bar, green where the capacity passes the demand (R > 1), red where not.
+    <Fact>
+    Public Sub EachDemandOfTheLimitStatesPageShowsOnePassOrFailColour()
+        Dim frm As frmPOvr18 = NewVulnerability()
+        Import(frm, "0, 0", "0.1, 0.05", "0.2, 0.1", "0.25, 0.2", "0.26, 0.4", "0.25, 0.6")
+        Dim pov As New frmPOvr
+        pov.Prepare(frm.model, Nothing, Nothing, Nothing)
+        pov.Show()
+        pov.SwitchToPush(frm.CurrentPushSet)
+        Ctl(Of TabControl)(pov, "TabControl1").SelectedIndex = 5
+        pov.UpdateGraphics()
+        Dim shown = pov.CurrentPushSet.LimitStates.Cast(Of LimitState).Where(Function(l) l.MustBeConsideredForAssessment = LimitState.LDToBeConsidered.ToBeConsidered).ToList()
+        Assert.NotEmpty(shown)
+        Dim g As BaseLyr.cGraph = pov.CGraph1
+        For Each l In shown
+            Dim pass As BaseLyr.cGraph.cGraphColor = If(l.R > 1, BaseLyr.cGraph.cGraphColor.Green, BaseLyr.cGraph.cGraphColor.Red)
+            Assert.Contains(g.Markers.Cast(Of BaseLyr.cGraphMarker), Function(mk) mk.CenterX = l.dMax AndAlso mk.FillingColor = pass)
+        Next
+        pov.Dispose()
+        frm.Dispose()
+    End Sub
+
     ' A file whose rows are not all numbers of one width is no curve: the user is told, and the
     ' curves stay as they were. Delete removes the curve shown, or every curve with allRB.
     <Fact>
