@@ -194,7 +194,8 @@ Partial Public Class frmPOvr18
         ' This group is hidden for bridge piers.
         GroupBox1.Visible = model.BuildingStructure <> Model.BuildingStructureType.ReinforcedConcrete
 
-        HideDetails()
+        ' Details shown above, as the model asks, stay shown.
+        If Not model.ShowDetails Then HideDetails()
 
         If ThemeManagementUI.ColorManagement.ApplyCustomTheme Then
             Dim t As ThemeManagementUI.Theme

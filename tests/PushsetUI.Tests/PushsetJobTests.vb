@@ -93,6 +93,18 @@ Public Class PushsetJobTests
         frm.Dispose()
     End Sub
 
+    ' Details opened in the vulnerability window stay open when the window is opened again.
+    <Fact>
+    Public Sub DetailsOpenedStayOpenWhenTheWindowOpensAgain()
+        Dim frm As frmPOvr18 = NewVulnerability()
+        Ctl(Of ToolStripButton)(frm, "ToolStripButton11").PerformClick()
+        Dim again As New frmPOvr18
+        again.Prepare(frm.model, Nothing, Nothing, Nothing)
+        Assert.False(Ctl(Of SplitContainer)(again, "SplitContainer1").Panel2Collapsed)
+        again.Dispose()
+        frm.Dispose()
+    End Sub
+
     ' A file whose rows are not all numbers of one width is no curve: the user is told, and the
     ' curves stay as they were. Delete removes the curve shown, or every curve with allRB.
     <Fact>
