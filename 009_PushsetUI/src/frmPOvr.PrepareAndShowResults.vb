@@ -154,7 +154,8 @@ Partial Public Class frmPOvr
     ' The group is hidden for dam structures.
     GroupBox1.Visible = model.BuildingStructure <> Model.BuildingStructureType.ReinforcedConcrete
 
-    HideDetails()
+    ' Details shown above, as the model asks, stay shown.
+    If Not model.ShowDetails Then HideDetails()
 
     ThemeManagementUI.ColorManagement.ApplyThemeToControl(Me, False, False)
 

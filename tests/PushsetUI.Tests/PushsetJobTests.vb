@@ -93,7 +93,7 @@ Public Class PushsetJobTests
         frm.Dispose()
     End Sub
 
-    ' Details opened in the vulnerability window stay open when the window is opened again.
+    ' Details opened in the vulnerability window stay open when it or the pushover window opens.
     <Fact>
     Public Sub DetailsOpenedStayOpenWhenTheWindowOpensAgain()
         Dim frm As frmPOvr18 = NewVulnerability()
@@ -101,6 +101,10 @@ Public Class PushsetJobTests
         Dim again As New frmPOvr18
         again.Prepare(frm.model, Nothing, Nothing, Nothing)
         Assert.False(Ctl(Of SplitContainer)(again, "SplitContainer1").Panel2Collapsed)
+        Dim pov As New frmPOvr
+        pov.Prepare(frm.model, Nothing, Nothing, Nothing)
+        Assert.False(Ctl(Of SplitContainer)(pov, "SplitContainer1").Panel2Collapsed)
+        pov.Dispose()
         again.Dispose()
         frm.Dispose()
     End Sub
