@@ -74,12 +74,12 @@ internal partial class Report3DMacro : ReportBase.ReportBase
 				    cBody2.GetFormat().StructuralBehaviour !=
 				    FloorTemplate.StructuralType.Plate) continue;
 				bool firstBodyRow = true;
-				// nextSlot is reset only per compound body, so node ids of every element in the same
-				// floor body go into one array.
-				nextSlot = 0;
-				int[] nodeIds = new int[slotCount];
 				foreach (SimpleBody simpleBody in cBody2.Elements)
 				{
+					// Each element's node ids fill a fresh array from slot 0, the slot its rows
+					// read first; the empty slots after them close the element's segments.
+					nextSlot = 0;
+					int[] nodeIds = new int[slotCount];
 					// lastNodeIndex starts at -1 so that after both loops it is the last index used for this
 					// element's nodes.
 					lastNodeIndex = -1;
