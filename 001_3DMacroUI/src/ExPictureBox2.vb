@@ -624,8 +624,6 @@ Public Class ExPictureBox2
 
     Public Sub New()
         InitializeComponent()
-        AddHandler PictureBox1.KeyDown, AddressOf ExPictureBox_KeyDown
-        AddHandler PictureBox1.KeyUp, AddressOf ExPictureBox2_KeyUp
 
     End Sub
 

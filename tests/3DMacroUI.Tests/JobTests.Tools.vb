@@ -31,4 +31,11 @@ Partial Public Class JobTests
         Assert.Equal("DalteRen1 ReticolaPLUS 0.1 4 5 40", f("plaster"))
     End Sub
 
+    <Fact>
+    Public Sub BackspaceOnThePlanCanvasAsksOnce()
+        Dim f As Facts = Run("PlanBackspace")
+        Assert.Equal("SelectByClick", f("mode"))
+        Assert.Equal("1", f("asked"))
+    End Sub
+
 End Class

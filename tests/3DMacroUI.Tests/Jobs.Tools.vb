@@ -109,4 +109,28 @@ Partial Public Class Jobs
                                                 End Sub)}
     End Function
 
+    ''' <summary>
+    ''' The plan editor of a new model (one level, 300 cm) in its select mode: Backspace pressed on
+    ''' its canvas; the questions it asks (to delete the selection) counted.
+    ''' </summary>
+    Public Shared Function PlanBackspace(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w) NewModel()),
+                New JobStep("MainForm", Sub(w) Main.PlanBuilderButton.PerformClick()),
+                New JobStep("frmNewLevel2", Sub(w) NewLevel(CType(w, frmNewLevel2), 300)),
+                New JobStep("frmLevels2", Sub(w) CType(w, frmLevels2).ButtonOK.PerformClick()),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   Dim pb As frmPlanBuilder2 = CType(w, frmPlanBuilder2)
+                                                   f("mode") = pb.utility.modeOfUseCurrent.ToString()
+                                                   ' The questions are seen while they stand open (the driver answers them).
+                                                   Dim asked As New HashSet(Of Form)
+                                                   Dim t As New Timer With {.Interval = 20}
+                                                   AddHandler t.Tick, Sub() asked.UnionWith(Application.OpenForms.OfType(Of ThemeManagementUI.CustomForm3)())
+                                                   t.Start()
+                                                   Raise(pb.ExPictureBox1.PictureBox1, "OnKeyDown", New KeyEventArgs(Keys.Back))
+                                                   t.Stop()
+                                                   f("asked") = asked.Count.ToString()
+                                                   pb.TornaA3D.PerformClick()
+                                               End Sub)}
+    End Function
+
 End Class
