@@ -500,12 +500,12 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ToolStripButton43_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton43.Click
-        ' Exactly one selected item is required, and it must be a wall or a compound body.
+        ' Exactly one selected item is required, and it must be a simple or a compound body.
         If model.Selector.MultipleSelection.Count() <> 1 Then
             ShowMessage.CustomBoxMsgs("MainForm_solai2", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "3DMacro")
             Exit Sub
         End If
-        If (model.Selector.Selection.Type <> ElementType.Wall) And (model.Selector.Selection.Type <> ElementType.CompoundBody) Then
+        If (model.Selector.Selection.Type <> ElementType.SimpleBody) And (model.Selector.Selection.Type <> ElementType.CompoundBody) Then
             ShowMessage.CustomBoxMsgs("MainForm_solai2", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "3DMacro")
             Exit Sub
         End If

@@ -32,6 +32,12 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub AWallSelectionIsRefusedByTheOnlyBodyButton()
+        Dim f As Facts = Run("OnlyBodyWall")
+        Assert.Equal("0", f("hidden"))
+    End Sub
+
+    <Fact>
     Public Sub BackspaceOnThePlanCanvasAsksOnce()
         Dim f As Facts = Run("PlanBackspace")
         Assert.Equal("SelectByClick", f("mode"))

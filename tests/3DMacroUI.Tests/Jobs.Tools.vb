@@ -110,6 +110,19 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The walls model; a wall selected and the toolbar's "show only the selected body" button
+    ''' clicked (a wall is no body: the button says so); the compound bodies then hidden.
+    ''' </summary>
+    Public Shared Function OnlyBodyWall(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return Walls().Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            Main.model.Selector.SelectWall(Main.model.Elements.Walls.WallCollection(1), _3DMCore.ModelSelector.SelectionModeType.SingleSelection)
+                                            Main.ToolStripButton43.PerformClick()
+                                            f("hidden") = Main.model.Elements.Walls.Cast(Of _3DMCore.Surface)().Sum(Function(x) x.Elements.CBodies.Cast(Of _3DMCore.CompoundBody)().Count(Function(c) c.Hide)).ToString()
+                                        End Sub)})
+    End Function
+
+    ''' <summary>
     ''' The plan editor of a new model (one level, 300 cm) in its select mode: Backspace pressed on
     ''' its canvas; the questions it asks (to delete the selection) counted.
     ''' </summary>
