@@ -406,7 +406,6 @@ Partial Public Class ExcelOutputManager
 
         indexp = 0
         For Each pan As _3DMCore.Panel In pMinZ
-            XpMin = XpMin + pan.CurrentXLocalDeformation(0)
             If pan.IsAtX(XMax, refSys) Then
                 XpMin = XpMin + pan.CurrentXLocalDeformation(1)
                 indexp = indexp + 1
