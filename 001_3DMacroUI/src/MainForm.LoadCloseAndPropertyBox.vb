@@ -157,7 +157,9 @@ Partial Public Class MainForm
             Logger.Log("Form1_Load_17", DebugLevel.NORMAL)
             NewModel()
             Logger.Log("Form1_Load_18", DebugLevel.NORMAL)
-            ' This needs the model created by NewModel just above.
+            ' This needs the model created by NewModel just above, and the detail-window
+            ' repositories it is given.
+            FormatRepositories = New FormatRepositories()
             FormsReponseUI = New FormsResponse(Me, Model, FormatRepositories)
             Logger.Log("Form1_Load_19", DebugLevel.NORMAL)
             Application.DoEvents()
@@ -201,7 +203,6 @@ Partial Public Class MainForm
             Logger.Log("Form1_Load_26", DebugLevel.NORMAL)
             MainUISettings.CreateElementStatusVDLibrary()
             Logger.Log("Form1_Load_27", DebugLevel.NORMAL)
-            FormatRepositories = New FormatRepositories()
             Logger.Log("Form1_Load_28", DebugLevel.NORMAL)
 
             ToolStripMenuItem21.Image = ToolStripMenuItem21Image
