@@ -52,10 +52,10 @@ Public Class frmEditLevel2
                 Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.None ,0 ,1 ,"" ,Nothing ,Nothing)
             Else
                 ' For the base level, the model's first level is taken as the only neighbour, and
-                ' the new base level is validated against its elevation.
+                ' the new base level must stay below its elevation.
                 Me.NextLevel = Me.curModel.Levels.TDBFloorLevelCollection(0)
                 Me.next = Me.NextLevel.Level
-                Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.Larger ,Me.next ,1 ,"" ,Nothing ,Nothing)
+                Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.Less ,Me.next ,1 ,"" ,Nothing ,Nothing)
             End If
             ' The base level has no lower neighbour, and UpdateIntervalLabel does not show prev in
             ' this case.

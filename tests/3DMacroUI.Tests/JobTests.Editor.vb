@@ -41,4 +41,11 @@ Partial Public Class JobTests
         Assert.Equal("C 0 0 0 0 0 320;B 0 0 320 400 0 320", f("3d"))
     End Sub
 
+    <Fact>
+    Public Sub TheBaseLevelIsTakenBelowTheFirstFloorOnly()
+        Dim f As Facts = Run("BaseLevel")
+        Assert.Equal("0", f("base400"))
+        Assert.Equal("-50", f("base-50"))
+    End Sub
+
 End Class

@@ -48,6 +48,32 @@ Partial Public Class Jobs
                                                End Sub)})
     End Function
 
+    ''' <summary>
+    ''' The plan with one level (300 cm), back to 3D; the levels window (the main window's levels
+    ''' item) and the base level's row edited: 400 cm typed and OK (the base level the model then
+    ''' holds), then -50 cm and OK (likewise); OK on the levels window.
+    ''' </summary>
+    Public Shared Function BaseLevel(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return Plan({300}, Sub(pb) pb.TornaA3D.PerformClick()).Concat(
+               {New JobStep("MainForm", Sub(w) Main.QuoteImpalcatiToolStripMenuItem.PerformClick()),
+                New JobStep("frmLevels2", Sub(w)
+                                              Dim l As frmLevels2 = CType(w, frmLevels2)
+                                              l.ListViewModelLevels.Items(0).Selected = True
+                                              l.ToolStripButton2.PerformClick()
+                                              l.ButtonOK.PerformClick()
+                                          End Sub),
+                New JobStep("frmEditLevel2", Sub(w)
+                                                 Dim d As frmEditLevel2 = CType(w, frmEditLevel2)
+                                                 For Each z As Single In {400, -50}
+                                                     d.UnitsControl4.Assign(z)
+                                                     d.Button1.PerformClick()
+                                                     f("base" & z) = Main.model.BaseLevel.ToString()
+                                                 Next
+                                                 ' An accepted level has closed the window already.
+                                                 If Main.model.BaseLevel = 0 Then d.Close()
+                                             End Sub)})
+    End Function
+
     Private Shared Function GuideLines(ByVal m As _3DMCore.Model) As Integer
         Return m.Elements.PBGuidelines.Count + m.Elements.WBGuidelines.Count
     End Function
