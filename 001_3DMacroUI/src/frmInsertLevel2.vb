@@ -109,7 +109,8 @@ Public Class frmInsertLevel2
         Else
             If ShowMessage.CustomBoxMsgs("frmInsertLevel_level2", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "3DMacro") = MsgBoxResult.No Then Exit Sub
             NewLevelFL = New TDBFloorLevel(Me.model, Me.NewLevel, Me.TextBox5.Text, Me.CheckBox1.Checked, False)
-            Me.Inserted = Me.model.Levels.InsertBefore(Me.NextLevel.ModelIndex, Me.NewLevelFL)
+            ' With no level above the selected one, the new level goes last.
+            Me.Inserted = Me.model.Levels.InsertBefore(If(Me.NextLevel Is Nothing, Me.model.Levels.Count, Me.NextLevel.ModelIndex), Me.NewLevelFL)
         End If
 
         ' Inserted holds whatever the levels collection reported for the insertion.

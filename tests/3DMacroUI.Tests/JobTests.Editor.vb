@@ -48,4 +48,9 @@ Partial Public Class JobTests
         Assert.Equal("-50", f("base-50"))
     End Sub
 
+    <Fact>
+    Public Sub ALevelIsInsertedAfterTheTopOne()
+        Assert.Equal("300,700", Run("InsertLevel")("levels"))
+    End Sub
+
 End Class

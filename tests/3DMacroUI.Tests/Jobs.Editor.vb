@@ -74,6 +74,24 @@ Partial Public Class Jobs
                                              End Sub)})
     End Function
 
+    ''' <summary>
+    ''' The plan with one level (300 cm), back to 3D; the insert-level window on that level, the
+    ''' top one, 700 cm typed and OK; the levels the model then holds.
+    ''' </summary>
+    Public Shared Function InsertLevel(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return Plan({300}, Sub(pb) pb.TornaA3D.PerformClick()).Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            Dim d As New frmInsertLevel2
+                                            d.Prepare(Main.model.Levels.TDBFloorLevelCollection(0), Main.model)
+                                            d.ShowDialog(Main)
+                                        End Sub),
+                New JobStep("frmInsertLevel2", Sub(w)
+                                                   CType(w, frmInsertLevel2).UnitsControl4.Assign(700)
+                                                   CType(w, frmInsertLevel2).Button1.PerformClick()
+                                                   f("levels") = String.Join(",", Main.model.Levels.Cast(Of _3DMCore.TDBFloorLevel)().Select(Function(l) l.Level))
+                                               End Sub)})
+    End Function
+
     Private Shared Function GuideLines(ByVal m As _3DMCore.Model) As Integer
         Return m.Elements.PBGuidelines.Count + m.Elements.WBGuidelines.Count
     End Function
