@@ -823,10 +823,13 @@ Public Class frmViewOpt : Inherits ThemeManagementUI.FormBase
     End Sub
 
     Private Sub cbThirdParty_ItemCheck(sender As System.Object, e As System.Windows.Forms.ItemCheckEventArgs) Handles cbThirdParty.ItemCheck
+        ' As in Prepare, i1 counts only the models listed (those with option text), so it is the
+        ' index of m's item, and only the item checked is applied.
         Dim i1 As Integer = -1
         For Each m As ThirdPartyModel In frm.model.ThirdPartyModels
+            If m.GetVisualizationOptionsText() = "" Then Continue For
             i1 = i1 + 1
-            If m.GetID = Model.ThirdPartyID.Geo Then
+            If i1 = e.Index AndAlso m.GetID = Model.ThirdPartyID.Geo Then
                 Try
                     ' ItemCheck fires before the check state changes, so GetItemChecked still
                     ' returns the old state and its negation is the new one. Any exception from
