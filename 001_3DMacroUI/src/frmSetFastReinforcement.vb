@@ -932,10 +932,10 @@ Public Class frmSetFastReinforcement
                                     myreg.OverridingFeatures = New PanelOverridingFeatures(region.OverridingFeatures)
                                     myreg.OverridingFeatures.Fibers = FrmFiber
                                     myreg.OverridingFeatures.OverrideFibers = True
-                                    ' A failed check returns False at once. Regions handled
-                                    ' earlier in the loop keep the override already written to
-                                    ' them.
-                                    If Not RegionOperations.CheckMasonryMaterialDalteRen(myreg, False, dsaMaschiFasceMsg) Then Return False
+                                    ' A failed check stops here. Regions handled earlier in the
+                                    ' loop keep what was already written to or deleted from
+                                    ' them, so True is returned and the caller updates the mesh.
+                                    If Not RegionOperations.CheckMasonryMaterialDalteRen(myreg, False, dsaMaschiFasceMsg) Then Return True
                                 End If
                                 region.OverridingFeatures.OverrideFibers = True
                                 region.OverridingFeatures.Fibers = FrmFiber
