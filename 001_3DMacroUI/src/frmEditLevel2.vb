@@ -89,7 +89,8 @@ Public Class frmEditLevel2
             Me.UnitsControl1.PrepareLen(Me.curModel ,UnitsControl.ValidationType.None ,0 ,1 ,"" ,Nothing ,Nothing)
             Me.UnitsControl1.SetReadOnly(True, False)
             Me.UnitsControl1.Assign(Me.CurrentLevel.Level ,True)
-            Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.Interval ,prev ,[next] ,"" ,Nothing ,Nothing)
+            ' The level stays strictly between its neighbours, so no two levels share an elevation.
+            Me.UnitsControl4.PrepareLen(Me.curModel ,UnitsControl.ValidationType.OpenInterval ,prev ,[next] ,"" ,Nothing ,Nothing)
             Me.UnitsControl4.Assign(Me.CurrentLevel.Level ,True)
             Me.TextBox5.Text = oldlev.Comment
             Me.TextBox5.Enabled = True

@@ -46,6 +46,7 @@ Partial Public Class JobTests
         Dim f As Facts = Run("BaseLevel")
         Assert.Equal("0", f("base400"))
         Assert.Equal("-50", f("base-50"))
+        Assert.Equal("300", f("level"))
     End Sub
 
     <Fact>

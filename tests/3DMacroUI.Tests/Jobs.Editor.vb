@@ -51,7 +51,8 @@ Partial Public Class Jobs
     ''' <summary>
     ''' The plan with one level (300 cm), back to 3D; the levels window (the main window's levels
     ''' item) and the base level's row edited: 400 cm typed and OK (the base level the model then
-    ''' holds), then -50 cm and OK (likewise); OK on the levels window.
+    ''' holds), then -50 cm and OK (likewise); the level's row edited: -50 cm, the new base level,
+    ''' typed and OK (the level's elevation then); OK on the levels window.
     ''' </summary>
     Public Shared Function BaseLevel(ByVal f As Facts) As IEnumerable(Of JobStep)
         Return Plan({300}, Sub(pb) pb.TornaA3D.PerformClick()).Concat(
@@ -59,6 +60,8 @@ Partial Public Class Jobs
                 New JobStep("frmLevels2", Sub(w)
                                               Dim l As frmLevels2 = CType(w, frmLevels2)
                                               l.ListViewModelLevels.Items(0).Selected = True
+                                              l.ToolStripButton2.PerformClick()
+                                              l.ListViewModelLevels.Items(1).Selected = True
                                               l.ToolStripButton2.PerformClick()
                                               l.ButtonOK.PerformClick()
                                           End Sub),
@@ -71,6 +74,13 @@ Partial Public Class Jobs
                                                  Next
                                                  ' An accepted level has closed the window already.
                                                  If Main.model.BaseLevel = 0 Then d.Close()
+                                             End Sub),
+                New JobStep("frmEditLevel2", Sub(w)
+                                                 Dim d As frmEditLevel2 = CType(w, frmEditLevel2)
+                                                 d.UnitsControl4.Assign(-50)
+                                                 d.Button1.PerformClick()
+                                                 f("level") = d.CurrentLevel.Level.ToString()
+                                                 If d.CurrentLevel.Level = 300 Then d.Close()
                                              End Sub)})
     End Function
 
