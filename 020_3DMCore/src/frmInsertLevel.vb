@@ -120,7 +120,8 @@ Public Class frmInsertLevel
                 NewLevelFL = New TDBFloorLevel(theModel, NewLevel, TextBox5.Text, CheckBox1.Checked, False)
                 ' Inserted takes the collection's result, so it can be False even after the user
                 ' confirms.
-                Inserted = theModel.Levels.InsertBefore(NextLevel.ModelIndex, NewLevelFL)
+                ' With no level above the selected one, the new level goes last.
+                Inserted = theModel.Levels.InsertBefore(If(NextLevel Is Nothing, theModel.Levels.Count, NextLevel.ModelIndex), NewLevelFL)
 
             End If
 

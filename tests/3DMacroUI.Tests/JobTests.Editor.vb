@@ -51,7 +51,9 @@ Partial Public Class JobTests
 
     <Fact>
     Public Sub ALevelIsInsertedAfterTheTopOne()
-        Assert.Equal("300,700", Run("InsertLevel")("levels"))
+        Dim f As Facts = Run("InsertLevel")
+        Assert.Equal("300,700", f("levels"))
+        Assert.Equal("300,700", f("core"))
     End Sub
 
 End Class

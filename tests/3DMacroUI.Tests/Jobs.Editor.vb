@@ -86,7 +86,8 @@ Partial Public Class Jobs
 
     ''' <summary>
     ''' The plan with one level (300 cm), back to 3D; the insert-level window on that level, the
-    ''' top one, 700 cm typed and OK; the levels the model then holds.
+    ''' top one, 700 cm typed and OK; the levels the model then holds. The new level taken out
+    ''' again, the same with the 3DMCore insert-level window.
     ''' </summary>
     Public Shared Function InsertLevel(ByVal f As Facts) As IEnumerable(Of JobStep)
         Return Plan({300}, Sub(pb) pb.TornaA3D.PerformClick()).Concat(
@@ -99,7 +100,18 @@ Partial Public Class Jobs
                                                    CType(w, frmInsertLevel2).UnitsControl4.Assign(700)
                                                    CType(w, frmInsertLevel2).Button1.PerformClick()
                                                    f("levels") = String.Join(",", Main.model.Levels.Cast(Of _3DMCore.TDBFloorLevel)().Select(Function(l) l.Level))
-                                               End Sub)})
+                                                   Main.model.Levels.Remove(1)
+                                               End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            Dim d As New _3DMCore.frmInsertLevel
+                                            d.Prepare(Main.model.Levels.TDBFloorLevelCollection(0), Main.model)
+                                            d.ShowDialog(Main)
+                                        End Sub),
+                New JobStep("frmInsertLevel", Sub(w)
+                                                  CType(w.Controls.Find("UnitsControl4", True)(0), _3DMCore.UnitsControl).Assign(700)
+                                                  CType(w.Controls.Find("Button1", True)(0), Button).PerformClick()
+                                                  f("core") = String.Join(",", Main.model.Levels.Cast(Of _3DMCore.TDBFloorLevel)().Select(Function(l) l.Level))
+                                              End Sub)})
     End Function
 
     Private Shared Function GuideLines(ByVal m As _3DMCore.Model) As Integer
