@@ -223,12 +223,12 @@ Public Class FloorTexture
         If ProportionalEdge Then
             Dim TotLen As Single = 0
             For i = 0 To NumCornerNodes - 1
-                If CustomEdgeQuota(i) <> 0 Then TotLen += Element.Edge(i).Len()
+                If CustomEdgeQuota(i) <> 0 Then TotLen += If(Element Is Nothing, Elementary.CornerEdgeLen(i), Element.Edge(i).Len())
             Next
 
-            For i = 0 To Element.Edge.Count - 1
+            For i = 0 To NumCornerNodes - 1
                 If CustomEdgeQuota(i) <> 0 Then
-                    CustomEdgeQuota(i) = Element.Edge(i).Len() / TotLen
+                    CustomEdgeQuota(i) = If(Element Is Nothing, Elementary.CornerEdgeLen(i), Element.Edge(i).Len()) / TotLen
                 End If
             Next
         Else

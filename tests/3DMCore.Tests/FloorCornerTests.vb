@@ -37,6 +37,26 @@ Public Class FloorCornerTests
         End Using
     End Sub
 
+    ' A custom texture, as a saved body reads it, on a 400 x 300 floor polygon with edges 0 and 1
+    ' loaded: each takes its length over the loaded length, 400/700 and 300/700.
+    <Fact>
+    Public Sub CustomTextureOfAFloorPolygonSharesItsLoadedEdgesByLength()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim e As New BodyElementary(New Body(m, m.Elements.Walls(0)) With {.nNodes = 4}) With {.nNodes = 4, .nCornerNodes = 4}
+            e.Node = {New Node(m, 1, 0, 0, 0, 0), New Node(m, 2, 0, 400, 0, 0), New Node(m, 3, 0, 400, 300, 0), New Node(m, 4, 0, 0, 300, 0)}
+            For i As Integer = 0 To 3
+                e.CornerIndex(i) = i
+            Next
+            Dim t As New FloorTexture(e)
+            t.CustomEdgeQuota(0) = 1 : t.CustomEdgeQuota(1) = 1
+            Assert.True(t.SetType(FloorTexture.TextureTypes.Custom))
+            Assert.Equal(4 / 7, t.CustomEdgeQuota(0), 4)
+            Assert.Equal(3 / 7, t.CustomEdgeQuota(1), 4)
+        End Using
+    End Sub
+
     ' The same 400 x 300 rectangle drawn as a vault on a plan: edge 0 carries the half beside it,
     ' 400 x 150.
     <Fact>
