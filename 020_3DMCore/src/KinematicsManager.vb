@@ -353,6 +353,7 @@ Public Class KinematicsManager
                 For Each ffe As FaceElement In collFe
                     '........................................................................
                     If ffe.AppliedForcesSources Is Nothing And Not ffe.AppliedForcesSource Is Nothing Then
+                        ffe.AppliedForcesSources = New TDBPointLoadCollection
                         ffe.AppliedForcesSources.Add(ffe.AppliedForcesSource)
                     End If
                     If Not ffe.AppliedForcesSources Is Nothing Then
