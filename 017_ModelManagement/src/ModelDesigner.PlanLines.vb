@@ -236,15 +236,15 @@ Partial Public Class ModelDesigner
 
             tr.Format = format
 
+            tr.Plumbing = plumbing
             If _swapped Then
                 Select Case plumbing
                     Case TDBDrawingTool.PlumbingType.RightOrExternal
-                        plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
+                        tr.Plumbing = TDBDrawingTool.PlumbingType.LeftOrInternal
                     Case TDBDrawingTool.PlumbingType.LeftOrInternal
-                        plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
+                        tr.Plumbing = TDBDrawingTool.PlumbingType.RightOrExternal
                 End Select
             End If
-            tr.Plumbing = plumbing
 
             tr.Disax = 0
             tr.Normal = tr.GetNormal()
