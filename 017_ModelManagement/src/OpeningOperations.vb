@@ -892,24 +892,25 @@ Avanti:
                 gf = Nothing
                 Dim p1 As TDBDrawingTool.PlumbingType = r.Trace.Plumbing
                 ' One frame is tried for every pair of consecutive ordered points, so an edge
-                ' crossing several traces is split at each crossing.
+                ' crossing several traces is split at each crossing. Every piece is recorded, and
+                ' a freed end is freed on the first piece (node 0) or the last one (node 1).
                 For k As Integer = 0 To pg.Count - 2
                     Dim p01(1) As Vector3F
                     p01(0) = pg(k)
                     p01(1) = pg(k + 1)
                     gf = ModelDesigner.TryAddGFrame(r.model, p01, ArchFormat, p1, False, Nothing, -1, FromTranslate, silent)
-                Next
 
-                If gf IsNot Nothing Then
-                    SetPlumbingForSurrounding(ptsS, r, gf)
-                    If other = 0 Then
-                        gf.AttachTypeNode0 = Frame.AttachType.None
-                    ElseIf other = 1 Then
-                        gf.AttachTypeNode1 = Frame.AttachType.None
+                    If gf IsNot Nothing Then
+                        SetPlumbingForSurrounding(ptsS, r, gf)
+                        If other = 0 And k = 0 Then
+                            gf.AttachTypeNode0 = Frame.AttachType.None
+                        ElseIf other = 1 And k = pg.Count - 2 Then
+                            gf.AttachTypeNode1 = Frame.AttachType.None
+                        End If
+                        If r.Finishment.gframes Is Nothing Then r.Finishment.gframes = New List(Of TDBGeometryFrame)
+                        r.Finishment.gframes.Add(gf)
                     End If
-                    If r.Finishment.gframes Is Nothing Then r.Finishment.gframes = New List(Of TDBGeometryFrame)
-                    r.Finishment.gframes.Add(gf)
-                End If
+                Next
 #End Region
             End If
             ptsS.RemoveAt(0)

@@ -86,4 +86,30 @@ Public Class ModelDesignerTests
         End Using
     End Sub
 
+    ' Two wall points (x along the wall, y up) as the snaps of two clicks in the wall view.
+    Private Shared Function Snaps(x0 As Single, y0 As Single, x1 As Single, y1 As Single) As List(Of SnapPoint)
+        Dim l As New List(Of SnapPoint)
+        For Each p As TDBPoint In {New TDBPoint(x0, y0), New TDBPoint(x1, y1)}
+            Dim s As New SnapPoint
+            s.SetSnap(SnapTypeEnum.MidlePoint, p)
+            l.Add(s)
+        Next
+        Return l
+    End Function
+
+    <Fact>
+    Public Sub ASurroundOnAnOpeningAcrossTwoLinesOfAWallKeepsEveryPieceOfItsFrame()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Assert.True(DrawLine(m, New TDBPoint(0, 0), New TDBPoint(400, 0)))
+            Assert.True(DrawLine(m, New TDBPoint(400, 0), New TDBPoint(700, 0)))
+            Dim o As TDBGeometryRegion = Nothing
+            Assert.True(ModelDesigner.TryAddOpening(m, m.Levels(0), m.Elements.Walls(1), PreFilterContextEnum.WallContext, Snaps(300, 100, 500, 200), True, o))
+            OpeningOperations.CreateFrameSurroundingOpening(o, m.Elements.FrameTemplates(0), False)
+            ' The head and the sill cross the end of the first line at x 400, so each is two frames.
+            Assert.Equal(6, o.Finishment.gframes.Count)
+        End Using
+    End Sub
+
 End Class
