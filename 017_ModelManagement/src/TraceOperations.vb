@@ -681,7 +681,7 @@ Public NotInheritable Class TraceOperations
                 CopyRegionsProperty(trace.Regions, newTrace, deltaX, deltaY)
                 'copia tympanum property
                 CopyTympanumProperty(trace, newTrace)
-                If RemoveOriginal Then Delete(trace)
+                If RemoveOriginal AndAlso n = times Then Delete(trace)
             End If
         Next
     End Sub
