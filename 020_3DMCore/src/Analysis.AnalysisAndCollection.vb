@@ -480,6 +480,7 @@ Public Class Analysis
             Case BFILE_TOBEEXEC
                 ' The stored flag is read but not used. A loaded analysis is never marked to be
                 ' executed.
+                BinRead.GetBoolean(nfile)
                 ToBeExecuted = 0
             Case BFILE_NSTEP
                 nStep = BinRead.GetInteger(nfile)

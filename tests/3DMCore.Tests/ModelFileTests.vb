@@ -32,6 +32,8 @@ Public Class ModelFileTests
             tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
             tr.wall = w
             tr.Format = tpl
+            ' A modal analysis.
+            m.Elements.AddModesAn("Modi", "", 0, 3, Analysis.anNotExec, Nothing)
             Dim fn As String = dir & "\casa.tdm"
             Assert.True(DataFile.xSaveToFile(m, fn, True, False))
 
@@ -53,6 +55,7 @@ Public Class ModelFileTests
             Assert.Same(m2.Levels(1), tr2.UpLevel)
             Dim tpl2 = CType(tr2.Format, MasonryWallTemplate)
             Assert.Equal(("Muro 45", 45.0F, "Tufo", 2.5F), (tpl2.Name, tpl2.Thickness, tpl2.MasonryMaterial.Name, tpl2.MasonryMaterial.fm))
+            Assert.Equal(("Modi", 3), (m2.Elements.Analyses(0).Name, m2.Elements.Analyses(0).nStep))
 
             ' The same file cut in half does not open: the user is told the file could not be read.
             Dim b As Byte() = File.ReadAllBytes(fn)
