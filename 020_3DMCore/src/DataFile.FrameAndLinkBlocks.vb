@@ -497,9 +497,10 @@ Partial Public Module DataFile
             Next
         Next
 
-        ' This restraint holds UnwantedNode1, the joint written for frames whose nodes coincide.
+        ' This restraint holds UnwantedNode1, the joint written for frames whose nodes coincide,
+        ' and takes its ID, as the Coords block does.
         FileUtilities.DataFileBracketOpen(nfile, "Add")
-        FileUtilities.DataFileAssign(nfile, "ID", ConvertToString(b.Id), False, False)
+        FileUtilities.DataFileAssign(nfile, "ID", UnwantedNode1, False, False)
         FileUtilities.DataFileAssign(nfile, "Joints", UnwantedNode1 & ",0", True, False)
         FileUtilities.DataFileBracketClose(nfile)
 

@@ -42,6 +42,14 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub TheExportedDataFileGivesEachRestraintItsOwnID()
+        Dim f As Facts = Run("DataFileExport")
+        Delete(f)
+        Assert.NotEqual("0", f("restraints"))
+        Assert.Equal(f("restraints"), f("distinct"))
+    End Sub
+
+    <Fact>
     Public Sub AWallTemplateIsStoredAndItsEditorCloses()
         Dim f As Facts = Run("WallTemplate")
         Assert.Equal("45", f("thickness"))

@@ -123,6 +123,30 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The walls model, in the plan editor (its steps but the last) given a line foundation under
+    ''' every wall (the foundation-to-all button, first template); File, Export, Text file (the
+    ''' solver's data file), answering its file dialog; the IDs in the data file's restraints.
+    ''' </summary>
+    Public Shared Function DataFileExport(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim file As String = TempFile(f, ".txt")
+        Return Walls().Take(7).Concat(
+               {New JobStep("frmPlanBuilder2", Sub(w)
+                                                   CType(w, frmPlanBuilder2).ToolStripDropDownButton4.DropDownItems(0).PerformClick()
+                                                   CType(w, frmPlanBuilder2).TornaA3D.PerformClick()
+                                               End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            ProgramDriver.FileAnswers.Enqueue(file)
+                                            Main.FileDiTestoToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("MainForm", Sub(w)
+                                            Dim block = IO.File.ReadAllLines(file).SkipWhile(Function(l) l <> "[Restraints]").Skip(1).TakeWhile(Function(l) Not l.StartsWith("["))
+                                            Dim ids = block.Where(Function(l) l.Trim().StartsWith("ID")).ToList()
+                                            f("restraints") = ids.Count.ToString()
+                                            f("distinct") = ids.Distinct().Count().ToString()
+                                        End Sub)})
+    End Function
+
+    ''' <summary>
     ''' Elements, Masonry walls: the first template copied, the copy's thickness typed as 45 cm, OK.
     ''' </summary>
     Public Shared Function WallTemplate(ByVal f As Facts) As IEnumerable(Of JobStep)
