@@ -11,6 +11,8 @@ Public Class GroundMotion
   ''' Record codes written ahead of each field. Changing them makes files already saved unreadable.
   ''' </summary>
   Const BFILE_VALUES As Byte = 12
+  Const BFILE_FILENAME As Byte = 13
+  Const BFILE_SCALE As Byte = 14
 
   Public FileName As String
   Public DT As Single
@@ -66,6 +68,8 @@ Public Class GroundMotion
   Public Overrides Sub Serialize(ByVal nfile As System.IO.FileStream)
     MyBase.Serialize(nfile)
     BinaryWrite(nfile, BFILE_DT, DT)
+    BinaryWrite(nfile, BFILE_FILENAME, FileName)
+    BinaryWrite(nfile, BFILE_SCALE, Scale)
     If Not (Values Is Nothing) Then BinaryWrite(nfile, BFILE_VALUES, Values)
     BDataFileBracketClose(nfile)
   End Sub
@@ -80,6 +84,8 @@ Public Class GroundMotion
       Select Case cd
         Case BFILE_DT : DT = GetSingle(nfile)
         Case BFILE_VALUES : Values = GetNumericList(nfile)
+        Case BFILE_FILENAME : FileName = GetString(nfile, False)
+        Case BFILE_SCALE : Scale = GetSingle(nfile)
         Case FileUtilities.BDATAFILE_BRACKET_CLOSE : GetCode(nfile) : GoTo out
         Case Else : Error 200
       End Select

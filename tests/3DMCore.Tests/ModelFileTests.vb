@@ -32,8 +32,9 @@ Public Class ModelFileTests
             tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
             tr.wall = w
             tr.Format = tpl
-            ' A modal analysis.
+            ' A modal analysis; a ground motion with its file and scale.
             m.Elements.AddModesAn("Modi", "", 0, 3, Analysis.anNotExec, Nothing)
+            m.Elements.AddGroundMotion("Friuli", "friuli.acc", 0.01F, 2.5F)
             Dim fn As String = dir & "\casa.tdm"
             Assert.True(DataFile.xSaveToFile(m, fn, True, False))
 
@@ -56,6 +57,8 @@ Public Class ModelFileTests
             Dim tpl2 = CType(tr2.Format, MasonryWallTemplate)
             Assert.Equal(("Muro 45", 45.0F, "Tufo", 2.5F), (tpl2.Name, tpl2.Thickness, tpl2.MasonryMaterial.Name, tpl2.MasonryMaterial.fm))
             Assert.Equal(("Modi", 3), (m2.Elements.Analyses(0).Name, m2.Elements.Analyses(0).nStep))
+            Dim gm2 = CType(m2.Elements.GroundMotions(0), GroundMotion)
+            Assert.Equal(("friuli.acc", 2.5F), (gm2.FileName, gm2.Scale))
 
             ' The same file cut in half does not open: the user is told the file could not be read.
             Dim b As Byte() = File.ReadAllBytes(fn)
