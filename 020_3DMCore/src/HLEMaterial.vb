@@ -10,6 +10,7 @@ Public Class HLEMaterial
     Inherits SectionMaterial
 #Region "Costanti"
     Private Const BFILE_NI As Byte = 21
+    Private Const BFILE_G As Byte = 22
 #End Region
 #Region "Proprietà"
     Public G As Single
@@ -26,7 +27,8 @@ Public Class HLEMaterial
         w = 0.000007
         ni = 0.2
         ' Shear modulus from the isotropic relation G = E / (2(1 + ni)); with the defaults, 800 /
-        ' 2.4 ≈ 333.33. It is derived here and again on load; other changes to E or ni leave G as it was.
+        ' 2.4 ≈ 333.33. It is derived here and again on loading a file saved without G; other
+        ' changes to E or ni leave G as it was.
         G = E / (2 * (1 + ni))
     End Sub
 #End Region
@@ -49,16 +51,19 @@ Public Class HLEMaterial
     End Function
     Public Overrides Sub Serialize(ByVal nfile As FileStream)
         MyBase.Serialize(nfile)
-        ' Only ni is written here; everything else goes through the base record first.
+        ' Only ni and G are written here; everything else goes through the base record first.
         FileUtilities.BinaryWrite(nfile, BFILE_NI, ni)
+        FileUtilities.BinaryWrite(nfile, BFILE_G, G)
         FileUtilities.BDataFileBracketClose(nfile)
     End Sub
 
     Public Overrides Function inSerialize(ByVal nfile As FileStream) As Byte
         Dim i2 As Byte = MyBase.inSerialize(nfile)
+        Dim gRead As Boolean = False
         Do
             Select Case i2
                 Case BFILE_NI : ni = BinRead.GetSingle(nfile)
+                Case BFILE_G : G = BinRead.GetSingle(nfile) : gRead = True
                 ' 253 closes this object's record; consuming it leaves the stream at the next
                 ' object.
                 Case FileUtilities.BDATAFILE_BRACKET_CLOSE : BinRead.GetCode(nfile) : Exit Do
@@ -68,7 +73,7 @@ Public Class HLEMaterial
             End Select
             i2 = BinRead.GetCode(nfile)
         Loop
-        G = E / (2 * (1 + ni))
+        If Not gRead Then G = E / (2 * (1 + ni))
     End Function
 
     Public Overrides Sub CopyFrom(ByVal PF As PastableFormat)

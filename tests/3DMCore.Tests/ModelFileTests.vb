@@ -32,9 +32,11 @@ Public Class ModelFileTests
             tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
             tr.wall = w
             tr.Format = tpl
-            ' A modal analysis; a ground motion with its file and scale.
+            ' A modal analysis; a ground motion with its file and scale; the linear material's G
+            ' typed apart from E and ni.
             m.Elements.AddModesAn("Modi", "", 0, 3, Analysis.anNotExec, Nothing)
             m.Elements.AddGroundMotion("Friuli", "friuli.acc", 0.01F, 2.5F)
+            CType(m.Elements.HLEMaterials(0), HLEMaterial).G = 300
             Dim fn As String = dir & "\casa.tdm"
             Assert.True(DataFile.xSaveToFile(m, fn, True, False))
 
@@ -59,6 +61,7 @@ Public Class ModelFileTests
             Assert.Equal(("Modi", 3), (m2.Elements.Analyses(0).Name, m2.Elements.Analyses(0).nStep))
             Dim gm2 = CType(m2.Elements.GroundMotions(0), GroundMotion)
             Assert.Equal(("friuli.acc", 2.5F), (gm2.FileName, gm2.Scale))
+            Assert.Equal(300.0F, CType(m2.Elements.HLEMaterials(0), HLEMaterial).G)
 
             ' The same file cut in half does not open: the user is told the file could not be read.
             Dim b As Byte() = File.ReadAllBytes(fn)
