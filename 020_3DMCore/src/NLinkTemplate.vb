@@ -110,8 +110,7 @@ Public Class NLinkTemplate
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_RXCONTROL, CInt(RX))
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_RYCONTROL, CInt(RY))
         BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_RZCONTROL, CInt(RZ))
-        ' A Nothing law writes no tag. On load, a missing tag leaves the field as the constructor
-        ' set it.
+        ' A Nothing law writes no tag. On load, a missing tag leaves the field Nothing.
         If Xlaw IsNot Nothing Then BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_XLAW, Xlaw.Name)
         If Ylaw IsNot Nothing Then BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_YLAW, Ylaw.Name)
         If Zlaw IsNot Nothing Then BaseLyr.FileUtilities.BinaryWrite(nfile, BFILE_ZLAW, Zlaw.Name)
@@ -137,6 +136,8 @@ Public Class NLinkTemplate
         Dim tmpret As Byte
         ' The base reads its own tags and returns the first one it does not handle.
         tmpret = MyBase.inSerialize(nFile)
+        ' The constructor's X law is dropped: a template saved with a law has its tag.
+        Xlaw = Nothing
         Do
 
             Select Case tmpret

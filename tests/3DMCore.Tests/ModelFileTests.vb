@@ -33,10 +33,13 @@ Public Class ModelFileTests
             tr.wall = w
             tr.Format = tpl
             ' A modal analysis; a ground motion with its file and scale; the linear material's G
-            ' typed apart from E and ni.
+            ' typed apart from E and ni; a link template whose X law is cleared while the model has
+            ' a linear law.
             m.Elements.AddModesAn("Modi", "", 0, 3, Analysis.anNotExec, Nothing)
             m.Elements.AddGroundMotion("Friuli", "friuli.acc", 0.01F, 2.5F)
             CType(m.Elements.HLEMaterials(0), HLEMaterial).G = 300
+            m.Elements.FULinears.Add(New FULinear("Lineare", m, False))
+            m.Elements.NLinkTemplates.Add(New NLinkTemplate("Appoggio", m) With {.Xlaw = Nothing})
             Dim fn As String = dir & "\casa.tdm"
             Assert.True(DataFile.xSaveToFile(m, fn, True, False))
 
@@ -62,6 +65,7 @@ Public Class ModelFileTests
             Dim gm2 = CType(m2.Elements.GroundMotions(0), GroundMotion)
             Assert.Equal(("friuli.acc", 2.5F), (gm2.FileName, gm2.Scale))
             Assert.Equal(300.0F, CType(m2.Elements.HLEMaterials(0), HLEMaterial).G)
+            Assert.Null(m2.Elements.NLinkTemplates.Cast(Of NLinkTemplate).Single(Function(t) t.Name = "Appoggio").Xlaw)
 
             ' The same file cut in half does not open: the user is told the file could not be read.
             Dim b As Byte() = File.ReadAllBytes(fn)
