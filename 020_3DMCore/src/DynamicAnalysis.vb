@@ -34,7 +34,6 @@ Public Class DynamicAnalysis
                     ByVal nSt As Integer, ByVal stato As Integer, ByVal max_steps As Integer, ByVal max_iter As Integer, _
                      ByVal auto_save As Integer, ByVal save_step As Integer, ByVal m As Model)
         model = m
-        Sett(na, nic, n_acc, acc_dt, dt_sub, time_start, time_end, nSt, stato, max_steps, max_iter, auto_save, save_step)
         MassSources = New MassSourceCollection()
 
         'default values
@@ -46,6 +45,7 @@ Public Class DynamicAnalysis
         AutoSaveStep = 1
         TimeStart = 0
         TimeEnd = 10
+        Sett(na, nic, n_acc, acc_dt, dt_sub, time_start, time_end, nSt, stato, max_steps, max_iter, auto_save, save_step)
     End Sub
 
     ''' <summary>
