@@ -342,7 +342,8 @@ Public Class LoadElement
 
     ''' <summary>
     ''' This is the blank instance filled by inSerialize. Files without a BFILE_LOADTYPE tag
-    ''' keep MomentOrRotation. ConditionInfo stays 0 rather than -1 unless the file carries it.
+    ''' keep ForceOrDisplacement, the other constructors' default. ConditionInfo stays 0 rather
+    ''' than -1 unless the file carries it.
     ''' No drawings are made until postInSerialize runs.
     ''' </summary>
     Sub New(ByVal cmb As LoadCombo, ByVal m As Model)
@@ -356,7 +357,7 @@ Public Class LoadElement
         Node = Nothing
         Joint = 0
         Displacement = False  ': RVLT4.0.21
-        LoadType = LoadTypeEnum.MomentOrRotation  '.09.02
+        LoadType = LoadTypeEnum.ForceOrDisplacement  '.09.02
         EnableEccentricity = True
         X = 0
         Y = 0
