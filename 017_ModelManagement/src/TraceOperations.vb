@@ -2512,7 +2512,7 @@ Public NotInheritable Class TraceOperations
                                 If Not r.Finishment Is Nothing Then
                                     Dim finishml As New OpeningFinishment(r.Finishment)
                                     Select Case r.Finishment.Finishment
-                                        Case OpeningFinishment.FinishmentEnum.Surrounding
+                                        Case OpeningFinishment.FinishmentEnum.Architrave
                                             ' Old door frames are deleted before a new lintel or
                                             ' surround is built on the new region.
                                             If Not r.Finishment.gframes Is Nothing AndAlso Not r.Finishment.gframes(0) Is Nothing Then
@@ -2665,7 +2665,7 @@ Public NotInheritable Class TraceOperations
                     If Not r.Finishment Is Nothing Then
                         Dim _tipoFinitura As OpeningFinishment.FinishmentEnum = r.Finishment.Finishment
                         Select Case _tipoFinitura
-                            Case OpeningFinishment.FinishmentEnum.Surrounding
+                            Case OpeningFinishment.FinishmentEnum.Architrave
                                 OpeningOperations.CreateArchitraveOnOpening(CType(tr.Regions(tr.Regions.Count - 1), TDBGeometryRegion), r.Finishment.ArchitraveAmmorsLeft, r.Finishment.ArchitraveAmmorsRight, r.Finishment.FrameFormat, False)
                             Case OpeningFinishment.FinishmentEnum.Surrounding
                                 OpeningOperations.CreateFrameSurroundingOpening(CType(tr.Regions(tr.Regions.Count - 1), TDBGeometryRegion), r.Finishment.FrameFormat, r.Finishment.SurroundingDoor, False, False)

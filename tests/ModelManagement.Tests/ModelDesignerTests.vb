@@ -112,4 +112,24 @@ Public Class ModelDesignerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnOpeningKeepsItsLintelWhenItsWallLineIsStretched()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Assert.True(DrawLine(m, New TDBPoint(0, 0), New TDBPoint(400, 0)))
+            Dim t As Trace = m.Elements.Walls(1).Traces(0)
+            Dim o As TDBGeometryRegion = Nothing
+            Assert.True(ModelDesigner.TryAddOpening(m, m.Levels(0), m.Elements.Walls(1), PreFilterContextEnum.WallContext, Snaps(100, 0, 200, 250), True, o))
+            OpeningOperations.CreateArchitraveOnOpening(o, 20, 20, m.Elements.FrameTemplates(0))
+            Dim ends As List(Of SnapPoint) = Snaps(400, 0, 600, 0)
+            Assert.True(TraceOperations.Strech(t, ends(0), ends(1), PreFilterContextEnum.MODEL))
+            Dim copy As TDBGeometryRegion = Nothing
+            For Each r As TDBGeometryRegion In m.Elements.Walls(1).Traces(0).Regions
+                If r.IsOpening Then copy = r
+            Next
+            Assert.True(copy.Finishment IsNot Nothing AndAlso copy.Finishment.IsArchitrave)
+        End Using
+    End Sub
+
 End Class
