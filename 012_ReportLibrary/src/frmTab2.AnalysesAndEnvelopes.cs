@@ -135,11 +135,12 @@ namespace ReportLibrary
                         if (model.Elements.AUStatics.Find(AUS) != null)
                         {
                             aus = model.Elements.AUStatics.Find(AUS);
-                            // Input-data analyses have no limit states, so the descriptor is
-                            // rebuilt from the saved step with an unnamed limit state; otherwise
-                            // the step column is ignored and the step comes from the named limit
-                            // state and the capacity flag.
-                            if (aus.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Displacement)
+                            // Input-data analyses have no limit states, and a custom step saves
+                            // an empty limit-state name, so the descriptor is rebuilt from the
+                            // saved step with an unnamed limit state; otherwise the step column is
+                            // ignored and the step comes from the named limit state and the
+                            // capacity flag.
+                            if (aus.AUAnalysisType == Analysis.AUAnalysisTypeEnum.Displacement || data[3].Trim() == "")
                             {
                                 var limitStateDef = new LimitState("", 0, _model.PostProcessor.NewPushSet(aus, true));
                                 analysisList.Add(CreateDescriptorAtStep(limitStateDef, step));

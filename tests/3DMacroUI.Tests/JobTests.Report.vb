@@ -56,4 +56,12 @@ Partial Public Class JobTests
         Assert.Equal("Inviluppi", envelopes.FirstOrDefault())
     End Sub
 
+    <Fact>
+    Public Sub AnEnvelopeOfStepsOfAPushoverIsThereWhenTheReportWindowIsOpenedAgain()
+        Dim f As Facts = Run("EnvelopeOfStepsReopened")
+        Delete(f)
+        Assert.Equal(2, f("listed").Split(","c).Length)
+        Assert.Equal(f("listed"), f("reopened"))
+    End Sub
+
 End Class

@@ -59,6 +59,36 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The vertical and +X pushover analyses run, the pushover curves window opened and closed;
+    ''' Output, Tabulati: in the report window the +X pushover added at two steps of the user's
+    ''' (its "step" entry), an envelope made of them, the window left with Chiudi (which saves the
+    ''' envelopes) and opened again.
+    ''' </summary>
+    Public Shared Function EnvelopeOfStepsReopened(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim envelope As Func(Of Control, String) = Function(tab) String.Join(",", Member(Of TreeView)(tab, "TreeViewEnvelop").Nodes(0).Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Select(Function(n) n.Text))
+        Return Run(f, {0, 6}, Sub(w, grid, row) w.Close()).Concat(Curves()).Concat(
+               {New JobStep("MainForm", Sub(w) Main.TabulatiToolStripMenuItem.PerformClick()),
+                New JobStep("CustomForm", Sub(w)
+                                              Dim tab As Control = ReportTab(w)
+                                              Dim choice As ComboBox = Member(Of ComboBox)(tab, "ComboBox2")
+                                              Member(Of ComboBox)(tab, "ComboBox1").SelectedItem = Main.model.Elements.AUStatics(6)
+                                              choice.SelectedIndex = choice.Items.Count - 1
+                                              For Each s As Integer In {2, 3}
+                                                  Member(Of NumericUpDown)(tab, "numericUpDown1").Value = s
+                                                  Member(Of ToolStripButton)(tab, "btnAggiungi").PerformClick()
+                                              Next
+                                              Member(Of ToolStripButton)(tab, "btnAggiungiEnv").PerformClick()
+                                              f("listed") = envelope(tab)
+                                              Member(Of ToolStripButton)(tab, "toolStripButton3").PerformClick()
+                                          End Sub),
+                New JobStep("MainForm", Sub(w) Main.TabulatiToolStripMenuItem.PerformClick()),
+                New JobStep("CustomForm", Sub(w)
+                                              f("reopened") = envelope(ReportTab(w))
+                                              w.Close()
+                                          End Sub)})
+    End Function
+
+    ''' <summary>
     ''' The report window (frmTab2) inside its host window.
     ''' </summary>
     Private Shared Function ReportTab(ByVal w As Form) As Control
