@@ -302,7 +302,7 @@ Partial Public Class Model
       ' End-of-trace shaping is the mirror image, always using half steps. A positive extent of 10
       ' at NewDelta = L lands at L + 10. A negative extent of -5 at NewDelta = L lands at L - 5.
       ' Nodes up to 2*|extent| before the end are blended.
-      If NewDelta > TraceLength - ErrorTolerance Then
+      If NewDelta > ErrorTolerance Then
         If deltaex2 >= 0 Then
           If NewDelta > TraceLength - 2 * deltaex2 Then
             Dim dd As Single = NewDelta - (TraceLength - 2 * deltaex2)

@@ -151,4 +151,14 @@ Public Class AnalysisJobTests
         Assert.Equal("D0", d.GetICName())
     End Sub
 
+    ' The end extent of the model's trace (0 to 500 on x) set to 10 blends its last 20, not only the
+    ' last 4 (the tolerance): the node at 490 moves on by half its distance past 480, to 495.
+    <Fact>
+    Public Sub TheTraceEndExtentBlendsTheNodesBeforeTheEnd()
+        Dim tr As Trace = m.Elements.Walls(1).Traces(0)
+        tr.DeltaEx2 = 10
+        Dim p As BaseLyr.Vector3F = m.ProjectNode(New BaseLyr.Vector3F(490, 0, 0), tr, New BaseLyr.Vector3F(1, 0, 0), New BaseLyr.Vector3F(0, 1, 0), Model.ProjectOnType.Model)
+        Assert.Equal(495.0F, p.x, 3)
+    End Sub
+
 End Class
