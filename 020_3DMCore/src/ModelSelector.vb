@@ -321,7 +321,7 @@ Public Class ModelSelector
                 Dim Index As Integer = MultipleSelection.FindCompoundBody(panel)
                 If Index >= 0 Then
                     panel.Sel(False)
-                    MultipleSelection.Panels.Remove(Index)
+                    MultipleSelection.CompoundBodies.Remove(Index)
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
