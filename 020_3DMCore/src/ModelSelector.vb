@@ -352,7 +352,7 @@ Public Class ModelSelector
                 Dim Index As Integer = MultipleSelection.FindSimpleBody(panel)
                 If Index >= 0 Then
                     panel.Sel(False)
-                    MultipleSelection.Panels.Remove(Index)
+                    MultipleSelection.SimpleBodies.Remove(Index)
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else

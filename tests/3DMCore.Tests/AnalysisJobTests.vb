@@ -161,14 +161,18 @@ Public Class AnalysisJobTests
         Assert.Equal(495.0F, p.x, 3)
     End Sub
 
-    ' A compound body added to the selection and then subtracted from it (the toolbar's subtract
-    ' mode) is no longer in the selection.
+    ' A compound body, and then a simple body, added to the selection and subtracted from it (the
+    ' toolbar's subtract mode) is no longer in the selection.
     <Fact>
     Public Sub ABodySubtractedFromTheSelectionLeavesIt()
         Dim cb As New CompoundBody(m, m.Elements.Walls(1))
         m.Selector.SelectCompoundBody(cb, ModelSelector.SelectionModeType.AddToSelection)
         m.Selector.SelectCompoundBody(cb, ModelSelector.SelectionModeType.SubtractFromSeleciton)
         Assert.Equal(0, m.Selector.MultipleSelection.CompoundBodies.Count)
+        Dim sb As New SimpleBody(m, m.Elements.Walls(1))
+        m.Selector.SelectSimpleBody(sb, ModelSelector.SelectionModeType.AddToSelection)
+        m.Selector.SelectSimpleBody(sb, ModelSelector.SelectionModeType.SubtractFromSeleciton)
+        Assert.Equal(0, m.Selector.MultipleSelection.SimpleBodies.Count)
     End Sub
 
 End Class
