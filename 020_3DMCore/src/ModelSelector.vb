@@ -727,7 +727,7 @@ Public Class ModelSelector
                 Dim Index As Integer = MultipleSelection.FindLineLoad(load)
                 If Index >= 0 Then
                     load.Sel(False)
-                    MultipleSelection.FloorLoads.Remove(Index)
+                    MultipleSelection.LineLoads.Remove(Index)
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else
@@ -758,7 +758,7 @@ Public Class ModelSelector
                 Dim Index As Integer = MultipleSelection.FindLoadCombo(load)
                 If Index >= 0 Then
                     load.Sel(False)
-                    MultipleSelection.LoadElements.Remove(Index)
+                    MultipleSelection.LoadCombos.Remove(Index)
                     If MultipleSelection.Count = 0 Then
                         Selection = Nothing
                     Else

@@ -161,8 +161,8 @@ Public Class AnalysisJobTests
         Assert.Equal(495.0F, p.x, 3)
     End Sub
 
-    ' A compound body, and then a simple body, added to the selection and subtracted from it (the
-    ' toolbar's subtract mode) is no longer in the selection.
+    ' A compound body, then a simple body, a line load and a load combination, each added to the
+    ' selection and subtracted from it (the toolbar's subtract mode), is no longer in the selection.
     <Fact>
     Public Sub ABodySubtractedFromTheSelectionLeavesIt()
         Dim cb As New CompoundBody(m, m.Elements.Walls(1))
@@ -173,6 +173,14 @@ Public Class AnalysisJobTests
         m.Selector.SelectSimpleBody(sb, ModelSelector.SelectionModeType.AddToSelection)
         m.Selector.SelectSimpleBody(sb, ModelSelector.SelectionModeType.SubtractFromSeleciton)
         Assert.Equal(0, m.Selector.MultipleSelection.SimpleBodies.Count)
+        Dim lc As New LoadCombo("c", 0, m, False)
+        Dim ll As New LineLoad(lc, m.Elements.Walls(1), New BaseLyr.Vector3F(0, 0, 0), New BaseLyr.Vector3F(100, 0, 0))
+        m.Selector.SelectLineLoad(ll, ModelSelector.SelectionModeType.AddToSelection)
+        m.Selector.SelectLineLoad(ll, ModelSelector.SelectionModeType.SubtractFromSeleciton)
+        Assert.Equal(0, m.Selector.MultipleSelection.LineLoads.Count)
+        m.Selector.SelectLoadCombo(lc, ModelSelector.SelectionModeType.AddToSelection)
+        m.Selector.SelectLoadCombo(lc, ModelSelector.SelectionModeType.SubtractFromSeleciton)
+        Assert.Equal(0, m.Selector.MultipleSelection.LoadCombos.Count)
     End Sub
 
 End Class
