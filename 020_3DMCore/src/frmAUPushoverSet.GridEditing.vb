@@ -97,6 +97,7 @@ Partial Public Class frmAUPushoverSet
                                         Me.DataGridView1.CancelEdit()
                                         Exit Sub
                                     End If
+                                    mNewUSStatic.SetDirection(AUStatic.DirectionType.Custom)
                                 Case CStr(CType(cell, DataGridViewComboBoxCell).Items(17))
                                     mNewUSStatic.SetDirection(AUStatic.DirectionType.NegativeZ)
                                 Case CStr(CType(cell, DataGridViewComboBoxCell).Items(18))
