@@ -432,8 +432,9 @@ Public Class RegulationITA03
         Next
 
         n = 59 'Parte basic del Dictionary
+        ' Keys 59 to 65 name the first seven destinations; the last, "Scale", keeps its fixed name.
         For Each d As RegDestination In RegDestinations
-            d.Description = GetFromDictionary(XName, n) : n += 1
+            If n <= 65 Then d.Description = GetFromDictionary(XName, n) : n += 1
         Next
     End Sub
 

@@ -63,4 +63,17 @@ Public Class RegulationTests
         End Using
     End Sub
 
+    ' After a language change ITA03's last destination, "Scale", which has no dictionary key, keeps
+    ' its name; it took the text of key 66, a soil class.
+    <Fact>
+    Public Sub ITA03ScaleDestinationKeepsItsNameOnALanguageChange()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim ita03 As Regulation = m.Regulations.RegulationCollection(0)
+            ita03.UpdateDictionary()
+            Assert.Equal("Scale", ita03.RegDestinations.RegDestinationCollection(7).Description)
+        End Using
+    End Sub
+
 End Class
