@@ -267,6 +267,7 @@ Public Class RegulationITA05
         'RegDestinations
         ln = 61
         For Each dest As RegDestination In RegDestinations
+            If ln > 67 Then Exit For ' keys 61 to 67 name the first seven; "Scale" keeps its fixed name
             dest.Description = GetFromDictionary(base, ln)
             ln += 1
         Next
@@ -379,7 +380,6 @@ Public Class RegulationITA05
         dest = New RegDestination(Me, Language.GetFromDictionary("RegulationITA05", "RegulationITA05_Msg067"), Me.RegDestinations.Count, New RegITA05_LoadCombinationRule(0.7, 0.7, 0.6, 0.6))
         Me.RegDestinations.Add(dest)
 
-        ' UpdateDictionary also relabels this entry by position after a language change.
         dest = New RegDestination(Me, "Scale", Me.RegDestinations.Count, New RegITA05_LoadCombinationRule(0.7, 0.5, 0.3, 0.3))
         Me.RegDestinations.Add(dest)
 

@@ -63,16 +63,18 @@ Public Class RegulationTests
         End Using
     End Sub
 
-    ' After a language change ITA03's last destination, "Scale", which has no dictionary key, keeps
-    ' its name; it took the text of key 66, a soil class.
+    ' After a language change the last destination of ITA03 and ITA05, "Scale", which has no
+    ' dictionary key, keeps its name; it took the text of the next key, a soil class.
     <Fact>
-    Public Sub ITA03ScaleDestinationKeepsItsNameOnALanguageChange()
+    Public Sub TheScaleDestinationKeepsItsNameOnALanguageChange()
         Using f As New Form
             Dim m As Model = NewModel(f)
             m.DefaultModel()
-            Dim ita03 As Regulation = m.Regulations.RegulationCollection(0)
-            ita03.UpdateDictionary()
-            Assert.Equal("Scale", ita03.RegDestinations.RegDestinationCollection(7).Description)
+            For Each reg As Regulation In m.Regulations
+                If reg.Type <> Regulation.RegulationType.ITA03 AndAlso reg.Type <> Regulation.RegulationType.ITA05 Then Continue For
+                reg.UpdateDictionary()
+                Assert.Equal("Scale", reg.RegDestinations.RegDestinationCollection(7).Description)
+            Next
         End Using
     End Sub
 
