@@ -138,7 +138,8 @@ Public Class PlanControlKC
                 End If
 
             Else
-                Select Case NewTrace(LimitStateIndex)
+                ' A line with no trace is coloured as not checked.
+                Select Case If(NewTrace Is Nothing, Trace.OutOfPlaneCheckEnum.NotChecked, NewTrace(LimitStateIndex))
                     Case Trace.OutOfPlaneCheckEnum.NotChecked
                         TextBkColor = System.Drawing.Color.FromArgb(100, Color.White)
                         pl.Adopt(Brushes.LightGray)
@@ -227,7 +228,7 @@ Public Class PlanControlKC
                     pl.Adopt(Brushes.Gray)
                 End If
             Else
-                Select Case NewTrace(LimitStateIndex)
+                Select Case If(NewTrace Is Nothing, Trace.OutOfPlaneCheckEnum.NotChecked, NewTrace(LimitStateIndex))
                     Case Trace.OutOfPlaneCheckEnum.NotChecked
                         TextBkColor = System.Drawing.Color.Gray
                         pl.Adopt(Brushes.Gray)

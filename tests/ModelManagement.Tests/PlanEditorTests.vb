@@ -1,0 +1,31 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports _3DMCore
+
+''' <summary>
+''' The 3DMCore plan (TDBPlan) of a level of the default model, with its lines, grid and checks.
+''' </summary>
+Public Class PlanEditorTests
+
+    Private Shared Function NewPlan(m As Model, f As Form, level As Integer) As TDBPlan
+        Return New TDBPlan(m, New ExPictureBox, m.Levels(level), 0, f, New ToolStripButton, New ToolStripButton, New ToolStripButton, Nothing)
+    End Function
+
+    <Fact>
+    Public Sub ALineWithNoTraceIsColouredAsNotCheckedOnTheOutOfPlanePlan()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Dim pl As New TDBPlanLine(NewPlan(m, f, 0), 0, 0, 400, 0, Nothing)
+            Using kc As New PlanControlKC
+                For Each selected As Boolean In {True, False}
+                    pl.Selected = selected
+                    Dim c As Color = Color.Empty
+                    kc.AdoptPlanLine(pl, c)
+                    Assert.Equal(If(selected, Color.FromArgb(100, Color.White), Color.Gray), c)
+                Next
+            End Using
+        End Using
+    End Sub
+
+End Class
