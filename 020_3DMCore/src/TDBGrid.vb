@@ -10,6 +10,13 @@ Public Class TDBGrid
 
   Public Sub Sett(x0 As Single, x1 As Single, dx As Single, _
                   y0 As Single, y1 As Single, dy As Single)
+    ' The lines of an earlier call leave the parent's guide lines too.
+    For Each l As TDBGuideLine In HLines
+      If Parent.GuideLines.Contains(l) Then Parent.GuideLines.RemoveObject(l)
+    Next
+    For Each l As TDBGuideLine In VLines
+      If Parent.GuideLines.Contains(l) Then Parent.GuideLines.RemoveObject(l)
+    Next
     HLines.Clear()
     VLines.Clear()
 

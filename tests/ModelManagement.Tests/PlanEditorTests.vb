@@ -28,4 +28,19 @@ Public Class PlanEditorTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AGridSetAgainLeavesOnlyItsNewLinesOnThePlan()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Dim plan As TDBPlan = NewPlan(m, f, 0)
+            Dim before As Integer = plan.GuideLines.Count
+            Dim g As New TDBGrid(plan)
+            g.Sett(0, 400, 100, 0, 300, 100)
+            Assert.Equal(before + 9, plan.GuideLines.Count)
+            g.Sett(0, 400, 200, 0, 300, 300)
+            Assert.Equal(before + 5, plan.GuideLines.Count)
+        End Using
+    End Sub
+
 End Class
