@@ -82,6 +82,7 @@ Public Class TDBModelingChecker
   ''' </summary>
   Private Function ShowMessage(ByVal s As String, ByRef DoTheCheck As Boolean, ByVal EditingMode As Boolean) As msgModelingCheckerResult
     Dim dlg As msgModelingCheck = New msgModelingCheck
+    dlg.ShowMessage(s, model.UIForm, EditingMode)
     DoTheCheck = Not dlg.Result.StopThisCheck
     Return dlg.Result
   End Function

@@ -43,4 +43,32 @@ Public Class PlanEditorTests
         End Using
     End Sub
 
+    ' The second line starts 30 cm from the end of the first: the check asks, and the answer
+    ' (accept) keeps the line.
+    <Fact>
+    Public Sub ALineEndNearAVertexIsAskedAboutAndKeptWhenAccepted()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Dim plan As TDBPlan = NewPlan(m, f, 0)
+            Dim asked As String = Nothing
+            Using t As New Timer With {.Interval = 10}
+                AddHandler t.Tick, Sub()
+                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf d Is msgModelingCheck AndAlso d.Visible Then
+                                               asked = d.Controls.Find("Label1", True)(0).Text
+                                               CType(d.Controls.Find("Button1", True)(0), Button).PerformClick()
+                                           End If
+                                       Next
+                                   End Sub
+                t.Start()
+                Assert.NotNull(plan.AddLine("", New TDBPoint(0, 0), New TDBPoint(400, 0), True, Nothing))
+                Assert.Null(asked)
+                Assert.NotNull(plan.AddLine("", New TDBPoint(400, 30), New TDBPoint(400, 300), True, Nothing))
+            End Using
+            Assert.False(String.IsNullOrEmpty(asked))
+            Assert.Equal(2, plan.Lines.Count)
+        End Using
+    End Sub
+
 End Class

@@ -12,7 +12,8 @@ Friend Module TestModel
             closer = New Timer With {.Interval = 100}
             AddHandler closer.Tick, Sub()
                                         For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                            If d.Modal Then d.Close()
+                                            ' The modelling check's question has no close box: a test answers it.
+                                            If d.Modal AndAlso Not TypeOf d Is msgModelingCheck Then d.Close()
                                         Next
                                     End Sub
             closer.Start()
