@@ -744,8 +744,8 @@ Public Class TDBModelingChecker
     For Each l As TDBPlanLine In Plan.Lines
       If Not l Is pl Then
         dist = UtilBase.DistanceBetween(pl.p0.Point, l.p0.Point)
-        ' The first line seeds all four minima. With no other lines and no reference lines the
-        ' minima stay 0, and the check passes.
+        ' The first line seeds both minima from its p0, and its p1 takes them when nearer. With no
+        ' other lines and no reference lines the minima stay 0, and the check passes.
         If ListFirstTime Then
           mindist_p0 = dist
           lmindist_p0 = l
@@ -757,7 +757,7 @@ Public Class TDBModelingChecker
         End If
 
         dist = UtilBase.DistanceBetween(pl.p0.Point, l.p1.Point)
-        If ListFirstTime Then
+        If ListFirstTime AndAlso dist < mindist_p0 Then
           mindist_p0 = dist
           lmindist_p0 = l
         Else
@@ -779,7 +779,7 @@ Public Class TDBModelingChecker
         End If
 
         dist = UtilBase.DistanceBetween(pl.p1.Point, l.p1.Point)
-        If ListFirstTime Then
+        If ListFirstTime AndAlso dist < mindist_p1 Then
           mindist_p1 = dist
           lmindist_p1 = l
         Else
@@ -811,7 +811,7 @@ Public Class TDBModelingChecker
         End If
 
         dist = UtilBase.DistanceBetween(pl.p0.Point, r.p1.Point)
-        If ListFirstTime Then
+        If ListFirstTime AndAlso dist < mindist_p0 Then
           mindist_p0 = dist
           lmindist_p0 = r
         Else
@@ -833,7 +833,7 @@ Public Class TDBModelingChecker
         End If
 
         dist = UtilBase.DistanceBetween(pl.p1.Point, r.p1.Point)
-        If ListFirstTime Then
+        If ListFirstTime AndAlso dist < mindist_p1 Then
           mindist_p1 = dist
           lmindist_p1 = r
         Else

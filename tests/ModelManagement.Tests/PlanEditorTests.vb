@@ -71,4 +71,30 @@ Public Class PlanEditorTests
         End Using
     End Sub
 
+    ' The second line starts 30 cm from the start of the first, the first line drawn: the check
+    ' asks about it too.
+    <Fact>
+    Public Sub ALineEndNearTheStartOfTheFirstLineIsAskedAbout()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Dim plan As TDBPlan = NewPlan(m, f, 0)
+            Dim asked As Boolean = False
+            Using t As New Timer With {.Interval = 10}
+                AddHandler t.Tick, Sub()
+                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf d Is msgModelingCheck AndAlso d.Visible Then
+                                               asked = True
+                                               CType(d.Controls.Find("Button1", True)(0), Button).PerformClick()
+                                           End If
+                                       Next
+                                   End Sub
+                t.Start()
+                plan.AddLine("", New TDBPoint(0, 0), New TDBPoint(400, 0), True, Nothing)
+                plan.AddLine("", New TDBPoint(0, 30), New TDBPoint(0, 300), True, Nothing)
+            End Using
+            Assert.True(asked)
+        End Using
+    End Sub
+
 End Class
