@@ -688,6 +688,22 @@ Partial Public Class TDBPlan
                 lc0.Add(plx0)
             Next
         End If
+        ' Each line with an end at p is a single, until a line of the same wall ends there too:
+        ' the two then make a couple.
+        For Each plx0 In lc0
+            If plx0.p0.IsCoincidentWith(p, tol) Or plx0.p1.IsCoincidentWith(p, tol) Then
+                Dim k As Integer = singles.Count - 1
+                While k >= 0 AndAlso Not (plx0.PBWall IsNot Nothing AndAlso singles(k).PBWall Is plx0.PBWall)
+                    k -= 1
+                End While
+                If k < 0 Then
+                    singles.Add(plx0)
+                Else
+                    couples.Add(New TDBWallCouple(singles(k), plx0))
+                    singles.Remove(k)
+                End If
+            End If
+        Next
         ' With 0 couples, one single or fewer gives NoIntersection, exactly 2 gives Simple, and
         ' more gives Multiple. With 1 couple, 0, 1 or more singles give OneWall, OneWallPlus1 or
         ' OneWallPlus2. With 2 couples, 0 singles gives TwoWalls, else TwoWallsPlus. Three or more

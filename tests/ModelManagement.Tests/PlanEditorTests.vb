@@ -97,4 +97,29 @@ Public Class PlanEditorTests
         End Using
     End Sub
 
+    ' Two lines of one wall and a line of another meet at (400, 0); (0, 0) is a free end.
+    <Fact>
+    Public Sub ANodeWhereAWallGoesOnAndAnotherEndsIsOneWallPlusOne()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Dim plan As TDBPlan = NewPlan(m, f, 0)
+            Dim l1 As New TDBPlanLine(plan, 0, 0, 400, 0, Nothing)
+            Dim l2 As New TDBPlanLine(plan, 400, 0, 700, 0, Nothing)
+            Dim l3 As New TDBPlanLine(plan, 400, 0, 400, 300, Nothing)
+            l2.PBWall = New PBWall(l1)
+            Dim w2 As New PBWall(l3)
+            For Each l As TDBPlanLine In {l1, l2, l3}
+                plan.Lines.Add(l)
+            Next
+            Dim singles As TDBPlanLineCollection = Nothing
+            Dim couples As TDBWallCoupleCollection = Nothing
+            Assert.Equal(TDBPlan.IntersectionTypeEnum.OneWallPlus1, plan.ClassifyIntersection(New TDBPoint(400, 0), singles, couples, 0.01))
+            Assert.Same(l3, singles(0))
+            Assert.Same(l2, couples(0).l2)
+            Assert.Equal(TDBPlan.IntersectionTypeEnum.NoIntersection, plan.ClassifyIntersection(New TDBPoint(0, 0), singles, couples, 0.01))
+            Assert.Equal(1, singles.Count)
+        End Using
+    End Sub
+
 End Class
