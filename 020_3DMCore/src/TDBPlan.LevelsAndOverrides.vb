@@ -209,9 +209,10 @@ Partial Public Class TDBPlan
             fg.SetParent(lowerplan)
             lowerplan.GhostLines.Add(fg)
             ' The copies get their own model-plane points so later edits don't move the source
-            ' line's points. The wall reference is shared, not copied.
-            fg.ModelPlanePoint0 = New TDBPoint(pl.ModelPlanePoint0)
-            fg.ModelPlanePoint1 = New TDBPoint(pl.ModelPlanePoint1)
+            ' line's points; a line with none gives a copy with none. The wall reference is
+            ' shared, not copied.
+            If pl.ModelPlanePoint0 IsNot Nothing Then fg.ModelPlanePoint0 = New TDBPoint(pl.ModelPlanePoint0)
+            If pl.ModelPlanePoint1 IsNot Nothing Then fg.ModelPlanePoint1 = New TDBPoint(pl.ModelPlanePoint1)
             fg.PBWall = pl.PBWall
             fg.IsGhost = True
 skip_pl:
@@ -228,8 +229,8 @@ skip_pl:
                 fg = New TDBPlanLine(pl)
                 fg.SetParent(lowerplan)
                 lowerplan.GhostLines.Add(fg)
-                fg.ModelPlanePoint0 = New TDBPoint(pl.ModelPlanePoint0)
-                fg.ModelPlanePoint1 = New TDBPoint(pl.ModelPlanePoint1)
+                If pl.ModelPlanePoint0 IsNot Nothing Then fg.ModelPlanePoint0 = New TDBPoint(pl.ModelPlanePoint0)
+                If pl.ModelPlanePoint1 IsNot Nothing Then fg.ModelPlanePoint1 = New TDBPoint(pl.ModelPlanePoint1)
                 fg.PBWall = pl.PBWall
                 fg.IsGhost = True
 skip_gl:
