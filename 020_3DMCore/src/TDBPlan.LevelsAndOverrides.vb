@@ -188,11 +188,13 @@ Partial Public Class TDBPlan
         End If
     End Sub
 
-    Public Sub UpdateLowerLevelGhostLines()
+    Public Sub UpdateLowerLevelGhostLines(Optional ByVal _plans As TDBPlanCollection = Nothing)
         ' All lower-plan ghosts are rebuilt from scratch. Lines and ghosts of this plan are copied
         ' down, except those with both ends within 0.5 of a line that already exists below. This
-        ' plan's own ghosts are carried too, so ghosts cascade down through storeys.
-        Dim lowerplan As TDBPlan = PlanDown()
+        ' plan's own ghosts are carried too, so ghosts cascade down through storeys. With no plan
+        ' collection, or no plan below this one in it, nothing is done.
+        Dim lowerplan As TDBPlan = PlanDown(_plans)
+        If lowerplan Is Nothing Then Exit Sub
         Dim tolerance As Single = 0.5
         lowerplan.GhostLines = New TDBPlanLineCollection
         For Each pl As TDBPlanLine In Lines

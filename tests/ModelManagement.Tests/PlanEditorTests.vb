@@ -122,4 +122,20 @@ Public Class PlanEditorTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheLinesOfAnUpperPlanAreGhostedOnThePlanBelow()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            m.AddLevel(600)
+            Dim plans As New TDBPlanCollection
+            plans.Add(NewPlan(m, f, 0))
+            plans.Add(NewPlan(m, f, 1))
+            plans(1).Lines.Add(New TDBPlanLine(plans(1), 0, 0, 400, 0, Nothing))
+            plans(1).UpdateLowerLevelGhostLines(plans)
+            Assert.Equal(1, plans(0).GhostLines.Count)
+            Assert.True(plans(0).GhostLines(0).IsGhost)
+        End Using
+    End Sub
+
 End Class
