@@ -1073,7 +1073,7 @@ Public Class TDBPlanLine
             ' disegno ID
 
             If DrawLine And ActiveLine Then
-                If (PlanControl IsNot Nothing) AndAlso (Selected Or PlanControl.ShowLinesID) Then
+                If (PlanControl Is Nothing) OrElse (Selected Or PlanControl.ShowLinesID) Then
                     Dim s As String
                     If PlanControl IsNot Nothing Then
                         s = PlanControl.GetPlanLineText(Me)

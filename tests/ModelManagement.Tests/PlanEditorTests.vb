@@ -138,4 +138,32 @@ Public Class PlanEditorTests
         End Using
     End Sub
 
+    ' A line of a wall not yet made, drawn on a white sheet: its label (the wall's number and
+    ' "+") is written in black, above and below the row of the line too.
+    <Fact>
+    Public Sub APlanLineIsDrawnWithItsLabel()
+        Using f As New Form
+            Dim m As Model = TestModel.NewModel(f)
+            m.AddLevel(300)
+            Dim plan As TDBPlan = NewPlan(m, f, 0)
+            Dim pl As New TDBPlanLine(plan, 0, 0, 200, 0, Nothing)
+            Dim w As New PBWall(pl)
+            plan.Lines.Add(pl)
+            Using b As New Bitmap(300, 300), gr As Graphics = Graphics.FromImage(b)
+                gr.Clear(Color.White)
+                gr.TranslateTransform(50, 150)
+                gr.ScaleTransform(plan.PictureBox.View.ScaleFactor, -plan.PictureBox.View.ScaleFactor)
+                pl.Draw(gr, True, False, False, True, False, False, TDBObject.TDBDrawingPhaseEnum.Lines)
+                Dim black As Integer = 0
+                For x As Integer = 0 To 299
+                    For y As Integer = 0 To 299
+                        Dim c As Color = b.GetPixel(x, y)
+                        If Math.Abs(y - 150) > 4 AndAlso c.R < 60 AndAlso c.G < 60 AndAlso c.B < 60 Then black += 1
+                    Next
+                Next
+                Assert.True(black > 0)
+            End Using
+        End Using
+    End Sub
+
 End Class
