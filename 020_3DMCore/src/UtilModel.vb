@@ -470,12 +470,13 @@ Public Module UtilModel
                 End If
             End If
         Else
-            ' Here q1 gave a code other than 1, so the overlap starts at q2 and runs toward p2 or
-            ' p1 under the same direction rule.
+            ' Here q1 gave a code other than 1, so the overlap starts at q2 and runs back toward
+            ' the end of p that q passes before q2: p1 when both segments point the same way, p2
+            ' otherwise. For p from x 0 to 10 and q from -5 to 5, the result runs from 5 to 0.
             If UtilBase.SameVerse(p1, p2, q1, q2) Then
-                Return New Intersection(Nothing, -1, q2, p2)
-            Else
                 Return New Intersection(Nothing, -1, q2, p1)
+            Else
+                Return New Intersection(Nothing, -1, q2, p2)
             End If
         End If
 

@@ -28,4 +28,15 @@ Public Class PlaneTests
         Assert.Equal(80.0F, pl.v4.z, 3)
     End Sub
 
+    ' Segments on the x axis where q starts outside p = (0 to 10) and ends inside it: q from -5 to
+    ' 5 overlaps p from 5 back to 0, and q from 15 to 5, the other way, from 5 to 10.
+    <Fact>
+    Public Sub ASegmentEndingInsideAnotherOverlapsItUpToTheEndItPasses()
+        Dim x = Function(v As Single) New BaseLyr.Vector3F(v, 0, 0)
+        For Each c In {(-5.0F, 5.0F, 0.0F), (15.0F, 5.0F, 10.0F)}
+            Dim i As Intersection = UtilModel.FindIntersection(x(0), x(10), x(c.Item1), x(c.Item2))
+            Assert.Equal((5.0F, c.Item3), (i.Point(0).x, i.Point(1).x))
+        Next
+    End Sub
+
 End Class
