@@ -83,16 +83,11 @@ Public Class TDBView
       res = New BaseLyr.Vector2F(x, y, 0, False)
     Else
       Dim p() As System.Drawing.PointF = {New System.Drawing.PointF(x, y)}
-      ' InvTransform already holds any x mirror from SetTransform. XInverted here negates x once
-      ' more on top of it.
+      ' InvTransform already holds any x mirror from SetTransform, so XInverted, the flag the
+      ' caller gave SetTransform, adds no second negation.
       InvTransform.TransformPoints(p)
       Dim xscale As Single = 1
       Dim yscale As Single = 1
-      If XInverted Then
-        xscale = -1
-      Else
-        xscale = 1
-      End If
       res = New BaseLyr.Vector2F(xscale * p(0).X, yscale * p(0).Y, 0, False)
     End If
     Return res

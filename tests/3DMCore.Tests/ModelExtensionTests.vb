@@ -23,4 +23,18 @@ Public Class ModelExtensionTests
         End Using
     End Sub
 
+    ' The plan editor's front view mirrored on x (scale 2, pan 100 and 300): world (10, 20) is drawn
+    ' at screen (80, 260), and the cursor there, taken back with the same mirror flag, is on (10, 20).
+    <Fact>
+    Public Sub AMirroredViewTakesTheCursorBackToThePointDrawnUnderIt()
+        Dim v As New TDBView(0, 0, 100, 100) With {.ScaleFactor = 2, .PanX = 100, .PanY = 300}
+        Using bmp As New System.Drawing.Bitmap(10, 10), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
+            v.SetTransform(g, True)
+        End Using
+        Dim s As BaseLyr.Vector2F = v.ToScreen(10, 20)
+        Dim w As BaseLyr.Vector2F = v.ToWorld(s.x, s.y, True)
+        Assert.Equal((80.0F, 260.0F), (s.x, s.y))
+        Assert.Equal((10.0, 20.0), (Math.Round(w.x, 3), Math.Round(w.y, 3)))
+    End Sub
+
 End Class
