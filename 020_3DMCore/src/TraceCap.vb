@@ -174,7 +174,7 @@ Public Class TraceCap
                             Dim d1 As Vector3F = New Vector3F(Elem.SidePanels(s).Trace.Normal)
                             Dim pm As New Vector3F(0.5 * (x(i) + x(k)), 0.5 * (y(i) + y(k)), 0.5 * (z(i) + z(k)))
                             pm.Subtr(cp)
-                            If d1.ScalarProduct(cp) < 0 Then
+                            If d1.ScalarProduct(pm) < 0 Then
                                 d1.Multiply(-1)
                             End If
                             ' d is the side height and w the edge length in plan.
