@@ -107,7 +107,8 @@ Public Class VaultProperties
         End Select
 
 
-        ' Rib values are stored only for ribbed vaults; otherwise they stay 0.
+        ' Rib values are stored only for ribbed vaults; otherwise they stay 0. Diagonal ribs are
+        ' given by a nonzero diagonal rib thickness and size.
         If Ribbed Then
             RibThickness = RibThickness_
             RibSize = RibSize_
@@ -115,6 +116,7 @@ Public Class VaultProperties
             RibNumber = RibNumber_
         End If
 
+        RibbedDiagonal = DiagonalRibThickness_ <> 0 And DiagonalRibSize_ <> 0
         If RibbedDiagonal Then
             DiagonalRibThickness = DiagonalRibThickness_
             DiagonalRibSize = DiagonalRibSize_
