@@ -65,7 +65,7 @@ Public Class SectionShapeFiberLine
 
     ''' <summary>
     ''' At least one group is needed because Larg(0) is read. Coincident ends give L = 0 and
-    ''' non-finite positions. Every fiber takes area A(0).
+    ''' non-finite positions. Each fiber takes its group's area A(j).
     ''' </summary>
     Public Overrides Sub RefreshFibers()
         Dim step_, L, stX, stY As Single
@@ -94,7 +94,7 @@ Public Class SectionShapeFiberLine
         L = 0
         For j As Integer = 0 To nGroups - 1
             For i = 0 To Number(j) - 1
-                Fibers.Add(New Fiber(Larg(j), x0 - stX + (x1 - x0) * L, y0 - stY + (y1 - y0) * L, A(0)))
+                Fibers.Add(New Fiber(Larg(j), x0 - stX + (x1 - x0) * L, y0 - stY + (y1 - y0) * L, A(j)))
                 L += step_  '! incremento il parametro di interpolazione
             Next
         Next

@@ -20,6 +20,19 @@ Public Class SectionShapeTests
         Assert.Equal({16, 16, 20, 16, 16}, diameters.ToArray())
     End Sub
 
+    ' An FRP strip line 100 long with two groups of strips 2 wide: two of area 1.5 and three of
+    ' area 4. Each strip keeps its group's area, 15 in all.
+    <Fact>
+    Public Sub FibreLineStripsKeepTheirGroupsArea()
+        Dim line As New SectionShapeFiberLine("F", -50, 25, 50, 25)
+        line.SetFibers(2, {2, 3}, {2, 2}, {1.5F, 4})
+        Dim areas As New List(Of Single)
+        For Each fb As Fiber In line.Fibers
+            areas.Add(fb.A)
+        Next
+        Assert.Equal({1.5F, 1.5F, 4, 4, 4}, areas.ToArray())
+    End Sub
+
     ' A channel section 30 long with legs 10 thick, 50 wide and a web 5 thick, as the section
     ' editor builds it (New Section, then SetShape). By its three rectangles (legs 300 at x = 15,
     ' web 150 at x = 2.5, centroid 12.5): I2 = 2·(22500 + 300·2.5²) + 312.5 + 150·10² = 64062.5,
