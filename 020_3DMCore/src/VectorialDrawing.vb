@@ -115,8 +115,8 @@ Public Class VectorialDrawing
                 Next
             Case NormalizationType.OnlyX
                 For Each v As Vector3F In last_element.points
-                    v.x /= maxx
-                    v.y /= maxx
+                    If maxx <> 0 Then v.x /= maxx
+                    If maxx <> 0 Then v.y /= maxx
                 Next
             Case NormalizationType.OnlyY
                 For Each v As Vector3F In last_element.points

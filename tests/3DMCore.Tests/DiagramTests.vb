@@ -32,4 +32,18 @@ Public Class DiagramTests
         Assert.Equal(5.0F, d.GCentre.x, 3)
     End Sub
 
+    ' A vertical line through the origin, from (0, -2) to (0, 4), scaled by its x extent, which is
+    ' 0: the line is left as it is, not turned into NaN.
+    <Fact>
+    Public Sub VerticalLineNormalizedOnXKeepsItsPoints()
+        Dim vd As New VectorialDrawing
+        Dim el As VectorialDrawingElement = vd.AddPolyline(0)
+        vd.AddVertex(0, -2)
+        vd.AddVertex(0, 4)
+        vd.Normalize(VectorialDrawing.NormalizationType.OnlyX)
+        Assert.Equal(0.0F, el.points(0).x)
+        Assert.Equal(-2.0F, el.points(0).y)
+        Assert.Equal(4.0F, el.points(1).y)
+    End Sub
+
 End Class
