@@ -66,23 +66,23 @@ Public Class WallGrid
     ny = (y - y0) / dy
     If nx - Int(nx) > 0.5 Then
       ndx = CInt(Int(nx) + 1)
-      dsx = (nx - Int(nx)) * dx
+      dsx = (1 - nx + Int(nx)) * dx
     Else
       ndx = CInt(Int(nx))
-      dsx = (1 - nx + Int(nx)) * dx
+      dsx = (nx - Int(nx)) * dx
     End If
     If ny - Int(ny) > 0.5 Then
       ndy = CInt(Int(ny) + 1)
-      dsy = (ny - Int(ny)) * dy
+      dsy = (1 - ny + Int(ny)) * dy
     Else
       ndy = CInt(Int(ny))
-      dsy = (1 - ny + Int(ny)) * dy
+      dsy = (ny - Int(ny)) * dy
     End If
     Dim d As Double
     d = dsx ^ 2 + dsy ^ 2
     ' d is a squared distance, so the 100 threshold accepts offsets within 10 units.
     If d < 100 Then
-      InspectNode = New WallGridNode(Me, CInt(Int(nx)), CInt(Int(ny)))
+      InspectNode = New WallGridNode(Me, ndx, ndy)
     Else
       InspectNode = Nothing
     End If
