@@ -120,8 +120,8 @@ Public Class VectorialDrawing
                 Next
             Case NormalizationType.OnlyY
                 For Each v As Vector3F In last_element.points
-                    v.x /= maxy
-                    v.y /= maxy
+                    If maxy <> 0 Then v.x /= maxy
+                    If maxy <> 0 Then v.y /= maxy
                 Next
             Case NormalizationType.Max
                 For Each v As Vector3F In last_element.points

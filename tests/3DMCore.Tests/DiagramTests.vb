@@ -46,4 +46,16 @@ Public Class DiagramTests
         Assert.Equal(4.0F, el.points(1).y)
     End Sub
 
+    ' Likewise a horizontal line through the origin, from (-2, 0) to (4, 0), scaled by its y extent.
+    <Fact>
+    Public Sub HorizontalLineNormalizedOnYKeepsItsPoints()
+        Dim vd As New VectorialDrawing
+        Dim el As VectorialDrawingElement = vd.AddPolyline(0)
+        vd.AddVertex(-2, 0)
+        vd.AddVertex(4, 0)
+        vd.Normalize(VectorialDrawing.NormalizationType.OnlyY)
+        Assert.Equal(-2.0F, el.points(0).x)
+        Assert.Equal(0.0F, el.points(0).y)
+    End Sub
+
 End Class
