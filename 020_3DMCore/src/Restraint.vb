@@ -580,6 +580,7 @@ Public Class Restraint : Inherits WallElement
                     ' At most two node ids are accepted. A larger count raises error 200.
                     If n > 2 Then Error 200
                     For k = 0 To n - 1
+                        Node(k) = model.Elements.ComputationalNodes.NodeCollection(TmpId(k))
                     Next
                     nNodes = n
                 Case FileUtilities.BFILE_ELEMENTORIENTATION

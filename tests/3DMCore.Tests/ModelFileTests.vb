@@ -80,6 +80,29 @@ Public Class ModelFileTests
         End Using
     End Sub
 
+    ' A line restraint on two computational nodes, written as Restraint.Serialize writes it and read
+    ' back as the model file's restraint block reads it (Surface.AddRestraint, then inSerialize).
+    <Fact>
+    Public Sub ARestraintReadBackStandsOnItsNodes()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim w As Wall = m.Elements.AddWall(1, False)
+            Dim n1 As Node = m.Elements.AddComputationalNode(1, 0, 0, 0)
+            Dim n2 As Node = m.Elements.AddComputationalNode(2, 500, 0, 0)
+            Dim r As New Restraint(1, w, n1, n2, Nothing)
+            Using fs As New FileStream(Path.GetTempFileName(), FileMode.Create, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose)
+                r.Serialize(fs)
+                fs.Position = 0
+                Dim r2 As Restraint = w.AddRestraint()
+                r2.inSerialize(fs)
+                Assert.Equal(2, r2.nNodes)
+                Assert.Same(n1, r2.Node(0))
+                Assert.Same(n2, r2.Node(1))
+            End Using
+        End Using
+    End Sub
+
     ' An inverted T frame section with the shape's defaults (b 120, h 120, bw 50, hw 50, hf 25): each
     ' fillet triangle's first moment about the vertical axis has the lever arm hw/2 + (b - hw)/6, so
     ' the plastic modulus is 2 x (21875 + 16041.7 + 90000). A slab as wide as the web makes the fillet
