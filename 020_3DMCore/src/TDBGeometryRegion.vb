@@ -2183,11 +2183,11 @@ nextRegion:
     End Function
 
     ''' <summary>
-    ''' The getter always returns an empty string. The value that is set is kept in Name_.
+    ''' The value that is set is kept in Name_.
     ''' </summary>
     Public Overrides Property Name As String
         Get
-            Return ""
+            Return Name_
 
         End Get
         Set(value As String)

@@ -6,7 +6,7 @@ Imports _3DMCore
 Public Class ModelFileTests
 
     ' A model as MainForm builds it (the desktop constructor, then DefaultModel), with two levels,
-    ' a masonry material and a wall with one trace, saved as MainForm's Save does
+    ' a masonry material and a wall with one trace and its region, saved as MainForm's Save does
     ' (DataFile.xSaveToFile) and opened as its LoadNativeFile does (Serializer.LoadModelFromNativeFile).
     <Fact>
     Public Sub SavedModelOpensAgainAsTheSameModel()
@@ -32,6 +32,13 @@ Public Class ModelFileTests
             tr.SetCornerStones(m.Elements.AddCornerStone(New TDBPoint(0, 0, 0, False)), m.Elements.AddCornerStone(New TDBPoint(500, 0, 0, False)), False)
             tr.wall = w
             tr.Format = tpl
+            ' The trace's wall region, named for its wall as the plan builder names it.
+            Dim reg As New TDBGeometryRegion(m, tr, w.ElementName(False), tpl, True, False)
+            For Each p As TDBPoint In {New TDBPoint(0, 0), New TDBPoint(500, 0), New TDBPoint(500, 350), New TDBPoint(0, 350)}
+                reg.Points.Add(p)
+            Next
+            tr.Regions.Add(reg)
+            Assert.Equal(reg.Name_, New TDBGeometryRegion(Nothing, reg).Name_)
             ' A modal analysis; a ground motion with its file and scale; the linear material's G
             ' typed apart from E and ni; a link template whose X law is cleared while the model has
             ' a linear law.
@@ -59,6 +66,7 @@ Public Class ModelFileTests
             Assert.Equal(500.0F, tr2.Len())
             Assert.Same(m2.Levels(0), tr2.DownLevel)
             Assert.Same(m2.Levels(1), tr2.UpLevel)
+            Assert.Equal(w.ElementName(False), CType(tr2.Regions(0), TDBGeometryRegion).Name_)
             Dim tpl2 = CType(tr2.Format, MasonryWallTemplate)
             Assert.Equal(("Muro 45", 45.0F, "Tufo", 2.5F), (tpl2.Name, tpl2.Thickness, tpl2.MasonryMaterial.Name, tpl2.MasonryMaterial.fm))
             Assert.Equal(("Modi", 3), (m2.Elements.Analyses(0).Name, m2.Elements.Analyses(0).nStep))
