@@ -245,8 +245,6 @@ lblnext:
 				BinRead.GetInteger(nfile)
 
 			Case BFILE_NPOINTLOAD
-				' One integer precedes the count and is skipped.
-				BinRead.GetInteger(nfile)
 				nPointLoad = BinRead.GetInteger(nfile)
 				' A count larger than the bytes left cannot be valid; rejecting it keeps ReDim
 				' from allocating a huge array. A count of 0 yields an empty array.

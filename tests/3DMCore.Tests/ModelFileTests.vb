@@ -111,6 +111,24 @@ Public Class ModelFileTests
         End Using
     End Sub
 
+    ' A wall drawing's restraint line in plan (not a profile), written by TDBRestraint.Serialize and
+    ' read back by its inSerialize.
+    <Fact>
+    Public Sub ARestraintLineIsReadBackAsWritten()
+        Using f As New Form
+            Dim m As Model = NewModel(f)
+            m.DefaultModel()
+            Dim r As New TDBRestraint(m) With {.p0 = New TDBPoint(0, 0), .p1 = New TDBPoint(500, 0), .IsProfile = False}
+            Using fs As New FileStream(Path.GetTempFileName(), FileMode.Create, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose)
+                r.Serialize(fs, True)
+                fs.Position = 0
+                Dim r2 As New TDBRestraint(m)
+                r2.inSerialize(fs)
+                Assert.Equal((500.0F, False, 0), (r2.p1.x, r2.IsProfile, r2.nPointLoad))
+            End Using
+        End Using
+    End Sub
+
     ' An inverted T frame section with the shape's defaults (b 120, h 120, bw 50, hw 50, hf 25): each
     ' fillet triangle's first moment about the vertical axis has the lever arm hw/2 + (b - hw)/6, so
     ' the plastic modulus is 2 x (21875 + 16041.7 + 90000). A slab as wide as the web makes the fillet
