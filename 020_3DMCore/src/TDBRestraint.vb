@@ -254,7 +254,7 @@ lblnext:
 				ReDim PointLoad(nPointLoad - 1)
 				For i = 0 To nPointLoad - 1
 					FileUtilities.BFileCheckAdd(nfile)
-					PointLoad(i) = New PointLoad(0, 0, 0)
+					PointLoad(i) = New PointLoad(model)
 					PointLoad(i).inSerialize(nfile)
 				Next
 

@@ -111,20 +111,23 @@ Public Class ModelFileTests
         End Using
     End Sub
 
-    ' A wall drawing's restraint line in plan (not a profile), written by TDBRestraint.Serialize and
-    ' read back by its inSerialize.
+    ' A wall drawing's restraint line in plan (not a profile) with one point load of the first load
+    ' condition, written by TDBRestraint.Serialize and read back by its inSerialize.
     <Fact>
     Public Sub ARestraintLineIsReadBackAsWritten()
         Using f As New Form
             Dim m As Model = NewModel(f)
             m.DefaultModel()
-            Dim r As New TDBRestraint(m) With {.p0 = New TDBPoint(0, 0), .p1 = New TDBPoint(500, 0), .IsProfile = False}
+            Dim r As New TDBRestraint(m) With {.p0 = New TDBPoint(0, 0), .p1 = New TDBPoint(500, 0), .IsProfile = False, .nPointLoad = 1}
+            r.PointLoad(0) = New PointLoad(m, m.Elements.LoadConditions(0), 0, 0, -5)
             Using fs As New FileStream(Path.GetTempFileName(), FileMode.Create, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose)
                 r.Serialize(fs, True)
                 fs.Position = 0
                 Dim r2 As New TDBRestraint(m)
                 r2.inSerialize(fs)
-                Assert.Equal((500.0F, False, 0), (r2.p1.x, r2.IsProfile, r2.nPointLoad))
+                Assert.Equal((500.0F, False, 1), (r2.p1.x, r2.IsProfile, r2.nPointLoad))
+                Assert.Equal(-5.0F, r2.PointLoad(0).ZValue)
+                Assert.Same(m.Elements.LoadConditions(0), r2.PointLoad(0).LoadCondition)
             End Using
         End Using
     End Sub
