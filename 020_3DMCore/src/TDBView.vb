@@ -86,9 +86,7 @@ Public Class TDBView
       ' InvTransform already holds any x mirror from SetTransform, so XInverted, the flag the
       ' caller gave SetTransform, adds no second negation.
       InvTransform.TransformPoints(p)
-      Dim xscale As Single = 1
-      Dim yscale As Single = 1
-      res = New BaseLyr.Vector2F(xscale * p(0).X, yscale * p(0).Y, 0, False)
+      res = New BaseLyr.Vector2F(p(0).X, p(0).Y, 0, False)
     End If
     Return res
   End Function
