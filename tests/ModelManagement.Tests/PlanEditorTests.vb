@@ -11,6 +11,25 @@ Public Class PlanEditorTests
         Return New TDBPlan(m, New ExPictureBox, m.Levels(level), 0, f, New ToolStripButton, New ToolStripButton, New ToolStripButton, Nothing)
     End Function
 
+    ' Runs the edit, accepting each modelling-check question it asks; gives the text of the last
+    ' question, or Nothing when none was asked.
+    Private Shared Function QuestionAsked(edit As Action) As String
+        Dim asked As String = Nothing
+        Using t As New Timer With {.Interval = 10}
+            AddHandler t.Tick, Sub()
+                                   For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If TypeOf d Is msgModelingCheck AndAlso d.Visible Then
+                                           asked = d.Controls.Find("Label1", True)(0).Text
+                                           CType(d.Controls.Find("Button1", True)(0), Button).PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            edit()
+        End Using
+        Return asked
+    End Function
+
     <Fact>
     Public Sub ALineWithNoTraceIsColouredAsNotCheckedOnTheOutOfPlanePlan()
         Using f As New Form
@@ -51,21 +70,8 @@ Public Class PlanEditorTests
             Dim m As Model = TestModel.NewModel(f)
             m.AddLevel(300)
             Dim plan As TDBPlan = NewPlan(m, f, 0)
-            Dim asked As String = Nothing
-            Using t As New Timer With {.Interval = 10}
-                AddHandler t.Tick, Sub()
-                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                           If TypeOf d Is msgModelingCheck AndAlso d.Visible Then
-                                               asked = d.Controls.Find("Label1", True)(0).Text
-                                               CType(d.Controls.Find("Button1", True)(0), Button).PerformClick()
-                                           End If
-                                       Next
-                                   End Sub
-                t.Start()
-                Assert.NotNull(plan.AddLine("", New TDBPoint(0, 0), New TDBPoint(400, 0), True, Nothing))
-                Assert.Null(asked)
-                Assert.NotNull(plan.AddLine("", New TDBPoint(400, 30), New TDBPoint(400, 300), True, Nothing))
-            End Using
+            Assert.Null(QuestionAsked(Sub() Assert.NotNull(plan.AddLine("", New TDBPoint(0, 0), New TDBPoint(400, 0), True, Nothing))))
+            Dim asked As String = QuestionAsked(Sub() Assert.NotNull(plan.AddLine("", New TDBPoint(400, 30), New TDBPoint(400, 300), True, Nothing)))
             Assert.False(String.IsNullOrEmpty(asked))
             Assert.Equal(2, plan.Lines.Count)
         End Using
@@ -79,21 +85,8 @@ Public Class PlanEditorTests
             Dim m As Model = TestModel.NewModel(f)
             m.AddLevel(300)
             Dim plan As TDBPlan = NewPlan(m, f, 0)
-            Dim asked As Boolean = False
-            Using t As New Timer With {.Interval = 10}
-                AddHandler t.Tick, Sub()
-                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                           If TypeOf d Is msgModelingCheck AndAlso d.Visible Then
-                                               asked = True
-                                               CType(d.Controls.Find("Button1", True)(0), Button).PerformClick()
-                                           End If
-                                       Next
-                                   End Sub
-                t.Start()
-                plan.AddLine("", New TDBPoint(0, 0), New TDBPoint(400, 0), True, Nothing)
-                plan.AddLine("", New TDBPoint(0, 30), New TDBPoint(0, 300), True, Nothing)
-            End Using
-            Assert.True(asked)
+            QuestionAsked(Sub() plan.AddLine("", New TDBPoint(0, 0), New TDBPoint(400, 0), True, Nothing))
+            Assert.NotNull(QuestionAsked(Sub() plan.AddLine("", New TDBPoint(0, 30), New TDBPoint(0, 300), True, Nothing)))
         End Using
     End Sub
 
