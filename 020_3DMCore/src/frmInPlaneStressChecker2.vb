@@ -662,7 +662,9 @@ Public Class frmInPlaneStressChecker2
                 If aus.LimitStates IsNot Nothing AndAlso aus.LimitStates.Count > 0 Then
                     For Each als As AnalysisLimitStateStep In aus.LimitStates
                         If ComboBox2.SelectedIndex > 0 Then
-                            If Not als Is ComboBox2.SelectedItem Then Continue For
+                            ' With "all analyses" selected the combo holds limit-state
+                            ' definitions, otherwise the analysis's own limit-state steps.
+                            If Not als Is ComboBox2.SelectedItem AndAlso Not als.LimitState.LSD Is ComboBox2.SelectedItem Then Continue For
                             If als.LimitState.nStepDemand < 0 Then
                                 lstep = als.LimitState.nStepCapacity
                             Else

@@ -12,6 +12,14 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub WithAllAnalysesALimitStatePickedInTheSecondListIsAdded()
+        Dim f As Facts = Run("StaticChecksOfALimitState")
+        Delete(f)
+        Assert.Equal("0", f("all"))
+        Assert.Contains(f("expected"), f("added").Split(";"c))
+    End Sub
+
+    <Fact>
     Public Sub AfterARunTheChooserListsTheAnalysesAndLoadsAStepOfThePushover()
         Dim f As Facts = Run("StepChooser")
         Delete(f)

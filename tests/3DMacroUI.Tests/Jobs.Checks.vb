@@ -28,6 +28,31 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The vertical and +X pushover analyses run as in ExcelExport, the pushover then made a
+    ''' non-seismic analysis (its type, as the pushover window's type column sets it); Checks,
+    ''' Static checks: with all analyses chosen, the pushover's first limit state picked in the
+    ''' second list and added.
+    ''' </summary>
+    Public Shared Function StaticChecksOfALimitState(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim ls As _3DMCore.AnalysisLimitStateStep = Nothing
+        Return Run(f, {0, 6}, Sub(w, grid, row) w.Close()).Concat(
+               {New JobStep("MainForm", Sub(w)
+                                            Dim push As _3DMCore.AUStatic = Main.model.Elements.AUStatics(6)
+                                            push.SetType(_3DMCore.Analysis.AUAnalysisTypeEnum.NotSeismic)
+                                            ls = push.LimitStates.Cast(Of _3DMCore.AnalysisLimitStateStep)().First()
+                                            f("expected") = push.Name & " " & ls.LimitState.LSD.Name & " (Step: " & If(ls.LimitState.nStepDemand < 0, ls.LimitState.nStepCapacity, Math.Min(ls.LimitState.nStepCapacity, ls.LimitState.nStepDemand)) & ")"
+                                            Main.VerificheStaticheToolStripMenuItem.PerformClick()
+                                        End Sub),
+                New JobStep("frmInPlaneStressChecker2", Sub(w)
+                                                            f("all") = Member(Of ComboBox)(w, "ComboBox1").SelectedIndex.ToString()
+                                                            Member(Of ComboBox)(w, "ComboBox2").SelectedItem = ls.LimitState.LSD
+                                                            Member(Of ToolStripButton)(w, "btnAggiungi").PerformClick()
+                                                            f("added") = String.Join(";", Member(Of FlowLayoutPanel)(w, "checkBoxPanel").Controls.Cast(Of Control)().Select(Function(c) c.Text))
+                                                            w.Close()
+                                                        End Sub)})
+    End Function
+
+    ''' <summary>
     ''' The vertical and +X pushover analyses run as in ExcelExport (the modal analysis runs with
     ''' them); in the main window's analysis chooser (the step slider's drop-down) the +X pushover
     ''' picked, then step 2 on the slider.
