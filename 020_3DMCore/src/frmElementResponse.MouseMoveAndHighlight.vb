@@ -146,12 +146,12 @@ Partial Public Class frmElementResponse
                     End Select
                 Next
                 ' Panel-type springs are searched in a separate pass, after interface springs and
-                ' hinges.
+                ' hinges, and only while no spring has been found.
                 For Each obj As ERObject In SelectedElements
                     Select Case obj.Type
                         Case ERObject.ERType.Panel
                             Panel = CType(obj, ERPanelRegion)
-                            If Not Panel.Springs Is Nothing Then
+                            If Not Panel.Springs Is Nothing AndAlso HighlightedSpring Is Nothing Then
                                 CurrentDiagram = -1
                                 HighlightedSpring = Nothing
                                 For i = 0 To Panel.Springs.Count - 1
