@@ -71,6 +71,14 @@ Public Class frmInputOpenings
             y = Val(CStr(DataGridView1.Item(1, i).Value))
             If b > 0 And h > 0 Then
                 vf.Clear()
+                ' The corners go bottom-left, bottom-right, top-right, top-left, back in wall
+                ' coordinates, as ShowOpenings measures them from Wall.Origin.
+                x += Wall.Origin.x
+                y += Wall.Origin.y
+                vf.Add(x, y)
+                vf.Add(x + b, y)
+                vf.Add(x + b, y + h)
+                vf.Add(x, y + h)
                 Wall.AddGeometricRegion("temp", Nothing, vf, Nothing, False, False)
             End If
         Next
