@@ -65,7 +65,8 @@ Public Class frmPointLoadDirection
 
         Dim p As Vector3F = New Vector3F(Me.UnitsControl1.GetValue(0), UnitsControl2.GetValue(0), UnitsControl3.GetValue(0))
         ' Only the direction is kept, not the typed length, e.g. (3, 0, 4) becomes (0.6, 0, 0.8).
-        p.Normalize()
+        ' An all-zero vector has no direction: nothing is written and the dialog stays open.
+        If p.Normalize() Is Nothing Then Exit Sub
         ' Every selected load gets the same direction, replacing any different directions they had
         ' before.
         For Each pl As TDBPointLoad In Wall.SelectedPointLoads
