@@ -47,7 +47,8 @@ Public Class frmWorkPath
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' multiselect counts ticked rows; above one, every ticked suffix goes to workPathList,
-        ' otherwise the first ticked row sets CurrentWorkPath.
+        ' otherwise the first ticked row, or the selected row while the check column is hidden,
+        ' sets CurrentWorkPath.
         If multiselect > 1 Then
             For Each row As DataGridViewRow In DataGridView1.Rows
                 If CBool(row.Cells(1).Value) Then
@@ -57,7 +58,7 @@ Public Class frmWorkPath
             Me.Close()
         Else
             For Each row As DataGridViewRow In DataGridView1.Rows
-                If CBool(row.Cells(1).Value) Then
+                If CBool(row.Cells(1).Value) OrElse (Not checkCol.Visible AndAlso row Is DataGridView1.CurrentRow) Then
                     model.CurrentWorkPath = row.Tag
                     Me.Close()
                     Exit Sub

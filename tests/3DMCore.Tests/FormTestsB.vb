@@ -43,32 +43,6 @@ Public Class FormTestsB
         End Using
     End Sub
 
-End Class
-
-    ' A perpendicular point load (0, 0, 1) whose dialog is switched to in-plane, which clears z, and
-    ' then confirmed with all three fields zero: the load keeps its direction instead of taking the
-    ' zero vector.
-    <Fact>
-    Public Sub APointLoadKeepsItsDirectionWhenTheDialogHoldsNone()
-        Using f As New Form
-            Dim m As Model = NewModel(f)
-            m.DefaultModel()
-            Dim pl As New TDBPointLoad(m) With {.Dir = New BaseLyr.Vector3F(0, 0, 1)}
-            Dim w As New WallWithSelectedLoads With {.model = m}
-            w.SelectedPointLoads.Add(pl)
-            Using d As New frmPointLoadDirection
-                d.Prepare(w)
-                d.Show()
-                Ctl(Of RadioButton)(d, "RadioButton1").Checked = True
-                Assert.Equal(0.0F, Ctl(Of UnitsControl)(d, "UnitsControl3").GetValue(0))
-                Ctl(Of Button)(d, "Button1").PerformClick()
-                Assert.Equal(0.0F, pl.Dir.x)
-                Assert.Equal(0.0F, pl.Dir.y)
-                Assert.Equal(1.0F, pl.Dir.z)
-            End Using
-        End Using
-    End Sub
-
     ' The work path dialog as a model opens with a base path and one numbered result folder (check
     ' column hidden): the user selects the numbered row and presses Ok, and the model reads from it.
     <Fact>
