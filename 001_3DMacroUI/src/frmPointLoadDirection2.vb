@@ -73,7 +73,8 @@ Public Class frmPointLoadDirection2
 
         Dim dir = New BaseLyr.Vector3F(UnitsControl1.GetValue(0), UnitsControl2.GetValue(0), UnitsControl3.GetValue(0))
         ' The fields hold only proportions: (0.5, 0, 0.5) becomes about (0.707, 0, 0.707).
-        dir.Normalize()
+        ' An all-zero vector has no direction: nothing is written and the dialog stays open.
+        If dir.Normalize() Is Nothing Then Exit Sub
 
         For Each pl As TDBPointLoad In Me.ploads
             pl.Dir.x = dir.x

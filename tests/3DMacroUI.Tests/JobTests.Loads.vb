@@ -22,6 +22,13 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub APointLoadKeepsItsDirectionWhenItsOrientationIsClearedToZero()
+        Dim f As Facts = Run("PointLoadDirection")
+        Assert.Equal("0 -1 0", f("before"))
+        Assert.Equal(f("before"), f("after"))
+    End Sub
+
+    <Fact>
     Public Sub TheWindSettingsKeepTheAltitudeAndTheUsersZoneAndRoughness()
         Dim f As Facts = Run("Wind")
         Assert.Equal("100", f("altitude0"))

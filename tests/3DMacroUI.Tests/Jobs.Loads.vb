@@ -85,6 +85,49 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The plan with one level (300 cm); the first wall picked and the wall view (its button); a
+    ''' point load pointing down on the wall, picked; the point loads' orientation window (the
+    ''' load's direction then, f("before")) with its three fields cleared to zero and OK (the load's
+    ''' direction then, f("after")); a direction typed and OK.
+    ''' </summary>
+    Public Shared Function PointLoadDirection(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim load As _3DMCore.TDBPointLoad = Nothing
+        Return Plan({300}, Sub(pb)
+                               pb.TerminaToolStripMenuItem.PerformClick()
+                               Click(pb.ExPictureBox1, New PointF(300, 0))
+                               pb.PassaAWall.PerformClick()
+                               ' The editor's click does not reach the point load tool's mode, so the load
+                               ' is put on the wall as that tool would (ModelDesigner.AddPointLoad).
+                               Dim wall As _3DMCore.Wall = pb.utility.WallSelected
+                               Dim pl As New _3DMCore.TDBPointLoad(wall, 300, 150, 300, 50, Nothing)
+                               pl.UpdateGlobal()
+                               wall.PointLoads.Add(pl)
+                               Click(pb.ExPictureBox1, New PointF(300, 150))
+                               load = ModelManagement.ModelSelector.GetListOfElementsSelected(Of _3DMCore.TDBPointLoad)().Single()
+                               f("before") = Direction(load)
+                               pb.CarichiPuntualiOrientamentoToolStripMenuItem.PerformClick()
+                           End Sub).Concat(
+               {New JobStep("frmPointLoadDirection2", Sub(w)
+                                                          Dim d As frmPointLoadDirection2 = CType(w, frmPointLoadDirection2)
+                                                          For Each u As _3DMCore.UnitsControl In {d.UnitsControl1, d.UnitsControl2, d.UnitsControl3}
+                                                              u.Assign(0)
+                                                          Next
+                                                          d.Button1.PerformClick()
+                                                          f("after") = Direction(load)
+                                                          ' A direction typed then (down, as it was) and OK.
+                                                          If Not d.IsDisposed Then
+                                                              d.UnitsControl2.Assign(-1)
+                                                              d.Button1.PerformClick()
+                                                          End If
+                                                      End Sub),
+                New JobStep("frmPlanBuilder2", Sub(w) CType(w, frmPlanBuilder2).TornaA3D.PerformClick())})
+    End Function
+
+    Private Shared Function Direction(ByVal pl As _3DMCore.TDBPointLoad) As String
+        Return String.Join(" ", pl.Dir.x, pl.Dir.y, pl.Dir.z)
+    End Function
+
+    ''' <summary>
     ''' Loads, wind: the window opened and the model's altitude read; wind switched on, a zone and a
     ''' roughness chosen, the window closed; opened again, the zone, roughness and altitude read.
     ''' </summary>
