@@ -176,6 +176,7 @@ Public Class ExPictureBox2
 
 
     Private Sub PictureBox1_MouseUp(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseUp
+        If utility Is Nothing Then Exit Sub
 
         Select Case utility.modeOfUseCurrent
 

@@ -57,6 +57,12 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub AButtonReleasedOnACanvasWithoutItsToolsDoesNothing()
+        Dim f As Facts = Run("BareCanvas")
+        Assert.Equal("True", f("released"))
+    End Sub
+
+    <Fact>
     Public Sub AMasonryMaterialAndALoadConditionAreEntered()
         Dim f As Facts = Run("MaterialsAndLoads")
         Assert.Equal("1", f("materials0"))

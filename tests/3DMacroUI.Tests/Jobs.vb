@@ -227,6 +227,20 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' A plan canvas not yet given the tools of an editor: the left button pressed on it and
+    ''' released.
+    ''' </summary>
+    Public Shared Function BareCanvas(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Return {New JobStep("MainForm", Sub(w)
+                                            Using pb As New ExPictureBox2
+                                                Raise(pb.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+                                                Raise(pb.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+                                            End Using
+                                            f("released") = "True"
+                                        End Sub)}
+    End Function
+
+    ''' <summary>
     ''' Materials and a load condition: in the masonry materials editor of the main window the first
     ''' material copied (the editor's copy button), the copy's compressive strength (fm_base) typed in
     ''' its details grid, OK; in the load conditions window a new condition "Neve" added.
