@@ -46,6 +46,7 @@ Public Class frmSetOpening2
         CheckBox1.Checked = (Opening.GetElevation = 0)
         UnitsControl2.Assign(Opening.GetH, True, 6)
         UnitsControl3.Assign(Opening.GetElevation, True, 6)
+        If Opening.Trace IsNot Nothing Then Tracelenght = Opening.Trace.Len
         applyTheme()
     End Sub
 
@@ -102,8 +103,7 @@ Public Class frmSetOpening2
 
     Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
         ' Centres the opening on the trace: x = (Tracelenght - B) / 2, e.g. a 5.0 trace and B =
-        ' 1.2 give x = 1.9. Tracelenght is assigned only by the Prepare overload that takes it, so
-        ' after Prepare(op) it is 0 here.
+        ' 1.2 give x = 1.9. Prepare(op) takes Tracelenght from the opening's trace.
         UnitsControl4.Assign((Tracelenght - UnitsControl1.GetValue(0)) / 2, True, 6)
     End Sub
 

@@ -63,6 +63,15 @@ Partial Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub TheCentreButtonOfAnOpeningBeingEditedCentresItOnItsTrace()
+        Dim f As Facts = Run("OpeningCentred")
+        ' Half of what the trace leaves beside the opening (about 600 and 100 cm here) on each side.
+        Assert.Equal((CSng(f("len")) - CSng(f("b"))) / 2, CSng(f("x")), 1)
+        Assert.Equal(f("x"), f("dist"))
+        Assert.Equal(CSng(f("dist")), CSng(f("rest")), 1)
+    End Sub
+
+    <Fact>
     Public Sub AMasonryMaterialAndALoadConditionAreEntered()
         Dim f As Facts = Run("MaterialsAndLoads")
         Assert.Equal("1", f("materials0"))

@@ -241,6 +241,45 @@ Partial Public Class Jobs
     End Function
 
     ''' <summary>
+    ''' The plan with one level (300 cm); an opening drawn with two clicks on the first wall (from
+    ''' 100 to 200 cm), selected and edited (the openings menu's edit item): in its window the centre
+    ''' button, the place it then gives (f("x")) beside the trace's length and the opening's width,
+    ''' OK; the opening's distances then from the start and from the end of its trace.
+    ''' </summary>
+    Public Shared Function OpeningCentred(ByVal f As Facts) As IEnumerable(Of JobStep)
+        Dim op As _3DMCore.TDBGeometryRegion = Nothing
+        Return Plan({300}, Sub(pb)
+                               pb.VicinoToolStripMenuItem.PerformClick()
+                               pb.PB_WB_AperturaMenuItem.PerformClick()
+                               Click(pb.ExPictureBox1, New PointF(100, 0))
+                               Click(pb.ExPictureBox1, New PointF(200, 0))
+                               For Each wall As _3DMCore.Wall In Main.model.Elements.Walls
+                                   For Each t As _3DMCore.Trace In wall.Traces
+                                       For Each r As _3DMCore.TDBGeometryRegion In t.Regions
+                                           If r.IsOpening() Then op = r
+                                       Next
+                                   Next
+                               Next
+                               ModelManagement.ModelSelector.ElementsSelected.Clear()
+                               ModelManagement.ModelSelector.ElementsSelected.Add(op)
+                               pb.ModificaToolStripMenuItem.PerformClick()
+                           End Sub).Concat(
+               {New JobStep("frmSetOpening2", Sub(w)
+                                                  Dim so As frmSetOpening2 = CType(w, frmSetOpening2)
+                                                  so.ToolStripButton2.PerformClick()
+                                                  f("x") = so.GetDist().ToString()
+                                                  f("len") = op.Trace.Len().ToString()
+                                                  f("b") = so.GetB().ToString()
+                                                  so.ToolStripButton1.PerformClick()
+                                              End Sub),
+                New JobStep("frmPlanBuilder2", Sub(w)
+                                                   f("dist") = op.GetDistance().ToString()
+                                                   f("rest") = (op.Trace.pt2.x - op.Points(1).x).ToString()
+                                                   CType(w, frmPlanBuilder2).TornaA3D.PerformClick()
+                                               End Sub)})
+    End Function
+
+    ''' <summary>
     ''' Materials and a load condition: in the masonry materials editor of the main window the first
     ''' material copied (the editor's copy button), the copy's compressive strength (fm_base) typed in
     ''' its details grid, OK; in the load conditions window a new condition "Neve" added.
