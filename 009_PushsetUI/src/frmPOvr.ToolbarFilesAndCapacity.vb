@@ -241,14 +241,15 @@ Partial Public Class frmPOvr
 
     Private Function AskToSave() As Boolean
         If model.ModelModified_NeedToSave Then
-            ' Cancel stops the open and No continues without saving. Any other answer continues
-            ' only if the model no longer needs saving.
+            ' Cancel stops the open and No continues without saving. Any other answer saves the
+            ' model and continues only if it no longer needs saving.
             Select Case CustomBoxMsgs("frmPOvr_save", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "3DMacro")
                 Case MsgBoxResult.Cancel
                     Return False
                 Case MsgBoxResult.No
                     Return True
                 Case Else
+                    model.UI.xSaveModel(Me, False, "")
             End Select
             If model.ModelModified_NeedToSave Then Return False Else Return True
         Else

@@ -365,9 +365,10 @@ Partial Public Class frmPOvr18
                     Return False
                 Case MsgBoxResult.No
                     Return True
-                ' Yes lands here. Opening goes ahead only if ModelModified_NeedToSave has been
-                ' cleared by the time the box returns; otherwise the open is abandoned.
+                ' Yes lands here and saves the model. Opening goes ahead only if the save cleared
+                ' ModelModified_NeedToSave; otherwise the open is abandoned.
                 Case Else
+                    Me.model.UI.xSaveModel(Me, False, "")
                     If Me.model.ModelModified_NeedToSave Then
                         Return False
                     Else

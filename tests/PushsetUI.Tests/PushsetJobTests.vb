@@ -132,6 +132,49 @@ Public Class PushsetJobTests
         frm.Dispose()
     End Sub
 
+    ' With changes not saved, opening a file asks to save them first: Yes saves the model to its
+    ' file and the open goes on to its file dialog, in the pushover window and in the vulnerability
+    ' one.
+    <Fact>
+    Public Sub YesToSavingBeforeOpeningAFileSavesTheModelAndTheOpenGoesOn()
+        Dim frm As frmPOvr18 = NewVulnerability()
+        Dim pov As New frmPOvr
+        pov.Prepare(frm.model, Nothing, Nothing, Nothing)
+        pov.Show()
+        Dim file As String = Path.Combine(BaseLyr.BaseMain.ApplicationDataFolder, "modello.tdm")
+        frm.model.ModelSource.SourceType = ModelSourceInfo.ModelSourceType.NativeFile
+        frm.model.ModelSource.SourcePath = Path.GetDirectoryName(file)
+        frm.model.ModelSource.FileName = "modello.tdm"
+        ' The 3D view the main program gives its model (the file takes a preview from it).
+        frm.model.UI.DXView = New DXModelView With {.model = frm.model}
+        Answer = DialogResult.Yes
+        Try
+            For Each w As Form In {pov, frm}
+                frm.model.ModelModified_NeedToSave = True
+                Dim opened As Boolean = False
+                Dim t As New Timer With {.Interval = 50}
+                AddHandler t.Tick, Sub()
+                                       Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.GetType().Assembly Is GetType(Form).Assembly)
+                                       If d Is Nothing Then Return
+                                       t.Stop()
+                                       opened = True
+                                       d.Close()
+                                   End Sub
+                t.Start()
+                Ctl(Of ToolStripMenuItem)(w, "ApriToolStripMenuItem").PerformClick()
+                t.Stop()
+                Assert.True(IO.File.Exists(file))
+                Assert.False(frm.model.ModelModified_NeedToSave)
+                Assert.True(opened)
+                IO.File.Delete(file)
+            Next
+        Finally
+            Answer = DialogResult.None
+        End Try
+        pov.Dispose()
+        frm.Dispose()
+    End Sub
+
     ' A model of the vulnerability program with one pushover analysis (force then displacement
     ' part, 10 and 5 steps) that has been run; its events are loaded on one step axis, the
     ' displacement ones after the force steps (as _3DOutFile reads them).

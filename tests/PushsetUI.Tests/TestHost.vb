@@ -3,10 +3,12 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ' Plays the user around the program: the town tables (res/geo) are not shipped, so a one-town
-' region file stands for them, and message boxes are closed (no answer given) and their text kept.
+' region file stands for them, and message boxes are closed (no answer given, unless Answer holds
+' one) and their text kept.
 Friend Module TestHost
 
     Friend Messages As New List(Of String)
+    Friend Answer As DialogResult = DialogResult.None
 
     Friend Sub Start()
         Dim data As String = Path.Combine(Path.GetTempPath(), "3dmdata" & Guid.NewGuid().ToString("N")) & "/"
@@ -19,7 +21,7 @@ Friend Module TestHost
                                     Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.GetType().Assembly Is GetType(ThemeManagementUI.ShowMessage).Assembly)
                                     If d Is Nothing Then Return
                                     Messages.Add(d.Controls.Find("TextLabel", True).Select(Function(c) c.Text).FirstOrDefault())
-                                    d.Close()
+                                    If Answer = DialogResult.None Then d.Close() Else d.DialogResult = Answer
                                 End Sub
         closer.Start()
     End Sub
