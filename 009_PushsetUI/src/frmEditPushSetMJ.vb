@@ -50,7 +50,7 @@ Public Class frmEditPushSetMJ
                     Me.DataGridView1.Item(1, i).Value = p.ID
                     Me.DataGridView1.Item(2, i).Value = p.GetDescription(False)
                     Me.DataGridView1.Item(3, i).Value = p.GetZ()
-                    Me.DataGridView1.Item(4, i).Value = 123
+                    Me.DataGridView1.Item(4, i).Value = If(p.IsInPushSet(au.PushSet), p.xMassCoefficient(au.PushSet), 1)
                     Me.DataGridView1.Item(0, i).Style.ForeColor = Color.Black
                     Me.DataGridView1.Item(1, i).Style.ForeColor = Color.Black
                     Me.DataGridView1.Item(2, i).Style.ForeColor = Color.Black

@@ -215,6 +215,29 @@ Public Class PushsetJobTests
         mini.Dispose()
     End Sub
 
+    ' The points window of a pushover shows the mass coefficient each point has in the push set,
+    ' and 1, what a point gets when ticked, for a point not in it.
+    <Fact>
+    Public Sub ThePointsOfAPushShowTheirOwnMassCoefficients()
+        Start()
+        Dim m As New Model(New Form)
+        Dim aus As AUStatic = RunPush(m)
+        Dim inSet As New AnalysisModelJoint(), outOfSet As New AnalysisModelJoint()
+        aus.ModelPoints.Add(inSet)
+        aus.ModelPoints.Add(outOfSet)
+        aus.PushSet = New PushSet(CType(m.PostProcessor, ModelPostProcessor))
+        aus.PushSet.ModelPoints = New ModelPointCollection
+        aus.PushSet.ModelPoints.Add(New ModelPoint With {.MJ = inSet, .MassCoefficient = 0.5F})
+        Dim frm As New frmEditPushSetMJ
+        frm.Prepare(m)
+        frm.Show()
+        Ctl(Of ListView)(frm, "ListView4").Items(0).Selected = True
+        Dim grid As DataGridView = Ctl(Of DataGridView)(frm, "DataGridView1")
+        Assert.Equal(0.5F, CSng(grid.Item(4, 0).Value))
+        Assert.Equal(1.0F, CSng(grid.Item(4, 1).Value))
+        frm.Dispose()
+    End Sub
+
     ' A weight typed in the weights window with a decimal comma is read as the number meant, and
     ' one written with a point (as the window shows weights) too, whatever the culture.
     <Fact>
