@@ -92,6 +92,25 @@ namespace BelleLio.Tests
             Assert.Equal("B", read.children[1].label);
         }
 
+        public class Wing
+        {
+            [SerializeList("children")] public Children children = new Children();
+            [SerializeList("notes")] public System.Collections.ArrayList notes = new System.Collections.ArrayList();
+        }
+
+        [Fact]
+        public void BinaryRoundTripKeepsAListClassOfItsOwnAndANonGenericList()
+        {
+            var wing = new Wing();
+            wing.children.Add(new Child { label = "A" });
+            wing.children.Add(new Child { label = "B" });
+            wing.notes.Add("west side");
+            var read = SerializeBinaryReader.ReadFromString<Wing>(SerializeBinaryWriter.WriteToString("wing", wing), "wing");
+            Assert.Equal(2, read.children.Count);
+            Assert.Equal("B", read.children[1].label);
+            Assert.Equal("west side", Assert.Single(read.notes));
+        }
+
         [Fact]
         public void FormulaEvaluatesWithFieldsAndReportsMissingOnes()
         {

@@ -461,7 +461,7 @@ namespace TeltaZo
             string rowName = (serializeListAttribute != null) ? serializeListAttribute.rowName : "row";
             list.Clear();
             Type implementedType = ReflectUti.GetImplementedType(list);
-            if (Serializer.IsAttribute(implementedType))
+            if (implementedType != null && Serializer.IsAttribute(implementedType))
             {
                 foreach (Node item in CurrentNode.Nodes)
                 {

@@ -574,9 +574,10 @@ namespace TeltaZo {
                 return;
             Type type = list.GetType();
 
-            // The element type comes from GetElementType for arrays and from the first generic
-            // argument otherwise.
-            if (Serializer.IsAttribute(!type.IsArray ? type.GetGenericArguments()[0] : type.GetElementType()))
+            // The element type comes from GetElementType for arrays and from the IList<T> the list
+            // implements otherwise; a list with none writes its items as objects.
+            Type itemType = !type.IsArray ? ReflectUti.GetImplementedType(list) : type.GetElementType();
+            if (itemType != null && Serializer.IsAttribute(itemType))
             {
                 foreach (object val in list)
                 {
