@@ -111,6 +111,45 @@ namespace BelleLio.Tests
             Assert.Equal("west side", Assert.Single(read.notes));
         }
 
+        // Run in a domain of its own, so that this domain loads the assembly only from its file.
+        static void SaveNamedTypes()
+        {
+            string path = (string)AppDomain.CurrentDomain.GetData("path");
+            var name = new System.Reflection.AssemblyName(Path.GetFileNameWithoutExtension(path));
+            var ab = AppDomain.CurrentDomain.DefineDynamicAssembly(name, System.Reflection.Emit.AssemblyBuilderAccess.Save, Path.GetDirectoryName(path));
+            var mb = ab.DefineDynamicModule(name.Name, Path.GetFileName(path));
+            var named = typeof(NameAttribute).GetConstructor(new[] { typeof(string) });
+            for (int i = 0; i < 3000; i++)
+            {
+                var tb = mb.DefineType(name.Name + ".Part" + i, System.Reflection.TypeAttributes.Public);
+                tb.SetCustomAttribute(new System.Reflection.Emit.CustomAttributeBuilder(named, new object[] { name.Name + "_part" + i }));
+                tb.CreateType();
+            }
+            ab.Save(Path.GetFileName(path));
+        }
+
+        [Fact]
+        public void TypeLookupsGoOnWhileAnotherThreadLoadsAnAssembly()
+        {
+            string path = Path.Combine(Path.GetTempPath(), "NamedParts" + Guid.NewGuid().ToString("N") + ".dll");
+            var domain = AppDomain.CreateDomain("save", null, AppDomain.CurrentDomain.SetupInformation);
+            domain.SetData("path", path);
+            domain.DoCallBack(SaveNamedTypes);
+            AppDomain.Unload(domain);
+
+            // the first lookup fills the registry; the assembly loaded next registers its types as it loads
+            Assert.Equal(typeof(string), "String".FindType());
+            string last = Path.GetFileNameWithoutExtension(path) + "_part2999";
+            var load = System.Threading.Tasks.Task.Run(() => System.Reflection.Assembly.LoadFrom(path));
+            while (!load.IsCompleted)
+            {
+                Assert.NotEmpty(ReflectUti.FindTypes("*"));
+                Assert.Equal(typeof(string), "String".FindType());
+            }
+            Assert.Equal(last, load.Result.GetType(Path.GetFileNameWithoutExtension(path) + ".Part2999").TypeName());
+            Assert.Equal(load.Result, last.FindType().Assembly);
+        }
+
         [Fact]
         public void FormulaEvaluatesWithFieldsAndReportsMissingOnes()
         {

@@ -143,20 +143,23 @@ namespace TeltaZo
 
         public static void RegisterAssembly(Assembly assembly)
         {
-            if (assembly == null ||
-                assembly.FullName.StartsWith("System.") ||
-                assembly.FullName.StartsWith("Microsoft.") ||
-                assembly.FullName.StartsWith("AppCodeImp.Business.") ||
-                registeredAssemblies.Contains(assembly.FullName) || assembly.GlobalAssemblyCache)
-                return;
-
-            if (!registeredAssemblies.Add(assembly.FullName))
-                return;
-
-            foreach (var fi in assembly.GetTypesSecure(false))
+            lock (namesByType)
             {
-                try { AddType(fi); }
-                catch { }
+                if (assembly == null ||
+                    assembly.FullName.StartsWith("System.") ||
+                    assembly.FullName.StartsWith("Microsoft.") ||
+                    assembly.FullName.StartsWith("AppCodeImp.Business.") ||
+                    registeredAssemblies.Contains(assembly.FullName) || assembly.GlobalAssemblyCache)
+                    return;
+
+                if (!registeredAssemblies.Add(assembly.FullName))
+                    return;
+
+                foreach (var fi in assembly.GetTypesSecure(false))
+                {
+                    try { AddType(fi); }
+                    catch { }
+                }
             }
         }
 
@@ -244,8 +247,11 @@ namespace TeltaZo
         {
             EnsureTypes(false);
 
-            if (namesByType.ContainsKey(type))
-                return namesByType[type];
+            lock (namesByType)
+            {
+                if (namesByType.ContainsKey(type))
+                    return namesByType[type];
+            }
 
             return type.Name;
         }
@@ -256,14 +262,17 @@ namespace TeltaZo
 
             EnsureTypes(false);
 
-            if (!typesByName.ContainsKey(name))
-                EnsureTypes(true);
+            lock (namesByType)
+            {
+                if (!typesByName.ContainsKey(name))
+                    EnsureTypes(true);
 
-            if (typesByName.ContainsKey(name))
+                if (typesByName.ContainsKey(name))
+                    return typesByName[name];
+
+                typesByName[name] = null;
                 return typesByName[name];
-
-            typesByName[name] = null;
-            return typesByName[name];
+            }
         }
 
         public static IEnumerable<Type> FindTypes(string search)
@@ -274,7 +283,11 @@ namespace TeltaZo
 
             EnsureTypes(false);
 
-            foreach (var ii in typesByName)
+            KeyValuePair<string, Type>[] all;
+            lock (namesByType)
+                all = typesByName.ToArray();
+
+            foreach (var ii in all)
             {
                 if (!Regex.IsMatch(ii.Key, search)) continue;
                 yield return ii.Value;
@@ -348,7 +361,11 @@ namespace TeltaZo
 
         public static IEnumerable<Type> GetDerived(this Type type)
         {
-            foreach (var ii in namesByType.Keys)
+            Type[] all;
+            lock (namesByType)
+                all = namesByType.Keys.ToArray();
+
+            foreach (var ii in all)
             {
                 if (!ii.IsSubclassOf(type))
                     continue;
