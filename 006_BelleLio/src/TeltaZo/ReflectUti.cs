@@ -82,7 +82,10 @@ namespace TeltaZo
 
             internal void LoadFromSearchPath(string path)
             {
-                var an = AssemblyName.GetAssemblyName(path);
+                AssemblyName an;
+                // a native library in the folder is no assembly: it is skipped, not the whole load
+                try { an = AssemblyName.GetAssemblyName(path); }
+                catch (BadImageFormatException) { return; }
                 Assembly assembly = AppDomain.CurrentDomain.Load(an);
 
                 this.assemblies.Add(assembly);
@@ -90,7 +93,10 @@ namespace TeltaZo
 
             internal void LoadFromBaseDirectory(string path)
             {
-                var an = AssemblyName.GetAssemblyName(path);
+                AssemblyName an;
+                // a native library in the folder is no assembly: it is skipped, not the whole load
+                try { an = AssemblyName.GetAssemblyName(path); }
+                catch (BadImageFormatException) { return; }
                 Assembly assembly = AppDomain.CurrentDomain.Load(an);
 
                 this.assemblies.Add(assembly);
