@@ -82,7 +82,7 @@ namespace BelleLio.Tests
         }
 
         [Fact]
-        public void XmlRoundTripKeepsAListClassOfItsOwn()
+        public void XmlRoundTripKeepsAListClassOfItsOwnAndReadsPastANonGenericList()
         {
             var wall = new Wall();
             wall.children.Add(new Child { label = "A" });
@@ -90,6 +90,11 @@ namespace BelleLio.Tests
             var read = SerializeXmlReader.ReadFromString<Wall>(SerializeXmlWriter.WriteToString("wall", wall), "wall");
             Assert.Equal(2, read.children.Count);
             Assert.Equal("B", read.children[1].label);
+            // a non-generic list beside a list no longer stops the read of the object
+            var wing = new Wing();
+            wing.children.Add(new Child { label = "C" });
+            wing.notes.Add("west side");
+            Assert.Equal("C", Assert.Single(SerializeXmlReader.ReadFromString<Wing>(SerializeXmlWriter.WriteToString("wing", wing), "wing").children).label);
         }
 
         public class Wing

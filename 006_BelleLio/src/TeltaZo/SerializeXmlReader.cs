@@ -585,7 +585,7 @@ namespace TeltaZo
             XmlNode saved = current;
             list.Clear();
             Type type = ReflectUti.GetImplementedType(list);
-            if (Serializer.IsAttribute(type))
+            if (type != null && Serializer.IsAttribute(type))
             {
                 foreach (XmlNode node in current.ChildNodes)
                 {
