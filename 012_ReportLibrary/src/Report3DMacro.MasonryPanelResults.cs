@@ -267,13 +267,12 @@ namespace ReportLibrary
                                     rate.GetLenghtFlex(panel, ref xiCompression, ref xiTension, side);
                                     contactArea = contactLenght * panel.GetThickness();
                                     float edgeArea = edgeLength * panel.GetThickness();
-                                    // Sliding strength is (c + μ·N/A_edge)·A_contact. normalSum is
-                                    // the sum so far over this edge, so with several interfaces
-                                    // each row uses only the interfaces already visited. For
+                                    // Sliding strength is (c + μ·N/A_edge)·A_contact, with this
+                                    // interface's own N over its own edge area. For
                                     // example, c=0.1, μ=0.4, N=50, A_edge=100, A_contact=80 gives
                                     // (0.1+0.2)·80=24. A zero edge length makes edgeArea zero and
                                     // the division gives infinity or NaN.
-                                    slidingStrength = (((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.sliding_c + ((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.sliding_mu * normalSum / edgeArea) * contactArea;
+                                    slidingStrength = (((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.sliding_c + ((MasonryWallTemplate)(object)panel.Format).MasonryMaterial.sliding_mu * n / edgeArea) * contactArea;
                                     // With more than one interface on the edge, one row is written
                                     // for each interface, and its label is marked with "*" and the
                                     // interface's own node ids. A summary row for the whole edge
