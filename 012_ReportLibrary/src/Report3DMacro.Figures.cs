@@ -179,11 +179,12 @@ namespace ReportLibrary
                                                     SetRow(ref t, ref cells, ref col, OOPStressChecker.fd * OOPStressChecker.PhiLong * OOPStressChecker.PhiTransv, Halign: Alignment.Center);
                                                     SetRow(ref t, ref cells, ref col, OOPStressChecker.p, Halign: Alignment.Center);
 
-                                                    // When this condition holds, the row is marked "EX"
-                                                    // and the result enum is ignored. Any enum value not
+                                                    // With IgnoreLimit set, a checker with either phi
+                                                    // invalid is marked "EX" and the result enum is
+                                                    // ignored. Any enum value not
                                                     // listed in the switch adds no cell, which shifts
                                                     // the safety factor into the result column.
-                                                    if (OOPStressChecker.aus.IgnoreLimit && !OOPStressChecker.ValidPhiLong || !OOPStressChecker.ValidPhiTranv)
+                                                    if (OOPStressChecker.aus.IgnoreLimit && (!OOPStressChecker.ValidPhiLong || !OOPStressChecker.ValidPhiTranv))
                                                         SetRow(ref t, ref cells, ref col, "EX");
                                                     else
                                                         switch (OOPStressChecker.Result.Result)

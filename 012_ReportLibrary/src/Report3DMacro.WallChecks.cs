@@ -346,11 +346,12 @@ namespace ReportLibrary
                                                     // gives 1.44.
                                                     SetRow(ref tabOOP2A, ref cells, ref col, u.fd * u.PhiLong * u.PhiTransv, 1, 1, 2);
                                                     SetRow(ref tabOOP2A, ref cells, ref col, u.p, 1, 1, 2);
-                                                    // "EX" marks an excluded check. Otherwise the stored
-                                                    // result maps to OK, NO, NF or EX. Any other enum
+                                                    // "EX" marks a check with either phi invalid under
+                                                    // IgnoreLimit. Otherwise the stored result maps to
+                                                    // OK, NO, NF or EX. Any other enum
                                                     // value writes no cell, which shifts the columns
                                                     // that follow.
-                                                    if (u.aus.IgnoreLimit && !u.ValidPhiLong || !u.ValidPhiTranv)
+                                                    if (u.aus.IgnoreLimit && (!u.ValidPhiLong || !u.ValidPhiTranv))
                                                         SetRow(ref tabOOP2A, ref cells, ref col, "EX");
                                                     else
                                                         switch (u.Result.Result)
