@@ -721,7 +721,10 @@ namespace ReportLibrary
                                 SetRow(ref SLE, ref cells, ref col, i.IdCombinazione, iSup, 1);
                                 SetRow(ref SLE, ref cells, ref col, i.Nsd, iSup, 1);
                                 SetRow(ref SLE, ref cells, ref col, i.A, iSup, 1);
-                                SetRow(ref SLE, ref cells, ref col, i.p, iSup, 1);
+                                // The undrained checks keep the contact pressure N / (B L) in
+                                // q and leave p unset, so p is shown from q, as in the
+                                // consolidation table.
+                                SetRow(ref SLE, ref cells, ref col, i.q, iSup, 1);
                                 SetRow(ref SLE, ref cells, ref col, i.Posizione, iSup, 1);
                                 SetRow(ref SLE, ref cells, ref col, i.Dz[j]);
                                 if (_ModelGeo.CalcoloCedCND != ModelGeo.CalcoloCedCNDEnum.SkemptonBjerrum)

@@ -207,6 +207,38 @@ namespace ReportLibrary.Tests
             }
         }
 
+        // An undrained settlement check (consolidation by Padfield-Sharrock) of one foundation on
+        // two layers, as ModelGeo leaves it: the contact pressure N / (B L) is kept in q, p is
+        // set by the drained check only. The fine-grained soil tables of the geotechnical output
+        // (<$Tables:OutputGeo$>), the immediate and the consolidation one, both show it as p.
+        [Fact]
+        public void UndrainedSettlementTablesShowTheContactPressure()
+        {
+            using (var f = new Form())
+            {
+                Model m = null;
+                Answering(() => m = SmallModel(f));
+                var geo = new _3DMGeoCore.ModelGeo(m, false) { CalcoloCedCND = _3DMGeoCore.ModelGeo.CalcoloCedCNDEnum.PadfieldSharrock, HasReportCND_SLE = true };
+                float[] two(float a, float b) => new[] { a, b };
+                geo.ReportsSLE.Add(new _3DMGeoCore.ReportSLE("", m, geo)
+                {
+                    NomeFondazione = "Plinto 1", IdCombinazione = "SLE 1", CD = false, IsNotError = true,
+                    Nsd = 600, A = 6, q = 100, W = 2, Wc = 1.5f,
+                    Dz = two(1, 2), E = two(5000, 8000), Iz = two(0.8f, 0.4f), R0 = two(1, 1), Rc = two(0.9f, 0.9f),
+                    W_strato = two(1.2f, 0.8f), W0_strato = two(1.2f, 0.8f), Wc_strato = two(0.9f, 0.6f)
+                });
+                Type report = typeof(frmTab2).Assembly.GetType("ReportLibrary.Report3DMacro");
+                string template = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "res", "report2", "it", "input.docx");
+                object r = Activator.CreateInstance(report, m, template, new Dictionary<string, object>(), new List<ReportTableEnum> { ReportTableEnum.CedGranaFine, ReportTableEnum.CedGranaFineCons }, false, null, -1, false);
+                report.GetField("_ModelGeo", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(r, geo);
+                var tables = ((IEnumerable<ReportBase.Table>)Call(r, "TablesOutputGeo")).ToList();
+                Assert.Equal(2, tables.Count);
+                string[] p = tables.Select(t => t.rows.Select(row => row.cells.Select(c => c.text).ToArray()).First(row => row[0] == "Plinto 1")[4]).ToArray();
+                Assert.Matches("[1-9]", p[0]);
+                Assert.Equal(p[1], p[0]);
+            }
+        }
+
         [Fact]
         public void ReportFolderThatCannotBeWrittenIsReportedAndNothingIsWritten()
         {
