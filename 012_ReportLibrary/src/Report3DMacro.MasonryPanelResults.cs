@@ -210,12 +210,14 @@ namespace ReportLibrary
                                 // count is reset here and counted again in the second pass.
                                 // Nothing below reads it.
                                 count = 0;
+                                InterfaceEdge edgeInterface = null;
                                 foreach (InterfaceEdge interf in panel.Interfaces)
                                 {
                                     if (!interf.IsIncludedInEdge(panel.ComputationalNode[i], panel.ComputationalNode[next]))
                                     {
                                         continue;
                                     }
+                                    edgeInterface = interf;
                                     // The response is looked up by the wall's ModelIndex and the
                                     // interface's WallIndex. Both indices must match the layout of
                                     // the response arrays, or the wrong interface response is
@@ -343,16 +345,15 @@ namespace ReportLibrary
                                 {
                                     this.SetRow(ref result2, ref cells, ref col, contactArea, 1, 1, 2);
                                     this.SetRow(ref result2, ref cells, ref col, slidingStrength, 1, 1, 2);
-                                    // Elongation is read from the panel's first interface, not
-                                    // from the interface matched to this edge. Rows on different
-                                    // edges of one panel therefore show the same value.
-                                    if (panel.Interfaces[0].Interf.SpringSliding0.Count > 0)
+                                    // Elongation is read from the interface matched to this
+                                    // edge.
+                                    if (edgeInterface.Interf.SpringSliding0.Count > 0)
                                     {
-                                        totalElongation += panel.Interfaces[0].Interf.SpringSliding0[0].CurrentElongation();
+                                        totalElongation += edgeInterface.Interf.SpringSliding0[0].CurrentElongation();
                                     }
-                                    if (panel.Interfaces[0].Interf.SpringSliding1.Count > 0)
+                                    if (edgeInterface.Interf.SpringSliding1.Count > 0)
                                     {
-                                        totalElongation += panel.Interfaces[0].Interf.SpringSliding1[0].CurrentElongation();
+                                        totalElongation += edgeInterface.Interf.SpringSliding1[0].CurrentElongation();
                                     }
                                     this.SetRow(ref result2, ref cells, ref col, totalElongation, 1, 1, 2);
                                 }
