@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports _3DMCore
 
-Public Class FormTestsB
+Public Class DialogTests
 
     ' The designer's controls of a form, as the user reaches them.
     Private Function Ctl(Of T)(f As Form, name As String) As T
